@@ -1,0 +1,516 @@
+Public Class DORVOLIO_AR_IN_ARS_2
+    Inherits CrystalDecisions.CrystalReports.Engine.ReportClass
+
+    Public Overrides Property ResourceName() As String
+        Get
+            Return "DORVOLIO_AR_IN_ARS_2.rpt"
+        End Get
+        Set(ByVal value As String)
+            'Do nothing
+        End Set
+    End Property
+
+    Public Overrides Property NewGenerator() As Boolean
+        Get
+            Return true
+        End Get
+        Set(ByVal value As Boolean)
+            'Do nothing
+        End Set
+    End Property
+
+    Public Overrides Property FullResourceName() As String
+        Get
+            Return "DORVOLIO.DORVOLIO_AR_IN_ARS_2.rpt"
+        End Get
+        Set(ByVal value As String)
+            'Do nothing
+        End Set
+    End Property
+
+    '''<summary>
+    '''Section H_NONE
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property H_NONE() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(0)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section H_LOGO_1
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property H_LOGO_1() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(1)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section H_LOGO_2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property H_LOGO_2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(2)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section H_SPACE_1
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property H_SPACE_1() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(3)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section H_TYPE_1
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property H_TYPE_1() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(4)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section ReportHeaderSection1
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property ReportHeaderSection1() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(5)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section REP_NAME
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property REP_NAME() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(6)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section H_TYPE_2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property H_TYPE_2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(7)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section H_SPACE_2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property H_SPACE_2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(8)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section PageHeaderSection2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property PageHeaderSection2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(9)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section Section2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Section2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(10)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section Section3
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Section3() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(11)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section DetailSection2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property DetailSection2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(12)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section Section4
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Section4() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(13)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section ReportFooterSection8
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property ReportFooterSection8() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(14)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section SIGN_5
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property SIGN_5() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(15)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section EMP_5
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property EMP_5() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(16)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section SIGN_4
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property SIGN_4() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(17)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section EMP_4
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property EMP_4() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(18)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section SIGN_3
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property SIGN_3() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(19)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section EMP_3
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property EMP_3() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(20)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section SIGN_2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property SIGN_2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(21)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section EMP_2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property EMP_2() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(22)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section SIGN_1
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property SIGN_1() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(23)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section EMP_1
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property EMP_1() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(24)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Section Section5
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Section5() As CrystalDecisions.CrystalReports.Engine.Section
+        Get
+            Return Me.ReportDefinition.Sections(25)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P1
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P1() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(0)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P2
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P2() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(1)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P3
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P3() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(2)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P4
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P4() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(3)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P5
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P5() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(4)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P6
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P6() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(5)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P7
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P7() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(6)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P8
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P8() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(7)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P9
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P9() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(8)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P10
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P10() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(9)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P11
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P11() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(10)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P12
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P12() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(11)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P13
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P13() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(12)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P14
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P14() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(13)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P15
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P15() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(14)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P16
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P16() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(15)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P17
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P17() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(16)
+        End Get
+    End Property
+
+    '''<summary>
+    '''Parameter field P18
+    '''</summary>
+    <Global.System.ComponentModel.DesignerSerializationVisibilityAttribute(Global.System.ComponentModel.DesignerSerializationVisibility.Hidden), _
+     Global.System.ComponentModel.Browsable(False)> _
+    Public ReadOnly Property Parameter_P18() As CrystalDecisions.Shared.IParameterField
+        Get
+            Return Me.DataDefinition.ParameterFields(17)
+        End Get
+    End Property
+
+
+End Class

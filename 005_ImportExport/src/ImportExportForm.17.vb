@@ -1,0 +1,303 @@
+Imports MySql.Data.MySqlClient
+Imports CustomClass
+
+Partial Public Class ImportExportForm
+    Inherits Form
+
+    Sub ImportArCashEntries()
+        Dim isCancelled As Boolean
+        Dim importRow As ImportContext12.ImportRow = Nothing
+        Try
+            Dim obj As New ImportContext12()
+            obj.Owner = Me
+            ' The result tables are used by position from 0 to 11. The procedure must keep
+            ' returning them in this order, or every key and lookup here points at the wrong
+            ' table.
+            obj.Database = GetProcedure("DORVOLIO_PRO_IMP_EXP_1", "P1", FormName.ToString())
+            With obj.Database
+                ' The two-column key on Tables(0) lets Rows.Find look up an entry by its id plus
+                ' the status "Open". The Find calls in the loop rely on this key shape.
+                .Tables(0).PrimaryKey = {.Tables(0).Columns(0), .Tables(0).Columns(1)}
+                .Tables(1).PrimaryKey = {.Tables(1).Columns(0)}
+                .Tables(2).PrimaryKey = {.Tables(2).Columns(0)}
+                .Tables(3).PrimaryKey = {.Tables(3).Columns(0)}
+                .Tables(4).PrimaryKey = {.Tables(4).Columns(0)}
+                .Tables(5).PrimaryKey = {.Tables(5).Columns(0)}
+                .Tables(6).PrimaryKey = {.Tables(6).Columns(0), .Tables(6).Columns(1)}
+                .Tables(7).PrimaryKey = {.Tables(7).Columns(0)}
+                .Tables(9).PrimaryKey = {.Tables(9).Columns(0)}
+                .Tables(10).PrimaryKey = {.Tables(10).Columns(0)}
+                .Tables(11).PrimaryKey = {.Tables(11).Columns(0)}
+            End With
+            ' The import works on copies of the loaded tables. Row states set here do not touch
+            ' _dataSet, and the copies are what the adapters save.
+            obj.InvoiceTable = _dataSet.Tables(0).Copy()
+            obj.FundTable = _dataSet.Tables(1).Copy()
+            obj.AuxiliaryTable = ExcelToDatatable(FilePath, "SHEET1")
+            obj.LineSourceTable = ExcelToDatatable(FilePath, "SHEET2")
+
+            obj.CurrencyRow = Nothing
+            obj.QuantityDecimals = 5
+            Dim Price As Integer = 6
+            obj.BaseAmountDecimals = 2.0
+            obj.PriceDecimals = 6
+            obj.LocalAmountDecimals = 2.0
+            obj.ExchangeRateDecimals = 6
+
+            ' With no row in Tables(8), the defaults stay in force: 5 quantity decimals and 2
+            ' amount decimals. Only the first row is read.
+            If obj.Database.Tables(8).Rows.Count > 0 Then
+                obj.QuantityDecimals = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_qty")
+                Price = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_price")
+                obj.BaseAmountDecimals = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_amt")
+            End If
+
+            ' ImportInvoice runs for every Sheet1 row before any check, so the checks below see
+            ' whatever it has filled in.
+            obj.AuxiliaryTable.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf obj.ImportInvoice)
+
+            If isCancelled Then
+                EndProcess()
+                Exit Sub
+            End If
+
+            Dim DxExitOrder As DataRow
+
+            '#################################### Check Data ####################################
+
+            ' Check Entry No
+            DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
+                Where(AddressOf obj.IsEntryNew).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                ' Each check stops the whole import at the first failing row, so one run reports
+                ' one error. The record number adds 2: one for the zero-based index and one for
+                ' the header row. For example, index 0 is shown as record 2. The column number
+                ' adds 1 for the same reason. A missing column shows as 0.
+                MsgBox("The entry no: '" & NullOK(DxExitOrder.Item("Entry No")) & "' is already posted or deleted." & vbNewLine &
+                       "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Entry No") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Item Type
+            obj.ExcludedTypes = {"General Item Sale", "Apply to GL Account"}
+            DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
+               Where(AddressOf obj.IsTypeAllowed).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The type: '" & NullOK(DxExitOrder.Item("Type")) & "' is not found." & vbNewLine &
+                       "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Type") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Customer
+            DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
+                Where(AddressOf obj.IsCustomerMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The customer id: '" & NullOK(DxExitOrder.Item("Customer ID")) & "' is not found." & vbNewLine &
+                       "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Customer ID") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Employee
+            DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
+               Where(AddressOf obj.IsEmployeeMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The employee id: '" & NullOK(DxExitOrder.Item("Employee ID")) & "' is not found." & vbNewLine &
+                       "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Employee ID") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Price Code
+            DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
+               Where(AddressOf obj.IsPriceCodeMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The price code: '" & NullOK(DxExitOrder.Item("Price Code")) & "' is not found." & vbNewLine &
+                       "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Price Code") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Class
+            DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
+              Where(AddressOf obj.IsClassMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                ' Only the first row flagged by IsClassMissing is tested. If SysClass returns
+                ' False for its class id, the check passes without looking at later rows. The same
+                ' applies to the Sheet2 class check.
+                If SysClass(NullOK(DxExitOrder.Item("Class ID"))) Then
+                    MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine &
+                           "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
+                           "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                    EndProcess()
+                    Exit Sub
+                End If
+            End If
+
+            ' Check Term
+            DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            Where(AddressOf obj.IsTermMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The term: '" & NullOK(DxExitOrder.Item("Term")) & "' is not found in Sheet1." & vbNewLine &
+                       "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Term") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Location
+            DxExitOrder = obj.LineSourceTable.Rows.Cast(Of DataRow)().
+             Where(AddressOf obj.IsLocationMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The location id: '" & NullOK(DxExitOrder.Item("Location ID")) & "' is not found in Sheet2." & vbNewLine &
+                       "- Column Number : " & CStr(obj.LineSourceTable.Columns.IndexOf("Location ID") + 1) & vbNewLine &
+                       "- Record Number : " & CStr(obj.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Class
+            DxExitOrder = obj.LineSourceTable.Rows.Cast(Of DataRow)().
+             Where(AddressOf obj.IsClassMissing2).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                If SysClass(NullOK(DxExitOrder.Item("Class ID"))) Then
+                    MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine &
+                           "- Column Number: " & CStr(obj.LineSourceTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
+                           "- Record Number: " & CStr(obj.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                    EndProcess()
+                    Exit Sub
+                End If
+            End If
+
+            ' Check Account
+            DxExitOrder = obj.LineSourceTable.Rows.Cast(Of DataRow)().
+                Where(AddressOf obj.IsAccountMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The account id: '" & NullOK(DxExitOrder.Item("Account ID")) & "' is not found in Sheet2." & vbNewLine &
+                       "- Column Number : " & CStr(obj.LineSourceTable.Columns.IndexOf("Account ID") + 1) & vbNewLine &
+                       "- Record Number : " & CStr(obj.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+
+            ' Check Item
+            DxExitOrder = obj.LineSourceTable.Rows.Cast(Of DataRow)().
+                       Where(AddressOf obj.IsItemMissing).Select(Function(x) x).FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The item id: '" & NullOK(DxExitOrder.Item("Item ID")) & "' is not found in Sheet2." & vbNewLine &
+                       "- Column Number : " & CStr(obj.LineSourceTable.Columns.IndexOf("Item ID") + 1) & vbNewLine &
+                       "- Record Number : " & CStr(obj.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+            ' Check UOM
+            DxExitOrder = obj.LineSourceTable.Rows.Cast(Of DataRow)().
+                        Where(AddressOf obj.IsItemUomMissing).Select(Function(x) x).Distinct().FirstOrDefault()
+
+            If Not IsNothing(DxExitOrder) Then
+                MsgBox("The uom id: '" & NullOK(DxExitOrder.Item("Uom ID")) & "' is not found in Sheet2." & vbNewLine &
+                       "- Column Number : " & CStr(obj.LineSourceTable.Columns.IndexOf("Uom ID") + 1) & vbNewLine &
+                       "- Record Number : " & CStr(obj.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
+            End If
+            '#################################### ########## ####################################
+
+            obj.RecordCount = obj.InvoiceTable.Rows.Count()
+            ' The counter starts at 1 and rises once per row, so the progress display runs from 1
+            ' to RecordCount + 1.
+            obj.ImportedCount = 1
+            BeginInvoke(New UiCallback(AddressOf obj.ResetProgress))
+            ' AcceptChanges marks every row Unchanged first, because DataRow.SetAdded and
+            ' SetModified below throw unless the row is Unchanged.
+            obj.InvoiceTable.AcceptChanges()
+
+            Dim o As Integer = 0
+            Dim a1 As New List(Of Object)
+            For Each Row As DataRow In obj.InvoiceTable.Rows
+                ' Each ImportRow is built from the previous one. The first is built from Nothing.
+                importRow = New ImportContext12.ImportRow(importRow)
+                importRow.VariableRow = Row
+                importRow.Importer = obj
+
+                BeginInvoke(New UiCallback(AddressOf importRow.AdvanceProgress))
+                obj.ImportedCount += 1
+
+                ' In update mode, an entry with no open header is added and an existing open one
+                ' is overwritten. Either way its id goes to a1, so its stored lines are replaced.
+                If UpdateModeRadio.Checked Then
+                    If IsNothing(obj.Database.Tables(0).Rows.Find({Row("var_id"), "Open"})) Then
+                        Row.SetAdded()
+                        o += 1
+                    Else
+                        Row.SetModified()
+                    End If
+                    a1.Add(Row("var_id"))
+                Else
+                    If IsNothing(obj.Database.Tables(0).Rows.Find({Row("var_id"), "Open"})) Then
+                        Row.SetAdded()
+                        a1.Add(Row("var_id"))
+                        o += 1
+                    Else
+                        obj.FundTable.Rows.Cast(Of DataRow).Where(AddressOf importRow.IsSameVariableId).ToList.ForEach(AddressOf importRow.RemoveRow)
+                    End If
+
+                End If
+
+                Threading.Thread.Sleep(1)
+            Next
+
+            ' The progress counters are reset for the second pass, which goes over the lines.
+            obj.RecordCount = obj.FundTable.Rows.Count()
+            obj.ImportedCount = 1
+            BeginInvoke(New UiCallback(AddressOf obj.ResetProgressBar))
+            ' AcceptChanges clears the row states left from loading and from the header pass, so
+            ' the lines start from Unchanged before AddImportedRow.
+            obj.FundTable.AcceptChanges()
+            obj.FundTable.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf obj.AddImportedRow)
+
+            IsUpdateDatabase = True
+            Dim cb As MySqlCommandBuilder
+            ' The builder must exist on the adapter before Update. Update takes its INSERT and
+            ' UPDATE commands from it, even though cb is never read.
+            cb = New MySqlCommandBuilder(_dataAdapters(0))
+            _dataAdapters(0).Update(obj.InvoiceTable)
+
+            ' Stored lines are deleted for every id in a1 after the headers are saved and before
+            ' the lines are written. This keeps rewritten entries from keeping their old lines
+            ' next to the new ones.
+            DeleteTable("dorvolio_ar_cn_det", "var_id", "IN", a1.ToArray)
+
+            cb = New MySqlCommandBuilder(_dataAdapters(1))
+            ' Lines are saved only after their headers and after the old lines are deleted.
+            _dataAdapters(1).Update(obj.FundTable)
+            BeginInvoke(New UiCallback(AddressOf obj.ShowFinalProgress))
+            CloseForm("import")
+
+        Catch ex As Exception
+            ' Any failure, whether in Excel reading, the checks or a database update, ends the
+            ' process and shows only the exception message.
+            EndProcess()
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,62 @@
+Partial Class AP_DN
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents M_NEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_DELETE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_IMP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_EXP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_CLOSE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_VIEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_PRINT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_T As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_Id As System.Windows.Forms.Label
+    Friend WithEvents T_ID As System.Windows.Forms.TextBox
+    Friend WithEvents C_TYPE As System.Windows.Forms.ComboBox
+    Friend WithEvents L_VenId As System.Windows.Forms.Label
+    Friend WithEvents T_VEN As System.Windows.Forms.TextBox
+    Friend WithEvents L_TransType As System.Windows.Forms.Label
+    Friend WithEvents L_ClaId As System.Windows.Forms.Label
+    Friend WithEvents T_CLA As System.Windows.Forms.TextBox
+    Friend WithEvents T_CLA_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents B_CLA As System.Windows.Forms.Button
+    Friend WithEvents T_VEN_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents B_VEN As System.Windows.Forms.Button
+    Friend WithEvents B_ID As System.Windows.Forms.Button
+    Friend WithEvents B_L As System.Windows.Forms.Button
+    Friend WithEvents B_F As System.Windows.Forms.Button
+    Friend WithEvents B_P As System.Windows.Forms.Button
+    Friend WithEvents L_Reference As System.Windows.Forms.Label
+    Friend WithEvents T_REF As System.Windows.Forms.TextBox
+    Friend WithEvents L_PayTerm As System.Windows.Forms.Label
+    Friend WithEvents D_DATE As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_TransDate As System.Windows.Forms.Label
+    Friend WithEvents L_DueDate As System.Windows.Forms.Label
+    Friend WithEvents D_DUE As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_Rem As System.Windows.Forms.Label
+    Friend WithEvents T_REM As System.Windows.Forms.TextBox
+    Friend WithEvents L_STATUS As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents L_DISC As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents B_PAID As System.Windows.Forms.Button
+    Friend WithEvents B_DISC As System.Windows.Forms.Button
+    Public WithEvents MAIN As System.Windows.Forms.MenuStrip
+    Public WithEvents B_N As System.Windows.Forms.Button
+    Friend WithEvents L_PMT As System.Windows.Forms.Label
+    Friend WithEvents M_SAVE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ATTACH As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DGV As CustomClass.CustomDataGridView
+    Friend WithEvents M_PUR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_VAT As System.Windows.Forms.Label
+    Friend WithEvents L_WHT As System.Windows.Forms.Label
+    Friend WithEvents B_WHT As System.Windows.Forms.Button
+
+End Class

@@ -1,0 +1,985 @@
+Partial Class AP_PR
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AP_PR))
+        Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle7 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.MAIN = New System.Windows.Forms.MenuStrip()
+        Me.M_NEW = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_SAVE = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_DELETE = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_PRINT = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_COPY = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_COPY_1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_COPY_2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_MARK = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_ATTACH = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_IMP = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_EXP = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_TST = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_T1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_T2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_CLOSE = New System.Windows.Forms.ToolStripMenuItem()
+        Me.L_Id = New System.Windows.Forms.Label()
+        Me.T_ID = New System.Windows.Forms.TextBox()
+        Me.C_TYPE = New System.Windows.Forms.ComboBox()
+        Me.L_EMP = New System.Windows.Forms.Label()
+        Me.T_EMP = New System.Windows.Forms.TextBox()
+        Me.L_TransType = New System.Windows.Forms.Label()
+        Me.L_ClaId = New System.Windows.Forms.Label()
+        Me.T_CLA = New System.Windows.Forms.TextBox()
+        Me.T_CLA_NAME = New System.Windows.Forms.TextBox()
+        Me.B_CLA = New System.Windows.Forms.Button()
+        Me.T_EMP_NAME = New System.Windows.Forms.TextBox()
+        Me.B_EMP = New System.Windows.Forms.Button()
+        Me.B_ID = New System.Windows.Forms.Button()
+        Me.B_N = New System.Windows.Forms.Button()
+        Me.B_L = New System.Windows.Forms.Button()
+        Me.B_F = New System.Windows.Forms.Button()
+        Me.B_P = New System.Windows.Forms.Button()
+        Me.L_Reference = New System.Windows.Forms.Label()
+        Me.T_REF = New System.Windows.Forms.TextBox()
+        Me.D_DATE = New System.Windows.Forms.DateTimePicker()
+        Me.L_TransDate = New System.Windows.Forms.Label()
+        Me.L_Rem = New System.Windows.Forms.Label()
+        Me.T_REM = New System.Windows.Forms.TextBox()
+        Me.L_STATUS = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.L_DISC = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.B_DISC = New System.Windows.Forms.Button()
+        Me.L_STATUS_PMT = New System.Windows.Forms.Label()
+        Me.L_VAT = New System.Windows.Forms.Label()
+        Me.L_WHT = New System.Windows.Forms.Label()
+        Me.B_WHT = New System.Windows.Forms.Button()
+        Me.B_VAT = New System.Windows.Forms.Button()
+        Me.DGV = New CustomClass.CustomDataGridView()
+        Me.T_TOTAL = New CustomClass.CustomTextBox()
+        Me.T_TOTAL_FUN = New CustomClass.CustomTextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.T_SUB = New CustomClass.CustomTextBox()
+        Me.T_DISC = New CustomClass.CustomTextBox()
+        Me.T_VAT = New CustomClass.CustomTextBox()
+        Me.T_WHT = New CustomClass.CustomTextBox()
+        Me.T_PAID = New CustomClass.CustomTextBox()
+        Me.T_BAL = New CustomClass.CustomTextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.GB1 = New System.Windows.Forms.GroupBox()
+        Me.T_QOH_ALL = New System.Windows.Forms.Label()
+        Me.T_QOH = New System.Windows.Forms.Label()
+        Me.L_QTY = New System.Windows.Forms.Label()
+        Me.T_LOC_ALL = New System.Windows.Forms.Label()
+        Me.T_LOC = New System.Windows.Forms.Label()
+        Me.B_RATE = New System.Windows.Forms.Button()
+        Me.L_RATE = New System.Windows.Forms.Label()
+        Me.MAIN.SuspendLayout()
+        CType(Me.DGV, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GB1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'MAIN
+        '
+        Me.MAIN.AllowMerge = False
+        Me.MAIN.BackColor = System.Drawing.SystemColors.ActiveCaption
+        Me.MAIN.Font = New System.Drawing.Font("Segoe UI Semibold", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MAIN.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_NEW, Me.M_SAVE, Me.M_DELETE, Me.M_PRINT, Me.M_COPY, Me.M_MARK, Me.M_IMP, Me.M_EXP, Me.M_TST, Me.M_ATTACH, Me.M_CLOSE})
+        Me.MAIN.Location = New System.Drawing.Point(0, 0)
+        Me.MAIN.Name = "MAIN"
+        Me.MAIN.Size = New System.Drawing.Size(964, 24)
+        Me.MAIN.TabIndex = 0
+        '
+        'M_NEW
+        '
+        Me.M_NEW.Name = "M_NEW"
+        Me.M_NEW.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.N), System.Windows.Forms.Keys)
+        Me.M_NEW.Size = New System.Drawing.Size(43, 20)
+        Me.M_NEW.Text = "New"
+        '
+        'M_SAVE
+        '
+        Me.M_SAVE.Name = "M_SAVE"
+        Me.M_SAVE.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
+        Me.M_SAVE.Size = New System.Drawing.Size(44, 20)
+        Me.M_SAVE.Text = "Save"
+        '
+        'M_DELETE
+        '
+        Me.M_DELETE.Name = "M_DELETE"
+        Me.M_DELETE.Size = New System.Drawing.Size(53, 20)
+        Me.M_DELETE.Text = "Delete"
+        '
+        'M_PRINT
+        '
+        Me.M_PRINT.Name = "M_PRINT"
+        Me.M_PRINT.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.P), System.Windows.Forms.Keys)
+        Me.M_PRINT.Size = New System.Drawing.Size(44, 20)
+        Me.M_PRINT.Text = "Print"
+        '
+        'M_COPY
+        '
+        Me.M_COPY.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_COPY_1, Me.M_COPY_2})
+        Me.M_COPY.Name = "M_COPY"
+        Me.M_COPY.Size = New System.Drawing.Size(46, 20)
+        Me.M_COPY.Text = "Copy"
+        '
+        'M_COPY_1
+        '
+        Me.M_COPY_1.Name = "M_COPY_1"
+        Me.M_COPY_1.Size = New System.Drawing.Size(144, 22)
+        Me.M_COPY_1.Text = "Copy To New"
+        '
+        'M_COPY_2
+        '
+        Me.M_COPY_2.Name = "M_COPY_2"
+        Me.M_COPY_2.Size = New System.Drawing.Size(144, 22)
+        Me.M_COPY_2.Text = "Copy From"
+        '
+        'M_MARK
+        '
+        Me.M_MARK.Name = "M_MARK"
+        Me.M_MARK.Size = New System.Drawing.Size(116, 20)
+        Me.M_MARK.Text = "Mark As Cancelled"
+        '
+        'M_ATTACH
+        '
+        Me.M_ATTACH.Name = "M_ATTACH"
+        Me.M_ATTACH.Size = New System.Drawing.Size(87, 20)
+        Me.M_ATTACH.Text = "Attachments"
+        '
+        'M_IMP
+        '
+        Me.M_IMP.Name = "M_IMP"
+        Me.M_IMP.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.I), System.Windows.Forms.Keys)
+        Me.M_IMP.Size = New System.Drawing.Size(56, 20)
+        Me.M_IMP.Text = "Import"
+        '
+        'M_EXP
+        '
+        Me.M_EXP.Name = "M_EXP"
+        Me.M_EXP.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.E), System.Windows.Forms.Keys)
+        Me.M_EXP.Size = New System.Drawing.Size(53, 20)
+        Me.M_EXP.Text = "Export"
+        '
+        'M_TST
+        '
+        Me.M_TST.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_T1, Me.M_T2})
+        Me.M_TST.Name = "M_TST"
+        Me.M_TST.Size = New System.Drawing.Size(52, 20)
+        Me.M_TST.Text = "Create"
+        '
+        'M_T1
+        '
+        Me.M_T1.Name = "M_T1"
+        Me.M_T1.Size = New System.Drawing.Size(164, 22)
+        Me.M_T1.Text = "Purchase Order"
+        '
+        'M_T2
+        '
+        Me.M_T2.Name = "M_T2"
+        Me.M_T2.Size = New System.Drawing.Size(164, 22)
+        Me.M_T2.Text = "Purchase Invoice"
+        '
+        'M_CLOSE
+        '
+        Me.M_CLOSE.Name = "M_CLOSE"
+        Me.M_CLOSE.Size = New System.Drawing.Size(47, 20)
+        Me.M_CLOSE.Text = "Close"
+        '
+        'L_Id
+        '
+        Me.L_Id.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_Id.Location = New System.Drawing.Point(12, 34)
+        Me.L_Id.Name = "L_Id"
+        Me.L_Id.Size = New System.Drawing.Size(60, 23)
+        Me.L_Id.TabIndex = 1
+        Me.L_Id.Text = "Entry No"
+        Me.L_Id.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_ID
+        '
+        Me.T_ID.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_ID.Location = New System.Drawing.Point(138, 34)
+        Me.T_ID.MaxLength = 100
+        Me.T_ID.Name = "T_ID"
+        Me.T_ID.Size = New System.Drawing.Size(200, 23)
+        Me.T_ID.TabIndex = 4
+        '
+        'C_TYPE
+        '
+        Me.C_TYPE.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.C_TYPE.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.C_TYPE.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.C_TYPE.FormattingEnabled = True
+        Me.C_TYPE.Location = New System.Drawing.Point(138, 63)
+        Me.C_TYPE.Name = "C_TYPE"
+        Me.C_TYPE.Size = New System.Drawing.Size(200, 23)
+        Me.C_TYPE.TabIndex = 13
+        '
+        'L_EMP
+        '
+        Me.L_EMP.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_EMP.Location = New System.Drawing.Point(12, 92)
+        Me.L_EMP.Name = "L_EMP"
+        Me.L_EMP.Size = New System.Drawing.Size(120, 23)
+        Me.L_EMP.TabIndex = 16
+        Me.L_EMP.Text = "Employee ID"
+        Me.L_EMP.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_EMP
+        '
+        Me.T_EMP.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_EMP.Location = New System.Drawing.Point(138, 92)
+        Me.T_EMP.MaxLength = 100
+        Me.T_EMP.Name = "T_EMP"
+        Me.T_EMP.Size = New System.Drawing.Size(200, 23)
+        Me.T_EMP.TabIndex = 17
+        '
+        'L_TransType
+        '
+        Me.L_TransType.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_TransType.Location = New System.Drawing.Point(12, 63)
+        Me.L_TransType.Name = "L_TransType"
+        Me.L_TransType.Size = New System.Drawing.Size(120, 23)
+        Me.L_TransType.TabIndex = 12
+        Me.L_TransType.Text = "Type"
+        Me.L_TransType.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_ClaId
+        '
+        Me.L_ClaId.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_ClaId.Location = New System.Drawing.Point(12, 121)
+        Me.L_ClaId.Name = "L_ClaId"
+        Me.L_ClaId.Size = New System.Drawing.Size(120, 23)
+        Me.L_ClaId.TabIndex = 23
+        Me.L_ClaId.Text = "Class ID"
+        Me.L_ClaId.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_CLA
+        '
+        Me.T_CLA.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_CLA.Location = New System.Drawing.Point(138, 121)
+        Me.T_CLA.MaxLength = 100
+        Me.T_CLA.Name = "T_CLA"
+        Me.T_CLA.Size = New System.Drawing.Size(200, 23)
+        Me.T_CLA.TabIndex = 24
+        '
+        'T_CLA_NAME
+        '
+        Me.T_CLA_NAME.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_CLA_NAME.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_CLA_NAME.Location = New System.Drawing.Point(370, 121)
+        Me.T_CLA_NAME.MaxLength = 1000
+        Me.T_CLA_NAME.Name = "T_CLA_NAME"
+        Me.T_CLA_NAME.ReadOnly = True
+        Me.T_CLA_NAME.Size = New System.Drawing.Size(582, 23)
+        Me.T_CLA_NAME.TabIndex = 26
+        Me.T_CLA_NAME.TabStop = False
+        '
+        'B_CLA
+        '
+        Me.B_CLA.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_CLA.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_CLA.FlatAppearance.BorderSize = 0
+        Me.B_CLA.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_CLA.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_CLA.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_CLA.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.B_CLA.Image = CType(resources.GetObject("B_CLA.Image"), System.Drawing.Image)
+        Me.B_CLA.Location = New System.Drawing.Point(344, 121)
+        Me.B_CLA.Name = "B_CLA"
+        Me.B_CLA.Size = New System.Drawing.Size(20, 23)
+        Me.B_CLA.TabIndex = 25
+        Me.B_CLA.TabStop = False
+        Me.B_CLA.UseVisualStyleBackColor = True
+        '
+        'T_EMP_NAME
+        '
+        Me.T_EMP_NAME.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_EMP_NAME.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_EMP_NAME.Location = New System.Drawing.Point(370, 92)
+        Me.T_EMP_NAME.MaxLength = 1000
+        Me.T_EMP_NAME.Name = "T_EMP_NAME"
+        Me.T_EMP_NAME.ReadOnly = True
+        Me.T_EMP_NAME.Size = New System.Drawing.Size(582, 23)
+        Me.T_EMP_NAME.TabIndex = 19
+        Me.T_EMP_NAME.TabStop = False
+        '
+        'B_EMP
+        '
+        Me.B_EMP.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_EMP.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_EMP.FlatAppearance.BorderSize = 0
+        Me.B_EMP.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_EMP.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_EMP.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_EMP.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.B_EMP.Image = CType(resources.GetObject("B_EMP.Image"), System.Drawing.Image)
+        Me.B_EMP.Location = New System.Drawing.Point(344, 92)
+        Me.B_EMP.Name = "B_EMP"
+        Me.B_EMP.Size = New System.Drawing.Size(20, 23)
+        Me.B_EMP.TabIndex = 18
+        Me.B_EMP.TabStop = False
+        Me.B_EMP.UseVisualStyleBackColor = True
+        '
+        'B_ID
+        '
+        Me.B_ID.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_ID.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_ID.FlatAppearance.BorderSize = 0
+        Me.B_ID.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_ID.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_ID.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_ID.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.B_ID.Image = CType(resources.GetObject("B_ID.Image"), System.Drawing.Image)
+        Me.B_ID.Location = New System.Drawing.Point(344, 34)
+        Me.B_ID.Name = "B_ID"
+        Me.B_ID.Size = New System.Drawing.Size(20, 23)
+        Me.B_ID.TabIndex = 5
+        Me.B_ID.TabStop = False
+        Me.B_ID.UseVisualStyleBackColor = True
+        '
+        'B_N
+        '
+        Me.B_N.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_N.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_N.FlatAppearance.BorderSize = 0
+        Me.B_N.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_N.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_N.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_N.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_N.Image = CType(resources.GetObject("B_N.Image"), System.Drawing.Image)
+        Me.B_N.Location = New System.Drawing.Point(370, 34)
+        Me.B_N.Name = "B_N"
+        Me.B_N.Size = New System.Drawing.Size(16, 23)
+        Me.B_N.TabIndex = 6
+        Me.B_N.TabStop = False
+        Me.B_N.UseVisualStyleBackColor = True
+        '
+        'B_L
+        '
+        Me.B_L.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_L.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_L.FlatAppearance.BorderSize = 0
+        Me.B_L.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_L.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_L.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_L.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_L.Image = CType(resources.GetObject("B_L.Image"), System.Drawing.Image)
+        Me.B_L.Location = New System.Drawing.Point(392, 34)
+        Me.B_L.Name = "B_L"
+        Me.B_L.Size = New System.Drawing.Size(16, 23)
+        Me.B_L.TabIndex = 7
+        Me.B_L.TabStop = False
+        Me.B_L.UseVisualStyleBackColor = True
+        '
+        'B_F
+        '
+        Me.B_F.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_F.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_F.FlatAppearance.BorderSize = 0
+        Me.B_F.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_F.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_F.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_F.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_F.Image = CType(resources.GetObject("B_F.Image"), System.Drawing.Image)
+        Me.B_F.Location = New System.Drawing.Point(94, 34)
+        Me.B_F.Name = "B_F"
+        Me.B_F.Size = New System.Drawing.Size(16, 23)
+        Me.B_F.TabIndex = 2
+        Me.B_F.TabStop = False
+        Me.B_F.UseVisualStyleBackColor = True
+        '
+        'B_P
+        '
+        Me.B_P.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_P.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_P.FlatAppearance.BorderSize = 0
+        Me.B_P.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_P.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_P.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_P.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_P.Image = CType(resources.GetObject("B_P.Image"), System.Drawing.Image)
+        Me.B_P.Location = New System.Drawing.Point(116, 34)
+        Me.B_P.Name = "B_P"
+        Me.B_P.Size = New System.Drawing.Size(16, 23)
+        Me.B_P.TabIndex = 3
+        Me.B_P.TabStop = False
+        Me.B_P.UseVisualStyleBackColor = True
+        '
+        'L_Reference
+        '
+        Me.L_Reference.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.L_Reference.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_Reference.Location = New System.Drawing.Point(626, 63)
+        Me.L_Reference.Name = "L_Reference"
+        Me.L_Reference.Size = New System.Drawing.Size(120, 23)
+        Me.L_Reference.TabIndex = 14
+        Me.L_Reference.Text = "Reference"
+        Me.L_Reference.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_REF
+        '
+        Me.T_REF.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_REF.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_REF.Location = New System.Drawing.Point(752, 63)
+        Me.T_REF.MaxLength = 250
+        Me.T_REF.Name = "T_REF"
+        Me.T_REF.Size = New System.Drawing.Size(200, 23)
+        Me.T_REF.TabIndex = 15
+        '
+        'D_DATE
+        '
+        Me.D_DATE.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.D_DATE.CustomFormat = "dd-MMM-yyyy"
+        Me.D_DATE.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.D_DATE.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.D_DATE.Location = New System.Drawing.Point(752, 34)
+        Me.D_DATE.Name = "D_DATE"
+        Me.D_DATE.Size = New System.Drawing.Size(200, 23)
+        Me.D_DATE.TabIndex = 11
+        '
+        'L_TransDate
+        '
+        Me.L_TransDate.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.L_TransDate.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_TransDate.Location = New System.Drawing.Point(626, 34)
+        Me.L_TransDate.Name = "L_TransDate"
+        Me.L_TransDate.Size = New System.Drawing.Size(120, 23)
+        Me.L_TransDate.TabIndex = 10
+        Me.L_TransDate.Text = "Date"
+        Me.L_TransDate.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_Rem
+        '
+        Me.L_Rem.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_Rem.Location = New System.Drawing.Point(12, 150)
+        Me.L_Rem.Name = "L_Rem"
+        Me.L_Rem.Size = New System.Drawing.Size(120, 23)
+        Me.L_Rem.TabIndex = 33
+        Me.L_Rem.Text = "Remark"
+        Me.L_Rem.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_REM
+        '
+        Me.T_REM.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_REM.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_REM.Location = New System.Drawing.Point(138, 150)
+        Me.T_REM.MaxLength = 2000
+        Me.T_REM.Name = "T_REM"
+        Me.T_REM.Size = New System.Drawing.Size(814, 23)
+        Me.T_REM.TabIndex = 34
+        '
+        'L_STATUS
+        '
+        Me.L_STATUS.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_STATUS.ForeColor = System.Drawing.Color.Red
+        Me.L_STATUS.Location = New System.Drawing.Point(414, 34)
+        Me.L_STATUS.Name = "L_STATUS"
+        Me.L_STATUS.Size = New System.Drawing.Size(100, 23)
+        Me.L_STATUS.TabIndex = 8
+        Me.L_STATUS.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label1
+        '
+        Me.Label1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label1.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.Location = New System.Drawing.Point(698, 568)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(80, 23)
+        Me.Label1.TabIndex = 45
+        Me.Label1.Text = "Grand Total"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.Location = New System.Drawing.Point(698, 597)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(80, 23)
+        Me.Label2.TabIndex = 50
+        Me.Label2.Text = "Paid History"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label3
+        '
+        Me.Label3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label3.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.Location = New System.Drawing.Point(698, 626)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(80, 23)
+        Me.Label3.TabIndex = 55
+        Me.Label3.Text = "Balance"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'L_DISC
+        '
+        Me.L_DISC.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.L_DISC.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_DISC.Location = New System.Drawing.Point(418, 568)
+        Me.L_DISC.Name = "L_DISC"
+        Me.L_DISC.Size = New System.Drawing.Size(100, 23)
+        Me.L_DISC.TabIndex = 42
+        Me.L_DISC.Text = "Disc."
+        Me.L_DISC.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label6
+        '
+        Me.Label6.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label6.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(418, 539)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(100, 23)
+        Me.Label6.TabIndex = 38
+        Me.Label6.Text = "Sub Total"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'B_DISC
+        '
+        Me.B_DISC.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.B_DISC.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_DISC.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_DISC.FlatAppearance.BorderSize = 0
+        Me.B_DISC.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_DISC.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_DISC.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_DISC.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_DISC.Image = CType(resources.GetObject("B_DISC.Image"), System.Drawing.Image)
+        Me.B_DISC.Location = New System.Drawing.Point(524, 568)
+        Me.B_DISC.Name = "B_DISC"
+        Me.B_DISC.Size = New System.Drawing.Size(12, 23)
+        Me.B_DISC.TabIndex = 43
+        Me.B_DISC.TabStop = False
+        Me.B_DISC.UseVisualStyleBackColor = True
+        '
+        'L_STATUS_PMT
+        '
+        Me.L_STATUS_PMT.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_STATUS_PMT.ForeColor = System.Drawing.Color.Green
+        Me.L_STATUS_PMT.Location = New System.Drawing.Point(517, 34)
+        Me.L_STATUS_PMT.Name = "L_STATUS_PMT"
+        Me.L_STATUS_PMT.Size = New System.Drawing.Size(100, 23)
+        Me.L_STATUS_PMT.TabIndex = 9
+        Me.L_STATUS_PMT.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.L_STATUS_PMT.Visible = False
+        '
+        'L_VAT
+        '
+        Me.L_VAT.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.L_VAT.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_VAT.Location = New System.Drawing.Point(418, 597)
+        Me.L_VAT.Name = "L_VAT"
+        Me.L_VAT.Size = New System.Drawing.Size(100, 23)
+        Me.L_VAT.TabIndex = 47
+        Me.L_VAT.Tag = ""
+        Me.L_VAT.Text = "VAT"
+        Me.L_VAT.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'L_WHT
+        '
+        Me.L_WHT.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.L_WHT.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_WHT.Location = New System.Drawing.Point(418, 626)
+        Me.L_WHT.Name = "L_WHT"
+        Me.L_WHT.Size = New System.Drawing.Size(100, 23)
+        Me.L_WHT.TabIndex = 52
+        Me.L_WHT.Text = "WHT"
+        Me.L_WHT.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'B_WHT
+        '
+        Me.B_WHT.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.B_WHT.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_WHT.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_WHT.FlatAppearance.BorderSize = 0
+        Me.B_WHT.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_WHT.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_WHT.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_WHT.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_WHT.Image = CType(resources.GetObject("B_WHT.Image"), System.Drawing.Image)
+        Me.B_WHT.Location = New System.Drawing.Point(524, 626)
+        Me.B_WHT.Name = "B_WHT"
+        Me.B_WHT.Size = New System.Drawing.Size(12, 23)
+        Me.B_WHT.TabIndex = 53
+        Me.B_WHT.TabStop = False
+        Me.B_WHT.UseVisualStyleBackColor = True
+        '
+        'B_VAT
+        '
+        Me.B_VAT.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.B_VAT.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_VAT.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_VAT.FlatAppearance.BorderSize = 0
+        Me.B_VAT.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_VAT.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_VAT.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_VAT.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_VAT.Image = CType(resources.GetObject("B_VAT.Image"), System.Drawing.Image)
+        Me.B_VAT.Location = New System.Drawing.Point(524, 597)
+        Me.B_VAT.Name = "B_VAT"
+        Me.B_VAT.Size = New System.Drawing.Size(12, 23)
+        Me.B_VAT.TabIndex = 48
+        Me.B_VAT.TabStop = False
+        Me.B_VAT.UseVisualStyleBackColor = True
+        '
+        'DGV
+        '
+        Me.DGV.AllowUserToDeleteRows = False
+        Me.DGV.AllowUserToResizeRows = False
+        Me.DGV.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DGV.BackgroundColor = System.Drawing.Color.White
+        Me.DGV.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DGV.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.[None]
+        DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle5.Font = New System.Drawing.Font("Segoe UI", 8.25!)
+        Me.DGV.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle5
+        Me.DGV.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        DataGridViewCellStyle6.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle6.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        DataGridViewCellStyle6.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle6.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle6.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle6.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV.DefaultCellStyle = DataGridViewCellStyle6
+        Me.DGV.GridColor = System.Drawing.SystemColors.Control
+        Me.DGV.IsAllowUserToDeleteCells = True
+        Me.DGV.IsDisplayRowNumber = True
+        Me.DGV.IsNumberDoubleFormatIndex = New String(-1) {}
+        Me.DGV.IsNumberDoubleIndex = New Integer(-1) {}
+        Me.DGV.IsNumberIntegerFormatIndex = New String(-1) {}
+        Me.DGV.IsNumberIntegerIndex = New Integer(-1) {}
+        Me.DGV.Location = New System.Drawing.Point(12, 179)
+        Me.DGV.MultiSelect = False
+        Me.DGV.Name = "DGV"
+        Me.DGV.RowHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.[None]
+        DataGridViewCellStyle7.Font = New System.Drawing.Font("Segoe UI", 8.25!)
+        DataGridViewCellStyle7.Padding = New System.Windows.Forms.Padding(4)
+        Me.DGV.RowHeadersDefaultCellStyle = DataGridViewCellStyle7
+        Me.DGV.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DGV.RowTemplate.Height = 23
+        Me.DGV.ShowButtonImage = CType(resources.GetObject("DGV.ShowButtonImage"), System.Drawing.Image)
+        Me.DGV.ShowButtonIndex = New Integer(-1) {}
+        Me.DGV.ShowEditingIcon = False
+        Me.DGV.Size = New System.Drawing.Size(940, 276)
+        Me.DGV.TabIndex = 35
+        '
+        'T_TOTAL
+        '
+        Me.T_TOTAL.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_TOTAL.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_TOTAL.CustomTextBoxInputNumber = False
+        Me.T_TOTAL.CustomTextBoxInputNumberInteger = False
+        Me.T_TOTAL.CustomTextBoxReadOnly = True
+        Me.T_TOTAL.Location = New System.Drawing.Point(802, 568)
+        Me.T_TOTAL.Name = "T_TOTAL"
+        Me.T_TOTAL.Size = New System.Drawing.Size(150, 23)
+        Me.T_TOTAL.TabIndex = 46
+        '
+        'T_TOTAL_FUN
+        '
+        Me.T_TOTAL_FUN.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_TOTAL_FUN.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_TOTAL_FUN.CustomTextBoxInputNumber = False
+        Me.T_TOTAL_FUN.CustomTextBoxInputNumberInteger = False
+        Me.T_TOTAL_FUN.CustomTextBoxReadOnly = True
+        Me.T_TOTAL_FUN.Location = New System.Drawing.Point(802, 539)
+        Me.T_TOTAL_FUN.Name = "T_TOTAL_FUN"
+        Me.T_TOTAL_FUN.Size = New System.Drawing.Size(150, 23)
+        Me.T_TOTAL_FUN.TabIndex = 41
+        '
+        'Label4
+        '
+        Me.Label4.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label4.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.Location = New System.Drawing.Point(698, 539)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(80, 23)
+        Me.Label4.TabIndex = 40
+        Me.Label4.Text = "Fun. Total"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'T_SUB
+        '
+        Me.T_SUB.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_SUB.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_SUB.CustomTextBoxInputNumber = False
+        Me.T_SUB.CustomTextBoxInputNumberInteger = False
+        Me.T_SUB.CustomTextBoxReadOnly = True
+        Me.T_SUB.Location = New System.Drawing.Point(542, 539)
+        Me.T_SUB.Name = "T_SUB"
+        Me.T_SUB.Size = New System.Drawing.Size(150, 23)
+        Me.T_SUB.TabIndex = 39
+        '
+        'T_DISC
+        '
+        Me.T_DISC.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_DISC.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_DISC.CustomTextBoxInputNumber = False
+        Me.T_DISC.CustomTextBoxInputNumberInteger = False
+        Me.T_DISC.CustomTextBoxReadOnly = True
+        Me.T_DISC.Location = New System.Drawing.Point(542, 568)
+        Me.T_DISC.Name = "T_DISC"
+        Me.T_DISC.Size = New System.Drawing.Size(150, 23)
+        Me.T_DISC.TabIndex = 44
+        '
+        'T_VAT
+        '
+        Me.T_VAT.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_VAT.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_VAT.CustomTextBoxInputNumber = False
+        Me.T_VAT.CustomTextBoxInputNumberInteger = False
+        Me.T_VAT.CustomTextBoxReadOnly = True
+        Me.T_VAT.Location = New System.Drawing.Point(542, 597)
+        Me.T_VAT.Name = "T_VAT"
+        Me.T_VAT.Size = New System.Drawing.Size(150, 23)
+        Me.T_VAT.TabIndex = 49
+        '
+        'T_WHT
+        '
+        Me.T_WHT.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_WHT.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_WHT.CustomTextBoxInputNumber = False
+        Me.T_WHT.CustomTextBoxInputNumberInteger = False
+        Me.T_WHT.CustomTextBoxReadOnly = True
+        Me.T_WHT.Location = New System.Drawing.Point(542, 626)
+        Me.T_WHT.Name = "T_WHT"
+        Me.T_WHT.Size = New System.Drawing.Size(150, 23)
+        Me.T_WHT.TabIndex = 54
+        '
+        'T_PAID
+        '
+        Me.T_PAID.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_PAID.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_PAID.CustomTextBoxInputNumber = False
+        Me.T_PAID.CustomTextBoxInputNumberInteger = False
+        Me.T_PAID.CustomTextBoxReadOnly = True
+        Me.T_PAID.Location = New System.Drawing.Point(802, 597)
+        Me.T_PAID.Name = "T_PAID"
+        Me.T_PAID.Size = New System.Drawing.Size(150, 23)
+        Me.T_PAID.TabIndex = 51
+        '
+        'T_BAL
+        '
+        Me.T_BAL.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_BAL.CustomTextBoxAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.T_BAL.CustomTextBoxInputNumber = False
+        Me.T_BAL.CustomTextBoxInputNumberInteger = False
+        Me.T_BAL.CustomTextBoxReadOnly = True
+        Me.T_BAL.Location = New System.Drawing.Point(802, 626)
+        Me.T_BAL.Name = "T_BAL"
+        Me.T_BAL.Size = New System.Drawing.Size(150, 23)
+        Me.T_BAL.TabIndex = 56
+        '
+        'Label5
+        '
+        Me.Label5.BackColor = System.Drawing.Color.Red
+        Me.Label5.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.Location = New System.Drawing.Point(138, 34)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(2, 23)
+        Me.Label5.TabIndex = 59
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.Red
+        Me.Label7.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label7.Location = New System.Drawing.Point(138, 92)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(2, 23)
+        Me.Label7.TabIndex = 60
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.Red
+        Me.Label8.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.Location = New System.Drawing.Point(138, 63)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(2, 23)
+        Me.Label8.TabIndex = 61
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'GB1
+        '
+        Me.GB1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GB1.Controls.Add(Me.T_QOH_ALL)
+        Me.GB1.Controls.Add(Me.T_QOH)
+        Me.GB1.Controls.Add(Me.L_QTY)
+        Me.GB1.Controls.Add(Me.T_LOC_ALL)
+        Me.GB1.Controls.Add(Me.T_LOC)
+        Me.GB1.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GB1.Location = New System.Drawing.Point(12, 461)
+        Me.GB1.Name = "GB1"
+        Me.GB1.Size = New System.Drawing.Size(940, 72)
+        Me.GB1.TabIndex = 99
+        Me.GB1.TabStop = False
+        Me.GB1.Text = "Quantity on Hand Information"
+        '
+        'T_QOH_ALL
+        '
+        Me.T_QOH_ALL.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_QOH_ALL.Location = New System.Drawing.Point(226, 50)
+        Me.T_QOH_ALL.Name = "T_QOH_ALL"
+        Me.T_QOH_ALL.Size = New System.Drawing.Size(100, 20)
+        Me.T_QOH_ALL.TabIndex = 95
+        Me.T_QOH_ALL.Text = "0"
+        Me.T_QOH_ALL.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'T_QOH
+        '
+        Me.T_QOH.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_QOH.Location = New System.Drawing.Point(226, 30)
+        Me.T_QOH.Name = "T_QOH"
+        Me.T_QOH.Size = New System.Drawing.Size(100, 20)
+        Me.T_QOH.TabIndex = 94
+        Me.T_QOH.Text = "0"
+        Me.T_QOH.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'L_QTY
+        '
+        Me.L_QTY.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_QTY.Location = New System.Drawing.Point(229, 10)
+        Me.L_QTY.Name = "L_QTY"
+        Me.L_QTY.Size = New System.Drawing.Size(97, 20)
+        Me.L_QTY.TabIndex = 92
+        Me.L_QTY.Text = "Qty. on Hand"
+        Me.L_QTY.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'T_LOC_ALL
+        '
+        Me.T_LOC_ALL.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_LOC_ALL.Location = New System.Drawing.Point(6, 50)
+        Me.T_LOC_ALL.Name = "T_LOC_ALL"
+        Me.T_LOC_ALL.Size = New System.Drawing.Size(214, 20)
+        Me.T_LOC_ALL.TabIndex = 91
+        Me.T_LOC_ALL.Text = "All Locations"
+        Me.T_LOC_ALL.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_LOC
+        '
+        Me.T_LOC.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_LOC.Location = New System.Drawing.Point(6, 30)
+        Me.T_LOC.Name = "T_LOC"
+        Me.T_LOC.Size = New System.Drawing.Size(214, 20)
+        Me.T_LOC.TabIndex = 90
+        Me.T_LOC.Text = "Location"
+        Me.T_LOC.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'B_RATE
+        '
+        Me.B_RATE.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.B_RATE.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.B_RATE.FlatAppearance.BorderColor = System.Drawing.SystemColors.Control
+        Me.B_RATE.FlatAppearance.BorderSize = 0
+        Me.B_RATE.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.Control
+        Me.B_RATE.FlatAppearance.MouseDownBackColor = System.Drawing.SystemColors.Control
+        Me.B_RATE.FlatAppearance.MouseOverBackColor = System.Drawing.SystemColors.Control
+        Me.B_RATE.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.B_RATE.Image = CType(resources.GetObject("B_RATE.Image"), System.Drawing.Image)
+        Me.B_RATE.Location = New System.Drawing.Point(248, 539)
+        Me.B_RATE.Name = "B_RATE"
+        Me.B_RATE.Size = New System.Drawing.Size(12, 23)
+        Me.B_RATE.TabIndex = 103
+        Me.B_RATE.TabStop = False
+        Me.B_RATE.UseVisualStyleBackColor = True
+        '
+        'L_RATE
+        '
+        Me.L_RATE.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.L_RATE.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_RATE.Location = New System.Drawing.Point(12, 539)
+        Me.L_RATE.Name = "L_RATE"
+        Me.L_RATE.Size = New System.Drawing.Size(235, 23)
+        Me.L_RATE.TabIndex = 102
+        Me.L_RATE.Text = "Exchange Rate : 1 USD ="
+        Me.L_RATE.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'AP_PR
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(964, 661)
+        Me.Controls.Add(Me.B_RATE)
+        Me.Controls.Add(Me.L_RATE)
+        Me.Controls.Add(Me.GB1)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.T_BAL)
+        Me.Controls.Add(Me.T_PAID)
+        Me.Controls.Add(Me.T_WHT)
+        Me.Controls.Add(Me.T_VAT)
+        Me.Controls.Add(Me.T_DISC)
+        Me.Controls.Add(Me.T_SUB)
+        Me.Controls.Add(Me.T_TOTAL_FUN)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.T_TOTAL)
+        Me.Controls.Add(Me.B_VAT)
+        Me.Controls.Add(Me.L_WHT)
+        Me.Controls.Add(Me.B_WHT)
+        Me.Controls.Add(Me.L_VAT)
+        Me.Controls.Add(Me.L_DISC)
+        Me.Controls.Add(Me.B_DISC)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.L_STATUS)
+        Me.Controls.Add(Me.L_Rem)
+        Me.Controls.Add(Me.T_REM)
+        Me.Controls.Add(Me.L_TransDate)
+        Me.Controls.Add(Me.D_DATE)
+        Me.Controls.Add(Me.L_Reference)
+        Me.Controls.Add(Me.T_REF)
+        Me.Controls.Add(Me.B_N)
+        Me.Controls.Add(Me.B_L)
+        Me.Controls.Add(Me.B_F)
+        Me.Controls.Add(Me.B_P)
+        Me.Controls.Add(Me.B_ID)
+        Me.Controls.Add(Me.T_EMP_NAME)
+        Me.Controls.Add(Me.B_EMP)
+        Me.Controls.Add(Me.T_CLA_NAME)
+        Me.Controls.Add(Me.B_CLA)
+        Me.Controls.Add(Me.L_ClaId)
+        Me.Controls.Add(Me.T_CLA)
+        Me.Controls.Add(Me.L_TransType)
+        Me.Controls.Add(Me.L_EMP)
+        Me.Controls.Add(Me.T_EMP)
+        Me.Controls.Add(Me.C_TYPE)
+        Me.Controls.Add(Me.L_Id)
+        Me.Controls.Add(Me.T_ID)
+        Me.Controls.Add(Me.MAIN)
+        Me.Controls.Add(Me.DGV)
+        Me.Controls.Add(Me.L_STATUS_PMT)
+        Me.MinimumSize = New System.Drawing.Size(865, 500)
+        Me.Name = "AP_PR"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Tag = "AP_PR"
+        Me.Text = "Purchase Request"
+        Me.MAIN.ResumeLayout(False)
+        Me.MAIN.PerformLayout()
+        CType(Me.DGV, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GB1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class

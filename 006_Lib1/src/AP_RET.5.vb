@@ -1,0 +1,213 @@
+Imports CustomClass.CustomModule
+Imports MySql.Data.MySqlClient
+Partial Public Class AP_RET
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Returns True to block the save and False to allow it; every failed check moves focus or
+    ''' shows a message before returning True.
+    ''' </summary>
+    Public Function Permission_Save(ByVal Type As String, ByVal Action As String) As Boolean
+        '(C-HEADER)______________________________________
+        If InvalidComboBox(C_TYPE, "Transaction Type") Then Return True
+        ' The vendor must be active, and the next lookup also requires its currency to equal the
+        ' header currency.
+        If InvalidTextBoxDatabase(T_VEN, {"Vendor"}, "dorvolio_mt_ven", "var_id", "var_id", "=", T_VEN.Text.Trim, "AND", "tin_inactive", "=", 0) Then Return True
+        If InvalidTextBoxDatabase(T_VEN, {"Currency"}, "dorvolio_mt_ven", "var_id", "var_id", "=", T_VEN.Text.Trim, "AND", "var_cur", "=", T_CUR.Text.Trim) Then Return True
+        ' The payment term is optional, so an empty box skips the lookup.
+        If T_TERM.Text.Trim <> "" Then
+            If InvalidTextBoxDatabase(T_TERM, {"Payment Term"}, "dorvolio_mt_pmt_term", "var_id", "var_id", "=", T_TERM.Text.Trim, "AND", "tin_inactive", "=", 0) Then Return True
+        End If
+        ' The class is looked up only when SysClass accepts the entered value.
+        If SysClass(T_CLA.Text.Trim) Then If InvalidTextBoxDatabase(T_CLA, {"Class"}, "dorvolio_mt_cla", "var_id", "var_id", "=", T_CLA.Text.Trim, "AND", "tin_inactive", "=", 0) Then Return True
+        '(C-LINE)___________________________________________________________________________________________________
+        If InvalidLineNumber(DGV, MyOperator.Greater) Then Return True
+        ' Commits the cell being edited so the checks below read its value and not the one before
+        ' the edit.
+        DGV.EndEdit()
+        DGV.Select()
+        Select Case Type
+            Case ("Purchase Inventory")
+                Dim DT As DataTable, Drow As DataGridViewCell
+                Dim List_ID = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) Not IsNothing(F.Cells(0).Value)).Select(Function(S) S.Cells(1).Value).ToArray
+                DT = GetTable("dorvolio_ap_in T1", "T1.var_id, T1.var_venid", , {"T1.var_id", "IN", List_ID})
+                DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
+                ' Invoices are keyed on invoice id plus vendor, so a line whose invoice belongs to
+                ' a different vendor than the header is refused just like a missing invoice.
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(0).Value) AndAlso DT.Rows.Find({A.Cells(1).Value, T_VEN.Text.Trim}) Is Nothing).Select(Function(S) S.Cells(0)).FirstOrDefault
+                If Not IsNothing(Drow) Then
+                    MsgBox("The vendor you chosen is not exist invoice: '" & Drow.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
+                    DGV.CurrentCell = DGV.Rows(Drow.RowIndex).Cells(0)
+                    Return True
+                End If
+                DT = GetTable("dorvolio_mt_ite", "var_id", , {"tin_inactive", "=", 0})
+                DT.PrimaryKey = {DT.Columns(0)}
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(3).Value) AndAlso DT.Rows.Find(A.Cells(3).Value) Is Nothing).Select(Function(S) S.Cells(3)).FirstOrDefault
+                If Not IsNothing(Drow) Then
+                    Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Item")
+                    DGV.CurrentCell = Drow
+                    Return True
+                End If
+                DT = GetTable("dorvolio_mt_loc", "var_id", , {"tin_inactive", "=", 0})
+                DT.PrimaryKey = {DT.Columns(0)}
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(4).Value) AndAlso DT.Rows.Find(A.Cells(4).Value) Is Nothing).Select(Function(S) S.Cells(4)).FirstOrDefault
+                If Not IsNothing(Drow) Then
+                    Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Location")
+                    DGV.CurrentCell = Drow
+                    Return True
+                End If
+                DT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
+                DT.PrimaryKey = {DT.Columns(0)}
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(17).Value) AndAlso DT.Rows.Find(A.Cells(17).Value) Is Nothing).Select(Function(S) S.Cells(17)).FirstOrDefault
+                If Not IsNothing(Drow) Then
+                    ' An unknown or inactive line class is refused only when SysClass accepts that
+                    ' value.
+                    If SysClass(NullOK(Drow.Value)) Then
+                        Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Class")
+                        DGV.CurrentCell = Drow
+                        Return True
+                    End If
+                End If
+                DT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid")
+                DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
+                ' A row is flagged only when its item and unit pair is found and differs from cell
+                ' 21, so pairs missing from the table pass this check.
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not DT.Rows.Find({A.Cells(3).Value, A.Cells(5).Value}) Is Nothing AndAlso DT.Rows.Find({A.Cells(3).Value, A.Cells(5).Value}).Item(2) <> A.Cells(21).Value).Select(Function(S) S.Cells(5)).FirstOrDefault
+                If Not IsNothing(Drow) Then
+                    Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Unit of Measure")
+                    DGV.CurrentCell = Drow
+                    Return True
+                End If
+
+                ' Only rows where SysClass rejects the cell 3 value are matched against the
+                ' purchase invoices. If there are none, the save is refused.
+                Dim lstDgv = Me.DGV.Rows.Cast(Of DataGridViewRow) _
+                .Where(Function(F) Not SysClass(NullOK(F.Cells(3).Value))).ToList
+
+                If lstDgv.Count > 0 Then
+                    ' P2 is one quoted, comma-joined list of distinct invoice ids, for example
+                    ' 'INV1','INV2', and only the second result table is used.
+                    DT = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AP-IN", "P2", _
+                      "'" & String.Join("','", lstDgv.Select(Function(Fv) Fv.Cells(1).Value).Distinct.ToList) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim).Tables(1)
+
+                    DT.PrimaryKey = {DT.Columns("var_id"), DT.Columns("int_poline"), DT.Columns("var_itemid"), DT.Columns("var_locid"), DT.Columns("var_uomid")}
+
+                    Dim lstExist = lstDgv.Where(Function(Fv) Not DT.Rows.Find({Fv.Cells(1).Value, Fv.Cells(2).Value, Fv.Cells(3).Value, Fv.Cells(4).Value, Fv.Cells(5).Value}) Is Nothing).ToList
+
+                    If lstExist.Count > 0 Then
+                        Drow = lstDgv.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells(1).Value, 1, Fv1.Cells(3).Value, Fv1.Cells(4).Value, Fv1.Cells(5).Value}) Is Nothing).Select(Function(Sv) Sv.Cells(3)).FirstOrDefault
+
+                        If Not IsNothing(Drow) Then
+                            MsgBox("The item with record id: '" & Drow.Value & "' is not exist in purchase." & vbNewLine & "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
+                            DGV.CurrentCell = Drow
+                            Return True
+                        End If
+
+                        Drow = lstExist.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells(1).Value, 1, Fv1.Cells(3).Value, Fv1.Cells(4).Value, Fv1.Cells(5).Value}).Item(12) = 1).Select(Function(Sv) Sv.Cells(1)).FirstOrDefault
+
+                        If Not IsNothing(Drow) Then
+                            DGV.CurrentCell = Drow
+                            Return True
+                        End If
+
+                        Drow = lstExist.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells(1).Value, 1, Fv1.Cells(3).Value, Fv1.Cells(4).Value, Fv1.Cells(5).Value}).Item(13) = 1).Select(Function(Sv) Sv.Cells(1)).FirstOrDefault()
+
+                        If Not IsNothing(Drow) Then
+                            DGV.CurrentCell = Drow
+                            Return True
+                        End If
+                    Else
+                        MsgBox("The items in list is not exist in purchase invoicing." & vbNewLine & "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
+                        Return True
+                    End If
+                Else
+                    MsgBox("The items in list is not exist in purchase invoicing." & vbNewLine & "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
+                    Return True
+                End If
+
+                ' The tax rows are written through the adapter before SysNegativeMsg runs, so a
+                ' True result there blocks the save after that write has already been made.
+                If (SysNegative() Or Action = "REPOST") Then
+                    Ds.Tables(1).Rows.Clear()
+                    DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) Not SysClass(NullOK(F.Cells(3).Value))).ToList.ForEach(Sub(F)
+                                                                                                                                   Dim Nrow = Ds.Tables(1).NewRow
+                                                                                                                                   Nrow("var_id") = T_ID.Text.Trim
+                                                                                                                                   Nrow("int_poline") = F.Cells(1).Value
+                                                                                                                                   Nrow("var_taxid") = F.Cells(19).Value
+                                                                                                                                   Ds.Tables(1).Rows.Add(Nrow)
+                                                                                                                               End Sub)
+                    ' The command builder derives the insert, update and delete commands from the
+                    ' adapter's select, so it must exist before Update is called.
+                    Dim DBC As New MySqlCommandBuilder(Da(1))
+                    Da(1).Update(Ds.Tables(1))
+                    If SysNegativeMsg("AP-RET", T_ID.Text.Trim, Action) Then Return True
+                End If
+        End Select
+        Dim R7, R6 As Double
+        ' R7 is the payment already applied to this return and R6 is the return total, both in the
+        ' document currency. For example, a total of 100 with 120 applied is refused, and nothing
+        ' applied never blocks.
+        R7 = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-RET", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+        R6 = ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR)
+        If R7 > 0 And R7 > R6 Then
+            MsgBox("- Applied Payment : " & ToDoubleFormat(R7, 2) & " is bigger than" & vbNewLine & "- Original Amount : " & ToDoubleFormat(R6, 2) _
+                       & vbNewLine & "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
+            Return True
+        End If
+        If MyEditVendor(0) Then Return True
+        Return False
+    End Function
+
+    Public Sub Insert_Detail(ByVal Num As String)
+        '(L-LINE)___________________________________________________________________________________________________
+        Dim VTE, VWH As Double
+        Ds.Tables(0).Rows.Clear()
+        VTE = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)
+        VWH = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
+        Dim LastRow1 = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) Not IsNothing(F.Cells(8).Value)).LastOrDefault
+        Dim LastRow2 = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) Not IsNothing(F.Cells(24).Value)).LastOrDefault
+        ' A missing, zero or negative rate counts as 1. For example, a header discount of 10.00 at
+        ' rate 4100 becomes 41000, rounded to P_DEC_AMT_FUN places.
+        Dim R1 = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)) ' Rate1
+        Dim TGD = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN)
+        Dim TGV = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN)
+        Dim TGH = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN)
+        Select Case C_TYPE.Text.Trim
+            Case ("Purchase Inventory")
+                Dim MaxItem As Integer = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(F) F.Cells(0).Value)
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F2) Not SysClass(NullOK(F2.Cells(3).Value))).ToList.ForEach(Sub(F)
+                                                                                                                             End Sub)
+        End Select
+        '-(ITEM AMOUNT)______________________________________________________________________
+        If TGD <> 0 Then 'Add Discount to last row
+            ' The whole header discount goes to the last row whose var_lotvar SysClass rejects,
+            ' and that row's net is recalculated. For example, sub 500 with discount 20 plus 10
+            ' gives discount 30 and net 470. If no row matches, the discount is not applied.
+            Dim Drow = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(F) Not SysClass(NullOK(F.Item("var_lotvar")))).LastOrDefault, DataRow)
+            If Not IsNothing(Drow) Then
+                Drow.Item("dou_fundisdol") = ToDouble(Drow.Item("dou_fundisdol") + TGD, P_DEC_AMT_FUN)
+                Drow.Item("dou_funnet") = ToDouble(Drow.Item("dou_funsub") - Drow.Item("dou_fundisdol"), P_DEC_AMT_FUN)
+            End If
+        End If
+
+        '-(TAX)______________________________________________________________________________
+        If TGV <> 0 Then 'Add VAT
+            ' Header VAT is added to the last row whose tax code SysClass rejects. Net amounts are
+            ' not changed here.
+            Dim Drow1 = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(F) Not SysClass(NullOK(F.Item("var_tax")))).LastOrDefault, DataRow)
+            If Not IsNothing(Drow1) Then Drow1.Item("dou_funtaxdol") = ToDouble(Drow1.Item("dou_funtaxdol") + TGV, P_DEC_AMT_FUN)
+        End If
+        If TGH <> 0 Then 'Add WHT
+            ' Withholding tax is placed the same way, on the last row whose var_tax1 SysClass
+            ' rejects.
+            Dim Drow2 = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(F) Not SysClass(NullOK(F.Item("var_tax1")))).LastOrDefault, DataRow)
+            If Not IsNothing(Drow2) Then Drow2.Item("dou_funtaxdol1") = ToDouble(Drow2.Item("dou_funtaxdol1") + TGH, P_DEC_AMT_FUN)
+        End If
+
+        '-(DELETE BEFORE INSERT)______________________________________________________________________________
+        DeleteTable("dorvolio_ap_ret_det", "var_id", "=", Num)
+        '-(INSERT TO DETAIL TABLE)___________________________________________________________________________________________________
+        Dim DBC As New MySqlCommandBuilder(Da(0))
+        Da(0).Update(Ds.Tables(0))
+    End Sub
+End Class

@@ -1,0 +1,408 @@
+Imports CustomClass.CustomModule
+Imports MySql.Data.MySqlClient
+
+Partial Public Class AR_IN
+    Inherits System.Windows.Forms.Form
+
+#Disable Warning IDE1006 ' Naming Styles
+#Enable Warning IDE1006 ' Naming Styles
+    Private WithEvents BTN_GRID As Button
+
+    ''' <summary>
+    ''' Returns True to block the operation when payments on this document exceed its total;
+    ''' payments equal to the total are allowed.
+    ''' </summary>
+    Public Function Permission_Post(Num As String) As Boolean
+        ' Sums amount, applied and discount over all payment lines for the document, ignoring
+        ' payments with status Deleted; COALESCE gives 0 when none exist.
+        Dim Dt As DataTable = GetTable("dorvolio_ar_py_det T1 LEFT JOIN dorvolio_ar_py T2 ON T1.var_id = T2.var_id", "COALESCE(SUM(T1.dou_amt + T1.dou_app + T1.dou_disc), 0)", Nothing, {"T1.var_docid", "=", Num, "AND", "T2.var_status", "<>", "Deleted"}, Nothing, Nothing)
+        If Dt.Rows.Count > 0 Then
+            Dim Tot_Paid As Double = ToDouble(Dt(0)(0), P_DEC_AMT_FOR)
+            Dim Tot_Ori As Double = ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR)
+
+            ' Example: paid 1050.00 against a total of 1000.00 shows the message and returns True.
+            If Tot_Paid > 0.0 And Tot_Paid > Tot_Ori Then
+                MsgBox("- Total Payment : " & ToDoubleFormat(Tot_Paid, 2) & " is bigger than" & vbNewLine &
+                       "- Original Amount : " & ToDoubleFormat(Tot_Ori, 2) & vbNewLine &
+                       "Operation not allowed!", vbExclamation, AppMsg)
+                Return True
+            End If
+        End If
+        Return False
+    End Function
+
+    Public Sub Insert_Detail(Num As String)
+        Dim Trans_Id As String = Num
+        ' Clear removes the rows outright instead of marking them Deleted, so Update issues no
+        ' DELETE for them; stored rows are removed separately just before saving.
+        Ds.Tables(0).Rows.Clear()
+        Dim VAT As Double = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), WHT As Double = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
+        ' Last grid row whose VAT percent equals the header VAT percent; Nothing when no row
+        ' matches.
+        Dim Det_VAT_Amt As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(13).Value = TXT_HIDE(1).Text.Trim).LastOrDefault
+        ' Same lookup for the ST percent, taken from cell 28.
+        Dim Det_WHT_Amt As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(28).Value = TXT_HIDE(2).Text.Trim).LastOrDefault
+        ' A non-positive rate is treated as 1, so home-currency amounts equal invoice amounts
+        ' rather than becoming zero or negative.
+        Dim Rate_1 As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
+
+        ' Invoice amounts are converted to home currency and rounded to home decimals, e.g. a
+        ' discount of 10.00 at rate 4100 gives 41000.
+        Dim Dis As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)
+        Dim Tax As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)
+        Dim Tax1 As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)
+
+        Dim cb As MySqlCommandBuilder
+        Select Case C_TYPE.Text.Trim
+            Case "General Item Sale"
+                ' Insert detail apply to transaction
+                Dim MaxVAT As Integer = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(A) A.Cells(13).Value)
+                ' Only lines with a non-empty dimension string not ending in ";" are processed.
+                Dim Det_Sub_Amt As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(5).Value.ToString <> "" And Not A.Cells(5).Value.ToString.EndsWith(";")).ToList
+                Det_Sub_Amt.ForEach(Sub(A)
+                                        ' Get current detail line
+                                        Dim V_Ord As Integer = A.Cells(1).Value
+                                        Dim V_Item As String = A.Cells(6).Value
+                                        Dim V_Dep As String = A.Cells(16).Value.ToString
+                                        Dim V_Loc As String = A.Cells(21).Value.ToString
+                                        Dim V_Emp As String = A.Cells(26).Value.ToString
+                                        Dim V_Qty As Double = A.Cells(9).Value
+                                        Dim V_Amt As Double = A.Cells(23).Value
+                                        Dim V_VAT As Double = A.Cells(13).Value
+                                        Dim V_Dimen() As String = A.Cells(5).Value.ToString.Split(";")
+                                        ' With no VAT-matching row, the first processed line
+                                        ' becomes the row that collects VAT.
+                                        If Det_VAT_Amt Is Nothing Then Det_VAT_Amt = A
+                                        With Det_VAT_Amt
+                                            ' Update VAT amount
+                                            If .Cells(6).Value.ToString = V_Item And .Cells(23).Value.ToString = V_Amt And
+                                                .Cells(16).Value.ToString = V_Dep And .Cells(21).Value.ToString = V_Loc And .Cells(26).Value.ToString = V_Emp Then
+                                                .Cells(23).Value += VAT
+                                                ' Cell 25 is recomputed as the sum of cells 23, 24,
+                                                ' 15, 18, 20 and 14 after every change to cell 23.
+                                                .Cells(25).Value = .Cells(23).Value + .Cells(24).Value + .Cells(15).Value + .Cells(18).Value + .Cells(20).Value + .Cells(14).Value
+                                            Else
+                                                ' Insert new VAT amount
+                                                Det_VAT_Amt = A
+                                                Det_VAT_Amt.Cells(23).Value = VAT
+                                                Det_VAT_Amt.Cells(25).Value = Det_VAT_Amt.Cells(23).Value + Det_VAT_Amt.Cells(24).Value + Det_VAT_Amt.Cells(15).Value + Det_VAT_Amt.Cells(18).Value + Det_VAT_Amt.Cells(20).Value + Det_VAT_Amt.Cells(14).Value
+                                                ' Use max to enable insert multi row
+                                                MaxVAT = Det_VAT_Amt.Cells(0).Value
+
+                                                ' Update to accounting
+                                                V_Dep = CType(Det_VAT_Amt.Cells(16).Value, String).Split(vbNewLine)(0).Trim
+                                                V_Loc = CType(Det_VAT_Amt.Cells(21).Value, String).Split(vbNewLine)(0).Trim
+                                            End If
+                                        End With
+                                    End Sub)
+            Case "Apply to GL Account"
+                ' Insert detail apply to GL account
+                Dim Det_Acc_Amt As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(4).Value.ToString <> "" And Not A.Cells(4).Value.ToString.EndsWith(";")).ToList
+                Det_Acc_Amt.ForEach(Sub(A)
+                                        Dim V_Ord As Integer = A.Cells(1).Value
+                                        Dim V_Group As String = A.Cells(4).Value
+                                        Dim V_Dem As String = A.Cells(3).Value
+                                        Dim V_Dep As String = A.Cells(8).Value
+                                        Dim V_Loc As String = A.Cells(9).Value
+                                        Dim V_Emp As String = A.Cells(10).Value
+                                        Dim V_Cur As String = A.Cells(11).Value
+                                        Dim V_Rate1 As Double = ToDoubleNoRound(A.Cells(15).Value)
+                                        Dim V_Rate2 As Double = ToDoubleNoRound(A.Cells(16).Value)
+                                        Dim V_Amt As Double = A.Cells(5).Value
+                                        Dim V_Disc As Double = A.Cells(6).Value
+                                        Dim V_VAT As Double = A.Cells(12).Value
+                                        Dim V_Dimen(3) As String
+                                        For L = 0 To 3
+                                            ' Four dimension values come from cells 17 to 20.
+                                            V_Dimen(L) = A.Cells(17 + L).Value.ToString
+                                        Next
+                                    End Sub)
+            Case Else
+        End Select
+
+        ' Insert discount
+        If Dis <> 0 Then
+            ' Picks the last DIS row whose link, reference and dimension fields are blank and
+            ' whose tax currency value equals the header VAT.
+            Dim Det_Dis_Amt As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(A) A.Item("ven_model") = "DIS" _
+                                            And A.Item("var_link").ToString.Trim = "" And A.Item("var_ref").ToString.Trim = "" And A.Item("var_group2").ToString.Trim = "" _
+                                            And A.Item("var_dem2").ToString.Trim = "" And A.Item("var_dim1").ToString.Trim = "" And A.Item("var_dim2").ToString.Trim = "" _
+                                            And A.Item("var_dim3").ToString.Trim = "" And A.Item("dou_cost").ToString.Trim = "" And A.Item("dou_qty").ToString.Trim = "" _
+                                            And A.Item("dou_costdol").ToString.Trim = "" And A.Item("dou_amtdol").ToString.Trim = "" And A.Item("dou_fundisdol").Length <> 0 _
+                                            And A.Item("dou_fundis").ToString.Trim = "" And A.Item("var_taxitem").ToString.Trim = "" And A.Item("var_taxgrp").ToString.Trim = "" _
+                                            And A.Item("dou_amtdis").ToString.Trim = "" And A.Item("dou_taxdis").ToString.Trim = "" And A.Item("dou_taxcur").ToString.Trim = VAT And A.Item("dou_tax").ToString.Trim = "" _
+                                            And A.Item("dou_secure").ToString.Trim = "").LastOrDefault ' Get lastest row has same group, dem
+            If Not IsNothing(Det_Dis_Amt) Then
+                ' Example: existing 20000 plus Dis 41000 gives 61000; with funsub 500000 the net
+                ' becomes 439000.
+                Det_Dis_Amt.Item("dou_fundisdol") = ToDouble(Det_Dis_Amt.Item("dou_fundisdol") + Dis, P_DEC_AMT_FUN)
+                Det_Dis_Amt.Item("dou_funnet") = ToDouble(Det_Dis_Amt.Item("dou_funsub") - Det_Dis_Amt.Item("dou_fundisdol"), P_DEC_AMT_FUN)
+            End If
+        End If
+
+        ' Insert tax
+        If Tax <> 0 Then
+            Dim Det_Tax_Amt As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(A) A.Item("ven_model") = "TAX" _
+                                            And A.Item("var_link").ToString.Trim = "" And A.Item("var_ref").ToString.Trim = "" And A.Item("var_group2").ToString.Trim = "" _
+                                            And A.Item("var_dem2").ToString.Trim = "" And A.Item("var_dim1").ToString.Trim = "" And A.Item("var_dim2").ToString.Trim = "" _
+                                            And A.Item("var_dim3").ToString.Trim = "" And A.Item("dou_cost").ToString.Trim = "" And A.Item("dou_qty").ToString.Trim = "" _
+                                            And A.Item("dou_costdol").ToString.Trim = "" And A.Item("dou_amtdol").ToString.Trim = "" And A.Item("dou_fundisdol").ToString.Trim = "" _
+                                            And A.Item("dou_fundis").ToString.Trim = "" And A.Item("var_taxitem").ToString.Trim = "" And A.Item("var_taxgrp").ToString.Trim = "" _
+                                            And A.Item("dou_amtdis").ToString.Trim = "" And A.Item("dou_taxdis").ToString.Trim = "" And A.Item("dou_taxcur").ToString.Trim = VAT And A.Item("dou_tax").ToString.Trim = "" _
+                                            And A.Item("dou_secure").ToString.Trim = "").LastOrDefault ' Get lastest row has same group, dem
+            If Not IsNothing(Det_Tax_Amt) Then
+                ' Adds home-currency VAT to the matching TAX row; nothing is added when no row
+                ' matches.
+                Det_Tax_Amt.Item("dou_funtaxdol") = ToDouble(Det_Tax_Amt.Item("dou_funtaxdol") + Tax, P_DEC_AMT_FUN)
+            End If
+        End If
+
+        ' Insert taxdol
+        If Tax1 <> 0 Then
+            Dim Det_Tax1_Amt As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(A) A.Item("ven_model") = "TAX1" _
+                                            And A.Item("var_link").ToString.Trim = "" And A.Item("var_ref").ToString.Trim = "" And A.Item("var_group2").ToString.Trim = "" _
+                                            And A.Item("var_dem2").ToString.Trim = "" And A.Item("var_dim1").ToString.Trim = "" And A.Item("var_dim2").ToString.Trim = "" _
+                                            And A.Item("var_dim3").ToString.Trim = "" And A.Item("dou_cost").ToString.Trim = "" And A.Item("dou_qty").ToString.Trim = "" _
+                                            And A.Item("dou_costdol").ToString.Trim = "" And A.Item("dou_amtdol").ToString.Trim = "" And A.Item("dou_fundisdol").ToString.Trim = "" _
+                                            And A.Item("dou_fundis").ToString.Trim = "" And A.Item("var_taxitem").ToString.Trim = "" And A.Item("var_taxgrp").ToString.Trim = "" _
+                                            And A.Item("dou_amtdis").ToString.Trim = "" And A.Item("dou_taxdis").ToString.Trim = "" And A.Item("dou_taxcur").ToString.Trim = VAT And A.Item("dou_tax").ToString.Trim = "" _
+                                            And A.Item("dou_secure").ToString.Trim = "").LastOrDefault ' Get lastest row has same group, dem
+            If Not IsNothing(Det_Tax1_Amt) Then
+                ' Adds home-currency ST to the matching TAX1 row; nothing is added when no row
+                ' matches.
+                Det_Tax1_Amt.Item("dou_funtaxdol1") = ToDouble(Det_Tax1_Amt.Item("dou_funtaxdol1") + Tax1, P_DEC_AMT_FUN)
+            End If
+        End If
+
+        ' Stored detail rows for this id are deleted before Update so the database ends up holding
+        ' exactly the rows now in the table, with no leftovers from an earlier save.
+        DeleteTable("dorvolio_ar_in_det", {"var_id", "=", Trans_Id})
+        ' The builder generates the insert, update and delete commands from the adapter's select,
+        ' so it must exist before Update is called.
+        cb = New MySqlCommandBuilder(Da(0))
+        Da(0).Update(Ds.Tables(0))
+    End Sub
+
+
+    Public Sub Pagination(Num As String, Type As String)
+        If Exist("dorvolio_ar_in", "var_id", {"var_id", "=", Num}, New String() {}, False) Then
+            Dim Ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", {"P1", "AR-IN", "P2", Type, "P3", Num})
+            ' Detail
+            Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(F)
+                                                                  With F
+                                                                  End With
+                                                              End Sub)
+            ' Calculate remaining amount
+            T_SA.Text = ""
+            ' Remaining amount stays blank when the second result table is empty.
+            If Ds.Tables(1).Rows.Count > 0 Then T_SA.Text = Ds.Tables(1)(0)(0)
+            M_SAVE.Tag = "SAVE"
+            BTN_GRID.Visible = False
+            Enable(True)
+            ' Labels show the header percentages held in the hidden text boxes: 0 discount, 1 VAT,
+            ' 2 ST.
+            L_DISC.Text = "Disc. (" & ToDouble(TXT_HIDE(0).Text.Trim, P_DEC_PER) & "%)"
+            L_VAT.Text = "VAT (" & ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER) & "%)"
+            L_WHT.Text = "ST (" & ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER) & "%)"
+            ' Paid must be set before Calculate_Master, which derives the balance from T_PAID.
+            Dim Paid As Double = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", {"P1", "AR-IN", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR}), P_DEC_AMT_FOR)
+            T_PAID.T_1.Text = ToDoubleFormat(Paid, P_DEC_AMT_FOR)
+            ' Visible
+            MyCurrency(3)
+            MyStatus()
+            Calculate_Master()
+            MyAttachFile("AR_IN\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
+        End If
+    End Sub
+
+    Public Sub Prefix()
+        Dim DT As DataTable = GetProcedure("DORVOLIO_PRO_SYS_PREFIX_CUSTOM", New Object() {}).Tables(0)
+        ' CopyToDataTable throws when no prefix has module id "04".
+        C_PREFIX.DataSource = DT.Rows.Cast(Of DataRow).Where(Function(A) A.Item("Module Id").ToString = "04").CopyToDataTable()
+        C_PREFIX.DisplayMember = "Format" : C_PREFIX.ValueMember = "Module Id"
+        C_PREFIX.SelectedValue = GetFunction("DORVOLIO_FUN_PREFIX_CUSTOM_DEF", {"P1", UID, "P2", "AR-IN"})
+    End Sub
+
+    Public Sub Prefix_Refresh(Cmb As ComboBox)
+        Dim DT As DataTable = GetProcedure("DORVOLIO_PRO_SYS_PREFIX_CUSTOM", New Object() {}).Tables(0)
+        ' The typed text is kept because rebinding the data source replaces the combo text.
+        Dim Txt As String = Cmb.Text.Trim
+        Cmb.DataSource = DT.Rows.Cast(Of DataRow).Where(Function(A) A.Item("Module Id").ToString = "04").CopyToDataTable()
+        Cmb.DisplayMember = "Format" : Cmb.ValueMember = "Module Id" : Cmb.Text = Txt : Cmb.SelectAll()
+    End Sub
+
+    ''' <summary>
+    ''' Everything is disabled first, so a status other than OPEN or POSTED leaves all actions off.
+    ''' </summary>
+    Public Sub MyStatus()
+        C_PREFIX.Enabled = False
+        EnableCtrl(False, M_SAVE, M_DELETE, M_PAID, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_ACTION_2,
+                   M_VIEW, M_ATTACH, M_GEN, M_PMT_SCH, M_TST)
+        Select Case L_STATUS.Text.ToUpper
+            Case "OPEN"
+                EnableCtrl(True, M_SAVE, M_DELETE, M_PAID, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_PRINT, M_ATTACH, M_GEN)
+                M_ACTION_1.Text = "Post"
+                ' The tag, not the caption, tells the action handler whether to post or repost.
+                M_ACTION_1.Tag = "POST"
+            Case "POSTED"
+                EnableCtrl(True, M_PAID, M_COPY, M_COPY_1, M_ACTION, M_ACTION_1, M_ACTION_2, M_PRINT, M_VIEW, M_ATTACH, M_GEN, M_PMT_SCH, M_TST)
+                M_ACTION_1.Text = "Repost"
+                M_ACTION_1.Tag = "RE-POST"
+        End Select
+        ' Index 1 disables M_GEN whatever the status.
+        If C_TYPE.SelectedIndex = 1 Then
+            M_GEN.Enabled = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Returns True when the document is referenced elsewhere; an empty result means no references
+    ''' and returns False.
+    ''' </summary>
+    Public Function MyEditVendor(Optional DEL As Integer = 0) As Boolean
+        Dim Str As String = GetFunction("DORVOLIO_FUN_EDIT_VEN_CUS", {"P1", "AR-IN", "P2", T_ID.Text.Trim, "P3", T_CUS.Text.Trim, "P4", DEL})
+        If Str = "" Then Return False
+        If DEL = 1 Then
+            MsgBox("You cannot delete posted transaction because it used in:" & vbNewLine & Str, MsgBoxStyle.Exclamation, AppMsg)
+        Else
+            MsgBox("You cannot change customer because it used in:" & vbNewLine & Str, MsgBoxStyle.Exclamation, AppMsg)
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' P6 packs currency and cells 26, 27 and 28 as text, then cells 29 and 36 rounded to whole
+    ''' numbers, all joined by ";", e.g. "CUR;a;b;c;3;0".
+    ''' </summary>
+    Public Function MyDefUomAndPrice(P3 As String, P4 As String) As List(Of Object)
+        Dim Dr As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
+        Dim L As New List(Of Object)
+        Dim Ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DEF_UOM", {"P1", "AR-IN", "P2", T_CUS.Text.Trim, "P3", P3, "P4", P4, "P5", T_PRI_COD.Text.Trim _
+                                                   , "P6", T_CUR.Text.Trim & ";" & NullOK(Dr.Cells(26).Value).Trim & ";" & NullOK(Dr.Cells(27).Value).Trim _
+                                                   & ";" & NullOK(Dr.Cells(28).Value).Trim & ";" & ToDouble(Dr.Cells(29).Value, 0) & ";" & ToDouble(Dr.Cells(36).Value, 0)})
+        ' The list holds the first row only when one exists; otherwise it holds just the second
+        ' value, so callers cannot rely on position alone.
+        If Ds.Tables(0).Rows.Count > 0 Then L.Add(Ds.Tables(0)(0))
+        If Ds.Tables(1).Rows.Count > 0 Then L.Add(Ds.Tables(1)(0)(0)) Else L.Add(0)
+        Return L
+    End Function
+
+    Public Sub Calculate_Detail(ColInd As Integer, RowInd As Integer)
+        Dim Dr = DGV.Rows(RowInd)
+        ' The grid's new-row placeholder is skipped.
+        If Not Dr.IsNewRow Then
+            Select Case C_TYPE.Text.Trim
+                Case "General Item Sale"
+                    ' Calculate by qty * cost
+                    Dim Qty As Double = ToDouble(Dr.Cells(6).Value, P_DEC_QTY_FOR)
+                    Dim Cost As Double = ToDouble(Dr.Cells(7).Value, P_DEC_COST_FOR)
+                    Dim Amt As Double = ToDouble(Qty * Cost, P_DEC_AMT_FOR)
+                    If ColInd = 8 Then
+                        ' Editing the amount back-computes unit cost, e.g. 150.00 over qty 4 gives
+                        ' 37.5; a quantity of zero has no finite result.
+                        Dr.Cells(7).Value = ToDouble(ToDouble(Dr.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
+                        Amt = ToDouble(Dr.Cells(8).Value, P_DEC_AMT_FOR)
+                        ' P_DisPct or P_DisDol
+                    Else
+                        Dr.Cells(8).Value = Amt
+                    End If
+                    Dim Dol As Double = 0
+                    ' Discount is only derived when the amount is non-zero, so the percent
+                    ' division never divides by zero.
+                    If Amt <> 0 Then
+                        If ColInd = 10 Then ' P_Dol change
+                            ' Example: discount 15 on amount 150 gives 10%.
+                            Dr.Cells(9).Value = ToDouble(ToDouble(Dr.Cells(10).Value, P_DEC_AMT_FOR) * 100.0 / Amt, P_DEC_PER_SYS)
+                            Dol = ToDouble(Dr.Cells(10).Value, P_DEC_AMT_FOR)
+                        Else ' P_Pct change
+                            ' Example: 10% of 150 gives a discount of 15.
+                            Dol = ToDouble(ToDouble(Dr.Cells(9).Value, P_DEC_PER_SYS) / 100.0 * Amt, P_DEC_AMT_FOR)
+                            Dr.Cells(10).Value = Dol
+                        End If
+                    Else
+                        Dr.Cells(10).Value = 0.0
+                    End If
+                    ' Example: 150 less 15 gives a net of 135.
+                    Dr.Cells(11).Value = ToDouble(Amt - Dol, P_DEC_AMT_FOR)
+                Case "Apply to GL Account"
+                    Dim ToTal_Amt As Double = ToDouble(Dr.Cells(4).Value, P_DEC_AMT_FOR)
+                    Dim Dis_Pct As Double = 0, Dis_Dol As Double = 0
+                    If ToTal_Amt <> 0 Then
+                        If ColInd = 6 Then ' P_Dol change
+                            Dr.Cells(5).Value = ToDouble(ToDouble(Dr.Cells(6).Value, P_DEC_AMT_FOR) * 100.0 / ToTal_Amt, P_DEC_PER_SYS)
+                            Dis_Pct = ToDouble(Dr.Cells(6).Value, P_DEC_AMT_FOR)
+                        Else ' P_Pct change
+                            Dis_Pct = ToDouble(ToDouble(Dr.Cells(5).Value, P_DEC_PER_SYS) / 100.0 * ToTal_Amt, P_DEC_AMT_FOR)
+                            Dr.Cells(6).Value = Dis_Pct
+                        End If
+                    Else
+                        Dr.Cells(6).Value = 0.0
+                    End If
+                    ' Dis_Dol stays 0, so the net is amount less discount.
+                    Dr.Cells(7).Value = ToDouble(ToTal_Amt - Dis_Pct + Dis_Dol, P_DEC_AMT_FOR)
+                Case Else
+            End Select
+            Calculate_Master()
+        End If
+    End Sub
+
+    Public Sub Calculate_Detail_Again_Disc(Type As String, DisPer As Double, DisDol As Double, DT As DataTable)
+        ' Re calculate if had change discount
+        Dim Det As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(6).Value IsNot Nothing AndAlso
+                                                                                A.Cells(6).Value.ToString = "N").ToList
+        Det.ForEach(Sub(A)
+                        Dim R = DT.Rows(A.Index)
+                        With R
+                            Select Case Type
+                                Case Else ' Dollar
+                            End Select
+                        End With
+                    End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Totals are rebuilt from the grid each time; VAT and ST are taken from their text boxes, not
+    ''' recomputed.
+    ''' </summary>
+    Public Sub Calculate_Master()
+        Dim Sub_Amt As Double, Dis_Amt As Double
+        Dim Tot As Double
+        Select Case C_TYPE.Text.Trim
+            Case "General Item Sale"
+                Dim Det As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(13).Value <> "").ToList
+                Det.ForEach(Sub(A)
+                                With A
+                                    Dim VAT_Pct As Double = ToDouble(.Cells(13).Value, 2)
+                                    Dim F_Amt As Double = ToDouble(.Cells(5).Value, P_DEC_AMT_FOR)
+                                    Dim F_Dis As Double = ToDouble(.Cells(6).Value, P_DEC_AMT_FOR)
+                                    Dim F_VAT As Double = ToDouble(.Cells(7).Value, P_DEC_AMT_FOR)
+                                    ' Only lines whose VAT percent rounds to 0 add to the
+                                    ' subtotal.
+                                    If VAT_Pct = 0 Then Sub_Amt += F_Amt - F_Dis
+                                End With
+                            End Sub)
+            Case "Apply to GL Account"
+                Dim Det As List(Of DataGridViewRow) =
+                    DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(4).Value <> "").ToList
+                Det.ForEach(Sub(A)
+                                Dim F_Amt As Double = ToDouble(A.Cells(4).Value, P_DEC_AMT_FOR)
+                                Dim F_Dis As Double = 0
+                                Dim F_VAT As Double = 0
+                                Sub_Amt += F_Amt
+                            End Sub)
+            Case Else
+        End Select
+        T_SUB.T_1.Text = ToDoubleFormat(Sub_Amt, P_DEC_AMT_FOR)
+        T_DISC.T_1.Text = ToDoubleFormat(Dis_Amt, P_DEC_AMT_FOR)
+        T_VAT.T_1.Text = ToDoubleFormat(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)
+        T_WHT.T_1.Text = ToDoubleFormat(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
+        ' Example: subtotal 1000, discount 0, VAT 100, ST 20 gives 1120.
+        Tot = ToDouble(Sub_Amt - Dis_Amt + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+        ' The rate is used as entered, with no fallback to 1, e.g. 1120 at 4100 gives 4592000.
+        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(Tot * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
+        T_TOTAL.T_1.Text = ToDoubleFormat(Tot, P_DEC_AMT_FOR)
+        T_PAID.T_1.Text = ToDoubleFormat(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR)
+        ' Balance goes negative when payments exceed the total.
+        T_BAL.T_1.Text = ToDoubleFormat(Tot - ToDouble(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+    End Sub
+End Class

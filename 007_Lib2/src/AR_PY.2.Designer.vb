@@ -1,0 +1,65 @@
+Partial Class AR_PY
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents M_NEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_DELETE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_CREDIT_GLACC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_CLOSE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_VIEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_PRINT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents L_Id As System.Windows.Forms.Label
+    Friend WithEvents T_ID As System.Windows.Forms.TextBox
+    Friend WithEvents C_TYPE As System.Windows.Forms.ComboBox
+    Friend WithEvents L_ACC As System.Windows.Forms.Label
+    Friend WithEvents T_ACC As System.Windows.Forms.TextBox
+    Friend WithEvents L_TransType As System.Windows.Forms.Label
+    Friend WithEvents L_ClaId As System.Windows.Forms.Label
+    Friend WithEvents T_CLA As System.Windows.Forms.TextBox
+    Friend WithEvents T_CLA_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents B_CLA As System.Windows.Forms.Button
+    Friend WithEvents T_ACC_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents B_ACC As System.Windows.Forms.Button
+    Friend WithEvents B_ID As System.Windows.Forms.Button
+    Friend WithEvents B_L As System.Windows.Forms.Button
+    Friend WithEvents B_F As System.Windows.Forms.Button
+    Friend WithEvents B_P As System.Windows.Forms.Button
+    Friend WithEvents L_Reference As System.Windows.Forms.Label
+    Friend WithEvents T_REF As System.Windows.Forms.TextBox
+    Friend WithEvents D_DATE As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_TransDate As System.Windows.Forms.Label
+    Friend WithEvents L_Rem As System.Windows.Forms.Label
+    Friend WithEvents T_REM As System.Windows.Forms.TextBox
+    Friend WithEvents L_STATUS As System.Windows.Forms.Label
+    Friend WithEvents L_APP As System.Windows.Forms.Label
+    Friend WithEvents L_CASH As System.Windows.Forms.Label
+    Friend WithEvents M_AUTO As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MAIN As System.Windows.Forms.MenuStrip
+    Friend WithEvents C_PREFIX As System.Windows.Forms.ComboBox
+    Friend WithEvents T_CUS_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents B_CUS As System.Windows.Forms.Button
+    Friend WithEvents L_CUS As System.Windows.Forms.Label
+    Friend WithEvents T_CUS As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents T_PMT_REF As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Public WithEvents B_N As Button
+    Friend WithEvents L_DISC As Label
+    Friend WithEvents DGV As CustomClass.CustomDataGridView
+    Friend WithEvents M_SAVE As ToolStripMenuItem
+    Friend WithEvents M_ACTION_1 As ToolStripMenuItem
+    Friend WithEvents M_ACTION_2 As ToolStripMenuItem
+    Friend WithEvents L_PMT As Label
+    Friend WithEvents M_ATTACH As ToolStripMenuItem
+    Friend WithEvents M_T As ToolStripMenuItem
+    Friend WithEvents L_PAID As Label
+    Friend WithEvents L_BAL As Label
+    Friend WithEvents B_PAID As Button
+    Friend WithEvents T_BAL As CustomClass.CustomTextBox
+    Friend WithEvents T_PAID As CustomClass.CustomTextBox
+    Friend WithEvents T_CASH As CustomClass.CustomTextBox
+    Friend WithEvents T_DISC As CustomClass.CustomTextBox
+    Friend WithEvents T_APP As CustomClass.CustomTextBox
+    Friend WithEvents T_TOTAL_FUN As CustomClass.CustomTextBox
+End Class

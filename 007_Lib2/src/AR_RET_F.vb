@@ -1,0 +1,293 @@
+Imports CustomClass.CustomModule
+
+Partial Public Class AR_RET
+    Inherits System.Windows.Forms.Form
+
+    Partial Friend Class bx
+        Partial Friend Class bz
+            Public ahd As Integer
+            Public ahe As AR_RET.bx
+
+            Public Sub AddReturnRow(ByVal r As DataGridViewRow)
+                Dim d1 As Double
+                Dim d2 As Double
+                Dim d3 As Double
+                Dim d4 As Double
+                Dim d5 As Double
+                Dim d6 As Double
+
+                ' The tax base is the gross amount in cell 8. When tax is not charged before
+                ' discount, the discount in cell 10 is taken off first.
+                Dim d11 As Double = If(ahe.ahc.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR), 2))
+
+                Dim Whta, Vata, WhtAmount, vatAmount As Double
+
+                ' A zero base clears all tax, which also keeps the rate back-calculations below
+                ' from dividing by zero.
+                If d11 = 0 Then
+                    Vata = 0
+                    vatAmount = 0
+                    WhtAmount = 0
+                    Whta = 0
+                Else
+                    ' Here WhtAmount receives a percentage and Whta the money amount.
+                    If Not IsNothing(ahe.agx) And ToBoolean(r.Cells("WHT").Value) = True Then
+                        If r.Index = ahe.agx.Index Then
+                            ' Only this row takes what is left of the withholding total, and its
+                            ' rate is worked back from that. With 19.99 left on a base of 1000 the
+                            ' rate is 1.999. The remainder only balances when this row comes after
+                            ' every other WHT row.
+                            WhtAmount = ToDouble(ahe.agv * 100 / d11, P_DEC_PER_SYS)
+                            Whta = ahe.agv
+                        Else
+                            WhtAmount = ToDouble(ahe.ahc.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS)
+                            Whta = ToDouble((WhtAmount / 100) * d11, ahe.ahc.P_DEC_AMT_FOR)
+                            ' agv is reduced by each row's share so that the last row can absorb
+                            ' the rounding difference.
+                            ahe.agv = ToDouble(ahe.agv - (Whta), ahe.ahc.P_DEC_AMT_FOR)
+                        End If
+                    Else
+                        WhtAmount = 0
+                        Whta = 0
+                    End If
+
+                    ' VAT is worked out after WHT because its base includes Whta. A base of 1000
+                    ' with 2% WHT gives 20, and 7% VAT is then charged on 1020, giving 71.4.
+                    If Not IsNothing(ahe.agw) And ToBoolean(r.Cells("VAT").Value) = True Then
+                        If r.Index = ahe.agw.Index Then
+                            ' Like the WHT row above, this row takes the VAT still left in agu and
+                            ' works its rate back from it.
+                            Vata = ToDouble(ahe.agu * 100 / (d11 + Whta), P_DEC_PER_SYS)
+                            vatAmount = ahe.agu
+                        Else
+                            Vata = ToDouble(ahe.ahc.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS)
+                            vatAmount = ToDouble((Vata / 100) * (d11 + Whta), ahe.ahc.P_DEC_AMT_FOR)
+                            ahe.agu = ToDouble(ahe.agu - (vatAmount), ahe.ahc.P_DEC_AMT_FOR)
+                        End If
+
+                    Else
+                        Vata = 0
+                        vatAmount = 0
+                    End If
+                End If
+
+                ' Only rows without a line number get the next value of the running counter ahd.
+                ' Existing numbers are kept.
+                If ToDouble(r.Cells("Line").Value, 2) = 0 Then
+                    ahd += 1
+                    r.Cells("Line").Value = ahd
+                End If
+
+                ' Values are converted to the home currency at rate agy. Unit prices use cost
+                ' precision and amounts use amount precision.
+                d2 = ToDouble(ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
+
+                d4 = ToDouble(ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
+                d5 = ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                d1 = ToDouble(ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+
+                d3 = ToDouble(vatAmount * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+
+                d6 = ToDouble(Whta * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+
+                ' The running totals are reduced by this line's home-currency discount, VAT and
+                ' WHT.
+                ahe.agz = ToDouble(ahe.agz - d1, ahe.ahc.P_DEC_AMT_FUN)
+                ahe.aha = ToDouble(ahe.aha - d3, ahe.ahc.P_DEC_AMT_FUN)
+                ahe.ahb = ToDouble(ahe.ahb - d6, ahe.ahc.P_DEC_AMT_FUN)
+
+                ' The order of this array must match the column order of Ds.Tables(0).
+                ahe.ahc.Ds.Tables(0).Rows.Add(New Object() {ahe.agt, ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR), _
+                                                  (r.Index + 1), r.Cells(0).Value, r.Cells(2).Value, _
+                                                        r.Cells(3).Value, r.Cells(4).Value, _
+                                                         r.Cells(5).Value, ToDouble(r.Cells(6).Value, ahe.ahc.P_DEC_QTY_FUN), _
+                                                          ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR), ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR), _
+                                                           ToDouble(r.Cells(9).Value, P_DEC_PER_SYS), ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR), _
+                                                            Vata, vatAmount, _
+                                                             WhtAmount, Whta, _
+                                                              ToDouble(r.Cells(11).Value, ahe.ahc.P_DEC_AMT_FOR), _
+                                                               ToDouble(r.Cells(12).Value, ahe.ahc.P_DEC_QTY_FUN), ToBoolean(r.Cells(13).Value), ToBoolean(r.Cells(14).Value), _
+                                                                r.Cells(19).Value, r.Cells("Line").Value, _
+                                                                 r.Cells("Num").Value, _
+                                                                 d2, _
+                                                                 d4, d5, d1, d3, d6, _
+                                                                 ToDouble(d5 - d1, ahe.ahc.P_DEC_AMT_FUN), If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), _
+                                                                  NullOK(r.Cells(25).Value), ToDouble(r.Cells(26).Value, 0), _
+                                                                  ToDouble(r.Cells(27).Value, 0)})
+
+            End Sub
+
+        End Class
+
+    End Class
+    Friend Class ca
+        Public DiscPercent As Double
+        Public ExcludedItems As DataTable
+        Public RowIndex As Integer
+        Public RowList As List(Of DataGridViewRow)
+        Public DiscRemaining As Double
+        Public SaleType As String
+        Public Owner As AR_RET
+
+        ''' <summary>
+        ''' RowIndex advances on every call, so this must be called once per row in RowList order.
+        ''' </summary>
+        Public Sub ApplyDiscount(ByVal r As DataGridViewRow)
+            Dim d As Double
+            ' For any other sale type d stays 0, so the row gets no discount.
+            Select Case SaleType
+                Case Is = "General Item Sale"
+                    d = ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR)
+                Case Is = "Apply to GL Account"
+                    d = ToDouble(r.Cells(4).Value, Owner.P_DEC_AMT_FOR)
+            End Select
+            If d = 0 Then
+                r.Cells("Disc %").Value = 0.0
+                r.Cells("Disc").Value = 0.0
+            ElseIf Not IsNothing(ExcludedItems.Rows.Find(r.Cells(0).Value)) Then
+                r.Cells("Disc %").Value = 0.0
+                r.Cells("Disc").Value = 0.0
+            ElseIf RowIndex = RowList.Count - 1 Then
+                r.Cells("Disc %").Value = ToDouble(DiscRemaining * 100 / d, P_DEC_PER_SYS)
+                r.Cells("Disc").Value = DiscRemaining
+            Else
+                r.Cells("Disc %").Value = DiscPercent
+                r.Cells("Disc").Value = ToDouble((DiscPercent / 100) * d, Owner.P_DEC_AMT_FOR)
+                DiscRemaining = ToDouble(DiscRemaining - (ToDouble(r.Cells("Disc").Value, Owner.P_DEC_AMT_FOR)), 2)
+            End If
+            Select Case SaleType
+                Case Is = "General Item Sale"
+                    'Sales Amount
+                    r.Cells(11).Value = ToDouble(d - r.Cells("Disc").Value, 2)
+                Case Is = "Apply to GL Account"
+
+                    r.Cells(7).Value = ToDouble(d - r.Cells("Disc").Value, 2)
+
+                    'GL Account Amouunt
+            End Select
+            RowIndex += 1
+
+        End Sub
+
+
+    End Class
+    Friend Class cb
+        Public TotalDisc As Double
+        Public TotalAmount As Double
+        Public Owner As AR_RET
+
+        ''' <summary>
+        ''' The sums are not rounded while they accumulate, unlike in the classes below.
+        ''' </summary>
+        Public Sub SumRow(ByVal r As DataGridViewRow)
+            TotalAmount += ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR)
+            TotalDisc += ToDouble(r.Cells(10).Value, Owner.P_DEC_AMT_FOR)
+
+        End Sub
+
+    End Class
+    Friend Class cc
+        Public Total As Double
+        Public OtherTotal As Double
+        Public Owner As AR_RET
+
+        Public Sub AddAmount(ByVal r As DataGridViewRow)
+            ' The running total is rounded again after each row is added.
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+        End Sub
+        Public Sub AddOtherAmount(ByVal r As DataGridViewRow)
+            OtherTotal = ToDouble(OtherTotal + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+        End Sub
+
+        Public Sub AddNetAmount(ByVal r As DataGridViewRow)
+            ' Net means the amount in cell 8 less the discount in cell 10.
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+        End Sub
+
+        Public Sub AddOtherNetAmount(ByVal r As DataGridViewRow)
+            OtherTotal = ToDouble(OtherTotal + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+        End Sub
+
+    End Class
+    Friend Class cd
+        Public ExcludedItems As DataTable
+        Public Total As Double
+        Public Owner As AR_RET
+
+        Public Function IsIncluded(ByVal r As DataGridViewRow) As Boolean
+            ' This skips the grid's new-row placeholder and any item found in ExcludedItems.
+            Return Not r.IsNewRow And IsNothing(ExcludedItems.Rows.Find(r.Cells(0).Value))
+        End Function
+        Public Sub AddAmount(ByVal r1 As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r1.Cells(8).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+        End Sub
+        Public Sub AddAccountAmount(ByVal r1 As DataGridViewRow)
+            ' For GL account lines the amount is read from cell 4 instead of cell 8.
+            Total = ToDouble(Total + ToDouble(r1.Cells(4).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+        End Sub
+    End Class
+    Friend Class ce
+        Public Total As Double
+
+        Public Owner As AR_RET
+        Public Sub AddAmount(ByVal r As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+        Public Sub AddNetAmount(ByVal r As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+        Public Sub AddAccountAmount(ByVal r As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+        Public Sub AddNetAccountAmount(ByVal r As DataGridViewRow)
+            ' For account lines the discount is read from cell 6.
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, Owner.P_DEC_AMT_FOR) - ToDouble(r.Cells(6).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+    End Class
+    Friend Class cf
+
+        Public Total As Double
+
+        Public Owner As AR_RET
+        Public Sub AddAmount(ByVal r As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+        Public Sub AddNetAmount(ByVal r As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+        Public Sub AddAccountAmount(ByVal r As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+        Public Sub AddNetAccountAmount(ByVal r As DataGridViewRow)
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, Owner.P_DEC_AMT_FOR) - ToDouble(r.Cells(6).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
+
+        End Sub
+    End Class
+
+    Public Enum CTRL_KEYPRESS As Integer
+        T_ID
+        T_CUS
+        T_EMP
+        T_PRI_COD
+        T_TERM
+        T_CLA
+        T_SA
+        T_PUR
+        T_CLA_DET
+        T_ITE
+        T_LOC
+        T_ITE_UOM
+        T_ACC_DET
+        T_AC
+        T_TC
+        T_TC_DET
+        T_TI
+    End Enum
+End Class

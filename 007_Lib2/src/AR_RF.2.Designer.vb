@@ -1,0 +1,62 @@
+Partial Class AR_RF
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents T_PMT_REF As System.Windows.Forms.TextBox
+    Friend WithEvents L_METH As System.Windows.Forms.Label
+    Friend WithEvents L_REF As System.Windows.Forms.Label
+    Friend WithEvents T_REF As System.Windows.Forms.TextBox
+    Friend WithEvents L_DESC As System.Windows.Forms.Label
+    Friend WithEvents T_DESC As System.Windows.Forms.TextBox
+    Friend WithEvents L_DATE As System.Windows.Forms.Label
+    Friend WithEvents L_TYPE As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents B_F As System.Windows.Forms.Button
+    Friend WithEvents B_P As System.Windows.Forms.Button
+    Public WithEvents B_N As System.Windows.Forms.Button
+    Friend WithEvents B_L As System.Windows.Forms.Button
+    Friend WithEvents L_STATUS As System.Windows.Forms.Label
+    Friend WithEvents B_ID As System.Windows.Forms.Button
+    Friend WithEvents M_ACTION_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION_2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MAIN As System.Windows.Forms.MenuStrip
+    Public WithEvents C_TYPE As System.Windows.Forms.ComboBox
+    Public WithEvents T_ID As System.Windows.Forms.TextBox
+    Public WithEvents M_SAVE As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents M_CLOSE As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents M_NEW As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents M_DELETE As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents M_ACTION As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents D_DATE As System.Windows.Forms.DateTimePicker
+    Public WithEvents T_ACC_NAME As System.Windows.Forms.TextBox
+    Public WithEvents B_ACC As System.Windows.Forms.Button
+    Public WithEvents T_CLA_NAME As System.Windows.Forms.TextBox
+    Public WithEvents B_CLA As System.Windows.Forms.Button
+    Public WithEvents L_CLA As System.Windows.Forms.Label
+    Public WithEvents T_CLA As System.Windows.Forms.TextBox
+    Public WithEvents L_ACC As System.Windows.Forms.Label
+    Public WithEvents T_ACC As System.Windows.Forms.TextBox
+    Public WithEvents L_AMT As System.Windows.Forms.Label
+    Public WithEvents T_CUS_NAME As System.Windows.Forms.TextBox
+    Public WithEvents B_CUS As System.Windows.Forms.Button
+    Public WithEvents L_CUS As System.Windows.Forms.Label
+    Public WithEvents T_CUS As System.Windows.Forms.TextBox
+    Public WithEvents M_VIEW As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents M_ATTACH As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents T_AMT As CustomClass.CustomTextBox
+    Public WithEvents T_TOTAL_FUN As CustomClass.CustomTextBox
+    Public WithEvents L_TOTAL_FUN As System.Windows.Forms.Label
+    Friend WithEvents L_PMT_REF As Label
+    Public WithEvents B_METH As Button
+    Public WithEvents T_METH As TextBox
+    Friend WithEvents M_PRINT As ToolStripMenuItem
+    Friend WithEvents B_RATE As Button
+    Friend WithEvents L_RATE As Label
+    Friend WithEvents DGV As CustomClass.CustomDataGridView
+    Friend WithEvents T_APP As CustomClass.CustomTextBox
+    Friend WithEvents L_APP As Label
+    Friend WithEvents M_AUTO As ToolStripMenuItem
+    Friend WithEvents M_CREDIT_GLACC As ToolStripMenuItem
+    Public WithEvents T_TOTAL As CustomClass.CustomTextBox
+    Public WithEvents L_TOTAL As System.Windows.Forms.Label
+
+End Class

@@ -1,0 +1,92 @@
+Imports CustomClass.CustomModule
+Imports MySql.Data.MySqlClient
+
+Partial Public Class AR_RF
+    Inherits System.Windows.Forms.Form
+
+    Public Property DT_TEMP As DataTable
+
+    Enum CTRL_KEYPRESS
+        T_ID
+        T_PER_ID
+        T_METH
+        T_DOC
+        T_ACC
+        T_CLA
+    End Enum
+
+
+    ''' <summary>
+    ''' Opens the document behind a read-only cell in the main window. The first cell of the row
+    ''' must hold the document's var_id.
+    ''' </summary>
+    Public Sub DGV_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV.CellDoubleClick
+        ' Index -1 means a header was double-clicked, which has no row to open.
+        If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
+            ' Editable columns are skipped so double-clicking them still starts an edit.
+            If DGV.Columns(e.ColumnIndex).ReadOnly = True Then
+                Dim Row As DataGridViewRow = DGV.Rows(e.RowIndex)
+                ' Matching ignores case and surrounding spaces. Any other type text does nothing.
+                Select Case C_TYPE.Text.Trim.ToLower
+                    Case "sale return"
+                        ' A True result ends the handler before anything is queried or opened.
+                        If MyPermission(FrmRep.AR, Permission.VIEW_ONLY, "AR_RET") = True Then Exit Sub
+                        Dim DT As DataTable = GetTable("dorvolio_ar_ret T", "T.var_id", Nothing, New Object() {"T.var_id", "=", Row.Cells(0).Value}, Nothing, Nothing)
+                        ' If the id has no matching row, nothing opens and this screen stays up.
+                        If DT.Rows.Count > 0 Then
+                            Dim child As Form = GetChild("AR_RET", "AR_RET")
+                            Dim F As AR_RET = Nothing
+                            ' An instance returned by GetChild is reused rather than opening a
+                            ' second window.
+                            If IsNothing(child) Then F = New AR_RET Else F = child
+                            With F
+                                .BringToFront()
+                                .MdiParent = CustomClass.CustomModule.F
+                                ' PerformClick raises Click only when the button can be selected,
+                                ' so the form must be shown first.
+                                .Show()
+                                ARR_INDEX(17) = INDEX_NUM("dorvolio_ar_ret", DT(0)(0), "")
+                                .B_N.PerformClick()
+                            End With
+                            ' A screen shown modelessly stays open after navigating.
+                            If Me.Modal Then Close()
+                        End If
+                    Case "credit note"
+                        If MyPermission(FrmRep.AR, Permission.VIEW_ONLY, "AR_CN") = True Then Exit Sub
+                        Dim DT As DataTable = GetTable("dorvolio_ar_cn T", "T.var_id", Nothing, New Object() {"T.var_id", "=", Row.Cells(0).Value}, Nothing, Nothing)
+                        If DT.Rows.Count > 0 Then
+                            Dim child As Form = GetChild("AR_CN", "AR_CN")
+                            Dim F As AR_CN = Nothing
+                            If IsNothing(child) Then F = New AR_CN Else F = child
+                            With F
+                                .BringToFront()
+                                .MdiParent = CustomClass.CustomModule.F
+                                .Show()
+                                ARR_INDEX(18) = INDEX_NUM("dorvolio_ar_cn", DT(0)(0), "")
+                                .B_N.PerformClick()
+                            End With
+                            If Me.Modal Then Close()
+                        End If
+                    Case "prepayment"
+                        If MyPermission(FrmRep.AR, Permission.VIEW_ONLY, "AR_PY") = True Then Exit Sub
+                        Dim DT As DataTable = GetTable("dorvolio_ar_py T", "T.var_id", Nothing, New Object() {"T.var_id", "=", Row.Cells(0).Value}, Nothing, Nothing)
+                        If DT.Rows.Count > 0 Then
+                            Dim child As Form = GetChild("AR_PY", "AR_PY")
+                            Dim F As AR_PY = Nothing
+                            If IsNothing(child) Then F = New AR_PY Else F = child
+                            With F
+                                .BringToFront()
+                                .MdiParent = CustomClass.CustomModule.F
+                                .Show()
+                                ARR_INDEX(21) = INDEX_NUM("dorvolio_ar_py", DT(0)(0), "")
+                                .B_N.PerformClick()
+                            End With
+                            If Me.Modal Then Close()
+                        End If
+                End Select
+            End If
+        End If
+    End Sub
+
+
+End Class

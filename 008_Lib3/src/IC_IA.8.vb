@@ -1,0 +1,40 @@
+Imports CustomClass.CustomModule
+Imports System.Data.SqlClient
+Imports MySql.Data
+
+Partial Public Class IC_IA
+    Inherits System.Windows.Forms.Form
+
+    Enum CTRL_KEYPRESS
+        T_ID = 0
+        T_ITE
+        T_ITE_UOM
+        T_TYPE
+        T_LOC
+
+        T_ACC
+        T_CLA
+        T_CLA_D
+        T_LOT_NUM
+    End Enum
+
+    Partial Class f
+        Public hc As Integer
+        Public hd As String
+        Public he As IC_IA
+
+        Sub hf(r As Windows.Forms.DataGridViewRow)
+            ' A zero Line gets the next number, so hc holds the last number assigned.
+            If ToDouble(r.Cells("Line").Value, 2) = 0 Then
+                hc += 1
+                r.Cells("Line").Value = Me.hc
+            End If
+            ' Lot is stored as 0 whenever "Lot Number" is blank. Values must follow the table's
+            ' column order, and grid row index 0 is stored as 1.
+            he.Ds.Tables(0).Rows.Add(Me.hd, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, r.Cells(5).Value, ToDouble(r.Cells(6).Value, 0), ToDouble(r.Cells(7).Value, he.P_DEC_QTY_FUN), ToDouble(r.Cells(8).Value, he.P_DEC_COST_FUN), r.Cells("Line").Value, If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), ToDouble(r.Cells("Temporary Batch No").Value, 0))
+
+        End Sub
+
+    End Class
+
+End Class

@@ -1,0 +1,51 @@
+Partial Class IC_IP
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents M_DELETE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_CLOSE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_PRINT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_Id As System.Windows.Forms.Label
+    Friend WithEvents T_ID As System.Windows.Forms.TextBox
+    Friend WithEvents C_TYPE As System.Windows.Forms.ComboBox
+    Friend WithEvents L_TransType As System.Windows.Forms.Label
+    Friend WithEvents B_ID As System.Windows.Forms.Button
+    Friend WithEvents B_L As System.Windows.Forms.Button
+    Friend WithEvents B_F As System.Windows.Forms.Button
+    Friend WithEvents B_P As System.Windows.Forms.Button
+    Friend WithEvents L_Reference As System.Windows.Forms.Label
+    Friend WithEvents T_REF As System.Windows.Forms.TextBox
+    Friend WithEvents D_DATE As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_TransDate As System.Windows.Forms.Label
+    Friend WithEvents L_Rem As System.Windows.Forms.Label
+    Friend WithEvents T_REM As System.Windows.Forms.TextBox
+    Friend WithEvents L_STATUS As System.Windows.Forms.Label
+    Public WithEvents MAIN As System.Windows.Forms.MenuStrip
+    Public WithEvents B_N As System.Windows.Forms.Button
+    Friend WithEvents M_SAVE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ATTACH As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DGV1 As CustomClass.CustomDataGridView
+    Friend WithEvents M_NEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T_CLA_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents B_CLA As System.Windows.Forms.Button
+    Friend WithEvents L_CLA As System.Windows.Forms.Label
+    Friend WithEvents T_CLA As System.Windows.Forms.TextBox
+    Friend WithEvents M_VIEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TC As System.Windows.Forms.TabControl
+    Friend WithEvents TP1 As System.Windows.Forms.TabPage
+    Friend WithEvents TP2 As System.Windows.Forms.TabPage
+    Public WithEvents DGV2 As CustomClass.CustomDataGridView
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GB1 As System.Windows.Forms.GroupBox
+    Friend WithEvents T_QOH_ALL As System.Windows.Forms.Label
+    Friend WithEvents T_QOH As System.Windows.Forms.Label
+    Friend WithEvents L_QTY As System.Windows.Forms.Label
+    Friend WithEvents T_LOC_ALL As System.Windows.Forms.Label
+    Friend WithEvents T_LOC As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,100 @@
+Imports System.ComponentModel
+Imports MySql.Data.MySqlClient
+Imports CustomClass.MyClass
+Imports CustomClass.StartClass
+Imports [Lib]
+
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class IC_IU
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The Finally block lets the base form release its handle and controls even if disposing
+        ' the component container throws.
+        Try
+            ' When disposing is False the call comes from the finalizer, where other managed
+            ' objects must not be touched. The container stays Nothing when the form has no
+            ' non-visual components.
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' WithEvents lets Handles clauses attach to these fields. Assigning a new control to one moves
+    ''' its handlers to that control, and assigning Nothing detaches them.
+    ''' </summary>
+    Friend WithEvents M_DELETE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_CLOSE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_PRINT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_Id As System.Windows.Forms.Label
+    Friend WithEvents T_ID As System.Windows.Forms.TextBox
+    Friend WithEvents C_TYPE As System.Windows.Forms.ComboBox
+    Friend WithEvents L_TransType As System.Windows.Forms.Label
+    Friend WithEvents B_ID As System.Windows.Forms.Button
+    Friend WithEvents B_L As System.Windows.Forms.Button
+    Friend WithEvents B_F As System.Windows.Forms.Button
+    Friend WithEvents B_P As System.Windows.Forms.Button
+    Friend WithEvents L_Reference As System.Windows.Forms.Label
+    Friend WithEvents T_REF As System.Windows.Forms.TextBox
+    Friend WithEvents D_DATE As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_TransDate As System.Windows.Forms.Label
+    Friend WithEvents L_Rem As System.Windows.Forms.Label
+    Friend WithEvents T_REM As System.Windows.Forms.TextBox
+    Friend WithEvents L_STATUS As System.Windows.Forms.Label
+    Friend WithEvents M_SAVE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ATTACH As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_NEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ACTION_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_COPY_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T_CLA_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents B_CLA As System.Windows.Forms.Button
+    Friend WithEvents L_CLA As System.Windows.Forms.Label
+    Friend WithEvents T_CLA As System.Windows.Forms.TextBox
+    Friend WithEvents M_VIEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GB1 As System.Windows.Forms.GroupBox
+    Friend WithEvents T_QOH_ALL As System.Windows.Forms.Label
+    Friend WithEvents T_QOH As System.Windows.Forms.Label
+    Friend WithEvents L_QTY As System.Windows.Forms.Label
+    Friend WithEvents T_LOC_ALL As System.Windows.Forms.Label
+    Friend WithEvents T_LOC As System.Windows.Forms.Label
+    Friend WithEvents M_TEMPLATE As System.Windows.Forms.ToolStripMenuItem
+
+    Public Property ModuleID As String
+
+    Private CTRL As CTRL_KEYPRESS
+    ''' <summary>
+    ''' Starts False for every new form instance.
+    ''' </summary>
+    Private Changed As Boolean
+
+    'Variable Array
+    Private Da() As MySqlDataAdapter
+    Private Ds As DataSet
+    Private TableName As String
+    Private Field As String
+    Private OrderBy As String
+    ''' <summary>
+    ''' Cond and Ctr are declared without bounds, so they stay Nothing until ReDim'd or assigned.
+    ''' Indexing them before that throws NullReferenceException.
+    ''' </summary>
+    Private Cond() As Object
+    Private Ctr() As Control
+
+
+End Class

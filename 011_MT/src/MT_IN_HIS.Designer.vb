@@ -1,0 +1,461 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class MT_IN_HIS
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MT_IN_HIS))
+        Me.DGV1 = New CustomClass.CustomDataGridView()
+        Me.G = New System.Windows.Forms.GroupBox()
+        Me.L_CUR7 = New System.Windows.Forms.Label()
+        Me.L_PAID = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.L_CUR6 = New System.Windows.Forms.Label()
+        Me.L_AMT = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.L_CUR5 = New System.Windows.Forms.Label()
+        Me.L_CUR4 = New System.Windows.Forms.Label()
+        Me.L_CUR3 = New System.Windows.Forms.Label()
+        Me.L_CUR2 = New System.Windows.Forms.Label()
+        Me.L_CUR1 = New System.Windows.Forms.Label()
+        Me.L_OUT = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.L_BAL = New System.Windows.Forms.Label()
+        Me.L_CREDIT_TEM = New System.Windows.Forms.Label()
+        Me.L_CREDIT_TOTAL = New System.Windows.Forms.Label()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.L_CREDIT = New System.Windows.Forms.Label()
+        Me.L_CUS = New System.Windows.Forms.Label()
+        Me.L_METH = New System.Windows.Forms.Label()
+        Me.L_TERM = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.L_CUS_ID = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.L_Id = New System.Windows.Forms.Label()
+        CType(Me.DGV1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.G.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'DGV1
+        '
+        Me.DGV1.AllowUserToAddRows = False
+        Me.DGV1.AllowUserToDeleteRows = False
+        Me.DGV1.AllowUserToResizeRows = False
+        Me.DGV1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.DGV1.BackgroundColor = System.Drawing.Color.White
+        Me.DGV1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DGV1.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle1.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DGV1.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
+        Me.DGV1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV1.DefaultCellStyle = DataGridViewCellStyle2
+        Me.DGV1.GridColor = System.Drawing.SystemColors.Control
+        Me.DGV1.IsDisplayRowNumber = True
+        Me.DGV1.IsNumberDoubleFormatIndex = New String(-1) {}
+        Me.DGV1.IsNumberDoubleIndex = New Integer(-1) {}
+        Me.DGV1.IsNumberIntegerFormatIndex = New String(-1) {}
+        Me.DGV1.IsNumberIntegerIndex = New Integer(-1) {}
+        Me.DGV1.Location = New System.Drawing.Point(12, 158)
+        Me.DGV1.Name = "DGV1"
+        Me.DGV1.ReadOnly = True
+        Me.DGV1.RowHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle3.Padding = New System.Windows.Forms.Padding(4)
+        Me.DGV1.RowHeadersDefaultCellStyle = DataGridViewCellStyle3
+        Me.DGV1.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DGV1.RowTemplate.Height = 23
+        Me.DGV1.ShowButtonImage = CType(resources.GetObject("DGV1.ShowButtonImage"), System.Drawing.Image)
+        Me.DGV1.ShowButtonIndex = New Integer(-1) {}
+        Me.DGV1.ShowEditingIcon = False
+        Me.DGV1.Size = New System.Drawing.Size(940, 441)
+        Me.DGV1.TabIndex = 39
+        '
+        'G
+        '
+        Me.G.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.G.Controls.Add(Me.L_CUR7)
+        Me.G.Controls.Add(Me.L_PAID)
+        Me.G.Controls.Add(Me.Label8)
+        Me.G.Controls.Add(Me.L_CUR6)
+        Me.G.Controls.Add(Me.L_AMT)
+        Me.G.Controls.Add(Me.Label6)
+        Me.G.Controls.Add(Me.L_CUR5)
+        Me.G.Controls.Add(Me.L_CUR4)
+        Me.G.Controls.Add(Me.L_CUR3)
+        Me.G.Controls.Add(Me.L_CUR2)
+        Me.G.Controls.Add(Me.L_CUR1)
+        Me.G.Controls.Add(Me.L_OUT)
+        Me.G.Controls.Add(Me.Label7)
+        Me.G.Controls.Add(Me.L_BAL)
+        Me.G.Controls.Add(Me.L_CREDIT_TEM)
+        Me.G.Controls.Add(Me.L_CREDIT_TOTAL)
+        Me.G.Controls.Add(Me.Label9)
+        Me.G.Controls.Add(Me.Label10)
+        Me.G.Controls.Add(Me.Label11)
+        Me.G.Controls.Add(Me.L_CREDIT)
+        Me.G.Controls.Add(Me.L_CUS)
+        Me.G.Controls.Add(Me.L_METH)
+        Me.G.Controls.Add(Me.L_TERM)
+        Me.G.Controls.Add(Me.Label4)
+        Me.G.Controls.Add(Me.L_CUS_ID)
+        Me.G.Controls.Add(Me.Label2)
+        Me.G.Controls.Add(Me.L_Id)
+        Me.G.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.G.Location = New System.Drawing.Point(12, 12)
+        Me.G.Name = "G"
+        Me.G.Size = New System.Drawing.Size(940, 140)
+        Me.G.TabIndex = 0
+        Me.G.TabStop = False
+        Me.G.Text = "Document Information"
+        '
+        'L_CUR7
+        '
+        Me.L_CUR7.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUR7.Location = New System.Drawing.Point(244, 111)
+        Me.L_CUR7.Name = "L_CUR7"
+        Me.L_CUR7.Size = New System.Drawing.Size(40, 23)
+        Me.L_CUR7.TabIndex = 43
+        Me.L_CUR7.Text = "7"
+        Me.L_CUR7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'L_PAID
+        '
+        Me.L_PAID.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_PAID.Location = New System.Drawing.Point(118, 111)
+        Me.L_PAID.Name = "L_PAID"
+        Me.L_PAID.Size = New System.Drawing.Size(120, 23)
+        Me.L_PAID.TabIndex = 42
+        Me.L_PAID.Text = "Balance Due"
+        Me.L_PAID.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label8
+        '
+        Me.Label8.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.Location = New System.Drawing.Point(12, 111)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(100, 23)
+        Me.Label8.TabIndex = 41
+        Me.Label8.Text = "Payment to Date"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_CUR6
+        '
+        Me.L_CUR6.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUR6.Location = New System.Drawing.Point(244, 88)
+        Me.L_CUR6.Name = "L_CUR6"
+        Me.L_CUR6.Size = New System.Drawing.Size(40, 23)
+        Me.L_CUR6.TabIndex = 40
+        Me.L_CUR6.Text = "6"
+        Me.L_CUR6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'L_AMT
+        '
+        Me.L_AMT.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_AMT.Location = New System.Drawing.Point(118, 88)
+        Me.L_AMT.Name = "L_AMT"
+        Me.L_AMT.Size = New System.Drawing.Size(120, 23)
+        Me.L_AMT.TabIndex = 39
+        Me.L_AMT.Text = "Balance Due"
+        Me.L_AMT.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label6
+        '
+        Me.Label6.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(12, 88)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(100, 23)
+        Me.Label6.TabIndex = 38
+        Me.Label6.Text = "Original Amount"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_CUR5
+        '
+        Me.L_CUR5.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUR5.Location = New System.Drawing.Point(792, 111)
+        Me.L_CUR5.Name = "L_CUR5"
+        Me.L_CUR5.Size = New System.Drawing.Size(40, 23)
+        Me.L_CUR5.TabIndex = 37
+        Me.L_CUR5.Text = "5"
+        Me.L_CUR5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'L_CUR4
+        '
+        Me.L_CUR4.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUR4.Location = New System.Drawing.Point(792, 88)
+        Me.L_CUR4.Name = "L_CUR4"
+        Me.L_CUR4.Size = New System.Drawing.Size(40, 23)
+        Me.L_CUR4.TabIndex = 36
+        Me.L_CUR4.Text = "4"
+        Me.L_CUR4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'L_CUR3
+        '
+        Me.L_CUR3.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUR3.Location = New System.Drawing.Point(792, 65)
+        Me.L_CUR3.Name = "L_CUR3"
+        Me.L_CUR3.Size = New System.Drawing.Size(40, 23)
+        Me.L_CUR3.TabIndex = 35
+        Me.L_CUR3.Text = "3"
+        Me.L_CUR3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'L_CUR2
+        '
+        Me.L_CUR2.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUR2.Location = New System.Drawing.Point(792, 42)
+        Me.L_CUR2.Name = "L_CUR2"
+        Me.L_CUR2.Size = New System.Drawing.Size(40, 23)
+        Me.L_CUR2.TabIndex = 34
+        Me.L_CUR2.Text = "2"
+        Me.L_CUR2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'L_CUR1
+        '
+        Me.L_CUR1.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUR1.Location = New System.Drawing.Point(792, 19)
+        Me.L_CUR1.Name = "L_CUR1"
+        Me.L_CUR1.Size = New System.Drawing.Size(40, 23)
+        Me.L_CUR1.TabIndex = 33
+        Me.L_CUR1.Text = "1"
+        Me.L_CUR1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'L_OUT
+        '
+        Me.L_OUT.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_OUT.Location = New System.Drawing.Point(666, 88)
+        Me.L_OUT.Name = "L_OUT"
+        Me.L_OUT.Size = New System.Drawing.Size(120, 23)
+        Me.L_OUT.TabIndex = 21
+        Me.L_OUT.Text = "Cash"
+        Me.L_OUT.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label7
+        '
+        Me.Label7.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label7.Location = New System.Drawing.Point(560, 88)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(100, 23)
+        Me.Label7.TabIndex = 20
+        Me.Label7.Text = "Outstanding"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_BAL
+        '
+        Me.L_BAL.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_BAL.Location = New System.Drawing.Point(666, 111)
+        Me.L_BAL.Name = "L_BAL"
+        Me.L_BAL.Size = New System.Drawing.Size(120, 23)
+        Me.L_BAL.TabIndex = 15
+        Me.L_BAL.Text = "Balance Due"
+        Me.L_BAL.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'L_CREDIT_TEM
+        '
+        Me.L_CREDIT_TEM.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CREDIT_TEM.Location = New System.Drawing.Point(666, 42)
+        Me.L_CREDIT_TEM.Name = "L_CREDIT_TEM"
+        Me.L_CREDIT_TEM.Size = New System.Drawing.Size(120, 23)
+        Me.L_CREDIT_TEM.TabIndex = 11
+        Me.L_CREDIT_TEM.Text = "Applied Payment"
+        Me.L_CREDIT_TEM.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'L_CREDIT_TOTAL
+        '
+        Me.L_CREDIT_TOTAL.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CREDIT_TOTAL.Location = New System.Drawing.Point(666, 65)
+        Me.L_CREDIT_TOTAL.Name = "L_CREDIT_TOTAL"
+        Me.L_CREDIT_TOTAL.Size = New System.Drawing.Size(120, 23)
+        Me.L_CREDIT_TOTAL.TabIndex = 7
+        Me.L_CREDIT_TOTAL.Text = "Discount"
+        Me.L_CREDIT_TOTAL.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label9
+        '
+        Me.Label9.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label9.Location = New System.Drawing.Point(560, 111)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(100, 23)
+        Me.Label9.TabIndex = 14
+        Me.Label9.Text = "Avialable Credit"
+        Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label10
+        '
+        Me.Label10.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label10.Location = New System.Drawing.Point(560, 42)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(100, 23)
+        Me.Label10.TabIndex = 10
+        Me.Label10.Text = "Temporary Credit"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label11
+        '
+        Me.Label11.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label11.Location = New System.Drawing.Point(560, 65)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(100, 23)
+        Me.Label11.TabIndex = 6
+        Me.Label11.Text = "Total Credit"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_CREDIT
+        '
+        Me.L_CREDIT.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CREDIT.Location = New System.Drawing.Point(666, 19)
+        Me.L_CREDIT.Name = "L_CREDIT"
+        Me.L_CREDIT.Size = New System.Drawing.Size(120, 23)
+        Me.L_CREDIT.TabIndex = 13
+        Me.L_CREDIT.Text = "Original"
+        Me.L_CREDIT.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'L_CUS
+        '
+        Me.L_CUS.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUS.Location = New System.Drawing.Point(118, 19)
+        Me.L_CUS.Name = "L_CUS"
+        Me.L_CUS.Size = New System.Drawing.Size(433, 23)
+        Me.L_CUS.TabIndex = 9
+        Me.L_CUS.Text = "Customer"
+        Me.L_CUS.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_METH
+        '
+        Me.L_METH.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_METH.Location = New System.Drawing.Point(118, 65)
+        Me.L_METH.Name = "L_METH"
+        Me.L_METH.Size = New System.Drawing.Size(433, 23)
+        Me.L_METH.TabIndex = 5
+        Me.L_METH.Text = "Customer"
+        Me.L_METH.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_TERM
+        '
+        Me.L_TERM.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_TERM.Location = New System.Drawing.Point(118, 42)
+        Me.L_TERM.Name = "L_TERM"
+        Me.L_TERM.Size = New System.Drawing.Size(433, 23)
+        Me.L_TERM.TabIndex = 1
+        Me.L_TERM.Text = "Customer"
+        Me.L_TERM.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label4
+        '
+        Me.Label4.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.Location = New System.Drawing.Point(560, 19)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(100, 23)
+        Me.Label4.TabIndex = 12
+        Me.Label4.Text = "Credit Limit"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_CUS_ID
+        '
+        Me.L_CUS_ID.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_CUS_ID.Location = New System.Drawing.Point(12, 19)
+        Me.L_CUS_ID.Name = "L_CUS_ID"
+        Me.L_CUS_ID.Size = New System.Drawing.Size(100, 23)
+        Me.L_CUS_ID.TabIndex = 8
+        Me.L_CUS_ID.Text = "Customer"
+        Me.L_CUS_ID.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label2
+        '
+        Me.Label2.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.Location = New System.Drawing.Point(12, 65)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(100, 23)
+        Me.Label2.TabIndex = 4
+        Me.Label2.Text = "Payment Method"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_Id
+        '
+        Me.L_Id.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_Id.Location = New System.Drawing.Point(12, 42)
+        Me.L_Id.Name = "L_Id"
+        Me.L_Id.Size = New System.Drawing.Size(100, 23)
+        Me.L_Id.TabIndex = 0
+        Me.L_Id.Text = "Payment Term"
+        Me.L_Id.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'MT_IN_HIS
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(964, 611)
+        Me.Controls.Add(Me.DGV1)
+        Me.Controls.Add(Me.G)
+        Me.MinimumSize = New System.Drawing.Size(880, 500)
+        Me.Name = "MT_IN_HIS"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Outstanding Invoice"
+        CType(Me.DGV1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.G.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents DGV1 As CustomClass.CustomDataGridView
+    Friend WithEvents G As System.Windows.Forms.GroupBox
+    Friend WithEvents L_Id As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents L_CUR5 As System.Windows.Forms.Label
+    Public WithEvents L_CUR4 As System.Windows.Forms.Label
+    Public WithEvents L_CUR3 As System.Windows.Forms.Label
+    Public WithEvents L_CUR2 As System.Windows.Forms.Label
+    Public WithEvents L_CUR1 As System.Windows.Forms.Label
+    Friend WithEvents L_CUS_ID As System.Windows.Forms.Label
+    Public WithEvents L_CUR6 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Public WithEvents L_AMT As System.Windows.Forms.Label
+    Public WithEvents L_TERM As System.Windows.Forms.Label
+    Public WithEvents L_CREDIT As System.Windows.Forms.Label
+    Public WithEvents L_METH As System.Windows.Forms.Label
+    Public WithEvents L_BAL As System.Windows.Forms.Label
+    Public WithEvents L_CREDIT_TEM As System.Windows.Forms.Label
+    Public WithEvents L_CREDIT_TOTAL As System.Windows.Forms.Label
+    Public WithEvents L_OUT As System.Windows.Forms.Label
+    Public WithEvents L_CUS As System.Windows.Forms.Label
+    Public WithEvents L_CUR7 As System.Windows.Forms.Label
+    Public WithEvents L_PAID As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+End Class

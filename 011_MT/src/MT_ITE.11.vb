@@ -1,0 +1,4 @@
+Partial Public Class MT_ITE
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class MT_ITE
+    Inherits System.Windows.Forms.Form
+
+End Class

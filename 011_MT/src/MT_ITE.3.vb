@@ -1,0 +1,295 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports CustomClass
+Partial Public Class MT_ITE
+    Inherits System.Windows.Forms.Form
+
+    Sub MyPagination()
+        ' A grid bound to a DataSource cannot have its rows cleared directly, so bound grids are
+        ' unbound instead and unbound ones are cleared.
+        If IsNothing(DGV4.DataSource) = True Then
+            DGV4.Rows.Clear()
+        Else
+            DGV4.DataSource = Nothing
+        End If
+        If IsNothing(DGV5.DataSource) = True Then
+            DGV5.Rows.Clear()
+        Else
+            DGV5.DataSource = Nothing
+        End If
+        If IsNothing(DGV6.DataSource) = True Then
+            DGV6.Rows.Clear()
+        Else
+            DGV6.DataSource = Nothing
+        End If
+        DGV1.Rows.Clear()
+        DGV2.Rows.Clear()
+        DGV3.Rows.Clear()
+
+
+        Dim Obj() As Control = {T_IC, T_IC_NAME,
+                                T_REV, T_REV_NAME,
+                                T_REV_RET, T_REV_RET_NAME,
+                                T_COGS, T_COGS_NAME,
+                                T_AC1, T_AC1_NAME,
+                                T_AC2, T_AC2_NAME,
+                                T_AC3, T_AC3_NAME,
+                                T_AC4, T_AC4_NAME,
+                                T_AC5, T_AC5_NAME,
+                                T_IA, T_IA_NAME,
+                                T_IU, T_IU_NAME,
+                                T_UR, T_UR_NAME,
+                                T_DD, T_DD_NAME,
+                                T_AD, T_AD_NAME,
+                                T_DE, T_DE_NAME}
+        ClearCtrl(Obj, True)
+
+        ' This local Ds hides the form-level Ds, so the load result is not the DataSet that
+        ' Insert_Detail writes from.
+        Dim Ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_MT_ITE", "P1", T_ID.Text.Trim, "P2", UID)
+
+        'MASTER
+        If Ds.Tables(0).Rows.Count > 0 Then
+            ' Everything down to the add-ons runs only when the item exists; attachments are
+            ' refreshed either way.
+            MyEnable(True)
+            C_PREFIX.Enabled = False
+            ' Assembly rows can be entered only for "Inventory Assembly", matching the save, which
+            ' rewrites assembly rows only for that type.
+            If C_TYPE.Text.Trim = "Inventory Assembly" Then
+                DGV2.AllowUserToAddRows = True
+            Else
+                DGV2.AllowUserToAddRows = False
+            End If
+            If {"Inventory Part", "Fixed Asset"}.Contains(C_TYPE.Text.Trim) Then
+                K_LOT.Enabled = True
+            Else
+                K_LOT.Enabled = False
+            End If
+            M_SAVE.Tag = "SAVE"
+            ' Column positions are fixed by the procedure's result order; CBool and CDec throw if
+            ' a value is DBNull.
+            Ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(
+                Sub(N)
+                    DGV1.Rows.Add()
+                    Dim I As Integer = DGV1.Rows.Count - 1
+                    DGV1.Item(0, I).Value = CBool(N(0))
+                    DGV1.Item(1, I).Value = N(1)
+                    DGV1.Item(2, I).Value = CDec(N(2))
+                    DGV1.Item(3, I).Value = CDec(N(3))
+                    DGV1.Item(4, I).Value = CDec(N(4))
+                    DGV1.Item(5, I).Value = N(5)
+                    DGV1.Item(6, I).Value = N(6)
+                End Sub)
+            Ds.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(
+                Sub(N)
+                    DGV2.Rows.Add()
+                    Dim I As Integer = DGV2.Rows.Count - 1
+                    DGV2.Item(0, I).Value = N(0)
+                    DGV2.Item(1, I).Value = N(1)
+                    DGV2.Item(2, I).Value = CDec(N(2))
+                End Sub)
+            Ds.Tables(3).Rows.Cast(Of DataRow).ToList.ForEach(
+                Sub(N)
+                    DGV3.Rows.Add()
+                    Dim I As Integer = DGV3.Rows.Count - 1
+                    DGV3.Item(0, I).Value = CDate(N(0))
+                    DGV3.Item(1, I).Value = CDate(N(1))
+                    DGV3.Item(2, I).Value = CDec(N(2))
+                    DGV3.Item(3, I).Value = CDec(N(3))
+                    DGV3.Item(4, I).Value = CDec(N(4))
+                    DGV3.Item(5, I).Value = CDec(N(5))
+                End Sub)
+            Ds.Tables(4).Rows.Cast(Of DataRow).ToList.ForEach(
+                Sub(N)
+                    DGV4.Rows.Add()
+                    Dim I As Integer = DGV4.Rows.Count - 1
+                    DGV4.Item(0, I).Value = N(0)
+                End Sub)
+            DGV5.DataSource = Ds.Tables(5)
+            'OH AND BAL
+            Dim ORD As List(Of DataRow) = Ds.Tables(5).AsEnumerable.GroupBy(Function(Result) CStr(Result.Item(0))).Select(Function(G) G(0)).ToList
+            Dim StyleRight As New DataGridViewCellStyle With {.Alignment = DataGridViewContentAlignment.MiddleRight}
+            Dim NumFormat As New List(Of String)
+            Dim NumIndex As New List(Of Integer)
+            DGV5.Columns.Cast(Of DataGridViewColumn).ToList.ForEach(
+                Sub(C)
+                    ' NumIndex and NumFormat are parallel lists, one "N2" per numeric column, so
+                    ' they must stay the same length.
+                    If C.ValueType Is GetType(Double) OrElse C.ValueType Is GetType(Decimal) Then
+                        C.HeaderCell.Style = StyleRight
+                        NumIndex.Add(C.Index)
+                        NumFormat.Add("N2")
+                    End If
+                End Sub)
+            DGV5.IsNumberDoubleIndex = NumIndex.ToArray
+            DGV5.IsNumberDoubleFormatIndex = NumFormat.ToArray
+            Dim OHBal As New DataTable
+            OHBal.Columns.Add("Location Code", GetType(String))
+            OHBal.Columns.Add("Qty on Hand", GetType(Double))
+            OHBal.Columns.Add("Balance", GetType(Double))
+            ' Columns 1 and 2 of the first row per location become on-hand and balance; a DBNull
+            ' there makes CDbl throw.
+            ORD.ForEach(Sub(R) OHBal.Rows.Add(R(0), CDbl(R(1)), CDbl(R(2))))
+            DGV7.DataSource = OHBal
+            DGV7.Columns(1).HeaderCell.Style = StyleRight
+            DGV7.Columns(1).DefaultCellStyle = StyleRight
+            DGV7.Columns(2).HeaderCell.Style = StyleRight
+            DGV7.Columns(2).DefaultCellStyle = StyleRight
+
+            T_ID.Focus()
+
+            'IMG
+            If T_PIC.Text.Trim = "" Then
+                P_PIC.ImageLocation = Nothing
+                UploadFile = False
+            Else
+                ' Indexing (0)(0) throws if the config has no IMG_PATH row. The file is looked for
+                ' at IMG_PATH\MT_ITE\<picture name>.
+                Dim IMG_PATH As String = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, New Object() {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)(0)(0)
+                IMG_PATH = IMG_PATH & "\MT_ITE\" & T_PIC.Text.Trim
+                If FileExists(IMG_PATH) Then
+                    Dim TMP As String = Application.StartupPath & "\File\IMG\MT_ITE"
+                    ' The folder is wiped first so that an image left from an earlier item, even
+                    ' with another extension, never remains.
+                    If DirectoryExists(TMP) Then My.Computer.FileSystem.DeleteDirectory(TMP, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                    My.Computer.FileSystem.CreateDirectory(TMP)
+                    ' The copy is always named "1" plus the source extension, so each load
+                    ' replaces the previous copy.
+                    TMP = TMP & "\1" & Path.GetExtension(IMG_PATH)
+                    My.Computer.FileSystem.CopyFile(IMG_PATH, TMP, True)
+                    P_PIC.ImageLocation = TMP
+                    ' UploadFile is true only when a stored picture was found and shown.
+                    UploadFile = True
+                Else
+                    P_PIC.ImageLocation = Nothing
+                    UploadFile = False
+                End If
+            End If
+
+            'ADD ON
+            DGV_ADDON.Rows.Clear()
+            Ds.Tables(6).Rows.Cast(Of DataRow).ToList.ForEach(
+                Sub(N)
+                    DGV_ADDON.Rows.Add()
+                    Dim I As Integer = DGV_ADDON.Rows.Count - 1
+                    DGV_ADDON.Item(0, I).Value = N(0)
+                End Sub)
+        End If
+
+        'ATTACH
+        MyAttachFile("MT_ITE\" & T_ID.Text.Trim, "", M_ATTACH)
+    End Sub
+    ''' <summary>
+    ''' Expects the form-level Da and Ds to be set up with at least six matching adapters and tables
+    ''' before this runs.
+    ''' </summary>
+    Sub Insert_Detail(ByVal Num As String)
+        Ds.Tables(0).Rows.Clear()
+        Ds.Tables(1).Rows.Clear()
+        Ds.Tables(2).Rows.Clear()
+        Ds.Tables(3).Rows.Clear()
+        Ds.Tables(4).Rows.Clear()
+        '1
+        If T_IC.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("IC", Num, "NA", T_IC.Text.Trim)
+        If T_REV.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("REVENUE", Num, "NA", T_REV.Text.Trim)
+        If T_REV_RET.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("REVENUE_RETURN", Num, "NA", T_REV_RET.Text.Trim)
+        If T_COGS.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("COGS", Num, "NA", T_COGS.Text.Trim)
+        If T_AC1.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("COGS", Num, "AC1", T_AC1.Text.Trim)
+        If T_AC2.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("COGS", Num, "AC2", T_AC2.Text.Trim)
+        If T_AC3.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("COGS", Num, "AC3", T_AC3.Text.Trim)
+        If T_AC4.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("COGS", Num, "AC4", T_AC4.Text.Trim)
+        If T_AC5.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("COGS", Num, "AC5", T_AC5.Text.Trim)
+        If T_IA.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("IC-IA", Num, "NA", T_IA.Text.Trim)
+        If T_IU.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("IC-IU", Num, "NA", T_IU.Text.Trim)
+        If T_UR.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("UNEARNED_REVENUE", Num, "NA", T_UR.Text.Trim)
+        If T_DD.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("DEFERRED_DISCOUNT", Num, "NA", T_DD.Text.Trim)
+        If T_AD.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("FA_ACCU_DEPRE", Num, "NA", T_AD.Text.Trim)
+        If T_DE.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("FA_DEPRE_EXP", Num, "NA", T_DE.Text.Trim)
+
+        '2
+        If DGV1.Rows.Count > 1 Then
+            ' Commits a pending cell edit so the checkbox and flag values read below are current.
+            DGV1.EndEdit()
+            Dim Content As Boolean
+            Dim Code As Boolean
+            DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(
+            Sub(R)
+                If R.Cells(6).Value = 1 Then Content = True
+                If R.Cells(5).Value = 1 Then Code = True
+            End Sub)
+            ' Each flag is negated: if any checked unit row has 1 in column 6, the base unit's
+            ' content flag is saved as False, likewise column 5 for code. An empty grid saves both
+            ' as 1.
+            Ds.Tables(1).Rows.Add(Num, T_UOM.Text.Trim, 0, 1, Not Content, Not Code, 1, 0)
+        Else
+            Ds.Tables(1).Rows.Add(Num, T_UOM.Text.Trim, 0, 1, 1, 1, 1, 0)
+        End If
+
+        '3
+        If DGV2.Rows.Count > 1 Then DGV2.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(Sub(R) Ds.Tables(2).Rows.Add(Num, R.Cells(1).Value, CDec(R.Cells(2).Value)))
+
+        '4
+        If DGV3.Rows.Count > 1 And K_SCH.Checked = False Then
+            Dim DT As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_MT_ITE_PRI_HIS", "P1", Num).Tables(0)
+            ' The key on the first four columns lets Rows.Find match a grid row on cells 1 to 4.
+            ' Only new rows and rows whose column 5 value differs are queued.
+            DT.PrimaryKey = {DT.Columns(0), DT.Columns(1), DT.Columns(2), DT.Columns(3)}
+            DGV3.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(
+                Sub(R)
+                    Dim FR As DataRow = DT.Rows.Find({R.Cells(1).Value, R.Cells(2).Value, R.Cells(3).Value, R.Cells(4).Value})
+                    If IsNothing(FR) Then
+                        Ds.Tables(3).Rows.Add(Num, R.Cells(1).Value, CDec(R.Cells(2).Value), CDec(R.Cells(3).Value), R.Cells(4).Value, CDec(R.Cells(5).Value))
+                    Else
+                        If FR(5) <> CDec(R.Cells(5).Value) Then Ds.Tables(3).Rows.Add(Num, R.Cells(1).Value, CDec(R.Cells(2).Value), CDec(R.Cells(3).Value), R.Cells(4).Value, CDec(R.Cells(5).Value))
+                    End If
+                End Sub)
+        End If
+
+        '5
+        If DGV_ADDON.Rows.Count > 1 Then
+            DGV_ADDON.EndEdit()
+            DGV_ADDON.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(Sub(R) Ds.Tables(5).Rows.Add(Num, R.Cells(1).Value))
+        End If
+
+        '3
+        Dim Obj() As String = {"IC", "REVENUE", "REVENUE_RETURN", "COGS", "IC-IA", "IC-IU", "UNEARNED_REVENUE", "DEFERRED_DISCOUNT", "FA_ACCU_DEPRE", "FA_DEPRE_EXP"}
+        ' Mappings are replaced by delete then insert. This list must cover every type added
+        ' above, or stale rows of a missing type stay beside the new ones; types not listed are
+        ' left alone.
+        DeleteTable("dorvolio_mt_acc_set", "var_groupid", "=", Num, "AND", "var_type", "IN", Obj)
+        ' The builder attaches to the adapter and supplies the INSERT that Update runs for the
+        ' added rows; the variable is not used otherwise.
+        Dim CMD As New MySqlCommandBuilder(Da(0))
+        Da(0).Update(Ds.Tables(0))
+
+        ' Each delete and its insert are separate calls, so if a later step throws, the tables
+        ' before it are already rewritten.
+        DeleteTable("dorvolio_mt_ite_uom", "var_id", "=", Num)
+        CMD = New MySqlCommandBuilder(Da(1))
+        Da(1).Update(Ds.Tables(1))
+
+        ' For other item types, existing assembly rows are left unchanged.
+        If C_TYPE.Text.Trim = "Inventory Assembly" Then
+            DeleteTable("dorvolio_mt_ite_ass", "var_id", "=", Num)
+            CMD = New MySqlCommandBuilder(Da(2))
+            Da(2).Update(Ds.Tables(2))
+        End If
+
+        If K_SCH.Checked = False Then
+            ' Only price rows with an empty or null var_prog_type are removed; rows tagged with a
+            ' program type survive.
+            DeleteTable("dorvolio_mt_ite_pri", "var_id", "=", Num, "AND", "COALESCE(var_prog_type, '')", "=", "")
+            CMD = New MySqlCommandBuilder(Da(3))
+            Da(3).Update(Ds.Tables(3))
+
+            CMD = New MySqlCommandBuilder(Da(4))
+            Da(4).Update(Ds.Tables(4))
+        End If
+
+        ' Add-ons are fully replaced by the checked rows queued above.
+        DeleteTable("dorvolio_mt_ite_gro_addon", "var_id", "=", Num)
+        CMD = New MySqlCommandBuilder(Da(5))
+        Da(5).Update(Ds.Tables(5))
+    End Sub
+End Class

@@ -1,0 +1,342 @@
+Imports System.IO
+Imports CrystalDecisions.CrystalReports.Engine
+Imports CrystalDecisions.Shared
+Imports System.Drawing.Imaging
+Imports CrystalDecisions.Windows.Forms
+Imports CrystalDecisions.ReportSource
+Imports CrystalDecisions.CrystalReports
+Imports MySql.Data.MySqlClient
+Imports CustomClass
+Imports CustomClass.CustomModule
+Partial Public Class MT_ITE_MAIN
+    Inherits System.Windows.Forms.Form
+
+    Private Shared Sub ResetControlValue(ByVal c As Control)
+        If TypeOf c Is ComboBox Then
+            ' Setting SelectedValue to -1 clears the selection, and clearing Text removes any
+            ' typed entry.
+            TryCast(c, ComboBox).SelectedValue = -1
+            c.Text = ""
+        ElseIf TypeOf c Is FlowLayoutPanel Then
+            ' The child controls are removed from the panel but are not disposed.
+            c.Controls.Clear()
+        End If
+    End Sub
+    Private Shared Sub ResetCombo(ByVal c As Control)
+        TryCast(c, ComboBox).SelectedValue = -1
+        c.Text = ""
+    End Sub
+    Private Shared Function CheckComboIsNothing(ByVal c As Control) As Boolean
+        Return TypeOf c Is ComboBox
+    End Function
+    Private Shared Function CheckFloxIsNothing(ByVal c As Control) As Boolean
+        Return TypeOf c Is FlowLayoutPanel
+    End Function
+    Private Shared Function CheckNullControl(ByVal c As Control) As Boolean
+        Return c.Controls.Count > 0
+    End Function
+
+    Friend Class ControlGroupList
+        Public Groups As List(Of List(Of Control))
+
+        Public Sub AddGroup(ByVal c As List(Of Control))
+            Groups.Add(c)
+        End Sub
+
+        Friend Class ControlList
+            Public Items As List(Of Control)
+
+            Public Sub AddItem(ByVal s As Control)
+                Items.Add(s)
+            End Sub
+        End Class
+    End Class
+
+    Private Sub NewDataGridView(ByVal c As List(Of Control))
+        ' Every control must be a MyLable, or TryCast gives Nothing and reading MyKey throws. Keys
+        ' are joined with "," and captions with " , ", and AddItemRows later splits both on ",".
+        Dim Str1 As String = String.Join(",", c.[Select](Function(c1) TryCast(c1, MyLable).MyKey))
+        Dim Str2 As String = String.Join(" , ", c.[Select](Function(c1) TryCast(c1, MyLable).Text.Trim))
+        ' The twelve values must follow DGV1's column order. Column 0 is the selection tick and
+        ' the last column the picture.
+        DGV1.Rows.Add(False, Str1, Str2, False, Nothing, Nothing, Nothing, False, Nothing, Nothing, Nothing, Nothing)
+    End Sub
+    Friend Class ComboFlowContext
+        Public Combo As ComboBox
+        Public Flow As FlowLayoutPanel
+        Public Caption As Label
+        Public IsMulti As Boolean
+        Public Index As Integer
+        Public Total As Integer
+        Public MainForm As MT_ITE_MAIN
+    End Class
+    Friend Class ChildControlGroups
+        Public Groups As List(Of List(Of Control))
+
+        Public Sub AddChildren(ByVal c As Control)
+            Dim tmp As New List(Of Control)
+            c.Controls.Cast(Of Control).ToList(). _
+            ForEach(Sub(c1) tmp.Add(c1))
+            Groups.Add(tmp)
+        End Sub
+
+        Friend Class ChildControlList
+            Public Items As List(Of Control)
+
+            Public Sub AddItem(ByVal c1 As Control)
+                Items.Add(c1)
+            End Sub
+        End Class
+    End Class
+
+    Partial Friend Class MainItemSaver
+        Public MainItemID As String
+        Public ImagePath As String
+        Public DefaultCurrency As String
+        Public NextNumber As Integer
+        Public NumberDigits As Integer
+        Public ItemID As String
+        Public ItemPrefix As String
+        Public DefaultPriceCode As String
+
+        Public MainForm As MT_ITE_MAIN
+
+        Public Sub ReadDefault(ByVal r As DataRow)
+            ' Setting keys are matched without regard to case, and unknown keys are ignored.
+            Select Case NullOK(r(0)).ToUpper
+                Case "DEFAULTCURRENCY" : DefaultCurrency = r(1)
+                Case "DEFAULTPRICECODE" : DefaultPriceCode = r(1)
+            End Select
+        End Sub
+        Public Function IsMainItemFile(ByVal f As String) As Boolean
+            ' Matching is by substring of the file name without its extension.
+            Return IO.Path.GetFileNameWithoutExtension(f).Contains("MAIN_ITEM_" & MainItemID)
+        End Function
+
+        ''' <summary>
+        ''' Each grid row becomes one item with a header row, an item row, a unit row, an optional
+        ''' price row and one attribute row per combination key. Cell 10 holds an ID already given
+        ''' to the row; when it is empty a new one is built and written back, so saving again reuses
+        ''' that ID.
+        ''' </summary>
+        Public Sub AddItemRows(ByVal r As DataGridViewRow)
+            Dim NameAdder As New AttributeRowAdder
+            NameAdder.Saver = Me
+
+            ' A new ID is the prefix plus NextNumber left-padded with zeros to NumberDigits, e.g.
+            ' prefix "IT", number 7 and 4 digits give "IT0007".
+            If NullOK(r.Cells(10).Value) = "" Then
+                ItemID = ItemPrefix & NextNumber.ToString("D" & NumberDigits.ToString)
+            Else
+                ItemID = r.Cells(10).Value
+            End If
+
+            MainForm.Var_DataSet.Tables(0).Rows.Add(MainItemID, ItemID, r.Cells(2).Value, ToBoolean(r.Cells(3).Value), ToBoolean(r.Cells(7).Value), ToDouble(r.Cells(8).Value, MainForm.Var_Decimal_Qty), ToDouble(r.Cells(9).Value, MainForm.Var_Decimal_Qty))
+
+            Dim FileName As String = ""
+            Try
+
+                Dim p As Image
+                ' The picture is always in the last column of DGV1, whatever the column count.
+                p = r.Cells(MainForm.DGV1.ColumnCount - 1).Value
+
+                If Not IsNothing(p) Then
+                    Dim mg As New System.Drawing.Bitmap(p)
+                    ' The extension is the matching encoder's lowercased format description, e.g.
+                    ' "main_item_5_it0007" gets ".jpeg" for a JPEG. If no encoder matches, this
+                    ' line throws and FileName stays empty.
+                    FileName = "MAIN_ITEM_" & MainItemID & "_" & ItemID & "." & ImageCodecInfo.GetImageEncoders().FirstOrDefault(Function(v) v.FormatID = p.RawFormat.Guid).FormatDescription.ToLower
+                    ' Creating the thumb folder also creates the MT_ITE folder above it, so one
+                    ' check covers both.
+                    If DirectoryExists(ImagePath & "\MT_ITE\thumb") = False Then
+                        Directory.CreateDirectory(ImagePath & "\MT_ITE\thumb")
+                    End If
+                    mg.Save(ImagePath & "\MT_ITE\" & FileName, p.RawFormat)
+                    ResizeImage(mg, ImagePath & "\MT_ITE\thumb\" & FileName)
+                End If
+            Catch ex As Exception
+            End Try
+            ' The item name is the English name, a space, then the row's combination names as
+            ' shown in cell 2.
+            MainForm.Var_DataSet.Tables(4).Rows.Add(ItemID, MainForm.T_NAME_EN.Text.Trim & " " & NullOK(r.Cells(2).Value), "Inventory Part", MainForm.T_GRO.Text.Trim, MainForm.T_UOM.Text.Trim, NullOK(r.Cells(4).Value), NullOK(r.Cells(5).Value), MainItemID, MainForm.C_PREFIX.SelectedValue, FileName)
+            ' The base unit row uses 1 for every factor.
+            MainForm.Var_DataSet.Tables(5).Rows.Add(ItemID, MainForm.T_UOM.Text.Trim, 1, 1, 1, 1, 1)
+            Dim pr As Double = ToDouble(r.Cells(6).Value, MainForm.Var_Decimal_Price)
+            ' A price row is only written for a positive price, so zero or blank prices leave no
+            ' row.
+            If pr > 0 Then
+                MainForm.Var_DataSet.Tables(6).Rows.Add(ItemID, DefaultPriceCode, MainForm.T_UOM.Text.Trim, DefaultCurrency, 1, pr)
+            End If
+            ' Index must restart at 0 for each grid row because the adder is shared across the key
+            ' list. Cell 2 needs at least as many comma-separated names as cell 1 has keys, or
+            ' Names(Index) goes out of range.
+            NameAdder.Index = 0
+            NameAdder.Names = NullOK(r.Cells(2).Value).Split(","c)
+            NullOK(r.Cells(1).Value).Split(","c).ToList _
+            .ForEach(AddressOf NameAdder.AddRow)
+            ' The counter only advances when a new ID was made, so rows that already had an ID use
+            ' no number.
+            If NullOK(r.Cells(10).Value) = "" Then
+                r.Cells(10).Value = ItemID : NextNumber += 1
+            End If
+        End Sub
+
+        Public Sub AddSpecificRow(ByVal r As DataGridViewRow)
+            ' The "Specific" and "Package" tags are read back by AddNewRowsDV2DV3ByDataRow to
+            ' choose the grid.
+            MainForm.Var_DataSet.Tables(2).Rows.Add(MainItemID, NullOK(r.Cells(0).Value), NullOK(r.Cells(1).Value), "Specific")
+        End Sub
+        Public Sub AddPackageRow(ByVal r As DataGridViewRow)
+            MainForm.Var_DataSet.Tables(2).Rows.Add(MainItemID, NullOK(r.Cells(0).Value), NullOK(r.Cells(1).Value), "Package")
+        End Sub
+
+        Friend Class AttributeRowAdder
+            Public Index As Integer
+            Public Names() As String
+            Public Saver As MainItemSaver
+            Public Sub AddRow(ByVal s As String)
+                Saver.MainForm.Var_DataSet.Tables(1).Rows.Add(Saver.MainItemID, Saver.ItemID, Names(Index).Trim, s)
+                Index += 1
+            End Sub
+
+            Friend Class EncoderMatcher
+                Public Picture As Image
+                Public Function IsEncoderOf(ByVal v As ImageCodecInfo) As Boolean
+                    Return v.FormatID = Picture.RawFormat.Guid
+                End Function
+            End Class
+        End Class
+        Partial Friend Class ItemFileFilter
+            Public Key As String
+            Public Saver As MainItemSaver
+        End Class
+
+    End Class
+
+    Private Shared Sub DeleteImgInDirectory(ByVal f As String)
+        ' Uses the default delete call, which throws if the file cannot be removed.
+        My.Computer.FileSystem.DeleteFile(f)
+    End Sub
+    Private Shared Function DGVRowIsNotNewRow(ByVal r As DataGridViewRow) As Boolean
+        ' Skips the grid's empty placeholder row for new entries.
+        Return r.IsNewRow = False
+    End Function
+    Private Shared Function DGVRowIsNotNewRow_get_Value(ByVal r As DataGridViewRow) As Boolean
+        Return r.IsNewRow = False
+    End Function
+    Private Shared Sub DeleteAtachInDirectory(ByVal f As String)
+        ' Deletes skip the recycle bin, show only error dialogs and do nothing if the user
+        ' cancels.
+        My.Computer.FileSystem.DeleteFile(f, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently, FileIO.UICancelOption.DoNothing)
+    End Sub
+    Private Shared Function CheckNullPicture(ByVal c As Control) As Boolean
+        Return TypeOf c Is PictureBox
+    End Function
+    Private Shared Function CheckNullPicture_get_Controls_Count(ByVal c As Control) As Boolean
+        Return c.Controls.Count > 0
+    End Function
+    Private Shared Sub DeletePictureInDirectory(ByVal p As String)
+        My.Computer.FileSystem.DeleteFile(p, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently, FileIO.UICancelOption.DoNothing)
+    End Sub
+    Private Shared Sub ClearControlPictureBox(ByVal c As Control)
+        c.Controls.Clear()
+    End Sub
+    Private Shared Function CheckLOP_ADDEDITDELIsFlowLayout(ByVal c As Control) As Boolean
+        Return TypeOf c Is FlowLayoutPanel
+    End Function
+    Private Shared Function CheckLOP_ADDEDITDELIsCombo(ByVal c As Control) As Boolean
+        Return TypeOf c Is ComboBox
+    End Function
+    Private Sub AddNewRowsByDataRow(ByVal r As DataRow)
+        ' The data row's columns must be in the same order as DGV1's columns.
+        DGV1.Rows.Add(r.ItemArray)
+    End Sub
+    Private Sub AddNewRowsDV2DV3ByDataRow(ByVal r As DataRow)
+        ' Any type other than "SPECIFIC", including empty, goes to DGV3.
+        If NullOK(r(2)).ToUpper = "SPECIFIC" Then
+            DGV2.Rows.Add(r(0), r(1))
+        Else
+            DGV3.Rows.Add(r(0), r(1))
+        End If
+    End Sub
+    Private Shared Function CheckComboIsNothing_get_DataSource_Nothing(ByVal c As Control) As Boolean
+        Return TypeOf c Is ComboBox
+    End Function
+    Private Shared Sub ClearDataSource(ByVal c As Control)
+        TryCast(c, ComboBox).DataSource = Nothing
+    End Sub
+    Private Shared Function IsComboBox(ByVal c As Control) As Boolean
+        Return TypeOf c Is ComboBox
+    End Function
+    Private Shared Function GetValueInCombo(ByVal r As DataGridViewRow) As String
+        Return NullOK(r.Cells("Item ID").Value)
+    End Function
+    Private Shared Function GetValueItemIDInGrid1(ByVal r As DataGridViewRow) As String
+        Return NullOK(r.Cells("Item ID").Value)
+    End Function
+    Private Shared Sub ClearAttach(ByVal c As Control)
+        c.Controls.Clear()
+    End Sub
+    Private Shared Function CheckNullPicture_get_Cells_Count(ByVal c As Control) As Boolean
+        Return TypeOf c Is PictureBox
+    End Function
+    Private Shared Function GetRowIsCheck(ByVal r As DataGridViewRow) As Boolean
+        ' Column 0 holds the row's selection tick.
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Sub DeletePictureInDirectoryAndaddNullPictureBox(ByVal p As String)
+        My.Computer.FileSystem.DeleteFile(p, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently, FileIO.UICancelOption.DoNothing)
+    End Sub
+    Private Sub ClearPictureCell(ByVal r As DataGridViewRow)
+        ' Clearing the picture also sets the row to a fixed height of 23 pixels.
+        r.Cells(DGV1.ColumnCount - 1).Value = Nothing
+        r.Height = 23
+    End Sub
+    Private Shared Function GetRowIsCHecked(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Sub RemoveRowOfDataGzidview1(ByVal r As DataGridViewRow)
+        DGV1.Rows.Remove(r)
+    End Sub
+    Private Shared Function GetRowChecked(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Sub SetValueOfCellAtIndex3(ByVal r As DataGridViewRow)
+        ' Column 3 is a tick column that AddItemRows stores as a boolean on the header row.
+        r.Cells(3).Value = True
+    End Sub
+    Private Shared Function GetRowChecked_get_Cells_Value(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Sub SetValueOfCellAtIndex3_set_Value_False(ByVal r As DataGridViewRow)
+        r.Cells(3).Value = False
+    End Sub
+    Private Shared Function GetRowChecked_get_ToBoolean(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Sub SetValueOfCellAtIndex7(ByVal r As DataGridViewRow)
+        ' Column 7 is a tick column that AddItemRows stores as a boolean on the header row.
+        r.Cells(7).Value = True
+    End Sub
+    Private Shared Function GetRowChecked_get_ToBoolean_get_Cells_All_Value(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Sub SetValueOfCellAtIndex7_set_Value_False(ByVal r As DataGridViewRow)
+        r.Cells(7).Value = False
+    End Sub
+    Private Shared Function GetRowChecked_get_ToBoolean_get_Cells_All_Value_get_All(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Function GetRowChecked_get_ToBoolean_get_Cells_All_Value_get_All_Enumerator_get_Current(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Function IsRowChecked(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+    Private Shared Function GetSameRow(ByVal r As DataGridViewRow) As DataGridViewRow
+        Return r
+    End Function
+    Private Shared Function IsRowTicked(ByVal r As DataGridViewRow) As Boolean
+        Return ToBoolean(r.Cells(0).Value) = True
+    End Function
+End Class

@@ -1,0 +1,73 @@
+Partial Class MT_VEN
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MAIN As System.Windows.Forms.MenuStrip
+    Friend WithEvents L_ID As System.Windows.Forms.Label
+    Friend WithEvents L_NAME_EN As System.Windows.Forms.Label
+    Friend WithEvents T_NAME_EN As System.Windows.Forms.TextBox
+    Friend WithEvents L_TEL1 As System.Windows.Forms.Label
+    Friend WithEvents T_TEL1 As System.Windows.Forms.TextBox
+    Friend WithEvents K_INC As System.Windows.Forms.CheckBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+
+    Friend WithEvents L_TEL2 As System.Windows.Forms.Label
+    Friend WithEvents T_TEL2 As System.Windows.Forms.TextBox
+    Friend WithEvents L_NAME_KH As System.Windows.Forms.Label
+    Friend WithEvents T_NAME_KH As System.Windows.Forms.TextBox
+    Friend WithEvents T_FAX As System.Windows.Forms.TextBox
+    Friend WithEvents B_F As System.Windows.Forms.Button
+    Friend WithEvents B_P As System.Windows.Forms.Button
+    Public WithEvents B_N As System.Windows.Forms.Button
+    Friend WithEvents B_L As System.Windows.Forms.Button
+    Friend WithEvents B_ID As System.Windows.Forms.Button
+    Friend WithEvents TC As System.Windows.Forms.TabControl
+
+    Friend WithEvents TP1 As System.Windows.Forms.TabPage
+    Friend WithEvents TP2 As System.Windows.Forms.TabPage
+    Friend WithEvents TP3 As System.Windows.Forms.TabPage
+    Friend WithEvents TP4 As System.Windows.Forms.TabPage
+    Friend WithEvents B_CUS_GRO As System.Windows.Forms.Button
+    Friend WithEvents T_CUS_GRO As System.Windows.Forms.TextBox
+    Friend WithEvents L_VEN_GRO As System.Windows.Forms.Label
+    Friend WithEvents T_EMAIL As System.Windows.Forms.TextBox
+    Friend WithEvents T_ADDR As System.Windows.Forms.TextBox
+    Friend WithEvents T_SHIP As System.Windows.Forms.TextBox
+    Friend WithEvents L_SHIP As System.Windows.Forms.Label
+    Friend WithEvents B_BILL As System.Windows.Forms.Button
+    Friend WithEvents B_SHIP_LIST As System.Windows.Forms.Button
+    Friend WithEvents L_WEB As System.Windows.Forms.Label
+    Friend WithEvents T_WEB As System.Windows.Forms.TextBox
+    Friend WithEvents L_EMAIL As System.Windows.Forms.Label
+    Friend WithEvents L_FAX As System.Windows.Forms.Label
+    Friend WithEvents L_NAME_CON As System.Windows.Forms.Label
+    Friend WithEvents T_NAME_CON As System.Windows.Forms.TextBox
+    Friend WithEvents T_TAX As System.Windows.Forms.TextBox
+    Friend WithEvents L_TAX As System.Windows.Forms.Label
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents C_LIST As System.Windows.Forms.CheckedListBox
+    Friend WithEvents DGV As CustomClass.CustomDataGridView
+    Friend WithEvents L_TERM As System.Windows.Forms.Label
+    Friend WithEvents T_CREDIT As System.Windows.Forms.TextBox
+    Friend WithEvents L_CREDIT As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents L_NOTE As System.Windows.Forms.Label
+    Friend WithEvents T_DESC As System.Windows.Forms.TextBox
+    Friend WithEvents B_ACC As System.Windows.Forms.Button
+    Friend WithEvents L_ACC As System.Windows.Forms.Label
+    Friend WithEvents T_ACC As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents D_DT As System.Windows.Forms.DateTimePicker
+    Friend WithEvents L_DRF As System.Windows.Forms.Label
+    Friend WithEvents D_DF As System.Windows.Forms.DateTimePicker
+    Friend WithEvents B_SEARCH As System.Windows.Forms.Button
+    Friend WithEvents C_RANGE As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents C_STATUS As System.Windows.Forms.ComboBox
+    Friend WithEvents B_SHIP_DEL As System.Windows.Forms.Button
+    Friend WithEvents B_SHIP_EDIT As System.Windows.Forms.Button
+    Friend WithEvents B_SHIP_ADD As System.Windows.Forms.Button
+    Friend WithEvents K_SHIP As System.Windows.Forms.CheckBox
+    Friend WithEvents T_ADDR_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents L_CUR_WARN As System.Windows.Forms.Label
+End Class

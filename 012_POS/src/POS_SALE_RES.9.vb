@@ -1,0 +1,435 @@
+Imports CustomClass
+Imports MySql.Data.MySqlClient
+
+Partial Public Class POS_SALE_RES
+    Inherits System.Windows.Forms.Form
+
+    Private Sub B_SPL_BILL_Click(sender As Object, e As EventArgs) Handles B_SPL_BILL.Click
+        If SALE_STATUS <> "Dine In" Then
+            MsgBox("Split bill feature can be used only in Dine In Mode!", vbExclamation + vbOKOnly, "WARNING") : Exit Sub
+        End If
+
+        If IsNothing(OTL.OTL_SELECTED) Then
+            MsgBox("Invalid Outlet!", vbExclamation + vbOKOnly, "WARNING") : Exit Sub
+        End If
+
+        Dim blur As New POS_BLUR : blur.Show()
+        Try
+            Dim form As New POS_SPL_BILL With {.OTL = OTL.OTL_SELECTED.Clone}
+            ' Exit Sub inside Try still runs Finally, so the blur form closes on cancel. No
+            ' database write has happened at that point.
+            If form.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+            'temporary save pos_bill_det
+            DeleteTable("pos_bill", {"var_otlid", "=", OTL.OTL_SELECTED.Name})
+            DS_BILL.Tables(0).Rows.Clear()
+            form.OTL.DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(
+                Sub(r)
+                    Dim nRow As DataRow = DS_BILL.Tables(0).NewRow
+                    With nRow
+            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("bit_active") = r.Item("bit_active")
+            .Item("var_cashier") = r.Item("var_cashier") : .Item("var_staff") = r.Item("var_staff") : .Item("var_authorize") = r.Item("var_authorize")
+            .Item("dou_amt_pax") = r.Item("dou_amt_pax") : .Item("dou_total_pax") = r.Item("dou_total_pax") : .Item("var_note") = r.Item("var_note")
+            .Item("dat_void") = r.Item("dat_void") : .Item("bit_void") = r.Item("bit_void")
+        .Item("bit_complimentary") = r.Item("bit_complimentary") : .Item("int_num_of_bill") = r.Item("int_num_of_bill")
+            .Item("var_closer") = r.Item("var_closer")
+                    End With
+                    DS_BILL.Tables(0).Rows.Add(nRow)
+                End Sub)
+
+            DS_BILL.Tables(0).AcceptChanges()
+            ' AcceptChanges marks every copied row Unchanged, and SetModified then marks it
+            ' Modified, so Update sends each row through the adapter's update command rather than
+            ' its insert command.
+            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+
+
+            ' The builder attaches itself to the adapter and supplies the commands Update needs;
+            ' the variable is never read, but the builder must be created before Update.
+            Dim _Change As New MySqlCommandBuilder(DA_BILL(0))
+            DA_BILL(0).Update(DS_BILL.Tables(0))
+
+            DeleteTable("pos_bill_det", {"var_otlid", "=", OTL.OTL_SELECTED.Name})
+            DS_BILL.Tables(1).Rows.Clear()
+            form.OTL.DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(
+                Sub(r)
+                    Dim nRow As DataRow = DS_BILL.Tables(1).NewRow
+                    With nRow
+            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("int_line") = r.Item("int_line")
+            .Item("int_line_main") = r.Item("int_line_main") : .Item("var_itecode") = r.Item("var_itecode") : .Item("var_itename") = r.Item("var_itename")
+            .Item("var_itegrpcode") = r.Item("var_itegrpcode") : .Item("var_itegrpname") = r.Item("var_itegrpname") : .Item("var_itecat") = r.Item("var_itecat") : .Item("int_qty") = r.Item("int_qty")
+            .Item("dou_price") = r.Item("dou_price") : .Item("dou_total") = r.Item("dou_total") : .Item("var_note") = r.Item("var_note") : .Item("var_void") = r.Item("var_void")
+            ' bit_print is forced to 1 on every rewritten line, whatever the dialog's row held.
+            .Item("dat_void") = r.Item("dat_void") : .Item("var_voidto") = r.Item("var_voidto") : .Item("bit_void") = r.Item("bit_void") : .Item("bit_print") = 1
+        .Item("int_qty_print") = r.Item("int_qty_print") : .Item("var_itemod") = r.Item("var_itemod") : .Item("dou_taxper") = r.Item("dou_taxper")
+        .Item("dou_taxdol") = r.Item("dou_taxdol") : .Item("dou_taxper1") = r.Item("dou_taxper1") : .Item("dou_taxdol1") = r.Item("dou_taxdol1")
+                .Item("dou_svcper") = r.Item("dou_svcper") : .Item("dou_svcdol") = r.Item("dou_svcdol") : .Item("dou_disper") = r.Item("dou_disper")
+                .Item("dou_disdol") = r.Item("dou_disdol") : .Item("dou_margin") = r.Item("dou_margin") : .Item("var_disrea") = r.Item("var_disrea")
+            .Item("int_qty_bef_void") = r.Item("int_qty_bef_void")
+                    End With
+                    DS_BILL.Tables(1).Rows.Add(nRow)
+
+                End Sub)
+
+            DS_BILL.Tables(1).AcceptChanges()
+            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+
+            Dim _Change2 As New MySqlCommandBuilder(DA_BILL(1))
+            DA_BILL(1).Update(DS_BILL.Tables(1))
+
+            ' The outlet's data is reloaded from the database before GenerateBill, so the bill
+            ' view shows what was just saved.
+            OTL.OTL_SELECTED.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", {"P1", OTL.OTL_SELECTED.Name})
+
+            GenerateBill()
+
+        Catch ex As Exception
+            MsgBox(ex.Message, vbCritical + vbOKOnly, "ERROR")
+        Finally
+            blur.Close()
+        End Try
+    End Sub
+
+    Private Sub B_TSF_ITE_Click(sender As Object, e As EventArgs) Handles B_TSF_ITE.Click
+        If SALE_STATUS <> "Dine In" Then
+            MsgBox("Transfer item feature can be used only in Dine In Mode!", vbExclamation + vbOKOnly, "WARNING") : Exit Sub
+        End If
+
+        If IsNothing(OTL.OTL_SELECTED) Then
+            MsgBox("Invalid Outlet!", vbExclamation + vbOKOnly, "WARNING") : Exit Sub
+        End If
+
+        Dim blur As New POS_BLUR : blur.Show()
+        Try
+            Dim form As New POS_TRF_ITE With {.OTL = OTL.OTL_SELECTED.Clone}
+            If form.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+            'delete data from ds on bill  
+            DeleteTable("pos_bill", {"var_otlid", "=", form.OTL.Name, "AND", "int_billid", "=", form.OTL.BILL_SELECTED})
+            DeleteTable("pos_bill_det", {"var_otlid", "=", form.OTL.Name, "AND", "int_billid", "=", form.OTL.BILL_SELECTED})
+
+            'temporary save pos_bill_det
+            DS_BILL.Tables(0).Rows.Clear()
+            ' Only rows whose var_itecode is empty are written as bill headers.
+            form.OTL.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(p) p.Item("var_itecode") = "").ToList.ForEach(
+              Sub(r)
+                  Dim nRow As DataRow = DS_BILL.Tables(0).NewRow
+                  With nRow
+          .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("bit_active") = r.Item("bit_active")
+          .Item("var_cashier") = r.Item("var_cashier") : .Item("var_staff") = r.Item("var_staff") : .Item("var_authorize") = r.Item("var_authorize")
+          .Item("dou_amt_pax") = r.Item("dou_amt_pax") : .Item("dou_total_pax") = r.Item("dou_total_pax") : .Item("var_note") = r.Item("var_note")
+          .Item("dat_void") = r.Item("dat_void") : .Item("bit_void") = r.Item("bit_void")
+              .Item("bit_complimentary") = r.Item("bit_complimentary") : .Item("int_num_of_bill") = r.Item("int_num_of_bill")
+          .Item("var_closer") = r.Item("var_closer")
+                  End With
+                  DS_BILL.Tables(0).Rows.Add(nRow)
+              End Sub)
+
+            DS_BILL.Tables(0).AcceptChanges()
+            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+
+            Dim _Change As New MySqlCommandBuilder(DA_BILL(0))
+            DA_BILL(0).Update(DS_BILL.Tables(0))
+
+            DS_BILL.Tables(1).Rows.Clear()
+            form.OTL.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
+                Sub(r)
+                    Dim nRow As DataRow = DS_BILL.Tables(1).NewRow
+                    With nRow
+            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("int_line") = r.Item("int_line")
+            .Item("int_line_main") = r.Item("int_line_main") : .Item("var_itecode") = r.Item("var_itecode") : .Item("var_itename") = r.Item("var_itename")
+            .Item("var_itegrpcode") = r.Item("var_itegrpcode") : .Item("var_itegrpname") = r.Item("var_itegrpname") : .Item("var_itecat") = r.Item("var_itecat") : .Item("int_qty") = r.Item("int_qty")
+            .Item("dou_price") = r.Item("dou_price") : .Item("dou_total") = r.Item("dou_total") : .Item("var_note") = r.Item("var_note") : .Item("var_void") = r.Item("var_void")
+            .Item("dat_void") = r.Item("dat_void") : .Item("var_voidto") = r.Item("var_voidto") : .Item("bit_void") = r.Item("bit_void") : .Item("bit_print") = 1
+        .Item("int_qty_print") = r.Item("int_qty_print") : .Item("var_itemod") = r.Item("var_itemod") : .Item("dou_taxper") = r.Item("dou_taxper")
+        .Item("dou_taxdol") = r.Item("dou_taxdol") : .Item("dou_taxper1") = r.Item("dou_taxper1") : .Item("dou_taxdol1") = r.Item("dou_taxdol1")
+                .Item("dou_svcper") = r.Item("dou_svcper") : .Item("dou_svcdol") = r.Item("dou_svcdol") : .Item("dou_disper") = r.Item("dou_disper")
+                .Item("dou_disdol") = r.Item("dou_disdol") : .Item("dou_margin") = r.Item("dou_margin") : .Item("var_disrea") = r.Item("var_disrea")
+            .Item("int_qty_bef_void") = r.Item("int_qty_bef_void")
+                    End With
+                    DS_BILL.Tables(1).Rows.Add(nRow)
+
+                End Sub)
+
+            DS_BILL.Tables(1).AcceptChanges()
+            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+
+            Dim _Change2 As New MySqlCommandBuilder(DA_BILL(1))
+            DA_BILL(1).Update(DS_BILL.Tables(1))
+
+            'delete data from ds on bill  
+            DeleteTable("pos_bill", {"var_otlid", "=", form.CTR_OTL1.OTL_SELECTED.Name, "AND", "int_billid", "=", form.CTR_OTL1.OTL_SELECTED.BILL_SELECTED})
+            DeleteTable("pos_bill_det", {"var_otlid", "=", form.CTR_OTL1.OTL_SELECTED.Name, "AND", "int_billid", "=", form.CTR_OTL1.OTL_SELECTED.BILL_SELECTED})
+
+            'temporary save pos_bill_det
+            DS_BILL.Tables(0).Rows.Clear()
+            form.CTR_OTL1.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(p) p.Item("var_itecode") = "").ToList.ForEach(
+              Sub(r)
+                  Dim nRow As DataRow = DS_BILL.Tables(0).NewRow
+                  With nRow
+          .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("bit_active") = r.Item("bit_active")
+          .Item("var_cashier") = r.Item("var_cashier") : .Item("var_staff") = r.Item("var_staff") : .Item("var_authorize") = r.Item("var_authorize")
+          .Item("dou_amt_pax") = r.Item("dou_amt_pax") : .Item("dou_total_pax") = r.Item("dou_total_pax") : .Item("var_note") = r.Item("var_note")
+          .Item("dat_void") = r.Item("dat_void") : .Item("bit_void") = r.Item("bit_void")
+              .Item("bit_complimentary") = r.Item("bit_complimentary") : .Item("int_num_of_bill") = r.Item("int_num_of_bill")
+          .Item("var_closer") = r.Item("var_closer")
+                  End With
+                  DS_BILL.Tables(0).Rows.Add(nRow)
+              End Sub)
+
+            DS_BILL.Tables(0).AcceptChanges()
+            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+
+            Dim _Change1 As New MySqlCommandBuilder(DA_BILL(0))
+            DA_BILL(0).Update(DS_BILL.Tables(0))
+
+            DS_BILL.Tables(1).Rows.Clear()
+            form.CTR_OTL1.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
+                Sub(r)
+                    Dim nRow As DataRow = DS_BILL.Tables(1).NewRow
+                    With nRow
+            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("int_line") = r.Item("int_line")
+            .Item("int_line_main") = r.Item("int_line_main") : .Item("var_itecode") = r.Item("var_itecode") : .Item("var_itename") = r.Item("var_itename")
+            .Item("var_itegrpcode") = r.Item("var_itegrpcode") : .Item("var_itegrpname") = r.Item("var_itegrpname") : .Item("var_itecat") = r.Item("var_itecat") : .Item("int_qty") = r.Item("int_qty")
+            .Item("dou_price") = r.Item("dou_price") : .Item("dou_total") = r.Item("dou_total") : .Item("var_note") = r.Item("var_note") : .Item("var_void") = r.Item("var_void")
+            .Item("dat_void") = r.Item("dat_void") : .Item("var_voidto") = r.Item("var_voidto") : .Item("bit_void") = r.Item("bit_void") : .Item("bit_print") = 1
+        .Item("int_qty_print") = r.Item("int_qty_print") : .Item("var_itemod") = r.Item("var_itemod") : .Item("dou_taxper") = r.Item("dou_taxper")
+        .Item("dou_taxdol") = r.Item("dou_taxdol") : .Item("dou_taxper1") = r.Item("dou_taxper1") : .Item("dou_taxdol1") = r.Item("dou_taxdol1")
+                .Item("dou_svcper") = r.Item("dou_svcper") : .Item("dou_svcdol") = r.Item("dou_svcdol") : .Item("dou_disper") = r.Item("dou_disper")
+                .Item("dou_disdol") = r.Item("dou_disdol") : .Item("dou_margin") = r.Item("dou_margin") : .Item("var_disrea") = r.Item("var_disrea")
+            .Item("int_qty_bef_void") = r.Item("int_qty_bef_void")
+                    End With
+                    DS_BILL.Tables(1).Rows.Add(nRow)
+
+                End Sub)
+
+            DS_BILL.Tables(1).AcceptChanges()
+            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+
+            Dim _Change3 As New MySqlCommandBuilder(DA_BILL(1))
+            DA_BILL(1).Update(DS_BILL.Tables(1))
+
+            ' The target outlet's tile is reloaded so its start time reflects the moved items; it
+            ' is left unchanged when no tile has that code.
+            Dim yyO As MyOtl = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(p) p.OTL_INFO.CODE = form.CTR_OTL1.OTL_SELECTED.OTL_INFO.CODE).FirstOrDefault
+            If Not IsNothing(yyO) Then
+                yyO.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", {"P1", yyO.Name})
+                ' The first row is read only when one exists; an empty result leaves DAT_START as
+                ' it was.
+                If yyO.DS.Tables(0).Rows.Count > 0 Then
+                    yyO.DAT_START = yyO.DS.Tables(0).AsEnumerable(0).Item("dat_date")
+                End If
+            End If
+
+
+            OTL.OTL_SELECTED.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", {"P1", OTL.OTL_SELECTED.Name})
+
+            ' With no header rows left after the transfer, the source outlet no longer has a start
+            ' time.
+            If OTL.OTL_SELECTED.DS.Tables(0).Rows.Count <= 0 Then
+                OTL.OTL_SELECTED.DAT_START = Nothing
+            End If
+
+            GenerateBill()
+
+            ' With no detail lines left, the source outlet's tile also loses its start time.
+            If OTL.OTL_SELECTED.DS.Tables(1).Rows.Count <= 0 Then
+                yyO = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(p) p.OTL_INFO.CODE = OTL.OTL_SELECTED.OTL_INFO.CODE).FirstOrDefault
+                If Not IsNothing(yyO) Then
+                    yyO.DAT_START = Nothing
+                End If
+            End If
+
+        Catch ex As Exception
+            MsgBox(ex.Message, vbCritical + vbOKOnly, "ERROR")
+        Finally
+            blur.Close()
+        End Try
+    End Sub
+
+    Private Sub B_CHA_ITE_Click(sender As Object, e As EventArgs) Handles B_CHA_ITE.Click
+        If DGV.SelectedRows.Count <= 0 Then Exit Sub
+        IsChangeItem = Not IsChangeItem
+
+        If IsChangeItem = True Then
+            DGV.RowsDefaultCellStyle.SelectionBackColor = POS_COLOR1
+            DGV.RowsDefaultCellStyle.SelectionForeColor = Color.White
+        Else
+            DGV.RowsDefaultCellStyle.SelectionBackColor = POS_COLOR4
+            DGV.RowsDefaultCellStyle.SelectionForeColor = POS_COLOR2
+        End If
+
+        DGV.RowsDefaultCellStyle.SelectionBackColor = If(IsChangeItem = True, POS_COLOR1, POS_COLOR4)
+        DGV.RowsDefaultCellStyle.SelectionForeColor = If(IsChangeItem = True, Color.White, POS_COLOR2)
+
+        ' RowEnter is raised by hand for the selected row so its handling runs again under the new
+        ' mode without moving the selection.
+        Dim r As DataGridViewRow = DGV.SelectedRows.Item(0)
+        Dim e2 As New DataGridViewCellEventArgs(DGV.Columns("int_line_dgv").Index, r.Index)
+        DGV_RowEnter(DGV, e2)
+
+    End Sub
+
+    Private Sub B_BREAK_ITE_Click(sender As Object, e As EventArgs) Handles B_BREAK_ITE.Click
+        If DGV.SelectedRows.Count <= 0 Then Exit Sub
+
+        Dim ROW As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(p) p.Selected = True).FirstOrDefault
+        Dim ROW_LIST As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(p) p.Selected = True).ToList
+        Dim QTY As Double = ToDouble(ROW.Cells("dou_qty").Value, POS_DEC_QTY)
+        Dim PRINT As Double = ToDouble(ROW.Cells("dou_print").Value, POS_DEC_QTY)
+
+        ' A single unit has nothing to break. A fractional quantity cannot be spread over one-unit
+        ' lines, for example 2.5 would leave half a unit.
+        If QTY <= 1 Then Exit Sub
+        If QTY - Math.Floor(QTY) > 0 Then
+            MsgBox("Can't break item with decimal quantity.", vbExclamation + vbOKOnly, "WARNING") : Exit Sub
+        End If
+
+
+        Dim orw As DataRow = Nothing
+        If SALE_STATUS = "Dine In" Then
+            orw = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+        ElseIf SALE_STATUS = "Take Away" Then
+            orw = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+        End If
+
+
+        ' Rates and price are read once, because the loop below overwrites orw for each copy.
+        Dim PRICE As Double = ToDouble(orw.Item("dou_price"), POS_DEC_PRICE)
+        Dim DIS_PER As Double = ToDouble(orw.Item("dou_disper"), POS_DEC_PER)
+        Dim TAX_PER As Double = ToDouble(orw.Item("dou_taxper1"), POS_DEC_PER)
+        Dim COM_PER As Double = ToDouble(orw.Item("dou_taxper"), POS_DEC_PER)
+        Dim SVC_PER As Double = ToDouble(orw.Item("dou_svcper"), POS_DEC_PER)
+
+        ' The template is rebuilt for one unit: every amount is recomputed from PRICE, and each
+        ' step is rounded to POS_DEC_AMT.
+        orw.Item("dou_qty") = 1
+        orw.Item("dou_price") = PRICE
+        orw.Item("dou_sub") = PRICE
+
+        orw.Item("dou_disper") = DIS_PER
+        orw.Item("dou_disdol") = ToDouble(PRICE * DIS_PER / 100, POS_DEC_AMT)
+        orw.Item("dou_afterdis") = ToDouble(PRICE - orw.Item("dou_disdol"), POS_DEC_AMT)
+
+        orw.Item("dou_taxper1") = TAX_PER
+        orw.Item("dou_taxdol1") = ToDouble(orw.Item("dou_afterdis") * TAX_PER / 100, POS_DEC_AMT)
+
+        orw.Item("dou_taxper") = COM_PER
+        ' This tax is charged on the discounted amount plus the first tax, so it compounds. With
+        ' PRICE 10, DIS 10, TAX 10, COM 5 and SVC 10: disdol 1, afterdis 9, taxdol1 0.9, taxdol
+        ' 0.495 before rounding, svcdol 0.9, net 11.295 before rounding to POS_DEC_AMT.
+        orw.Item("dou_taxdol") = ToDouble((orw.Item("dou_afterdis") + orw.Item("dou_taxdol1")) * COM_PER / 100, POS_DEC_AMT)
+
+        orw.Item("dou_svcper") = SVC_PER
+        ' The service charge is taken from the discounted amount only, not from the taxes.
+        orw.Item("dou_svcdol") = ToDouble(orw.Item("dou_afterdis") * SVC_PER / 100, POS_DEC_AMT)
+
+        orw.Item("dou_net") = ToDouble(orw.Item("dou_afterdis") + orw.Item("dou_taxdol1") + orw.Item("dou_taxdol") + orw.Item("dou_svcdol"), POS_DEC_AMT)
+
+        ' Example: QTY 3 and PRINT 2 give three single-unit rows with dou_print 1, 1 and 0, and
+        ' three new line numbers in LINE_LIST.
+        Dim LINE_LIST As New List(Of Integer)
+        For i = 1 To CInt(QTY)
+            If SALE_STATUS = "Dine In" Then
+                orw.Item("int_line") = OTL.OTL_SELECTED.NEW_LINE()
+            ElseIf SALE_STATUS = "Take Away" Then
+                orw.Item("int_line") = TAKE_AWAY.OTL_SELECTED.NEW_LINE()
+            End If
+
+            orw.Item("int_line_main") = orw.Item("int_line")
+            LINE_LIST.Add(orw.Item("int_line"))
+
+            If PRINT > 0 Then
+                orw.Item("dou_print") = 1
+                PRINT = PRINT - 1
+            Else
+                orw.Item("dou_print") = 0
+            End If
+
+            If SALE_STATUS = "Dine In" Then
+                ' ImportRow copies orw as it stands, so each pass adds a row with its own new
+                ' int_line and dou_print while orw serves as the template; orw itself is removed
+                ' after the loop.
+                OTL.OTL_SELECTED.DS.Tables(1).ImportRow(orw)
+            ElseIf SALE_STATUS = "Take Away" Then
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).ImportRow(orw)
+            End If
+        Next
+
+        If SALE_STATUS = "Dine In" Then
+            OTL.OTL_SELECTED.DS.Tables(1).Rows.Remove(orw)
+        ElseIf SALE_STATUS = "Take Away" Then
+            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Remove(orw)
+        End If
+
+        Dim int_qty_print As Double = 0 ' TOTAL END POINT
+        Dim int_qty_void As Double = 0 ' TOTAL VOID
+        Dim int_qty_change As Double = 0 ' TOTAL CHANGE
+
+        Dim tmpROW As List(Of DataRow) = Nothing
+        If SALE_STATUS = "Dine In" Then
+            tmpROW = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) LINE_LIST.Contains(p.Item("int_line_main"))).ToList
+        ElseIf SALE_STATUS = "Take Away" Then
+            tmpROW = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) LINE_LIST.Contains(p.Item("int_line_main"))).ToList
+        End If
+
+        tmpROW.ForEach(
+            Sub(t)
+                DS_BILL.Tables(1).ImportRow(t)
+
+                If t.Item("bit_void") = True Then
+                    int_qty_void += ToDouble(t.Item("int_qty"))
+                End If
+
+                If t.Item("int_qty_print") > 0 Then
+                    int_qty_print += ToDouble(t.Item("int_qty_print"))
+                End If
+
+                If t.Item("bit_change_item") = True Then
+                    int_qty_change += ToDouble(t.Item("int_qty"))
+                End If
+
+            End Sub)
+
+
+        ' This clears the rows imported just above, so only the rows imported below are saved.
+        DS_BILL.Tables(1).Rows.Clear()
+        If SALE_STATUS = "Dine In" Then
+            ' Every detail line of the bill is deleted from the database and rewritten from the
+            ' in-memory table, including the new single-unit lines.
+            DeleteTable("pos_bill_det", {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED})
+            ' Rows whose int_line_main is -1 are never saved; the "= 0" clause adds nothing beyond
+            ' "<> -1".
+            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
+                Sub(r)
+                    DS_BILL.Tables(1).ImportRow(r)
+                End Sub)
+        ElseIf SALE_STATUS = "Take Away" Then
+            DeleteTable("pos_bill_det", {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED})
+            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
+                Sub(r)
+                    DS_BILL.Tables(1).ImportRow(r)
+                End Sub)
+        End If
+
+        DS_BILL.Tables(1).AcceptChanges()
+        DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+
+        Dim _Change As New MySqlCommandBuilder(DA_BILL(1))
+        DA_BILL(1).Update(DS_BILL.Tables(1))
+
+        ' Totals are recalculated after the save, then the bill is reloaded from the database and
+        ' the grid refilled from it.
+        CalculateTotal()
+
+        If SALE_STATUS = "Dine In" Then
+            OTL.OTL_SELECTED.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", {"P1", OTL.OTL_SELECTED.Name})
+        ElseIf SALE_STATUS = "Take Away" Then
+            TAKE_AWAY.OTL_SELECTED.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", {"P1", TAKE_AWAY.OTL_SELECTED.Name})
+        End If
+
+        LOAD_DATA_TO_DGV()
+
+    End Sub
+
+End Class
