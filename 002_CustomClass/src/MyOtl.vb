@@ -129,4 +129,19 @@ Public Class MyOtl
         If Not IsNothing(DR) Then bill = DS.Tables(0).Rows.Cast(Of DataRow).Select(Function(x) ToDouble(x("int_billid"), 0)).Max + 1
         Return bill
     End Function
+    ''' <summary>
+    ''' Drops a bill header row of an emptied bill from DS; the caller deletes it from pos_bill.
+    ''' </summary>
+    Public Sub DAT(ByVal Row As DataRow)
+        DS.Tables(0).Rows.Remove(Row)
+    End Sub
+    ''' <summary>
+    ''' The table's identity, compared between a tile and a clone by CODE, the table code (Name).
+    ''' </summary>
+    Public Function OTL_INFO() As MyOtl
+        Return Me
+    End Function
+    Public Function CODE() As String
+        Return Name
+    End Function
 End Class

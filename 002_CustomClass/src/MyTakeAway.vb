@@ -148,4 +148,10 @@ Public Class MyTakeAway
     Private Sub CLOSE_CLICK(sender As Object, e As EventArgs)
         popup1.Hide()
     End Sub
+    ''' <summary>
+    ''' Drops a bill header row of an emptied bill from DS; the caller deletes it from pos_bill.
+    ''' </summary>
+    Public Sub DAT(ByVal Row As DataRow)
+        DS.Tables(0).Rows.Remove(Row)
+    End Sub
 End Class

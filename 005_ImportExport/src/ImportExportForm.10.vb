@@ -4,7 +4,7 @@ Imports System.Threading
 Imports OfficeOpenXml
 Imports OfficeOpenXml.Style
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "Import/Export"

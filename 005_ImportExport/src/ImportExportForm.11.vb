@@ -1,6 +1,6 @@
 Imports CustomClass
 Imports MySql.Data.MySqlClient
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "AP PO"

@@ -4,7 +4,7 @@ Imports CustomClass.clsLanguage
 Imports System.Threading
 Imports MySql.Data.MySqlClient
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 #Region "Inventory"
     Public Sub ImportArQuote()

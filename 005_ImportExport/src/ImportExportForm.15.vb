@@ -2,7 +2,7 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Sub ImportArSalesOrders()

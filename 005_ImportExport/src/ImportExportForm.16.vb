@@ -1,6 +1,6 @@
 Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
@@ -195,10 +195,10 @@ Partial Public Class ImportExportForm
             ThreadFunction.HeaderTable.AcceptChanges()
             Dim i = 0
             Dim List As New List(Of Object)
-            Dim RowState As ImportRowState = Nothing
+            Dim RowState As ImportContext11.ImportRowState = Nothing
             For Each HeaderRow As DataRow In ThreadFunction.HeaderTable.Rows
                 ' Each RowState is built from the one before it.
-                RowState = New ImportRowState(RowState)
+                RowState = New ImportContext11.ImportRowState(RowState)
                 RowState.VarRow = HeaderRow
                 RowState.Owner = ThreadFunction
                 BeginInvoke(New UiCallback(AddressOf RowState.ReportProgress))

@@ -1,7 +1,7 @@
 Imports MySql.Data.MySqlClient
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Sub ImportArCashEntries()

@@ -1,6 +1,6 @@
 Imports MySql.Data.MySqlClient
 Imports CustomClass.CustomModule
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "ADJUSTMENT"

@@ -1,7 +1,7 @@
 Imports System.Data.Common
 Imports System.Threading
 Imports CustomClass.CustomModule
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
 

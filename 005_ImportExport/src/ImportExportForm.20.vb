@@ -4,7 +4,7 @@ Imports OfficeOpenXml
 Imports System.Threading
 Imports System.Windows.Forms.VisualStyles
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "Import GL Journal Entry"
@@ -26,6 +26,14 @@ Partial Public Class ImportExportForm
             Dim SkippedCount As Integer = 2
             ' Rounding precision for the balance check.
             Dim DecimalPlaces As Integer = 2
+            ' The checks below, on the sheets and the lookup set (0 journals by id and status,
+            ' 1 classes, 2 accounts, 3 currencies, 4 decimal places).
+            Dim ValidatePostDelJE = Function(x As DataRow, Column As String) LookupData.Tables(0).Rows.Cast(Of DataRow).Any(Function(j) NullOK(j(0)) = NullOK(x(Column))) AndAlso IsNothing(LookupData.Tables(0).Rows.Find({x(Column), "Open"}))
+            Dim ValidateCurrency = Function(x As DataRow) If(x.Table.Columns.Contains("Currency ID"), LookupData.Tables(3).Rows.Find(x("Currency ID")), LookupData.Tables(2).Rows.Find(x("Account ID"))) IsNot Nothing
+            Dim ValidateVar = Function(x As DataRow) x.Table.Columns.Contains("tin_default") AndAlso ToBoolean(x("tin_default"))
+            Dim ValidateClsID = Function(x As DataRow) IsNothing(LookupData.Tables(1).Rows.Find(x("Class ID")))
+            Dim CheckDrCr = Function(x As DataRow) (ToDouble(x("Debit"), DecimalPlaces) <> 0 AndAlso ToDouble(x("Credit"), DecimalPlaces) <> 0) OrElse ToDouble(x("Debit"), DecimalPlaces) < 0 OrElse ToDouble(x("Credit"), DecimalPlaces) < 0
+            Dim PostedJE As List(Of DataRow) = TransactionLines.Rows.Cast(Of DataRow).ToList
 
             '----------------------------------------------------------------------------------------------------------------------
             ' Validate The Excel Sheets
@@ -48,6 +56,7 @@ Partial Public Class ImportExportForm
             '   Then Add to The GL-JE, Period is From Journal Entry
             '   No Need To Add The Period To The List 
             Dim ExcludedSources As String() = {"GL-JE"}
+            Dim ValidateSource = Function(x As DataRow) ExcludedSources.Contains(NullOK(x("Source")))
 
             ' - Validate The Source Column
             dr = (From x As DataRow In TransactionLines.Rows Where ValidateSource(x) = False Select x).FirstOrDefault
@@ -83,6 +92,7 @@ Partial Public Class ImportExportForm
 
             ' USD is used unless a row of table 3 passes ValidateVar.
             Dim BaseCurrency As String = "USD"
+            Dim OneFrgCurrencyInSheet2 = Function(x As DataRow) ItemLines.Rows.Cast(Of DataRow).Where(Function(y) NullOK(y("Entry No")) = NullOK(x("Entry No"))).Select(Function(y) NullOK(If(LookupData.Tables(2).Rows.Find(y("Account ID")), LookupData.Tables(2).NewRow)("var_cur")).ToUpper).Where(Function(c) c <> "" AndAlso c <> BaseCurrency).Distinct.Count > 1
             dr = (From x As DataRow In LookupData.Tables(3).Rows Where ValidateVar(x)).FirstOrDefault
             If Not IsNothing(dr) Then
                 BaseCurrency = CStr(NullOK(dr("var_id"))).ToUpper

@@ -3,7 +3,7 @@ Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "Variables"

@@ -8,7 +8,7 @@ Imports OfficeOpenXml.FormulaParsing.Excel.Functions.Statistical
 Imports CustomClass
 Imports OfficeOpenXml.Style.ExcelBorderStyle
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports CustomClass
 Imports MySql.Data.MySqlClient
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
 #Region "Variables"

@@ -2,7 +2,7 @@ Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
 Imports System.Threading
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
 #Region "Variables"

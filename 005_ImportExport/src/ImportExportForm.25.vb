@@ -2,7 +2,7 @@ Imports System.Threading
 Imports System.Drawing.Printing
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Public Sub IMP_POS_CARD_TYPE()

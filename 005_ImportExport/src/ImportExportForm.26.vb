@@ -2,7 +2,7 @@ Imports CustomClass
 Imports MySql.Data.MySqlClient
 Imports OfficeOpenXml
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     Public Sub IMP_POS_CARD()
@@ -84,7 +84,7 @@ Partial Public Class ImportExportForm
                     EndProcess()
                     Exit Sub
                 End If
-                .Security = New ZalveTix
+                .Security = New DORVOLIOSecurity
                 tb.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .InsertVariationRow)
                 .TotalRecords = _dataSet.Tables(0).Rows.Count
                 .CurrentIndex = 1
@@ -120,7 +120,7 @@ Partial Public Class ImportExportForm
                 CloseForm("import")
             End With
         Catch ex As Exception
-            BeginInvoke(New UiCallback(Sub() MDIMain.StatusLabel.Text = "Importing has been failed."))
+            BeginInvoke(New UiCallback(Sub() lblLoading.Text = "Importing has been failed."))
             EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try

@@ -3,7 +3,7 @@ Imports OfficeOpenXml
 Imports System.ComponentModel
 Imports MySql.Data.MySqlClient
 Imports CustomClass
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 #Region "IMPORT"
     Public Sub IMP_MT_ITE_MAIN()

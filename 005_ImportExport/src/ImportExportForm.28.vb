@@ -4,7 +4,7 @@ Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
 Imports System.IO
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
@@ -31,7 +31,7 @@ Partial Public Class ImportExportForm
                 End If
             Case Else
                 OFD.DefaultExt = "*.xlsx"
-                OFD.Filter = "Excel File (*.xlsx)|*.xlsx|(*.xls)|*.xls"
+                OFD.Filter = "Excel File (*.xlsx)|*.xlsx"
         End Select
 
         OFD.RestoreDirectory = True

@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Imports OfficeOpenXml
 Imports System.IO
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
 #Region "IMPORT"
@@ -258,7 +258,7 @@ Partial Public Class ImportExportForm
                                                                              Dim vals As String() = DR.Item(12).ToString.Split(vbNewLine)
                                                                              Dim str As String = vals(0)
                                                                              Dim ARR() As String = str.Split(";")
-                                                                             For x = 0 To CInt(ARR.Count - 1)
+                                                                             For x As Integer = 0 To CInt(ARR.Count - 1)
                                                                                  stro &= Chr((Security.GetRecord(Mid(ARR(x), 1, ARR(x).Length - 1))))
                                                                              Next
                                                                              DR.Item(Pos_Position.Password) = stro

@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Threading
 Imports OfficeOpenXml
 Imports CustomClass
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "Reportstuff"

@@ -3,7 +3,7 @@ Imports OfficeOpenXml
 Imports OfficeOpenXml.Style
 Imports CustomClass.CustomModule
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Public Sub Temp_GridView_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)

@@ -9,7 +9,7 @@ Imports CustomClass
 Imports CustomClass.FuncCustomClass
 Imports CustomClass.FuncDefault
 Imports CustomClass.FncReport
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Public Sub EXP_RPT_TOS(ByVal WS As ExcelWorksheet, ByVal wsOrder As Integer)

@@ -1,6 +1,6 @@
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     ''' <summary>

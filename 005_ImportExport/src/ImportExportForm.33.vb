@@ -6,7 +6,7 @@ Imports CustomClass.clsExcel
 Imports CustomClass.clsDataSource
 #End Region
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
 #Region "Function Export Tax Reports"

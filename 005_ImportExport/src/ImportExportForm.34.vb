@@ -6,7 +6,7 @@ Imports OfficeOpenXml.Table
 Imports OfficeOpenXml.FormulaParsing.Excel.Functions.Math
 Imports System.Threading
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Public Sub EXP_RPT_WHT(ByVal WS As ExcelWorksheet, ByVal wsOrder As Integer)
@@ -206,7 +206,7 @@ Partial Public Class ImportExportForm
                 ' Shading and the outer border cover the three header rows and as many columns as
                 ' the table has.
                 .Cells(6, 1, 8, Dataset.Tables(TableIndex).Columns.Count).Style.Fill.PatternType = ExcelFillStyle.Solid
-                .Cells(6, 1, 8, Dataset.Tables(TableIndex).Columns.Count).Style.Fill.BackgroundColor.SetColor(Drawing.Color.FromArgb(251, 228, 213))
+                .Cells(6, 1, 8, Dataset.Tables(TableIndex).Columns.Count).Style.Fill.BackgroundColor.SetColor(System.Drawing.Color.FromArgb(251, 228, 213))
                 .Cells(6, 1, 8, Dataset.Tables(TableIndex).Columns.Count).Style.Border.BorderAround(ExcelBorderStyle.Thin)
 
             End With

@@ -3,7 +3,7 @@ Imports System.IO
 Imports OfficeOpenXml
 Imports CustomClass.CustomModule
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Public Sub EXP_RPT_M007D003()

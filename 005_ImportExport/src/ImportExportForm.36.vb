@@ -6,7 +6,7 @@ Imports OfficeOpenXml.Style
 Imports OfficeOpenXml.Drawing.Chart
 Imports System.Threading
 Imports CustomClass
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     ''' <summary>

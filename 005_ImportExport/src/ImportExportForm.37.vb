@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports MySql.Data.MySqlClient
 Imports CustomClass.CustomModule
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     Private Shared Function IsColumnOneBlank(row As DataRow) As Boolean

@@ -1,6 +1,6 @@
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext7
@@ -282,7 +282,7 @@ Partial Public Class ImportExportForm
         Public ImportedCount As Integer
         Public CurrentIndex As Integer
         Public LastRow As DataRow
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
     End Class
 
 End Class

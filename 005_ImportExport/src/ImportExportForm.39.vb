@@ -1,6 +1,6 @@
 Imports CustomClass.CustomModule
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class ImportContext8

@@ -2,7 +2,7 @@ Imports CustomClass
 Imports OfficeOpenXml
 Imports OfficeOpenXml.Style
 Imports System.IO
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Sub EXP_RPT_M005D013_M1()

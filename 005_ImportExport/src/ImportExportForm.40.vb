@@ -2,7 +2,7 @@ Imports MySql.Data.MySqlClient
 Imports System.Data.OleDb
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class ImportContext8
@@ -297,6 +297,6 @@ Partial Public Class ImportExportForm
         Public FirstIndex As Integer
         Public ProcessedCount2 As Integer
         Public PreviousRow As DataRow
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
     End Class
 End Class

@@ -2,7 +2,7 @@ Imports CustomClass.CustomModule
 Imports CustomClass
 Imports System.Threading
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext9

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports CustomClass
 Imports OfficeOpenXml
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext9
@@ -54,7 +54,7 @@ Partial Public Class ImportExportForm
         Public RecordCount As Integer
         Public ProcessedCount As Integer
         Public CustomerRow As DataRow
-        Public OwnerForm As ImportExportForm
+        Public OwnerForm As SYS_IE
 
         Public Sub ImportRow(r As DataRow)
             Dim holder As New EntryRowHolder

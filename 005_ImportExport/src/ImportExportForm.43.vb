@@ -2,7 +2,7 @@ Imports CustomClass.CustomModule
 Imports CustomClass.ClassData
 Imports MySql.Data.MySqlClient
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
 #Region "Methods"

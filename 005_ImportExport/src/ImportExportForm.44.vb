@@ -3,7 +3,7 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 Imports OfficeOpenXml
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext10
@@ -11,7 +11,7 @@ Partial Public Class ImportExportForm
         Public TargetDataSet As DataSet
         Public TotalRecords As Integer
         Public ImportedCount As Integer
-        Public Owner As ImportExportForm
+        Public Owner As SYS_IE
 
         ''' <summary>
         ''' Maximum equals TotalRecords, so one step of Value stands for one record.
@@ -353,7 +353,7 @@ Partial Public Class ImportExportForm
         Public RecordCount As Integer
         Public EndIndex As Integer
         Public CurrentRow As DataRow
-        Public Owner As ImportExportForm
+        Public Owner As SYS_IE
 
         Public Sub New()
         End Sub

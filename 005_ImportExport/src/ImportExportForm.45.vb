@@ -1,7 +1,7 @@
 Imports CustomClass
 Imports MySql.Data.MySqlClient
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
     Partial Friend Class ImportContext11
         ''' <summary>
@@ -43,7 +43,7 @@ Partial Public Class ImportExportForm
                     ' through HasErrors.
                     If SysNegativeMsg("AR-IN", NullOK(.Item("Entry No")), "SAVE") = True Then HasErrors = True : Exit Sub
                 End If
-                totals.FirstRow = totals.EntryRows.Where(AddressOf ImportExportForm.IsFirstRowCandidate).LastOrDefault
+                totals.FirstRow = totals.EntryRows.Where(AddressOf SYS_IE.IsFirstRowCandidate).LastOrDefault
                 totals.ExchangeRate = ToDouble(.Item("Exchange Rate"), DefaultRate)
                 totals.EntryRows.ForEach(AddressOf totals.AccumulateEntryRow)
                 totals.VatPercent = ToDouble(.Item("VAT %"), P_DEC_PER_SYS)
@@ -72,7 +72,7 @@ Partial Public Class ImportExportForm
                 If totals.DiscountInDollars <> 0 Then
                     ' Each amount goes to the last matching account row only. When no row matches,
                     ' the amount is not posted anywhere.
-                    Dim discountRow As DataRow = AccountsTable.Rows.Cast(Of DataRow)().Where(AddressOf ImportExportForm.IsDiscountAccountRow).LastOrDefault
+                    Dim discountRow As DataRow = AccountsTable.Rows.Cast(Of DataRow)().Where(AddressOf SYS_IE.IsDiscountAccountRow).LastOrDefault
                     If IsNothing(discountRow) = False Then
                         discountRow.Item("dou_fundisdol") = ToDouble(discountRow.Item("dou_fundisdol") + totals.DiscountInDollars, RateDecimals)
                         ' The net is recomputed only on the discount row, because only its
@@ -81,11 +81,11 @@ Partial Public Class ImportExportForm
                     End If
                 End If
                 If totals.TaxInDollars <> 0 Then
-                    Dim vatRow As DataRow = AccountsTable.Rows.Cast(Of DataRow)().Where(AddressOf ImportExportForm.IsVatAccountRow).LastOrDefault
+                    Dim vatRow As DataRow = AccountsTable.Rows.Cast(Of DataRow)().Where(AddressOf SYS_IE.IsVatAccountRow).LastOrDefault
                     If IsNothing(vatRow) = False Then vatRow.Item("dou_funtaxdol") = ToDouble(vatRow.Item("dou_funtaxdol") + totals.TaxInDollars, RateDecimals)
                 End If
                 If totals.SctInDollars <> 0 Then
-                    Dim sctRow As DataRow = AccountsTable.Rows.Cast(Of DataRow)().Where(AddressOf ImportExportForm.IsSctAccountRow).LastOrDefault
+                    Dim sctRow As DataRow = AccountsTable.Rows.Cast(Of DataRow)().Where(AddressOf SYS_IE.IsSctAccountRow).LastOrDefault
                     If IsNothing(sctRow) = False Then sctRow.Item("dou_funtaxdol1") = ToDouble(sctRow.Item("dou_funtaxdol1") + totals.SctInDollars, RateDecimals)
                 End If
                 ' Values are positional and must follow the HeaderTable column order. CDate throws

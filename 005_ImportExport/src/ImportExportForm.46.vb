@@ -1,6 +1,6 @@
 Imports CustomClass.CustomModule
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext11
@@ -273,7 +273,7 @@ Partial Public Class ImportExportForm
         Public CurrencyRow As DataRow
         Public RecordCount, ImportedCount As Integer
         Public CustomerRow As DataRow
-        Public Owner As ImportExportForm
+        Public Owner As SYS_IE
 
         ''' <summary>
         ''' This is a shallow copy: tables, the dataset and rows are shared with the source, not

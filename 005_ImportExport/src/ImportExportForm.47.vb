@@ -1,7 +1,7 @@
 Imports MySql.Data.MySqlClient
 Imports CustomClass.CustomModule
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext12
@@ -257,7 +257,7 @@ Partial Public Class ImportExportForm
         Public ColumnNames As String()
         Public ProcessedCount As Integer
         Public ProcessedCount2 As Integer
-        Public Owner As ImportExportForm
+        Public Owner As SYS_IE
 
         Public Sub SaveEntry(ByVal r As DataRow)
             Dim holder As New EntryHolder

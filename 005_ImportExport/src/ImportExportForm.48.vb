@@ -1,7 +1,7 @@
 Imports CustomClass
 Imports MySql.Data.MySqlClient
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class EntryImporter '檔案匯入
@@ -207,7 +207,7 @@ Partial Public Class ImportExportForm
         Public ExcludedTypes() As String '設定檔型態
         Public ProgressMaximum As Integer '資料列數
         Public CompletedCount As Integer '目前資料列
-        Public ImportForm As ImportExportForm
+        Public ImportForm As SYS_IE
 
         Public Sub ImportTransfer(r As DataRow)
             Dim holder As New EntryHolder()

@@ -2,7 +2,7 @@ Imports MySql.Data.MySqlClient
 Imports System.ComponentModel
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
 	Inherits System.Windows.Forms.Form
 
     Partial Class EntryFilters
@@ -148,7 +148,7 @@ Partial Public Class ImportExportForm
         Public ExcludedSources() As String
         Public TotalRecords As Integer
         Public ProcessedRecords As Integer
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
 
 
 #Region "Check"

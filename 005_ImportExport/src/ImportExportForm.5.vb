@@ -4,7 +4,7 @@ Imports MySql.Data.MySqlClient
 Imports OfficeOpenXml
 Imports System.IO
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
 #Region "DECLARATION"

@@ -4,7 +4,7 @@ Imports OfficeOpenXml
 Imports System.Windows.Forms
 Imports System.Linq
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class ImportContext13
@@ -173,10 +173,10 @@ Partial Public Class ImportExportForm
 
     Friend Class ImportBatch
         Public Data As DataSet
-        Public Source As RowGroup(Of GroupKey(Of Object), IEnumerable(Of DataRow))
+        Public Source As Object
 
         Public TotalCount, CurrentIndex As Integer
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
 
         Public Sub New(other As ImportBatch)
             If other IsNot Nothing Then
@@ -245,7 +245,7 @@ Partial Public Class ImportExportForm
         Public LineTable As DataTable
         Public TotalDiscount As Double
         Public TotalTax As Double
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
 
         Public Sub New()
         End Sub

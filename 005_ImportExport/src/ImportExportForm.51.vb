@@ -1,7 +1,7 @@
 Imports CustomClass
 Imports MySql.Data.MySqlClient
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext15
@@ -21,12 +21,12 @@ Partial Public Class ImportExportForm
         Public Saved As Boolean
         Public CurrencyRow As DataRow
         Public CustomerRow As DataRow
-        Public ParentForm As ImportExportForm
+        Public ParentForm As SYS_IE
 
         Public Sub PostEntry(r As DataRow)
             Dim entry As New EntryData()
             entry.SourceRow = r
-            Dim calc As New EntryCalculator()
+            Dim calc As New EntryData.EntryCalculator()
             calc.Context = Me
             calc.Entry = entry
             ' Once SysNegativeMsg has approved a save, Saved stays True. Every later call then

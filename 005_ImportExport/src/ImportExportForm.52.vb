@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Imports MySql.Data.MySqlClient
 Imports OfficeOpenXml
 Imports OfficeOpenXml.Drawing.Chart
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits Form
 
     Partial Friend Class ImportContext16
@@ -14,7 +14,7 @@ Partial Public Class ImportExportForm
         Public ExistingKeys As String()
         Public TotalRecords As Integer
         Public CurrentIndex As Integer
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
 
         Public Function IsUnmatchedTable1Col10(row As DataRow) As Boolean
             ' Both sides of And are always evaluated, so Find runs even for a blank cell. A blank
@@ -197,11 +197,11 @@ Partial Public Class ImportExportForm
         Public ExcludedItemCodes As String()
         Public Data As DataSet
         Public Security As CustomClass.DORVOLIOSecurity
-        Public Lookup As RowGroup(Of GroupKey(Of Object), IEnumerable(Of DataRow))
+        Public Lookup As Object
         Public TotalRecords As Integer
         Public CurrentIndex As Integer
         Public ExcludedCodesUpper As String()
-        Public Owner As ImportExportForm
+        Public Owner As SYS_IE
 
         ''' <summary>
         ''' Copies references only, so both instances share the same arrays, DataSet and owner form.
@@ -303,7 +303,7 @@ Partial Public Class ImportExportForm
     Partial Friend Class ImportContext18
         Public Data As DataSet
         Public ExcludedValues As String()
-        Public Lookup As RowGroup(Of GroupKey(Of Object), IEnumerable(Of DataRow))
+        Public Lookup As Object
         Public CurrentIndex As Integer
         Public ProcessedCount As Integer
         Public ItemTable As DataTable
@@ -311,7 +311,7 @@ Partial Public Class ImportExportForm
         Public DefaultCurrency As String
         Public DefaultPriceCode As String
         Public CurrentRow As DataRow
-        Public Owner As ImportExportForm
+        Public Owner As SYS_IE
 
         Public Sub New(other As ImportContext18)
             If other IsNot Nothing Then

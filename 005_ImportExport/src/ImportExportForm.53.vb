@@ -4,7 +4,7 @@ Imports System.Threading
 Imports OfficeOpenXml
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class ImportContext18
@@ -285,7 +285,7 @@ Partial Public Class ImportExportForm
         Public Total As Integer
         Public Count As Integer
         Public Excluded As String()
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
     End Class
 
 End Class

@@ -6,7 +6,7 @@ Imports OfficeOpenXml.Style
 Imports System.Windows
 
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class ExcelExportContext
@@ -192,7 +192,7 @@ Partial Public Class ImportExportForm
         Public Headers() As String
         Public Worksheet As ExcelWorksheet
         Public ReportType As Integer
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
 
         Public Sub New(ByVal other As ExcelExportState)
             If other IsNot Nothing Then
@@ -323,7 +323,7 @@ Partial Public Class ImportExportForm
         Public AlternateValues() As String
         Public Worksheet As ExcelWorksheet
         Public ValueMode As Integer
-        Public Form As ImportExportForm
+        Public Form As SYS_IE
 
         Public Sub New(ByVal other As ExcelReportState)
             If other IsNot Nothing Then

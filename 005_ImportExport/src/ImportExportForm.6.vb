@@ -2,7 +2,7 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 Imports CustomClass.CustomModule
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "Import Location and Item"
@@ -82,8 +82,7 @@ Partial Public Class ImportExportForm
             End If
 
 
-            DT_Header.Rows.Cast(Of DataRow)().ToList.ForEach(Sub(d As DataRow)
-                                                             End Sub)
+            DT_Header.Rows.Cast(Of DataRow)().ToList.ForEach(AddressOf AddStockLocationRow)
             pbCounter = _dataSet.Tables(0).Rows.Count
             bw_PBCount = 1
             Me.BeginInvoke(New MethodInvoker(AddressOf PerformStep_BW_PBCount))

@@ -5,7 +5,7 @@ Imports OfficeOpenXml
 Imports OfficeOpenXml.Style
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
 #Region "Imports Master"

@@ -6,7 +6,7 @@ Imports System.Text.RegularExpressions
 Imports System.Runtime.InteropServices
 Imports CustomClass
 
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
@@ -344,48 +344,12 @@ Partial Public Class ImportExportForm
         End Try
     End Sub
 
-    Function IsValidExcelSheet(ExcelFilePath As String, SheetName As String) As Boolean
-        Dim oExcelStr As String, oConnection As OleDbConnection
-
-        '* Ekstrak Extention Pada Path Excel File ----------------------------------------------------------
-        Dim extensions As String = Path.GetExtension(FilePath)
-        ' The first sheet row supplies the column names that the import looks up, such as
-        ' "Customer ID" and "Name".
-        Dim header As String = "YES"
-
-        oExcelStr = ""
-
-        If extensions = ".xls" Then
-            oExcelStr = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties='Excel 8.0;HDR={1}'", FilePath, header)
-        ElseIf extensions = ".xlsx" Then
-            oExcelStr = String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended Properties='Excel 8.0;HDR={1}'", FilePath, header)
-        End If
-
-        '*-------------------------------------------------------------------------------------------------
-
-        oConnection = New OleDbConnection(oExcelStr)
-        Dim oTable As New DataTable
-
-        Try
-            oConnection.Open()
-
-            oTable = oConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
-            oConnection.Close()
-
-            Dim lRow As DataRow
-            ' The schema lists sheet names either as SHEET$ or quoted as 'SHEET$', so both forms
-            ' are accepted.
-            lRow = (From q As DataRow In oTable.Rows Where q.Item("TABLE_NAME") Like "'" + SheetName + "$'" Or q.Item("TABLE_NAME") Like SheetName + "$").FirstOrDefault
-            If Not IsNothing(lRow) Then
-                Return True
-            Else
-                Return False
-            End If
-
-        Catch ex As Exception
-            Throw ex
-        End Try
-
+    Shared Function IsValidExcelSheet(ExcelFilePath As String, SheetName As String) As Boolean
+        ' OLE DB (Jet/ACE) is not available, so the workbook is read with EPPlus; the sheet is
+        ' matched as ExcelToDatatable matches it.
+        Using Package As New OfficeOpenXml.ExcelPackage(New FileInfo(ExcelFilePath))
+            Return FindSheet(Package, SheetName) IsNot Nothing
+        End Using
     End Function
 
 End Class

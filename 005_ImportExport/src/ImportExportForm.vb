@@ -1,5 +1,5 @@
 Imports CustomClass.CustomModule
-Partial Public Class ImportExportForm
+Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

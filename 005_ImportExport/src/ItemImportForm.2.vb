@@ -1,7 +1,7 @@
 Imports MySql.Data.MySqlClient
 Imports System.Threading
 Imports CustomClass
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
 Imports OfficeOpenXml
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits Form
 
     ''' <summary>

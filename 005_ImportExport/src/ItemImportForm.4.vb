@@ -1,14 +1,14 @@
 Imports CustomClass.CustomModule
 Imports System.Math
 Imports OfficeOpenXml
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits Form
 
     Partial Friend Class ExportArguments
         Public FlagValues As String()
         Public ExcludedItemTypes As String()
         Public LotTrackedItemTypes As String()
-        Public OwnerForm As ItemImportForm
+        Public OwnerForm As SYS_IE_ITE
 
         Partial Friend Class ItemImportBatch
             Public Data As DataSet

@@ -1,6 +1,6 @@
 Imports CustomClass.CustomModule
 
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits Form
 
     Partial Friend Class ExportArguments

@@ -1,12 +1,12 @@
 Imports CustomClass.CustomModule
 
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class ExportArguments
 
         Partial Friend Class ItemImportBatch
-            Public ItemNames As KeyedRows(Of GroupKey(Of Object), IEnumerable(Of DataRow))
+            Public ItemNames As RowGroup(Of GroupKey(Of Object), IEnumerable(Of DataRow))
 
             Public Sub ResetProgress()
                 Owner.OwnerForm.ImportProgressBar.Value = 0

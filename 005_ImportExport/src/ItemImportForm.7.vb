@@ -2,20 +2,24 @@ Imports System.Threading
 Imports OfficeOpenXml
 Imports CustomClass
 
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits System.Windows.Forms.Form
 
     Enum IMP_EXP
         Import3 = 0
         EXP = 1
+        Import = 0
+        IMP = 0
+        Export = 1
     End Enum
 
     Enum FORM_NAME
         ItemImport = 0
+        MT_ITE = 0
     End Enum
 End Class
 
-Partial Class ItemImportForm
+Partial Class SYS_IE_ITE
     Partial Friend Class ExportArguments
         Partial Friend Class AssemblyImportBatch
 
@@ -91,7 +95,7 @@ Partial Class ItemImportForm
                 Dim writer As New PriceRowHolder.PriceColumnWriter
                 writer.Importer = Me
                 writer.RowHolder = holder
-                writer.NextId = CInt(Owner.OwnerForm.Data.Tables(5).Rows.Cast(Of DataRow)().Where(AddressOf writer.MatchesItemId).Max(New Func(Of DataRow, Object)(AddressOf ItemImportForm.GetLineNumber3)) + 1)
+                writer.NextId = CInt(Owner.OwnerForm.Data.Tables(5).Rows.Cast(Of DataRow)().Where(AddressOf writer.MatchesItemId).Max(New Func(Of DataRow, Object)(AddressOf SYS_IE_ITE.GetLineNumber3)) + 1)
                 PriceColumnNames.ForEach(AddressOf writer.WritePriceColumn)
             End Sub
 
@@ -240,7 +244,7 @@ Partial Class ItemImportForm
     End Class
 End Class
 
-Partial Class ItemImportForm
+Partial Class SYS_IE_ITE
     Friend Class SheetFilter
         Public TableName As String
 
@@ -252,12 +256,12 @@ Partial Class ItemImportForm
     End Class
 End Class
 
-Partial Class ItemImportForm
+Partial Class SYS_IE_ITE
     Friend Class ExportJob
         Public ExportData As DataSet
         Public TotalRecords As Integer
         Public ProcessedCount As Integer
-        Public Owner As ItemImportForm
+        Public Owner As SYS_IE_ITE
 
         Sub CompleteExportProgress()
             Me.Owner.lblLoading.Text = "Now exporting " & Me.Owner.ProgressValue & " " & ProcessedCount - 1 & " of " & TotalRecords & " records"
@@ -309,7 +313,7 @@ Partial Class ItemImportForm
     End Class
 End Class
 
-Partial Class ItemImportForm
+Partial Class SYS_IE_ITE
     Friend Class ExcelHeaderMapper
         Public HeaderRow As DataRow
 
@@ -327,10 +331,10 @@ Partial Class ItemImportForm
     End Class
 End Class
 
-Partial Class ItemImportForm
+Partial Class SYS_IE_ITE
     Friend Class CloseRequest
         Public OperationName As String
-        Public Dialog As ItemImportForm
+        Public Dialog As SYS_IE_ITE
 
         Sub ShowCompletion()
             MsgBox("The " & OperationName & " is completed successfully!", MsgBoxStyle.Information, AppMsg)

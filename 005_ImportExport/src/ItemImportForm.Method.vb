@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Threading
 Imports OfficeOpenXml
 Imports CustomClass.CustomModule
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits System.Windows.Forms.Form
 
     ''[ 1. Declare Variable ]'''''''''''''''''''''''''''''''''''''''''''''
@@ -11,37 +11,8 @@ Partial Public Class ItemImportForm
 #Region "Method_1. Import-Export"
 #Region "Import"
     Public Function IsValidExcelSheet(ByVal ExcelFilePath As String, ByVal SheetName As String) As Boolean
-        Dim con As OleDbConnection
-        ' The provider is chosen from the extension of Me.FilePath, so it must be set before this
-        ' call; any extension other than .xls or .xlsx leaves Provider empty and Open then throws.
-        Dim Ext = Path.GetExtension(Me.FilePath)
-        Dim HDR = "YES"
-        Dim Provider As String = ""
-        Select Case Ext
-            Case ".xls" 'Excel 97-03
-                Provider = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties='Excel 8.0;HDR={1}'", Me.FilePath, HDR)
-            Case ".xlsx" 'Excel 07
-                Provider = String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended Properties='Excel 12.0 Xml;HDR={1}'", Me.FilePath, HDR)
-        End Select
-        con = New OleDbConnection(Provider)
-        Dim ObjDT As New DataTable
-        Try
-            'Get SheetName
-            Dim rowdr As DataRow
-            con.Open()
-            ObjDT = con.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, Nothing)
-            con.Close()
-            ' OLE DB lists worksheets with a trailing $ (for example Sheet1$), so SheetName must
-            ' include it here, while ExcelToDatatable appends the $ itself.
-            rowdr = ObjDT.Rows.Cast(Of DataRow)().Where(Function(r) r("TABLE_NAME").ToString() = SheetName).FirstOrDefault()
-            If Not IsNothing(rowdr) Then
-                Return True
-            Else
-                Return False
-            End If
-        Catch ex As Exception
-            Throw ex
-        End Try
+        ' OLE DB (Jet/ACE) is not available, so the workbook is read with EPPlus.
+        Return SYS_IE.IsValidExcelSheet(ExcelFilePath, SheetName)
     End Function
     Public Sub Import()
         Dim OFD As New OpenFileDialog
@@ -75,47 +46,8 @@ Partial Public Class ItemImportForm
 
     End Sub
     Public Function ExcelToDatatable(ByVal ExcelFilePath As String, ByVal SheetName As String) As DataTable
-        Dim Ext = Path.GetExtension(Me.FilePath)
-        Dim Provider As String = ""
-        Select Case Ext
-            Case ".xls" 'Excel 97-03
-                ' IMEX=1 makes the driver read mixed-type columns as text.
-                Provider = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended Properties='Excel 8.0;HDR=NO;IMEX=1;'", Me.FilePath)
-            Case ".xlsx" 'Excel 07
-                Provider = String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended Properties='Excel 12.0 Xml;HDR=NO;IMEX=1;';", Me.FilePath)
-        End Select
-        Dim DT As New DataTable
-        Try
-            Dim HeaderRow As DataRow
-            Using Connection As New OleDbConnection(Provider)
-                Connection.Open()
-                ' A ] in the sheet name is doubled so the name stays inside the brackets.
-                Using Command As New OleDbCommand("SELECT * From [" & SheetName.Replace("]", "]]") & "$]", Connection)
-                    Command.CommandType = CommandType.Text
-                    Using Reader As OleDbDataReader = Command.ExecuteReader()
-                        DT.Load(Reader)
-                    End Using
-                End Using
-
-            End Using
-
-            ' HDR=NO reads the header as ordinary data, so row 0 supplies the column names; a
-            ' sheet with no rows at all throws here.
-            HeaderRow = DT.Rows(0)
-            ' Two header cells with the same text make this throw a DuplicateNameException.
-            DT.Columns.Cast(Of DataColumn).ToList.ForEach(Sub(nc) nc.ColumnName = HeaderRow(nc).ToString())
-            ' CopyToDataTable throws on an empty sequence, so a sheet holding only the header row
-            ' returns DT emptied of rows but keeping its renamed columns.
-            Dim rr = DT.Rows.Cast(Of DataRow).Where(Function(r) r IsNot HeaderRow).ToList
-            If rr.Count > 0 Then
-                Return rr.CopyToDataTable()
-            Else
-                DT.Rows.Clear()
-                Return DT
-            End If
-        Catch ex As Exception
-            Throw ex
-        End Try
+        ' OLE DB (Jet/ACE) is not available, so the workbook is read with EPPlus.
+        Return SYS_IE.ExcelToDatatable(ExcelFilePath, SheetName)
     End Function
 #End Region
 #Region "Export"

@@ -4,7 +4,7 @@ Imports MySql.Data.MySqlClient
 Imports System.IO
 Imports OfficeOpenXml
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Public Class ItemImportForm
+Partial Public Class SYS_IE_ITE
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -31,7 +31,7 @@ Partial Public Class ItemImportForm
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ItemImportForm))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SYS_IE_ITE))
         Me.PercentLabel = New System.Windows.Forms.Label()
         Me.lblLoading = New System.Windows.Forms.Label()
         Me.ImportProgressBar = New System.Windows.Forms.ProgressBar()

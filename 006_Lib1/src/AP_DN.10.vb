@@ -3,19 +3,6 @@ Imports CustomClass
 Partial Public Class AP_DN
     Inherits System.Windows.Forms.Form
 
-    Enum CTRL_KEYPRESS
-        T_ID
-        T_VEN
-        T_TERM
-        T_CLA
-        T_CLA_DET
-        T_ITE
-        T_LOC
-        T_ITE_UOM
-        T_ACC_DET
-        T_AC
-        T_LOT_NUM
-    End Enum
     Sub OnKeyDownCell(ByVal sender As Object, ByVal e As KeyEventArgs)
         Try
             If e.KeyCode = Keys.F5 Then

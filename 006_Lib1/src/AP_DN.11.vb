@@ -4,8 +4,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AP_DN
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR, T_RATE1, T_RATE2 As TextBox
-
     ''' <summary>
     ''' Clicking an option cell does not commit its value until the cell loses focus, so EndEdit
     ''' forces it through right away. The option columns depend on the note type: 13/14 for

@@ -354,4 +354,12 @@ Partial Class AP_DN
         T_AC = 9
         T_LOT_NUM = 10
     End Enum
+    ''' <summary>
+    ''' What MyEditVendor checks the note's use for: a change (Edit) or a delete of the posting
+    ''' (Delete), its DEL argument.
+    ''' </summary>
+    Public Enum Action
+        Edit = 0
+        Delete = 1
+    End Enum
 End Class

@@ -52,7 +52,6 @@ Partial Public Class AP_DN
     Friend WithEvents L_RATE As System.Windows.Forms.Label
     Friend WithEvents M_T1 As System.Windows.Forms.ToolStripMenuItem
 
-    Public Property ModuleID As String
     ''' <summary>
     ''' CTRL and Ds start as Nothing, and Changed and Tax_Bf_Disc start False, until code assigns
     ''' them. Reading them earlier sees those defaults.
@@ -61,8 +60,6 @@ Partial Public Class AP_DN
     Dim Changed As Boolean
     Dim Tax_Bf_Disc As Boolean
 
-    Friend WithEvents T_RATE1 As TextBox
-    Friend WithEvents T_RATE2 As TextBox
     Dim Da() As MySqlDataAdapter
     Dim Ds As DataSet
     Dim TableName As String

@@ -2,10 +2,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AP_IN
     Inherits System.Windows.Forms.Form
 
-    Private Property T_CUR As System.Windows.Forms.TextBox
-    Private Property T_RATE1 As System.Windows.Forms.TextBox
-    Private Property T_RATE2 As System.Windows.Forms.TextBox
-
 #Region "PAID"
     Public Sub Click_Paid(ByVal Num As String)
         Dim TB As DataTable = GetTable("dorvolio_ap_in", "COALESCE(var_status, '')", Nothing, {"var_id", "=", Num, "AND", "var_status", "<>", "Deleted"}, Nothing, Nothing)

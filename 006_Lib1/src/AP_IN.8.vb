@@ -33,13 +33,13 @@ Partial Public Class AP_IN
         Select Case C_TYPE.Text.Trim
 
             Case "Purchase Inventory"
-                Da = MySqlDataAdapter({"dorvolio_ap_in_det", "dorvolio_sys_tem_ap_in"}, "AP_IN_PI", {"var_id = @var_id", "int_line = @int_line"}, Ds)
+                Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det", "dorvolio_sys_tem_ap_in"}, "AP_IN_PI", {"var_id = @var_id", "int_line = @int_line"}, Ds)
 
             Case "Additional Costing"
-                Da = MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_AC", {"var_id = @var_id"}, Ds)
+                Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_AC", {"var_id = @var_id"}, Ds)
 
             Case "Apply to GL Account"
-                Da = MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_GL", {"var_id = @var_id"}, Ds)
+                Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_GL", {"var_id = @var_id"}, Ds)
 
         End Select
 

@@ -29,7 +29,7 @@ Public Class AP_IN_COST
             End If
         End With
         ' The adapter for dorvolio_ap_in_ac fills Ds.Tables(0). Save appends new rows to that table.
-        Da = MySqlDataAdapter({"dorvolio_ap_in_ac"}, "AP_IN_AC_COST", {"var_id = @var_id"}, Ds)
+        Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_in_ac"}, "AP_IN_AC_COST", {"var_id = @var_id"}, Ds)
     End Sub
     ''' <summary>
     ''' Recomputes every footer total from the grid. It runs after load, after each cell edit, and

@@ -3,8 +3,6 @@ Imports CustomClass
 Partial Public Class AP_PO
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
-
     Sub Click_Delete()
         Try
             ' A True result ends the sub before any status check or delete.

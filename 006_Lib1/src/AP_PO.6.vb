@@ -6,7 +6,6 @@ Partial Public Class AP_PO
     Inherits System.Windows.Forms.Form
 
     Private WithEvents BTN_GRID As System.Windows.Forms.Button
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
 
     Sub Insert_Detail(ByVal Num As String)
 

@@ -56,12 +56,6 @@ Partial Public Class AP_PO
     ''' Tax_Bf_Disc starts as False until code sets it.
     ''' </summary>
     Dim Tax_Bf_Disc As Boolean
-    Friend WithEvents T_RATE2 As TextBox
-    ''' <summary>
-    ''' This array is Nothing until one is assigned, so anything that indexes or loops over it must
-    ''' run after that assignment.
-    ''' </summary>
-    Dim TXT_HIDE() As TextBox
 
 #Region "Process"
     ''' <summary>

@@ -6,9 +6,6 @@ Partial Public Class AP_PR
     Inherits System.Windows.Forms.Form
 
     Private WithEvents BTN_GRID As System.Windows.Forms.Button
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE2 As System.Windows.Forms.TextBox
 
     Public Sub Click_New()
         Enable(True)

@@ -5,20 +5,6 @@ Partial Public Class AP_PR
 
     Private WithEvents TXT_GRID As System.Windows.Forms.TextBox
 
-#Region "....System...."
-    Enum CTRL_KEYPRESS
-        T_ID = 0
-        T_EMP = 1
-        T_VEN
-        T_CLA
-        T_CLA_DET
-        T_ITE
-        T_LOC
-        T_ITE_UOM
-        T_ACC_DET
-        T_AC
-    End Enum
-#End Region
     Sub OnKeyDownCell(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Try
             Select Case e.KeyCode

@@ -3,7 +3,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AP_PY
     Inherits System.Windows.Forms.Form
 
-    Private Property BTN_GRID As Button
     ''' <summary>
     ''' These three boxes are created here, not by the designer. They hold the currency and the two
     ''' rates so that they can sit in Ctr with the visible controls.

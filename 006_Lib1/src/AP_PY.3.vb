@@ -5,8 +5,6 @@ Imports Rep1
 Partial Public Class AP_PY
     Inherits System.Windows.Forms.Form
 
-    Public Property DT_TEMP As DataTable
-
     ''' <summary>
     ''' Saves the payment. An empty M_SAVE.Tag means a new record, which is inserted; any other
     ''' value means an edit, which updates it. A True result from MyPermission or Permission_Save
@@ -286,8 +284,9 @@ Partial Public Class AP_PY
                                 ' again at foreign decimals.
                                 DRV.Cells(11).Value = ToDouble(.L_8.Text, P_DEC_AMT_FOR)
                                 Dim LIST_DT As List(Of DataRow) = (From DR As DataRow In DT_TEMP.Rows
-                                                                   Where DR.Item(0) = DRV.Cells(0).Value).ToList
+                                                                   Where DR.Item("var_num") = DRV.Cells(0).Value).ToList
                                 LIST_DT.ForEach(Sub(DR)
+                                                    DT_TEMP.Rows.Remove(DR)
                                                 End Sub)
 
                                 ' LoadDataRow with True updates the row that has the same primary
@@ -340,6 +339,7 @@ Partial Public Class AP_PY
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             Dim LIST_DR As List(Of DataRow) = (From DR As DataRow In DT_TEMP.Rows).ToList
                             LIST_DR.ForEach(Sub(DRX)
+                                                DT_TEMP.Rows.Remove(DRX)
                                             End Sub)
 
                             .DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(DRVV)

@@ -4,7 +4,6 @@ Partial Public Class AP_PY
     Inherits System.Windows.Forms.Form
 
 #Region "Grid"
-    Public Property DT_TEMP As System.Data.DataTable
 
     Sub DoubleClick_KeyPress(ByVal sender As Object)
         Dim SHOW As Form = Controls.Item("SHOW")

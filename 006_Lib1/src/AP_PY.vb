@@ -61,21 +61,4 @@ Partial Public Class AP_PY
     ''' throws.
     ''' </summary>
     Private Ctr() As Control ''=============ต้องใส่ Array เพราะเป็นพวก Text พวก object
-    ''' <summary>
-    ''' Handlers for T_CUR run only once a TextBox instance has been assigned to this field.
-    ''' </summary>
-    Private WithEvents T_CUR As TextBox
-#Region "Temp table"
-    ''' <summary>
-    ''' DT_TEMP is Nothing until assigned, so the table must be created before rows or columns are
-    ''' read.
-    ''' </summary>
-    Private Property DT_TEMP As DataTable
-    ''' <summary>
-    ''' The two rate boxes follow the T_CUR rule: they stay Nothing and raise no events until an
-    ''' instance is assigned.
-    ''' </summary>
-    Private WithEvents T_RATE1 As TextBox
-    Private WithEvents T_RATE2 As TextBox
-#End Region
 End Class

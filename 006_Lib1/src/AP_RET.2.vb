@@ -4,10 +4,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AP_RET
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE2 As System.Windows.Forms.TextBox
-
     Public Sub Click_Save()
         Try
             ' An empty Tag means this return has not been saved yet. The save sets it to "SAVE",

@@ -28,8 +28,6 @@ Partial Public Class AP_RET
     Public T_RATE2 As New TextBox
     Public TXT_HIDE() As TextBox = {New TextBox, New TextBox, New TextBox}
 
-    Public Property ModuleID As String
-
     Public Sub New()
         InitializeComponent()
         Try

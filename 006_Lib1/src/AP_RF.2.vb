@@ -16,7 +16,7 @@ Partial Public Class AP_RF
             Param = New List(Of Object)
             LoadSysType("AP_RF", {C_TYPE}, {"AP_RF"})
             GridProperty("AP-RF", "AP-RF", DGV)
-            Da = MySqlDataAdapter({"dorvolio_ap_rf_1", "dorvolio_ap_rf_2"}, "AP_RF", {"var_id = @var_id", "var_id = @var_id"}, Ds)
+            Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_rf_1", "dorvolio_ap_rf_2"}, "AP_RF", {"var_id = @var_id", "var_id = @var_id"}, Ds)
             ' DT_TEMP is the same object as Ds.Tables(1), not a copy, so clearing or editing its
             ' rows also changes that table inside Ds.
             DT_TEMP = Ds.Tables(1)

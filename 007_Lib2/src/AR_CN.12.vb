@@ -3,7 +3,6 @@ Imports CustomClass
 Partial Public Class AR_CN
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_RATE2 As System.Windows.Forms.TextBox
 
     Sub DGV_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellEnter
         ' Header cells report -1; only real cells of a General Item Sale load stock on hand.

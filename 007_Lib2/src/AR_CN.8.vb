@@ -3,7 +3,6 @@ Partial Public Class AR_CN
     Inherits System.Windows.Forms.Form
 
     Private WithEvents BTN_GRID As System.Windows.Forms.Button
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
 
     Public Sub Insert_Detail(ByVal Num As String)
         ' The table is cleared first so that only the lines now in the grid are written. Rows

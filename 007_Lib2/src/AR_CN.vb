@@ -22,7 +22,6 @@ Partial Public Class AR_CN
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents T_WHT As CustomClass.CustomTextBox
     Friend WithEvents T_PAID As CustomClass.CustomTextBox
     Friend WithEvents T_BAL As CustomClass.CustomTextBox
     Friend WithEvents T_EMP_NAME As TextBox

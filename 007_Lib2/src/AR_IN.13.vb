@@ -3,7 +3,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_IN
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_RATE2 As TextBox
 
 
     Sub B_DISC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_DISC.Click, B_VAT.Click, B_WHT.Click, B_RATE.Click, B_PAID.Click

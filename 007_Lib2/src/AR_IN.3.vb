@@ -2,7 +2,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_IN
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR As TextBox
 
     ''' <summary>
     ''' The new price code goes to the header only if it is still active when read back after the

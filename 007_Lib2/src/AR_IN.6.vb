@@ -4,7 +4,6 @@ Imports CustomClass
 Partial Public Class AR_IN
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
 
     Public Sub Click_View()
         Dim MyFrm As System.Windows.Forms.Form

@@ -4,9 +4,6 @@ Partial Public Class AR_PY
     Inherits System.Windows.Forms.Form
 
     Private WithEvents BTN_GRID As System.Windows.Forms.Button
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE2 As System.Windows.Forms.TextBox
 
     Public Property DT_TEMP As DataTable
 

@@ -41,6 +41,25 @@ Partial Public Class AR_PY
     Friend WithEvents T_EMP As System.Windows.Forms.TextBox
 
     Dim CTRL As CTRL_KEYPRESS
+    ''' <summary>
+    ''' Which box opened the lookup. A header box and its _DET/TXT_ name are the same value, so
+    ''' the key press (T_CUS, T_ACC ...) and the shared Temp_ handlers (T_CUS_DET, TXT_ACC ...)
+    ''' agree; T_ACC_DET and T_CLA_DET are the grid cells.
+    ''' </summary>
+    Enum CTRL_KEYPRESS
+        T_ID
+        T_CUS
+        T_EMP
+        T_METH
+        T_ACC
+        T_CLA
+        T_ACC_DET
+        T_CLA_DET
+        T_CUS_DET = T_CUS
+        T_EMP_DET = T_EMP
+        TXT_ACC = T_ACC
+        TXT_CLA = T_CLA
+    End Enum
     Dim Changed As Boolean
     Dim FUN_AR_NET As Double
     Private P_DEC_AMT_FOR As Integer

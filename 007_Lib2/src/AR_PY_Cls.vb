@@ -3,7 +3,7 @@ Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
 Partial Public Class AR_PY
     Inherits System.Windows.Forms.Form
-    WithEvents TXT_GRID, T_CUR, T_RATE1, T_RATE2 As TextBox
+    WithEvents TXT_GRID As TextBox
     Public Sub OnKeyDownCell(sender As Object, e As KeyEventArgs)
         If e.KeyCode = Keys.F5 Then
             BTN_GRID.PerformClick()
@@ -245,7 +245,6 @@ Partial Public Class AR_PY
     Public Sub Prefix_MouseDown(sender As Object, e As MouseEventArgs) Handles C_PREFIX.MouseDown
         Prefix_Refresh(TryCast(sender, ComboBox))
     End Sub
-    Public Property DT_TEMP As DataTable
     Public Sub AR_PY_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub

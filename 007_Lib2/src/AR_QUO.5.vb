@@ -3,7 +3,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_QUO
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR As TextBox
 
     ''' <summary>
     ''' Validates the quotation before saving and returns True to block the save, or False when

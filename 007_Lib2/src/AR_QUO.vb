@@ -75,8 +75,6 @@ Partial Public Class AR_QUO
     Private Tax_Bf_Disc As Boolean
 
     'GRID PART
-    Friend WithEvents T_RATE1 As System.Windows.Forms.TextBox
-    Friend WithEvents T_RATE2 As System.Windows.Forms.TextBox
 
     'TABLE CONST
     Dim Da() As MySqlDataAdapter

@@ -14,7 +14,6 @@ Partial Public Class AR_RET
     Private TXT_HIDE() As System.Windows.Forms.TextBox = {New System.Windows.Forms.TextBox, New System.Windows.Forms.TextBox, _
                                                           New System.Windows.Forms.TextBox, New System.Windows.Forms.TextBox}
 
-    Property ModuleID As String
     Public Sub New()
 
         ' This call is required by the designer.

@@ -3,9 +3,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_RET
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE2 As System.Windows.Forms.TextBox
 
 
     ''-----------------------------------------------------------------------------------------------------------------------------

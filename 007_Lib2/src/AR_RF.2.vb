@@ -14,8 +14,6 @@ Partial Public Class AR_RF
     ''' Handed back as DialogResult on close. It stays Cancel unless changed.
     ''' </summary>
     Private DR As DialogResult = Windows.Forms.DialogResult.Cancel
-    Private Param As List(Of Object)
-    Private DT_TEMP As DataTable
 
     Sub New()
         InitializeComponent()

@@ -3,8 +3,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_RF
     Inherits System.Windows.Forms.Form
 
-    Public Property Param As List(Of Object)
-    Public Property DT_TEMP As DataTable
 
     Sub Insert_Detail(ByVal Num As String)
         Ds.Tables(0).Rows.Clear()

@@ -4,7 +4,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class AR_RF
     Inherits System.Windows.Forms.Form
 
-    Public Property DT_TEMP As DataTable
 
     Enum CTRL_KEYPRESS
         T_ID

@@ -25,8 +25,6 @@ Partial Public Class AR_RF
     Private components As System.ComponentModel.IContainer
 
     Public Changed As Boolean
-    Private Property Param As List(Of Object)
-    Private Property DT_TEMP As DataTable
     ''' <summary>
     ''' Da is declared without a size and stays Nothing until ReDim or assignment, so indexing it
     ''' earlier throws.

@@ -2,7 +2,6 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_SO
     Inherits System.Windows.Forms.Form
 
-    Private Property T_CUR As System.Windows.Forms.TextBox
 
     ''' <summary>
     ''' Returns True when something is invalid, so the save should stop, and False when every check

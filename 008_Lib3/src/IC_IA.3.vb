@@ -7,7 +7,6 @@ Partial Public Class IC_IA
     Inherits System.Windows.Forms.Form
 
     Private WithEvents BTN_GRID As Button
-    Private WithEvents T_CUR As TextBox
 
 #Region "Add New"
 

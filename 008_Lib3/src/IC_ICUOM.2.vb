@@ -3,7 +3,6 @@ Partial Public Class IC_ICUOM
     Inherits System.Windows.Forms.Form
 
     Private WithEvents BTN_GRID As System.Windows.Forms.Button
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
 
     Public Sub MyAddNewLocation(ByVal rr As DataGridViewRow)
         ' MyPermission returning True means access is denied, so the lookup form is never opened.

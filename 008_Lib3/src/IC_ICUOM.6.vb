@@ -248,7 +248,7 @@ Partial Public Class IC_ICUOM
                         ' Pro_ProcedureName.
                         .Pro_ProcedureName = NullOK(Row.Cells("Conversion Type").Value)
                     End With
-                    CTRL = CTRL_KEYPRESS.T_TYPE
+                    CTRL = CTRL_KEYPRESS.T_CON_TYPE
                     Me.Controls.Add(F)
                     Dim R As Rectangle = DGV.GetCellDisplayRectangle(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex, False)
                     ' A cell in the lower half of the grid puts the three-row popup at the grid's

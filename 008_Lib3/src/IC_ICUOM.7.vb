@@ -292,4 +292,18 @@ Partial Public Class IC_ICUOM
         End If
     End Sub
 
+    Enum CTRL_KEYPRESS
+        T_ID
+        T_CLA
+        T_CLA_D
+        T_ITE
+        T_ITE_UOM
+        T_CON_TYPE
+        T_TO_ITE
+        T_TO_ITE_UOM
+        T_LOC
+        T_TO_LOC
+        T_LOT_NUM
+    End Enum
+
 End Class

@@ -12,7 +12,6 @@ Partial Public Class IC_IU
     ''' </summary>
     Dim P_DEC_QTY_FUN As Integer = 5
 
-    Public Property ModuleID As String
     Sub New()
         InitializeComponent()
         Try

@@ -3,7 +3,6 @@ Imports CustomClass.CustomModule
 Partial Public Class IC_IU
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents T_CUR As System.Windows.Forms.TextBox
 
     ''' <summary>
     ''' Copies a chosen document's contents into the form, which then stays in new or save mode

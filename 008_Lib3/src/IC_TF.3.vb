@@ -5,7 +5,6 @@ Partial Public Class IC_TF
     Inherits System.Windows.Forms.Form
 
     Private WithEvents BTN_GRID As Button
-    Private WithEvents T_CUR As TextBox
 
     Sub MyAddNewLocation(rr As DataGridViewRow)
         Dim P0 As String = "MT_LOC"

@@ -4,8 +4,8 @@ Partial Public Class CB_CAC
     Inherits System.Windows.Forms.Form
 
     Public WithEvents B_N As System.Windows.Forms.Button
-    Private WithEvents T_RATE1 As System.Windows.Forms.TextBox
-    Private WithEvents T_RATE2 As System.Windows.Forms.TextBox
+    Private WithEvents T_RATE1 As New System.Windows.Forms.TextBox
+    Private WithEvents T_RATE2 As New System.Windows.Forms.TextBox
 
     Sub Click_Save()
         Try

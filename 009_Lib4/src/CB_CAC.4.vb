@@ -5,7 +5,7 @@ Partial Public Class CB_CAC
     Inherits System.Windows.Forms.Form
 
     Dim WithEvents TXT_GRID As TextBox
-    Dim WithEvents T_CUR, T_RATE1 As TextBox
+    Dim WithEvents T_CUR As New TextBox
     Public Sub Calculate_Detail(ColInd As Integer, RowInd As Integer)
         If C_TYPE.Text.Trim = "Apply to Cash Advance" Then
             Dim _ROW As DataGridViewRow = DGV.Rows(RowInd)
@@ -372,4 +372,11 @@ Partial Public Class CB_CAC
         If TXT_GRID.IsHandleCreated Then RemoveHandler TXT_GRID.KeyDown, AddressOf OnKeyDownCell
         AddHandler TXT_GRID.KeyDown, AddressOf OnKeyDownCell
     End Sub
+    Enum CTRL_KEYPRESS
+        T_ID
+        T_ACC
+        T_CUS
+        T_METH
+        T_CLA
+    End Enum
 End Class

@@ -112,7 +112,6 @@ Partial Public Class CB_CAR
     End Sub
 
 
-    Public Property Param As List(Of Object)
 
     Public Enum CTRL_KEYPRESS
         T_ID

@@ -51,7 +51,7 @@ Public Class FL_ACC_SET_DEF
         Try
             ' Without edit permission nothing is saved, and DialogResult None keeps the form from
             ' closing.
-            If MyPermission(FrmRep, Permission.Edit, UCase(Name)) = False Then
+            If MyPermission(FrmRep.Frm, Permission.Edit, UCase(Name)) = False Then
                 Me.DialogResult = DialogResult.None
                 Exit Sub
             End If

@@ -131,7 +131,7 @@ Public Class MT_COM
                             "var_quo_footer", T_DESC_QUO.Text.TrimEnd _
                             )
             Else
-                UpdateTable("dorvolio_mt_com", , _
+                UpdateTable("dorvolio_mt_com", Nothing, _
                             "var_name1", T_NAME_1.Text.Trim, _
                             "var_name2", T_NAME_2.Text.Trim, _
                             "var_addr1", T_ADDR_1.Text.Trim, _

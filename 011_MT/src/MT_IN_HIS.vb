@@ -2,6 +2,11 @@ Imports CustomClass.CustomModule
 Public Class MT_IN_HIS
 #Region "Property"
     Public Property Params As New List(Of Object)
+    ''' <summary>ARR_INDEX slots of the two documents a row opens.</summary>
+    Private Enum FORMID
+        AP_IN = 7
+        AR_IN = 14
+    End Enum
 #End Region
 #Region "ProceduresList"
 #Region "Load_Press"

@@ -32,10 +32,10 @@ Partial Public Class MT_ITE_GRO
     End Sub
     Private Sub SetupAddCostControl(ByVal Ro As DataRow)
         SetupControl(
-                        Ctr:=New Object() {Controls("T_" & Ro(0)), Controls("L_" & Ro(0)), Controls("K_" & Ro(0)), Controls("B_" & Ro(0))},
+                        Ctr:=New Object() {GB.Controls("T_" & Ro(0)), GB.Controls("L_" & Ro(0)), GB.Controls("K_" & Ro(0)), GB.Controls("B_" & Ro(0))},
         {Nothing, GrupText(Ro)},
         Mch:={True, True, False, False},
-        If1:=Not IsNothing(Controls("K_" & Ro(0))))
+        If1:=Not IsNothing(GB.Controls("K_" & Ro(0))))
     End Sub
     Public Sub Prefix_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles C_PREFIX.MouseDown
         ' Reloads the prefix list on every mouse down, so prefixes added elsewhere show up without

@@ -64,7 +64,7 @@ Partial Public Class MT_ITE_GRO
         ' Every setting type this screen owns is deleted for the group before any rows are
         ' re-added, so a save replaces the settings rather than adding to them. A field left blank
         ' therefore leaves no row, and clearing a field removes that setting.
-        CustomClass.CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", Num, "AND", "var_type", "IN", {"IC-GRO", "REVENUE-GRO", "REVENUE_RETURN-GRO", "COGS-GRO", "IC-IA-GRO", "IC-IU-GRO", "UNEARNED_REVENUE-GRO", "DEFERRED_DISCOUNT-GRO", "FA_ACCU_DEPRE-GRO", "FA_DEPRE_EXP-GRO"}})
+        CustomClass.CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", Num, "AND", "var_type", "IN", New String() {"IC-GRO", "REVENUE-GRO", "REVENUE_RETURN-GRO", "COGS-GRO", "IC-IA-GRO", "IC-IU-GRO", "UNEARNED_REVENUE-GRO", "DEFERRED_DISCOUNT-GRO", "FA_ACCU_DEPRE-GRO", "FA_DEPRE_EXP-GRO"}})
         ' Rows.Clear drops rows without marking them Deleted, so the Update below sends only
         ' inserts. The delete above must run first or the old rows would stay alongside the new
         ' ones.

@@ -125,7 +125,6 @@ Partial Public Class MT_ITE_GRO
             F.Close()
         End If
     End Sub
-    Private WithEvents TXT_GRID As TextBox
     ''' <summary>
     ''' One handler serves all fifteen account code boxes. Each sender matches exactly one branch,
     ''' so the order of the checks does not matter.

@@ -29,6 +29,7 @@ Partial Public Class MT_ITE_GRO
         T_IU_DET
         T_TYPE
         T_ID
+        GRID_FIND = T_ID
         T_UR
         T_DD
         T_AD

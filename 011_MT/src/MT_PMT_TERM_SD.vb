@@ -56,7 +56,7 @@ Public Class MT_PMT_TERM_SD
         DGV.IsNumberDoubleIndex = {8}
 
         'SELECT TABLE FROM INDEX
-        Dim DT As DataTable = CustomClass.CustomModule.GetTable("dorvolio_sys_type", "var_id, var_name AS `Installment Period`", "var_id, int_sortor", {"var_id", "IN", {"SCHEDULE", "SCHEDULE_START"}}, Nothing, Nothing)
+        Dim DT As DataTable = CustomClass.CustomModule.GetTable("dorvolio_sys_type", "var_id, var_name AS `Installment Period`", "var_id, int_sortor", {"var_id", "IN", New String() {"SCHEDULE", "SCHEDULE_START"}}, Nothing, Nothing)
 
         'Installment Period
         DT.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r)

@@ -23,7 +23,7 @@ Public Class MT_TEM_TC
         T_CLA
     End Enum
     Private P_DEC_AMT_FOR As Int32 = 2
-    Private P_DEC_AMT_FUN As Double = 2
+    Private P_DEC_AMT_FUN As Integer = 2
     Private P_DEC_RATE_FOR As Double = 6
 
 

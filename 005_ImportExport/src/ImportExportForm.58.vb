@@ -1,0 +1,219 @@
+Imports CustomClass.CustomModule
+
+Partial Public Class SYS_IE
+    Inherits System.Windows.Forms.Form
+
+#Region "Rows shown in the messages"
+    ' The document imports pick the first failing row with Where(check).Select(selector); the
+    ' selector hands the row on unchanged.
+    Private Shared Function SelectRow(ByVal row As DataRow) As DataRow
+        Return row
+    End Function
+
+    Private Shared Function SelectDeletedEntryRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectPostedEntryRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectTypeRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectVendorRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectTermRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectClassRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectDetailClassRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectAccountRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SelectUomRow(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetEntryNo(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetType(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetClass(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetFromLocMasterData(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetToLocMasterData(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetClassDetail(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetItemMasterData(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+
+    Private Shared Function SetUomDetail(ByVal row As DataRow) As DataRow
+        Return SelectRow(row)
+    End Function
+#End Region
+
+#Region "Lines that take the rounding rest"
+    ' A document's tax is worked out on its total and then shared over its lines; the last line
+    ' of the entry that carries the tax (a non-zero Grand Total with its flag set) takes what
+    ' rounding leaves over.
+    Private Shared Function IsTaxedLine(ByVal r As DataRow, ByVal Flag As String) As Boolean
+        Return ToDouble(r("Grand Total"), 6) <> 0 AndAlso ToBoolean(r(Flag))
+    End Function
+
+    Friend Shared Function IsFirstRowCandidate(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "VAT (0 OR 1)") OrElse IsTaxedLine(r, "SCT (0 OR 1)")
+    End Function
+
+    Friend Shared Function pq(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "VAT (0 OR 1)")
+    End Function
+
+    Friend Shared Function pr(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "WHT (0 OR 1)")
+    End Function
+
+    Friend Shared Function MatchesLastRow(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "VAT (0 OR 1)")
+    End Function
+
+    Friend Shared Function MatchesLastOtherRow(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "SCT (0 OR 1)")
+    End Function
+
+    Friend Shared Function IsPrimaryLine(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "VAT (0 OR 1)")
+    End Function
+
+    Friend Shared Function IsSecondaryLine(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "SCT (0 OR 1)")
+    End Function
+
+    Friend Shared Function se(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "VAT (0 OR 1)")
+    End Function
+
+    Friend Shared Function sf(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "SCT (0 OR 1)")
+    End Function
+
+    Friend Shared Function uu(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "VAT (0 OR 1)")
+    End Function
+
+    Friend Shared Function uw(ByVal r As DataRow) As Boolean
+        Return IsTaxedLine(r, "SCT (0 OR 1)")
+    End Function
+#End Region
+
+#Region "Detail rows that take the rest in home currency"
+    ' After the lines are converted to home currency, the rest of the discount, of the first and
+    ' second tax and of the service charge goes to the last detail row that already carries one.
+    Private Shared Function HasAmount(ByVal r As DataRow, ByVal Column As String) As Boolean
+        Return ToDouble(r(Column), 6) <> 0
+    End Function
+
+    Friend Shared Function IsDiscountAccountRow(ByVal r As DataRow) As Boolean
+        Return HasAmount(r, "dou_fundisdol")
+    End Function
+
+    Friend Shared Function IsVatAccountRow(ByVal r As DataRow) As Boolean
+        Return HasAmount(r, "dou_funtaxdol")
+    End Function
+
+    Friend Shared Function IsSctAccountRow(ByVal r As DataRow) As Boolean
+        Return HasAmount(r, "dou_funtaxdol1")
+    End Function
+
+    Friend Shared Function ps(ByVal r As DataRow) As Boolean
+        Return IsDiscountAccountRow(r)
+    End Function
+
+    Friend Shared Function pt(ByVal r As DataRow) As Boolean
+        Return IsVatAccountRow(r)
+    End Function
+
+    Friend Shared Function pu(ByVal r As DataRow) As Boolean
+        Return IsSctAccountRow(r)
+    End Function
+
+    Friend Shared Function IsFundDiscountRow(ByVal r As DataRow) As Boolean
+        Return IsDiscountAccountRow(r)
+    End Function
+
+    Friend Shared Function IsFundTaxRow(ByVal r As DataRow) As Boolean
+        Return IsVatAccountRow(r)
+    End Function
+
+    Friend Shared Function IsFundTaxSecondRow(ByVal r As DataRow) As Boolean
+        Return IsSctAccountRow(r)
+    End Function
+
+    Friend Shared Function IsDiscountFundRow(ByVal r As DataRow) As Boolean
+        Return IsDiscountAccountRow(r)
+    End Function
+
+    Friend Shared Function IsVatFundRow(ByVal r As DataRow) As Boolean
+        Return IsVatAccountRow(r)
+    End Function
+
+    Friend Shared Function IsSctFundRow(ByVal r As DataRow) As Boolean
+        Return IsSctAccountRow(r)
+    End Function
+
+    Friend Shared Function sg(ByVal r As DataRow) As Boolean
+        Return IsDiscountAccountRow(r)
+    End Function
+
+    Friend Shared Function sh(ByVal r As DataRow) As Boolean
+        Return IsVatAccountRow(r)
+    End Function
+
+    Friend Shared Function si(ByVal r As DataRow) As Boolean
+        Return IsSctAccountRow(r)
+    End Function
+
+    Friend Shared Function ux(ByVal r As DataRow) As Boolean
+        Return IsDiscountAccountRow(r)
+    End Function
+
+    Friend Shared Function uy(ByVal r As DataRow) As Boolean
+        Return IsVatAccountRow(r)
+    End Function
+
+    Friend Shared Function uz(ByVal r As DataRow) As Boolean
+        Return IsSctAccountRow(r)
+    End Function
+
+    Friend Shared Function va(ByVal r As DataRow) As Boolean
+        Return HasAmount(r, "dou_funsvcdol")
+    End Function
+#End Region
+
+End Class

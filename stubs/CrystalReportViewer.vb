@@ -1,0 +1,90 @@
+' Stand-in for SAP Crystal Reports' Windows Forms viewer (CrystalDecisions.Windows.Forms,
+' CrystalReportViewer), which 013_Reports' CrystalView puts on its form. It is a real control:
+' it shows the rows of its ReportSource (a ReportDocument) in a read-only grid, one tab per
+' result table, and a double-click on a row raises DoubleClickPage with that row's fields.
+
+Imports CrystalDecisions.CrystalReports.Engine
+
+Namespace CrystalDecisions.Windows.Forms
+
+    Public Enum ToolPanelViewType
+        None = 0
+    End Enum
+
+    Public Delegate Sub PageMouseEventHandler(ByVal sender As Object, ByVal e As PageMouseEventArgs)
+
+    ''' <summary>A report field on the page: its name and the text shown.</summary>
+    Public Class ObjectInfo
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property Text As String
+        Public Sub New(ByVal name As String, ByVal text As String)
+            _Name = name
+            _Text = text
+        End Sub
+    End Class
+
+    ''' <summary>A double-click on the page: the clicked field and every field of its row.</summary>
+    Public Class PageMouseEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property ObjectInfo As ObjectInfo
+        Public ReadOnly Property ObjectInfos As ObjectInfo()
+        Public Sub New(ByVal objectInfo As ObjectInfo, ByVal objectInfos As ObjectInfo())
+            _ObjectInfo = objectInfo
+            _ObjectInfos = objectInfos
+        End Sub
+    End Class
+
+    Public Class CrystalReportViewer
+        Inherits UserControl
+
+        Private ReadOnly Pages As New TabControl With {.Dock = DockStyle.Fill}
+        Private _ReportSource As Object
+
+        Public Property ToolPanelView As ToolPanelViewType
+        Public Event DoubleClickPage As PageMouseEventHandler
+
+        Public Sub New()
+            Controls.Add(Pages)
+        End Sub
+
+        ''' <summary>The report shown; setting it shows its rows again.</summary>
+        Public Property ReportSource As Object
+            Get
+                Return _ReportSource
+            End Get
+            Set(ByVal value As Object)
+                _ReportSource = value
+                ShowReport()
+            End Set
+        End Property
+
+        ''' <summary>The cursor waits while the rows are laid out, so CursorChanged tells when they are shown.</summary>
+        Private Sub ShowReport()
+            Cursor = Cursors.WaitCursor
+            Try
+                Pages.TabPages.Clear()
+                Dim doc As ReportDocument = TryCast(_ReportSource, ReportDocument)
+                If doc Is Nothing OrElse doc.Data Is Nothing Then Return
+                For Each table As DataTable In doc.Data.Tables
+                    Dim grid As New DataGridView With {.Dock = DockStyle.Fill, .DataSource = table, .ReadOnly = True,
+                        .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersVisible = False}
+                    AddHandler grid.CellDoubleClick, AddressOf Grid_CellDoubleClick
+                    Dim page As New TabPage(If(table.TableName = "", IO.Path.GetFileNameWithoutExtension(doc.FileName), table.TableName))
+                    page.Controls.Add(grid)
+                    Pages.TabPages.Add(page)
+                Next
+            Finally
+                Cursor = Cursors.Default
+            End Try
+        End Sub
+
+        Private Sub Grid_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+            If e.RowIndex < 0 Then Return
+            Dim row As DataGridViewRow = DirectCast(sender, DataGridView).Rows(e.RowIndex)
+            Dim infos As ObjectInfo() = row.Cells.Cast(Of DataGridViewCell)().
+                Select(Function(c) New ObjectInfo(c.OwningColumn.Name, Convert.ToString(c.FormattedValue))).ToArray()
+            RaiseEvent DoubleClickPage(Me, New PageMouseEventArgs(If(e.ColumnIndex >= 0, infos(e.ColumnIndex), Nothing), infos))
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,104 @@
+''' <summary>
+''' The CustomModule rules the forms rest on, against the test company database.
+''' </summary>
+Public Class CustomModuleTests
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        TestDb.Connect()
+    End Sub
+
+    <Fact>
+    Public Sub GetTable_Selects_By_The_Where_Array_With_Values_As_Parameters()
+        Try
+            For Each N As String In {"A", "B", "O'Brien \ C"}
+                CustomModule.InsertTable("dorvolio_sys_type", {"var_id", "T_WHERE", "var_name", N, "int_sortor", Asc(N)})
+            Next
+            Dim Names = Function(Dt As DataTable) String.Join("|", Dt.Rows.Cast(Of DataRow).Select(Function(R) R(0).ToString))
+            Assert.Equal("A|O'Brien \ C", Names(CustomModule.GetTable("dorvolio_sys_type", "var_name", "var_name", {"var_id", "=", "T_WHERE", "AND", "var_name", "IN", New String() {"A", "O'Brien \ C"}}, Nothing, Nothing)))
+            Assert.Equal("B|O'Brien \ C", Names(CustomModule.GetTable("dorvolio_sys_type", "var_name", "var_name", "var_id", "=", "T_WHERE", "AND", "var_name", "<>", "A")))
+            Assert.Equal("A|B", Names(CustomModule.GetTable("dorvolio_sys_type", "var_name", "var_name", {"var_name", "=", "A", "OR", "int_sortor", "=", Asc("B"), "OR", "var_name", "LIKE", "'%Z%'"})))
+            Assert.Equal("2", Names(CustomModule.GetTable("dorvolio_sys_type", "COUNT(*)", Nothing, {"var_id", "=", "T_WHERE", "AND", "int_sortor", ">", Asc("A")}, Nothing, "var_id")))
+        Finally
+            CustomModule.DeleteTable("dorvolio_sys_type", "var_id", "=", "T_WHERE")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Insert_Update_And_Delete_Write_The_Rows_Named()
+        Try
+            CustomModule.InsertTable("dorvolio_mt_pmt_term", "var_id", "T_TERM", "var_name", "Net 30", "int_daydue", 30)
+            CustomModule.UpdateTable("dorvolio_mt_pmt_term", {"var_id", "=", "T_TERM"}, "int_daydue", 45, "var_name", Nothing)
+            Dim Row As DataRow = CustomModule.GetTable("dorvolio_mt_pmt_term", "int_daydue, var_name", Nothing, {"var_id", "=", "T_TERM"}, Nothing, Nothing).Rows(0)
+            Assert.Equal(45, CInt(Row(0)))
+            Assert.True(IsDBNull(Row(1)))
+            CustomModule.DeleteTable("dorvolio_mt_pmt_term", {"var_id", "=", "T_TERM"})
+            Assert.False(CustomModule.Exist("dorvolio_mt_pmt_term", "var_id", {"var_id", "=", "T_TERM"}, Nothing, False))
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_pmt_term", {"var_id", "=", "T_TERM"})
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GetProcedure_Passes_Parameters_By_Position_And_Returns_Every_Result_Set()
+        Try
+            CustomModule.InsertTable("dorvolio_sys_per_frm", "var_modid", "T_FORM", "var_name", "Test form")
+            CustomModule.InsertTable("dorvolio_user_per_frm", "int_id", 7, "var_modid", "T_FORM", "tin_view", 1, "tin_export", 1)
+            Dim Ds As DataSet = CustomModule.GetProcedure("DORVOLIO_PRO_LOAD_FL_USER_PER", New Object() {"P1", 7, "P2", ""})
+            Assert.Equal(4, Ds.Tables.Count)
+            Dim Row As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).Single(Function(R) R("var_modid").ToString = "T_FORM")
+            Assert.Equal({1, 0, 1}, {CInt(Row("Open")), CInt(Row("Add")), CInt(Row("Export"))})
+            Assert.Equal(0, CInt(CustomModule.GetProcedure("DORVOLIO_PRO_LOAD_FL_USER_PER", "P1", 8, "P2", "").Tables(0).Rows.Cast(Of DataRow).Single(Function(R) R("var_modid").ToString = "T_FORM")("Open")))
+        Finally
+            CustomModule.DeleteTable("dorvolio_sys_per_frm", "var_modid", "=", "T_FORM")
+            CustomModule.DeleteTable("dorvolio_user_per_frm", "var_modid", "=", "T_FORM")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub INDEX_NUM_And_MOVE_Walk_The_Records_In_Order()
+        Dim Box As New TextBox, Name As New TextBox, Slot As Integer = 45
+        Dim Move = Sub(M As Action(Of String, String, String, Integer, Control(), Object(), Integer)) M("dorvolio_mt_acc", "var_id, var_name", "var_id", Slot, {Box, Name}, Nothing, 0)
+        Try
+            For Each Id As String In {"T_ACC1", "T_ACC2", "T_ACC3"}
+                CustomModule.InsertTable("dorvolio_mt_acc", "var_id", Id, "var_name", "Account " & Id)
+            Next
+            CustomModule.ARR_INDEX(Slot) = CustomModule.INDEX_NUM("dorvolio_mt_acc", "T_ACC2", "")
+            Move(AddressOf CustomModule.MOVE_N)
+            Assert.Equal({"T_ACC2", "Account T_ACC2"}, {Box.Text, Name.Text})
+            Move(AddressOf CustomModule.MOVE_L)
+            Move(AddressOf CustomModule.MOVE_N)
+            Assert.Equal("T_ACC3", Box.Text)
+            Move(AddressOf CustomModule.MOVE_P)
+            Assert.Equal("T_ACC2", Box.Text)
+            Move(AddressOf CustomModule.MOVE_F)
+            Move(AddressOf CustomModule.MOVE_P)
+            Assert.Equal("T_ACC1", Box.Text)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_acc", "var_id", "LIKE", "T_ACC%")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ToDouble_And_NullOK_Read_DBNull_And_Text()
+        Assert.Equal(0, CustomModule.ToDouble(DBNull.Value, 2))
+        Assert.Equal(0, CustomModule.ToDouble("abc"))
+        Assert.Equal(1234.57, CustomModule.ToDouble(CustomModule.ToDoubleFormat("1234.567", 3), 2))
+        Assert.Equal("", CustomModule.NullOK(DBNull.Value))
+        Assert.Equal("-", CustomModule.NullOK(Nothing, "-"))
+        Assert.Equal("12.5", CustomModule.NullOK(12.5))
+    End Sub
+
+    <Fact>
+    Public Sub MyPermission_Is_True_And_Says_So_Only_Without_The_Right()
+        Try
+            CustomModule.InsertTable("dorvolio_user_per_frm", "int_id", 1, "var_modid", "T_PER", "tin_view", 1, "tin_delete", 0)
+            Dim Denied As Boolean
+            Assert.Equal(0, TestDb.CloseMessages(Sub() Denied = CustomModule.MyPermission(CustomModule.FrmRep.Frm, CustomModule.Permission.View, "T_PER")))
+            Assert.False(Denied)
+            Assert.Equal(1, TestDb.CloseMessages(Sub() Denied = CustomModule.MyPermission(0, CustomModule.Permission.Delete, "T_PER")))
+            Assert.True(Denied)
+        Finally
+            CustomModule.DeleteTable("dorvolio_user_per_frm", "var_modid", "=", "T_PER")
+        End Try
+    End Sub
+End Class
