@@ -65,14 +65,16 @@ Public Class CustomModuleTests
             CustomModule.ARR_INDEX(Slot) = CustomModule.INDEX_NUM("dorvolio_mt_acc", "T_ACC2", "")
             Move(AddressOf CustomModule.MOVE_N)
             Assert.Equal({"T_ACC2", "Account T_ACC2"}, {Box.Text, Name.Text})
+            Dim Ends = CustomModule.GetTable("dorvolio_mt_acc", "MIN(var_id), MAX(var_id)")
             Move(AddressOf CustomModule.MOVE_L)
             Move(AddressOf CustomModule.MOVE_N)
-            Assert.Equal("T_ACC3", Box.Text)
+            Assert.Equal(Ends(0)(1), Box.Text)
+            CustomModule.ARR_INDEX(Slot) = CustomModule.INDEX_NUM("dorvolio_mt_acc", "T_ACC3", "") + 1
             Move(AddressOf CustomModule.MOVE_P)
             Assert.Equal("T_ACC2", Box.Text)
             Move(AddressOf CustomModule.MOVE_F)
             Move(AddressOf CustomModule.MOVE_P)
-            Assert.Equal("T_ACC1", Box.Text)
+            Assert.Equal(Ends(0)(0), Box.Text)
         Finally
             CustomModule.DeleteTable("dorvolio_mt_acc", "var_id", "LIKE", "T_ACC%")
         End Try
@@ -100,5 +102,52 @@ Public Class CustomModuleTests
         Finally
             CustomModule.DeleteTable("dorvolio_user_per_frm", "var_modid", "=", "T_PER")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Option_Fields_Of_A_Master_Are_Built_Saved_Reloaded_And_Required()
+        Dim Page As New TabPage
+        Try
+            CustomModule.InsertTable("dorvolio_mt_of", "int_id", 901, "var_name", "Blood type", "var_type", "LIST", "tin_required", 1, "tin_emp", 1)
+            CustomModule.InsertTable("dorvolio_mt_of", "int_id", 902, "var_name", "Vendor only", "tin_ven", 1)
+            CustomModule.InsertTable("dorvolio_mt_of_list", "int_id", 901, "int_line", 1, "var_value", "O+")
+            CustomModule.LoadOptionField(Page, CustomModule.FIELD_FORM.EMP)
+            Assert.Null(Page.Controls("T_902"))
+            Assert.Equal(1, TestDb.CloseMessages(Sub() Assert.True(CustomModule.CheckRequireOptionField(Page, CustomModule.FIELD_FORM.MTEmp))))
+            CType(Page.Controls("T_901"), ComboBox).SelectedIndex = 0
+            CustomModule.SaveOptionField(Page, CustomModule.FIELD_FORM.EMP, "T_EMP1")
+            CustomModule.ClearValueOptionalField(Page)
+            CustomModule.LoadOptionFieldValue(Page, CustomModule.FIELD_FORM.EMP, "T_EMP1")
+            Assert.Equal("O+", Page.Controls("T_901").Text)
+            Assert.Equal("MT_EMP", CustomModule.GetTable("dorvolio_mt_of_value", "var_modid", Nothing, {"var_num", "=", "T_EMP1"}, Nothing, Nothing)(0)(0))
+        Finally
+            CustomModule.DeleteOptionFieldValue(CustomModule.FIELD_FORM.EMP, "T_EMP1")
+            CustomModule.DeleteTable("dorvolio_mt_of", "int_id", "IN", {901, 902})
+            CustomModule.DeleteTable("dorvolio_mt_of_list", "int_id", "=", 901)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MyLoadQOH_Shows_Stock_At_The_Location_And_Everywhere_In_The_Unit()
+        Dim L() As Label = {New Label, New Label, New Label, New Label}
+        Try
+            CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "T_ITE", "var_uomid", "BOX", "dou_con", 12)
+            CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "T_ITE", "var_locid", "L1", "dou_qty", 24)
+            CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "T_ITE", "var_locid", "L2", "dou_qty", 36)
+            CustomModule.MyLoadQOH("L1", "T_ITE", "BOX", L)
+            Assert.Equal({2, 5}, {CustomModule.ToDouble(L(2).Text), CustomModule.ToDouble(L(3).Text)})
+            Assert.Equal("L1", L(0).Text)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", "var_id", "=", "T_ITE")
+            CustomModule.DeleteTable("dorvolio_sl_ic_batch", "var_itemid", "=", "T_ITE")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConString_Opens_Directly_On_The_Company_Database()
+        Using Con As New MySql.Data.MySqlClient.MySqlConnection(CustomModule.ConString)
+            Con.Open()
+            Assert.Equal("lab_dorvolio", Con.Database)
+        End Using
     End Sub
 End Class

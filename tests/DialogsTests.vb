@@ -21,9 +21,20 @@ Public Class DialogsTests
                                         Dim Row As DataGridViewRow = D.dgv.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(0).Value) = "TDLG2")
                                         GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D.dgv, {New DataGridViewCellEventArgs(0, Row.Index)})
                                     End Sub
-                Assert.Equal(DialogResult.OK, D.ShowDialog())
+                Dim Result As DialogResult
+                Assert.Equal(0, TestDb.CloseMessages(Sub() Result = D.ShowDialog()))
+                Assert.Equal(DialogResult.OK, Result)
                 Assert.Equal("TDLG2", D.dgv.SelectedRows(0).Cells(0).Value)
                 Assert.Equal("Dialog test two", D.dgv.SelectedRows(0).Cells(1).Value)
+            End Using
+            ' A search that finds a single row picks it without asking.
+            Using D As New DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
+                D.Pro_Param.Add("TDLG1")
+                D.Pro_Param.Add("TRUE")
+                Dim Result As DialogResult
+                Assert.Equal(0, TestDb.CloseMessages(Sub() Result = D.ShowDialog()))
+                Assert.Equal(DialogResult.OK, Result)
+                Assert.Equal("TDLG1", D.dgv.SelectedRows(0).Cells(0).Value)
             End Using
         Finally
             CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "LIKE", "TDLG%"})

@@ -41,7 +41,7 @@ Public Class MT_COM_ADD
                     ' clock ("hh"), and the same value becomes the company's var_id.
                     NewDatabase = Now.ToString("yyyy_MM_dd_hh_mm_ss")
 
-                    Con = New MySqlConnection(ConString)
+                    Con = New MySqlConnection(CompanyConString())
                     Cmd = New MySqlCommand
                     Cmd.Connection = Con
 

@@ -5,7 +5,8 @@ Public Class MT_CONFIG_CLOUD
     ''' DialogResult.
     ''' </summary>
     Public Sub OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click, B_TEST.Click
-        Dim conStr = "server=172.31.26.208; port=3306;uid=" & T_USER.Text.Trim & ";pwd='" & T_PWD.Text.Trim & "';" & _
+        Dim Server As XElement = XElement.Load(IO.Path.Combine(Application.StartupPath, "DORVOLIO.xml")).<Cloud>(0)
+        Dim conStr = "server=" & Server.@Server & "; port=" & Server.@Port & ";uid=" & T_USER.Text.Trim & ";pwd='" & T_PWD.Text.Trim & "';" & _
                                 "CharacterSet=utf8;CheckParameters=False;UseProcedureBodies=False;convert zero datetime=True;"
 
         If CheckConnection(conStr) Then

@@ -186,6 +186,7 @@ Public Class APP_DOC
                                 "tin_paid", If(ModuleCode.EndsWith("RET"), 2, 3),
                                 "var_cur", Param(3),
                                 "dou_rate", Rate,
+                                "dou_rate1", Param(8),
                                 "dou_funapp", ToDouble(Applied * Rate, DecFun),
                                 "dou_fundisc", 0,
                                 "dou_funamt", 0,

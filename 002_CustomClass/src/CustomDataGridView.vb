@@ -238,6 +238,8 @@ Public Class CustomDataGridView
         ' The grid reuses one editing TextBox for every text column, so the key filter below asks
         ' which column is current.
         EditBox = TryCast(e.Control, TextBox)
+        ' The forms' lookup keys (F12) ask the editing box which column it edits.
+        If CurrentCell IsNot Nothing Then e.Control.Tag = Columns(CurrentCell.ColumnIndex).Name
         ' When the box already holds the formatted text of a numeric cell, it is replaced by the
         ' plain number ("1234.5", not "1,234.50"), which the key filter accepts and every cell type
         ' parses.

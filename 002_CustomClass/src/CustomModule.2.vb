@@ -38,15 +38,16 @@ Partial Public Module CustomModule
         Return D
     End Function
 
-    ''' <summary>Value formatted N{Dec} with thousands separators ("1,234.50"); empty gives 0.</summary>
-    Public Function ToDoubleFormat(Value As Object, Dec As Integer) As String
-        Return ToDouble(Value, Dec).ToString("N" & Math.Max(Dec, 0))
+    ''' <summary>Value formatted N{Dec} with thousands separators ("1,234.50"); empty gives 0. Dec may come as any number.</summary>
+    Public Function ToDoubleFormat(Value As Object, Dec As Object) As String
+        Dim D As Integer = ToInt(Dec)
+        Return ToDouble(Value, D).ToString("N" & Math.Max(D, 0))
     End Function
 
     ''' <summary>ToDoubleFormat called on a number.</summary>
     <System.Runtime.CompilerServices.Extension>
     Public Function ToDoubleFormat(Value As Double, Dec As Integer) As String
-        Return ToDoubleFormat(CObj(Value), Dec)
+        Return ToDoubleFormat(CObj(Value), CObj(Dec))
     End Function
 
     ''' <summary>Typed numeric text in the default number format, "" when it is no number.</summary>
@@ -85,6 +86,31 @@ Partial Public Module CustomModule
         Return ToInt(Value)
     End Function
 
+    ''' <summary>Text of a cell value; Nothing (not "") for Nothing and DBNull, so callers can tell an empty cell.</summary>
+    Public Function NullToString(Value As Object) As String
+        If Value Is Nothing OrElse IsDBNull(Value) Then Return Nothing
+        Return Value.ToString
+    End Function
+
+    ''' <summary>ToBoolean of a cell value (a check box cell).</summary>
+    Public Function NullToBoolean(Value As Object) As Boolean
+        Return ToBoolean(Value)
+    End Function
+
+    ''' <summary>ToInt of a cell value (0 for Nothing and DBNull).</summary>
+    Public Function NullToInteger(Value As Object) As Integer
+        Return ToInt(Value)
+    End Function
+
+    ''' <summary>The number of a cell value, unrounded (0 for Nothing and DBNull).</summary>
+    Public Function NullToDouble(Value As Object) As Double
+        Return ToDoubleNoRound(Value)
+    End Function
+
+    Public Function NullToDecimal(Value As Object) As Decimal
+        Return CDec(ToDoubleNoRound(Value))
+    End Function
+
     ''' <summary>A date for a dat_* column: the Date itself, DBNull for an empty value.</summary>
     Public Function ToDateTime(Value As Object) As Object
         If Value Is Nothing OrElse IsDBNull(Value) OrElse Not IsDate(Value) Then Return DBNull.Value
@@ -105,22 +131,34 @@ Partial Public Module CustomModule
 
 #Region "Messages"
     ''' <summary>
-    ''' Shows the message of Key, filled from Args (usually entity and id, or an error text), as the
-    ''' kind Type. A question kind with a confirm key asks Yes/No and returns True for Yes; any
-    ''' other message returns False.
+    ''' Shows the message of Key (a MSG_KEY or its number), filled from the texts that follow, one by
+    ''' one or in one array (usually entity and id, or an error text), as the kind Type. A question
+    ''' kind with a confirm key asks Yes/No and returns True for Yes; any other message returns
+    ''' False. Left out, the kind follows the key and the key shows the text as it is.
     ''' </summary>
-    <System.Runtime.CompilerServices.Extension>
-    Public Function Loading_Message(Type As MSG_TYPE, Key As MSG_KEY, ParamArray Args() As Object) As Boolean
-        Dim A() As String = Unwrap(Args).Select(Function(X) NullOK(X).Trim).ToArray
-        Dim Ask As Boolean = CInt(Type) = 2 AndAlso CInt(Key) >= 5 AndAlso CInt(Key) <= 8
+    Public Function Loading_Message(Optional Type As Object = -1, Optional Key As Object = MSG_KEY.Show, Optional Arg1 As Object = Nothing, Optional Arg2 As Object = Nothing) As Boolean
+        Dim A() As String = Flatten({Arg1, Arg2}).Select(Function(X) NullOK(X).Trim).ToArray
+        Dim K As Integer = CInt(Key), T As Integer = CInt(Type)
+        ' No kind given: the kind of the key (saved/updated information, confirm question, error text, else a warning).
+        If T = -1 Then T = If(K <= 3, 1, If(K <= 4 OrElse K > 9, 3, If(K = 9, 0, 2)))
+        Dim Ask As Boolean = T = 2 AndAlso K >= 5 AndAlso K <= 8
         Dim Style As MsgBoxStyle
-        Select Case CInt(Type)
+        Select Case T
             Case 0 : Style = MsgBoxStyle.Critical
             Case 1 : Style = MsgBoxStyle.Information
             Case Else : Style = If(Ask, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, MsgBoxStyle.Exclamation)
         End Select
-        Dim Answer As MsgBoxResult = MsgBox(MessageText(Key, A, Ask), Style, AppMsg)
+        Dim Answer As MsgBoxResult = MsgBox(MessageText(CType(K, MSG_KEY), A, Ask), Style, AppMsg)
         Return Ask AndAlso Answer = MsgBoxResult.Yes
+    End Function
+
+    ''' <summary>
+    ''' Loading_Message called on a kind: MSG_TYPE.Warning.Loading_Message(Key, Text). The text comes
+    ''' as characters, so a plain call, which needs no narrowing for the function above, never picks this one.
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
+    Public Function Loading_Message(Type As MSG_TYPE, Key As MSG_KEY, Text As Char()) As Boolean
+        Return Loading_Message(CObj(Type), CObj(Key), New String(Text))
     End Function
 
     ''' <summary>Text of a message key; Ask chooses the question form of the confirm keys.</summary>
@@ -217,8 +255,12 @@ Partial Public Module CustomModule
         Return IO.Directory.Exists(LocalPath(Path))
     End Function
 
-    ''' <summary>A copy of the image in the file, so the file stays unlocked.</summary>
+    ''' <summary>
+    ''' A copy of the image in the file, so the file stays unlocked. A missing file gives a blank
+    ''' (transparent) picture of its own, so MyPage's dots still differ by reference.
+    ''' </summary>
     Public Function SafeImageFromFile(Path As String) As Bitmap
+        If Not FileExists(Path) Then Return New Bitmap(1, 1)
         Using S As New IO.FileStream(LocalPath(Path), IO.FileMode.Open, IO.FileAccess.Read), Img As Image = Image.FromStream(S)
             Return New Bitmap(Img)
         End Using
@@ -228,7 +270,8 @@ Partial Public Module CustomModule
     ''' Shows on Menu how many files are attached to the document in File\ATTACH\Key (the folder
     ''' MT_UPLOAD fills): the count as its image and, with the document status, as its tooltip.
     ''' </summary>
-    Public Sub MyAttachFile(Key As String, Status As String, Menu As ToolStripMenuItem)
+    Public Sub MyAttachFile(Key As String, Optional Status As String = "", Optional Menu As ToolStripMenuItem = Nothing)
+        If Menu Is Nothing Then Exit Sub
         Dim Folder As String = LocalPath(Application.StartupPath & "\File\ATTACH\" & Key)
         Dim Count As Integer = If(IO.Directory.Exists(Folder), IO.Directory.GetFiles(Folder).Length, 0)
         Menu.ToolTipText = Count & " file(s) attached" & If(NullOK(Status) = "", "", " (" & Status & ")")

@@ -691,7 +691,7 @@ Partial Public Module CustomModule
         USER_ENAB = 0
         V_PRIVILEGE = 0
         V_VIEW_JE = 0
-        VIEW = 0
+        View = 0
         VIEW_ONLY = 0
         View_Tab = 0
         ViewJornal = 0
@@ -895,6 +895,8 @@ Partial Public Module CustomModule
         Users = 43
         _UOM = 44
         Customer = 6
+        MT_LOC = 45
+        MT_PRI_COD = 46
     End Enum
 
     ''' <summary>Form id of each ModuleType value (2 = AP_IN and 35 = MT_CUS are called by number).</summary>
@@ -902,7 +904,7 @@ Partial Public Module CustomModule
         "AR_PY_SD_LIS1", "AR_QUO", "AR_SO", "CB_CAC", "CB_CAR", "FL_CHA_PWD", "MT_CUR", "FL_USER_LIST", "MT_ACC", "IC_IU",
         "IC_IA", "AR_PY", "IC_ICUOM", "IC_IP", "IC_IU_TEM", "IC_TF", "MT_PMT_METH", "POS_CARD_TYPE", "MT_EMP", "MT_CLA",
         "MT_CUS_GRO", "MT_CUS_ZONE", "MT_EMP_GRO", "MT_ITE", "MT_ITE_GRO", "MT_CUS", "MT_PMT_TERM", "MT_PENALTY", "MT_POS", "MT_VEN",
-        "MT_VEN_GRO", "AP_PR", "FL_USER_PER", "FL_USER_PRO", "MT_UOM"}
+        "MT_VEN_GRO", "AP_PR", "FL_USER_PER", "FL_USER_PRO", "MT_UOM", "MT_LOC", "MT_PRI_COD"}
 
     ''' <summary>ARR_INDEX slot of the form that moves with MOVE_F/P/N/L.</summary>
     Public Enum OFFSET

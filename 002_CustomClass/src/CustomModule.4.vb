@@ -74,6 +74,8 @@ Partial Public Module CustomModule
     Public Sub DoubleInput(e As KeyPressEventArgs, Sender As Object)
         Dim Text As String = NullOK(Sender.Text)
         Dim Sel As Integer = If(TypeOf Sender Is TextBoxBase, CType(Sender, TextBoxBase).SelectionStart, Text.Length)
+        ' The selected text is replaced by the key, so only the rest counts.
+        If TypeOf Sender Is TextBoxBase Then Text = Text.Remove(Math.Min(Sel, Text.Length), Math.Min(CType(Sender, TextBoxBase).SelectionLength, Math.Max(Text.Length - Sel, 0)))
         If Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar) Then Exit Sub
         If e.KeyChar = "."c AndAlso Not Text.Contains(".") Then Exit Sub
         If e.KeyChar = "-"c AndAlso Sel = 0 AndAlso Not Text.Contains("-") Then Exit Sub

@@ -7,8 +7,24 @@
 Partial Public Module CustomModule
 
 #Region "Session"
-    ''' <summary>Server connection string without a database (MT_CONFIG builds it).</summary>
-    Public ConString As String = ""
+    Private _ConString As String = ""
+    ''' <summary>
+    ''' Server connection string (MT_CONFIG builds it, without a database). It reads back in the
+    ''' form this MySql.Data takes (options of older connectors left out) and, when it names no
+    ''' database, with the selected company's, so New MySqlConnection(ConString) reaches the company.
+    ''' </summary>
+    Public Property ConString As String
+        Get
+            If _ConString = "" Then Return ""
+            Dim B As MySql.Data.MySqlClient.MySqlConnectionStringBuilder = Builder(_ConString)
+            If B.Database = "" AndAlso Not String.IsNullOrEmpty(Custom_Database) Then B.Database = Custom_Database
+            B.PersistSecurityInfo = True
+            Return B.ConnectionString
+        End Get
+        Set(value As String)
+            _ConString = If(value, "")
+        End Set
+    End Property
     ''' <summary>The selected company database; the main database "dorvolio" when none is selected.</summary>
     Public Custom_Database As String = ""
     ''' <summary>Customer-specific edition code; "" is the standard edition.</summary>

@@ -11,14 +11,14 @@ Public Class DIALOG
     Public Property Pro_AddNew As Boolean
     ''' <summary>Lists inactive records too: a "TRUE" (active only) P2 is sent as "FALSE".</summary>
     Public Property Pro_AllStatus As Boolean
-    ''' <summary>Keeps only the employees linked to the user UID.</summary>
+    ''' <summary>Keeps only the employee linked to the user UID (dorvolio_user.var_empid), if any.</summary>
     Public Property UserLinkEmployee As Boolean
 
     Private Searching As Boolean
 
     ''' <summary>
     ''' Result set 0 of procedure Name called with Values as P1, P2, ... (with AllStatus a "TRUE"
-    ''' P2 becomes "FALSE"). With LinkEmployee only rows whose column 0 is an employee linked to UID
+    ''' P2 becomes "FALSE"). With LinkEmployee only rows whose column 0 is the employee linked to UID
     ''' are kept. SHOW fills its list the same way.
     ''' </summary>
     Friend Shared Function LoadList(Name As String, Values As List(Of Object), AllStatus As Boolean, Optional LinkEmployee As Boolean = False) As DataTable
@@ -31,11 +31,14 @@ Public Class DIALOG
         Next
         Dim DT As DataTable = GetProcedure(Name, Args.ToArray).Tables(0)
         If LinkEmployee AndAlso DT.Columns.Count > 0 Then
-            Dim Linked As List(Of String) = (From R As DataRow In GetTable("dorvolio_user", "COALESCE(var_empid, '')", Nothing, {"var_id", "=", UID}).Rows Select NullOK(R(0))).ToList
-            For Each R As DataRow In DT.Select()
-                If Not Linked.Contains(NullOK(R(0))) Then R.Delete()
-            Next
-            DT.AcceptChanges()
+            Dim Linked As List(Of String) = (From R As DataRow In GetTable("dorvolio_user", "var_empid", Nothing, {"var_id", "=", UID, "AND", "COALESCE(var_empid, '')", "<>", ""}).Rows Select NullOK(R(0))).ToList
+            ' A user linked to no employee is not limited.
+            If Linked.Count > 0 Then
+                For Each R As DataRow In DT.Select()
+                    If Not Linked.Contains(NullOK(R(0))) Then R.Delete()
+                Next
+                DT.AcceptChanges()
+            End If
         End If
         Return DT
     End Function

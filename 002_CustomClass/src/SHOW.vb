@@ -53,7 +53,8 @@ Public Class SHOW
     End Sub
 
     Private Sub SearchBox_TextChanged(sender As Object, e As EventArgs) Handles SearchBox.TextChanged
-        If Not Loaded OrElse Pro_DT IsNot Nothing OrElse Pro_Param.Count = 0 Then Exit Sub
+        ' Only typing counts: the caller writing the picked value must not reload the list it reads.
+        If Not Loaded OrElse Not SearchBox.Focused OrElse Pro_DT IsNot Nothing OrElse Pro_Param.Count = 0 Then Exit Sub
         Dim Values As New List(Of Object)(Pro_Param)
         Values(0) = SearchBox.Text.Trim
         Try

@@ -75,7 +75,7 @@ Public Class SYS_GEN
         Dim F() As String = Finder()
         Dim Keys() As String = F(3).Split("|"c)
         If DGV.Columns.Count = 0 Then
-            DGV.Columns.Add(New DataGridViewCheckBoxColumn With {.Name = "COL_C1", .HeaderText = "", .Width = 30})
+            DGV.Columns.Add(New DataGridViewCheckBoxColumn With {.Name = "COL_C1", .HeaderText = "", .Width = 30, .AutoSizeMode = DataGridViewAutoSizeColumnMode.None})
             For Each K As String In Keys
                 DGV.Columns.Add(Fields(K)(0), Fields(K)(1))
             Next

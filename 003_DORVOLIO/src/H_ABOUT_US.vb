@@ -34,6 +34,7 @@ Public Class H_ABOUT_US
         Catch ex As Exception
 
         End Try
+        lblHolder.Text = "" : lblSerialName.Text = "" : lblExpiryDate.Text = ""
         If System.IO.File.Exists(FilePath) Then
             Dim dorvolio As New CustomClass.DORVOLIOSecurity
             DT.Clear()
@@ -44,8 +45,7 @@ Public Class H_ABOUT_US
                     DT.Add(myRead.ReadString)
                 End While
             End Using
-            ' Fewer than seven entries throws in the Try, so labels not yet reached keep their old
-            ' text.
+            ' Fewer than seven entries throws in the Try, so labels not yet reached stay blank.
             If DT.Count > 0 Then
                 Try
                     lblHolder.Text = GetDecrypt(DT(Fields.Holder))

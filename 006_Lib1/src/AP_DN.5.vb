@@ -125,7 +125,7 @@ Partial Public Class AP_DN
                 T_PO.Text = CStr(DT(0)("P_PO"))
                 ' This runs after T_CUR is set and before any amount is formatted with
                 ' P_DEC_AMT_FOR.
-                MyCurrency(TranType.AP_CREDIT_NOTE)
+                MyCurrency(2)
                 '-----------------------------------------
                 TXT_HIDE(0).Text = CStr(DT(0)("P_DISC_PER"))
                 T_DISC.T_1.Text = ToDoubleFormat(DT(0)("P_DISC_DOL"), P_DEC_AMT_FOR)

@@ -10,156 +10,36 @@ Partial Public Class AP_DN
     ''' </summary>
     Public Sub Insert_Detail(ByVal Num As String)
         Ds.Tables(0).Rows.Clear()
-        Dim TaxVat As Double = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)
-        Dim TaxWht As Double = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
-        Dim loai_vat As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Trim(r.Cells(1).Value) Is Nothing AndAlso ToDouble(r.Cells(13).Value, P_DEC_AMT_FOR) <> 0).LastOrDefault
-        Dim loai_wht As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Trim(r.Cells(1).Value) Is Nothing AndAlso ToDouble(r.Cells(14).Value, P_DEC_AMT_FOR) <> 0).LastOrDefault
         ' A rate of zero, negative or unreadable counts as 1, so home-currency amounts equal the
         ' foreign ones instead of becoming zero or negative.
         Dim rate As Double = ToDoubleNoRound(T_RATE1.Text.Trim) : If rate <= 0 Then rate = 1
-        ' Header discount in home currency, rounded to P_DEC_AMT_FUN: for example 100.00 at rate
-        ' 1.35 gives 135.00.
-        Dim disc_fun As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)
-        Dim vat_fun As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)
-        Dim wht_fun As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)
+        Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow AndAlso NullOK(r.Cells(0).Value) <> "").ToList
+        ' Each line takes its share of the header VAT and WHT, the last taxed line what is left;
+        ' sx, sy and sz keep what the rounding of the lines leaves of the home discount, VAT and WHT.
+        Dim S As New s With {.ta = Me, .sr = Num, .sw = rate,
+                             .ss = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .st = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                             .su = Lines.Where(Function(r) ToBoolean(r.Cells("VAT").Value)).LastOrDefault,
+                             .sv = Lines.Where(Function(r) ToBoolean(r.Cells("WHT").Value)).LastOrDefault,
+                             .sx = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN),
+                             .sy = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN),
+                             .sz = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)}
+        Dim LastLine As Integer = Lines.Select(Function(r) ToInt(r.Cells("Line").Value)).DefaultIfEmpty(0).Max
         ' Only these two types add rows. For any other type the table stays empty, and the save
         ' below leaves no stored lines for Num.
         Select Case C_TYPE.Text.Trim
             Case "Purchase Inventory"
-                Dim _Max As Integer = DGV.Rows.Cast(Of DataGridViewRow)().Max(Function(r) r.Index)
-                ' Only grid rows with column 1 blank and a nonzero column 5 become detail lines.
-                DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Trim(r.Cells(1).Value) Is Nothing AndAlso ToDouble(r.Cells(5).Value, P_DEC_QTY_FUN) <> 0).ToList.ForEach(
-                    Sub(row)
-                        MyAddNewRow()
-                        Select Case T_VEN.Text.Trim
-                            Case "414"
-                                With Grid_Data.CtrlGrid(1, Ds.Tables(0).Rows.Count - 1)
-                                    .Cells("descripton").Value = row.Cells(2).Value
-                                    .Cells("uom").Value = row.Cells(5).Value
-                                    .Cells("inv_code").Selected = True
-                                End With
-                            Case Else
-                                Grid_Data.CtrlGrid(1, Ds.Tables(0).Rows.Count - 1).Cells("inv_code").Selected = True
-                        End Select
-
-                        With Ds.Tables(0).Rows(Ds.Tables(0).Rows.Count - 1)
-                            Dim disc_per_line As Double = ToDouble(row.Cells(9).Value, P_DEC_PER_SYS)
-                            Dim vat_per_line As Double = ToDouble(row.Cells(13).Value, P_DEC_AMT_FOR)
-                            Dim wht_per_line As Double = ToDouble(row.Cells(14).Value, P_DEC_AMT_FOR)
-
-                            .Item("var_pur_id") = Num
-                            ' The line number follows the grid index, so grid rows that are
-                            ' skipped leave gaps in the numbering.
-                            .Item("int_linenum") = row.Index + 1
-                            .Item("int_mat") = ToDouble(row.Cells(0).Value, FieldWD.Mat_Wid)
-                            .Item("int_emp") = ToDouble(row.Cells(1).Value, FieldWD.Emp_Wid)
-                            .Item("var_item") = row.Cells(2).Value
-                            .Item("var_type") = row.Cells(3).Value
-                            .Item("var_unit") = row.Cells(4).Value
-                            .Item("var_so") = row.Cells(5).Value
-                            .Item("var_interbrand") = row.Cells(6).Value
-                            .Item("var_barcode") = row.Cells(7).Value
-                            .Item("dou_qty") = ToDouble(row.Cells(8).Value, P_DEC_QTY_FUN)
-                            .Item("var_uom") = row.Cells(9).Value
-                            .Item("dou_uomqty") = ToDouble(row.Cells(10).Value, P_DEC_QTY_FUN)
-                            .Item("dou_stockuomqty") = ToDouble(row.Cells(11).Value, P_DEC_QTY_FUN)
-                            .Item("dou_purcostdis") = ToDouble(ToDouble(row.Cells(12).Value, P_DEC_COST_FOR), P_DEC_PK_COST)
-                            .Item("dou_purcost") = ToDouble(ToDouble(row.Cells(13).Value, P_DEC_COST_FOR), P_DEC_PK_COST)
-                            .Item("dou_puramtdis") = ToDouble(row.Cells(14).Value, P_DEC_AMT_FOR)
-                            .Item("dou_puramt") = ToDouble(row.Cells(15).Value, P_DEC_AMT_FOR)
-                            .Item("dou_freight") = ToDouble(row.Cells(16).Value, P_DEC_AMT_FOR)
-                            .Item("dou_qtyrec") = ToDouble(row.Cells(17).Value, P_DEC_QTY_FUN)
-                            .Item("dou_qtyinv") = ToDouble(row.Cells(18).Value, P_DEC_QTY_FUN)
-                            .Item("var_pr") = row.Cells(19).Value
-                            .Item("var_po") = row.Cells(20).Value
-                            .Item("var_lot") = row.Cells(21).Value
-                            .Item("def_date") = ToDateTime(row.Cells(22).Value)
-                            .Item("dou_disper") = disc_per_line
-                            ' Line discount amount is column 15 times the line percent: 200 at 5%
-                            ' gives 10.00.
-                            .Item("dou_disdol") = ToDouble(row.Cells(15).Value * disc_per_line / 100, P_DEC_AMT_FOR)
-                            .Item("dou_fundisdol") = ToDouble(ToDouble(row.Cells(15).Value * disc_per_line / 100, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)
-                            .Item("dou_vatrate") = vat_per_line
-                            .Item("dou_ven") = ToDouble(row.Cells(3).Value, P_DEC_AMT_FOR)
-                            .Item("dou_funven") = ToDouble(row.Cells(3).Value, P_DEC_AMT_FOR) * rate
-                            ' Line net is column 12 minus the discounted column 15, plus column 3.
-                            ' With 1000, 200, 5% and 30 this gives 1000 - 190 + 30 = 840.00. The
-                            ' VAT and WHT lines below repeat this expression, so all copies must
-                            ' change together.
-                            .Item("dou_purnet") = ToDouble(row.Cells(12).Value - (row.Cells(15).Value - (row.Cells(15).Value * disc_per_line / 100)) + row.Cells(3).Value, P_DEC_AMT_FOR)
-                            .Item("dou_funsub") = ToDouble((row.Cells(12).Value - (row.Cells(15).Value - (row.Cells(15).Value * disc_per_line / 100)) + row.Cells(3).Value) * rate, P_DEC_AMT_FUN)
-                            .Item("dou_vatrate") = vat_per_line
-                            ' Line VAT is the line net times the line rate: 840 at 10 gives 84.00.
-                            .Item("dou_vatval") = ToDouble((row.Cells(12).Value - (row.Cells(15).Value - (row.Cells(15).Value * disc_per_line / 100)) + row.Cells(3).Value) * vat_per_line / 100, P_DEC_AMT_FOR)
-                            .Item("dou_funtax") = ToDouble(((row.Cells(12).Value - (row.Cells(15).Value - (row.Cells(15).Value * disc_per_line / 100)) + row.Cells(3).Value) * vat_per_line / 100) * rate, P_DEC_AMT_FUN)
-                            .Item("dou_wht") = wht_per_line
-                            .Item("dou_whtval") = ToDouble((row.Cells(12).Value - (row.Cells(15).Value - (row.Cells(15).Value * disc_per_line / 100)) + row.Cells(3).Value) * wht_per_line / 100, P_DEC_AMT_FOR)
-                            .Item("dou_funtax1") = ToDouble(((row.Cells(12).Value - (row.Cells(15).Value - (row.Cells(15).Value * disc_per_line / 100)) + row.Cells(3).Value) * wht_per_line / 100) * rate, P_DEC_AMT_FUN)
-                            .Item("dou_taxdis") = ToDouble(ToDouble(row.Cells(14).Value, P_DEC_AMT_FOR) * vat_per_line / 100, P_DEC_AMT_FOR)
-                            .Item("dou_fortaxdis") = ToDouble((ToDouble(row.Cells(14).Value, P_DEC_AMT_FOR) * vat_per_line / 100) * rate, P_DEC_AMT_FUN)
-                            .Item("var_der_inv") = row.Cells(23).Value
-                            .Item("def_last_date") = ToDateTime(row.Cells(24).Value)
-                            .Item("dou_def_qty") = ToDouble(row.Cells(25).Value, P_DEC_QTY_FUN)
-                            .Item("var_sogiaohang") = row.Cells(28).Value
-                            .Item("var_dongiaoihang") = row.Cells(29).Value
-                            .Item("int_so") = row.Cells(30).Value
-                            .Item("def_duedate") = row.Cells(31).Value
-                            .Item("var_project") = row.Cells(32).Value
-
-                            .Item("dou_FinishedQty") = ToDouble(row.Cells(33).Value, P_DEC_QTY_FUN)
-                            .Item("dou_OpenQty") = ToDouble(row.Cells(34).Value, P_DEC_QTY_FUN)
-                            .Item("dou_RemainQty") = ToDouble(row.Cells(35).Value, P_DEC_QTY_FUN)
-                            .Item("dou_OrderQty") = ToDouble(row.Cells(36).Value, P_DEC_QTY_FUN)
-                            .Item("int_type") = row.Cells(37).Value
-                        End With
-                    End Sub)
+                Dim P As New s.t With {.tc = S, .tb = LastLine}
+                Lines.ForEach(AddressOf P.td)
             Case "Apply to GL Account"
-                Dim _Max As Integer = DGV.Rows.Cast(Of DataGridViewRow)().Max(Function(r) r.Index)
-                ' GL lines are taken from every grid row with a nonblank column 0, the account.
-                DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Trim(r.Cells(0).Value) <> "").ToList.ForEach(
-                    Sub(row)
-                        MyAddNewRow()
-                        With Ds.Tables(0).Rows(Ds.Tables(0).Rows.Count - 1)
-                            Dim disc_per_line As Double = ToDouble(row.Cells(6).Value, P_DEC_PER_SYS)
-                            .Item("var_pur_id") = Num
-                            .Item("int_gl") = row.Cells(0).Value
-                            .Item("var_gl") = row.Cells(1).Value
-                            .Item("var_item") = row.Cells(2).Value
-                            .Item("dou_netamt") = ToDouble(row.Cells(3).Value, P_DEC_AMT_FOR)
-                            .Item("var_itemacc") = row.Cells(4).Value
-                            .Item("dou_disper") = disc_per_line
-                            .Item("dou_disdol") = ToDouble(row.Cells(3).Value * disc_per_line / 100, P_DEC_AMT_FOR)
-                            .Item("dou_fundisdol") = ToDouble(ToDouble(row.Cells(3).Value * disc_per_line / 100, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)
-
-                            ' Net is the amount less its discount: 500 at 5% gives 475.00. It is
-                            ' then multiplied by the rate for the home-currency value.
-                            .Item("dou_purnet") = ToDouble(row.Cells(3).Value - (row.Cells(3).Value * disc_per_line / 100), P_DEC_AMT_FOR)
-                            .Item("dou_funsub") = ToDouble((row.Cells(3).Value - (row.Cells(3).Value * disc_per_line / 100)) * rate, P_DEC_AMT_FUN)
-                        End With
-                    End Sub)
+                Dim G As New s.u With {.tf = S, .te = LastLine}
+                Lines.ForEach(AddressOf G.tg)
         End Select
-        ' The header discount is added to the last row with a nonzero int_mat, and that row's home
-        ' net is recomputed. If no such row exists, the discount is stored on no line.
-        If disc_fun <> 0 Then
-            Dim row_disc As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow)().Where(Function(row) ToDouble(row.Item("int_mat"), FieldWD.Mat_Wid) <> 0).LastOrDefault
-            If Not IsNothing(row_disc) Then
-                row_disc.Item("dou_fundisdol") = ToDouble(row_disc.Item("dou_fundisdol") + disc_fun, P_DEC_AMT_FUN)
-                row_disc.Item("dou_funnet") = ToDouble(row_disc.Item("dou_funsub") - row_disc.Item("dou_fundisdol"), P_DEC_AMT_FUN)
-            End If
-        End If
-        ' Header VAT is added to the last matching row only. If no row matches, it is stored on no
-        ' line.
-        If vat_fun <> 0 Then
-            Dim row_vat As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow)().Where(Function(row) ToDouble(row.Item("int_mat"), FieldWD.Mat_Wid) <> 0 AndAlso Trim(row.Item("int_linenum")) Is Nothing).LastOrDefault
-            If Not IsNothing(row_vat) Then
-                row_vat.Item("dou_funtaxdol") = ToDouble(row_vat.Item("dou_funtaxdol") + vat_fun, P_DEC_AMT_FUN)
-            End If
-        End If
-        If wht_fun <> 0 Then
-            Dim row_wht As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow)().Where(Function(row) ToDouble(row.Item("int_mat"), FieldWD.Mat_Wid) <> 0 AndAlso Trim(row.Item("int_linenum")) Is Nothing).LastOrDefault
-            If Not IsNothing(row_wht) Then
-                row_wht.Item("dou_funtaxdol1") = ToDouble(row_wht.Item("dou_funtaxdol1") + wht_fun, P_DEC_AMT_FUN)
-            End If
+        Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow)().LastOrDefault
+        If Not IsNothing(Last) Then
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.sx, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.sy, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.sz, P_DEC_AMT_FUN)
+            Last("dou_funnet") = ToDouble(ToDouble(Last("dou_funsub")) - ToDouble(Last("dou_fundisdol")), P_DEC_AMT_FUN)
         End If
         ' The existing lines must be deleted before Update runs, because every row in the table is
         ' new and Update inserts all of them.
@@ -177,7 +57,9 @@ Partial Public Class AP_DN
         If Exist("dorvolio_ap_dn", "var_id", New Object() {"var_id", "=", Num}, New String() {}, False) = True Then
             ' P3 passes the note id and UID joined by ";".
             Dim se As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", "P1", "AP-DN", "P2", Type, "P3", Num & ";" & UID)
+            DGV.Rows.Clear()
             se.Tables(0).Rows.Cast(Of DataRow)().ToList.ForEach(Sub(row)
+                                                                    ei(row)
                                                                 End Sub)
             M_SAVE.Tag = "SAVE"
             BTN_GRID.Visible = False

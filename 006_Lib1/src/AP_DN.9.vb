@@ -21,7 +21,7 @@ Partial Public Class AP_DN
                         .Pro_Param.Add("TRUE")
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 ' Column 0 of the selected dialog row holds the id and column 1
                                 ' the name.
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
@@ -68,7 +68,7 @@ Partial Public Class AP_DN
                                 End If
                             ' With Pro_AddNew set, a Cancel result leads to adding a new entry for
                             ' this line rather than simply closing.
-                            Case v_DialogResult.Cancel
+                            Case Windows.Forms.DialogResult.Cancel
                                 MyAddNewItem(True, c)
                         End Select
                     End With
@@ -89,10 +89,10 @@ Partial Public Class AP_DN
                         .Pro_Param.Add("TRUE")
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 c.Cells("Location Id").Value = sr.Cells(0).Value
-                            Case v_DialogResult.Cancel
+                            Case Windows.Forms.DialogResult.Cancel
                                 MyAddNewLocation(c)
                         End Select
                     End With
@@ -105,10 +105,10 @@ Partial Public Class AP_DN
                         .Pro_Param.Add("TRUE")
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 c.Cells("Class Id").Value = sr.Cells(0).Value
-                            Case v_DialogResult.Cancel
+                            Case Windows.Forms.DialogResult.Cancel
                                 MyAddNewClass(c)
                         End Select
                     End With
@@ -121,7 +121,7 @@ Partial Public Class AP_DN
                         .Pro_Param.Add(NullOK(c.Cells("Item Id").Value))
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 c.Cells("Uom Id").Value = sr.Cells(0).Value
                                 If C_TYPE.Text.Trim = "Purchase Inventory" Then
@@ -130,7 +130,7 @@ Partial Public Class AP_DN
                                     Dim y = MyDefUomAndPrice(CStr(c.Cells("Item Id").Value), CStr(c.Cells("Uom Id").Value))
                                     c.Cells(7).Value = y(1)
                                 End If
-                            Case v_DialogResult.Cancel
+                            Case Windows.Forms.DialogResult.Cancel
                                 MyAddNewItem(False, c)
                         End Select
                     End With
@@ -143,7 +143,7 @@ Partial Public Class AP_DN
                         .Pro_Param.Add("TRUE")
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 c.Cells("Account Id").Value = sr.Cells(0).Value
                                 c.Cells("Account Name").Value = sr.Cells(1).Value
@@ -153,7 +153,7 @@ Partial Public Class AP_DN
                                     Dim c1 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
                                     c.Cells("Class Id").Value = c1.Cells("Class Id").Value
                                 End If
-                            Case v_DialogResult.Cancel
+                            Case Windows.Forms.DialogResult.Cancel
                                 MyAddNewAccount(c)
                         End Select
                     End With
@@ -168,7 +168,7 @@ Partial Public Class AP_DN
                         .Pro_Param.Add(NullOK(c.Cells("Item Id").Value))
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 ' Column 0 of the lot lookup goes to the Lot cell and column 1 to
                                 ' the shown Lot Number.
@@ -183,7 +183,7 @@ Partial Public Class AP_DN
                         .Pro_Param.Add(c.Cells("Job No.").Value)
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 ' Choosing a different job clears the task and planning line,
                                 ' since both belong to the old job. Picking the same job again
@@ -203,7 +203,7 @@ Partial Public Class AP_DN
                         .Pro_Param.Add(NullOK(c.Cells("Job No.").Value))
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 ' A new task clears the planning line, which belongs to the old
                                 ' task. Re-picking the same task keeps it.
@@ -223,7 +223,7 @@ Partial Public Class AP_DN
                         .Pro_Param.Add("BUDGET")
                         .ShowDialog()
                         Select Case .DialogResult
-                            Case v_DialogResult.OK
+                            Case Windows.Forms.DialogResult.OK
                                 Dim sr As DataGridViewRow = .dgv.SelectedRows(0)
                                 c.Cells("Job Planning Line No.").Value = sr.Cells(0).Value
                         End Select
@@ -234,7 +234,7 @@ Partial Public Class AP_DN
             DGV.EndEdit()
             DGV.Select()
         Catch ex As Exception
-            Loading_Message(M_ERR, K_SAVE, ex.Message)
+            Loading_Message(0, 9, ex.Message)
         End Try
     End Sub
 

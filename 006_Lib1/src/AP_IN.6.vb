@@ -135,12 +135,11 @@ Partial Public Class AP_IN
                         MyCurrency(2)
 
                     End If
-                    ' A finder row counts as chosen when its F_CO cell holds a true value. Me.F_CO
-                    ' is this form's column name, used to index the finder's grid.
+                    ' A finder row counts as chosen when its tick (column 0) is set.
                     Dim L_PO As List(Of String) = (From D_ROW As DataGridViewRow In .DGV.Rows Where _
                                 Not DirectCast(D_ROW, DataGridViewRow).IsNewRow _
-                                AndAlso DirectCast(D_ROW, DataGridViewRow).Cells(Me.F_CO).Value Select _
-                                DirectCast(D_ROW, DataGridViewRow).Cells(F_PO).Value.ToString).ToList()
+                                AndAlso DirectCast(D_ROW, DataGridViewRow).Cells(0).Value Select _
+                                CStr(DirectCast(D_ROW, DataGridViewRow).Cells(F_PO).Value)).ToList()
 
                     ' The chosen PO ids are sent as one quoted SQL list. {"PO1","PO2"} becomes
                     ' "'PO1','PO2'", and an empty selection becomes "''". P3 packs the invoice id

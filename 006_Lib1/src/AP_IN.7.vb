@@ -78,7 +78,7 @@ Partial Public Class AP_IN
                                                  "P3", T_ID.Text.Trim & ";" & UID, _
                                                  "P4", T_CUR.Text.Trim)
                 DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(X)
-
+                                                                      DGV.Rows.Add(X.ItemArray)
                                                                   End Sub)
 
 

@@ -33,13 +33,13 @@ Partial Public Class AP_IN
         Select Case C_TYPE.Text.Trim
 
             Case "Purchase Inventory"
-                Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det", "dorvolio_sys_tem_ap_in"}, "AP_IN_PI", {"var_id = @var_id", "int_line = @int_line"}, Ds)
+                Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det", "dorvolio_sys_tem_ap_in"}, "AP_IN_PI", {"var_id = @var_id", "int_line = @int_line"}, Ds)
 
             Case "Additional Costing"
-                Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_AC", {"var_id = @var_id"}, Ds)
+                Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_AC", {"var_id = @var_id"}, Ds)
 
             Case "Apply to GL Account"
-                Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_GL", {"var_id = @var_id"}, Ds)
+                Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_ap_in_det"}, "AP_IN_GL", {"var_id = @var_id"}, Ds)
 
         End Select
 
@@ -211,7 +211,7 @@ Partial Public Class AP_IN
                 CCheck = (From row In DGV.Rows.Cast(Of DataGridViewRow)() Where DT.Rows.Find(row.Cells(1).Value) Is Nothing Select row.Cells(1)).FirstOrDefault
                 If Not IsNothing(CCheck) Then If SysClass(NullOK(CCheck.Value)) Then Loading_Message(MSG_TYPE.Critical, MSG_KEY.Input_Invalid, "Class") : DGV.CurrentCell = CCheck : Return True
 
-                Dim ItemList As List(Of String) = (From row In DGV.Rows.Cast(Of DataGridViewRow)() Where NullOK(row.Cells(0).Value) <> "" Select row.Cells(0).Value.ToString).ToList
+                Dim ItemList As List(Of String) = (From row In DGV.Rows.Cast(Of DataGridViewRow)() Where NullOK(row.Cells(0).Value) <> "" Select CStr(row.Cells(0).Value)).ToList
                 If MyDisallowMultiCurrency(Enum_People.Vendor, T_CUR.Text.Trim, ToQuotedSqlList(ItemList)) Then Return True
 
                 ' A row counts as empty when either cell 7 or cell 0 is blank.

@@ -40,7 +40,7 @@ Partial Public Class AP_PO
                 ' Rows.Contains needs a primary key. The first failing row's cell gets focus.
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullCheck(My_Line.Cells(0).Value))
+                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullOK(My_Line.Cells(0).Value))
                             Select My_Line.Cells(0)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Item"})
@@ -51,7 +51,7 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_loc", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullCheck(My_Line.Cells(1).Value))
+                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullOK(My_Line.Cells(1).Value))
                             Select My_Line.Cells(1)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Location"})
@@ -62,7 +62,7 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullCheck(My_Line.Cells(2).Value))
+                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(2).Value))
                             Select My_Line.Cells(2)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     ' A class not found among active classes blocks the save only when SysClass
@@ -156,7 +156,7 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_acc", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullCheck(My_Line.Cells(0).Value))
+                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullOK(My_Line.Cells(0).Value))
                             Select My_Line.Cells(0)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Account"})
@@ -166,7 +166,7 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullCheck(My_Line.Cells(2).Value))
+                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(2).Value))
                             Select My_Line.Cells(2)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     If SysClass(NullOK(D_Result.Value)) Then

@@ -9,14 +9,6 @@ Partial Public Class AP_PO
 
     Sub Insert_Detail(ByVal Num As String)
 
-        Dim TEMP_VAT_DOL, TEMP_WHT_DOL, DISC_DOL, VAT_DOL, WHT_DOL As Double
-        Dim TEMP_RATE1 As Double
-        Dim DS_MAIN_DETAIL As DataRow
-        Dim DS_VAT_DETAIL As DataRow
-        Dim DS_WHT_DETAIL As DataRow
-        Dim DS_MAIN_LAST_ROW As DataGridViewRow
-        Dim DS_VAT_LAST_ROW As DataGridViewRow
-
         Select Case C_TYPE.Text.Trim
             Case "Purchase Inventory"
                 Da = CustomModule.MySqlDataAdapter({"dorvolio_ap_po_det"}, "AP_PO_PI", {"var_id = @var_id"}, Ds)
@@ -28,60 +20,32 @@ Partial Public Class AP_PO
         ' remove the stored lines. The explicit DeleteTable before Update does that.
         Ds.Tables(0).Rows.Clear()
 
-        TEMP_VAT_DOL = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)
-        TEMP_WHT_DOL = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
-        ' The order-level discount is added to one detail line only: the last grid row with a
-        ' value in column 0.
-        DS_MAIN_LAST_ROW = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(v) v.Cells(0).Value Is Nothing = False).LastOrDefault
-        ' VAT goes to the last grid row that has a value in column 6.
-        DS_VAT_LAST_ROW = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(v) v.Cells(6).Value Is Nothing = False).LastOrDefault
-        ' A rate of zero or below counts as 1, so amounts pass through unconverted. Otherwise a
-        ' discount of 10.00 at rate 4100 becomes 41000 after rounding to P_DEC_AMT_FUN.
-        TEMP_RATE1 = IIf(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
-
-        'CALCULATE DISC, VAT, WHT DOLLAR AMOUNT WITH RATE
-        DISC_DOL = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * TEMP_RATE1, P_DEC_AMT_FUN)
-        ' Like the discount, each amount is first rounded to the foreign-currency decimals, then
-        ' multiplied by the rate, then rounded to the functional-currency decimals.
-        VAT_DOL = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * TEMP_RATE1, P_DEC_AMT_FUN)
-        WHT_DOL = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * TEMP_RATE1, P_DEC_AMT_FUN)
-
+        ' Each line takes its share of the header VAT and WHT, the last taxed line what is left;
+        ' aao, aap and aaq keep what the rounding of the lines leaves of the home discount, VAT and WHT.
+        Dim Rate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
+        Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(v) Not v.IsNewRow AndAlso NullOK(v.Cells(0).Value) <> "").ToList
+        Dim S As New az With {.aar = Me, .aai = Num, .aan = Rate,
+                              .aaj = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .aak = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                              .aal = Lines.Where(Function(v) ToBoolean(v.Cells("VAT").Value)).LastOrDefault,
+                              .aam = Lines.Where(Function(v) ToBoolean(v.Cells("WHT").Value)).LastOrDefault,
+                              .aao = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
+                              .aap = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
+                              .aaq = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)}
+        Dim LastLine As Integer = Lines.Select(Function(v) ToInt(v.Cells("Line").Value)).DefaultIfEmpty(0).Max
         Select Case C_TYPE.Text.Trim
             Case "Purchase Inventory"
-                Dim MAX_ORDER As Integer = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(v) v.Cells(0).Value)
-                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(v) v.Cells(1).Value Is Nothing = False AndAlso v.Cells(1).Value.ToString.Trim <> "" AndAlso v.Cells(4).Value Is Nothing AndAlso v.Cells(5).Value Is Nothing AndAlso v.Cells(7).Value Is Nothing).ToList.ForEach(
-                Sub(v)
-                End Sub)
+                Dim P As New az.ba With {.aat = S, .aas = LastLine}
+                Lines.ForEach(AddressOf P.aau)
             Case "Apply to GL Account"
-                Dim MAX_ORDER As Integer = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(v) v.Cells(0).Value)
-                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(v) v.Cells(1).Value Is Nothing = False AndAlso v.Cells(1).Value.ToString.Trim <> "" AndAlso v.Cells(4).Value Is Nothing AndAlso v.Cells(5).Value Is Nothing AndAlso v.Cells(7).Value Is Nothing).ToList.ForEach(
-                Sub(v)
-                End Sub)
+                Dim P As New az.bb With {.aaw = S, .aav = LastLine}
+                Lines.ForEach(AddressOf P.aax)
         End Select
-
-        'ADD DISC DOLLAR AMOUNT TO DETAIL ROW
-        If DISC_DOL <> 0 Then
-            ' Detail rows are matched to the grid row by int_order against the grid row's column
-            ' 0.
-            DS_MAIN_DETAIL = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(v) v.Item("int_order") = DS_MAIN_LAST_ROW.Cells(0).Value).LastOrDefault
-            If IsNothing(DS_MAIN_DETAIL) = False Then
-                DS_MAIN_DETAIL("dou_fundisdol") = ToDouble(DS_MAIN_DETAIL("dou_fundisdol") + DISC_DOL, P_DEC_AMT_FUN)
-                ' Net is recomputed because the discount changed. For example, sub 100, existing
-                ' discount 5, added 10 gives discount 15 and net 85.
-                DS_MAIN_DETAIL("dou_funnet") = ToDouble(DS_MAIN_DETAIL("dou_funsub") - DS_MAIN_DETAIL("dou_fundisdol"), P_DEC_AMT_FUN)
-            End If
-        End If
-
-        'ADD VAT DOLLAR AMOUNT TO DETAIL ROW
-        If VAT_DOL <> 0 Then
-            DS_VAT_DETAIL = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(v) v.Item("int_order") = DS_VAT_LAST_ROW.Cells(0).Value).LastOrDefault
-            If IsNothing(DS_VAT_DETAIL) = False Then DS_VAT_DETAIL("dou_funtaxdol") = ToDouble(DS_VAT_DETAIL("dou_funtaxdol") + VAT_DOL, P_DEC_AMT_FUN)
-        End If
-
-        'ADD WHT DOLLAR AMOUNT TO DETAIL ROW
-        If WHT_DOL <> 0 Then
-            DS_WHT_DETAIL = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(v) v.Item("int_order") = DS_VAT_LAST_ROW.Cells(0).Value).LastOrDefault
-            If IsNothing(DS_WHT_DETAIL) = False Then DS_WHT_DETAIL("dou_funtaxdol1") = ToDouble(DS_WHT_DETAIL("dou_funtaxdol1") + WHT_DOL, P_DEC_AMT_FUN)
+        Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
+        If IsNothing(Last) = False Then
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.aao, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.aap, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.aaq, P_DEC_AMT_FUN)
+            Last("dou_funnet") = ToDouble(ToDouble(Last("dou_funsub")) - ToDouble(Last("dou_fundisdol")), P_DEC_AMT_FUN)
         End If
 
         ' Every stored line for this order is removed first, then Update writes the rebuilt rows,
@@ -100,6 +64,7 @@ Partial Public Class AP_PO
         If Exist("dorvolio_ap_po", "var_id", {"var_id", "=", Num}, New String() {}, False) = True Then
             ' P3 carries the order number and UID joined by ";".
             Dim DS_MAIN As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", {"P1", "AP-PO", "P2", Type, "P3", Num & ";" & UID})
+            DGV.Rows.Clear()
             DS_MAIN.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf Load_Detail_Row)
             M_SAVE.Tag = "SAVE"
             BTN_GRID.Visible = False

@@ -120,7 +120,7 @@ Partial Public Class AP_PO
     ''' </summary>
     Public Sub Menu_Click(sender As Object, e As EventArgs) Handles _
     M_NEW.Click, M_SAVE.Click, M_DELETE.Click, M_PRINT.Click, M_COPY_1.Click, M_COPY_2.Click, M_MARK.Click, M_T1.Click, M_ATTACH.Click, M_IMP.Click, M_EXP.Click, M_CLOSE.Click
-        Dim AP_PO As SYS_IE
+        Dim AP_PO As IE.SYS_IE
         If sender Is M_NEW Then
             Click_New()
         ElseIf sender Is M_SAVE Then
@@ -156,7 +156,7 @@ Partial Public Class AP_PO
             If MyPermissionHideCost() = True Then
                 Exit Sub
             End If
-            AP_PO = New SYS_IE(SYS_IE.IMP_EXP.IMP, SYS_IE.FORM_NAME.AP_PO, "purchase order") With {.Text = "Purchase Order"}
+            AP_PO = New IE.SYS_IE(IE.SYS_IE.IMP_EXP.IMP, IE.SYS_IE.FORM_NAME.AP_PO, "purchase order") With {.Text = "Purchase Order"}
             AP_PO.ShowDialog()
         ElseIf sender Is M_EXP Then
             ' Export goes through the same two checks as import.
@@ -166,7 +166,7 @@ Partial Public Class AP_PO
             If MyPermissionHideCost() = True Then
                 Exit Sub
             End If
-            AP_PO = New SYS_IE(SYS_IE.IMP_EXP.EXP, SYS_IE.FORM_NAME.AP_PO, "purchase order") With {.Text = "Purchase Order"}
+            AP_PO = New IE.SYS_IE(IE.SYS_IE.IMP_EXP.EXP, IE.SYS_IE.FORM_NAME.AP_PO, "purchase order") With {.Text = "Purchase Order"}
             AP_PO.ShowDialog()
         ElseIf sender Is M_CLOSE Then
             Me.Close()

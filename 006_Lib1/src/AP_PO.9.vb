@@ -12,7 +12,7 @@ Partial Public Class AP_PO
     ''' current cell value. For the dialogs that set Pro_AddNew, DialogResult.Yes means the user
     ''' asked to create a new record instead of picking one.
     ''' </summary>
-    Public Sub BTN_GRID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub BTN_GRID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_GRID.Click
         Try
             Dim RowDetail As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag

@@ -59,7 +59,7 @@ Partial Public Class AP_PR
                 P_ID = T_ID.Text.Trim
                 ' Editing needs the row to be in one of these four statuses. A request marked
                 ' Deleted by Click_Delete fails this check and only gets a warning.
-                If Not Exist("dorvolio_ap_pr", "var_id", {"var_id", "=", P_ID, "AND", "var_status", "IN", {"Open", "Cancelled", "Partially Received", "Fully Received"}}, New String() {}, False) Then
+                If Not Exist("dorvolio_ap_pr", "var_id", {"var_id", "=", P_ID, "AND", "var_status", "IN", New String() {"Open", "Cancelled", "Partially Received", "Fully Received"}}, New String() {}, False) Then
                     Loading_Message(MSG_TYPE.WAR, MSG_KEY.UPDATE_NOT_EXIST, {"Purchase Request"})
                     Return
                 End If
@@ -132,7 +132,7 @@ Partial Public Class AP_PR
         Try
             If MyPermission(FrmRep.AP_PMT, Permission.DEL, UCase(Me.Name)) Then Return
             If Exist("dorvolio_ap_pr", "var_status", {"var_id", "=", T_ID.Text.Trim, "AND", "var_status", "IN", _
-                                             {"Open", "Cancelled", "Partially Received", "Fully Received"}}, New String() {}, False) Then
+                                             New String() {"Open", "Cancelled", "Partially Received", "Fully Received"}}, New String() {}, False) Then
                 If Loading_Message(MSG_TYPE.QUS, MSG_KEY.IS_DELETE, {"purchase request", T_ID.Text.Trim}) Then
                     ' Deleting only sets the status to Deleted. The row stays and drops out of the
                     ' status lists used by save and delete.
@@ -151,7 +151,7 @@ Partial Public Class AP_PR
 
     Public Sub Click_Preview()
         If MyPermission(FrmRep.AP_PMT, Permission.PRINT, UCase(Me.Name)) Then Return
-        With New RPT_IN
+        With New Rep1.RPT_IN
             .Text = "Purchase Request"
             .Param.Add(T_ID.Text.Trim)
             .Param.Add(C_TYPE.Text.Trim)

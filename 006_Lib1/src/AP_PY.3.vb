@@ -217,7 +217,7 @@ Partial Public Class AP_PY
                                                              D_pay += bkn.Cells(8).Value
                                                          End Sub)
 
-        Dim opn As New AUTOPAY(New Double() {ToDouble(D_Bill_bal + D_dis + D_pay, P_DEC_AMT_FOR), T_APP.T_1.Text.Trim, P_DEC_AMT_FOR})
+        Dim opn As New Lib2.AUTOPAY(New Double() {ToDouble(D_Bill_bal + D_dis + D_pay, P_DEC_AMT_FOR), T_APP.T_1.Text.Trim, P_DEC_AMT_FOR})
         If opn.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' Master totals are recalculated only after the rows have been filled.
             Calculate_AutoPay(opn.Balance)
@@ -353,7 +353,7 @@ Partial Public Class AP_PY
     Public Sub Click_Preview()
         ' Opening the voucher preview requires View permission.
         If MyPermission(FrmRep.AP_PY, Permission.View, UCase(Me.Name)) Then Exit Sub
-        With New RPT_PY
+        With New Rep1.RPT_PY
             .Text = "Make Payment"
             ' The report receives these values in this order: id, type, vendor, module code,
             ' currency.

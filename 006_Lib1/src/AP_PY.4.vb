@@ -248,12 +248,12 @@ Partial Public Class AP_PY
                 'Prepayment
                 Load_Press(T_VEN.Text.Trim, "***NEW***")
 
-                'UnApplied
+                ' The line of invoice P1 is ticked for payment (column 10).
                 Dim FNR = (From ROW As DataGridViewRow In DGV.Rows Where _
-                           CBool(ROW.Cells(DGV_C_TYPE.Index).Value) = True).FirstOrDefault
+                           NullOK(ROW.Cells(0).Value) = P1).FirstOrDefault
                 If Not IsNothing(FNR) Then
-                    DGV.CurrentCell = FNR.Cells(DGV_C_MODIFY.Index)
-                    FNR.Cells(DGV_C_MODIFY.Index).Value = True
+                    DGV.CurrentCell = FNR.Cells(10)
+                    FNR.Cells(10).Value = True
                 End If
                 ' Totals are recalculated after the tick so the master reflects the selected row.
                 Calculate_Master()

@@ -254,6 +254,8 @@ Partial Public Class AP_PY
 
                 DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R As DataRow)
                                                                   R("var_pre") = C_PREFIX.Text
+                                                                  ' Written as new rows: the stored ones were deleted above.
+                                                                  R.AcceptChanges() : R.SetAdded()
                                                               End Sub)
 
                 ' Application rows in DT_TEMP are written only for these two types, each now

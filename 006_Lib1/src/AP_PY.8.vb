@@ -12,7 +12,7 @@ Partial Public Class AP_PY
         If DGV_SHOW.SelectedRows.Count > 0 Then
             Dim r As DataGridViewRow = DGV_SHOW.SelectedRows.Item(0)
             Select Case CTRL
-                Case CTRL_KEYPRESS.C_PREFIX
+                Case CTRL_KEYPRESS.T_ID
                     ' ARR_INDEX(10) is set before B_N is clicked for the same reason.
                     ARR_INDEX(10) = INDEX_NUM("dorvolio_ap_py", r.Cells(0).Value, "")
                     B_N.PerformClick()
@@ -33,7 +33,7 @@ Partial Public Class AP_PY
                     T_ACC.Text = r.Cells(0).Value
                     T_ACC_NAME.Text = r.Cells(1).Value
                     SHOW.Close()
-                Case CTRL_KEYPRESS.DGV_ACC
+                Case CTRL_KEYPRESS.T_ACC_DET
                     Dim r1 As DataGridViewRow = DGV.Rows.Item(DGV.CurrentCell.RowIndex)
                     r1.Cells("Account Id").Value = r.Cells(0).Value
                     r1.Cells("Account Name").Value = r.Cells(1).Value
@@ -50,7 +50,7 @@ Partial Public Class AP_PY
                     T_CLA.Text = r.Cells(0).Value
                     T_CLA_NAME.Text = r.Cells(1).Value
                     SHOW.Close()
-                Case CTRL_KEYPRESS.DGV_CLA
+                Case CTRL_KEYPRESS.T_CLA_DET
                     Dim r1 As DataGridViewRow = DGV.Rows.Item(DGV.CurrentCell.RowIndex)
                     r1.Cells("Class Id").Value = r.Cells(0).Value
                     SHOW.Close()

@@ -164,7 +164,7 @@ Partial Public Class AP_RET
         End Try
     End Sub
 
-    Public Sub BTN_GRID_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub BTN_GRID_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_GRID.Click
         Try
             Dim DGV_ROW As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
             ' Tag holds the grid column name whose lookup should run. Values that match no case do

@@ -262,7 +262,7 @@ Partial Public Class AP_RET
                     DGV_INDEX.Cells("Location Id").Value = Index.Cells(0).Value
                     TEMP_FORM.Close()
 
-                Case CTRL_KEYPRESS.T_ITE_CLA
+                Case CTRL_KEYPRESS.T_CLA_DET
                     Dim DGV_INDEX As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     DGV_INDEX.Cells("Class Id").Value = Index.Cells(0).Value
                     TEMP_FORM.Close()

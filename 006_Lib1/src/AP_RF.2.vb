@@ -268,7 +268,7 @@ Partial Public Class AP_RF
         ' For example, cells 6, 7 and 9 of 100, 20 and 30 give N = 120 and T1 = 150, each rounded
         ' to P_DEC_AMT_FOR.
         T1 = ToDouble(N + T2, P_DEC_AMT_FOR)
-        Dim AUTO As New AUTOPAY(T1, N, P_DEC_AMT_FOR)
+        Dim AUTO As New Lib2.AUTOPAY(T1, N, P_DEC_AMT_FOR)
         If AUTO.ShowDialog = Windows.Forms.DialogResult.OK Then
             Calculate_AutoPay(AUTO.Balance)
             Calculate_Master()

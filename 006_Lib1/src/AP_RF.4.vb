@@ -46,9 +46,12 @@ Partial Public Class AP_RF
         'detail
         DT_TEMP.AcceptChanges()
         DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW)
+                                                         ROW("var_id") = Num
                                                      End Sub)
         DT_TEMP.AcceptChanges()
+        ' Written as new rows: the stored ones were deleted above.
         DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW)
+                                                         ROW.SetAdded()
                                                      End Sub)
         BUILDER = New MySqlCommandBuilder(Da(1))
         Da(1).Update(DT_TEMP)

@@ -6,6 +6,14 @@ Partial Public Class AR_CN
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class x
+        ' The other half of this closure: the credit note id, the foreign VAT and WHT still to
+        ' place with the rows that take the remainder, the rate, the functional amounts still to
+        ' place, and the form.
+        Public vz As String
+        Public wa, wb As Double
+        Public wc, wd As DataGridViewRow
+        Public we, wf, wg, wh As Double
+        Public wi As AR_CN
         Partial Friend Class z
 
             Public wm As Integer

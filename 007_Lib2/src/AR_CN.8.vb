@@ -38,7 +38,7 @@ Partial Public Class AR_CN
 
                 ' MaxOff is the highest value in the first grid column. Only rows whose offset
                 ' flag is 1 store it, and all others store 0.
-                Dim MaxOff As Integer = Aggregate DR As DataGridViewRow In DGV.Rows Into Max(DR.Cells(0).Value)
+                Dim MaxOff As Integer = Aggregate DR As DataGridViewRow In DGV.Rows Into Max(ToInt(DR.Cells(0).Value))
                 Call (From DR As DataGridViewRow In DGV.Rows Where Not DR.IsNewRow).ToList.ForEach(
                     Sub(Row As DataGridViewRow)
                         M_Qty = ToDouble(Row.Cells(DGV_Qty.Index).Value, P_DEC_QTY_FOR)
@@ -111,7 +111,7 @@ Partial Public Class AR_CN
                 Dim M_Sub As Double
                 Dim M_Disc As Double
 
-                Dim MaxOff As Integer = Aggregate DR As DataGridViewRow In DGV.Rows Into Max(DR.Cells(0).Value)
+                Dim MaxOff As Integer = Aggregate DR As DataGridViewRow In DGV.Rows Into Max(ToInt(DR.Cells(0).Value))
                 Call (From DR As DataGridViewRow In DGV.Rows Where Not DR.IsNewRow).ToList.ForEach(
                     Sub(Row As DataGridViewRow)
                         M_Sub = ToDouble(Row.Cells(DGV_Am_Local.Index).Value, P_DEC_AMT_FOR)

@@ -111,7 +111,7 @@ Partial Public Class AR_IN
                             Dim TEMP_ROW As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                             Dim TEMP_DT As DataTable = GetTable("sch_prog_type T1", "T1.var_term_type", Nothing, {
                                                          "T1.var_id", "=", TEMP_ROW.Cells("Program Type").Value}, Nothing, Nothing)
-                            .CTRL = CTRL_KEYPRESS.T_TERM_BEG
+                            .CTRL = CTRL_KEYPRESS.T_TERM_END
                             .Pro_ProcedureName = "DORVOLIO_PRO_SCH_TERM_PROG_TYPE"
                             .Pro_Param.Add(NullOK(TXT_GRID.Text.Trim))
                             .Pro_Param.Add("TRUE")

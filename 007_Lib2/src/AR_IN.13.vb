@@ -18,7 +18,7 @@ Partial Public Class AR_IN
                 .PrimaryKey = New DataColumn() {T_ITE.Columns(0)}
                 ' Discount base: only rows with both Num and NumType set, minus rows whose item is
                 ' in T_ITE (items flagged tin_no_disc = 1).
-                Dim _List As List(Of DataGridViewRow) = ((From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where ((NullOK(r.Cells.Item("Num").Value) <> "" And NullOK(r.Cells("NumType").Value) <> "") And (Not .Rows.Contains(CV(r.Cells.Item("Num").Value))))).ToList)
+                Dim _List As List(Of DataGridViewRow) = ((From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where ((NullOK(r.Cells.Item("Num").Value) <> "" And NullOK(r.Cells("NumType").Value) <> "") And (Not .Rows.Contains(NullOK(r.Cells.Item("Num").Value))))).ToList)
                 Select Case C_TYPE.Text.Trim
                     Case Is = "General Item Sale"
                         _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Total").Value, P_DEC_AMT_FOR)))

@@ -5,6 +5,14 @@ Partial Public Class AR_IN
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class i
+        ' The other half of this closure: the invoice id, the foreign VAT and WHT still to place
+        ' with the rows that take the remainder, the rate, and the functional discount, VAT and
+        ' WHT still to place, and the form.
+        Public tg As String
+        Public th, ti As Double
+        Public tj, tk As DataGridViewRow
+        Public tl, tm, tn, [to] As Double
+        Public tp As AR_IN
 
         Partial Friend Class j
             Public tr As Integer

@@ -40,7 +40,7 @@ Partial Public Class AR_IN
             ' entries, so a column added to Field needs its control at the same position here.
             Ctr = {T_ID, C_TYPE, T_CUS, T_CUS_NAME, T_EMP, T_EMP_NAME, T_CLA, T_CLA_NAME, T_PRI_COD, L_STATUS, L_PMT, L_PMT_1, L_PMT_2, T_TERM, T_REF, T_REM, D_DATE, D_DUE, T_PAID.T_1, TXT_HIDE(0), TXT_HIDE(1), TXT_HIDE(2), T_CUR, T_RATE1, T_RATE2, T_VAT.T_1, T_WHT.T_1, TXT_HIDE(3), T_SA_NAME, C_PREFIX, T_PO, T_SO}
 
-            Cond = vbNullString
+            Cond = Nothing
 
             ModuleID = F.Tag
         Catch ex As Exception

@@ -104,7 +104,7 @@ Partial Public Class AR_IN
                     T_CUR.Text = dt(0)("var_cur")
                     ' The currency is applied after T_CUR is set and before totals are
                     ' recalculated.
-                    MyCurrency(CUR_STR.BASE)
+                    MyCurrency(2)
                     Calculate_Master()
                 End If
 

@@ -17,9 +17,9 @@ Partial Public Class AR_IN
 
         ' Da is assigned only for these two types; any other C_TYPE text leaves it unchanged.
         If C_TYPE.Text.Trim = "General Item Sale" Then
-            Da = MySqlDataAdapter({"dorvolio_ar_in_det", "dorvolio_sys_tem_ar_in"}, "AR_IN_GS", {"var_id = @var_id", "int_line = @int_line"}, Ds)
+            Da = CustomModule.MySqlDataAdapter({"dorvolio_ar_in_det", "dorvolio_sys_tem_ar_in"}, "AR_IN_GS", {"var_id = @var_id", "int_line = @int_line"}, Ds)
         ElseIf C_TYPE.Text.Trim = "Apply to GL Account" Then
-            Da = MySqlDataAdapter({"dorvolio_ar_in_det"}, "AR_IN_GL", {"var_id = @var_id"}, Ds)
+            Da = CustomModule.MySqlDataAdapter({"dorvolio_ar_in_det"}, "AR_IN_GL", {"var_id = @var_id"}, Ds)
         End If
         Dim IsValid As Boolean
 
@@ -75,7 +75,7 @@ Partial Public Class AR_IN
             If CheckDue.Rows.Count > 0 Then
                 Dim DtCust As DataRow = CheckDue.Rows(0)
                 ' The invoice total is parsed from the T_TOTAL text using P_DEC_AMT_FOR decimals.
-                Dim InvTotal As Double = T_TOTAL.T_1.Text.Trim.ToDouble(P_DEC_AMT_FOR)
+                Dim InvTotal As Double = ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR)
 
                 ' Applies only when over-credit is not allowed and dou_limit is above 0, so a
                 ' limit of 0 is never checked. The comparison is strict: with dou_outstanding
@@ -520,9 +520,9 @@ Partial Public Class AR_IN
                 End If
                 'Quantity (Order FOC)
                 FindCell = (From DGVRow As DataGridViewRow In NewCheckGridSch2 Where
-                                 Math.Round(CDec(DGVRow.Cells(6).Value), P_DEC_QTY) < Math.Round(CDec(DGVRow.Cells(25).Value), P_DEC_QTY)
+                                 Math.Round(CDec(DGVRow.Cells(6).Value), P_DEC_QTY_FOR) < Math.Round(CDec(DGVRow.Cells(25).Value), P_DEC_QTY_FOR)
                                  Select DGVRow.Cells(6)).FirstOrDefault
-                ' Both sides are rounded to P_DEC_QTY places first. With 2 places, 4.996 rounds to
+                ' Both sides are rounded to P_DEC_QTY_FOR places first. With 2 places, 4.996 rounds to
                 ' 5.00 and passes against 5.00. Math.Round on Decimal rounds half to even, so
                 ' 2.345 becomes 2.34.
                 If Not IsNothing(FindCell) Then
@@ -574,7 +574,7 @@ Partial Public Class AR_IN
                 ' loaded as empty strings so the three-part key (job, task, planning line) can
                 ' match.
                 DtVsd2 = GetTable("dorvolio_jc_job_2 T1", "T1.var_jobid, COALESCE(T1.int_taskid, ''), COALESCE(T1.int_planline, ''), " &
-                                  "COALESCE(T1.var_type, ''), COALESCE(T1.var_itemid, '')", Nothing, {"T1.var_type", "IN", {"Item", "Text"}})
+                                  "COALESCE(T1.var_type, ''), COALESCE(T1.var_itemid, '')", Nothing, {"T1.var_type", "IN", {"Item", "Text"}.ToArray})
                 'Validasi Job Planning Date
                 DtVsd2.PrimaryKey = {DtVsd2.Columns(0), DtVsd2.Columns(1), DtVsd2.Columns(2)}
 
@@ -667,7 +667,7 @@ Partial Public Class AR_IN
                 End If
 
                 DtAcc = GetTable("dorvolio_jc_job_2 T1", "T1.var_jobid, COALESCE(T1.int_taskid, ''), COALESCE(T1.int_planline, ''), " &
-                                  "COALESCE(T1.var_type, ''), COALESCE(T1.var_itemid, '')", Nothing, {"T1.var_type", "IN", {"Account", "Text"}})
+                                  "COALESCE(T1.var_type, ''), COALESCE(T1.var_itemid, '')", Nothing, {"T1.var_type", "IN", {"Account", "Text"}.ToArray})
                 'Validasi Job Planning Date
                 DtAcc.PrimaryKey = {DtAcc.Columns(0), DtAcc.Columns(1), DtAcc.Columns(2)}
                 ' Here planning lines of type Account or Text are accepted; the key is job, task

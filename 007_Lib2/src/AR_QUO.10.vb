@@ -16,22 +16,53 @@ Partial Public Class AR_QUO
         T_LOC = 9
         T_ITE_UOM = 10
         T_ACC_DET = 11
+        MT_INFO = T_ID
+        MT_CUS = T_CUS
+        MT_EMP = T_EMP
+        MT_PRI = T_PRI_COD
+        MT_TRM = T_TERM
+        MT_CLA = T_CLA
+        SHIP_TO = T_SA
+        ITE_EDIT = T_ITE
+        AR_LOC_ID = T_LOC
+        AR_UNIT = T_ITE_UOM
+        AR_CLA_ID = T_CLA_DET
+        AR_ACC_ID = T_ACC_DET
     End Enum
 
 #Region "Constant_Load"
 
-    Partial Friend Class bm
+    ''' <summary>The line discount column, "Disc" in both grid layouts.</summary>
+    Private Const AR_COL_DIS_DOL As String = "Disc"
 
-        Partial Friend Class bn
-            Public ael As Integer
-            Public aem As AR_QUO.bm
+    ''' <summary>
+    ''' What Insert_Detail hands to clsARQuoDetail: the form, the quotation id, the rate and the
+    ''' functional-currency header discount, VAT and WHT (each row takes its share off them, the
+    ''' rest goes to the last row), and the foreign VAT and WHT with the last row flagged for each.
+    ''' </summary>
+    Friend Class CommandClass
+        Public FRM As AR_QUO
+        Public ID As String
+        Public DIS_RATE As Double
+        Public DISC As Double
+        Public VAT As Double
+        Public WHT As Double
+        Public VAT_FOR As Double
+        Public WHT_FOR As Double
+        Public ROW_VAT As DataGridViewRow
+        Public ROW_WHT As DataGridViewRow
+    End Class
 
-            Sub AddDetailRow(ByVal r As DataGridViewRow)
+        Friend Class clsARQuoDetail
+            Public BIL As Integer
+            Public FRM As AR_QUO.CommandClass
+
+            Sub clsARQuoDetail(ByVal r As DataGridViewRow)
 
                 ' The tax base is the gross amount when Tax_Bf_Disc is set, otherwise gross
                 ' minus discount rounded to 2 places. Example: gross 1000 with discount 50
                 ' gives 1000 with the flag and 950 without it.
-                Dim baseAmt As Double = If(aem.aek.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, aem.aek.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, aem.aek.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, aem.aek.P_DEC_AMT_FOR), 2))
+                Dim baseAmt As Double = If(FRM.FRM.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, FRM.FRM.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, FRM.FRM.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, FRM.FRM.P_DEC_AMT_FOR), 2))
                 Dim vatAmt, whtAmt, discFun As Double
                 Dim vatPct, otherCostFun, amtFun As Double
                 Dim costFun, vatAmtFun, whtAmtFun As Double
@@ -39,47 +70,47 @@ Partial Public Class AR_QUO
                 Dim isWhtLast As Boolean
                 Dim isVatLast As Boolean
                 ' A zero base gives zero rates and amounts. It keeps the percentage divisions
-                ' below from dividing by zero and takes nothing from aem.aed or aem.aec.
+                ' below from dividing by zero and takes nothing from FRM.WHT_FOR or FRM.VAT_FOR.
                 If baseAmt = 0 Then
                     vatPct = 0
                     vatAmt = 0
                     whtPct = 0
                     whtAmt = 0
                 Else
-                    ' A WHT row other than the one matching aem.aef gets the rate from
-                    ' TXT_HIDE(2), and its rounded amount is subtracted from aem.aed. The
+                    ' A WHT row other than the one matching FRM.ROW_WHT gets the rate from
+                    ' TXT_HIDE(2), and its rounded amount is subtracted from FRM.WHT_FOR. The
                     ' matching row takes whatever is left, so the rounded line amounts add
                     ' back to the starting value. That only holds if the matching row comes
                     ' after every other WHT row.
-                    If Not IsNothing(aem.aef) And r.Cells("WHT").Value = True Then
-                        isWhtLast = r.Index = aem.aef.Index
+                    If Not IsNothing(FRM.ROW_WHT) And r.Cells("WHT").Value = True Then
+                        isWhtLast = r.Index = FRM.ROW_WHT.Index
                         If isWhtLast Then
                             ' The rate is worked back from the remainder. Example: 12.35 left
                             ' on a base of 1000 gives 1.235, rounded to P_DEC_PER_SYS.
-                            whtPct = ToDouble(aem.aed * 100 / baseAmt, P_DEC_PER_SYS)
-                            whtAmt = aem.aed
+                            whtPct = ToDouble(FRM.WHT_FOR * 100 / baseAmt, P_DEC_PER_SYS)
+                            whtAmt = FRM.WHT_FOR
                         Else
-                            whtPct = ToDouble(aem.aek.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS)
-                            whtAmt = ToDouble(whtPct / 100 * baseAmt, aem.aek.P_DEC_AMT_FOR)
-                            aem.aed = ToDouble(aem.aed - whtAmt, aem.aek.P_DEC_AMT_FOR)
+                            whtPct = ToDouble(FRM.FRM.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS)
+                            whtAmt = ToDouble(whtPct / 100 * baseAmt, FRM.FRM.P_DEC_AMT_FOR)
+                            FRM.WHT_FOR = ToDouble(FRM.WHT_FOR - whtAmt, FRM.FRM.P_DEC_AMT_FOR)
                         End If
                     Else
                         whtPct = 0
                         whtAmt = 0
                     End If
 
-                    ' VAT uses the same remainder scheme with aem.aec and aem.aee. Its base
+                    ' VAT uses the same remainder scheme with FRM.VAT_FOR and FRM.ROW_VAT. Its base
                     ' includes whtAmt, so this block must stay after the WHT block. Example:
                     ' base 1000 and WHT 30 at 7% give 72.10.
-                    If Not IsNothing(aem.aee) And r.Cells("VAT").Value = True Then
-                        isVatLast = r.Index = aem.aee.Index
+                    If Not IsNothing(FRM.ROW_VAT) And r.Cells("VAT").Value = True Then
+                        isVatLast = r.Index = FRM.ROW_VAT.Index
                         If isVatLast Then
-                            vatPct = ToDouble(aem.aec * 100 / (baseAmt + whtAmt), P_DEC_PER_SYS)
-                            vatAmt = aem.aec
+                            vatPct = ToDouble(FRM.VAT_FOR * 100 / (baseAmt + whtAmt), P_DEC_PER_SYS)
+                            vatAmt = FRM.VAT_FOR
                         Else
-                            vatPct = ToDouble(aem.aek.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS)
-                            vatAmt = ToDouble(vatPct / 100 * (baseAmt + whtAmt), aem.aek.P_DEC_AMT_FOR)
-                            aem.aec = ToDouble(aem.aec - vatAmt, aem.aek.P_DEC_AMT_FOR)
+                            vatPct = ToDouble(FRM.FRM.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS)
+                            vatAmt = ToDouble(vatPct / 100 * (baseAmt + whtAmt), FRM.FRM.P_DEC_AMT_FOR)
+                            FRM.VAT_FOR = ToDouble(FRM.VAT_FOR - vatAmt, FRM.FRM.P_DEC_AMT_FOR)
                         End If
                     Else
                         vatPct = 0
@@ -88,86 +119,84 @@ Partial Public Class AR_QUO
 
                 End If
                 ' Only rows whose Line is empty or zero get a number, and existing numbers are
-                ' kept. ael keeps counting across calls on this instance.
+                ' kept. BIL keeps counting across calls on this instance.
                 If ToDouble(r.Cells("Line").Value, 2) = 0 Then
-                    ael = ael + 1
-                    r.Cells("Line").Value = ael
+                    BIL = BIL + 1
+                    r.Cells("Line").Value = BIL
                 End If
-                ' Each value is multiplied by aem.aeg and rounded with the FUN decimal
+                ' Each value is multiplied by FRM.DIS_RATE and rounded with the FUN decimal
                 ' settings. Example: 100.00 × 35.5 gives 3550.00.
-                costFun = ToDouble(ToDouble(r.Cells(7).Value, aem.aek.P_DEC_COST_FOR) * aem.aeg, aem.aek.P_DEC_COST_FUN)
-                otherCostFun = ToDouble(ToDouble(r.Cells(18).Value, aem.aek.P_DEC_COST_FOR) * aem.aeg, aem.aek.P_DEC_COST_FUN)
+                costFun = ToDouble(ToDouble(r.Cells(7).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, FRM.FRM.P_DEC_COST_FUN)
+                otherCostFun = ToDouble(ToDouble(r.Cells(18).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, FRM.FRM.P_DEC_COST_FUN)
 
-                amtFun = ToDouble(ToDouble(r.Cells(8).Value, aem.aek.P_DEC_COST_FOR) * aem.aeg, CInt(aem.aek.P_DEC_AMT_FUN))
-                discFun = ToDouble(ToDouble(r.Cells(10).Value, aem.aek.P_DEC_COST_FOR) * aem.aeg, CInt(aem.aek.P_DEC_AMT_FUN))
+                amtFun = ToDouble(ToDouble(r.Cells(8).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
+                discFun = ToDouble(ToDouble(r.Cells(10).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
 
-                vatAmtFun = ToDouble(vatAmt * aem.aeg, CInt(aem.aek.P_DEC_AMT_FUN))
-                whtAmtFun = ToDouble(whtAmt * aem.aeg, CInt(aem.aek.P_DEC_AMT_FUN))
+                vatAmtFun = ToDouble(vatAmt * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
+                whtAmtFun = ToDouble(whtAmt * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
 
                 ' These running values go down for every row, including zero-base rows, which
                 ' subtract zero VAT and WHT.
-                aem.aeh = ToDouble(aem.aeh - discFun, CInt(aem.aek.P_DEC_AMT_FUN))
-                aem.aei = ToDouble(aem.aei - vatAmtFun, CInt(aem.aek.P_DEC_AMT_FUN))
-                aem.aej = ToDouble(aem.aej - whtAmtFun, CInt(aem.aek.P_DEC_AMT_FUN))
+                FRM.DISC = ToDouble(FRM.DISC - discFun, CInt(FRM.FRM.P_DEC_AMT_FUN))
+                FRM.VAT = ToDouble(FRM.VAT - vatAmtFun, CInt(FRM.FRM.P_DEC_AMT_FUN))
+                FRM.WHT = ToDouble(FRM.WHT - whtAmtFun, CInt(FRM.FRM.P_DEC_AMT_FUN))
 
                 ' The array order must match the column order of Ds.Tables(0). The second
                 ' value is the 1-based grid position and does not depend on Line. The last
                 ' value is the converted amount minus the converted discount.
-                aem.aek.Ds.Tables(0).Rows.Add(New Object() {aem.aeb, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, r.Cells(5).Value, ToDouble(r.Cells(6).Value, aem.aek.P_DEC_QTY_FOR),
-                                                        ToDouble(r.Cells(7).Value, aem.aek.P_DEC_COST_FOR), ToDouble(r.Cells(8).Value, CInt(aem.aek.P_DEC_AMT_FOR)), ToDouble(r.Cells(9).Value, P_DEC_PER_SYS),
-                                                        ToDouble(r.Cells(10).Value, CInt(aem.aek.P_DEC_AMT_FOR)), vatPct, vatAmt, whtPct, whtAmt, ToDouble(r.Cells(11).Value, CInt(aem.aek.P_DEC_AMT_FOR)),
-                                                        ToDouble(r.Cells(12).Value, aem.aek.P_DEC_QTY_FOR), ToBoolean(r.Cells(13).Value), ToBoolean(r.Cells(14).Value), ToDouble(r.Cells(15).Value, aem.aek.P_DEC_QTY_FOR),
-                                                        ToDouble(r.Cells(16).Value, aem.aek.P_DEC_QTY_FOR), ToDouble(r.Cells("Line").Value, 2), ToDouble(r.Cells(18).Value, aem.aek.P_DEC_COST_FOR), costFun, otherCostFun, amtFun, discFun, vatAmtFun, whtAmtFun, ToDouble(amtFun - discFun, CInt(aem.aek.P_DEC_AMT_FUN))})
+                FRM.FRM.Ds.Tables(0).Rows.Add(New Object() {FRM.ID, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, r.Cells(5).Value, ToDouble(r.Cells(6).Value, FRM.FRM.P_DEC_QTY_FOR),
+                                                        ToDouble(r.Cells(7).Value, FRM.FRM.P_DEC_COST_FOR), ToDouble(r.Cells(8).Value, CInt(FRM.FRM.P_DEC_AMT_FOR)), ToDouble(r.Cells(9).Value, P_DEC_PER_SYS),
+                                                        ToDouble(r.Cells(10).Value, CInt(FRM.FRM.P_DEC_AMT_FOR)), vatPct, vatAmt, whtPct, whtAmt, ToDouble(r.Cells(11).Value, CInt(FRM.FRM.P_DEC_AMT_FOR)),
+                                                        ToDouble(r.Cells(12).Value, FRM.FRM.P_DEC_QTY_FOR), ToBoolean(r.Cells(13).Value), ToBoolean(r.Cells(14).Value), ToDouble(r.Cells(15).Value, FRM.FRM.P_DEC_QTY_FOR),
+                                                        ToDouble(r.Cells(16).Value, FRM.FRM.P_DEC_QTY_FOR), ToDouble(r.Cells("Line").Value, 2), ToDouble(r.Cells(18).Value, FRM.FRM.P_DEC_COST_FOR), costFun, otherCostFun, amtFun, discFun, vatAmtFun, whtAmtFun, ToDouble(amtFun - discFun, CInt(FRM.FRM.P_DEC_AMT_FUN))})
 
             End Sub
         End Class
 
-    End Class
-
     ''' <summary>
     ''' Spreads a document discount over rows in call order. The call made when RowIndex equals
-    ''' GridRows.Count - 1 takes RemainingDisc, so the line discounts add up to the total.
+    ''' DGVRow.Count - 1 takes DISDOL, so the line discounts add up to the total.
     ''' </summary>
-    Friend Class DiscountSpreader
-        Public DiscPercent As Double
-        Public ExcludedItems As DataTable
+    Friend Class clsCalculateDiscDetail
+        Public DISPER As Double
+        Public DT As DataTable
         Public RowIndex As Integer
-        Public GridRows As List(Of DataGridViewRow)
-        Public RemainingDisc As Double
-        Public DocType As String
-        Public Owner As AR_QUO
+        Public DGVRow As List(Of DataGridViewRow)
+        Public DISDOL As Double
+        Public SELECTED As String
+        Public FRM As AR_QUO
 
-        Sub ApplyRowDiscount(ByVal r As DataGridViewRow)
+        Sub clsCalculateDiscDetail(ByVal r As DataGridViewRow)
             Dim lineAmt As Double
-            ' Any other DocType leaves lineAmt at 0, so the row gets no discount.
-            Select Case DocType
+            ' Any other SELECTED leaves lineAmt at 0, so the row gets no discount.
+            Select Case SELECTED
                 Case "General Item Sale"
-                    lineAmt = ToDouble(r.Cells(8).Value, Owner.P_DEC_AMT_FOR)
+                    lineAmt = ToDouble(r.Cells(8).Value, FRM.P_DEC_AMT_FOR)
                 Case "Apply to GL Account"
-                    lineAmt = ToDouble(r.Cells(4).Value, Owner.P_DEC_AMT_FOR)
+                    lineAmt = ToDouble(r.Cells(4).Value, FRM.P_DEC_AMT_FOR)
             End Select
             If lineAmt = 0 Then
                 r.Cells("Disc %").Value = 0.0
                 r.Cells("Disc").Value = 0.0
             Else
-                ' Rows.Find needs a primary key on ExcludedItems.
-                If Not IsNothing(ExcludedItems.Rows.Find(r.Cells(0).Value)) Then
+                ' Rows.Find needs a primary key on DT.
+                If Not IsNothing(DT.Rows.Find(r.Cells(0).Value)) Then
                     r.Cells("Disc %").Value = 0.0
                     r.Cells("Disc").Value = 0.0
                 Else
                     ' Example: a discount of 100 at 10% over lines of 333.33, 333.33 and
                     ' 333.34 gives 33.33, 33.33 and 33.34.
-                    If RowIndex = GridRows.Count - 1 Then
-                        r.Cells("Disc %").Value = ToDouble(RemainingDisc * 100 / lineAmt, P_DEC_PER_SYS)
-                        r.Cells("Disc").Value = RemainingDisc
+                    If RowIndex = DGVRow.Count - 1 Then
+                        r.Cells("Disc %").Value = ToDouble(DISDOL * 100 / lineAmt, P_DEC_PER_SYS)
+                        r.Cells("Disc").Value = DISDOL
                     Else
-                        r.Cells("Disc %").Value = DiscPercent
-                        r.Cells("Disc").Value = ToDouble(DiscPercent / 100 * lineAmt, CInt(Owner.P_DEC_AMT_FOR))
-                        RemainingDisc = ToDouble(RemainingDisc - ToDouble(r.Cells("Disc").Value, CInt(Owner.P_DEC_AMT_FOR)), 2)
+                        r.Cells("Disc %").Value = DISPER
+                        r.Cells("Disc").Value = ToDouble(DISPER / 100 * lineAmt, CInt(FRM.P_DEC_AMT_FOR))
+                        DISDOL = ToDouble(DISDOL - ToDouble(r.Cells("Disc").Value, CInt(FRM.P_DEC_AMT_FOR)), 2)
                     End If
                 End If
             End If
-            Select Case DocType
+            Select Case SELECTED
                 Case "General Item Sale"
                     ' The net is written for every row, including excluded and zero rows,
                     ' where it equals the line amount.
@@ -175,7 +204,7 @@ Partial Public Class AR_QUO
                 Case "Apply to GL Account"
                     r.Cells(7).Value = ToDouble(lineAmt - r.Cells("Disc").Value, 2)
             End Select
-            ' RowIndex advances for skipped rows too, so it tracks the position in GridRows
+            ' RowIndex advances for skipped rows too, so it tracks the position in DGVRow
             ' and not the number of discounted rows.
             RowIndex = RowIndex + 1
         End Sub
@@ -185,22 +214,22 @@ Partial Public Class AR_QUO
     ''' Item rows read amount and discount from columns 8 and 10, and account rows from 4 and 6.
     ''' The running totals here are not re-rounded after each addition.
     ''' </summary>
-    Friend Class AmountDiscountTotals
-        Public DiscTotal As Double
-        Public AmountTotal As Double
-        Public Owner As AR_QUO
+    Friend Class clsCalculateMaster
+        Public DISC As Double
+        Public [SUB] As Double
+        Public FRM As AR_QUO
 
-        Sub AddItemRow(ByVal r As DataGridViewRow)
+        Sub clsCalculateMaster_GS(ByVal r As DataGridViewRow)
 
-            AmountTotal = AmountTotal + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR))
-            DiscTotal = DiscTotal + ToDouble(r.Cells(10).Value, CInt(Owner.P_DEC_AMT_FOR))
+            [SUB] = [SUB] + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR))
+            DISC = DISC + ToDouble(r.Cells(10).Value, CInt(FRM.P_DEC_AMT_FOR))
 
         End Sub
 
-        Sub AddAccountRow(ByVal r As DataGridViewRow)
+        Sub clsCalculateMaster_GL(ByVal r As DataGridViewRow)
 
-            AmountTotal = AmountTotal + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR))
-            DiscTotal = DiscTotal + ToDouble(r.Cells(6).Value, CInt(Owner.P_DEC_AMT_FOR))
+            [SUB] = [SUB] + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR))
+            DISC = DISC + ToDouble(r.Cells(6).Value, CInt(FRM.P_DEC_AMT_FOR))
 
         End Sub
     End Class
@@ -209,48 +238,48 @@ Partial Public Class AR_QUO
     ''' Each total is re-rounded to P_DEC_AMT_FOR after every addition. The Net variants add
     ''' amount minus discount.
     ''' </summary>
-    Friend Class TwoAmountTotals
-        Public FirstTotal As Double
-        Public SecondTotal As Double
-        Public Owner As AR_QUO
+    Friend Class clsCalculateTax
+        Public AMT_VAT As Double
+        Public AMT_WHT As Double
+        Public FRM As AR_QUO
 
-        Sub AddItemAmountToFirst(ByVal r As DataGridViewRow)
-            FirstTotal = ToDouble(FirstTotal + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxVAT_GS(ByVal r As DataGridViewRow)
+            AMT_VAT = ToDouble(AMT_VAT + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
-        Sub AddItemAmountToSecond(ByVal r As DataGridViewRow)
-            SecondTotal = ToDouble(SecondTotal + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxWHT_GS(ByVal r As DataGridViewRow)
+            AMT_WHT = ToDouble(AMT_WHT + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
-        Sub AddAccountAmountToFirst(ByVal r As DataGridViewRow)
-            FirstTotal = ToDouble(FirstTotal + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxVAT_GL(ByVal r As DataGridViewRow)
+            AMT_VAT = ToDouble(AMT_VAT + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
-        Sub AddAccountAmountToSecond(ByVal r As DataGridViewRow)
-            SecondTotal = ToDouble(SecondTotal + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxWHT_GL(ByVal r As DataGridViewRow)
+            AMT_WHT = ToDouble(AMT_WHT + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
-        Sub AddItemNetToFirst(ByVal r As DataGridViewRow)
-            FirstTotal = ToDouble(FirstTotal + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxVAT_GS_1(ByVal r As DataGridViewRow)
+            AMT_VAT = ToDouble(AMT_VAT + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
-        Sub AddItemNetToSecond(ByVal r As DataGridViewRow)
-            SecondTotal = ToDouble(SecondTotal + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxWHT_GS_1(ByVal r As DataGridViewRow)
+            AMT_WHT = ToDouble(AMT_WHT + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
-        Sub AddAccountNetToFirst(ByVal r As DataGridViewRow)
-            FirstTotal = ToDouble(FirstTotal + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxVAT_GL_1(ByVal r As DataGridViewRow)
+            AMT_VAT = ToDouble(AMT_VAT + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
-        Sub AddAccountNetToSecond(ByVal r As DataGridViewRow)
-            SecondTotal = ToDouble(SecondTotal + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+        Sub clsCalculateTaxWHT_GL_1(ByVal r As DataGridViewRow)
+            AMT_WHT = ToDouble(AMT_WHT + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
     End Class
 
     Friend Class UnlistedAmountTotal
         Public ListedItems As DataTable
         Public Total As Double
-        Public Owner As AR_QUO
+        Public FRM As AR_QUO
 
         ''' <summary>
         ''' The new-row placeholder is never counted. Rows.Find needs a primary key on
@@ -261,55 +290,90 @@ Partial Public Class AR_QUO
         End Function
 
         Sub AddItemAmount(ByVal r1 As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r1.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r1.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
         Sub AddAccountAmount(ByVal r1 As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r1.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r1.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
     End Class
 
     Friend Class AmountTotal
         Public Total As Double
-        Public Owner As AR_QUO
+        Public FRM As AR_QUO
 
         Sub AddItemAmount(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
         Sub AddItemNet(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
         Sub AddAccountAmount(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
         Sub AddAccountNet(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
     End Class
 
     Friend Class SecondAmountTotal
         Public Total As Double
-        Public Owner As AR_QUO
+        Public FRM As AR_QUO
 
         Sub AddItemAmount(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
         Sub AddItemNet(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(8).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
         Sub AddAccountAmount(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
 
         Sub AddAccountNet(ByVal r As DataGridViewRow)
-            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(Owner.P_DEC_AMT_FOR)), CInt(Owner.P_DEC_AMT_FOR))
+            Total = ToDouble(Total + ToDouble(r.Cells(4).Value, CInt(FRM.P_DEC_AMT_FOR)) - ToDouble(r.Cells(6).Value, CInt(FRM.P_DEC_AMT_FOR)), CInt(FRM.P_DEC_AMT_FOR))
         End Sub
     End Class
+
+    ''' <summary>
+    ''' The total the discount and ST dialogs work on: the line amounts when tax is figured before
+    ''' discount (Tax_Bf_Disc), the amounts less their line discounts otherwise.
+    ''' </summary>
+    Private ReadOnly Property Grand_Detail As Double
+        Get
+            Dim T As New AmountTotal With {.FRM = Me}
+            Dim Rows = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+            Select Case C_TYPE.Text.Trim
+                Case "General Item Sale"
+                    If Tax_Bf_Disc Then Rows.ForEach(AddressOf T.AddItemAmount) Else Rows.ForEach(AddressOf T.AddItemNet)
+                Case "Apply to GL Account"
+                    If Tax_Bf_Disc Then Rows.ForEach(AddressOf T.AddAccountAmount) Else Rows.ForEach(AddressOf T.AddAccountNet)
+            End Select
+            Return T.Total
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The base the VAT dialog adds ST to, on the same footing as Calculate_Tax's AMT_VAT.
+    ''' </summary>
+    Private ReadOnly Property Grand_Discount As Double
+        Get
+            Dim T As New SecondAmountTotal With {.FRM = Me}
+            Dim Rows = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+            Select Case C_TYPE.Text.Trim
+                Case "General Item Sale"
+                    If Tax_Bf_Disc Then Rows.ForEach(AddressOf T.AddItemAmount) Else Rows.ForEach(AddressOf T.AddItemNet)
+                Case "Apply to GL Account"
+                    If Tax_Bf_Disc Then Rows.ForEach(AddressOf T.AddAccountAmount) Else Rows.ForEach(AddressOf T.AddAccountNet)
+            End Select
+            Return T.Total
+        End Get
+    End Property
 
 #End Region
 

@@ -33,12 +33,14 @@ Partial Public Class AR_QUO
         qINSERT.DISC = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * qINSERT.DIS_RATE, P_DEC_AMT_FUN)
         qINSERT.VAT = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * qINSERT.DIS_RATE, P_DEC_AMT_FUN)
         qINSERT.WHT = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * qINSERT.DIS_RATE, P_DEC_AMT_FUN)
+        qINSERT.VAT_FOR = VAT : qINSERT.WHT_FOR = WHT
+        qINSERT.ROW_VAT = RowLast : qINSERT.ROW_WHT = RowLast_DISC
 
         Select Case C_TYPE.Text.Trim
             Case "General Item Sale"
                 Dim DETAIL As New clsARQuoDetail
                 DETAIL.FRM = qINSERT
-                DETAIL.BIL = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(r) r.Cells(0).Value)
+                DETAIL.BIL = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(r) ToDouble(r.Cells("Line").Value, 0))
 
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.IsNewRow = False).ToList.ForEach(AddressOf DETAIL.clsARQuoDetail)
         End Select
@@ -125,6 +127,14 @@ Partial Public Class AR_QUO
         MyStatus()
         Calculate_Master()
         MyAttachFile("AR_QUO\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
+    End Sub
+
+    ''' <summary>
+    ''' One line of the loaded quotation into the grid. DORVOLIO_PRO_LOAD_DETAIL returns the
+    ''' columns in the grid's order, so the row goes in by position.
+    ''' </summary>
+    Sub SetDefaultValueGrid(ByVal Row As DataRow)
+        DGV.Rows.Add(Row.ItemArray)
     End Sub
 
     Public Sub MyStatus()

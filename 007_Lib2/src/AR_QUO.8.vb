@@ -11,7 +11,7 @@ Partial Public Class AR_QUO
     ''' into the current row, and Yes opens the add-new form instead. Any exception, including a
     ''' cast that yields Nothing, is reported through the Catch below rather than thrown.
     ''' </summary>
-    Sub BTN_GRID_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Sub BTN_GRID_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_GRID.Click
         Try
             ' Commits the pending cell edit first, so that text typed into the cell is what gets
             ' passed to the lookup as its search value.

@@ -29,7 +29,7 @@ Partial Public Class AR_QUO
                     ' The currency is set before MyCurrency and Calculate_Master run, so master
                     ' totals use the customer's currency.
                     T_CUR.Text = row.Cells("Currency").Value
-                    MyCurrency(CTRL_KEYPRESS.AR_QUO)
+                    MyCurrency(2)
                     Calculate_Master()
                     frm.Close()
                 Case CTRL_KEYPRESS.MT_EMP 'Employee
@@ -204,7 +204,7 @@ Partial Public Class AR_QUO
         DGV.EndEdit()
         If sender Is B_DISC Then 'ส่วน ลด
             ' Rows whose first cell is blank are left out of every tax and discount pass.
-            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where String_Nothing(row.Cells(0).Value) <> "" Select row.Cells(0).Value).ToArray
+            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where NullOK(row.Cells(0).Value) <> "" Select row.Cells(0).Value).ToArray
             Dim sum As Double = Grand_Detail
             Dim Dt_Disc_Item As DataTable = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"tin_no_disc", "=", 1, "AND", "var_id", "IN", Row_Index_Arr}, Nothing, Nothing) 'Item ซึ่งไม่ลด
             ' Setting the first column as primary key lets Rows.Find look up no-discount items by
@@ -260,7 +260,7 @@ Partial Public Class AR_QUO
                 End If
             End With
         ElseIf sender Is B_VAT Then 'ส่วน VAT
-            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where String_Nothing(row.Cells(0).Value) <> "").ToList 'Item ซึ่ง VAT 
+            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where NullOK(row.Cells(0).Value) <> "").ToList 'Item ซึ่ง VAT 
             Dim sum As Double = Grand_Detail
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
@@ -313,7 +313,7 @@ Partial Public Class AR_QUO
                 End If
             End With
         ElseIf sender Is B_WHT Then 'ส่วน WHT
-            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where String_Nothing(row.Cells(0).Value) <> "").ToList 'Item ซึ่ง WHT 
+            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where NullOK(row.Cells(0).Value) <> "").ToList 'Item ซึ่ง WHT 
             Dim sum As Double = Grand_Detail
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
@@ -372,10 +372,24 @@ Partial Public Class AR_QUO
             frm.Param.Add(T_CUR.Text.Trim)
             ' Currency and master totals are re-read only when the rate form closes with OK.
             If frm.ShowDialog = DialogResult.OK Then
-                MyCurrency(CTRL_KEYPRESS.AR_QUO)
+                MyCurrency(2)
                 Calculate_Master()
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The due date follows the document date through the term, and the rate is read for the
+    ''' new date, so the totals are worked again.
+    ''' </summary>
+    Sub D_DATE_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles D_DATE.Leave
+        D_DUE.Value = SysDueDate(T_TERM.Text.Trim, D_DATE.Value.Date)
+        MyCurrency(2)
+        Calculate_Master()
+    End Sub
+
+    Sub AR_QUO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        MyIcon(Me)
     End Sub
 
 End Class

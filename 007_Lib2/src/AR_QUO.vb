@@ -87,10 +87,10 @@ Partial Public Class AR_QUO
     'SETUP PRIN DECIMAL DIGIT
     Dim P_DEC_QTY_FUN As Integer                            'NUM OF DIGIT QTY   (FUNCTION CUR)
     Dim P_DEC_COST_FUN As Integer                           'NUM OF DIGIT COST  (FUNCTION CUR)
-    Dim P_DEC_AMT_FUN As Double                             'NUM OF DIGIT AMT   (FUNCTION CUR)
+    Dim P_DEC_AMT_FUN As Integer                            'NUM OF DIGIT AMT   (FUNCTION CUR)
     Dim P_DEC_PER As Integer                                'NUM OF DIGIT PER
     Dim P_DEC_QTY_FOR As Integer                            'NUM OF DIGIT QTY   (FOR CUR)
     Dim P_DEC_COST_FOR As Integer                           'NUM OF DIGIT COST  (FOR CUR)
-    Dim P_DEC_AMT_FOR As Double                             'NUM OF DIGIT AMT   (FOR CUR)
+    Dim P_DEC_AMT_FOR As Integer                            'NUM OF DIGIT AMT   (FOR CUR)
     Dim P_DEC_RATE_FOR As Integer                           'NUM OF DIGIT RATE  (FOR CUR)
 End Class

@@ -40,7 +40,7 @@ Partial Public Class AR_RET
                     T_CUR.Text = DGV_ROW.Cells("Currency").Value
                     ' Currency is refreshed before Calculate_Master, in the same order as when the
                     ' date is left.
-                    MyCurrency(C_Cur.Col_Price)
+                    MyCurrency(2)
                     Calculate_Master()
                     SHOW.Close()
                 Case CTRL_KEYPRESS.EMP_ID
@@ -463,7 +463,7 @@ Partial Public Class AR_RET
             INP.Param.Add(T_CUR.Text.Trim)
             If INP.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Rates and totals are refreshed only when the rate dialog returns OK.
-                MyCurrency(C_Cur.Col_Price)
+                MyCurrency(2)
                 Calculate_Master()
             End If
         Else
@@ -493,7 +493,7 @@ Partial Public Class AR_RET
         ' The due date, currency and totals all follow the document date, so leaving the date
         ' redoes them in the same order as picking a customer.
         D_DUE.Value = SysDueDate(T_TERM.Text.Trim, D_DATE.Value.Date)
-        MyCurrency(C_Cur.Col_Price)
+        MyCurrency(2)
         Calculate_Master()
     End Sub
 

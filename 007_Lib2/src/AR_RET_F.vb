@@ -4,6 +4,14 @@ Partial Public Class AR_RET
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class bx
+        ' The other half of this closure: the return id, the foreign VAT and WHT still to place
+        ' with the rows that take the remainder, the rate, the functional amounts still to place,
+        ' and the form.
+        Public agt As String
+        Public agu, agv As Double
+        Public agw, agx As DataGridViewRow
+        Public agy, agz, aha, ahb As Double
+        Public ahc As AR_RET
         Partial Friend Class bz
             Public ahd As Integer
             Public ahe As AR_RET.bx
@@ -289,5 +297,19 @@ Partial Public Class AR_RET
         T_TC
         T_TC_DET
         T_TI
+        H_AR_RET = T_ID
+        CUS_ID = T_CUS
+        EMP_ID = T_EMP
+        PRI_COD = T_PRI_COD
+        TER_CUS = T_TERM
+        CLA_ID = T_CLA
+        SA_ID = T_SA
+        ITE_ID = T_ITE
+        ACC_ID = T_ACC_DET
+        LOC_ID = T_LOC
+        CLA_ITE = T_CLA_DET
+        UOM_ID = T_ITE_UOM
+        AC_COS = T_AC
+        TAX_COD = T_TC_DET
     End Enum
 End Class

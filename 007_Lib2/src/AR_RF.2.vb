@@ -342,7 +342,7 @@ Partial Public Class AR_RF
                                                              T_AMABATE += (ToDouble(ROW.Cells(8).Value, P_DEC_AMT_FOR) + ToDouble(ROW.Cells(9).Value, P_DEC_AMT_FOR))
                                                          End Sub)
 
-        Dim FRM As AUTOPAY = New AUTOPAY(New Double() {ToDouble(T_AMT.T_1.Text.Trim + T_OPEN_AMT.Text.Trim, P_DEC_AMT_FOR), T_AMABATE, P_DEC_AMT_FOR})
+        Dim FRM As AUTOPAY = New AUTOPAY(New Double() {ToDouble(T_AMT.T_1.Text.Trim, P_DEC_AMT_FOR), T_AMABATE, P_DEC_AMT_FOR})
         If FRM.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Spread the balance over the rows first, then recompute the header totals from the
             ' rows.

@@ -57,7 +57,7 @@ Partial Public Class AR_RF
                                                 " LEFT JOIN dorvolio_mt_cla T4 ON T1.var_claid = T4.var_id" _
                                          , "COALESCE(T1.var_cur, '') AS P_CUR, COALESCE(T2.var_pmttype, '') AS P_PMT_TYPE, " & _
                                          "COALESCE(T1.var_cusid, '') AS P_CUS, COALESCE(T2.var_name, '') AS P_CUS_NAME, COALESCE(T1.var_claid, '') AS P_CLA, " & _
-                                         "COALESCE(T4.var_name, '') AS P_CLA_NAME", , "T1.var_id", "=", P1)
+                                         "COALESCE(T4.var_name, '') AS P_CLA_NAME", Nothing, "T1.var_id", "=", P1)
             If DT.Rows.Count > 0 Then
                 ' A table name outside these three leaves the type unchanged.
                 Select Case TableName
@@ -148,12 +148,12 @@ Partial Public Class AR_RF
         ChildDt = Nothing
         Select Case C_TYPE.Text.Trim.ToLower
             Case "sale return"
-                ChildDt = GetTable("dorvolio_ar_ret T1", "T1.var_id, T1.var_cusid", , "T1.var_id", "IN", MyArr)
+                ChildDt = GetTable("dorvolio_ar_ret T1", "T1.var_id, T1.var_cusid", Nothing, "T1.var_id", "IN", MyArr)
             Case "credit note"
-                ChildDt = GetTable("dorvolio_ar_cn T1", "T1.var_id, T1.var_cusid", , "T1.var_id", "IN", MyArr)
+                ChildDt = GetTable("dorvolio_ar_cn T1", "T1.var_id, T1.var_cusid", Nothing, "T1.var_id", "IN", MyArr)
             Case "prepayment"
                 ' Prepayments are also limited to rows whose var_type is "Prepayment".
-                ChildDt = GetTable("dorvolio_ar_py T1", "T1.var_id, T1.var_cusid", , "T1.var_type", "=", "Prepayment" _
+                ChildDt = GetTable("dorvolio_ar_py T1", "T1.var_id, T1.var_cusid", Nothing, "T1.var_type", "=", "Prepayment" _
                                    , "AND", "T1.var_id", "IN", MyArr)
         End Select
         ' The key is document id plus customer id. A ticked document that belongs to another

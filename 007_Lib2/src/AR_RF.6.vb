@@ -14,6 +14,33 @@ Partial Public Class AR_RF
         T_CLA
     End Enum
 
+    ' The message and permission kinds the handlers pass: an error with free text, and adding
+    ' a master record.
+    Private Const ERROR_HANDLE As MSG_TYPE = MSG_TYPE.ERR
+    Private Const CATCH_LOADING_FORM As MSG_KEY = MSG_KEY.CANNOT_LOAD
+    Private Const CERTAIN_FROM As FrmRep = FrmRep.MT
+    Private Const PERM_INSERT As Permission = Permission.Add
+
+    ''' <summary>
+    ''' Who posted and who last edited the refund, and when: loaded with the record, kept off the
+    ''' screen (the Tag holds the user id, the Text the user's name).
+    ''' </summary>
+    Private L_USER As New Label, L_USER_EDIT As New Label
+    Private D_POST As New DateTimePicker, D_EDIT As New DateTimePicker
+
+    ''' <summary>The document number column, the first of the grid.</summary>
+    Private ReadOnly Property DGV_No As DataGridViewColumn
+        Get
+            Return DGV.Columns(0)
+        End Get
+    End Property
+
+    ''' <summary>The name of user UserID ("" for none or an unknown user).</summary>
+    Private Function GetUserFromDiary(ByVal UserID As Object) As String
+        Dim DT As DataTable = GetTable("dorvolio_user", "COALESCE(var_name, '')", Nothing, {"var_id", "=", NullOK(UserID)}, Nothing, Nothing)
+        Return If(DT.Rows.Count > 0, NullOK(DT(0)(0)), "")
+    End Function
+
 
     ''' <summary>
     ''' Opens the document behind a read-only cell in the main window. The first cell of the row

@@ -11,10 +11,10 @@ Partial Public Class AR_SO
                 .Text = "Finder - Sale Order"
                 .ModuleId = "AR-SO"
 
-                Dim SELECTED As List(Of DataGridViewRow) = (From A As DataGridViewRow In DGV.Rows Where CBool(A.Cells(D_POST.Name).Value) = True).ToList
+                Dim SELECTED As List(Of DataGridViewRow) = (From A As DataGridViewRow In .DGV.Rows Where CBool(A.Cells("COL_C1").Value) = True).ToList
                 ' Adds one customer panel for each distinct customer among the ticked rows of this
                 ' grid.
-                SELECTED.Select(Function(A As DataGridViewRow) A.Cells(C_CUS.Name).Value).Distinct.ToList.ForEach(Sub(A As Object) alw.ShowCustomerPanel(A))
+                SELECTED.Select(Function(A As DataGridViewRow) CObj(.T_VEN.Text)).Distinct.ToList.ForEach(Sub(A As Object) alw.ShowCustomerPanel(A))
 
                 alw.T_VEN.Text = T_CUS.Text.Trim
                 alw.T_VEN_NAME.Text = T_CUS_NAME.Text.Trim
@@ -39,9 +39,8 @@ Partial Public Class AR_SO
                         MyCurrency(2)
                     End If
 
-                    ' Only finder rows that are ticked in D_POST and have C_DOC equal to 1 are
-                    ' loaded as source orders.
-                    Dim CODE As List(Of String) = (From R As DataGridViewRow In alw.DGV.Rows Where CBool(R.Cells(D_POST.Name).Value) = True And R.Cells(C_DOC.Name).Value = 1 Select R.Cells(C_ID.Name).Value.ToString).ToList
+                    ' The finder rows ticked in COL_C1 are loaded as source orders (COL_1 is the id).
+                    Dim CODE As List(Of String) = (From R As DataGridViewRow In alw.DGV.Rows Where CBool(R.Cells("COL_C1").Value) = True Select CStr(R.Cells("COL_1").Value)).ToList
                     Dim OBJSYS As New DataSet
                     ' P2 is one string of quoted, escaped IDs joined by commas, so codes A1 and B2
                     ' become 'A1','B2'. P4 passes the currency just loaded for the customer.

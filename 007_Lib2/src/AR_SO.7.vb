@@ -4,7 +4,7 @@ Partial Public Class AR_SO
     Inherits System.Windows.Forms.Form
 
     Public Sub Insert_Detail(ByVal Num As String)
-        Dim Trans As New Generic_Detail With {.ID = Num}
+        Dim Trans As New Generic_Detail With {.ID = Num, .FRM = Me}
         Dim Cmd As MySql.Data.MySqlClient.MySqlCommandBuilder
         Select Case C_TYPE.Text.Trim
             Case "General Item Sale"
@@ -29,7 +29,7 @@ Partial Public Class AR_SO
         Select Case C_TYPE.Text.Trim
             Case "General Item Sale" 'GENERAL ITEM SALE
                 Dim Detail As New DcDefTrans With {.Master = Trans}
-                Detail.Master.Seq = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(x) x.Cells(0).Value))
+                Detail.Master.Seq = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(x) ToDouble(x.Cells("Line").Value, 0)))
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList.ForEach(AddressOf Detail.INV)
         End Select
         ' Order-level discount, VAT and WHT are added to the last row that is not deleted, so

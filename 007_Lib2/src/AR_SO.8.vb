@@ -135,7 +135,7 @@ Partial Public Class AR_SO
                             ' The currency text is set before MyCurrency runs, and
                             ' Calculate_Master runs last so totals use the new price code and
                             ' currency.
-                            MyCurrency(CURRENCY_SENDER.CUSTOMER)
+                            MyCurrency(2)
                             Calculate_Master()
                         Case DialogResult.Yes
                             MyAddNewCustomer()

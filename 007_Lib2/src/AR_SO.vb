@@ -91,10 +91,10 @@ Partial Public Class AR_SO
     ''' </summary>
     Dim P_DEC_QTY_FUN As Integer
     Dim P_DEC_COST_FUN As Integer
-    Dim P_DEC_AMT_FUN As Double
+    Dim P_DEC_AMT_FUN As Integer
     Dim P_DEC_PER As Integer
     Dim P_DEC_QTY_FOR As Integer
     Dim P_DEC_COST_FOR As Integer
-    Dim P_DEC_AMT_FOR As Double
+    Dim P_DEC_AMT_FOR As Integer
     Dim P_DEC_RATE_FOR As Integer
 End Class

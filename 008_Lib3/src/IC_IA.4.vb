@@ -89,7 +89,7 @@ Partial Public Class IC_IA
             If IsNothing(FRM) = True Then O = New CustomClass.GL_JE Else O = FRM
             With O
                 .BringToFront()
-                .MdiParent = F
+                .MdiParent = CustomClass.CustomModule.F
                 .Show()
                 ARR_INDEX(31) = INDEX_NUM("dorvolio_gl_je", T.AsEnumerable(0)(0), "")
                 .B_N.PerformClick()

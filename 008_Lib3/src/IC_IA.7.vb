@@ -50,6 +50,9 @@ Partial Public Class IC_IA
                         End If
                         SHOW.Close()
                     End With
+                Case Is = CTRL_KEYPRESS.T_TYPE
+                    DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Adjustment Type").Value = ROWS.Cells(0).Value
+                    SHOW.Close()
                 Case Is = CTRL_KEYPRESS.T_CLA
                     T_CLA.Text = ROWS.Cells(0).Value
                     T_CLA_NAME.Text = ROWS.Cells(1).Value

@@ -16,6 +16,15 @@ Partial Public Class IC_IA
         T_CLA
         T_CLA_D
         T_LOT_NUM
+
+        ' The names DoubleClick_KeyPress, Temp_AddNew and Temp_Form_Closing read for the same fields.
+        TXT_S = T_ID
+        DGV = T_ITE
+        LOCID = T_LOC
+        CLAID = T_CLA_D
+        UOMID = T_ITE_UOM
+        LOTID = T_LOT_NUM
+        T_CLA_F = T_CLA
     End Enum
 
     Partial Class f

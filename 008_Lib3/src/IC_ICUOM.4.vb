@@ -22,7 +22,7 @@ Partial Public Class IC_ICUOM
 
         'item inactive
         Dim Item = (From r As DataGridViewRow In DGV.Rows Where r.Cells(0).Value.ToString <> "" _
-                   Select r.Cells(0).Value.ToString).ToArray
+                   Select ID = r.Cells(0).Value.ToString).ToArray
 
         DT = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", Nothing, _
             New Object() {"tin_inactive", "=", 0, "AND", _
@@ -195,7 +195,7 @@ Partial Public Class IC_ICUOM
     Public Sub Insert_Detail(ByVal Num As String)
         'TBL DETAIL
         Ds.Tables(0).Rows.Clear()
-        Dim Row As Integer = CInt(Aggregate r As DataGridViewRow In DGV.Rows Into Max(r.Cells(0).Value))
+        Dim Row As Integer = CInt(Aggregate r As DataGridViewRow In DGV.Rows Into Max(Val(r.Cells(0).Value)))
         Call (From r As DataGridViewRow In DGV.Rows Where r.Cells(1).Value <> "").ToList.ForEach( _
             Sub(r As DataGridViewRow)
                 With r

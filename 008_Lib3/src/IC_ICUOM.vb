@@ -44,7 +44,7 @@ Partial Public Class IC_ICUOM
             Ctr = New Control() {T_ID, C_TYPE, T_CUR, L_STATUS, T_REF, T_REM, T_CLA, T_CLA_NAME, D_DATE}
             Cond = Nothing
 
-            Da = MySqlDataAdapter(New String() {"dorvolio_ic_icuom_det", _
+            Da = CustomModule.MySqlDataAdapter(New String() {"dorvolio_ic_icuom_det", _
                                                 "dorvolio_sys_tem_ic_icuom"}, _
                                   "IC_ICUOM_ICUOM", _
                                   New String() {"var_id = @var_id", _

@@ -49,7 +49,7 @@ Partial Public Class IC_IP
             Cond = Nothing
 
             ' Detail rows are keyed by var_id together with int_line.
-            Da = MySqlDataAdapter(New String() {"dorvolio_ic_ip_det", "dorvolio_sys_tem_ic_ip"}, "IC_IP_IP", New String() {"var_id = @var_id", "int_line = @int_line"}, Ds)
+            Da = CustomModule.MySqlDataAdapter(New String() {"dorvolio_ic_ip_det", "dorvolio_sys_tem_ic_ip"}, "IC_IP_IP", New String() {"var_id = @var_id", "int_line = @int_line"}, Ds)
         Catch ex As Exception
             Loading_Message(MSG_TYPE.ER, MSG_KEY.ER_LOADING, ex.Message)
         End Try

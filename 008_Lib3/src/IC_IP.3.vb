@@ -50,7 +50,7 @@ Partial Public Class IC_IP
     Public Sub Click_Preview()
         If MyPermission(FrmRep.IC, Permission.Preview, UCase(Me.Name)) Then : Exit Sub : End If
 
-        With New RPT_TF
+        With New Rep1.RPT_TF
             .Text = "Inventory Production"
 
             ' The report takes the ID first, then the module code.

@@ -203,7 +203,7 @@ Partial Public Class IC_IP
                         With .dgv.SelectedRows.Item(0)
                             ' The chosen record's index is stored, and B_N is clicked so the
                             ' normal navigation path loads it.
-                            ARR_INDEX(MODULE_SUPPORT.IC_IP) = INDEX_NUM("dorvolio_ic_ip", .Cells(0).Value, "")
+                            ARR_INDEX(FrmRep.IC_IP) = INDEX_NUM("dorvolio_ic_ip", .Cells(0).Value, "")
                             B_N.PerformClick()
                         End With
                     End If

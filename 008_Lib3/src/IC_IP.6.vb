@@ -6,7 +6,7 @@ Partial Public Class IC_IP
     Private WithEvents TXT_GRID As System.Windows.Forms.TextBox
     Private WithEvents TXT_GRID_1 As System.Windows.Forms.TextBox
 
-    Sub BTN_GRID_Click(sender As Object, e As EventArgs)
+    Sub BTN_GRID_Click(sender As Object, e As EventArgs) Handles BTN_GRID.Click, BTN_GRID_1.Click
         Try
             ' The sender decides the grid: BTN_GRID serves DGV1 and any other sender is treated as
             ' BTN_GRID_1, which serves DGV2.
@@ -359,12 +359,12 @@ Partial Public Class IC_IP
         f.Close()
         Me.Refresh()
         Dim DGV As DataGridView = If(TC.SelectedIndex = 0, DGV1, DGV2)
-        ' CTRL picks which master record to add. T_CLA_D passes no row, while the other cases pass
+        ' CTRL picks which master record to add. T_CLA passes no row, while the other cases pass
         ' the current row of the grid on the selected tab.
         Select Case CTRL
-            Case CTRL_KEYPRESS.T_CLA_D
+            Case CTRL_KEYPRESS.T_CLA
                 MyAddNewClass(Nothing)
-            Case CTRL_KEYPRESS.T_CLA_G
+            Case CTRL_KEYPRESS.T_CLA_D
                 MyAddNewClass(DGV.Rows(DGV.CurrentCell.RowIndex))
             Case CTRL_KEYPRESS.T_LOC
                 MyAddNewLocation(DGV.Rows(DGV.CurrentCell.RowIndex))
@@ -388,14 +388,14 @@ Partial Public Class IC_IP
         End Select
     End Sub
     ''' <summary>
-    ''' Focus goes back by CTRL: T_ID focuses T_ID, T_CLA_D focuses T_CLA, and every other value
+    ''' Focus goes back by CTRL: T_ID focuses T_ID, T_CLA focuses T_CLA, and every other value
     ''' focuses DGV1.
     ''' </summary>
     Sub Temp_Form_Closing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
         Select Case CTRL
             Case CTRL_KEYPRESS.T_ID
                 T_ID.Focus()
-            Case CTRL_KEYPRESS.T_CLA_D
+            Case CTRL_KEYPRESS.T_CLA
                 T_CLA.Focus()
             Case Else
                 DGV1.Focus()

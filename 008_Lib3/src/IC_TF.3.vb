@@ -59,7 +59,7 @@ Partial Public Class IC_TF
                         rr.Cells("Item Name").Value = dt(0)(1)
 
                         ' The first element returned is used as the default unit of measure.
-                        Dim ARR_DEF As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value)
+                        Dim ARR_DEF As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
                         rr.Cells("Uom Id").Value = ARR_DEF(0)
 
                         ' The first row takes the class from the header. Later rows copy locations

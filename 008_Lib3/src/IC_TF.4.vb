@@ -86,7 +86,7 @@ Partial Public Class IC_TF
     Public Sub Insert_Detail(ByVal Num As String)
         Ds.Tables(0).Rows.Clear()
         ' Every saved line gets this same value in column 8.
-        Dim MaxLine As Integer = CType((Aggregate ROWS As DataGridViewRow In DGV.Rows Into Max(ROWS.Cells(0).Value)), Integer)
+        Dim MaxLine As Integer = CType((Aggregate ROWS As DataGridViewRow In DGV.Rows Into Max(Val(ROWS.Cells(0).Value))), Integer)
         ' Rows with an empty first cell are skipped.
         DGV.Rows.Cast(Of DataGridViewRow).Where(Function(ROWS) ROWS.Cells(0).Value IsNot Nothing).ToList.ForEach(Sub(ROWS)
                                Dim R1 As DataRow = Ds.Tables(0).NewRow

@@ -264,7 +264,7 @@ Partial Public Class CB_CAC
     ''' </summary>
     Sub Pagination(ByVal Num As String, ByVal Type As String)
         DGV.Rows.Clear()
-        If Exist("dorvolio_cb_cac", "var_id", "var_id", "=", Num) = True Then
+        If Exist("dorvolio_cb_cac", "var_id", {"var_id", "=", Num}, Nothing, False) = True Then
             Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_PY", "P1", Num, "P2", Type, "P3", "CB-CAC")
 
             DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(

@@ -51,7 +51,7 @@ Partial Public Class CB_CAC
         ' Example: 100.00 at rate 1.25 gives 125.00.
         T_TOTAL_FUN.T_1.Text = ToDoubleFormat(CASH * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
     End Sub
-    Public Sub Pagination_Click(sender As Object, e As EventArgs)
+    Public Sub Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_P.Click, B_N.Click, B_L.Click
         Try
             If sender Is B_F Then
                 MOVE_F(TableName, Field, OrderBy, OFFSET.TOP30, Ctr, Cond, 0)
@@ -69,7 +69,7 @@ Partial Public Class CB_CAC
             Loading_Message(MSG_TYPE.OOPS, MSG_KEY.ERROR, ex.Message)
         End Try
     End Sub
-    Public Sub Menu_Click(sender As Object, e As System.EventArgs)
+    Public Sub Menu_Click(sender As Object, e As System.EventArgs) Handles M_NEW.Click, M_SAVE.Click, M_DELETE.Click, M_PRINT.Click, M_AP.Click, M_ACTION_1.Click, M_ACTION_2.Click, M_VIEW.Click, M_ATTACH.Click, M_CLOSE.Click
         If sender Is M_NEW Then
             Click_New()
         ElseIf sender Is M_SAVE Then
@@ -100,7 +100,7 @@ Partial Public Class CB_CAC
             Me.Close()
         End If
     End Sub
-    Public Sub ComboBox_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Public Sub ComboBox_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles C_TYPE.SelectedIndexChanged
         Dim COMBO As ComboBox = TryCast(sender, ComboBox)
         ' GridProperty rebuilds the grid for the chosen type, so the settings below must come
         ' after it or they would be lost.
@@ -118,7 +118,7 @@ Partial Public Class CB_CAC
         ' another control has focus keeps the current account.
         If COMBO.Focused Then MyDefaultAccount()
     End Sub
-    Public Sub Button_Click(sender As Object, e As System.EventArgs)
+    Public Sub Button_Click(sender As Object, e As System.EventArgs) Handles B_ID.Click, B_EMP.Click, B_METH.Click, B_ACC.Click, B_CLA.Click, B_RATE.Click
         Try
             If sender Is B_ID Then
                 Dim FORM As New CustomClass.DIALOG
@@ -233,13 +233,13 @@ Partial Public Class CB_CAC
             Loading_Message(MSG_TYPE.OOPS, MSG_KEY.ERROR, ex.Message)
         End Try
     End Sub
-    Public Sub D_DATE_Leave(sender As Object, e As EventArgs)
+    Public Sub D_DATE_Leave(sender As Object, e As EventArgs) Handles D_DATE.Leave
         ' The rate depends on the date, so leaving the picker refreshes it and the functional
         ' total.
         MyCurrency(2)
         Calculate_Master()
     End Sub
-    Public Sub BTN_GRID_Click(sender As Object, e As EventArgs)
+    Public Sub BTN_GRID_Click(sender As Object, e As EventArgs) Handles BTN_GRID.Click
         Dim _ROW As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
         Select Case BTN_GRID.Tag
             Case "Account Id"
@@ -292,7 +292,7 @@ Partial Public Class CB_CAC
         ' Focus goes back to the grid after any of the dialogs.
         DGV.Select()
     End Sub
-    Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_ID.KeyPress, T_ACC.KeyPress, T_EMP.KeyPress, T_METH.KeyPress, T_CLA.KeyPress
         Try
             If e.KeyChar = ChrW(Keys.Enter) Then
                 ' The lookup opens just below the textbox. For T_METH it lines up with T_ACC, and
@@ -365,7 +365,7 @@ Partial Public Class CB_CAC
             Loading_Message(MSG_TYPE.OOPS, MSG_KEY.ERROR, ex.Message)
         End Try
     End Sub
-    Public Sub DGV_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
+    Public Sub DGV_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DGV.EditingControlShowing
         TXT_GRID = TryCast(e.Control, TextBox)
         ' The grid reuses the same editing TextBox, so the handler is removed before it is added.
         ' Without this, each edit would attach it again and a key would be handled more than once.

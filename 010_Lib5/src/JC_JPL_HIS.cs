@@ -189,7 +189,7 @@ namespace Lib5
                                     }
 
                                     f.BringToFront();
-                                    f.MdiParent = CustomClass.CustomModule.F;
+                                    f.MdiParent = (Form)CustomClass.CustomModule.F;
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     // Each document type writes its own ARR_INDEX slot: 7, 8, 9,
@@ -218,7 +218,7 @@ namespace Lib5
                                     }
 
                                     f.BringToFront();
-                                    f.MdiParent = CustomClass.CustomModule.F;
+                                    f.MdiParent = (Form)CustomClass.CustomModule.F;
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[8] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ap_ret", Conversions.ToString(dr.Cells["Document No"].Value), "");
@@ -243,7 +243,7 @@ namespace Lib5
                                     }
 
                                     f.BringToFront();
-                                    f.MdiParent = CustomClass.CustomModule.F;
+                                    f.MdiParent = (Form)CustomClass.CustomModule.F;
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[9] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ap_dn", Conversions.ToString(dr.Cells["Document No"].Value), "");
@@ -268,7 +268,7 @@ namespace Lib5
                                     }
 
                                     f.BringToFront();
-                                    f.MdiParent = CustomClass.CustomModule.F;
+                                    f.MdiParent = (Form)CustomClass.CustomModule.F;
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[14] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ar_in", Conversions.ToString(dr.Cells["Document No"].Value), "");
@@ -293,7 +293,7 @@ namespace Lib5
                                     }
 
                                     f.BringToFront();
-                                    f.MdiParent = CustomClass.CustomModule.F;
+                                    f.MdiParent = (Form)CustomClass.CustomModule.F;
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[17] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ar_ret", Conversions.ToString(dr.Cells["Document No"].Value), "");
@@ -318,7 +318,7 @@ namespace Lib5
                                     }
 
                                     f.BringToFront();
-                                    f.MdiParent = CustomClass.CustomModule.F;
+                                    f.MdiParent = (Form)CustomClass.CustomModule.F;
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[18] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ar_cn", Conversions.ToString(dr.Cells["Document No"].Value), "");
@@ -343,7 +343,7 @@ namespace Lib5
                                     }
 
                                     f.BringToFront();
-                                    f.MdiParent = CustomClass.CustomModule.F;
+                                    f.MdiParent = (Form)CustomClass.CustomModule.F;
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[24] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ic_iu", Conversions.ToString(dr.Cells["Document No"].Value), "");

@@ -29,7 +29,7 @@ Public Class FL_USER_PER
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Da = CustomModule.MySqlDataAdapter({"dorvolio_user_per_frm", "dorvolio_user_per_rep", "dorvolio_user_per_oth"}, "FL_USER_PER", {}, Ds)
+        Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_user_per_frm", "dorvolio_user_per_rep", "dorvolio_user_per_oth"}, "FL_USER_PER", {}, Ds)
     End Sub
 
     Public Function TableFrm(DT As DataTable) As DataTable

@@ -101,12 +101,12 @@ Public Class MT_COM
                 If FileExists(PIC_1) = True Then
                     ' The name is the database name plus _1 and the source extension, e.g. "shop"
                     ' with logo.png gives "shop_1.png"; an older file of that name is overwritten.
-                    strPic1 = Custom_Database & "_1" & Path.GetExtension(PIC_1)
-                    My.Computer.FileSystem.CopyFile(PIC_1, IMG_PATH & "\" & strPic1, True)
+                    strPic1 = IMG_PATH & "\" & Custom_Database & "_1" & Path.GetExtension(PIC_1)
+                    My.Computer.FileSystem.CopyFile(PIC_1, strPic1, True)
                 End If
                 If FileExists(PIC_2) = True Then
-                    strPic2 = Custom_Database & "_2" & Path.GetExtension(PIC_2)
-                    My.Computer.FileSystem.CopyFile(PIC_2, IMG_PATH & "\" & strPic2, True)
+                    strPic2 = IMG_PATH & "\" & Custom_Database & "_2" & Path.GetExtension(PIC_2)
+                    My.Computer.FileSystem.CopyFile(PIC_2, strPic2, True)
                 End If
             End If
 

@@ -276,12 +276,12 @@ Partial Public Class MT_CUS
         End With
     End Sub
     Sub MyMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles K_SHIP.MouseUp
-        ' Every ship-to row is reset to non-default first. When K_SHIP is checked, only rows whose
-        ' LOCAL matches the LEFT_LOC pattern are marked default. Like treats *, ?, # and [ ] in
-        ' LEFT_LOC as wildcards. Unchecking leaves no default.
-        DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(x) x("Pri_Def") = 0)
+        ' Every ship-to row is reset to non-default first. When K_SHIP is checked, only the row of
+        ' the address shown (its var_id is in T_ADDR_NAME.Tag) is marked default. Unchecking leaves
+        ' no default.
+        DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(x) x("tin_default") = 0)
         If K_SHIP.Checked = True Then
-            DT_SHIP.Rows.Cast(Of DataRow).Where(Function(x) Not x Is Nothing AndAlso CStr(x("LOCAL")) Like LEFT_LOC).ToList.ForEach(Sub(x) x("Pri_Def") = 1)
+            DT_SHIP.Rows.Cast(Of DataRow).Where(Function(x) Not x Is Nothing AndAlso CStr(x("var_id")) = CStr(T_ADDR_NAME.Tag)).ToList.ForEach(Sub(x) x("tin_default") = 1)
         End If
     End Sub
     Sub MyLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles T_CREDIT.Leave

@@ -33,7 +33,7 @@ Partial Public Class MT_EMP
                 P_DEC_AMT = DtGeneral.Tables(0)(0)("int_amt")
             End If
 
-            Da = MySqlDataAdapter({"dorvolio_mt_ship_addr"}, "MT_SHIP_ADDR", {"var_num = @var_num AND var_type = @var_type"}, Ds)
+            Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_mt_ship_addr"}, "MT_SHIP_ADDR", {"var_num = @var_num AND var_type = @var_type"}, Ds)
 
             TableName = "dorvolio_mt_emp T1 LEFT JOIN dorvolio_mt_msg T2 ON T1.int_msg = T2.int_id"
             OrderBy = "T1.var_id"

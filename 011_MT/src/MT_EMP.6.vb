@@ -5,13 +5,11 @@ Partial Public Class MT_EMP
 
     Private WithEvents BTN_GRID As Button
     Private WithEvents TXT_GRID As TextBox
-    Private WithEvents T_MSG As TextBox
-    Private WithEvents T_PIC1 As TextBox
-    Private WithEvents T_PIC2 As TextBox
     Enum CTRL_KEYPRESS
         T_ID
         T_ACC
         T_PRI_COD
+        T_POS = T_PRI_COD
         T_CUS_GRO
         T_TERM
         T_METH

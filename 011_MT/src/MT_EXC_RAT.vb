@@ -5,7 +5,7 @@ Public Class MT_EXC_RAT
     Sub New()
         InitializeComponent()
         Param = New List(Of String)
-        Da = CustomModule.MySqlDataAdapter(New String() {"dorvolio_mt_cur_rate"}, "MT_CUR_RAT", New String() {}, Ds)
+        Da = CustomClass.CustomModule.MySqlDataAdapter(New String() {"dorvolio_mt_cur_rate"}, "MT_CUR_RAT", New String() {}, Ds)
     End Sub
 
     Public Sub MT_CUR_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -1,7 +1,7 @@
 Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
 Imports System.IO
-Imports IE
+Imports ImportExport
 
 Partial Public Class MT_ITE
     Inherits System.Windows.Forms.Form
@@ -52,8 +52,8 @@ Partial Public Class MT_ITE
                 M_ATTACH.Image = Nothing
                 ARR_INDEX(3) = -1
                 Dim Dset As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_MT_GEN_SET")
-                Dset.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf Load_First_Record)
-                Dset.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf Load_One)
+                Dset.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ShowAccountRow)
+                Dset.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ShowAdditionalCogsLabel)
                 ' Images are copied on save only when this flag is set, so a fresh item starts
                 ' without an upload.
                 UploadFile = False

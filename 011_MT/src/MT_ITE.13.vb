@@ -34,5 +34,25 @@ Partial Public Class MT_ITE
         T_DD
         T_AD
         T_DE
+        ' The names the lookup pick (MT_ITE_SUB) uses for the same fields.
+        IC = T_ASSET
+        REV_RET = T_SALE_RET
+        REV = T_SALE
+        COGS = T_COGS
+        AC1 = T_AC1
+        AC2 = T_AC2
+        AC3 = T_AC3
+        AC4 = T_AC4
+        AC5 = T_AC5
+        IA = T_ADJ
+        IU = T_IU
+        UR = T_UR
+        DD = T_DD
+        AD = T_AD
+        DE = T_DE
+        T_PRI = T_PRI_COD
+        T_ASS_ITE = T_ITE
+        T_UOM_QUICK = T_UOM_ASS_DET
+        T_UOM_GRID = T_UOM_DET
     End Enum
 End Class

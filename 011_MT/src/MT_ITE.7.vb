@@ -225,7 +225,7 @@ Partial Public Class MT_ITE
             End If
         Catch ex As Exception
             ' Any failure is only shown as a message and is not rethrown.
-            Loading_Message(, , ex.Message)
+            Loading_Message(MSG_TYPE.Error, MSG_KEY.Show, ex.Message)
         End Try
     End Sub
     ''' <summary>

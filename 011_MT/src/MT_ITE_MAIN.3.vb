@@ -32,7 +32,7 @@ Partial Public Class MT_ITE_MAIN
             '--TABLE(2) Selected Properties
             DS.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(Sub(x As DataRow) CustomClass.CustomModule.Load_DataGridView(DGV2, x))
             '--TABLE(3) Stock Products
-            DS.Tables(3).Rows.Cast(Of DataRow).ToList.ForEach(Sub(x As DataRow) Sub_LoadStockOnHand(x))
+            DS.Tables(3).Rows.Cast(Of DataRow).ToList.ForEach(Sub(x As DataRow) AddNewRowsByDataRow(x))
             '--TABLE(4) Purchase Products
             DS.Tables(4).Rows.Cast(Of DataRow).ToList.ForEach(Sub(x As DataRow) CustomClass.CustomModule.Load_DataGridView(DGV3, x))
         End If

@@ -55,7 +55,7 @@ Partial Public Class MT_ITE_MAIN
     Public Sub Event_MainThumbnail(sender As Object, e As EventArgs)
         ' Clearing runs before the new label is added, so the picture just marked is not caught by
         ' the clear pass.
-        FLP.Controls.Cast(Of Control).Where(AddressOf HasThumbnail).ToList.ForEach(AddressOf ClearThumbnail)
+        FLP.Controls.Cast(Of Control).Where(AddressOf CheckNullPicture_get_Controls_Count).ToList.ForEach(AddressOf ClearControlPictureBox)
         Dim LBL As New Label With {.BackColor = Color.Red, .ForeColor = Color.White, .Text = "Thumbnail", .Size = New Size(65, 16), .TextAlign = ContentAlignment.TopCenter, .Font = New System.Drawing.Font("Segoe UI", 8.25, FontStyle.Bold)}
         Dim lbl1 As Label = TryCast(LBL, Label)
         ' Every picture in a batch shares one menu, so the clicked picture is found only through

@@ -339,4 +339,171 @@ Partial Public Class MT_ITE_MAIN
     Private Shared Function IsRowTicked(ByVal r As DataGridViewRow) As Boolean
         Return ToBoolean(r.Cells(0).Value) = True
     End Function
+    ''' <summary>New (M_NEW): an empty main item with the new-number placeholder, ready to be filled.</summary>
+    Private Sub Sub_MenuNew()
+        Sub_ControlClear()
+        ' Option combo boxes lose their pick, option flow panels their labels, and the Pictures tab
+        ' its pictures.
+        SC1.Panel1.Controls.Cast(Of Control).ToList.ForEach(AddressOf ResetControlValue)
+        ClearAttach(FLP)
+        B_REMOVE.Enabled = False : B_REMOVE_ALL.Enabled = False
+        Sub_ControlEnable(True)
+        ' A new main item has no stored id yet, so the actions that need one stay off until it is
+        ' saved.
+        EnableCtrl(False, M_DELETE, M_ATTACH, M_COPY_1)
+        Prefix()
+        M_ATTACH.Image = Nothing
+        ARR_INDEX(OFFSET.ITEM_MAIN) = -1
+        Var_ClickNew = True
+        T_NAME_EN.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Save (M_SAVE): the main item row, then everything under it written again from the form: its
+    ''' products (DGV1, one item with base unit and default price each), their attributes, the
+    ''' specification (DGV2) and package (DGV3) rows, and the pictures of the Pictures tab.
+    ''' </summary>
+    Private Sub Sub_MenuSave()
+        Try
+            Dim IsNew As Boolean = NullOK(M_SAVE.Tag) = ""
+            If MyPermission(FrmRep.MT_ITE, If(IsNew, Permission.ADD, Permission.EDIT), UCase(Me.Name)) Then Exit Sub
+            If Function_AllowSave() Then Exit Sub
+            Dim Saver As New MainItemSaver With {.MainForm = Me, .MainItemID = T_ID.Text.Trim, .DefaultPriceCode = "", .DefaultCurrency = "USD",
+                                                 .ImagePath = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)(0)(0)}
+            GetTable("dorvolio_sys_config", "var_id, var_name").Rows.Cast(Of DataRow).ToList.ForEach(AddressOf Saver.ReadDefault)
+            ' New product ids continue the counter of the chosen number prefix.
+            Dim P As DataRow = GetTable("dorvolio_sys_prefix", "var_id, int_lastid, int_length", Nothing, {"var_modid", "=", C_PREFIX.SelectedValue}, Nothing, Nothing)(0)
+            Saver.ItemPrefix = NullOK(P(0)) : Saver.NextNumber = P(1) : Saver.NumberDigits = P(2)
+            If IsNew Then
+                ' A new main item takes the number after the highest one, e.g. 5 after 4.
+                Saver.MainItemID = GetTable("sm_ite", "COALESCE(MAX(CAST(var_id AS UNSIGNED)), 0) + 1")(0)(0).ToString
+                InsertTable("sm_ite", "var_id", Saver.MainItemID, "var_name", T_NAME_EN.Text.Trim, "var_groupid", T_GRO.Text.Trim, "var_uomid", T_UOM.Text.Trim, "int_category", Var_Category,
+                            "tin_inactive", If(K_INC.Checked, 1, 0), "var_prefix", C_PREFIX.SelectedValue, "var_create", UID, "dat_create", Now)
+            Else
+                UpdateTable("sm_ite", {"var_id", "=", Saver.MainItemID}, "var_name", T_NAME_EN.Text.Trim, "var_groupid", T_GRO.Text.Trim, "var_uomid", T_UOM.Text.Trim, "int_category", Var_Category,
+                            "tin_inactive", If(K_INC.Checked, 1, 0), "var_prefix", C_PREFIX.SelectedValue, "var_modify", UID, "dat_modify", Now)
+            End If
+            ' The stored rows under the main item go first, with the item, base unit and default
+            ' price rows of the products that already have an id, and their pictures saved before.
+            Dim ItemIDs = DGV1.Rows.Cast(Of DataGridViewRow).Where(AddressOf DGVRowIsNotNewRow).Select(AddressOf GetValueItemIDInGrid1).Where(Function(s) s <> "").ToArray
+            DeleteTable("sm_ite_det", "var_web_id", "=", Saver.MainItemID)
+            DeleteTable("sm_ite_attr", "var_web_id", "=", Saver.MainItemID)
+            DeleteTable("sm_ite_spec", "var_id", "=", Saver.MainItemID)
+            DeleteTable("sm_ite_thumb", "var_web_id", "=", Saver.MainItemID)
+            DeleteTable("dorvolio_mt_ite", "var_id", "IN", ItemIDs)
+            DeleteTable("dorvolio_mt_ite_uom", "var_id", "IN", ItemIDs, "AND", "var_uomid", "=", T_UOM.Text.Trim)
+            DeleteTable("dorvolio_mt_ite_pri", "var_id", "IN", ItemIDs, "AND", "var_pricecode", "=", Saver.DefaultPriceCode, "AND", "var_uomid", "=", T_UOM.Text.Trim, "AND", "var_cur", "=", Saver.DefaultCurrency)
+            If DirectoryExists(Saver.ImagePath & "\MT_ITE") Then My.Computer.FileSystem.GetFiles(Saver.ImagePath & "\MT_ITE").Where(AddressOf Saver.IsMainItemFile).ToList.ForEach(AddressOf DeleteImgInDirectory)
+            Var_DataSet.Tables.Cast(Of DataTable).ToList.ForEach(Sub(t) t.Rows.Clear())
+            DGV1.Rows.Cast(Of DataGridViewRow).Where(AddressOf DGVRowIsNotNewRow).ToList.ForEach(AddressOf Saver.AddItemRows)
+            DGV2.Rows.Cast(Of DataGridViewRow).Where(AddressOf DGVRowIsNotNewRow).ToList.ForEach(AddressOf Saver.AddSpecificRow)
+            DGV3.Rows.Cast(Of DataGridViewRow).Where(AddressOf DGVRowIsNotNewRow).ToList.ForEach(AddressOf Saver.AddPackageRow)
+            ' Each picture goes to the main item's product folder under its name, the one labelled
+            ' Thumbnail flagged as the thumb (Load_Pic reads them back).
+            Dim ProductPath As String = Saver.ImagePath & "\product\" & Saver.MainItemID
+            If DirectoryExists(Saver.ImagePath) Then
+                If DirectoryExists(ProductPath) Then My.Computer.FileSystem.GetFiles(ProductPath).ToList.ForEach(AddressOf DeletePictureInDirectory) Else Directory.CreateDirectory(ProductPath)
+                FLP.Controls.Cast(Of Control).Where(AddressOf CheckNullPicture).ToList.ForEach(
+                Sub(c)
+                    Dim Name As String = Path.GetFileName(CType(c, PictureBox).ImageLocation)
+                    My.Computer.FileSystem.CopyFile(CType(c, PictureBox).ImageLocation, ProductPath & "\" & Name, True)
+                    Var_DataSet.Tables(3).Rows.Add(Saver.MainItemID, Name, If(CheckNullPicture_get_Controls_Count(c), 1, 0))
+                End Sub)
+            End If
+            For i As Integer = 0 To Var_Adapter.Length - 1
+                Dim CmB As New MySqlCommandBuilder(Var_Adapter(i)) : Var_Adapter(i).Update(Var_DataSet.Tables(i))
+            Next
+            UpdateTable("dorvolio_sys_prefix", {"var_modid", "=", C_PREFIX.SelectedValue}, "int_lastid", Saver.NextNumber)
+            T_ID.Text = Saver.MainItemID : M_SAVE.Tag = "SAVE" : Var_ClickNew = False
+            Sub_ControlEnable(True)
+            Loading_Message(MSG_TYPE.OK, If(IsNew, MSG_KEY.SaveSuccess, MSG_KEY.EditSuccess), "main item", Saver.MainItemID)
+        Catch ex As Exception
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.Err, ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Delete (M_DELETE): the main item with the rows under it, its product pictures and its
+    ''' attachments. Its products stay as items.
+    ''' </summary>
+    Private Sub Sub_MenuDelete()
+        Try
+            If MyPermission(FrmRep.MT_ITE, Permission.DELETE, UCase(Me.Name)) Then Exit Sub
+            Dim ID As String = T_ID.Text.Trim
+            If Not Loading_Message(MSG_TYPE.QUES, MSG_KEY.Delete, "main item", ID) Then Exit Sub
+            DeleteTable("sm_ite", "var_id", "=", ID)
+            DeleteTable("sm_ite_det", "var_web_id", "=", ID)
+            DeleteTable("sm_ite_attr", "var_web_id", "=", ID)
+            DeleteTable("sm_ite_spec", "var_id", "=", ID)
+            DeleteTable("sm_ite_thumb", "var_web_id", "=", ID)
+            Dim ProductPath As String = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)(0)(0) & "\product\" & ID
+            If DirectoryExists(ProductPath) Then My.Computer.FileSystem.GetFiles(ProductPath).ToList.ForEach(AddressOf DeletePictureInDirectory)
+            Dim AttachPath As String = Application.StartupPath & "\File\ATTACH\MT_ITE_MAIN\" & ID
+            If DirectoryExists(AttachPath) Then My.Computer.FileSystem.GetFiles(AttachPath).ToList.ForEach(AddressOf DeleteAtachInDirectory)
+            Loading_Message(MSG_TYPE.OK, MSG_KEY.DeleteSuccess, "main item", ID)
+            Sub_MenuNew()
+        Catch ex As Exception
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.Err, ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Copy To New (True) makes the shown main item a new one; Copy From (False) first loads a
+    ''' picked main item, keeping the id being edited when that one is stored. The products lose
+    ''' their item ids either way, so saving makes new items.
+    ''' </summary>
+    Private Sub Sub_MenuCopy(ByVal ToNew As Boolean)
+        Dim ID As String = T_ID.Text.Trim
+        If Not ToNew Then
+            Dim F As New DIALOG
+            F.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_MAIN" : F.Pro_Param.Add("") : F.Pro_Param.Add("FALSE")
+            If F.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+            ARR_INDEX(OFFSET.ITEM_MAIN) = INDEX_NUM("sm_ite", F.dgv.SelectedRows(0).Cells(0).Value, "")
+            B_N.PerformClick()
+        End If
+        If Not ToNew AndAlso Exist("sm_ite", "var_id", {"var_id", "=", ID}, {"main item", ID}, False) Then
+            T_ID.Text = ID : M_SAVE.Tag = "SAVE"
+        Else
+            T_ID.Text = "****NEW***" : M_SAVE.Tag = Nothing
+        End If
+        ARR_INDEX(OFFSET.ITEM_MAIN) = -1
+        DGV1.Rows.Cast(Of DataGridViewRow).Where(AddressOf DGVRowIsNotNewRow).ToList.ForEach(Sub(r) r.Cells("Item ID").Value = Nothing)
+        Var_ClickNew = True
+        Sub_ControlEnable(True)
+        EnableCtrl(False, M_DELETE, M_ATTACH, M_COPY_1)
+    End Sub
+
+    ''' <summary>Import (M_IMPORT): main items with their products from an Excel file.</summary>
+    Private Sub Sub_MenuImport()
+        If MyPermission(FrmRep.MT_ITE, Permission.IMPORT, UCase(Me.Name)) Then Exit Sub
+        With New IE.SYS_IE(IE.SYS_IE.IMP_EXP.IMP, IE.SYS_IE.FORM_NAME.MT_ITE_MAIN, "main item")
+            .Text = "Main Item" : .ShowDialog()
+        End With
+    End Sub
+
+    ''' <summary>Export (M_EXPORT): main items with their products to an Excel file.</summary>
+    Private Sub Sub_MenuExport()
+        If MyPermission(FrmRep.MT_ITE, Permission.EXPORT, UCase(Me.Name)) Then Exit Sub
+        With New IE.SYS_IE(IE.SYS_IE.IMP_EXP.EXP, IE.SYS_IE.FORM_NAME.MT_ITE_MAIN, "main item")
+            .Text = "Main Item" : .ShowDialog()
+        End With
+    End Sub
+
+    ''' <summary>Attachments (M_ATTACH): the files of the main item, counted on the menu afterwards.</summary>
+    Private Sub Sub_MenuAttach()
+        With New MT_UPLOAD
+            .Param.Add("MT_ITE_MAIN") : .Param.Add(T_ID.Text.Trim) : .ShowDialog()
+        End With
+        MyAttachFile("MT_ITE_MAIN\" & T_ID.Text.Trim, "", M_ATTACH)
+    End Sub
+
+    ''' <summary>
+    ''' Shows in a combo box or check box of GB1 the value the header table keeps for it (key in
+    ''' column 1, the control's name; value in column 2). A control without a row keeps its value.
+    ''' </summary>
+    Private Sub Sub_LoadHeader(ByVal DS As DataSet, ByVal x As Control)
+        Dim R As DataRow = DS.Tables(0).Rows.Find(x.Name)
+        If IsNothing(R) Then Exit Sub
+        If TypeOf x Is CheckBox Then CType(x, CheckBox).Checked = ToBoolean(R(2)) Else x.Text = NullOK(R(2))
+    End Sub
 End Class

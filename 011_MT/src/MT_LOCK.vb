@@ -41,7 +41,7 @@ Public Class MT_LOCK
 
             GridCellReadOnly(True, DGV1, {"Period", "Start Date", "End Date"})
 
-            Da = CustomModule.MySqlDataAdapter({"dorvolio_sys_lock"}, "MT_LOCK", {"var_modid = @var_modid"}, Ds)
+            Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_sys_lock"}, "MT_LOCK", {"var_modid = @var_modid"}, Ds)
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Critical, MSG_KEY.Unexpected, ex.Message)
         End Try

@@ -23,7 +23,7 @@ Partial Public Class MT_PMT_METH
             ' The code is the key for matching edited rows and for the update's WHERE clause, so
             ' it must not be edited in the grid.
             GridCellReadOnly(True, DGV, "Payment Method Code")
-            Da = CustomModule.MySqlDataAdapter(New String() {"dorvolio_mt_pmt_meth"}, "MT_PMT_METH", New String() {"var_id = @var_id"}, Ds)
+            Da = CustomClass.CustomModule.MySqlDataAdapter(New String() {"dorvolio_mt_pmt_meth"}, "MT_PMT_METH", New String() {"var_id = @var_id"}, Ds)
             Loading()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Exc, MSG_KEY.Err, ex.Message)

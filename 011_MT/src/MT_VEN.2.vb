@@ -1,5 +1,5 @@
 Imports CustomClass
-Imports Rep1
+Imports Reports
 
 Partial Public Class MT_VEN
     Inherits Form
@@ -9,7 +9,7 @@ Partial Public Class MT_VEN
     ''' Ctr so its 34 entries line up one-to-one with the 34 columns in Field. Keep both lists in
     ''' the same order when adding a column.
     ''' </summary>
-    Dim T_MSG As New TextBox, T_PIC As New TextBox, DT_SHIP As DataTable, P_DEC_AMT As Double = 2, Addr() As TextBox = {New TextBox, New TextBox, New TextBox, New TextBox, New TextBox, New TextBox, New TextBox}
+    Dim T_MSG As New TextBox, T_PIC As New TextBox, P_DEC_AMT As Double = 2, Addr() As TextBox = {New TextBox, New TextBox, New TextBox, New TextBox, New TextBox, New TextBox, New TextBox}
     Public Sub New()
         InitializeComponent()
         Try

@@ -6,7 +6,7 @@ Partial Public Class MT_VEN
     ''' <summary>
     ''' UploadFile is set True when a picture is attached and False when it is removed.
     ''' </summary>
-    Dim P_DEC_AMT As Double : Dim UploadFile As Boolean
+    Dim UploadFile As Boolean
 
     ''' <summary>
     ''' Enter in a lookup field opens an embedded SHOW list filled by a stored procedure that

@@ -60,8 +60,6 @@ Partial Public Class MT_VEN
     End Sub
     Private WithEvents BTN_GRID As Button
     Private WithEvents TXT_GRID As TextBox
-    Private WithEvents T_MSG As TextBox
-    Private WithEvents T_PIC As TextBox
     Public Sub MT_VEN_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
         MyOverFlowMenuStrip(MAIN) : Me.Top = 0

@@ -20,12 +20,11 @@ Partial Public Class MT_VEN
     ''' </summary>
     Dim TableName, Field, OrderBy As String
     ''' <summary>
-    ''' Arrays declared without a size stay Nothing until assigned, so Cond, Ctr, Addr and Da must
+    ''' Arrays declared without a size stay Nothing until assigned, so Cond, Ctr and Da must
     ''' be allocated before they are indexed.
     ''' </summary>
     Dim Cond() As Object
     Dim Ctr() As Control
-    Dim Addr() As TextBox
     ''' <summary>
     ''' DT_SHIP, F_SHIP_LIST and Ds are Nothing until assigned, so any use before then fails with a
     ''' null reference.

@@ -4,6 +4,8 @@ Partial Public Class POS_CARD_TYPE
 
     Private Cond As Object()
     Private IsEnter As Boolean = False
+    ' The grid columns the checks and the save read, as the GridHeader calls below make them.
+    Private ItemCol, ItemUomCol, PayItemCol, PayItemUomCol, CurCol, CurBaseCol, CurDeciCol, ImItemCol, ImItemUomCol, HIQty As DataGridViewColumn
     ''' <summary>
     ''' Builds six adapters, one per table. The card type row is keyed by var_id, and the four item
     ''' tables are linked to it by var_typeid.
@@ -29,10 +31,12 @@ Partial Public Class POS_CARD_TYPE
         ' Only Item ID (0) and UOM Code (2) get buttons.
         DGV_DIS.ShowButtonIndex = {0, 2}
         DGV_DIS.Columns("Item Name").ReadOnly = True
+        ItemCol = DGV_DIS.Columns("Item ID") : ItemUomCol = DGV_DIS.Columns("UOM Code")
 
         GridHeader(DGV_PMT, {"Item ID", "Item Name", "UOM Code"}, {15, 30, 15})
         DGV_PMT.ShowButtonIndex = {0, 2}
         DGV_PMT.Columns("Item Name").ReadOnly = True
+        PayItemCol = DGV_PMT.Columns("Item ID") : PayItemUomCol = DGV_PMT.Columns("UOM Code")
 
         GridHeader(DGV_PC, {"Currency Code", "Amount", "Point"}, {15, 15, 15})
         ' The formats pair with IsNumberDoubleIndex by position, so Amount (1) and Point (2) each
@@ -40,6 +44,7 @@ Partial Public Class POS_CARD_TYPE
         DGV_PC.IsNumberDoubleFormatIndex = {"N2", "N2"}
         DGV_PC.IsNumberDoubleIndex = {1, 2}
         DGV_PC.ShowButtonIndex = {0}
+        CurCol = DGV_PC.Columns("Currency Code") : CurBaseCol = DGV_PC.Columns("Amount") : CurDeciCol = DGV_PC.Columns("Point")
 
         GridHeader(DGV_IPP, {"Item ID", "Item Name", "UOM Code", "Point"}, {15, 30, 15, 15})
         ' The single N2 format applies to column 3, Point, the only numeric column in this grid.
@@ -47,6 +52,7 @@ Partial Public Class POS_CARD_TYPE
         DGV_IPP.IsNumberDoubleIndex = {3}
         DGV_IPP.ShowButtonIndex = {0, 2}
         DGV_IPP.Columns("Item Name").ReadOnly = True
+        ImItemCol = DGV_IPP.Columns("Item ID") : ImItemUomCol = DGV_IPP.Columns("UOM Code") : HIQty = DGV_IPP.Columns("Point")
 
 
     End Sub

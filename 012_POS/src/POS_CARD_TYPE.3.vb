@@ -67,7 +67,7 @@ Partial Public Class POS_CARD_TYPE
             ' than the last committed one.
             DGV_DIS.EndEdit()
 
-            Dim mArrItem As Object() = (From row As DataGridViewRow In DGV_DIS.Rows Where row.Cells(_itm_Oum_Type.Name).Value = ItemUom.ItemId Select row.Cells(ItemCol.Name).Value).ToArray
+            Dim mArrItem As Object() = (From row As DataGridViewRow In DGV_DIS.Rows Where Not row.IsNewRow Select row.Cells(ItemCol.Name).Value).ToArray
             ' Only codes found in dorvolio_mt_ite come back. Any grid value missing from this table is
             ' reported as a blank item.
             mTb = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"var_id", "IN", mArrItem}, Nothing, Nothing)
@@ -78,7 +78,7 @@ Partial Public Class POS_CARD_TYPE
             'CHECK BLANK ITEM NAME
             mDgvCel = (From row As DataGridViewRow In DGV_DIS.Rows _
                               Where Not row.IsNewRow _
-                              AndAlso (row.Cells(_itm_Oum_Type.Name).Value = ItemType.ItemId) AndAlso (mTb.Rows.Find(row.Cells(ItemCol.Name).Value) Is Nothing) _
+                              AndAlso (mTb.Rows.Find(row.Cells(ItemCol.Name).Value) Is Nothing) _
                               Select row.Cells(ItemCol.Name)).FirstOrDefault
 
             If Not IsNothing(mDgvCel) Then
@@ -89,8 +89,8 @@ Partial Public Class POS_CARD_TYPE
                 Return True
             End If
 
-            Dim mItemID As Object() = (From row As DataGridViewRow In DGV_DIS.Rows Where row.Cells(_itm_Oum_Type.Name).Value = ItemType.ItemId Select row.Cells(_itm_Oum_Type.Name).Value).ToArray
-            Dim mUomIDs As Object() = (From row As DataGridViewRow In DGV_DIS.Rows Where row.Cells(_Uom.Name).Value = ItemUom.ItemId AndAlso row.Cells(ItemUomCol.Name).Value <> Nothing Select row.Cells(ItemUomCol.Name).Value).ToArray
+            Dim mItemID As Object() = (From row As DataGridViewRow In DGV_DIS.Rows Where Not row.IsNewRow Select row.Cells(ItemCol.Name).Value).ToArray
+            Dim mUomIDs As Object() = (From row As DataGridViewRow In DGV_DIS.Rows Where Not row.IsNewRow AndAlso row.Cells(ItemUomCol.Name).Value <> Nothing Select row.Cells(ItemUomCol.Name).Value).ToArray
 
             mTb = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, {"var_id", "IN", mItemID, "AND", "var_uomid", "IN", mUomIDs}, Nothing, Nothing)
             ' The key has two columns, so Find takes {item, unit} in the same order as the
@@ -99,7 +99,7 @@ Partial Public Class POS_CARD_TYPE
 
             'CHECK BLANK ITEM UOM
             mDgvCel = (From row As DataGridViewRow In DGV_DIS.Rows _
-                              Where Not row.IsNewRow AndAlso row.Cells(_itm_Oum_Type.Name).Value = ItemType.ItemId AndAlso Not row.Cells(_Uom.Name).Value = ItemUom.ItemId AndAlso (mTb.Rows.Find({row.Cells(ItemCol.Name).Value, row.Cells(ItemUomCol.Name).Value}) Is Nothing) _
+                              Where Not row.IsNewRow AndAlso (mTb.Rows.Find({row.Cells(ItemCol.Name).Value, row.Cells(ItemUomCol.Name).Value}) Is Nothing) _
                               Select row.Cells(ItemUomCol.Name)).FirstOrDefault
 
             If Not IsNothing(mDgvCel) Then
@@ -137,14 +137,14 @@ Partial Public Class POS_CARD_TYPE
 
             DGV_PMT.EndEdit()
 
-            Dim mArrItem As Object() = (From row As DataGridViewRow In DGV_PMT.Rows Where row.Cells(_itm_any_Type.Name).Value = ItemUom.ItemId Select row.Cells(PayItemCol.Name).Value).ToArray
+            Dim mArrItem As Object() = (From row As DataGridViewRow In DGV_PMT.Rows Where Not row.IsNewRow Select row.Cells(PayItemCol.Name).Value).ToArray
             mTb = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"var_id", "IN", mArrItem}, Nothing, Nothing)
             mTb.PrimaryKey = {mTb.Columns(0)}
 
             'CHECK BLANK ITEM NAME
             mDgvCel = (From row As DataGridViewRow In DGV_PMT.Rows _
                               Where Not row.IsNewRow _
-                              AndAlso (row.Cells(_itm_Oum_Type.Name).Value = ItemType.ItemId) AndAlso (mTb.Rows.Find(row.Cells(PayItemCol.Name).Value) Is Nothing) _
+                              AndAlso (mTb.Rows.Find(row.Cells(PayItemCol.Name).Value) Is Nothing) _
                               Select row.Cells(PayItemCol.Name)).FirstOrDefault
 
             If Not IsNothing(mDgvCel) Then
@@ -155,15 +155,15 @@ Partial Public Class POS_CARD_TYPE
                 Return True
             End If
 
-            Dim mItemID As Object() = (From row As DataGridViewRow In DGV_PMT.Rows Where row.Cells(_itm_Oum_Type.Name).Value = ItemType.ItemId Select row.Cells(_itm_Oum_Type.Name).Value).ToArray
-            Dim mUomIDs As Object() = (From row As DataGridViewRow In DGV_PMT.Rows Where row.Cells(_itm_any_Type.Name).Value = ItemUom.ItemId AndAlso row.Cells(PayItemUomCol.Name).Value <> Nothing Select row.Cells(PayItemUomCol.Name).Value).ToArray
+            Dim mItemID As Object() = (From row As DataGridViewRow In DGV_PMT.Rows Where Not row.IsNewRow Select row.Cells(PayItemCol.Name).Value).ToArray
+            Dim mUomIDs As Object() = (From row As DataGridViewRow In DGV_PMT.Rows Where Not row.IsNewRow AndAlso row.Cells(PayItemUomCol.Name).Value <> Nothing Select row.Cells(PayItemUomCol.Name).Value).ToArray
 
             mTb = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, {"var_id", "IN", mItemID, "AND", "var_uomid", "IN", mUomIDs}, Nothing, Nothing)
             mTb.PrimaryKey = {mTb.Columns(0), mTb.Columns(1)}
 
             'CHECK BLANK ITEM UOM
             mDgvCel = (From row As DataGridViewRow In DGV_PMT.Rows _
-                              Where Not row.IsNewRow AndAlso row.Cells(_itm_Oum_Type.Name).Value = ItemType.ItemId AndAlso Not row.Cells(_itm_any_Type.Name).Value = ItemUom.ItemId AndAlso (mTb.Rows.Find({row.Cells(PayItemCol.Name).Value, row.Cells(PayItemUomCol.Name).Value}) Is Nothing) _
+                              Where Not row.IsNewRow AndAlso (mTb.Rows.Find({row.Cells(PayItemCol.Name).Value, row.Cells(PayItemUomCol.Name).Value}) Is Nothing) _
                               Select row.Cells(PayItemUomCol.Name)).FirstOrDefault
 
             If Not IsNothing(mDgvCel) Then
@@ -261,8 +261,8 @@ Partial Public Class POS_CARD_TYPE
             End If
         End If
 
-        ' Unlike the discount and payment grids, there is no type column here. Every non-new row
-        ' needs a known item, a known item/unit pair and a quantity above zero.
+        ' As in the discount and payment grids, every non-new row needs a known item, a known item/unit
+        ' pair and a quantity above zero.
         If DGV_IPP.RowCount > 1 Then
             'HERE CHECK all item dgv
             Dim mTb As DataTable

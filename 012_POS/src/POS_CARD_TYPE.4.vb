@@ -36,15 +36,13 @@ Partial Public Class POS_CARD_TYPE
         Ds.Tables(1).Rows.Add("MEM-CARD-POINT", Num, "DEFAULT", T_ACC_POINT.Text.Trim)
         Ds.Tables(1).Rows.Add("MEM-CARD-DIS", Num, "DEFAULT", T_ACC_DIS.Text.Trim)
         Ds.Tables(1).Rows.Add("MEM-CARD-SVC", Num, "DEFAULT", T_ACC_SVC.Text.Trim)
-        ' Only ticked rows are saved. The ID comes from the cell Tag and the name from the cell
-        ' Value.
-        If C_DIS_TYPE.SelectedItem <> "All items" Then DGV_DIS.Rows.Cast(Of DataGridViewRow).Where(Function(lw) NullToBoolean(lw.Cells(DISTYPE.Index).Value)).ToList.ForEach(Sub(lw) Ds.Tables(2).Rows.Add(Num, NullToInteger(lw.Cells(LDIS_ID.Index).Tag), NullToString(lw.Cells(LDIS_ID.Index).Value), NullToDouble(lw.Cells(LDIS_PER.Index).Value), NullToDouble(lw.Cells(LDIS_AMT.Index).Value)))
-        If C_PMT_TYPE.SelectedItem <> "All items" Then DGV_PMT.Rows.Cast(Of DataGridViewRow).Where(Function(lw) NullToBoolean(lw.Cells(PMTTYPE.Index).Value)).ToList.ForEach(Sub(lw) Ds.Tables(3).Rows.Add(Num, NullToInteger(lw.Cells(LPMT_ID.Index).Tag), NullToString(lw.Cells(LPMT_ID.Index).Value), NullToDouble(lw.Cells(LPMT_AMT.Index).Value)))
+        ' Each line with an item is saved as card type, item and unit (and, for item points, the
+        ' point); a currency line as card type, currency, amount and point.
+        If C_DIS_TYPE.SelectedItem <> "All items" Then DGV_DIS.Rows.Cast(Of DataGridViewRow).Where(Function(lw) NullToString(lw.Cells(ItemCol.Index).Value) <> "").ToList.ForEach(Sub(lw) Ds.Tables(2).Rows.Add(Num, NullToString(lw.Cells(ItemCol.Index).Value), NullToString(lw.Cells(ItemUomCol.Index).Value)))
+        If C_PMT_TYPE.SelectedItem <> "All items" Then DGV_PMT.Rows.Cast(Of DataGridViewRow).Where(Function(lw) NullToString(lw.Cells(PayItemCol.Index).Value) <> "").ToList.ForEach(Sub(lw) Ds.Tables(3).Rows.Add(Num, NullToString(lw.Cells(PayItemCol.Index).Value), NullToString(lw.Cells(PayItemUomCol.Index).Value)))
         ' Rows with both a zero conversion value and zero points are not saved.
-        DGV_PC.Rows.Cast(Of DataGridViewRow).Where(Function(lw) NullToDecimal(lw.Cells(CC_PC.Index).Value) <> 0 OrElse NullToDecimal(lw.Cells(CC_PNT.Index).Value) <> 0).ToList.ForEach(Sub(lw) Ds.Tables(4).Rows.Add(Num, NullToInteger(lw.Cells(CC_PMT.Index).Tag), NullToString(lw.Cells(CC_PMT.Index).Value), NullToDouble(lw.Cells(CC_PC.Index).Value), NullToDouble(lw.Cells(CC_PNT.Index).Value)))
-        ' The row Tag loses its last two characters, so "ABC01" is stored as "ABC". A Tag shorter
-        ' than two characters gives Mid a negative length, which raises an ArgumentException.
-        DGV_IPP.Rows.Cast(Of DataGridViewRow).Where(Function(lw) Not NullToString(lw.Cells(IP_ITE_BRA.Index).Tag) Is Nothing).ToList.ForEach(Sub(lw) Ds.Tables(5).Rows.Add(Num, NullToInteger(lw.Cells(IP_ITE_BRA.Index).Tag), Mid(lw.Tag.ToString, 1, lw.Tag.ToString.Length - 2), NullToDouble(lw.Cells(IP_ITE_PO_PRIORY.Index).Value), NullToDouble(lw.Cells(IP_ITE_PO_BASE.Index).Value), NullToDouble(lw.Cells(IP_ITE_PO_PRICE.Index).Value), NullToDouble(lw.Cells(IP_BAS_PNT.Index).Value)))
+        DGV_PC.Rows.Cast(Of DataGridViewRow).Where(Function(lw) NullToDecimal(lw.Cells(CurBaseCol.Index).Value) <> 0 OrElse NullToDecimal(lw.Cells(CurDeciCol.Index).Value) <> 0).ToList.ForEach(Sub(lw) Ds.Tables(4).Rows.Add(Num, NullToString(lw.Cells(CurCol.Index).Value), NullToDouble(lw.Cells(CurBaseCol.Index).Value), NullToDouble(lw.Cells(CurDeciCol.Index).Value)))
+        DGV_IPP.Rows.Cast(Of DataGridViewRow).Where(Function(lw) NullToString(lw.Cells(ImItemCol.Index).Value) <> "").ToList.ForEach(Sub(lw) Ds.Tables(5).Rows.Add(Num, NullToString(lw.Cells(ImItemCol.Index).Value), NullToString(lw.Cells(ImItemUomCol.Index).Value), NullToDouble(lw.Cells(HIQty.Index).Value)))
         ' Each adapter needs its own command builder to generate its INSERT command before Update
         ' runs.
         Dim CmB As New MySqlCommandBuilder(Da(1)) : Da(1).Update(Ds.Tables(1))

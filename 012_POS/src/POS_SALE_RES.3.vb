@@ -145,7 +145,7 @@ Partial Public Class POS_SALE_RES
         '-----------------------------------------------------------------------------
         TAKE_AWAY = New CustomClass.CTR_TAKE_AWAY
         TAKE_AWAY.Dock = DockStyle.Fill
-        AddHandler TAKE_AWAY.CLICK_ITE_GRO, AddressOf TAKE_AWAY_MENU
+        AddHandler TAKE_AWAY.CLICK_ITE_GRO, AddressOf CLICK_TAKE_AWAY
         TBL_TAKE_AWAY.Controls.Add(TAKE_AWAY, 0, 1)
         P_LEFT.Controls.Add(TBL_TAKE_AWAY)
         'LOAD FIRST ITTEM
@@ -179,6 +179,7 @@ Partial Public Class POS_SALE_RES
             TBL_ADD_ON.RowStyles.Clear()
             DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(NEW_ROW As DataRow)
                                                                   Dim ctr As New CTR_ITE_ADD_ON(NEW_ROW)
+                                                                  AddHandler ctr.CLICK_ADD_ON, AddressOf CLICK_ADD_ON
                                                                   TBL_ADD_ON.Controls.Add(ctr, 0, 0)
                                                                   TBL_ADD_ON.RowStyles.Add(New RowStyle(SizeType.Absolute, I)) 'height table 
                                                               End Sub)
@@ -216,7 +217,7 @@ Partial Public Class POS_SALE_RES
         TEMP_TEL1 = ""
         TEMP_ADDR = ""
         Dim Focus_Group As CustomClass.MyGroup
-        Focus_Group = ITE_GRO.TBL.Controls.Cast(Of CustomClass.MyGroup).Where(Function(p) p.Performclick()).FirstOrDefault
+        Focus_Group = ITE_GRO.TBL.Controls.Cast(Of CustomClass.MyGroup).Where(Function(p) p.Enabled).FirstOrDefault
         If Not IsNothing(Focus_Group) Then
             Focus_Group = ITE_GRO.TBL.Controls(0)
             Focus_Group.Performclick()

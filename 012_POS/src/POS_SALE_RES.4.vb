@@ -305,15 +305,15 @@ Partial Public Class POS_SALE_RES
                 DGV_ROW.Cells("dou_disdol").Value = DRbill_det("dou_disdol")
                 DGV_ROW.Cells("dou_afterdis").Value = DRbill_det("dou_afterdis")
                 '---------- DA LCH MAU
-                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Cells("SET").Value = True).ToList.ForEach(AddressOf ResetRowColor)
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) ToBoolean(x.Cells("tin_addon").Value)).ToList.ForEach(AddressOf ResetRowColor)
                 '--------- NEU DANG change thi set dgv.currentcell va su kien enter
                 DGV.CurrentCell = DGV_ROW.Cells("int_line_dgv")
                 IS_ENTER = False
             End If
             B_CHA_ITE.Performclick()
         Else
-            ' The new row is numbered after the rows whose SET flag is False.
-            Dim ROWC As Integer = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Cells("SET").Value = False).Count
+            ' The new row is numbered after the rows that are not add-ons.
+            Dim ROWC As Integer = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not ToBoolean(x.Cells("tin_addon").Value)).Count
             ' The values follow the grid's column order.
             DGV.Rows.Add(DRbill_det("int_line"), DRbill_det("int_line"), ROWC + 1, ITEMID, ITENAME, UOMID, 1, PRICE, 0, PRICE, 0, 0)
             '-------- MOVE TO ADDITONAL of LAST ROW

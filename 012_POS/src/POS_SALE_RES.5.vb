@@ -146,9 +146,8 @@ Partial Public Class POS_SALE_RES
                 _NewRowDGV.Cells("dou_disdol").Value = DR_BILL_DET("dou_disdol")
                 _NewRowDGV.Cells("dou_afterdis").Value = DR_BILL_DET("dou_afterdis")
                 Dim _SELECTED_ROW As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.Equals(_NewRowDGV) And x.Cells("int_line").Value = _NewRowDGV.Cells("int_line").Value).ToList
-                ' Other grid rows sharing the changed line get the values in cells 7 and 8 of
-                ' dgvtxt_item for their item id. Indexing (0) needs that item to be present there.
-                _SELECTED_ROW.ForEach(Sub(x) x.SetValues(dgvtxt_item.Rows.Cast(Of DataGridViewRow).Where(Function(y) y.Cells(1).Value = x.Cells("var_itemid").Value)(0).Cells(7).Value, dgvtxt_item.Rows.Cast(Of DataGridViewRow).Where(Function(y) y.Cells(1).Value = x.Cells("var_itemid").Value)(0).Cells(8).Value))
+                ' Other grid rows sharing the changed line show the lines deleted above, so they go.
+                _SELECTED_ROW.ForEach(Sub(x) DGV.Rows.Remove(x))
                 DGV.CurrentCell = _NewRowDGV.Cells("int_line_dgv")
                 IS_ENTER = False
             End If

@@ -22,7 +22,7 @@ Partial Public Class POS_SALE_RES
             .Cast(Of DataRow).Where(Function(row1) row1.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED) _
             .ToList.ForEach(Sub(ROW)
                                 POS_SUB += CDbl(ROW("dou_sub"))
-                                POS_AFTERDIS += CDbl(ROW("dou_afterdis"))
+                                POS_AFTERDIS += CDbl(ROW("dou_disdol"))
                                 POS_TAX1 += CDbl(ROW("dou_taxdol1"))
                                 POS_TAX2 += CDbl(ROW("dou_taxdol"))
                                 POS_SVC += CDbl(ROW("dou_svcdol"))

@@ -145,7 +145,7 @@ Partial Public Class POS_SALE_RES
                     ' under the same condition, so both checks must stay in step.
                     If COL_NAME = "dou_qty" Then blur.Show()
                     Try
-                        Dim OBJ As New CLS_QTY
+                        Dim OBJ As New CLS_QTY With {.POS = Me}
                         Dim QTY As New POS_CHANGE_QTY
                         QTY.T_ID.Text = DR("var_itemid")
                         QTY.T_NAME.Text = DR("var_itemname")

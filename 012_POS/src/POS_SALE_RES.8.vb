@@ -8,8 +8,8 @@ Partial Public Class POS_SALE_RES
 
 
     Private Sub L_DIS_Click(sender As System.Object, e As EventArgs) Handles B_VAT.Click, B_SVC.Click, B_ST.Click, B_DIS.Click
-        ' Leaves when this check returns True, before any selected bill is read.
-        If IsValid_OTL_or_TAKE_AWAY() Then Exit Sub
+        ' Leaves when no table or take-away order is selected, before any selected bill is read.
+        If Not IsValid_OTL_or_TAKE_AWAY() Then Exit Sub
         Dim ROW As DataRow = Nothing
         ' Only the exact strings "Dine In" and "Take Away" are handled; any other SALE_STATUS
         ' leaves ROW as Nothing, so the check below ends the handler.
@@ -23,7 +23,7 @@ Partial Public Class POS_SALE_RES
 
         If IsNothing(ROW) Then Exit Sub
 
-        Dim Total As Double = 0
+        Total = 0
         Dim PER As Double = 0
         Dim DISAMT As Double = 0
         Dim ACTION As String = "Discount"

@@ -23,25 +23,12 @@ Partial Public Class POS_SALE_RES
             'temporary save pos_bill_det
             DeleteTable("pos_bill", {"var_otlid", "=", OTL.OTL_SELECTED.Name})
             DS_BILL.Tables(0).Rows.Clear()
-            form.OTL.DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(
-                Sub(r)
-                    Dim nRow As DataRow = DS_BILL.Tables(0).NewRow
-                    With nRow
-            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("bit_active") = r.Item("bit_active")
-            .Item("var_cashier") = r.Item("var_cashier") : .Item("var_staff") = r.Item("var_staff") : .Item("var_authorize") = r.Item("var_authorize")
-            .Item("dou_amt_pax") = r.Item("dou_amt_pax") : .Item("dou_total_pax") = r.Item("dou_total_pax") : .Item("var_note") = r.Item("var_note")
-            .Item("dat_void") = r.Item("dat_void") : .Item("bit_void") = r.Item("bit_void")
-        .Item("bit_complimentary") = r.Item("bit_complimentary") : .Item("int_num_of_bill") = r.Item("int_num_of_bill")
-            .Item("var_closer") = r.Item("var_closer")
-                    End With
-                    DS_BILL.Tables(0).Rows.Add(nRow)
-                End Sub)
+            form.OTL.DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf DS_BILL.Tables(0).ImportRow)
 
             DS_BILL.Tables(0).AcceptChanges()
-            ' AcceptChanges marks every copied row Unchanged, and SetModified then marks it
-            ' Modified, so Update sends each row through the adapter's update command rather than
-            ' its insert command.
-            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+            ' AcceptChanges marks every copied row Unchanged, and SetAdded then marks it Added, so
+            ' Update inserts each row again after the delete above.
+            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
 
             ' The builder attaches itself to the adapter and supplies the commands Update needs;
@@ -51,28 +38,10 @@ Partial Public Class POS_SALE_RES
 
             DeleteTable("pos_bill_det", {"var_otlid", "=", OTL.OTL_SELECTED.Name})
             DS_BILL.Tables(1).Rows.Clear()
-            form.OTL.DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(
-                Sub(r)
-                    Dim nRow As DataRow = DS_BILL.Tables(1).NewRow
-                    With nRow
-            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("int_line") = r.Item("int_line")
-            .Item("int_line_main") = r.Item("int_line_main") : .Item("var_itecode") = r.Item("var_itecode") : .Item("var_itename") = r.Item("var_itename")
-            .Item("var_itegrpcode") = r.Item("var_itegrpcode") : .Item("var_itegrpname") = r.Item("var_itegrpname") : .Item("var_itecat") = r.Item("var_itecat") : .Item("int_qty") = r.Item("int_qty")
-            .Item("dou_price") = r.Item("dou_price") : .Item("dou_total") = r.Item("dou_total") : .Item("var_note") = r.Item("var_note") : .Item("var_void") = r.Item("var_void")
-            ' bit_print is forced to 1 on every rewritten line, whatever the dialog's row held.
-            .Item("dat_void") = r.Item("dat_void") : .Item("var_voidto") = r.Item("var_voidto") : .Item("bit_void") = r.Item("bit_void") : .Item("bit_print") = 1
-        .Item("int_qty_print") = r.Item("int_qty_print") : .Item("var_itemod") = r.Item("var_itemod") : .Item("dou_taxper") = r.Item("dou_taxper")
-        .Item("dou_taxdol") = r.Item("dou_taxdol") : .Item("dou_taxper1") = r.Item("dou_taxper1") : .Item("dou_taxdol1") = r.Item("dou_taxdol1")
-                .Item("dou_svcper") = r.Item("dou_svcper") : .Item("dou_svcdol") = r.Item("dou_svcdol") : .Item("dou_disper") = r.Item("dou_disper")
-                .Item("dou_disdol") = r.Item("dou_disdol") : .Item("dou_margin") = r.Item("dou_margin") : .Item("var_disrea") = r.Item("var_disrea")
-            .Item("int_qty_bef_void") = r.Item("int_qty_bef_void")
-                    End With
-                    DS_BILL.Tables(1).Rows.Add(nRow)
-
-                End Sub)
+            form.OTL.DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf DS_BILL.Tables(1).ImportRow)
 
             DS_BILL.Tables(1).AcceptChanges()
-            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
             Dim _Change2 As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
@@ -110,49 +79,20 @@ Partial Public Class POS_SALE_RES
 
             'temporary save pos_bill_det
             DS_BILL.Tables(0).Rows.Clear()
-            ' Only rows whose var_itecode is empty are written as bill headers.
-            form.OTL.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(p) p.Item("var_itecode") = "").ToList.ForEach(
-              Sub(r)
-                  Dim nRow As DataRow = DS_BILL.Tables(0).NewRow
-                  With nRow
-          .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("bit_active") = r.Item("bit_active")
-          .Item("var_cashier") = r.Item("var_cashier") : .Item("var_staff") = r.Item("var_staff") : .Item("var_authorize") = r.Item("var_authorize")
-          .Item("dou_amt_pax") = r.Item("dou_amt_pax") : .Item("dou_total_pax") = r.Item("dou_total_pax") : .Item("var_note") = r.Item("var_note")
-          .Item("dat_void") = r.Item("dat_void") : .Item("bit_void") = r.Item("bit_void")
-              .Item("bit_complimentary") = r.Item("bit_complimentary") : .Item("int_num_of_bill") = r.Item("int_num_of_bill")
-          .Item("var_closer") = r.Item("var_closer")
-                  End With
-                  DS_BILL.Tables(0).Rows.Add(nRow)
-              End Sub)
+            ' Only the transferred bill is written; the table's other bills stay as saved.
+            form.OTL.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = form.OTL.BILL_SELECTED).ToList.ForEach(AddressOf DS_BILL.Tables(0).ImportRow)
 
             DS_BILL.Tables(0).AcceptChanges()
-            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
             Dim _Change As New MySqlCommandBuilder(DA_BILL(0))
             DA_BILL(0).Update(DS_BILL.Tables(0))
 
             DS_BILL.Tables(1).Rows.Clear()
-            form.OTL.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
-                Sub(r)
-                    Dim nRow As DataRow = DS_BILL.Tables(1).NewRow
-                    With nRow
-            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("int_line") = r.Item("int_line")
-            .Item("int_line_main") = r.Item("int_line_main") : .Item("var_itecode") = r.Item("var_itecode") : .Item("var_itename") = r.Item("var_itename")
-            .Item("var_itegrpcode") = r.Item("var_itegrpcode") : .Item("var_itegrpname") = r.Item("var_itegrpname") : .Item("var_itecat") = r.Item("var_itecat") : .Item("int_qty") = r.Item("int_qty")
-            .Item("dou_price") = r.Item("dou_price") : .Item("dou_total") = r.Item("dou_total") : .Item("var_note") = r.Item("var_note") : .Item("var_void") = r.Item("var_void")
-            .Item("dat_void") = r.Item("dat_void") : .Item("var_voidto") = r.Item("var_voidto") : .Item("bit_void") = r.Item("bit_void") : .Item("bit_print") = 1
-        .Item("int_qty_print") = r.Item("int_qty_print") : .Item("var_itemod") = r.Item("var_itemod") : .Item("dou_taxper") = r.Item("dou_taxper")
-        .Item("dou_taxdol") = r.Item("dou_taxdol") : .Item("dou_taxper1") = r.Item("dou_taxper1") : .Item("dou_taxdol1") = r.Item("dou_taxdol1")
-                .Item("dou_svcper") = r.Item("dou_svcper") : .Item("dou_svcdol") = r.Item("dou_svcdol") : .Item("dou_disper") = r.Item("dou_disper")
-                .Item("dou_disdol") = r.Item("dou_disdol") : .Item("dou_margin") = r.Item("dou_margin") : .Item("var_disrea") = r.Item("var_disrea")
-            .Item("int_qty_bef_void") = r.Item("int_qty_bef_void")
-                    End With
-                    DS_BILL.Tables(1).Rows.Add(nRow)
-
-                End Sub)
+            form.OTL.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = form.OTL.BILL_SELECTED).ToList.ForEach(AddressOf DS_BILL.Tables(1).ImportRow)
 
             DS_BILL.Tables(1).AcceptChanges()
-            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
             Dim _Change2 As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
@@ -163,48 +103,19 @@ Partial Public Class POS_SALE_RES
 
             'temporary save pos_bill_det
             DS_BILL.Tables(0).Rows.Clear()
-            form.CTR_OTL1.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(p) p.Item("var_itecode") = "").ToList.ForEach(
-              Sub(r)
-                  Dim nRow As DataRow = DS_BILL.Tables(0).NewRow
-                  With nRow
-          .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("bit_active") = r.Item("bit_active")
-          .Item("var_cashier") = r.Item("var_cashier") : .Item("var_staff") = r.Item("var_staff") : .Item("var_authorize") = r.Item("var_authorize")
-          .Item("dou_amt_pax") = r.Item("dou_amt_pax") : .Item("dou_total_pax") = r.Item("dou_total_pax") : .Item("var_note") = r.Item("var_note")
-          .Item("dat_void") = r.Item("dat_void") : .Item("bit_void") = r.Item("bit_void")
-              .Item("bit_complimentary") = r.Item("bit_complimentary") : .Item("int_num_of_bill") = r.Item("int_num_of_bill")
-          .Item("var_closer") = r.Item("var_closer")
-                  End With
-                  DS_BILL.Tables(0).Rows.Add(nRow)
-              End Sub)
+            form.CTR_OTL1.OTL_SELECTED.DS.Tables(0).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = form.CTR_OTL1.OTL_SELECTED.BILL_SELECTED).ToList.ForEach(AddressOf DS_BILL.Tables(0).ImportRow)
 
             DS_BILL.Tables(0).AcceptChanges()
-            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+            DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
             Dim _Change1 As New MySqlCommandBuilder(DA_BILL(0))
             DA_BILL(0).Update(DS_BILL.Tables(0))
 
             DS_BILL.Tables(1).Rows.Clear()
-            form.CTR_OTL1.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
-                Sub(r)
-                    Dim nRow As DataRow = DS_BILL.Tables(1).NewRow
-                    With nRow
-            .Item("var_otlid") = r.Item("var_otlid") : .Item("int_billid") = r.Item("int_billid") : .Item("int_line") = r.Item("int_line")
-            .Item("int_line_main") = r.Item("int_line_main") : .Item("var_itecode") = r.Item("var_itecode") : .Item("var_itename") = r.Item("var_itename")
-            .Item("var_itegrpcode") = r.Item("var_itegrpcode") : .Item("var_itegrpname") = r.Item("var_itegrpname") : .Item("var_itecat") = r.Item("var_itecat") : .Item("int_qty") = r.Item("int_qty")
-            .Item("dou_price") = r.Item("dou_price") : .Item("dou_total") = r.Item("dou_total") : .Item("var_note") = r.Item("var_note") : .Item("var_void") = r.Item("var_void")
-            .Item("dat_void") = r.Item("dat_void") : .Item("var_voidto") = r.Item("var_voidto") : .Item("bit_void") = r.Item("bit_void") : .Item("bit_print") = 1
-        .Item("int_qty_print") = r.Item("int_qty_print") : .Item("var_itemod") = r.Item("var_itemod") : .Item("dou_taxper") = r.Item("dou_taxper")
-        .Item("dou_taxdol") = r.Item("dou_taxdol") : .Item("dou_taxper1") = r.Item("dou_taxper1") : .Item("dou_taxdol1") = r.Item("dou_taxdol1")
-                .Item("dou_svcper") = r.Item("dou_svcper") : .Item("dou_svcdol") = r.Item("dou_svcdol") : .Item("dou_disper") = r.Item("dou_disper")
-                .Item("dou_disdol") = r.Item("dou_disdol") : .Item("dou_margin") = r.Item("dou_margin") : .Item("var_disrea") = r.Item("var_disrea")
-            .Item("int_qty_bef_void") = r.Item("int_qty_bef_void")
-                    End With
-                    DS_BILL.Tables(1).Rows.Add(nRow)
-
-                End Sub)
+            form.CTR_OTL1.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = form.CTR_OTL1.OTL_SELECTED.BILL_SELECTED).ToList.ForEach(AddressOf DS_BILL.Tables(1).ImportRow)
 
             DS_BILL.Tables(1).AcceptChanges()
-            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+            DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
             Dim _Change3 As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
@@ -413,7 +324,7 @@ Partial Public Class POS_SALE_RES
         End If
 
         DS_BILL.Tables(1).AcceptChanges()
-        DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+        DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
         Dim _Change As New MySqlCommandBuilder(DA_BILL(1))
         DA_BILL(1).Update(DS_BILL.Tables(1))

@@ -4,7 +4,7 @@ Imports CrystalDecisions.Shared
 Imports MySql.Data.MySqlClient
 Imports CustomClass
 
-Public Class CashAdvanceRequestForm
+Public Class RPT_CB_CAR
 #Region "System Constructor "
     Sub New()
 
@@ -15,7 +15,7 @@ Public Class CashAdvanceRequestForm
         MyIcon(Me)
         BTN_GRID = SignatureGrid.att_Button
         Param = New List(Of Object)
-        Da = MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
+        Da = CustomModule.MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
     End Sub
 #End Region
     Dim DTS As DataSet

@@ -286,9 +286,9 @@ Partial Public Class CrystalView
     ''' </summary>
     Sub DoubleClick_GL(ByVal P1 As String, ByVal P2 As String)
         Dim ck As Form = CustomClass.GetChild("GL_JE", "GL_JE")
-        Dim child As CustomClass.GeneralLedgerJournalEntry = Nothing
+        Dim child As CustomClass.GL_JE = Nothing
         If IsNothing(ck) Then
-            child = New CustomClass.GeneralLedgerJournalEntry
+            child = New CustomClass.GL_JE
         Else
             child = ck
         End If

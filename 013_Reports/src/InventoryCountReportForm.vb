@@ -5,7 +5,7 @@ Imports CustomClass.CustomModule
 Imports CustomClass
 #End Region
 
-Public Class InventoryCountReportForm
+Public Class RPT_IA_LIS
     Public Sub New()
         MyBase.New()
 

@@ -1,6 +1,6 @@
 Imports CustomClass
 
-Public Class InventoryTransferForm
+Public Class RPT_TF
     Dim DTS As DataSet
     Dim Da() As MySql.Data.MySqlClient.MySqlDataAdapter
     Dim Ds As DataSet

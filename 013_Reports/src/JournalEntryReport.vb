@@ -4,7 +4,7 @@ Imports CustomClass
 ''' Print-settings window for journal entry vouchers. Settings are saved per module as a named
 ''' template, with the template's signature lines in dorvolio_sys_sign.
 ''' </summary>
-Public Class JournalEntryReport
+Public Class RPT_JE
     Property Param As List(Of Object)
     Property UserID As String
     Property RoleID As String

@@ -1,6 +1,6 @@
 Imports CustomClass
 
-Public Class PaymentSchedulePrintForm
+Public Class RPT_PY_SD
 
 #Region "Property"
     ''' <summary>

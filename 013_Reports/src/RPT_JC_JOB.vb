@@ -16,7 +16,7 @@ Partial Public Class RPT_JC_JOB
         Param = New List(Of Object)
         ' Every signature write goes through this one adapter, keyed on var_id, int_line and
         ' int_sortor.
-        Da = MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
+        Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
     End Sub
     Public Sub MyVisible()
         ' Only indexes 0 and 2 ("Logo + Company Name + Address" and "Letter Head") offer a logo

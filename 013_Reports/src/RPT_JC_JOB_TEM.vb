@@ -25,7 +25,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
         Me.Param = New List(Of Object)
         ' The where clause keys one signature row by var_id, int_line and int_sortor.
         ' DGV_CellValueChanged and MyResetSignature use the same key.
-        Da = MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
+        Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
     End Sub
 
     Sub MyVisible()

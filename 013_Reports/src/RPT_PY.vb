@@ -13,7 +13,7 @@ Public Class RPT_PY
         Param = New List(Of Object)
 
         ' These three columns form the key the adapter uses to match dorvolio_sys_sign rows.
-        Da = MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
+        Da = CustomModule.MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
     End Sub
     Sub MyVisible()
         ' Only header styles 0 and 2 can carry a logo.

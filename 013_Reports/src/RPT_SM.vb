@@ -21,7 +21,7 @@ Public Class RPT_SM
         BTN_GRID = DGV.att_Button
         Param = New List(Of Object)
 
-        Da = MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI",
+        Da = CustomModule.MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI",
                          {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"},
                          Ds)
 

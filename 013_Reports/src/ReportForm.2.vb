@@ -6,7 +6,7 @@ Imports CustomClass.CustomModule
 Imports CustomClass.MyFileManagment
 
 
-Partial Public Class ReportForm
+Partial Public Class RPT_CTRL
     Inherits Form
 
     ''' <summary>

@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 Imports CrystalDecisions.CrystalReports.Engine
 Imports MySql.Data.MySqlClient
 Imports CrystalDecisions.Shared
-Partial Public Class ReportForm
+Partial Public Class RPT_CTRL
     Inherits System.Windows.Forms.Form
 
     '1 For Interger And Double

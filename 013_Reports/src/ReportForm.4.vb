@@ -2,7 +2,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CustomClass
 Imports CustomClass.CustomModule
 Imports CrystalDecisions.Shared
-Partial Public Class ReportForm
+Partial Public Class RPT_CTRL
     Inherits Form
 
     Private Sub PrintBarcode_F2(GType As String, PrinterName As String, Optional ByRef IsShowPrice As Boolean = False)

@@ -4,7 +4,7 @@ Imports System.Collections.Generic
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 
-Partial Public Class ReportForm
+Partial Public Class RPT_CTRL
     Inherits System.Windows.Forms.Form
 
 #Region " Methods "

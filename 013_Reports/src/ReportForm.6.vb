@@ -6,7 +6,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports CustomClass
 Imports CustomClass.CustomModule
-Partial Public Class ReportForm
+Partial Public Class RPT_CTRL
     Inherits Form
 
     ''' <summary>

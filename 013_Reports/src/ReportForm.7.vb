@@ -1,7 +1,7 @@
 Imports CustomClass
 Imports CustomClass.Controls
 
-Partial Public Class ReportForm
+Partial Public Class RPT_CTRL
     Inherits System.Windows.Forms.Form
 
     Dim MyTextBox As TextBox

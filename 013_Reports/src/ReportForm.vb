@@ -3,7 +3,7 @@ Imports CrystalDecisions.Windows.Forms
 Imports System.IO
 Imports CustomClass
 Imports CustomClass.CustomModule
-Partial Public Class ReportForm
+Partial Public Class RPT_CTRL
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents T_TREE As System.Windows.Forms.TreeView

@@ -1,0 +1,73 @@
+''' <summary>
+''' The journal entry window GL_JE and the Post Transaction window POST, against the test company
+''' database as the user ADMIN (role 1).
+''' </summary>
+Public Class JournalTests
+    Public Sub New()
+        TestDb.Connect()
+    End Sub
+
+    ''' <summary>
+    ''' Accounts TJE1 and TJE2 exist, and role 1 may add, edit and post journals, while Action runs;
+    ''' its journals go afterwards.
+    ''' </summary>
+    Private Sub WithJournals(Action As Action)
+        CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "IN", New String() {"TJE1", "TJE2"}})
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TJE1", "var_name", "TJE1")
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TJE2", "var_name", "TJE2")
+        CustomModule.DeleteTable("dorvolio_user_per_frm", {"int_id", "=", 1, "AND", "var_modid", "=", "GL_JE"})
+        CustomModule.InsertTable("dorvolio_user_per_frm", "int_id", 1, "var_modid", "GL_JE", "tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_post", 1)
+        Try
+            Action()
+        Finally
+            CustomModule.DeleteTable("dorvolio_user_per_frm", {"int_id", "=", 1, "AND", "var_modid", "=", "GL_JE"})
+            Dim Jids As Object() = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_desc", "=", "JournalTests"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+            CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "IN", Jids})
+            CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "IN", Jids})
+            CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "IN", New String() {"TJE1", "TJE2"}})
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Journal_Is_Saved_Only_When_Debits_Equal_Credits()
+        WithJournals(Sub()
+                         Using F As New GL_JE
+                             F.Show()
+                             F.M_NEW.PerformClick()
+                             F.T_DESC.Text = "JournalTests"
+                             F.DGV.Rows.Add("TJE1", "", "", 100, 0, "")
+                             F.DGV.Rows.Add("TJE2", "", "", 0, 90, "")
+                             TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                             Assert.Equal("***NEW***", F.T_ID.Text)
+                             Assert.Equal(0, CustomModule.GetTable("dorvolio_gl_je", "var_id", Nothing, {"var_desc", "=", "JournalTests"}, Nothing, Nothing).Rows.Count)
+                             F.DGV.Rows(1).Cells("Credit").Value = 100
+                             TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                             Assert.Equal("Open", F.L_STATUS.Text)
+                             Dim Dt As DataTable = CustomModule.GetTable("dorvolio_gl_je T1 INNER JOIN dorvolio_gl_je_det T2 ON T1.int_jid = T2.int_jid", "T2.var_accid, T2.dou_debit, T2.dou_credit", "T2.int_line", {"T1.var_id", "=", F.T_ID.Text}, Nothing, Nothing)
+                             Assert.Equal({"TJE1|100|0", "TJE2|0|100"}, Dt.Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
+                         End Using
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Post_Posts_Only_The_Ticked_Documents()
+        WithJournals(Sub()
+                         For Each Id As String In {"TJE-A", "TJE-B"}
+                             CustomModule.InsertTable("dorvolio_gl_je", "var_id", Id, "dat_date", Now, "var_desc", "JournalTests")
+                             Dim Jid As Object = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", Id}, Nothing, Nothing).Rows(0)(0)
+                             CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 1, "var_accid", "TJE1", "dou_debit", 5)
+                             CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 2, "var_accid", "TJE2", "dou_credit", 5)
+                         Next
+                         Using P As New CustomClass.POST
+                             P.Show()
+                             P.C_MOD.SelectedItem = "GL-JE"
+                             P.B_SHOW.PerformClick()
+                             P.DGV.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("Entry No").Value) = "TJE-A").Cells("Post").Value = True
+                             Assert.Equal(1, P.PostChosen())
+                         End Using
+                         Dim Dt As DataTable = CustomModule.GetTable("dorvolio_gl_je", "var_id, var_status", "var_id", {"var_id", "IN", New String() {"TJE-A", "TJE-B"}}, Nothing, Nothing)
+                         Assert.Equal({"TJE-A|Posted", "TJE-B|Open"}, Dt.Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
+                     End Sub)
+    End Sub
+
+End Class

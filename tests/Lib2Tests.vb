@@ -1,0 +1,93 @@
+Imports System.Reflection
+
+''' <summary>
+''' Accounts receivable: auto pay spreading a receipt, the quotation totals, and the receipt of
+''' one invoice.
+''' </summary>
+Public Class Lib2Tests
+
+    Private Const Any As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ''' <summary>A control or field of a form, whatever its access.</summary>
+    Private Shared Function Member(O As Object, Name As String) As Object
+        Dim P As PropertyInfo = O.GetType.GetProperty(Name, Any)
+        Return If(P IsNot Nothing, P.GetValue(O), O.GetType.GetField(Name, Any).GetValue(O))
+    End Function
+
+    Private Shared Sub SetField(O As Object, Name As String, Value As Object)
+        O.GetType.GetField(Name, Any).SetValue(O, Value)
+    End Sub
+
+    <Fact>
+    Public Sub AutoPay_Spreads_An_Amount_Over_Open_Documents_Oldest_First()
+        Dim Balance() As Double = {100}
+        Dim Share() As Double = Lib2.AUTOPAY.Spread(Balance, {40.0, 80.0, 30.0}, {#3/1/2024#, #1/1/2024#, #2/1/2024#}, 2)
+        Assert.Equal({0.0, 80.0, 20.0}, Share)
+        Assert.Equal(0.0, Balance(0))
+    End Sub
+
+    ''' <summary>A quotation of "General Item Sale" lines (amount, discount, and the tags of the VAT and ST columns).</summary>
+    Private Shared Function Quotation(ParamArray Lines()() As Object) As Lib2.AR_QUO
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        TestDb.Connect()
+        Dim Q As Lib2.AR_QUO = Nothing
+        TestDb.CloseMessages(Sub() Q = New Lib2.AR_QUO)
+        Dim Type As ComboBox = Member(Q, "C_TYPE")
+        Type.Items.Add("General Item Sale") : Type.Text = "General Item Sale"
+        SetField(Q, "P_DEC_AMT_FOR", 2) : SetField(Q, "P_DEC_AMT_FUN", 2)
+        SetField(Q, "Tax_Bf_Disc", False)
+        For Each Name As String In {"Item Id", "Item Name", "C2", "C3", "C4", "C5", "Qty", "Price", "Amount", "Disc %", "Disc", "Net", "C12", "VAT", "WHT", "VAT1"}
+            Q.DGV.Columns.Add(Name, Name)
+        Next
+        For Each L As Object() In Lines
+            Dim R As DataGridViewRow = Q.DGV.Rows(Q.DGV.Rows.Add())
+            R.Cells("Item Id").Value = L(0) : R.Cells("Amount").Value = L(1) : R.Cells("Disc").Value = L(2)
+            R.Cells("VAT").Tag = L(3) : R.Cells("VAT1").Tag = L(4)
+        Next
+        Return Q
+    End Function
+
+    <Fact>
+    Public Sub Quotation_Totals_Take_ST_On_The_Net_And_VAT_On_The_Net_Plus_ST()
+        Using Q As Lib2.AR_QUO = Quotation({"A", 1000.0, 100.0, "1", "1"}, {"B", 500.0, 0.0, "1", Nothing})
+            Dim Hide() As TextBox = Member(Q, "TXT_HIDE")
+            Hide(1).Text = "7" : Hide(2).Text = "2"
+            Q.Calculate_Tax()
+            ' ST 2% of 900 = 18; VAT 7% of (900 + 500 + 18) = 99.26; 1,500 - 100 + 99.26 + 18.
+            Assert.Equal("18.00", CType(Member(Q, "T_WHT"), CustomTextBox).T_1.Text)
+            Assert.Equal("99.26", CType(Member(Q, "T_VAT"), CustomTextBox).T_1.Text)
+            Assert.Equal("1,517.26", CType(Member(Q, "T_TOTAL"), CustomTextBox).T_1.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Quotation_Discount_Is_Spread_Over_The_Lines_With_The_Last_Taking_The_Rest()
+        Using Q As Lib2.AR_QUO = Quotation({"A", 333.33, 0.0, Nothing, Nothing}, {"B", 333.33, 0.0, Nothing, Nothing}, {"C", 333.34, 0.0, Nothing, Nothing})
+            Dim NoDisc As New DataTable
+            NoDisc.PrimaryKey = {NoDisc.Columns.Add("var_id")}
+            Q.Calculate_Detail_Again_Disc("General Item Sale", 10, 100, NoDisc)
+            Assert.Equal({33.33, 33.33, 33.34}, Q.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) CDbl(R.Cells("Disc").Value)).ToArray)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Invoice_Receipt_Takes_What_Other_Receipts_And_The_Discount_Leave_Open()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        TestDb.Connect()
+        CustomModule.InsertTable("dorvolio_ar_py", {"var_id", "T-RC1", "var_status", "Open"})
+        CustomModule.InsertTable("dorvolio_ar_py_det", {"var_id", "T-RC1", "int_line", 1, "var_docid", "T-IN1", "dou_amt", 250, "dou_disc", 50})
+        Try
+            Using F As New Lib2.AR_IN_PY
+                F.Param.AddRange({"T-IN1", 1000.0, "C1", "USD", 1.0, 2, 2, 6})
+                CType(Member(F, "T_DISC"), CustomTextBox).T_1.Text = "20"
+                CType(Member(F, "C_PAID"), CheckBox).Checked = True
+                ' 1,000 less the 300 another receipt took, less this receipt's discount of 20.
+                Assert.Equal("680.00", CType(Member(F, "T_CASH"), CustomTextBox).T_1.Text)
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_py_det", "var_id", "=", "T-RC1")
+            CustomModule.DeleteTable("dorvolio_ar_py", "var_id", "=", "T-RC1")
+        End Try
+    End Sub
+
+End Class
