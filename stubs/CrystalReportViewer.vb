@@ -1,7 +1,8 @@
 ' Stand-in for SAP Crystal Reports' Windows Forms viewer (CrystalDecisions.Windows.Forms,
 ' CrystalReportViewer), which 013_Reports' CrystalView puts on its form. It is a real control:
-' it shows the rows of its ReportSource (a ReportDocument) in a read-only grid, one tab per
-' result table, and a double-click on a row raises DoubleClickPage with that row's fields.
+' it shows its ReportSource (a ReportDocument): the report's title and its rows in read-only
+' grids, one tab per result table; a double-click on a row raises DoubleClickPage with that row's
+' fields.
 
 Imports CrystalDecisions.CrystalReports.Engine
 
@@ -38,6 +39,8 @@ Namespace CrystalDecisions.Windows.Forms
         Inherits UserControl
 
         Private ReadOnly Pages As New TabControl With {.Dock = DockStyle.Fill}
+        Private ReadOnly Title As New Label With {.Dock = DockStyle.Top, .Height = 32, .TextAlign = ContentAlignment.MiddleLeft,
+            .Font = New Font(SystemFonts.DefaultFont.FontFamily, 12, FontStyle.Bold)}
         Private _ReportSource As Object
 
         Public Property ToolPanelView As ToolPanelViewType
@@ -45,6 +48,7 @@ Namespace CrystalDecisions.Windows.Forms
 
         Public Sub New()
             Controls.Add(Pages)
+            Controls.Add(Title)
         End Sub
 
         ''' <summary>The report shown; setting it shows its rows again.</summary>
@@ -58,23 +62,28 @@ Namespace CrystalDecisions.Windows.Forms
             End Set
         End Property
 
-        ''' <summary>The cursor waits while the rows are laid out, so CursorChanged tells when they are shown.</summary>
+        ''' <summary>
+        ''' The cursor waits while the report reads its rows and returns once the window has shown
+        ''' them (after the messages already queued), so CursorChanged tells when it is done. A
+        ''' report that cannot read its rows throws to the one who set ReportSource.
+        ''' </summary>
         Private Sub ShowReport()
             Cursor = Cursors.WaitCursor
             Try
                 Pages.TabPages.Clear()
                 Dim doc As ReportDocument = TryCast(_ReportSource, ReportDocument)
-                If doc Is Nothing OrElse doc.Data Is Nothing Then Return
-                For Each table As DataTable In doc.Data.Tables
+                Title.Text = If(doc Is Nothing, "", doc.Title)
+                If doc Is Nothing Then Return
+                For Each table As DataTable In doc.GetData().Tables
                     Dim grid As New DataGridView With {.Dock = DockStyle.Fill, .DataSource = table, .ReadOnly = True,
                         .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersVisible = False}
                     AddHandler grid.CellDoubleClick, AddressOf Grid_CellDoubleClick
-                    Dim page As New TabPage(If(table.TableName = "", IO.Path.GetFileNameWithoutExtension(doc.FileName), table.TableName))
+                    Dim page As New TabPage(If(Pages.TabCount = 0, doc.Title, doc.Title & " (" & Pages.TabCount + 1 & ")"))
                     page.Controls.Add(grid)
                     Pages.TabPages.Add(page)
                 Next
             Finally
-                Cursor = Cursors.Default
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() Cursor = Cursors.Default)) Else Cursor = Cursors.Default
             End Try
         End Sub
 

@@ -1,42 +1,60 @@
 ' Stand-in for SAP Crystal Reports for Visual Studio, the report engine's libraries
 ' (CrystalDecisions.CrystalReports.Engine, CrystalDecisions.Shared, CrystalDecisions.ReportSource).
 ' No registry serves them. It carries what the typed report classes and their cache components
-' (003_DORVOLIO) and the viewer window (013_Reports CrystalView) use. It reads no .rpt layout:
-' a report is the file it was loaded from and the rows handed to it by SetDataSource, which the
-' viewer (CrystalReportViewer.vb) shows.
+' (003_DORVOLIO) and the viewer window (013_Reports CrystalView) use. A report file here is plain
+' text: its title on the first line, then its query (SQL with @name parameters, e.g. a CALL of the
+' report's procedure). The report's rows are what that query returns for the parameter values set,
+' one table per result set, which the viewer (CrystalReportViewer.vb) shows.
 
 Namespace CrystalDecisions.CrystalReports.Engine
 
-    ''' <summary>A report: the file it was loaded from and the rows it shows.</summary>
+    ''' <summary>A report: the file it was loaded from, its query and the parameter values set.</summary>
     Public Class ReportDocument
         Inherits System.ComponentModel.Component
 
         Public ReadOnly Property ReportDefinition As New ReportDefinition
         Public ReadOnly Property DataDefinition As New DataDefinition
         Public ReadOnly Property FileName As String = ""
-        Friend ReadOnly Property Data As DataSet
+        ''' <summary>The report's title, the first line of its file.</summary>
+        Public ReadOnly Property Title As String = ""
+        ''' <summary>
+        ''' The database the query reads. The real engine keeps the connection in the report file;
+        ''' the stand-in's files hold none, so the program gives it (stand-in only).
+        ''' </summary>
+        Public Property ConnectionString As String = ""
+        Private Query As String = ""
+        Private ReadOnly Values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
         ''' <summary>Opens the report file; a missing file fails as the viewer's callers expect.</summary>
         Public Overridable Sub Load(ByVal fileName As String)
-            If Not IO.File.Exists(fileName) Then Throw New IO.FileNotFoundException("Report file not found.", fileName)
+            Dim Lines As String() = IO.File.ReadAllLines(fileName)
             _FileName = fileName
+            _Title = If(Lines.Length > 0, Lines(0).Trim, "")
+            Query = String.Join(vbLf, Lines.Skip(1))
+            Values.Clear()
         End Sub
 
-        ''' <summary>The rows the report shows: a DataSet, or a DataTable taken as a set of one.</summary>
-        Public Sub SetDataSource(ByVal source As Object)
-            If TypeOf source Is DataSet Then
-                _Data = DirectCast(source, DataSet)
-            ElseIf TypeOf source Is DataTable Then
-                Dim table As DataTable = DirectCast(source, DataTable)
-                _Data = New DataSet
-                _Data.Tables.Add(If(table.DataSet Is Nothing, table, table.Copy()))
-            Else
-                Throw New ArgumentException("A report's data source is a DataSet or a DataTable.", NameOf(source))
-            End If
+        ''' <summary>The value of the query's parameter @name.</summary>
+        Public Sub SetParameterValue(ByVal name As String, ByVal value As Object)
+            Values(name) = value
         End Sub
+
+        ''' <summary>Runs the query with the values set: one table per result set.</summary>
+        Friend Function GetData() As DataSet
+            Dim Data As New DataSet
+            Using Con As New MySql.Data.MySqlClient.MySqlConnection(ConnectionString),
+                  Cmd As New MySql.Data.MySqlClient.MySqlCommand(Query, Con)
+                For Each V As KeyValuePair(Of String, Object) In Values
+                    Cmd.Parameters.AddWithValue("@" & V.Key, If(V.Value, DBNull.Value))
+                Next
+                Call New MySql.Data.MySqlClient.MySqlDataAdapter(Cmd).Fill(Data)
+            End Using
+            Return Data
+        End Function
 
         Public Overridable Sub Close()
-            _Data = Nothing
+            Values.Clear()
+            Query = ""
             _FileName = ""
         End Sub
 

@@ -162,7 +162,6 @@ Partial Class LOGIN
         'B_CANCEL
         '
         Me.B_CANCEL.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.B_CANCEL.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.B_CANCEL.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.B_CANCEL.Location = New System.Drawing.Point(343, 138)
         Me.B_CANCEL.Name = "B_CANCEL"

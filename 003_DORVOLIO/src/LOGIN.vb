@@ -85,13 +85,14 @@ Public Class LOGIN
         Custom_Database = C_COM.SelectedValue
         If Not CheckUser(T_USER.Text.Trim, T_PWD.Text.Trim) Then Exit Sub
 
-        ' The session: edition, VAT, lot numbers and percent decimals, as FL_SET saves them.
+        ' The session: edition, percent decimals of the home currency, and VAT and lot numbers as
+        ' FL_SET saves them.
         Custom_Client = NullOK(Setting.@Client)
-        Dim DT As DataTable = GetTable("dorvolio_sys_config", "var_desc", Nothing, {"var_id", "=", "DEFAULT_VAT", "AND", "var_name", "=", "TRUE"}, Nothing, Nothing)
+        Dim DT As DataTable = GetTable("dorvolio_mt_cur T1 INNER JOIN dorvolio_sys_decimal T2 ON T1.var_id = T2.var_id", "T2.int_per", Nothing, {"T1.tin_default", "=", 1}, Nothing, Nothing)
+        If DT.Rows.Count > 0 Then P_DEC_PER_SYS = ToInt(DT.Rows(0)(0))
+        DT = GetTable("dorvolio_sys_config", "var_desc", Nothing, {"var_id", "=", "DEFAULT_VAT", "AND", "var_name", "=", "TRUE"}, Nothing, Nothing)
         System_DefaultVAT = If(DT.Rows.Count > 0, ToDouble(DT.Rows(0)(0), P_DEC_PER_SYS), 0)
         System_EnableLotNumber = GetTable("dorvolio_sys_config", "var_id", Nothing, {"var_id", "=", "LOT_NUMBER", "AND", "var_name", "=", "TRUE"}, Nothing, Nothing).Rows.Count > 0
-        DT = GetTable("dorvolio_mt_cur T1 INNER JOIN dorvolio_sys_decimal T2 ON T1.var_id = T2.var_id", "T2.int_per", Nothing, {"T1.tin_default", "=", 1}, Nothing, Nothing)
-        If DT.Rows.Count > 0 Then P_DEC_PER_SYS = ToInt(DT.Rows(0)(0))
 
         F = New MT.MAIN
         F.Show()
@@ -102,6 +103,10 @@ Public Class LOGIN
             Dim Remind As New Reminder.MYREMINDER With {.MdiParent = F}
             Remind.Show()
         End If
+        Close()
+    End Sub
+
+    Sub B_CANCEL_Click(sender As Object, e As EventArgs) Handles B_CANCEL.Click
         Close()
     End Sub
 

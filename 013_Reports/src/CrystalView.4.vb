@@ -16,20 +16,17 @@ Partial Public Class CrystalView
     End Property
 
     ''' <summary>
-    ''' Loads the report file at Path, fills it with the rows of its data procedure
-    ''' DORVOLIO_PRO_REP_RPT_&lt;file name&gt; called with Names(i) = Values(i), and shows it in Viewer.
-    ''' A missing file or procedure throws, which the caller shows as ERR_CrystalView.
+    ''' Loads the report file at Path, gives it the company database and the values Names(i) =
+    ''' Values(i), and shows it in Viewer, which reads its rows. A missing file or a query that fails
+    ''' throws, which the caller shows as ERR_CrystalView.
     ''' </summary>
     Private Sub AddParameter(ByVal Viewer As CrystalReportViewer, ByVal Doc As ReportDocument, ByVal Path As String, ByVal Values As ArrayList, ByVal Names As String())
         Doc.Load(Path.Replace("\"c, IO.Path.DirectorySeparatorChar))
         RepNames = Names
-        Dim Args As New List(Of Object)
+        Doc.ConnectionString = CompanyConString()
         For i As Integer = 0 To Names.Length - 1
-            Args.Add(Names(i))
-            Args.Add(If(i < Values.Count, Values(i), Nothing))
+            Doc.SetParameterValue(Names(i), If(i < Values.Count, Values(i), Nothing))
         Next
-        Dim Base As String = Path.Split("\"c, "/"c).Last
-        Doc.SetDataSource(GetProcedure("DORVOLIO_PRO_REP_RPT_" & IO.Path.GetFileNameWithoutExtension(Base), Args.ToArray))
         Viewer.ReportSource = Doc
     End Sub
 
