@@ -194,7 +194,7 @@ Partial Public Module CustomModule
         DS_LANG = New DataSet
         For Kind As Integer = 0 To 1
             DS_LANG.Tables.Add(GetTable("dorvolio_sys_lang", "var_keyword AS Keyword, COALESCE(var_text, '') AS var_id", Nothing,
-                                        {"var_lang", "=", Lang, "AND", "var_form", "=", Frm.Name, "AND", "int_type", "=", Kind}, Nothing, Nothing).Copy)
+                                        {"var_lang", "=", Lang, "AND", "var_form", "=", Frm.Name, "AND", "int_type", "=", Kind}, Nothing, Nothing).Copy) : DS_LANG.Tables(Kind).TableName = "T" & Kind
         Next
         Dim Caption = Function(Kind As Integer, Key As String) DS_LANG.Tables(Kind).Rows.Cast(Of DataRow).Where(Function(R) NullOK(R("Keyword")) = Key AndAlso NullOK(R("var_id")) <> "").Select(Function(R) NullOK(R("var_id"))).FirstOrDefault
         If Caption(0, Frm.Name) IsNot Nothing Then Frm.Text = Caption(0, Frm.Name)

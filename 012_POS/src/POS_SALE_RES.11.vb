@@ -124,11 +124,17 @@ Partial Public Class POS_SALE_RES
         If e.RowIndex >= 0 AndAlso e.RowIndex < DGV.Rows.Count Then LOAD_ITE_ADD_ON(NullOK(DGV.Rows(e.RowIndex).Cells("var_itemid").Value))
     End Sub
 
-    ''' <summary>Decimal places of the POS currency (the default currency when none is set).</summary>
+    ''' <summary>
+    ''' Decimal places and symbol of the POS currency; with none set, the POS sells in the home
+    ''' currency at the first active price code.
+    ''' </summary>
     Private Sub LOAD_DECIMAL_PLACE()
         Dim WHERE As Object() = If(NullOK(POS_DEF_CUR) = "", New Object() {"T2.tin_default", "=", 1}, New Object() {"T1.var_id", "=", POS_DEF_CUR})
-        Dim DT As DataTable = GetTable("dorvolio_sys_decimal T1 INNER JOIN dorvolio_mt_cur T2 ON T1.var_id = T2.var_id", "T1.int_amt,T1.int_per,T1.int_price,T1.int_qty", Nothing, WHERE, Nothing, Nothing)
+        Dim DT As DataTable = GetTable("dorvolio_sys_decimal T1 INNER JOIN dorvolio_mt_cur T2 ON T1.var_id = T2.var_id", "T1.int_amt,T1.int_per,T1.int_price,T1.int_qty,T1.var_id,COALESCE(T2.var_symbol,'') AS var_symbol", Nothing, WHERE, Nothing, Nothing)
+        If NullOK(POS_DEF_PRICECODE) = "" Then POS_DEF_PRICECODE = NullOK(GetTable("dorvolio_mt_pri_cod", "MIN(var_id)", Nothing, {"tin_inactive", "=", 0}, Nothing, Nothing)(0)(0))
         If DT.Rows.Count = 0 Then Exit Sub
+        POS_DEF_CUR = DT(0)("var_id")
+        If DT(0)("var_symbol") <> "" Then POS_CUR_SYM = DT(0)("var_symbol")
         POS_DEC_AMT = ToInteger(DT(0)("int_amt"))
         POS_DEC_PER = ToInteger(DT(0)("int_per"))
         POS_DEC_PRICE = ToInteger(DT(0)("int_price"))
@@ -174,8 +180,16 @@ Partial Public Class POS_SALE_RES
         Return If(SALE_STATUS = "Dine In", L_OTL.Text & " : " & O.Text, "Take Away No. " & O.Name) & "   Bill " & O.BILL_SELECTED
     End Function
 
-    ''' <summary>Prints Lines on the default (receipt) printer; an empty list prints an empty job.</summary>
+    ''' <summary>
+    ''' Prints Lines on the default (receipt) printer; an empty list prints an empty job. Where no
+    ''' printer is installed, the job is added to the file Printer\Receipt.txt beside the program.
+    ''' </summary>
     Private Sub PRINT_TEXT(ByVal Lines As List(Of String))
+        If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
+            IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Printer"))
+            IO.File.AppendAllLines(IO.Path.Combine(Application.StartupPath, "Printer", "Receipt.txt"), Lines.Concat({New String("="c, 40)}))
+            Exit Sub
+        End If
         Dim I As Integer = 0
         Using P As New Printing.PrintDocument
             AddHandler P.PrintPage, Sub(s As Object, e As Printing.PrintPageEventArgs)

@@ -111,11 +111,10 @@ Partial Public Class POS_SALE_RES
         DGV.RowsDefaultCellStyle.SelectionBackColor = POS_COLOR4
         DGV.RowsDefaultCellStyle.SelectionForeColor = POS_COLOR2
 
-        ' FromFile throws if an image is absent under the startup folder, and the file stays
-        ' locked while the bitmap is alive.
-        BM_MIN = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\" & "MINUS.PNG")
-        BM_PLUS = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\" & "PLUS.PNG")
-        BM_DEL = Bitmap.FromFile(Application.StartupPath & "\File\IMG\SYS_MENU\" & "DELETE.PNG")
+        ' An image absent under the startup folder gives a blank 1x1 bitmap (SafeImageFromFile).
+        BM_MIN = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\" & "MINUS.PNG")
+        BM_PLUS = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\" & "PLUS.PNG")
+        BM_DEL = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\" & "DELETE.PNG")
         With DGV
             .Columns.Add("int_line", "")
             .Columns.Add("int_line_main", "")

@@ -10,6 +10,8 @@ Partial Public Class POS_SALE_RES
     Private Sub L_DIS_Click(sender As System.Object, e As EventArgs) Handles B_VAT.Click, B_SVC.Click, B_ST.Click, B_DIS.Click
         ' Leaves when no table or take-away order is selected, before any selected bill is read.
         If Not IsValid_OTL_or_TAKE_AWAY() Then Exit Sub
+        ' The bill as saved: its lines carry the flags (int_dis, int_st, int_tax, int_svc) of the charges they take.
+        CUR_ORDER().DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", CUR_ORDER().Name)
         Dim ROW As DataRow = Nothing
         ' Only the exact strings "Dine In" and "Take Away" are handled; any other SALE_STATUS
         ' leaves ROW as Nothing, so the check below ends the handler.
