@@ -2834,3 +2834,5666 @@ INSERT IGNORE INTO `dorvolio_sys_in_used` (`var_modid`, `var_table`, `var_column
   ('MT_VEN_GRO', 'dorvolio_mt_ven', 'var_groupid'), ('MT_EMP_GRO', 'dorvolio_mt_emp', 'var_groupid'),
   ('MT_ITE_GRO', 'dorvolio_mt_ite', 'var_groupid'), ('MT_UOM', 'dorvolio_mt_ite', 'var_uomid'),
   ('MT_ACC', 'dorvolio_mt_cus', 'var_accid'), ('MT_ACC', 'dorvolio_mt_ven', 'var_accid');
+
+-- ---------------------------------------------------------------------------------------------
+-- Reports (013_Reports): the templates and signatures of the print forms, the documents'
+-- prints, the statements, the report selector's tree, criteria and reports. A report file
+-- (File\RPT\<name>.RPT) holds a title and a CALL of one of the DORVOLIO_PRO_REP_RPT_* procedures
+-- below with the parameters the program sets (D1..D5 = user, currency flag, home currency, sort
+-- field, sort order; P1..Pn = the criteria or the print form's values).
+-- ---------------------------------------------------------------------------------------------
+
+-- Customer-specific report files (File\RPT\CUSTOM\<var_id>) of a Custom_Client.
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_custom_rep` (
+  `var_id` varchar(255) NOT NULL,
+  `var_name` varchar(255) DEFAULT NULL,
+  `var_cusid` varchar(50) NOT NULL DEFAULT '',
+  `var_modid` varchar(50) NOT NULL DEFAULT '',
+  `int_line` int NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_cusid`, `var_modid`, `var_id`)
+);
+
+-- The signature grid of the print forms (GridProperty "SIGNATURE"), in the order of
+-- dorvolio_sys_sign's columns: tin_display, var_desc1, var_desc2, var_empid, tin_per1..3, int_line.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `tin_button`) VALUES
+  ('SIGNATURE', '', 0, 'Display', 'Display', 50, 1, 0, 'CHECK', 0),
+  ('SIGNATURE', '', 1, 'Title', 'Title', 150, 1, 0, 'TEXT', 0),
+  ('SIGNATURE', '', 2, 'Description', 'Description', 150, 1, 0, 'TEXT', 0),
+  ('SIGNATURE', '', 3, 'Employee ID', 'Employee ID', 100, 1, 0, 'TEXT', 1),
+  ('SIGNATURE', '', 4, 'Show Name', 'Show Name', 70, 1, 0, 'CHECK', 0),
+  ('SIGNATURE', '', 5, 'Show Position', 'Show Position', 70, 1, 0, 'CHECK', 0),
+  ('SIGNATURE', '', 6, 'Show Date', 'Show Date', 70, 1, 0, 'CHECK', 0),
+  ('SIGNATURE', '', 7, 'Line', 'Line', 30, 0, 1, 'INTEGER', 0);
+
+-- The statements of a document's print, one result set each, in int_line order: SQL with one "?",
+-- the document id (DORVOLIO_PRO_REP_RPT_DOC runs them).
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_rep_doc` (
+  `var_modid` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_sql` text NOT NULL,
+  PRIMARY KEY (`var_modid`, `int_line`)
+);
+
+INSERT IGNORE INTO `dorvolio_sys_rep_doc` (`var_modid`, `int_line`, `var_sql`) VALUES
+  ('AP-PR', 1, 'SELECT T.*, E.var_name AS `Requester Name` FROM dorvolio_ap_pr T LEFT JOIN dorvolio_mt_emp E ON E.var_id = T.var_empid WHERE T.var_id = ?'),
+  ('AP-PR', 2, 'SELECT * FROM dorvolio_ap_pr_det WHERE var_id = ? ORDER BY int_line'),
+  ('AP-PO', 1, 'SELECT T.*, V.var_name AS `Vendor Name` FROM dorvolio_ap_po T LEFT JOIN dorvolio_mt_ven V ON V.var_id = T.var_venid WHERE T.var_id = ?'),
+  ('AP-PO', 2, 'SELECT * FROM dorvolio_ap_po_det WHERE var_id = ? ORDER BY int_line'),
+  ('AP-IN', 1, 'SELECT T.*, V.var_name AS `Vendor Name` FROM dorvolio_ap_in T LEFT JOIN dorvolio_mt_ven V ON V.var_id = T.var_venid WHERE T.var_id = ?'),
+  ('AP-IN', 2, 'SELECT * FROM dorvolio_ap_in_det WHERE var_id = ? ORDER BY int_line'),
+  ('AP-RET', 1, 'SELECT T.*, V.var_name AS `Vendor Name` FROM dorvolio_ap_ret T LEFT JOIN dorvolio_mt_ven V ON V.var_id = T.var_venid WHERE T.var_id = ?'),
+  ('AP-RET', 2, 'SELECT * FROM dorvolio_ap_ret_det WHERE var_id = ? ORDER BY int_line'),
+  ('AP-DN', 1, 'SELECT T.*, V.var_name AS `Vendor Name` FROM dorvolio_ap_dn T LEFT JOIN dorvolio_mt_ven V ON V.var_id = T.var_venid WHERE T.var_id = ?'),
+  ('AP-DN', 2, 'SELECT * FROM dorvolio_ap_dn_det WHERE var_id = ? ORDER BY int_line'),
+  ('AP-PY', 1, 'SELECT T.*, V.var_name AS `Vendor Name` FROM dorvolio_ap_py T LEFT JOIN dorvolio_mt_ven V ON V.var_id = T.var_venid WHERE T.var_id = ?'),
+  ('AP-PY', 2, 'SELECT * FROM dorvolio_ap_py_det WHERE var_id = ? ORDER BY int_line'),
+  ('AP-PY', 3, 'SELECT * FROM dorvolio_ap_py_app WHERE var_id = ? ORDER BY int_line'),
+  ('AP-RF', 1, 'SELECT T.*, V.var_name AS `Vendor Name` FROM dorvolio_ap_rf T LEFT JOIN dorvolio_mt_ven V ON V.var_id = T.var_venid WHERE T.var_id = ?'),
+  ('AP-RF', 2, 'SELECT * FROM dorvolio_ap_rf_1 WHERE var_id = ?'),
+  ('AP-RF', 3, 'SELECT * FROM dorvolio_ap_rf_2 WHERE var_id = ?'),
+  ('AR-QUO', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_quo T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-QUO', 2, 'SELECT * FROM dorvolio_ar_quo_det WHERE var_id = ? ORDER BY int_line'),
+  ('AR-SO', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_so T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-SO', 2, 'SELECT * FROM dorvolio_ar_so_det WHERE var_id = ? ORDER BY int_line'),
+  ('AR-IN', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_in T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-IN', 2, 'SELECT * FROM dorvolio_ar_in_det WHERE var_id = ? ORDER BY int_line'),
+  ('AR-RET', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_ret T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-RET', 2, 'SELECT * FROM dorvolio_ar_ret_det WHERE var_id = ? ORDER BY int_line'),
+  ('AR-CN', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_cn T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-CN', 2, 'SELECT * FROM dorvolio_ar_cn_det WHERE var_id = ? ORDER BY int_line'),
+  ('AR-PY', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_py T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-PY', 2, 'SELECT * FROM dorvolio_ar_py_det WHERE var_id = ? ORDER BY int_line'),
+  ('AR-PY', 3, 'SELECT * FROM dorvolio_ar_py_app WHERE var_id = ? ORDER BY int_line'),
+  ('AR-RF', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_rf T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-RF', 2, 'SELECT * FROM dorvolio_ar_rf_1 WHERE var_id = ?'),
+  ('AR-RF', 3, 'SELECT * FROM dorvolio_ar_rf_2 WHERE var_id = ?'),
+  ('AR-SM', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_sm T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-SM', 2, 'SELECT * FROM dorvolio_ar_sm_det WHERE var_id = ? ORDER BY int_line'),
+  ('AR-PY-SD', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_in T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-PY-SD', 2, 'SELECT * FROM dorvolio_ar_py_sd WHERE var_id = ?'),
+  ('AR-PY-SD-D', 1, 'SELECT T.*, C.var_name AS `Customer Name` FROM dorvolio_ar_in T LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid WHERE T.var_id = ?'),
+  ('AR-PY-SD-D', 2, 'SELECT * FROM dorvolio_ar_py_sd_det WHERE var_id = ? ORDER BY int_id, int_line'),
+  ('AR-PY-SD-HIS', 1, 'SELECT P.var_id AS `Receipt No`, P.dat_date AS `Date`, P.var_ref AS `Reference`, D.dou_amt AS `Amount`, D.dou_disc AS `Discount`, D.dou_app AS `Applied`, P.var_status AS `Status` FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py P ON P.var_id = D.var_id WHERE D.var_docid = ? AND P.var_status <> ''Deleted'' ORDER BY P.dat_date, P.var_id'),
+  ('IC-TF', 1, 'SELECT * FROM dorvolio_ic_tf WHERE var_id = ?'),
+  ('IC-TF', 2, 'SELECT * FROM dorvolio_ic_tf_det WHERE var_id = ?'),
+  ('IC-IA', 1, 'SELECT * FROM dorvolio_ic_ia WHERE var_id = ?'),
+  ('IC-IA', 2, 'SELECT * FROM dorvolio_ic_ia_det WHERE var_id = ?'),
+  ('IC-IU', 1, 'SELECT * FROM dorvolio_ic_iu WHERE var_id = ?'),
+  ('IC-IU', 2, 'SELECT * FROM dorvolio_ic_iu_det WHERE var_id = ?'),
+  ('IC-ICUOM', 1, 'SELECT * FROM dorvolio_ic_icuom WHERE var_id = ?'),
+  ('IC-ICUOM', 2, 'SELECT * FROM dorvolio_ic_icuom_det WHERE var_id = ?'),
+  ('IC-IP', 1, 'SELECT * FROM dorvolio_ic_ip WHERE var_id = ?'),
+  ('IC-IP', 2, 'SELECT * FROM dorvolio_ic_ip_det WHERE var_id = ?'),
+  ('IC-IU-TEM', 1, 'SELECT * FROM dorvolio_ic_iu_form_1 WHERE var_id = ?'),
+  ('IC-IU-TEM', 2, 'SELECT * FROM dorvolio_ic_iu_form_2 WHERE var_id = ?'),
+  ('CB-CAR', 1, 'SELECT T.*, E.var_name AS `Employee Name` FROM dorvolio_cb_car T LEFT JOIN dorvolio_mt_emp E ON E.var_id = T.var_empid WHERE T.var_id = ?'),
+  ('CB-CAR', 2, 'SELECT C.var_id AS `Clearance No`, C.dat_date AS `Date`, C.var_status AS `Status`, D.dou_amount AS `Amount` FROM dorvolio_cb_cac_det D INNER JOIN dorvolio_cb_cac C ON C.var_id = D.var_id WHERE D.var_doc = ? AND C.var_status <> ''Deleted'' ORDER BY C.dat_date, C.var_id'),
+  ('CB-CAC', 1, 'SELECT T.*, E.var_name AS `Employee Name` FROM dorvolio_cb_cac T LEFT JOIN dorvolio_mt_emp E ON E.var_id = T.var_empid WHERE T.var_id = ?'),
+  ('CB-CAC', 2, 'SELECT * FROM dorvolio_cb_cac_det WHERE var_id = ? ORDER BY int_line'),
+  ('GL-JE', 1, 'SELECT * FROM dorvolio_gl_je WHERE var_id = ?'),
+  ('GL-JE', 2, 'SELECT D.int_line AS `Line`, D.var_accid AS `Account Id`, A.var_name AS `Account Name`, D.var_desc AS `Description`, D.dou_debit AS `Debit`, D.dou_credit AS `Credit`, D.var_claid AS `Class` FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid WHERE H.var_id = ? ORDER BY D.int_line'),
+  ('GL-JE', 3, 'SELECT COALESCE(SUM(D.dou_debit), 0) AS `Total Debit`, COALESCE(SUM(D.dou_credit), 0) AS `Total Credit` FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid WHERE H.var_id = ?'),
+  ('JC-JOB', 1, 'SELECT * FROM dorvolio_jc_job WHERE var_id = ?'),
+  ('JC-JOB', 2, 'SELECT * FROM dorvolio_jc_job_2 WHERE var_jobid = ?'),
+  ('JC-JOB-TEM', 1, 'SELECT * FROM dorvolio_jc_job WHERE var_id = ?'),
+  ('JC-JOB-TEM', 2, 'SELECT * FROM dorvolio_jc_job_2 WHERE var_jobid = ?');
+
+-- Report selector: the report groups. A group is listed when it carries its licence key in
+-- var_status (written by a licence; none here, so the selector lists nothing).
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_rep_mod` (
+  `var_id` varchar(100) NOT NULL,
+  `int_sortor` int NOT NULL DEFAULT 0,
+  `var_status` varchar(4000) DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+
+-- The reports of the tree (dorvolio_sys_per_rep, var_group = the group): their layouts (report
+-- files) and the layouts' names joined with ";" and the sort fields (";" per layout, "," per field).
+ALTER TABLE `dorvolio_sys_per_rep` ADD COLUMN IF NOT EXISTS `var_name_rep` varchar(1000) DEFAULT NULL;
+ALTER TABLE `dorvolio_sys_per_rep` ADD COLUMN IF NOT EXISTS `var_sd1` varchar(1000) DEFAULT NULL;
+ALTER TABLE `dorvolio_sys_per_rep` ADD COLUMN IF NOT EXISTS `var_sdso1` varchar(1000) DEFAULT NULL;
+
+INSERT IGNORE INTO `dorvolio_sys_rep_mod` (`var_id`, `int_sortor`) VALUES
+  ('Accounts Payable', 1), ('Accounts Receivable', 2), ('General Ledger', 4), ('Cash Book', 8), ('Job/Project Costing', 9);
+
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M001D001', 'Accounts Payable', 'AP Summary', 'Payable documents by date', 101, 'M001D001_M1.RPT', 'AP Summary', 'Date,Document No,Vendor'),
+  ('M002D001', 'Accounts Receivable', 'AR Summary', 'Receivable documents by date', 201, 'M002D001_M1.RPT', 'AR Summary', 'Date,Document No,Customer'),
+  ('M004D001', 'General Ledger', 'General Ledger', 'Posted journal lines by account', 401, 'M004D001_M1.RPT;M004D001_D1.RPT', 'General Ledger Summary;General Ledger Detail', 'Account;Account,Date'),
+  ('M008D001', 'Cash Book', 'Cash Advance Request', 'Cash advance requests and what is cleared', 801, 'M008D001_M1.RPT', 'Cash Advance Request', 'Date,Document No,Employee'),
+  ('M008D002', 'Cash Book', 'Cash Advance Clearance', 'Cash advance clearances', 802, 'M008D002_M1.RPT', 'Cash Advance Clearance', 'Date,Document No,Employee'),
+  ('M009D001', 'Job/Project Costing', 'Job List', 'Jobs by date', 901, 'M009D001_M1.RPT', 'Job List', 'Date,Document No')
+ON DUPLICATE KEY UPDATE `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+
+-- The administrator's role may preview them.
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES
+  (1, 'M001D001', 1), (1, 'M002D001', 1), (1, 'M004D001', 1), (1, 'M008D001', 1), (1, 'M008D002', 1), (1, 'M009D001', 1);
+
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M001D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M001D001', 1, 'T_Vendor', NULL, 1, 1, 0),
+  ('M002D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M002D001', 1, 'T_Customer', NULL, 1, 1, 0),
+  ('M004D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M004D001', 1, 'T_Account', NULL, 1, 1, 0),
+  ('M008D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M008D002', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M009D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0);
+
+DELIMITER $$
+
+-- The templates of module P1 a print form offers user P3 (T0: int_line, var_name, var_desc, tin_per1
+-- = may choose another, tin_per2 = may change the options, tin_focus = the one to start with) and
+-- the signature rows of the module's templates (T1, in the grid's column order; int_line 0 = the
+-- rows of no template). P4, the form's Tag, is set while a template is edited (ADD, EDIT, COPY):
+-- then every template of the module is offered. P2 (role) is not needed.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20))
+BEGIN
+  IF COALESCE(P4, '') IN ('ADD', 'EDIT', 'COPY') THEN
+    SELECT T.int_line, T.var_name, T.var_desc, 1 AS tin_per1, 1 AS tin_per2, 0 AS tin_focus
+      FROM dorvolio_sys_pro_pri_2 T WHERE T.var_modid = P1 ORDER BY T.int_line;
+  ELSE
+    SELECT T.int_line, T.var_name, T.var_desc, MAX(U.tin_per) AS tin_per1, T.tin_per AS tin_per2, MAX(U.tin_default) AS tin_focus
+      FROM dorvolio_sys_pro_pri_2 T
+     INNER JOIN dorvolio_user_pro_pri U ON U.var_modid = T.var_modid AND U.int_line = T.int_line
+     INNER JOIN dorvolio_user_pro_pri_link L ON L.int_id = U.int_id AND L.var_id = P3
+     INNER JOIN dorvolio_sys_pro_pri G ON G.int_id = U.int_id AND G.tin_inactive = 0
+     WHERE T.var_modid = P1
+     GROUP BY T.int_line, T.var_name, T.var_desc, T.tin_per
+     ORDER BY T.int_line;
+  END IF;
+  SELECT tin_display, var_desc1, var_desc2, var_empid, tin_per1, tin_per2, tin_per3, int_line
+    FROM dorvolio_sys_sign WHERE var_id = P1 ORDER BY int_line, int_sortor;
+END$$
+
+-- A printed document: the company (T0), the statements of layout P1 (dorvolio_sys_rep_doc) for
+-- document P2, and the signature rows shown of module P3's template P4 (of no template, 0, when
+-- the template has none).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_DOC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_DOC`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_SQL TEXT;
+  DECLARE V_LINE INT DEFAULT IF(COALESCE(P4, '') REGEXP '^[0-9]+$', P4, 0);
+  DECLARE C CURSOR FOR SELECT var_sql FROM dorvolio_sys_rep_doc WHERE var_modid = P1 ORDER BY int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_sys_rep_doc WHERE var_modid = P1) THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'This document has no print layout.';
+  END IF;
+  SELECT var_name1 AS `Company`, var_name2 AS `Company Other Name`, var_addr1 AS `Address`, var_tel1 AS `Phone`,
+         var_email AS `Email`, var_taxid AS `Tax Id`, var_repheader AS `Header`
+    FROM dorvolio_mt_com LIMIT 1;
+  SET @REP_DOC_ID = P2;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_SQL;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    SET @REP_DOC_SQL = V_SQL;
+    PREPARE S FROM @REP_DOC_SQL;
+    EXECUTE S USING @REP_DOC_ID;
+    DEALLOCATE PREPARE S;
+  END LOOP;
+  CLOSE C;
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_sys_sign WHERE var_id = P3 AND int_line = V_LINE) THEN SET V_LINE = 0; END IF;
+  SELECT var_desc1 AS `Title`, var_desc2 AS `Description`, var_empid AS `Employee ID`
+    FROM dorvolio_sys_sign WHERE var_id = P3 AND int_line = V_LINE AND tin_display = 1 ORDER BY int_sortor;
+END$$
+
+-- 1 when date D is in the period the criteria give: P1 "All" (any date), "AS OF" (up to P3) or
+-- another range, whose dates the form put in P2 and P3.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_REP_PERIOD`$$
+CREATE FUNCTION `DORVOLIO_FUN_REP_PERIOD`(D DATETIME, P1 VARCHAR(50), P2 DATETIME, P3 DATETIME) RETURNS TINYINT DETERMINISTIC
+RETURN CASE WHEN UPPER(COALESCE(P1, 'ALL')) = 'ALL' THEN 1
+            WHEN UPPER(P1) = 'AS OF' THEN DATE(D) <= DATE(P3)
+            ELSE DATE(D) BETWEEN DATE(P2) AND DATE(P3) END$$
+
+-- 1 when code V is in the range from P1 to P2 ("All" or blank: no bound).
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_REP_RANGE`$$
+CREATE FUNCTION `DORVOLIO_FUN_REP_RANGE`(V VARCHAR(255), P1 VARCHAR(255), P2 VARCHAR(255)) RETURNS TINYINT DETERMINISTIC
+RETURN (COALESCE(P1, '') IN ('', 'All') OR V >= P1) AND (COALESCE(P2, '') IN ('', 'All') OR V <= P2)$$
+
+-- Customer (AR-CS) or vendor (AP-VS) statement of partner P2 (the print form's P1, P4..P10):
+-- T0 the partner, T1 its transactions with the running balance (P5 statement date; P6 = 1: the
+-- period P8..P9 only, with the balance before it first when P10 = 1), T2 its open invoices as of
+-- the statement date with what is left to pay and the days past due.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_CS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_CS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P5 DATETIME, IN P6 VARCHAR(5), IN P8 DATETIME, IN P9 DATETIME, IN P10 VARCHAR(5))
+BEGIN
+  DECLARE V_FROM DATE DEFAULT IF(P6 = '1', DATE(P8), '1000-01-01');
+  DECLARE V_TO DATE DEFAULT IF(P6 = '1', DATE(P9), DATE(P5));
+  DECLARE V_OPEN DOUBLE DEFAULT 0;
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
+  CREATE TEMPORARY TABLE tmp_rep_cs (dat_date DATETIME, var_type VARCHAR(50), var_id VARCHAR(50), var_ref VARCHAR(255), dou_amt DOUBLE);
+  IF P1 = 'AP-VS' THEN
+    SELECT var_id AS `Vendor Id`, var_name AS `Vendor Name`, P5 AS `Statement Date` FROM dorvolio_mt_ven WHERE var_id = P2;
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ap_in WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ap_ret WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Debit Note', var_id, var_ref, -dou_net FROM dorvolio_ap_dn WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Payment', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ap_py WHERE var_venid = P2 AND var_status <> 'Deleted';
+  ELSE
+    SELECT var_id AS `Customer Id`, var_name AS `Customer Name`, P5 AS `Statement Date` FROM dorvolio_mt_cus WHERE var_id = P2;
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ar_in WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ar_ret WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Credit Note', var_id, var_ref, -dou_net FROM dorvolio_ar_cn WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Receipt', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ar_py WHERE var_cusid = P2 AND var_status <> 'Deleted';
+  END IF;
+  SELECT COALESCE(SUM(dou_amt), 0) INTO V_OPEN FROM tmp_rep_cs WHERE P6 = '1' AND P10 = '1' AND DATE(dat_date) < V_FROM;
+  SELECT NULL AS `Date`, 'Opening Balance' AS `Type`, NULL AS `Document No`, NULL AS `Reference`, V_OPEN AS `Amount`, V_OPEN AS `Balance`
+    FROM DUAL WHERE P6 = '1' AND P10 = '1'
+  UNION ALL
+  SELECT dat_date, var_type, var_id, var_ref, dou_amt, V_OPEN + SUM(dou_amt) OVER (ORDER BY dat_date, var_id)
+    FROM tmp_rep_cs WHERE DATE(dat_date) BETWEEN V_FROM AND V_TO;
+  IF P1 = 'AP-VS' THEN
+    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
+           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
+      FROM dorvolio_ap_in I
+      LEFT JOIN (dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
+        ON D.var_docid = I.var_id
+     WHERE I.var_venid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
+     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
+    HAVING ROUND(`Balance`, 6) <> 0
+     ORDER BY I.dat_date, I.var_id;
+  ELSE
+    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
+           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
+      FROM dorvolio_ar_in I
+      LEFT JOIN (dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
+        ON D.var_docid = I.var_id
+     WHERE I.var_cusid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
+     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
+    HAVING ROUND(`Balance`, 6) <> 0
+     ORDER BY I.dat_date, I.var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
+END$$
+
+-- Count sheet (RPT_IA_LIS): the stock on hand by location P1 (blank or "All": every location),
+-- with a column to write the count in; P2 = 1 leaves out what is not in stock.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_IC_IA_LIS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_IC_IA_LIS`(IN P1 VARCHAR(50), IN P2 VARCHAR(5))
+BEGIN
+  SELECT var_name1 AS `Company`, var_addr1 AS `Address` FROM dorvolio_mt_com LIMIT 1;
+  SELECT B.var_locid AS `Location`, B.var_itemid AS `Item Id`, I.var_name AS `Item Name`, B.int_batchno AS `Batch No`,
+         B.dou_qty AS `On Hand`, NULL AS `Counted`
+    FROM dorvolio_sl_ic_batch B LEFT JOIN dorvolio_mt_ite I ON I.var_id = B.var_itemid
+   WHERE DORVOLIO_FUN_REP_RANGE(B.var_locid, P1, P1) AND (P2 <> '1' OR B.dou_qty <> 0)
+   ORDER BY B.var_locid, B.var_itemid, B.int_batchno;
+END$$
+
+-- Report selector tree (013_Reports/src/ReportForm.vb): T0 the report groups with their licence
+-- key (Status), only those that have one; T1 the reports of edition P1: id, name, image, id,
+-- layouts, the layouts' names and sort fields.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_TREE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_TREE`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT var_id AS `Module`, var_status AS `Status` FROM dorvolio_sys_rep_mod WHERE var_status IS NOT NULL ORDER BY int_sortor;
+  SELECT var_modid, var_name AS `Report`, 0 AS `Image`, var_group AS `Module`, var_name_rep, var_sd1 AS SD1, var_sdso1 AS SDSO1
+    FROM dorvolio_sys_per_rep
+   WHERE var_cusid IN ('', COALESCE(P1, '')) AND COALESCE(var_name_rep, '') <> ''
+   ORDER BY int_sortor, var_modid;
+END$$
+
+-- AP Summary (M001D001_M1): the payable documents in the period P1..P3 of vendors P4..P5, in the
+-- documents' currency when D2 = 1, else in the home currency D3; sorted by D4 (Date, Document No,
+-- Vendor), D5 A-Z / Z-A. P_MODULE and P_ID open the document.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT X.P_MODULE, X.P_ID, X.`Date`, X.P_VEN, V.var_name AS P_VEN_NAME, IF(D2 = '1', X.var_cur, D3) AS `Currency`,
+         IF(D2 = '1', X.dou_net, X.dou_funnet) AS `Amount`, X.var_status AS `Status`
+    FROM (SELECT 'AP-PO' AS P_MODULE, var_id AS P_ID, dat_date AS `Date`, var_venid AS P_VEN, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ap_po
+          UNION ALL SELECT 'AP-IN', var_id, dat_date, var_venid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ap_in
+          UNION ALL SELECT 'AP-RET', var_id, dat_date, var_venid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ap_ret
+          UNION ALL SELECT 'AP-DN', var_id, dat_date, var_venid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ap_dn
+          UNION ALL SELECT 'AP-PY', var_id, dat_date, var_venid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ap_py) X
+    LEFT JOIN dorvolio_mt_ven V ON V.var_id = X.P_VEN
+   WHERE X.var_status <> 'Deleted' AND DORVOLIO_FUN_REP_PERIOD(X.`Date`, P1, P2, P3) AND DORVOLIO_FUN_REP_RANGE(X.P_VEN, P4, P5)
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN CASE D4 WHEN 'Document No' THEN X.P_ID WHEN 'Vendor' THEN V.var_name ELSE DATE_FORMAT(X.`Date`, '%Y%m%d%H%i%s') END END,
+            CASE WHEN D5 = 'Z-A' THEN CASE D4 WHEN 'Document No' THEN X.P_ID WHEN 'Vendor' THEN V.var_name ELSE DATE_FORMAT(X.`Date`, '%Y%m%d%H%i%s') END END DESC,
+            X.P_ID;
+END$$
+
+-- AR Summary (M002D001_M1): as the AP Summary, for the receivable documents of customers P4..P5.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT X.P_MODULE, X.P_ID, X.`Date`, X.P_CUS, C.var_name AS P_CUS_NAME, IF(D2 = '1', X.var_cur, D3) AS `Currency`,
+         IF(D2 = '1', X.dou_net, X.dou_funnet) AS `Amount`, X.var_status AS `Status`
+    FROM (SELECT 'AR-QUO' AS P_MODULE, var_id AS P_ID, dat_date AS `Date`, var_cusid AS P_CUS, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ar_quo
+          UNION ALL SELECT 'AR-SO', var_id, dat_date, var_cusid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ar_so
+          UNION ALL SELECT 'AR-IN', var_id, dat_date, var_cusid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ar_in
+          UNION ALL SELECT 'AR-RET', var_id, dat_date, var_cusid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ar_ret
+          UNION ALL SELECT 'AR-CN', var_id, dat_date, var_cusid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ar_cn
+          UNION ALL SELECT 'AR-PY', var_id, dat_date, var_cusid, var_cur, dou_net, dou_funnet, var_status FROM dorvolio_ar_py) X
+    LEFT JOIN dorvolio_mt_cus C ON C.var_id = X.P_CUS
+   WHERE X.var_status <> 'Deleted' AND DORVOLIO_FUN_REP_PERIOD(X.`Date`, P1, P2, P3) AND DORVOLIO_FUN_REP_RANGE(X.P_CUS, P4, P5)
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN CASE D4 WHEN 'Document No' THEN X.P_ID WHEN 'Customer' THEN C.var_name ELSE DATE_FORMAT(X.`Date`, '%Y%m%d%H%i%s') END END,
+            CASE WHEN D5 = 'Z-A' THEN CASE D4 WHEN 'Document No' THEN X.P_ID WHEN 'Customer' THEN C.var_name ELSE DATE_FORMAT(X.`Date`, '%Y%m%d%H%i%s') END END DESC,
+            X.P_ID;
+END$$
+
+-- General Ledger Summary (M004D001_M1): the posted lines of accounts P4..P5 in the period
+-- P1..P3, one row per account (P_ACC opens its detail). D2..D5 are not used: the journals are in
+-- the home currency, the rows in account order.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M004D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M004D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME, SUM(D.dou_debit) AS `Debit`, SUM(D.dou_credit) AS `Credit`,
+         SUM(D.dou_debit) - SUM(D.dou_credit) AS `Balance`
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+    LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid
+   WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, P1, P2, P3) AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
+   GROUP BY D.var_accid, A.var_name
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN D.var_accid END, CASE WHEN D5 = 'Z-A' THEN D.var_accid END DESC;
+END$$
+
+-- General Ledger Detail (M004D001_D1): the posted lines of accounts P4..P5 in the period P1..P3
+-- with each account's running balance; P_ID opens the journal, P_ACC_NAME the account's detail.
+-- P6.. (further criteria of the reports that open it) are not used.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M004D001_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M004D001_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME, H.var_id AS P_ID, H.dat_date AS `Date`, H.var_modid AS `Source`,
+         H.var_docid AS `Document No`, D.var_desc AS `Description`, D.dou_debit AS `Debit`, D.dou_credit AS `Credit`,
+         SUM(D.dou_debit - D.dou_credit) OVER (PARTITION BY D.var_accid ORDER BY H.dat_date, H.int_jid, D.int_line) AS `Balance`
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+    LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid
+   WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, P1, P2, P3) AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
+   ORDER BY D.var_accid, H.dat_date, H.int_jid, D.int_line;
+END$$
+
+-- Cash Advance Request (M008D001_M1): the requests of the period P1..P3 with what is cleared and
+-- what is left; P_ID opens the request. Amounts in the request's currency when D2 = 1, else home.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M008D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M008D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME)
+BEGIN
+  SELECT R.var_id AS P_ID, R.dat_date AS `Date`, R.var_empid AS `Employee`, R.var_desc AS `Description`, IF(D2 = '1', R.var_cur, D3) AS `Currency`,
+         IF(D2 = '1', R.dou_amt, R.dou_funamt) AS `Amount`,
+         IF(D2 = '1', 1, R.dou_rate) * COALESCE(SUM(CD.dou_amount), 0) AS `Cleared`,
+         IF(D2 = '1', R.dou_amt, R.dou_funamt) - IF(D2 = '1', 1, R.dou_rate) * COALESCE(SUM(CD.dou_amount), 0) AS `Balance`, R.var_status AS `Status`
+    FROM dorvolio_cb_car R
+    LEFT JOIN (dorvolio_cb_cac_det CD INNER JOIN dorvolio_cb_cac C ON C.var_id = CD.var_id AND C.var_status <> 'Deleted') ON CD.var_doc = R.var_id
+   WHERE R.var_status <> 'Deleted' AND DORVOLIO_FUN_REP_PERIOD(R.dat_date, P1, P2, P3)
+   GROUP BY R.var_id, R.dat_date, R.var_empid, R.var_desc, R.var_cur, R.dou_amt, R.dou_funamt, R.dou_rate, R.var_status
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN CASE D4 WHEN 'Document No' THEN R.var_id WHEN 'Employee' THEN R.var_empid ELSE DATE_FORMAT(R.dat_date, '%Y%m%d%H%i%s') END END,
+            CASE WHEN D5 = 'Z-A' THEN CASE D4 WHEN 'Document No' THEN R.var_id WHEN 'Employee' THEN R.var_empid ELSE DATE_FORMAT(R.dat_date, '%Y%m%d%H%i%s') END END DESC,
+            R.var_id;
+END$$
+
+-- Cash Advance Clearance (M008D002_M1): the clearances of the period P1..P3; P_ID opens one.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M008D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M008D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME)
+BEGIN
+  SELECT C.var_id AS P_ID, C.dat_date AS `Date`, C.var_empid AS `Employee`, C.var_desc AS `Description`, IF(D2 = '1', C.var_cur, D3) AS `Currency`,
+         IF(D2 = '1', C.dou_amt, C.dou_funamt) AS `Amount`, C.var_status AS `Status`
+    FROM dorvolio_cb_cac C
+   WHERE C.var_status <> 'Deleted' AND DORVOLIO_FUN_REP_PERIOD(C.dat_date, P1, P2, P3)
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN CASE D4 WHEN 'Document No' THEN C.var_id WHEN 'Employee' THEN C.var_empid ELSE DATE_FORMAT(C.dat_date, '%Y%m%d%H%i%s') END END,
+            CASE WHEN D5 = 'Z-A' THEN CASE D4 WHEN 'Document No' THEN C.var_id WHEN 'Employee' THEN C.var_empid ELSE DATE_FORMAT(C.dat_date, '%Y%m%d%H%i%s') END END DESC,
+            C.var_id;
+END$$
+
+-- Job List (M009D001_M1): the jobs of the period P1..P3; P_ID opens the job.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M009D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M009D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME)
+BEGIN
+  SELECT J.var_id AS P_ID, J.var_name AS `Job Name`, J.dat_date AS `Date`, J.var_desc AS `Description`, J.var_status AS `Status`
+    FROM dorvolio_jc_job J
+   WHERE J.var_status <> 'Deleted' AND DORVOLIO_FUN_REP_PERIOD(J.dat_date, P1, P2, P3)
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN IF(D4 = 'Document No', J.var_id, DATE_FORMAT(J.dat_date, '%Y%m%d%H%i%s')) END,
+            CASE WHEN D5 = 'Z-A' THEN IF(D4 = 'Document No', J.var_id, DATE_FORMAT(J.dat_date, '%Y%m%d%H%i%s')) END DESC,
+            J.var_id;
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Accounts receivable documents of 007_Lib2: quotations (AR_QUO), sales orders (AR_SO), sales
+-- invoices (AR_IN, AR_IN_PY, AR_IN_PY_SD), instalment schedules (AR_PY_SD_*), returns (AR_RET),
+-- credit notes (AR_CN) and refunds (AR_RF), with their posting (stock out at cost in
+-- sl_ic_batch/sl_ic_tran, journals in gl_je/gl_je_det).
+-- ---------------------------------------------------------------------------------------------
+
+-- Headers, in the columns the forms read (Field) and write. var_status: Open, Posted, Deleted
+-- (quotations also Close - Won/Close - Lost); var_pmtstatus: Unpaid, Partially Paid, Fully Paid
+-- (quotations and orders: Partially Received, Fully Received as they are invoiced). var_so and
+-- var_po: the source order or quotation and the customer's order. int_jid: the journal of a
+-- posted document.
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_quo` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `var_cusid` varchar(50) DEFAULT NULL,
+  `var_empid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_pricecode` varchar(50) DEFAULT NULL,
+  `var_term` varchar(50) DEFAULT NULL,
+  `var_ref` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_status` varchar(30) NOT NULL DEFAULT 'Open',
+  `var_pmtstatus` varchar(30) DEFAULT NULL,
+  `var_retpmtstatus` varchar(30) DEFAULT NULL,
+  `var_shippmtstatus` varchar(30) DEFAULT NULL,
+  `var_prefix` varchar(50) DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `dat_due` datetime DEFAULT NULL,
+  `dat_from` datetime DEFAULT NULL,
+  `dat_to` datetime DEFAULT NULL,
+  `dou_sub` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `dou_rate` double NOT NULL DEFAULT 1,
+  `dou_rate1` double NOT NULL DEFAULT 1,
+  `var_shipid` varchar(50) DEFAULT NULL,
+  `var_shipaddr` varchar(2000) DEFAULT NULL,
+  `var_po` varchar(50) DEFAULT NULL,
+  `var_so` varchar(50) DEFAULT NULL,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `tin_paid_sd` tinyint(1) NOT NULL DEFAULT 0,
+  `int_jid` int DEFAULT NULL,
+  `var_post` varchar(50) DEFAULT NULL,
+  `dat_post` datetime DEFAULT NULL,
+  `var_create` varchar(50) DEFAULT NULL,
+  `dat_create` datetime DEFAULT NULL,
+  `var_modify` varchar(50) DEFAULT NULL,
+  `dat_modify` datetime DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_so` LIKE `dorvolio_ar_quo`;
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_in` LIKE `dorvolio_ar_quo`;
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_ret` LIKE `dorvolio_ar_quo`;
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_cn` LIKE `dorvolio_ar_quo`;
+
+-- Lines of quotations and orders, in the order AR_QUO (clsARQuoDetail) and AR_SO (DcDefTrans) add
+-- them: item (the account of "Apply to GL Account" lines) ... amounts in the document currency,
+-- the VAT and ST share of the line, the quantities still open (dou_orderqty/foc, an order's
+-- source lines), the line number later documents refer to (int_poline), the comparative price
+-- and the home-currency amounts.
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_quo_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `txt_desc` text DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_price` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `tin_vat` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_wht` tinyint(1) NOT NULL DEFAULT 0,
+  `dou_orderqty` double NOT NULL DEFAULT 0,
+  `dou_orderfoc` double NOT NULL DEFAULT 0,
+  `int_poline` int NOT NULL DEFAULT 0,
+  `dou_comprice` double NOT NULL DEFAULT 0,
+  `dou_funprice` double NOT NULL DEFAULT 0,
+  `dou_funcomprice` double NOT NULL DEFAULT 0,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_so_det` LIKE `dorvolio_ar_quo_det`;
+
+-- Lines of sales invoices, in the order AR_IN (class i.j) adds them: as an order line, then the
+-- source document (var_poid, of type var_potype AR-QUO or AR-SO) after int_poline, the
+-- home-currency amounts, the lot, the job line and the school-fee columns; the posting keeps the
+-- home cost of the stock taken out (dou_funcost).
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_in_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `txt_desc` text DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_price` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `tin_vat` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_wht` tinyint(1) NOT NULL DEFAULT 0,
+  `dou_orderqty` double NOT NULL DEFAULT 0,
+  `dou_orderfoc` double NOT NULL DEFAULT 0,
+  `int_poline` int NOT NULL DEFAULT 0,
+  `var_poid` varchar(50) DEFAULT NULL,
+  `var_potype` varchar(20) DEFAULT NULL,
+  `dou_comprice` double NOT NULL DEFAULT 0,
+  `dou_funprice` double NOT NULL DEFAULT 0,
+  `dou_funcomprice` double NOT NULL DEFAULT 0,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  `var_jobid` varchar(50) DEFAULT NULL,
+  `int_taskid` int NOT NULL DEFAULT 0,
+  `int_planline` int NOT NULL DEFAULT 0,
+  `var_progtype` varchar(50) DEFAULT NULL,
+  `var_grade` varchar(50) DEFAULT NULL,
+  `var_session` varchar(50) DEFAULT NULL,
+  `int_sequence` int NOT NULL DEFAULT 0,
+  `var_termstart` varchar(50) DEFAULT NULL,
+  `dat_start` datetime DEFAULT NULL,
+  `dat_accstart` datetime DEFAULT NULL,
+  `var_termend` varchar(50) DEFAULT NULL,
+  `dat_end` datetime DEFAULT NULL,
+  `dat_accend` datetime DEFAULT NULL,
+  `int_numterm` int NOT NULL DEFAULT 0,
+  `dou_funcost` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`),
+  KEY `var_poid` (`var_poid`, `int_poline`)
+);
+
+-- Lines an invoice would take out of stock (Update_DTVSD2 writes them while checking, read by
+-- DORVOLIO_PRO_SYS_NEGATIVE): item, location, quantity and free quantity, lot.
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ar_in` (
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  `var_id` varchar(50) DEFAULT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  PRIMARY KEY (`int_line`),
+  KEY `var_id` (`var_id`)
+);
+
+-- Stock movements (the same table the purchase side keeps): what each posting took from or gave to
+-- a batch, so that deleting the posting can put it back; batches keep their home unit cost.
+ALTER TABLE `dorvolio_sl_ic_batch` ADD COLUMN IF NOT EXISTS `dou_cost` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `dat_date` datetime DEFAULT NULL;
+CREATE TABLE IF NOT EXISTS `dorvolio_sl_ic_tran` (
+  `int_id` int NOT NULL AUTO_INCREMENT,
+  `var_modid` varchar(20) NOT NULL,
+  `var_docid` varchar(50) NOT NULL,
+  `int_line` int NOT NULL DEFAULT 0,
+  `var_itemid` varchar(50) NOT NULL,
+  `var_locid` varchar(50) NOT NULL,
+  `int_batchno` int NOT NULL DEFAULT 0,
+  `int_lotid` int DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`int_id`),
+  KEY `var_docid` (`var_modid`, `var_docid`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_lot` (
+  `int_lotid` int NOT NULL,
+  `var_name` varchar(100) NOT NULL,
+  PRIMARY KEY (`int_lotid`),
+  UNIQUE KEY `var_name` (`var_name`)
+);
+
+-- Receipts: the schedule instalment a receipt pays (AR_IN_PY_SD).
+ALTER TABLE `dorvolio_ar_py` ADD COLUMN IF NOT EXISTS `tin_paid_sd` tinyint(1) NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `int_sdid` int NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `int_sdline` int NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `int_jid` int DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `var_post` varchar(50) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `dat_post` datetime DEFAULT NULL;
+
+-- Instalment schedules of an invoice (AR_PY_SD_LIS2 writes both by position): one header row per
+-- version int_id of the schedule of invoice var_id, and its instalments.
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_py_sd` (
+  `var_id` varchar(50) NOT NULL,
+  `int_sdid` int NOT NULL DEFAULT 1,
+  `int_id` int NOT NULL,
+  `dat_start` datetime DEFAULT NULL,
+  `var_tag` varchar(255) DEFAULT NULL,
+  `var_period` varchar(50) DEFAULT NULL,
+  `var_method` varchar(50) DEFAULT NULL,
+  `var_pmttype` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_rate` double NOT NULL DEFAULT 0,
+  `dou_other` double NOT NULL DEFAULT 0,
+  `int_term` int NOT NULL DEFAULT 0,
+  `dou_type_amt` double NOT NULL DEFAULT 0,
+  `dou_other1` double NOT NULL DEFAULT 0,
+  `var_per` varchar(5) DEFAULT NULL,
+  `var_cal_type` varchar(50) DEFAULT NULL,
+  PRIMARY KEY (`var_id`, `int_sdid`, `int_id`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_py_sd_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_sdid` int NOT NULL DEFAULT 1,
+  `int_id` int NOT NULL,
+  `int_line` int NOT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `dou_balance` double NOT NULL DEFAULT 0,
+  `dou_principal` double NOT NULL DEFAULT 0,
+  `dou_interest` double NOT NULL DEFAULT 0,
+  `dou_total` double NOT NULL DEFAULT 0,
+  `dou_balance_after` double NOT NULL DEFAULT 0,
+  `dou_paid` double NOT NULL DEFAULT 0,
+  `int_day` int NOT NULL DEFAULT 0,
+  `dou_wave` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_sdid`, `int_id`, `int_line`)
+);
+
+-- Transaction types, numbering and the accounts the posting of sales needs besides the defaults
+-- the general settings keep (VAT and specific tax collected, cash received).
+INSERT IGNORE INTO `dorvolio_sys_type` (`var_id`, `var_name`, `int_sortor`) VALUES
+  ('AR_IN_TT', 'General Item Sale', 1), ('AR_IN_TT', 'Apply to GL Account', 2),
+  ('AR_PY_TT', 'Apply to Sale Invoice', 1), ('AR_PY_TT', 'Prepayment', 2),
+  ('AR_RF', 'Sales Return', 1), ('AR_RF', 'Credit Note', 2), ('AR_RF', 'Prepayment', 3);
+INSERT IGNORE INTO `dorvolio_sys_prefix` (`var_modid`, `var_id`, `int_length`, `int_lastid`) VALUES
+  ('AR-QUO', 'QUO', 5, 1), ('AR-SO', 'SO', 5, 1), ('AR-RET', 'SRT', 5, 1), ('AR-CN', 'CN', 5, 1), ('AR-RF', 'RFR', 5, 1);
+INSERT IGNORE INTO `dorvolio_sys_def_acc` (`var_id`, `var_name`, `var_sys_module`, `var_group`, `int_group_line`, `tin_req`, `int_sortor`) VALUES
+  ('VAT-AR', 'VAT Collected', 'AR', 'Sales', 6, 0, 41), ('ST-AR', 'Specific Tax Collected', 'AR', 'Sales', 7, 0, 42),
+  ('DISC-AR', 'Discount Allowed', 'AR', 'Sales', 8, 0, 43), ('CASH-RCP', 'Cash Received', 'AR', 'Sales', 9, 0, 44);
+INSERT IGNORE INTO `dorvolio_mt_acc` (`var_id`, `var_name`, `int_typeid`, `var_cur`, `var_desc`, `tin_inactive`) VALUES
+  ('2100', 'VAT Collected', 8, 'USD', '', 0), ('2110', 'Specific Tax Collected', 8, 'USD', '', 0), ('4200', 'Discount Allowed', 11, 'USD', '', 0);
+INSERT IGNORE INTO `dorvolio_mt_acc_set` (`var_type`, `var_groupid`, `var_subgroupid`, `var_accid`) VALUES
+  ('VAT-AR', 'DEFAULT', 'DEFAULT', '2100'), ('ST-AR', 'DEFAULT', 'DEFAULT', '2110'), ('DISC-AR', 'DEFAULT', 'DEFAULT', '4200'),
+  ('CASH-RCP', 'DEFAULT', 'DEFAULT', '1000');
+
+-- Grid columns of the sales documents per transaction type, in the order the forms read them by
+-- position (quantity 6, price 7, amount 8, discount 9-10, net 11, FOC 12, VAT 13, ST 14 on item
+-- lines; amount 4, discount 5-6, net 7, VAT 8, ST 9 on account lines) and the order
+-- DORVOLIO_PRO_LOAD_DETAIL and DORVOLIO_PRO_LOAD_ORDER return.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AR-QUO', 'General Item Sale', 0, 'Item Id', 'Item Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'General Item Sale', 1, 'Item Name', 'Item Name', 160, 1, 1, 'TEXT', NULL, 0),
+  ('AR-QUO', 'General Item Sale', 2, 'Description', 'Description', 160, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'General Item Sale', 3, 'Location Id', 'Location', 80, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'General Item Sale', 4, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'General Item Sale', 5, 'Uom Id', 'Unit', 60, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'General Item Sale', 6, 'Qty', 'Qty', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 7, 'Price', 'Unit Price', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 8, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 9, 'Disc %', 'Disc %', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 10, 'Disc', 'Disc', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 11, 'Net', 'Net Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 12, 'FOC', 'FOC', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 13, 'VAT', 'VAT', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AR-QUO', 'General Item Sale', 14, 'WHT', 'ST', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AR-QUO', 'General Item Sale', 15, 'Order Qty', 'Order Qty', 60, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 16, 'Order FOC', 'Order FOC', 60, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'General Item Sale', 17, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-QUO', 'General Item Sale', 18, 'Comparative Price', 'Comparative Price', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'Apply to GL Account', 0, 'Account Id', 'Account Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'Apply to GL Account', 1, 'Account Name', 'Account Name', 180, 1, 1, 'TEXT', NULL, 0),
+  ('AR-QUO', 'Apply to GL Account', 2, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'Apply to GL Account', 3, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-QUO', 'Apply to GL Account', 4, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'Apply to GL Account', 5, 'Disc %', 'Disc %', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'Apply to GL Account', 6, 'Disc', 'Disc', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'Apply to GL Account', 7, 'Net', 'Net Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-QUO', 'Apply to GL Account', 8, 'VAT', 'VAT', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AR-QUO', 'Apply to GL Account', 9, 'WHT', 'ST', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AR-QUO', 'Apply to GL Account', 10, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0);
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`)
+SELECT M.var_modid, G.var_type, G.int_order, G.var_name, G.var_header, G.int_width, G.tin_visible, G.tin_readonly, G.var_coltype, G.var_format, G.tin_button
+  FROM dorvolio_sys_grid G CROSS JOIN (SELECT 'AR-SO' AS var_modid UNION ALL SELECT 'AR-IN') M
+ WHERE G.var_modid = 'AR-QUO';
+-- An invoice line also names its source, lot, job line and the school-fee terms it bills.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AR-IN', 'General Item Sale', 19, 'Num', 'Source', 80, 1, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'General Item Sale', 20, 'NumType', 'Source Type', 60, 0, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'General Item Sale', 21, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-IN', 'General Item Sale', 22, 'Lot Number', 'Lot Number', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'General Item Sale', 23, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'General Item Sale', 24, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AR-IN', 'General Item Sale', 25, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AR-IN', 'General Item Sale', 26, 'Program Type', 'Program Type', 80, 0, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'General Item Sale', 27, 'Grade', 'Grade', 60, 0, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'General Item Sale', 28, 'Session', 'Session', 60, 0, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'General Item Sale', 29, 'Sequence', 'Sequence', 50, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-IN', 'General Item Sale', 30, 'Term Start', 'Term Start', 70, 0, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'General Item Sale', 31, 'Start Date', 'Start Date', 80, 0, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'General Item Sale', 32, 'Acc. Start Date', 'Acc. Start Date', 80, 0, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'General Item Sale', 33, 'Term End', 'Term End', 70, 0, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'General Item Sale', 34, 'End Date', 'End Date', 80, 0, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'General Item Sale', 35, 'Acc. End Date', 'Acc. End Date', 80, 0, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'General Item Sale', 36, 'Num. of Term', 'Num. of Term', 50, 0, 0, 'INTEGER', NULL, 0),
+  ('AR-IN', 'Apply to GL Account', 11, 'Num', 'Source', 80, 1, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'Apply to GL Account', 12, 'NumType', 'Source Type', 60, 0, 1, 'TEXT', NULL, 0),
+  ('AR-IN', 'Apply to GL Account', 13, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-IN', 'Apply to GL Account', 14, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AR-IN', 'Apply to GL Account', 15, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1);
+
+DELIMITER $$
+
+-- Lookups of the sales documents: P1 part of the number, reference or customer ('' = all).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_DOC_LIST`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_DOC_LIST`(IN P_TABLE VARCHAR(30), IN P1 VARCHAR(255))
+BEGIN
+  SET @SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
+    'COALESCE(T1.var_cusid, '''') AS `Customer Id`, COALESCE(T2.var_name, '''') AS `Customer Name`, ',
+    'COALESCE(T1.var_type, '''') AS `Type`, T1.var_status AS `Status`, COALESCE(T1.var_cur, '''') AS `Currency`, ',
+    IF(P_TABLE IN ('dorvolio_ar_py', 'dorvolio_ar_rf'), 'T1.dou_amt', 'T1.dou_net'), ' AS `Amount` ',
+    'FROM ', P_TABLE, ' T1 LEFT JOIN dorvolio_mt_cus T2 ON T2.var_id = T1.var_cusid',
+    ' WHERE (? = '''' OR T1.var_id LIKE ? OR T1.var_ref LIKE ? OR T1.var_cusid LIKE ? OR T2.var_name LIKE ?) ORDER BY T1.var_id');
+  SET @P = COALESCE(P1, ''), @L = CONCAT('%', COALESCE(P1, ''), '%');
+  PREPARE S FROM @SQL;
+  EXECUTE S USING @P, @L, @L, @L, @L;
+  DEALLOCATE PREPARE S;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AR_QUO`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AR_QUO`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AR_DOC_LIST('dorvolio_ar_quo', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AR_SO`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AR_SO`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AR_DOC_LIST('dorvolio_ar_so', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AR_IN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AR_IN`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AR_DOC_LIST('dorvolio_ar_in', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AR_RET`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AR_RET`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AR_DOC_LIST('dorvolio_ar_ret', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AR_CN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AR_CN`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AR_DOC_LIST('dorvolio_ar_cn', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AR_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AR_PY`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AR_DOC_LIST('dorvolio_ar_py', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AR_RF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AR_RF`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AR_DOC_LIST('dorvolio_ar_rf', P1);
+END$$
+
+-- The account of kind P1 (AR, REVENUE, COGS, IC, VAT-AR, ST-AR, CASH-RCP ...) for record P2
+-- (customer, item) of group P3: the record's own, its group's (P1-GRO), else the default.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AR_ACC`$$
+CREATE FUNCTION `DORVOLIO_FUN_AR_ACC`(P1 VARCHAR(50), P2 VARCHAR(50), P3 VARCHAR(50)) RETURNS VARCHAR(50)
+BEGIN
+  RETURN COALESCE(
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = COALESCE(P2, '') AND var_subgroupid = 'NA' LIMIT 1),
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = CONCAT(P1, '-GRO') AND var_groupid = COALESCE(P3, '') AND var_subgroupid = 'NA' LIMIT 1),
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = 'DEFAULT' AND var_subgroupid = 'DEFAULT' LIMIT 1));
+END$$
+
+-- Defaults of item P3 on a sales line of customer P2 (AR_QUO, AR_SO, AR_IN, AR_CN): T0 the unit
+-- (P4, or the item's sales unit), the sales description, the VAT and specific-tax ticks and the
+-- comparative price (the price of the base unit times the unit's size); T1 the price of price code
+-- P5 in that unit and currency (first part of P6; an AR-IN school line adds its programme type).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM_AR`(IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(255))
+BEGIN
+  DECLARE V_UOM VARCHAR(50);
+  DECLARE V_CUR VARCHAR(10) DEFAULT SUBSTRING_INDEX(COALESCE(P6, ''), ';', 1);
+  DECLARE V_PROG VARCHAR(50) DEFAULT IF(LOCATE(';', COALESCE(P6, '')) > 0, SUBSTRING_INDEX(SUBSTRING_INDEX(P6, ';', 2), ';', -1), '');
+  SET V_UOM = COALESCE(NULLIF(P4, ''),
+                       (SELECT var_uomid FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_sal = 1 ORDER BY tin_def DESC, int_line LIMIT 1),
+                       (SELECT var_uomid FROM dorvolio_mt_ite WHERE var_id = P3), '');
+  SELECT V_UOM AS DEF_UOM, COALESCE(NULLIF(I.var_desc_sal, ''), I.var_name, '') AS DEF_DESC,
+         COALESCE(I.tin_vat, 0) AS DEF_VAT, COALESCE(I.tin_sct, 0) AS DEF_SCT,
+         COALESCE((SELECT P.dou_price FROM dorvolio_mt_ite_pri P WHERE P.var_id = P3 AND P.var_pricecode = P5 AND P.var_cur = V_CUR
+                     AND P.var_uomid = I.var_uomid LIMIT 1) * (SELECT U.dou_con FROM dorvolio_mt_ite_uom U WHERE U.var_id = P3 AND U.var_uomid = V_UOM), 0) AS DEF_COM_PRICE
+    FROM dorvolio_mt_ite I WHERE I.var_id = P3;
+  SELECT P.dou_price FROM dorvolio_mt_ite_pri P
+   WHERE P.var_id = P3 AND P.var_pricecode = COALESCE(P5, '') AND P.var_uomid = V_UOM AND P.var_cur = V_CUR
+   ORDER BY COALESCE(P.var_prog_type, '') = V_PROG DESC LIMIT 1;
+END$$
+
+-- The lines of sales document P3 ('id' or 'id;user') of module P1 (AR-QUO, AR-SO, AR-IN) and type
+-- P2 in the columns of its grid (dorvolio_sys_grid), then its ship-to address name.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_det AS
+    SELECT var_id, int_line, var_itemid, txt_desc, var_locid, var_claid, var_uomid, dou_qty, dou_price, dou_amt, dou_disper, dou_disdol,
+           dou_net, dou_foc, tin_vat, tin_wht, dou_orderqty, dou_orderfoc, int_poline, dou_comprice, NULL AS var_poid, NULL AS var_potype,
+           0 AS int_lotid, NULL AS var_jobid, 0 AS int_taskid, 0 AS int_planline, NULL AS var_progtype, NULL AS var_grade,
+           NULL AS var_session, 0 AS int_sequence, NULL AS var_termstart, NULL AS dat_start, NULL AS dat_accstart,
+           NULL AS var_termend, NULL AS dat_end, NULL AS dat_accend, 0 AS int_numterm
+      FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
+    UNION ALL
+    SELECT var_id, int_line, var_itemid, txt_desc, var_locid, var_claid, var_uomid, dou_qty, dou_price, dou_amt, dou_disper, dou_disdol,
+           dou_net, dou_foc, tin_vat, tin_wht, dou_orderqty, dou_orderfoc, int_poline, dou_comprice, NULL, NULL, 0, NULL, 0, 0,
+           NULL, NULL, NULL, 0, NULL, NULL, NULL, NULL, NULL, NULL, 0
+      FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID
+    UNION ALL
+    SELECT var_id, int_line, var_itemid, txt_desc, var_locid, var_claid, var_uomid, dou_qty, dou_price, dou_amt, dou_disper, dou_disdol,
+           dou_net, dou_foc, tin_vat, tin_wht, dou_orderqty, dou_orderfoc, int_poline, dou_comprice, var_poid, var_potype, int_lotid,
+           var_jobid, int_taskid, int_planline, var_progtype, var_grade, var_session, int_sequence, var_termstart, dat_start,
+           dat_accstart, var_termend, dat_end, dat_accend, int_numterm
+      FROM dorvolio_ar_in_det WHERE P1 = 'AR-IN' AND var_id = V_ID;
+  IF P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_claid, '') AS var_claid,
+           D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline
+           , COALESCE(D.var_poid, '') AS var_poid, COALESCE(D.var_potype, '') AS var_potype, COALESCE(D.var_jobid, '') AS var_jobid,
+           NULLIF(D.int_taskid, 0) AS int_taskid, NULLIF(D.int_planline, 0) AS int_planline
+      FROM dorvolio_tmp_ar_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     ORDER BY D.int_line;
+  ELSE
+    SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
+           COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty, D.dou_price, D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, D.dou_comprice,
+           COALESCE(D.var_poid, '') AS var_poid, COALESCE(D.var_potype, '') AS var_potype, NULLIF(D.int_lotid, 0) AS int_lotid,
+           COALESCE(L.var_name, '') AS var_lot, COALESCE(D.var_jobid, '') AS var_jobid, NULLIF(D.int_taskid, 0) AS int_taskid,
+           NULLIF(D.int_planline, 0) AS int_planline, COALESCE(D.var_progtype, '') AS var_progtype, COALESCE(D.var_grade, '') AS var_grade,
+           COALESCE(D.var_session, '') AS var_session, NULLIF(D.int_sequence, 0) AS int_sequence, COALESCE(D.var_termstart, '') AS var_termstart,
+           DATE_FORMAT(D.dat_start, '%Y-%m-%d') AS dat_start, DATE_FORMAT(D.dat_accstart, '%Y-%m-%d') AS dat_accstart,
+           COALESCE(D.var_termend, '') AS var_termend, DATE_FORMAT(D.dat_end, '%Y-%m-%d') AS dat_end,
+           DATE_FORMAT(D.dat_accend, '%Y-%m-%d') AS dat_accend, NULLIF(D.int_numterm, 0) AS int_numterm
+      FROM dorvolio_tmp_ar_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     ORDER BY D.int_line;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
+  SELECT COALESCE(S.var_name, '')
+    FROM (SELECT var_cusid, var_shipid FROM dorvolio_ar_quo WHERE P1 = 'AR-QUO' AND var_id = V_ID
+          UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_so WHERE P1 = 'AR-SO' AND var_id = V_ID
+          UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_in WHERE P1 = 'AR-IN' AND var_id = V_ID) H
+         INNER JOIN dorvolio_mt_ship_addr S ON S.var_type = 'MT-CUS' AND S.var_num = H.var_cusid AND S.var_id = H.var_shipid;
+END$$
+
+-- What is still open on quotation or order lines, that is their quantity less what the invoices
+-- (or the orders made from a quotation) took of them, other than document P3.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_ORDER_OPEN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_ORDER_OPEN`(IN P_TYPE VARCHAR(10), IN P_IDS TEXT, IN P3 VARCHAR(255))
+BEGIN
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_open AS
+    SELECT P_TYPE AS NumType, D.var_id, D.int_line, D.int_poline, D.var_itemid, D.txt_desc, D.var_locid, D.var_claid, D.var_uomid, D.dou_qty,
+           D.dou_price, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_comprice,
+           D.dou_qty AS dou_orderqty, D.dou_foc AS dou_orderfoc
+      FROM dorvolio_ar_quo_det D INNER JOIN dorvolio_ar_quo H ON H.var_id = D.var_id
+     WHERE P_TYPE = 'AR-QUO' AND FIND_IN_SET(D.var_id, P_IDS) > 0 AND H.var_status NOT IN ('Deleted', 'Close - Lost')
+    UNION ALL
+    SELECT P_TYPE, D.var_id, D.int_line, D.int_poline, D.var_itemid, D.txt_desc, D.var_locid, D.var_claid, D.var_uomid, D.dou_qty,
+           D.dou_price, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_comprice, D.dou_qty, D.dou_foc
+      FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
+     WHERE P_TYPE = 'AR-SO' AND FIND_IN_SET(D.var_id, P_IDS) > 0 AND H.var_status NOT IN ('Deleted', 'Cancelled');
+  -- Invoices made from these lines.
+  UPDATE dorvolio_tmp_ar_open O
+     SET O.dou_orderqty = O.dou_orderqty - COALESCE((SELECT SUM(D.dou_qty) FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
+                                                     WHERE D.var_potype = O.NumType AND D.var_poid = O.var_id AND D.int_poline = O.int_poline
+                                                       AND D.var_itemid = O.var_itemid AND H.var_status <> 'Deleted' AND H.var_id <> V_ID), 0),
+         O.dou_orderfoc = O.dou_orderfoc - COALESCE((SELECT SUM(D.dou_foc) FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
+                                                     WHERE D.var_potype = O.NumType AND D.var_poid = O.var_id AND D.int_poline = O.int_poline
+                                                       AND D.var_itemid = O.var_itemid AND H.var_status <> 'Deleted' AND H.var_id <> V_ID), 0);
+  -- Orders made from a quotation.
+  UPDATE dorvolio_tmp_ar_open O
+     SET O.dou_orderqty = O.dou_orderqty - COALESCE((SELECT SUM(D.dou_qty) FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
+                                                     WHERE H.var_so = O.var_id AND D.int_poline = O.int_poline AND D.var_itemid = O.var_itemid
+                                                       AND H.var_status NOT IN ('Deleted', 'Cancelled') AND H.var_id <> V_ID), 0),
+         O.dou_orderfoc = O.dou_orderfoc - COALESCE((SELECT SUM(D.dou_foc) FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
+                                                     WHERE H.var_so = O.var_id AND D.int_poline = O.int_poline AND D.var_itemid = O.var_itemid
+                                                       AND H.var_status NOT IN ('Deleted', 'Cancelled') AND H.var_id <> V_ID), 0)
+   WHERE O.NumType = 'AR-QUO';
+END$$
+
+-- Lines of the quotations or orders P2 (a quoted list 'A','B') still to invoice (P1 AR-IN-QUO,
+-- AR-IN-SO; AR-SO: the quotations an order is made from), other than document P3, in currency P4.
+-- T0 the source headers; T1 the lines in the columns of the grid (an order's first 19, an
+-- invoice's 37), then the keys and limits the forms check: NumType, var_id, int_poline,
+-- var_itemid, var_locid, var_uomid, dou_orderqty, dou_orderfoc, QtyMaxPO/QtyMaxSO.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AR`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  DECLARE V_TYPE VARCHAR(10) DEFAULT IF(P1 = 'AR-IN-SO', 'AR-SO', 'AR-QUO');
+  DECLARE V_IDS TEXT DEFAULT REPLACE(REPLACE(COALESCE(P2, ''), '''', ''), ' ', '');
+  CALL DORVOLIO_PRO_AR_ORDER_OPEN(V_TYPE, V_IDS, P3);
+  SELECT H.var_id, H.dat_date, H.var_cusid, H.var_cur, H.dou_net
+    FROM (SELECT var_id, dat_date, var_cusid, var_cur, dou_net FROM dorvolio_ar_quo WHERE V_TYPE = 'AR-QUO'
+          UNION ALL SELECT var_id, dat_date, var_cusid, var_cur, dou_net FROM dorvolio_ar_so WHERE V_TYPE = 'AR-SO') H
+   WHERE FIND_IN_SET(H.var_id, V_IDS) > 0 ORDER BY H.var_id;
+  SELECT O.var_itemid AS `Item Id`, COALESCE(I.var_name, '') AS `Item Name`, COALESCE(O.txt_desc, '') AS `Description`,
+         COALESCE(O.var_locid, '') AS `Location Id`, COALESCE(O.var_claid, '') AS `Class Id`, COALESCE(O.var_uomid, '') AS `Uom Id`,
+         GREATEST(O.dou_orderqty, 0) AS `Qty`, O.dou_price AS `Price`, ROUND(GREATEST(O.dou_orderqty, 0) * O.dou_price, 6) AS `Amount`,
+         O.dou_disper AS `Disc %`, ROUND(GREATEST(O.dou_orderqty, 0) * O.dou_price * O.dou_disper / 100, 2) AS `Disc`,
+         ROUND(GREATEST(O.dou_orderqty, 0) * O.dou_price * (1 - O.dou_disper / 100), 2) AS `Net`, GREATEST(O.dou_orderfoc, 0) AS `FOC`,
+         O.tin_vat AS `VAT`, O.tin_wht AS `WHT`, GREATEST(O.dou_orderqty, 0) AS `Order Qty`, GREATEST(O.dou_orderfoc, 0) AS `Order FOC`,
+         O.int_poline AS `Line`, O.dou_comprice AS `Comparative Price`,
+         O.var_id AS `Num`, O.NumType AS `Type`, NULL AS `Lot`, '' AS `Lot Number`, '' AS `Job No.`, NULL AS `Job Task No.`,
+         NULL AS `Job Planning Line No.`, '' AS `Program Type`, '' AS `Grade`, '' AS `Session`, NULL AS `Sequence`, '' AS `Term Start`,
+         NULL AS `Start Date`, NULL AS `Acc. Start Date`, '' AS `Term End`, NULL AS `End Date`, NULL AS `Acc. End Date`, NULL AS `Num. of Term`,
+         O.NumType, O.var_id, O.int_poline, O.var_itemid, COALESCE(O.var_locid, '') AS var_locid, COALESCE(O.var_uomid, '') AS var_uomid,
+         O.dou_orderqty, O.dou_orderfoc, O.dou_orderqty + O.dou_orderfoc AS QtyMaxPO, O.dou_orderqty + O.dou_orderfoc AS QtyMaxSO
+    FROM dorvolio_tmp_ar_open O LEFT JOIN dorvolio_mt_ite I ON I.var_id = O.var_itemid
+   WHERE P1 = 'AR-SO' OR O.dou_orderqty > 0 OR O.dou_orderfoc > 0
+   ORDER BY O.var_id, O.int_line;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
+END$$
+
+-- Invoiced status of quotation or order P2 (P1 AR-QUO, AR-SO): Fully Received when nothing is
+-- left to invoice, Partially Received when some is.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_LEFT, V_ALL DOUBLE;
+  CALL DORVOLIO_PRO_AR_ORDER_OPEN(P1, P2, '');
+  SELECT COALESCE(SUM(GREATEST(dou_orderqty, 0) + GREATEST(dou_orderfoc, 0)), 0), COALESCE(SUM(dou_qty + dou_foc), 0)
+    INTO V_LEFT, V_ALL FROM dorvolio_tmp_ar_open;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
+  SET @S = IF(V_ALL = 0 OR V_LEFT >= V_ALL, NULL, IF(V_LEFT <= 0, 'Fully Received', 'Partially Received'));
+  IF P1 = 'AR-QUO' THEN
+    UPDATE dorvolio_ar_quo SET var_pmtstatus = @S, var_status = IF(@S = 'Fully Received' AND var_status = 'Open', 'Close - Won', var_status)
+     WHERE var_id = P2;
+  ELSE
+    UPDATE dorvolio_ar_so SET var_pmtstatus = @S WHERE var_id = P2;
+  END IF;
+END$$
+
+-- What has been received on sales document P2 of type P1 (AR-IN, AR-RET, AR-CN: by receipts,
+-- applied credits and discounts of receipts that are not deleted; AR-PY: the receipt's own
+-- applications; AR-PY-SD1: what was paid on the invoice's schedule), in P3 decimals.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AR_PY_PAID`$$
+CREATE FUNCTION `DORVOLIO_FUN_AR_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  DECLARE V DOUBLE DEFAULT 0;
+  IF P1 = 'AR-IN' THEN
+    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
+      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
+  ELSEIF P1 IN ('AR-RET', 'AR-CN') THEN
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype IN ('Sales Return', 'Credit Note') AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                           WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'), 0);
+  ELSEIF P1 = 'AR-PY' THEN
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = 'Prepayment' AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                           WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'), 0);
+  ELSEIF P1 = 'AR-PY-SD1' THEN
+    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
+      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid_sd = 1;
+  END IF;
+  RETURN ROUND(V, COALESCE(P3, 2));
+END$$
+
+-- Payment status of sales document P2 of type P1 (AR-IN, AR-RET, AR-CN; AR-PY: the invoices and
+-- credits receipt P2 touches): Unpaid, Partially Paid or Fully Paid against its total.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE VARCHAR(20);
+  DECLARE V_DOC VARCHAR(50);
+  DECLARE C CURSOR FOR
+    SELECT 'AR-IN', var_docid FROM dorvolio_ar_py_det WHERE var_id = P2 AND COALESCE(var_docid, '') <> ''
+    UNION SELECT IF(var_doctype = 'Sales Return', 'AR-RET', 'AR-CN'), var_docid FROM dorvolio_ar_py_app
+     WHERE var_id = P2 AND var_doctype IN ('Sales Return', 'Credit Note')
+    UNION SELECT 'AR-IN', var_num FROM dorvolio_ar_py_app WHERE var_id = P2 AND COALESCE(var_num, '') <> '';
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  IF P1 = 'AR-PY' THEN
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_TYPE, V_DOC;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(V_TYPE, V_DOC);
+    END LOOP;
+    CLOSE C;
+  ELSE
+    SET @PAID = DORVOLIO_FUN_AR_PY_PAID(P1, P2, 6);
+    SET @S = NULL;
+    SET @SQL = CONCAT('SELECT IF(? <= 0, ''Unpaid'', IF(? >= ROUND(dou_net, 6) - 0.000001, ''Fully Paid'', ''Partially Paid'')) INTO @S FROM ',
+                      IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')), ' WHERE var_id = ?');
+    SET @ID = P2;
+    PREPARE S FROM @SQL;
+    EXECUTE S USING @PAID, @PAID, @ID;
+    DEALLOCATE PREPARE S;
+    SET @SQL = CONCAT('UPDATE ', IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')),
+                      ' SET var_pmtstatus = @S WHERE var_id = ?');
+    PREPARE S FROM @SQL;
+    EXECUTE S USING @ID;
+    DEALLOCATE PREPARE S;
+  END IF;
+END$$
+
+-- The documents that use sales document P2 of type P1 (customer P3), one a line: a change of
+-- customer (P4 = 0) or the delete of its posting (P4 = 1) is refused while there is one.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_CUS`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  DECLARE V TEXT DEFAULT '';
+  DECLARE V_CUS VARCHAR(50);
+  IF P1 = 'AR-IN' THEN
+    SELECT var_cusid INTO V_CUS FROM dorvolio_ar_in WHERE var_id = P2;
+    IF P4 = 1 OR COALESCE(V_CUS, '') <> COALESCE(P3, '') THEN
+      SELECT COALESCE(GROUP_CONCAT(DISTINCT CONCAT('- Receive Payment: ', H.var_id) SEPARATOR '\n'), '') INTO V
+        FROM dorvolio_ar_py H INNER JOIN dorvolio_ar_py_det D ON D.var_id = H.var_id
+       WHERE D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid <> 1;
+      SET V = CONCAT(V, COALESCE((SELECT GROUP_CONCAT(DISTINCT CONCAT('\n- Sales Return: ', H.var_id) SEPARATOR '')
+                                    FROM dorvolio_ar_ret H WHERE H.var_po = P2 AND H.var_status <> 'Deleted'), ''));
+    END IF;
+  ELSEIF P1 IN ('AR-RET', 'AR-CN') AND P4 = 1 THEN
+    SELECT COALESCE(GROUP_CONCAT(DISTINCT CONCAT('- Receive Payment: ', H.var_id) SEPARATOR '\n'), '') INTO V
+      FROM dorvolio_ar_py H INNER JOIN dorvolio_ar_py_app A ON A.var_id = H.var_id
+     WHERE A.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid NOT IN (2, 3);
+    SET V = CONCAT(V, COALESCE((SELECT GROUP_CONCAT(DISTINCT CONCAT('\n- Refund: ', H.var_id) SEPARATOR '')
+                                  FROM dorvolio_ar_rf H INNER JOIN dorvolio_ar_rf_1 R ON R.var_id = H.var_id
+                                 WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'), ''));
+  END IF;
+  RETURN TRIM(LEADING '\n' FROM V);
+END$$
+
+-- Non-zero when line P3 (item P4, location P5, unit P6) of invoice P2 is used further on (a
+-- return made from it), so it can no longer be edited.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_ITE`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_ITE`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(20), P4 VARCHAR(50), P5 VARCHAR(50), P6 VARCHAR(50)) RETURNS INT
+BEGIN
+  RETURN (SELECT COUNT(*) FROM dorvolio_ar_ret_det D INNER JOIN dorvolio_ar_ret H ON H.var_id = D.var_id
+           WHERE P1 = 'AR-IN' AND D.var_poid = P2 AND D.int_poline = CAST(COALESCE(NULLIF(P3, ''), '0') AS INT) AND D.var_itemid = P4
+             AND H.var_status <> 'Deleted');
+END$$
+
+-- Credit position of customer P2 for invoice P3 dated P4 (AR_IN): may it go over its limit, the
+-- limit, what is still available under it (other invoices' balances and temporary credit
+-- counted), may it buy while overdue, the days overdue allowed and whether it has an overdue
+-- invoice.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_OCL_ODD`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_OCL_ODD`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 DATETIME, IN P5 INT)
+BEGIN
+  DECLARE V_OPEN DOUBLE DEFAULT 0;
+  SELECT COALESCE(SUM(H.dou_net - DORVOLIO_FUN_AR_PY_PAID('AR-IN', H.var_id, 6)), 0) INTO V_OPEN
+    FROM dorvolio_ar_in H WHERE H.var_cusid = P2 AND H.var_status <> 'Deleted' AND H.var_id <> COALESCE(P3, '');
+  SELECT COALESCE(C.tin_overcredit, 0) AS tin_overcredit, COALESCE(C.dou_limit, 0) AS dou_limit,
+         ROUND(COALESCE(C.dou_limit, 0) - V_OPEN, COALESCE(P5, 2)) AS dou_outstanding,
+         COALESCE(C.tin_overduedate, 0) AS tin_overduedate, COALESCE(T.int_daydue, 0) AS int_daydue,
+         IF(EXISTS (SELECT 1 FROM dorvolio_ar_in H WHERE H.var_cusid = P2 AND H.var_status <> 'Deleted' AND H.var_id <> COALESCE(P3, '')
+                     AND COALESCE(H.var_pmtstatus, 'Unpaid') <> 'Fully Paid' AND DATE(H.dat_due) < DATE(P4)), 1, 0) AS tin_existoverduedate
+    FROM dorvolio_mt_cus C LEFT JOIN dorvolio_mt_pmt_term T ON T.var_id = C.var_term
+   WHERE C.var_id = P2;
+END$$
+
+-- The default account of kind P1 (CASH-PMT, CASH-PMT-PRE, CASH-RCP, CASH-RCP-PRE): id and name.
+DROP PROCEDURE IF EXISTS `DORVOLIO_LOAD_DEF_ACC`$$
+CREATE PROCEDURE `DORVOLIO_LOAD_DEF_ACC`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT A.var_id, COALESCE(A.var_name, '') FROM dorvolio_mt_acc A
+   WHERE A.var_id = COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = 'DEFAULT' AND var_subgroupid = 'DEFAULT' LIMIT 1),
+                             (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = SUBSTRING_INDEX(P1, '-PRE', 1) AND var_groupid = 'DEFAULT' AND var_subgroupid = 'DEFAULT' LIMIT 1));
+END$$
+
+-- Home cost of one unit P2 of item P1 at location P3 on date P4: the average cost of the stock on
+-- hand (every location when none is there), times the size of the unit.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_ITEM_COST`$$
+CREATE FUNCTION `DORVOLIO_FUN_ITEM_COST`(P1 VARCHAR(50), P2 VARCHAR(50), P3 VARCHAR(50), P4 VARCHAR(20)) RETURNS DOUBLE
+BEGIN
+  DECLARE V_COST DOUBLE;
+  SELECT SUM(dou_qty * dou_cost) / NULLIF(SUM(dou_qty), 0) INTO V_COST FROM dorvolio_sl_ic_batch
+   WHERE var_itemid = P1 AND var_locid = P3 AND dou_qty > 0 AND (dat_date IS NULL OR DATE(dat_date) <= DATE(P4));
+  IF V_COST IS NULL THEN
+    SELECT SUM(dou_qty * dou_cost) / NULLIF(SUM(dou_qty), 0) INTO V_COST FROM dorvolio_sl_ic_batch WHERE var_itemid = P1 AND dou_qty > 0;
+  END IF;
+  RETURN COALESCE(V_COST, 0) * COALESCE((SELECT dou_con FROM dorvolio_mt_ite_uom WHERE var_id = P1 AND var_uomid = P2), 1);
+END$$
+
+-- Takes quantity P_QTY (base unit) of item P_ITEM out of stock at location P_LOC for line P_LINE
+-- of document P_DOC of module P_MOD, oldest batch first (lot P_LOT when given), and returns the
+-- home cost taken. What the batches lack is taken from the newest batch at its cost (stock may
+-- go negative when the settings allow it). Every movement is kept in sl_ic_tran.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_STOCK_OUT`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_STOCK_OUT`(IN P_MOD VARCHAR(20), IN P_DOC VARCHAR(50), IN P_LINE INT, IN P_ITEM VARCHAR(50),
+                                            IN P_LOC VARCHAR(50), IN P_LOT INT, IN P_QTY DOUBLE, IN P_DATE DATETIME, OUT P_COST DOUBLE)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_BATCH INT;
+  DECLARE V_LOTID INT;
+  DECLARE V_ON, V_UNIT, V_TAKE DOUBLE;
+  DECLARE V_LEFT DOUBLE DEFAULT P_QTY;
+  DECLARE C CURSOR FOR
+    SELECT int_batchno, COALESCE(int_lotid, 0), dou_qty, dou_cost FROM dorvolio_sl_ic_batch
+     WHERE var_itemid = P_ITEM AND var_locid = P_LOC AND dou_qty > 0 AND (COALESCE(P_LOT, 0) = 0 OR int_lotid = P_LOT)
+     ORDER BY dat_date, int_batchno;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SET P_COST = 0;
+  OPEN C;
+  L: LOOP
+    IF V_LEFT <= 0 THEN LEAVE L; END IF;
+    FETCH C INTO V_BATCH, V_LOTID, V_ON, V_UNIT;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    SET V_TAKE = LEAST(V_ON, V_LEFT);
+    UPDATE dorvolio_sl_ic_batch SET dou_qty = dou_qty - V_TAKE
+     WHERE var_itemid = P_ITEM AND var_locid = P_LOC AND int_batchno = V_BATCH AND COALESCE(int_lotid, 0) = V_LOTID;
+    INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
+    VALUES (P_MOD, P_DOC, P_LINE, P_ITEM, P_LOC, V_BATCH, V_LOTID, P_DATE, -V_TAKE, V_UNIT);
+    SET P_COST = P_COST + V_TAKE * V_UNIT, V_LEFT = V_LEFT - V_TAKE;
+  END LOOP;
+  CLOSE C;
+  IF V_LEFT > 0 THEN
+    SET V_BATCH = NULL, V_UNIT = NULL;
+    SELECT int_batchno, COALESCE(int_lotid, 0), dou_cost INTO V_BATCH, V_LOTID, V_UNIT FROM dorvolio_sl_ic_batch
+     WHERE var_itemid = P_ITEM AND var_locid = P_LOC ORDER BY dat_date DESC, int_batchno DESC LIMIT 1;
+    IF V_BATCH IS NULL THEN
+      SET V_BATCH = 0, V_LOTID = COALESCE(P_LOT, 0), V_UNIT = DORVOLIO_FUN_ITEM_COST(P_ITEM, '', P_LOC, P_DATE);
+      INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+      VALUES (P_ITEM, P_LOC, 0, V_LOTID, 0, V_UNIT, P_DATE);
+    END IF;
+    UPDATE dorvolio_sl_ic_batch SET dou_qty = dou_qty - V_LEFT
+     WHERE var_itemid = P_ITEM AND var_locid = P_LOC AND int_batchno = V_BATCH AND COALESCE(int_lotid, 0) = V_LOTID;
+    INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
+    VALUES (P_MOD, P_DOC, P_LINE, P_ITEM, P_LOC, V_BATCH, V_LOTID, P_DATE, -V_LEFT, V_UNIT);
+    SET P_COST = P_COST + V_LEFT * V_UNIT;
+  END IF;
+END$$
+
+-- Undoes what the posting of document P2 of module P1 did: puts back the stock it moved and
+-- removes its journal.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_UNPOST`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_UNPOST`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  UPDATE dorvolio_sl_ic_batch B
+         INNER JOIN (SELECT var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0) AS int_lotid, SUM(dou_qty) AS dou_qty
+                       FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2
+                      GROUP BY var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0)) T
+                 ON T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno AND T.int_lotid = COALESCE(B.int_lotid, 0)
+     SET B.dou_qty = B.dou_qty - T.dou_qty;
+  DELETE FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2;
+  DELETE D FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid WHERE H.var_modid = P1 AND H.var_docid = P2;
+  DELETE FROM dorvolio_gl_je WHERE var_modid = P1 AND var_docid = P2;
+END$$
+
+-- A journal of document P2 of module P1 dated P3 for user P5 from the lines in the temporary table
+-- dorvolio_tmp_ar_je (account, description, class, debit, credit; lines of one account and class
+-- are added together). Refuses a journal out of balance or with a line that has no account;
+-- returns its number.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_JOURNAL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_JOURNAL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 DATETIME, IN P4 VARCHAR(2000), IN P5 VARCHAR(50), OUT P_JID INT)
+BEGIN
+  IF EXISTS (SELECT 1 FROM dorvolio_tmp_ar_je WHERE COALESCE(var_accid, '') = '' AND ROUND(dou_debit - dou_credit, 6) <> 0) THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'An account of this posting is not set (Setting > General Setting, or the customer or item).';
+  END IF;
+  IF ROUND((SELECT COALESCE(SUM(dou_debit - dou_credit), 0) FROM dorvolio_tmp_ar_je), 4) <> 0 THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'The journal of this posting is not in balance.';
+  END IF;
+  INSERT INTO dorvolio_gl_je (var_id, var_modid, var_docid, dat_date, var_ref, var_desc, var_cur, var_status, var_create, dat_create, var_post, dat_post)
+  VALUES (CONCAT('#', P1, '-', P2), P1, P2, P3, P2, P4, (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1), 'Posted', P5, NOW(), P5, NOW());
+  SET P_JID = LAST_INSERT_ID();
+  UPDATE dorvolio_gl_je SET var_id = CAST(P_JID AS CHAR) WHERE int_jid = P_JID;
+  SET @N = 0;
+  INSERT INTO dorvolio_gl_je_det (int_jid, int_line, var_accid, var_desc, dou_debit, dou_credit, var_claid)
+  SELECT P_JID, (@N := @N + 1), var_accid, var_desc, IF(V > 0, V, 0), IF(V < 0, -V, 0), var_claid
+    FROM (SELECT var_accid, MIN(var_desc) AS var_desc, COALESCE(var_claid, '') AS var_claid, ROUND(SUM(dou_debit - dou_credit), 6) AS V, MIN(int_sort) AS int_sort
+            FROM dorvolio_tmp_ar_je GROUP BY var_accid, COALESCE(var_claid, '')) J
+   WHERE V <> 0 ORDER BY int_sort;
+END$$
+
+-- Posts the Open sales invoice P1 for user P2 (P3..P6 -1): the stock of its item lines goes out
+-- at cost (oldest batch first) and a journal is written: the customer's receivable against the
+-- sales (net of discount) of each line's revenue account (or the line's account on "Apply to GL
+-- Account" invoices), VAT and specific tax collected, and cost of goods sold against inventory.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_IN_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE, V_CUS, V_CUSGRO VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_LINE, V_LOT, V_JID INT;
+  DECLARE V_ITEM, V_LOC, V_UOM, V_CLA, V_GRO VARCHAR(50);
+  DECLARE V_QTY, V_COST, V_CON DOUBLE;
+  DECLARE V_STOCK TINYINT;
+  DECLARE C CURSOR FOR
+    SELECT D.int_line, D.var_itemid, COALESCE(D.var_locid, ''), COALESCE(D.var_uomid, ''), COALESCE(D.var_claid, ''), D.dou_qty + D.dou_foc,
+           D.int_lotid, COALESCE(I.var_groupid, ''), COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part')
+      FROM dorvolio_ar_in_det D INNER JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE D.var_id = P1 AND D.dou_qty + D.dou_foc <> 0;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SELECT H.var_type, H.var_cusid, COALESCE(C.var_groupid, ''), H.dat_date INTO V_TYPE, V_CUS, V_CUSGRO, V_DATE
+    FROM dorvolio_ar_in H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_id = P1 AND H.var_status = 'Open';
+  IF V_CUS IS NULL THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open sales invoice can be posted.';
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
+  -- Stock out at cost.
+  IF V_TYPE <> 'Apply to GL Account' THEN
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_LOC, V_UOM, V_CLA, V_QTY, V_LOT, V_GRO, V_STOCK;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      IF V_STOCK THEN
+        SET V_CON = COALESCE((SELECT dou_con FROM dorvolio_mt_ite_uom WHERE var_id = V_ITEM AND var_uomid = V_UOM), 1);
+        CALL DORVOLIO_PRO_AR_STOCK_OUT('AR-IN', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * V_CON, V_DATE, V_COST);
+        UPDATE dorvolio_ar_in_det SET dou_funcost = V_COST WHERE var_id = P1 AND int_line = V_LINE;
+        INSERT INTO dorvolio_tmp_ar_je VALUES (4, DORVOLIO_FUN_AR_ACC('COGS', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, V_COST, 0),
+                                              (5, DORVOLIO_FUN_AR_ACC('IC', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, 0, V_COST);
+      END IF;
+    END LOOP;
+    CLOSE C;
+  END IF;
+  -- Receivable, sales, VAT and specific tax.
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 1, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Sales invoice ', P1), H.var_claid,
+         SUM(D.dou_funnet + D.dou_funtaxdol + D.dou_funtaxdol1), 0
+    FROM dorvolio_ar_in H INNER JOIN dorvolio_ar_in_det D ON D.var_id = H.var_id WHERE H.var_id = P1 GROUP BY H.var_claid;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 2, IF(V_TYPE = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AR_ACC('REVENUE', D.var_itemid, I.var_groupid)),
+         COALESCE(NULLIF(D.txt_desc, ''), D.var_itemid), D.var_claid, 0, D.dou_funnet
+    FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid WHERE D.var_id = P1;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 3, DORVOLIO_FUN_AR_ACC('VAT-AR', '', ''), 'VAT', '', 0, SUM(dou_funtaxdol) FROM dorvolio_ar_in_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AR_ACC('ST-AR', '', ''), 'Specific tax', '', 0, SUM(dou_funtaxdol1) FROM dorvolio_ar_in_det WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AR_JOURNAL('AR-IN', P1, V_DATE, CONCAT('Sales invoice ', P1, ' to ', V_CUS), P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  UPDATE dorvolio_ar_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW(),
+                            var_pmtstatus = COALESCE(var_pmtstatus, 'Unpaid')
+   WHERE var_id = P1;
+END$$
+
+-- Posted sales invoice P1: P3 = 1 posts it again as it now stands, P3 = 0 deletes the posting
+-- (stock and journal undone, the invoice Open again).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_IN_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_IN_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AR_UNPOST('AR-IN', P1);
+  UPDATE dorvolio_ar_in_det SET dou_funcost = 0 WHERE var_id = P1;
+  UPDATE dorvolio_ar_in SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AR_IN_1(P1, P2, -1, -1, -1, -1);
+  END IF;
+END$$
+
+-- Items the posting (P3 POST, REPOST, SAVE) of sales document P2 of module P1 would take below
+-- zero: item, location and the quantity missing (base unit). SAVE and REPOST read the lines the
+-- form has just written to dorvolio_sys_tem_ar_in and empty them.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_need;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_need AS
+    SELECT D.var_itemid, D.var_locid, (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) AS dou_qty
+      FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+     WHERE P1 = 'AR-IN' AND P3 = 'POST' AND D.var_id = P2
+    UNION ALL
+    SELECT T.var_itemid, T.var_locid, T.dou_qty + T.dou_foc
+      FROM dorvolio_sys_tem_ar_in T WHERE P1 = 'AR-IN' AND P3 <> 'POST' AND T.var_id = P2;
+  IF P1 = 'AR-IN' AND P3 <> 'POST' THEN
+    DELETE FROM dorvolio_sys_tem_ar_in WHERE var_id = P2;
+  END IF;
+  SELECT N.var_itemid AS `Item`, N.var_locid AS `Location`,
+         ROUND(SUM(N.dou_qty) - COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = N.var_itemid AND B.var_locid = N.var_locid), 0)
+               + COALESCE((SELECT SUM(T.dou_qty) FROM dorvolio_sl_ic_tran T WHERE T.var_modid = P1 AND T.var_docid = P2 AND T.var_itemid = N.var_itemid
+                            AND T.var_locid = N.var_locid), 0), 6) AS `Short`
+    FROM dorvolio_tmp_ar_need N INNER JOIN dorvolio_mt_ite I ON I.var_id = N.var_itemid
+   WHERE COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part')
+   GROUP BY N.var_itemid, N.var_locid
+  HAVING `Short` > 0;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_need;
+END$$
+
+DELIMITER ;
+
+-- Procedures both the sales and the purchase side call: each sends the sales modules (AR-...) to
+-- its _AR procedure above; the purchase branches go in the same procedure.
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 IN ('AR-QUO', 'AR-SO', 'AR-IN') THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(255))
+BEGIN
+  IF P1 LIKE 'AR-%' THEN
+    CALL DORVOLIO_PRO_LOAD_DEF_UOM_AR(P2, P3, P4, P5, P6);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  IF P1 IN ('AR-IN-QUO', 'AR-IN-SO', 'AR-SO') THEN
+    CALL DORVOLIO_PRO_LOAD_ORDER_AR(P1, P2, P3, P4);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'AR-%' THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(P1, P2);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  IF P1 IN ('AR-QUO', 'AR-SO') THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR(P1, P2);
+  END IF;
+END$$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID`$$
+CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  IF P1 LIKE 'AR-%' THEN
+    RETURN DORVOLIO_FUN_AR_PY_PAID(P1, P2, P3);
+  END IF;
+  RETURN 0;
+END$$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  IF P1 LIKE 'AR-%' THEN
+    RETURN DORVOLIO_FUN_EDIT_CUS(P1, P2, P3, P4);
+  END IF;
+  RETURN '';
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  IF P1 LIKE 'AR-%' THEN
+    CALL DORVOLIO_PRO_SYS_NEGATIVE_AR(P1, P2, P3);
+  ELSE
+    SELECT NULL AS `Item`, NULL AS `Location`, NULL AS `Short` FROM DUAL WHERE FALSE;
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Point of sale of 012_POS: the restaurant sale window POS_SALE_RES (table groups and tables, open
+-- bills, take-away orders, the menu panels CTR_* of 002_CustomClass), the POS invoices a tendered
+-- bill becomes, membership cards, card types (POS_CARD_TYPE) and card transactions (POS_CARD_TRAN)
+-- ---------------------------------------------------------------------------------------------
+
+-- Table groups and tables (dine in); imported by SYS_IE in this column order.
+CREATE TABLE IF NOT EXISTS `pos_otl_gro` (
+  `var_id` varchar(50) NOT NULL,
+  `var_name` varchar(255) DEFAULT NULL,
+  `tin_inactive` tinyint(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`)
+);
+
+CREATE TABLE IF NOT EXISTS `pos_otl` (
+  `var_id` varchar(50) NOT NULL,
+  `var_groupid` varchar(50) DEFAULT NULL,
+  `var_name` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `tin_active` tinyint(1) NOT NULL DEFAULT 1,
+  PRIMARY KEY (`var_id`)
+);
+
+-- Open bills: one header per bill of a table (var_otlid = table code) or of a take-away order
+-- (var_otlid = its number, "NEW" while it is being taken), and their lines. A line's int_line_main
+-- is the item line its add-ons belong to. The sale window writes every column of a row, so the
+-- columns it does not fill stay nullable.
+CREATE TABLE IF NOT EXISTS `pos_bill` (
+  `var_otlid` varchar(50) NOT NULL,
+  `int_billid` int NOT NULL,
+  `var_type` varchar(20) DEFAULT NULL,
+  `var_cusid` varchar(50) DEFAULT NULL,
+  `var_cusname` varchar(255) DEFAULT NULL,
+  `var_pricecode` varchar(50) DEFAULT NULL,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `var_cardid` varchar(50) DEFAULT NULL,
+  `int_cus_count` int DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `var_uid` varchar(50) DEFAULT NULL,
+  `dou_sub` double DEFAULT NULL,
+  `dou_disper` double DEFAULT NULL,
+  `dou_disdol` double DEFAULT NULL,
+  `dou_afterdis` double DEFAULT NULL,
+  `dou_taxper` double DEFAULT NULL,
+  `dou_taxdol` double DEFAULT NULL,
+  `dou_taxper1` double DEFAULT NULL,
+  `dou_taxdol1` double DEFAULT NULL,
+  `dou_svcper` double DEFAULT NULL,
+  `dou_svcdol` double DEFAULT NULL,
+  `dou_net` double DEFAULT NULL,
+  `dou_tip` double DEFAULT NULL,
+  `var_staff` varchar(50) DEFAULT NULL,
+  `var_cashier` varchar(50) DEFAULT NULL,
+  `var_authorize` varchar(50) DEFAULT NULL,
+  `var_closer` varchar(50) DEFAULT NULL,
+  `var_note` varchar(2000) DEFAULT NULL,
+  `bit_active` tinyint(1) DEFAULT NULL,
+  `bit_void` tinyint(1) DEFAULT NULL,
+  `dat_void` datetime DEFAULT NULL,
+  `bit_complimentary` tinyint(1) DEFAULT NULL,
+  `dou_amt_pax` double DEFAULT NULL,
+  `dou_total_pax` double DEFAULT NULL,
+  `int_num_of_bill` int DEFAULT NULL,
+  PRIMARY KEY (`var_otlid`, `int_billid`)
+);
+
+-- int_dis, int_st, int_tax, int_svc: the line takes the bill's discount, specific tax, VAT and
+-- service charge (L_DIS_Click); set from the item's flags when a line is written without them.
+CREATE TABLE IF NOT EXISTS `pos_bill_det` (
+  `var_otlid` varchar(50) NOT NULL,
+  `int_billid` int NOT NULL,
+  `int_line` int NOT NULL,
+  `int_line_main` int DEFAULT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_itemname` varchar(255) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double DEFAULT NULL,
+  `dou_price` double DEFAULT NULL,
+  `dou_sub` double DEFAULT NULL,
+  `dou_disper` double DEFAULT NULL,
+  `dou_disdol` double DEFAULT NULL,
+  `dou_afterdis` double DEFAULT NULL,
+  `dou_taxper` double DEFAULT NULL,
+  `dou_taxdol` double DEFAULT NULL,
+  `dou_taxper1` double DEFAULT NULL,
+  `dou_taxdol1` double DEFAULT NULL,
+  `dou_svcper` double DEFAULT NULL,
+  `dou_svcdol` double DEFAULT NULL,
+  `dou_net` double DEFAULT NULL,
+  `dou_print` double DEFAULT NULL,
+  `tin_addon` tinyint(1) DEFAULT NULL,
+  `tin_no_disc` tinyint(1) DEFAULT NULL,
+  `tin_vat` tinyint(1) DEFAULT NULL,
+  `tin_sct` tinyint(1) DEFAULT NULL,
+  `tin_svc` tinyint(1) DEFAULT NULL,
+  `int_free_order` int DEFAULT NULL,
+  `int_dis` tinyint(1) DEFAULT NULL,
+  `int_st` tinyint(1) DEFAULT NULL,
+  `int_tax` tinyint(1) DEFAULT NULL,
+  `int_svc` tinyint(1) DEFAULT NULL,
+  `var_note` varchar(2000) DEFAULT NULL,
+  `int_qty` int DEFAULT NULL,
+  `int_qty_print` int DEFAULT NULL,
+  `int_qty_bef_void` int DEFAULT NULL,
+  `bit_void` tinyint(1) DEFAULT NULL,
+  `bit_print` tinyint(1) DEFAULT NULL,
+  `bit_change_item` tinyint(1) DEFAULT NULL,
+  `dat_void` datetime DEFAULT NULL,
+  `var_void` varchar(50) DEFAULT NULL,
+  `var_voidto` varchar(50) DEFAULT NULL,
+  `var_disrea` varchar(255) DEFAULT NULL,
+  PRIMARY KEY (`var_otlid`, `int_billid`, `int_line`)
+);
+
+-- A tendered bill: its header and lines as they were (B_TENDER), numbered by the POS_INV prefix.
+CREATE TABLE IF NOT EXISTS `pos_ar_in` LIKE `pos_bill`;
+ALTER TABLE `pos_ar_in` ADD COLUMN IF NOT EXISTS `var_id` varchar(50) NOT NULL FIRST;
+ALTER TABLE `pos_ar_in` DROP PRIMARY KEY, ADD PRIMARY KEY (`var_id`);
+CREATE TABLE IF NOT EXISTS `pos_ar_in_det` LIKE `pos_bill_det`;
+ALTER TABLE `pos_ar_in_det` ADD COLUMN IF NOT EXISTS `var_id` varchar(50) NOT NULL FIRST;
+ALTER TABLE `pos_ar_in_det` DROP PRIMARY KEY, ADD PRIMARY KEY (`var_id`, `int_line`);
+
+-- Cashier shifts (the sale window shows whether the user's shift is open).
+CREATE TABLE IF NOT EXISTS `pos_shift` (
+  `var_id` varchar(50) NOT NULL,
+  `var_uid_in` varchar(50) DEFAULT NULL,
+  `dat_in` datetime DEFAULT NULL,
+  `var_uid_out` varchar(50) DEFAULT NULL,
+  `dat_out` datetime DEFAULT NULL,
+  `var_status` varchar(20) DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+
+-- The rates of a new line (percent): VAT, specific tax, service charge; the first row counts.
+CREATE TABLE IF NOT EXISTS `pos_tax` (
+  `dou_vat` double NOT NULL DEFAULT 0,
+  `dou_stax` double NOT NULL DEFAULT 0,
+  `dou_svc` double NOT NULL DEFAULT 0
+);
+
+-- Membership cards (SYS_IE imports them by these names), card types and what a type applies to.
+CREATE TABLE IF NOT EXISTS `pos_card` (
+  `var_id` varchar(50) NOT NULL,
+  `var_pin` varchar(255) DEFAULT NULL,
+  `var_typeid` varchar(50) DEFAULT NULL,
+  `var_cusid` varchar(50) DEFAULT NULL,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `dou_disper` double DEFAULT NULL,
+  `dat_sdate` datetime DEFAULT NULL,
+  `dat_edate` datetime DEFAULT NULL,
+  `tin_reset` tinyint(1) DEFAULT NULL,
+  `tin_limit` tinyint(1) DEFAULT NULL,
+  `tin_valid` tinyint(1) DEFAULT NULL,
+  `tin_dismiss` tinyint(1) DEFAULT NULL,
+  `var_empid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dat_create` datetime DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+
+CREATE TABLE IF NOT EXISTS `pos_card_type` (
+  `var_id` varchar(50) NOT NULL,
+  `var_name` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dou_disper` double DEFAULT NULL,
+  `dou_amt` double DEFAULT NULL,
+  `dou_point` double DEFAULT NULL,
+  `var_dis_type` varchar(50) DEFAULT NULL,
+  `var_pmt_type` varchar(50) DEFAULT NULL,
+  `tin_refill` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_refill_point` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_adjust` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_adjust_point` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_transfer` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_transfer_point` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_refund` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_refund_point` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_amt_neg` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_point_neg` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_inactive` tinyint(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`)
+);
+
+-- Written by row position (POS_CARD_TYPE.Insert_Detail): the type first.
+CREATE TABLE IF NOT EXISTS `pos_card_ite_dis` (
+  `var_typeid` varchar(50) NOT NULL,
+  `var_itemid` varchar(50) NOT NULL,
+  `var_uomid` varchar(50) NOT NULL DEFAULT '',
+  PRIMARY KEY (`var_typeid`, `var_itemid`, `var_uomid`)
+);
+CREATE TABLE IF NOT EXISTS `pos_card_ite_pmt` LIKE `pos_card_ite_dis`;
+CREATE TABLE IF NOT EXISTS `pos_card_point_conv` (
+  `var_typeid` varchar(50) NOT NULL,
+  `var_curid` varchar(10) NOT NULL,
+  `dou_amt` double DEFAULT NULL,
+  `dou_point` double DEFAULT NULL,
+  PRIMARY KEY (`var_typeid`, `var_curid`)
+);
+CREATE TABLE IF NOT EXISTS `pos_card_ite_pri_point` (
+  `var_typeid` varchar(50) NOT NULL,
+  `var_itemid` varchar(50) NOT NULL,
+  `var_uomid` varchar(50) NOT NULL DEFAULT '',
+  `dou_point` double DEFAULT NULL,
+  PRIMARY KEY (`var_typeid`, `var_itemid`, `var_uomid`)
+);
+
+-- Money or points put on (Refill), adjusted on (Adjust), moved from (Transfer, to var_tocardid) or
+-- refunded from (Refund) a card.
+CREATE TABLE IF NOT EXISTS `pos_card_tran` (
+  `var_id` varchar(50) NOT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `var_cardid` varchar(50) DEFAULT NULL,
+  `var_type` varchar(20) DEFAULT NULL,
+  `var_tocardid` varchar(50) DEFAULT NULL,
+  `dou_amt` double DEFAULT NULL,
+  `dou_point` double DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_uid` varchar(50) DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+
+DELIMITER $$
+
+DROP TRIGGER IF EXISTS `POS_TRG_BILL_DET_FLAGS`$$
+CREATE TRIGGER `POS_TRG_BILL_DET_FLAGS` BEFORE INSERT ON `pos_bill_det` FOR EACH ROW
+BEGIN
+  SET NEW.int_dis = COALESCE(NEW.int_dis, NOT COALESCE(NEW.tin_no_disc, 0));
+  SET NEW.int_st = COALESCE(NEW.int_st, COALESCE(NEW.tin_sct, 0));
+  SET NEW.int_tax = COALESCE(NEW.int_tax, COALESCE(NEW.tin_vat, 0));
+  SET NEW.int_svc = COALESCE(NEW.int_svc, COALESCE(NEW.tin_svc, 0));
+END$$
+
+-- The next number of module P2 (DORVOLIO_FUN_PREFIX, taken), skipping numbers already used by a
+-- take-away order (POS_QUE) or a POS invoice (POS_INV). P1: the format, '' = the module's own.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_PREFIX_LOOP`$$
+CREATE FUNCTION `DORVOLIO_FUN_PREFIX_LOOP`(P1 VARCHAR(50), P2 VARCHAR(50)) RETURNS VARCHAR(100)
+BEGIN
+  DECLARE V_ID VARCHAR(100);
+  REPEAT
+    SET V_ID = DORVOLIO_FUN_PREFIX(P2, 1);
+  UNTIL NOT EXISTS (SELECT 1 FROM pos_bill WHERE var_otlid = V_ID)
+    AND NOT EXISTS (SELECT 1 FROM pos_ar_in WHERE var_id = V_ID) END REPEAT;
+  RETURN V_ID;
+END$$
+
+-- Table groups of the sale window (CTR_OTL_GRO).
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_MENU_OTL_GRO_NEW`$$
+CREATE PROCEDURE `POS_PRO_LOAD_MENU_OTL_GRO_NEW`()
+BEGIN
+  SELECT var_id, var_name FROM pos_otl_gro WHERE tin_inactive = 0 ORDER BY var_id;
+END$$
+
+-- Tables of group P1 (CTR_OTL): the guests and the start of their open bills (NULL = free).
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_MENU_OTL_NEW`$$
+CREATE PROCEDURE `POS_PRO_LOAD_MENU_OTL_NEW`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT T1.var_id, T1.var_name, COALESCE(SUM(T2.int_cus_count), 0) AS int_cus_count, MIN(T2.dat_date) AS dat_date
+    FROM pos_otl T1 LEFT JOIN pos_bill T2 ON T2.var_otlid = T1.var_id
+   WHERE T1.var_groupid = P1
+   GROUP BY T1.var_id, T1.var_name ORDER BY T1.var_id;
+END$$
+
+-- The open bills of table or take-away order P1 (T0) and their lines, add-ons after their item (T1).
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_MENU_OTL_DET_NEW`$$
+CREATE PROCEDURE `POS_PRO_LOAD_MENU_OTL_DET_NEW`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT * FROM pos_bill WHERE var_otlid = P1 ORDER BY int_billid;
+  SELECT * FROM pos_bill_det WHERE var_otlid = P1 ORDER BY int_billid, int_line_main, int_line;
+END$$
+
+-- Open take-away orders (CTR_TAKE_AWAY), with the customer of their first bill.
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_MENU_TAKE_AWAY_NEW`$$
+CREATE PROCEDURE `POS_PRO_LOAD_MENU_TAKE_AWAY_NEW`()
+BEGIN
+  SELECT T1.var_otlid, T1.var_cusid, T1.var_cusname, T2.var_tel1, T2.var_addr, T1.dat_date
+    FROM pos_bill T1 LEFT JOIN dorvolio_mt_cus T2 ON T2.var_id = T1.var_cusid
+   WHERE T1.var_type = 'Take Away' AND T1.var_otlid <> 'NEW'
+     AND T1.int_billid = (SELECT MIN(T3.int_billid) FROM pos_bill T3 WHERE T3.var_otlid = T1.var_otlid)
+   ORDER BY T1.dat_date, T1.var_otlid;
+END$$
+
+-- Item groups of the menu (CTR_ITE_GRO): the active groups marked for POS.
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_MENU_ITE_GRO_NEW`$$
+CREATE PROCEDURE `POS_PRO_LOAD_MENU_ITE_GRO_NEW`()
+BEGIN
+  SELECT var_id, var_name, var_img FROM dorvolio_mt_ite_gro
+   WHERE COALESCE(tin_pos, 0) = 1 AND COALESCE(tin_inactive, 0) = 0 ORDER BY int_sort, var_id;
+END$$
+
+-- Items of group P1 for sale (CTR_ITE): T0 the items, T1 the price of each sales unit in price
+-- code P2 and currency P3 (0 where the unit has none), the item's base unit first.
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_MENU_ITE_NEW`$$
+CREATE PROCEDURE `POS_PRO_LOAD_MENU_ITE_NEW`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  SELECT T1.var_id, T1.var_name, T1.var_img, T1.tin_sct, T1.tin_vat, T1.tin_svc, T1.tin_no_disc
+    FROM dorvolio_mt_ite T1
+   WHERE T1.var_groupid = P1 AND COALESCE(T1.tin_inactive, 0) = 0 AND COALESCE(T1.tin_no_sal, 0) = 0
+     AND EXISTS (SELECT 1 FROM dorvolio_mt_ite_uom U WHERE U.var_id = T1.var_id AND U.tin_sal = 1)
+   ORDER BY T1.var_name, T1.var_id;
+  SELECT U.var_id, U.var_uomid, COALESCE(P.dou_price, 0) AS dou_price
+    FROM dorvolio_mt_ite T1 INNER JOIN dorvolio_mt_ite_uom U ON U.var_id = T1.var_id AND U.tin_sal = 1
+    LEFT JOIN dorvolio_mt_ite_pri P ON P.var_id = U.var_id AND P.var_uomid = U.var_uomid AND P.var_pricecode = P2 AND P.var_cur = P3
+   WHERE T1.var_groupid = P1
+   ORDER BY U.var_id, U.tin_def DESC, U.int_line, U.var_uomid;
+END$$
+
+-- Add-ons of item P1 (CTR_ITE_ADD_ON): the items of the add-on groups linked to it, at the base
+-- unit's price in the first active price code and the home currency.
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_MENU_ITE_ADDON_NEW`$$
+CREATE PROCEDURE `POS_PRO_LOAD_MENU_ITE_ADDON_NEW`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT T1.var_id, T1.var_name, U.var_uomid, COALESCE(P.dou_price, 0) AS dou_price,
+         T1.tin_sct, T1.tin_vat, T1.tin_svc, T1.tin_no_disc
+    FROM dorvolio_mt_ite_gro_addon A
+    INNER JOIN dorvolio_mt_ite_gro G ON G.var_id = A.var_groupid AND G.tin_addon = 1
+    INNER JOIN dorvolio_mt_ite T1 ON T1.var_groupid = G.var_id AND COALESCE(T1.tin_inactive, 0) = 0
+    INNER JOIN dorvolio_mt_ite_uom U ON U.var_id = T1.var_id AND U.tin_def = 1
+    LEFT JOIN dorvolio_mt_ite_pri P ON P.var_id = T1.var_id AND P.var_uomid = U.var_uomid
+         AND P.var_pricecode = (SELECT MIN(C.var_id) FROM dorvolio_mt_pri_cod C WHERE C.tin_inactive = 0)
+         AND P.var_cur = (SELECT MIN(R.var_id) FROM dorvolio_mt_cur R WHERE R.tin_default = 1)
+   WHERE A.var_id = P1
+   ORDER BY T1.var_name, T1.var_id;
+END$$
+
+-- Touch lookups of the sale window (POS_DIALOG): P1 text typed, P2 EMPLOYEE, CUSTOMER or ITEM.
+-- An item comes with the base unit's price (as the add-ons) and the rates of pos_tax its flags
+-- take; tin_wht is its specific-tax flag (B_SEARCH_Click keeps it as tin_sct).
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_DIALOG`$$
+CREATE PROCEDURE `POS_PRO_LOAD_DIALOG`(IN P1 VARCHAR(255), IN P2 VARCHAR(20), IN P3 DATETIME, IN P4 DATETIME)
+BEGIN
+  DECLARE V_LIKE VARCHAR(260) DEFAULT CONCAT('%', COALESCE(P1, ''), '%');
+  IF P2 = 'EMPLOYEE' THEN
+    SELECT var_id, var_name, var_cardid, var_tel1, var_tel2 FROM dorvolio_mt_emp
+     WHERE COALESCE(tin_inactive, 0) = 0 AND (var_id LIKE V_LIKE OR var_name LIKE V_LIKE) ORDER BY var_id;
+  ELSEIF P2 = 'CUSTOMER' THEN
+    SELECT var_id, var_name, var_pricecode, var_cur, var_tel1, var_addr FROM dorvolio_mt_cus
+     WHERE COALESCE(tin_inactive, 0) = 0 AND (var_id LIKE V_LIKE OR var_name LIKE V_LIKE OR var_tel1 LIKE V_LIKE) ORDER BY var_id;
+  ELSE
+    SELECT T1.var_id, T1.var_name, T1.var_itemcode, T1.var_barcode, U.var_uomid, COALESCE(P.dou_price, 0) AS dou_price,
+           IF(T1.tin_sct = 1, X.dou_stax, 0) AS dou_st, IF(T1.tin_vat = 1, X.dou_vat, 0) AS dou_vat, IF(T1.tin_svc = 1, X.dou_svc, 0) AS dou_svc,
+           T1.tin_sct AS tin_wht, T1.tin_vat, T1.tin_svc, T1.tin_no_disc
+      FROM dorvolio_mt_ite T1
+      INNER JOIN dorvolio_mt_ite_uom U ON U.var_id = T1.var_id AND U.tin_def = 1
+      LEFT JOIN dorvolio_mt_ite_pri P ON P.var_id = T1.var_id AND P.var_uomid = U.var_uomid
+           AND P.var_pricecode = (SELECT MIN(C.var_id) FROM dorvolio_mt_pri_cod C WHERE C.tin_inactive = 0)
+           AND P.var_cur = (SELECT MIN(R.var_id) FROM dorvolio_mt_cur R WHERE R.tin_default = 1)
+      LEFT JOIN (SELECT dou_vat, dou_stax, dou_svc FROM pos_tax LIMIT 1) X ON 1 = 1
+     WHERE COALESCE(T1.tin_inactive, 0) = 0 AND COALESCE(T1.tin_no_sal, 0) = 0
+       AND (T1.var_id LIKE V_LIKE OR T1.var_name LIKE V_LIKE OR T1.var_itemcode LIKE V_LIKE OR T1.var_barcode = P1)
+     ORDER BY T1.var_id;
+  END IF;
+END$$
+
+-- Card type lookup and list (POS_CARD_TYPE): P1 code or name part, P2 'TRUE' = active ones only.
+DROP PROCEDURE IF EXISTS `POS_PRO_DIALOG_CARD_TYPE`$$
+CREATE PROCEDURE `POS_PRO_DIALOG_CARD_TYPE`(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
+BEGIN
+  SELECT var_id AS `Card Type ID`, var_name AS `Card Type Name`, var_desc AS `Description`, tin_inactive AS `Inactive`
+    FROM pos_card_type
+   WHERE (var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') OR var_name LIKE CONCAT('%', COALESCE(P1, ''), '%'))
+     AND (P2 <> 'TRUE' OR tin_inactive = 0)
+   ORDER BY var_id;
+END$$
+
+-- Card lookup (sale window, POS_CARD_TRAN): P1 card, customer or type part; P2 'TRUE' = valid ones.
+DROP PROCEDURE IF EXISTS `POS_PRO_DIALOG_CARD`$$
+CREATE PROCEDURE `POS_PRO_DIALOG_CARD`(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
+BEGIN
+  SELECT T1.var_id AS `Card ID`, T2.var_name AS `Customer Name`, T1.var_typeid AS `Card Type`, T1.dat_edate AS `Expiry Date`
+    FROM pos_card T1 LEFT JOIN dorvolio_mt_cus T2 ON T2.var_id = T1.var_cusid
+   WHERE (T1.var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') OR T2.var_name LIKE CONCAT('%', COALESCE(P1, ''), '%')
+          OR T1.var_typeid LIKE CONCAT('%', COALESCE(P1, ''), '%'))
+     AND (P2 <> 'TRUE' OR COALESCE(T1.tin_valid, 1) = 1)
+   ORDER BY T1.var_id;
+END$$
+
+-- Card transaction lookup (POS_CARD_TRAN): P1 transaction or card part.
+DROP PROCEDURE IF EXISTS `POS_PRO_DIALOG_CARD_TRAN`$$
+CREATE PROCEDURE `POS_PRO_DIALOG_CARD_TRAN`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Transaction ID`, dat_date AS `Date`, var_cardid AS `Card ID`, var_type AS `Type`, dou_amt AS `Amount`, dou_point AS `Point`
+    FROM pos_card_tran
+   WHERE var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') OR var_cardid LIKE CONCAT('%', COALESCE(P1, ''), '%')
+   ORDER BY var_id;
+END$$
+
+-- A card type's accounts (T0) and what it applies to: discount items (T1), payment items (T2),
+-- point conversion per currency (T3), item prices in points (T4).
+DROP PROCEDURE IF EXISTS `POS_PRO_LOAD_CARD_ITE`$$
+CREATE PROCEDURE `POS_PRO_LOAD_CARD_ITE`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT T1.var_type, T1.var_accid, COALESCE(T2.var_name, '') AS var_name
+    FROM dorvolio_mt_acc_set T1 LEFT JOIN dorvolio_mt_acc T2 ON T2.var_id = T1.var_accid
+   WHERE T1.var_groupid = P1 AND T1.var_type IN ('MEM-CARD-PAY', 'MEM-CARD-POINT', 'MEM-CARD-DIS', 'MEM-CARD-SVC');
+  SELECT T1.var_itemid, COALESCE(T2.var_name, '') AS var_name, T1.var_uomid
+    FROM pos_card_ite_dis T1 LEFT JOIN dorvolio_mt_ite T2 ON T2.var_id = T1.var_itemid WHERE T1.var_typeid = P1 ORDER BY T1.var_itemid;
+  SELECT T1.var_itemid, COALESCE(T2.var_name, '') AS var_name, T1.var_uomid
+    FROM pos_card_ite_pmt T1 LEFT JOIN dorvolio_mt_ite T2 ON T2.var_id = T1.var_itemid WHERE T1.var_typeid = P1 ORDER BY T1.var_itemid;
+  SELECT var_curid, dou_amt, dou_point FROM pos_card_point_conv WHERE var_typeid = P1 ORDER BY var_curid;
+  SELECT T1.var_itemid, COALESCE(T2.var_name, '') AS var_name, T1.var_uomid, T1.dou_point
+    FROM pos_card_ite_pri_point T1 LEFT JOIN dorvolio_mt_ite T2 ON T2.var_id = T1.var_itemid WHERE T1.var_typeid = P1 ORDER BY T1.var_itemid;
+END$$
+
+DELIMITER ;
+
+-- Seed: the default POS location, the rates of new lines, the sale window's settings (add-on
+-- panel of 3 columns, no delivery service, a second pick of an item adds a line), the numbering
+-- of take-away orders and POS invoices, and where the masters are used by POS rows.
+INSERT IGNORE INTO `dorvolio_mt_loc` (`var_id`, `var_name`, `tin_default`) VALUES ('MAIN', 'Main', 1);
+INSERT INTO `pos_tax` (`dou_vat`, `dou_stax`, `dou_svc`) SELECT 10, 0, 0 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM `pos_tax`);
+INSERT IGNORE INTO `dorvolio_sys_config` (`var_id`, `var_name`) VALUES
+  ('POS_ADD_ON', 'TRUE'), ('POS_ADD_ON_COL', '3'), ('POS_DELIVERY', 'FALSE'), ('DELIVERY_API', ''), ('POS_SPL_ITE', 'FALSE');
+INSERT IGNORE INTO `dorvolio_sys_prefix` (`var_modid`, `var_id`, `int_length`, `int_lastid`) VALUES ('POS_QUE', 'Q', 5, 1), ('POS_INV', 'POS', 6, 1);
+INSERT IGNORE INTO `dorvolio_sys_in_used` (`var_modid`, `var_table`, `var_column`) VALUES
+  ('MT_CUS', 'pos_bill', 'var_cusid'), ('MT_CUS', 'pos_ar_in', 'var_cusid'), ('MT_CUS', 'pos_card', 'var_cusid'),
+  ('MT_ITE', 'pos_bill_det', 'var_itemid'), ('MT_ITE', 'pos_ar_in_det', 'var_itemid'), ('MT_ITE', 'pos_card_ite_dis', 'var_itemid'),
+  ('MT_ITE', 'pos_card_ite_pmt', 'var_itemid'), ('MT_ITE', 'pos_card_ite_pri_point', 'var_itemid'), ('MT_LOC', 'pos_card', 'var_locid'),
+  ('POS_CARD_TYPE', 'pos_card', 'var_typeid');
+
+-- ---------------------------------------------------------------------------------------------
+-- Accounts payable of 006_Lib1: purchase requests (AP_PR, AP_PR_VEN), orders (AP_PO), purchases
+-- (AP_IN, AP_IN_COST, AP_IN_LOT, AP_IN_PY), returns (AP_RET), debit notes (AP_DN), payments
+-- (AP_PY, AP_PY_APP, AP_PY_HIS_1/2) and refunds (AP_RF, AP_RF_APP), their lookups, loaders and
+-- posting (stock in sl_ic_batch/sl_ic_tran, journals in gl_je/gl_je_det).
+-- ---------------------------------------------------------------------------------------------
+
+-- Headers. var_status: Open, Posted, Deleted; orders and requests also Cancelled, Partially
+-- Received, Fully Received. int_jid: the journal of a posted document.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_pr` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `var_empid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_term` varchar(50) DEFAULT NULL,
+  `var_ref` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_status` varchar(30) NOT NULL DEFAULT 'Open',
+  `var_pmtstatus` varchar(30) DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `dat_due` datetime DEFAULT NULL,
+  `dou_sub` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `dou_rate` double NOT NULL DEFAULT 1,
+  `dou_rate1` double NOT NULL DEFAULT 1,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `var_shipid` varchar(50) DEFAULT NULL,
+  `var_shipaddr` varchar(2000) DEFAULT NULL,
+  `var_create` varchar(50) DEFAULT NULL,
+  `dat_create` datetime DEFAULT NULL,
+  `var_modify` varchar(50) DEFAULT NULL,
+  `dat_modify` datetime DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_po` LIKE `dorvolio_ap_pr`;
+ALTER TABLE `dorvolio_ap_po` CHANGE COLUMN IF EXISTS `var_empid` `var_venid` varchar(50) DEFAULT NULL;
+
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_in` LIKE `dorvolio_ap_po`;
+ALTER TABLE `dorvolio_ap_in` DROP COLUMN IF EXISTS `var_shipid`, DROP COLUMN IF EXISTS `var_shipaddr`,
+  ADD COLUMN IF NOT EXISTS `var_retpmtstatus` varchar(30) DEFAULT NULL AFTER `var_pmtstatus`,
+  ADD COLUMN IF NOT EXISTS `var_po` varchar(50) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `var_cal_ac` varchar(50) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `dou_cal_ac` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `dou_ac` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `dou_funac` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `var_carid` varchar(50) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `int_jid` int DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `var_post` varchar(50) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `dat_post` datetime DEFAULT NULL;
+
+-- A return or debit note names the purchase it comes from in var_po.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_ret` LIKE `dorvolio_ap_po`;
+ALTER TABLE `dorvolio_ap_ret` DROP COLUMN IF EXISTS `var_shipid`, DROP COLUMN IF EXISTS `var_shipaddr`,
+  ADD COLUMN IF NOT EXISTS `var_po` varchar(50) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `int_jid` int DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `var_post` varchar(50) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `dat_post` datetime DEFAULT NULL;
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_dn` LIKE `dorvolio_ap_ret`;
+
+-- Lines of orders and requests, in the order AP_PO and AP_PR_Handle add them: the type,
+-- the item (or the account of "Apply to GL Account" lines), amounts in the document currency,
+-- the received limits, the source line (int_poline) and the home-currency amounts; the last
+-- column is the source document of an order line, the vendor of a request line.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_po_det` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `txt_desc` text DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `tin_vat` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_wht` tinyint(1) NOT NULL DEFAULT 0,
+  `dou_orderqty` double NOT NULL DEFAULT 0,
+  `dou_orderfoc` double NOT NULL DEFAULT 0,
+  `int_poline` int NOT NULL DEFAULT 0,
+  `dou_funcost` double NOT NULL DEFAULT 0,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `var_poid` varchar(50) DEFAULT NULL,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_pr_det` LIKE `dorvolio_ap_po_det`;
+ALTER TABLE `dorvolio_ap_pr_det` CHANGE COLUMN IF EXISTS `var_poid` `var_venid` varchar(50) DEFAULT NULL;
+
+-- Lines of purchases, returns and debit notes, in the order AP_IN.Insert_Detail adds them:
+-- after the amounts the source line (int_poline) and document (var_poid, of type var_potype),
+-- what returns took of the line, the home-currency amounts, the lot, the job line and the
+-- batch the posting gives the line.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_in_det` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `txt_desc` text DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `tin_vat` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_wht` tinyint(1) NOT NULL DEFAULT 0,
+  `int_poline` int NOT NULL DEFAULT 0,
+  `var_poid` varchar(50) DEFAULT NULL,
+  `dou_orderqty` double NOT NULL DEFAULT 0,
+  `dou_orderfoc` double NOT NULL DEFAULT 0,
+  `dou_funcost` double NOT NULL DEFAULT 0,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  `var_potype` varchar(20) DEFAULT NULL,
+  `var_jobid` varchar(50) DEFAULT NULL,
+  `int_taskid` int NOT NULL DEFAULT 0,
+  `int_planline` int NOT NULL DEFAULT 0,
+  `int_batchno` int NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`),
+  KEY `var_poid` (`var_poid`, `int_poline`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_ret_det` LIKE `dorvolio_ap_in_det`;
+
+-- Lines of debit notes, in the order AP_DN adds them (the home-currency amounts before the lot,
+-- the job line and the line of the purchase, int_poline).
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_dn_det` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `txt_desc` text DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `tin_vat` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_wht` tinyint(1) NOT NULL DEFAULT 0,
+  `dou_funcost` double NOT NULL DEFAULT 0,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  `var_jobid` varchar(50) DEFAULT NULL,
+  `int_taskid` int NOT NULL DEFAULT 0,
+  `int_poline` int NOT NULL DEFAULT 0,
+  `int_planline` int NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Additional cost of a purchase spread over its lines (AP_IN_COST): per line the cost of each
+-- of the five kinds of additional cost, per unit and in all; int_keyno is the purchase line.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_in_ac` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `dou_ac1` double NOT NULL DEFAULT 0,
+  `dou_ac2` double NOT NULL DEFAULT 0,
+  `dou_ac3` double NOT NULL DEFAULT 0,
+  `dou_ac4` double NOT NULL DEFAULT 0,
+  `dou_ac5` double NOT NULL DEFAULT 0,
+  `dou_tac1` double NOT NULL DEFAULT 0,
+  `dou_tac2` double NOT NULL DEFAULT 0,
+  `dou_tac3` double NOT NULL DEFAULT 0,
+  `dou_tac4` double NOT NULL DEFAULT 0,
+  `dou_tac5` double NOT NULL DEFAULT 0,
+  `int_keyno` int NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Payments. tin_paid: 0 a payment of AP_PY, 1 paid at purchase (AP_IN_PY), 2 applied at return,
+-- 3 applied at debit note. var_accid is the cash or bank account; dou_amt cash, dou_app credits
+-- applied, dou_disc discount taken, dou_net their sum; dou_funar the payables cleared at the
+-- rates of the documents paid.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_py` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `var_accid` varchar(50) DEFAULT NULL,
+  `var_venid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_name` varchar(255) DEFAULT NULL,
+  `var_status` varchar(30) NOT NULL DEFAULT 'Open',
+  `var_pmtstatus` varchar(30) DEFAULT NULL,
+  `var_prefix` varchar(50) DEFAULT NULL,
+  `var_ref` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_pmttype` varchar(50) DEFAULT NULL,
+  `var_pmtref` varchar(255) DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_app` double NOT NULL DEFAULT 0,
+  `dou_disc` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `tin_paid` tinyint NOT NULL DEFAULT 0,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `dou_rate` double NOT NULL DEFAULT 1,
+  `dou_rate1` double NOT NULL DEFAULT 1,
+  `dou_funamt` double NOT NULL DEFAULT 0,
+  `dou_funapp` double NOT NULL DEFAULT 0,
+  `dou_fundisc` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `dou_funar` double NOT NULL DEFAULT 0,
+  `int_jid` int DEFAULT NULL,
+  `var_create` varchar(50) DEFAULT NULL,
+  `dat_create` datetime DEFAULT NULL,
+  `var_modify` varchar(50) DEFAULT NULL,
+  `dat_modify` datetime DEFAULT NULL,
+  `var_post` varchar(50) DEFAULT NULL,
+  `dat_post` datetime DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+
+-- A line of a payment, in the order AP_PY adds it: the purchase paid (or the account of a
+-- prepayment line), discount taken, cash and credits applied, and the same in home currency.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_py_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_docid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dou_disc` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_app` double NOT NULL DEFAULT 0,
+  `dou_fundisc` double NOT NULL DEFAULT 0,
+  `dou_funamt` double NOT NULL DEFAULT 0,
+  `dou_funapp` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`),
+  KEY `var_docid` (`var_docid`)
+);
+
+-- A credit (return, debit note, prepayment: var_doctype/var_docid) or GL account applied to the
+-- purchase var_num inside payment var_id (AP_PY_APP).
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_py_app` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_num` varchar(50) DEFAULT NULL,
+  `var_doctype` varchar(100) DEFAULT NULL,
+  `var_docid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dou_app` double NOT NULL DEFAULT 0,
+  `dou_funapp` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`),
+  KEY `var_docid` (`var_docid`)
+);
+
+-- Refunds received from a vendor (AP_RF): var_type the kind of credit refunded (Purchase Return,
+-- Debit Note, Prepayment), var_accid the account the money goes to.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_rf` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `var_accid` varchar(50) DEFAULT NULL,
+  `var_venid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_status` varchar(30) NOT NULL DEFAULT 'Open',
+  `var_ref` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_pmttype` varchar(50) DEFAULT NULL,
+  `var_pmtref` varchar(255) DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_app` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `dou_rate` double NOT NULL DEFAULT 1,
+  `dou_rate1` double NOT NULL DEFAULT 1,
+  `dou_funamt` double NOT NULL DEFAULT 0,
+  `dou_funapp` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `dou_funar` double NOT NULL DEFAULT 0,
+  `int_jid` int DEFAULT NULL,
+  `var_create` varchar(50) DEFAULT NULL,
+  `dat_create` datetime DEFAULT NULL,
+  `var_modify` varchar(50) DEFAULT NULL,
+  `dat_modify` datetime DEFAULT NULL,
+  `var_post` varchar(50) DEFAULT NULL,
+  `dat_post` datetime DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+
+-- The credit documents a refund takes money back for.
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_rf_1` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_refid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_app` double NOT NULL DEFAULT 0,
+  `dou_funamt` double NOT NULL DEFAULT 0,
+  `dou_funapp` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`),
+  KEY `var_refid` (`var_refid`)
+);
+
+-- GL accounts a refund line applies part of its credit to (AP_RF_APP).
+CREATE TABLE IF NOT EXISTS `dorvolio_ap_rf_2` (
+  `var_id` varchar(50) NOT NULL,
+  `var_refid` varchar(50) DEFAULT NULL,
+  `int_line` int NOT NULL,
+  `var_accid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_funamt` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Lot numbers (AP_IN "Lot Number" column, AP_IN_LOT).
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_lot` (
+  `int_lotid` int NOT NULL,
+  `var_name` varchar(100) NOT NULL,
+  PRIMARY KEY (`int_lotid`),
+  UNIQUE KEY `var_name` (`var_name`)
+);
+
+-- Lines a repost or an unpost would leave (filled by the forms, read and emptied by
+-- DORVOLIO_PRO_SYS_NEGATIVE): purchase lines with their batch, return and debit note lines.
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ap_in` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `int_batchno` int NOT NULL DEFAULT 0,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Stock: sl_ic_batch (kept by the 002 module and the other parts) holds what is on hand per
+-- batch; the posting of a purchase gives each line a batch at its unit cost (home currency,
+-- per base unit). sl_ic_tran keeps every movement a posting makes, so that an unpost can undo it.
+ALTER TABLE `dorvolio_sl_ic_batch` ADD COLUMN IF NOT EXISTS `dou_cost` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `dat_date` datetime DEFAULT NULL;
+CREATE TABLE IF NOT EXISTS `dorvolio_sl_ic_tran` (
+  `int_id` int NOT NULL AUTO_INCREMENT,
+  `var_modid` varchar(20) NOT NULL,
+  `var_docid` varchar(50) NOT NULL,
+  `int_line` int NOT NULL DEFAULT 0,
+  `var_itemid` varchar(50) NOT NULL,
+  `var_locid` varchar(50) NOT NULL,
+  `int_batchno` int NOT NULL DEFAULT 0,
+  `int_lotid` int DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`int_id`),
+  KEY `var_docid` (`var_modid`, `var_docid`)
+);
+
+-- Planning lines of a job (JC_JOB): the purchase and sales lines charged to a job name one
+-- (job, task, line) of type Item, Account or Text.
+CREATE TABLE IF NOT EXISTS `dorvolio_jc_job_2` (
+  `var_jobid` varchar(50) NOT NULL,
+  `int_taskid` int NOT NULL,
+  `int_planline` int NOT NULL,
+  `var_type` varchar(20) DEFAULT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  PRIMARY KEY (`var_jobid`, `int_taskid`, `int_planline`)
+);
+
+-- Transaction types of the purchase documents and of payments and refunds (LoadSysType).
+INSERT IGNORE INTO `dorvolio_sys_type` (`var_id`, `var_name`, `int_sortor`) VALUES
+  ('AP_IN_TT', 'Purchase Inventory', 1), ('AP_IN_TT', 'Apply to GL Account', 2),
+  ('AP_PY_TT', 'Apply to Purchase Invoice', 1), ('AP_PY_TT', 'Prepayment', 2),
+  ('AP_RF', 'Purchase Return', 1), ('AP_RF', 'Debit Note', 2), ('AP_RF', 'Prepayment', 3);
+
+-- Document numbers (DORVOLIO_FUN_PREFIX; AP-PY also through DORVOLIO_FUN_PREFIX_CUSTOM).
+INSERT IGNORE INTO `dorvolio_sys_prefix` (`var_modid`, `var_id`, `int_length`, `int_lastid`) VALUES
+  ('AP-PR', 'PR', 5, 1), ('AP-PO', 'PO', 5, 1), ('AP-IN', 'PI', 5, 1), ('AP-RET', 'PRT', 5, 1),
+  ('AP-DN', 'DN', 5, 1), ('AP-PY', 'PV', 5, 1), ('AP-RF', 'RFP', 5, 1);
+
+-- Grid columns of the purchase documents per transaction type, in the order the forms read them
+-- by position (quantity 6, unit cost 7, amount 8, discount 9-10, net 11 on item lines; amount
+-- 4, discount 5-6, net 7 on account lines) and the order DORVOLIO_PRO_LOAD_DETAIL returns.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AP-PO', 'Purchase Inventory', 0, 'Item Id', 'Item Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Purchase Inventory', 1, 'Item Name', 'Item Name', 160, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PO', 'Purchase Inventory', 2, 'Description', 'Description', 160, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Purchase Inventory', 3, 'Location Id', 'Location', 80, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Purchase Inventory', 4, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Purchase Inventory', 5, 'Uom Id', 'Unit', 60, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Purchase Inventory', 6, 'Qty', 'Qty', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 7, 'Unit Cost', 'Unit Cost', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 8, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 9, 'Disc %', 'Disc %', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 10, 'Disc', 'Disc', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 11, 'Net', 'Net Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 12, 'FOC', 'FOC', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 13, 'VAT', 'VAT', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AP-PO', 'Purchase Inventory', 14, 'WHT', 'WHT', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AP-PO', 'Purchase Inventory', 15, 'Order Qty', 'Order Qty', 60, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 16, 'Order FOC', 'Order FOC', 60, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Purchase Inventory', 17, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AP-PO', 'Purchase Inventory', 18, 'Num', 'Source', 80, 0, 1, 'TEXT', NULL, 0),
+  ('AP-PO', 'Apply to GL Account', 0, 'Account Id', 'Account Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Apply to GL Account', 1, 'Account Name', 'Account Name', 180, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PO', 'Apply to GL Account', 2, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Apply to GL Account', 3, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PO', 'Apply to GL Account', 4, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Apply to GL Account', 5, 'Disc %', 'Disc %', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Apply to GL Account', 6, 'Disc', 'Disc', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Apply to GL Account', 7, 'Net', 'Net Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PO', 'Apply to GL Account', 8, 'VAT', 'VAT', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AP-PO', 'Apply to GL Account', 9, 'WHT', 'WHT', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AP-PO', 'Apply to GL Account', 10, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AP-PO', 'Apply to GL Account', 11, 'Num', 'Source', 80, 0, 1, 'TEXT', NULL, 0);
+
+-- A request line names its vendor instead of a source.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`)
+SELECT 'AP-PR', var_type, int_order, var_name, var_header, int_width, tin_visible, tin_readonly, var_coltype, var_format, tin_button
+  FROM dorvolio_sys_grid WHERE var_modid = 'AP-PO' AND var_name <> 'Num';
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AP-PR', 'Purchase Inventory', 18, 'Vendor Id', 'Vendor Id', 80, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PR', 'Purchase Inventory', 19, 'Vendor Name', 'Vendor Name', 150, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PR', 'Apply to GL Account', 11, 'Vendor Id', 'Vendor Id', 80, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PR', 'Apply to GL Account', 12, 'Vendor Name', 'Vendor Name', 150, 1, 1, 'TEXT', NULL, 0);
+
+-- Purchases, returns and debit notes: the order columns, the lot and the job line.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`)
+SELECT M.var_modid, G.var_type, G.int_order, G.var_name, G.var_header, G.int_width, G.tin_visible, G.tin_readonly, G.var_coltype, G.var_format, G.tin_button
+  FROM dorvolio_sys_grid G CROSS JOIN (SELECT 'AP-IN' AS var_modid UNION SELECT 'AP-RET') M
+ WHERE G.var_modid = 'AP-PO' AND G.int_order < 15;
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`)
+SELECT M.var_modid, G.var_type, G.int_order, G.var_name, G.var_header, G.int_width, G.tin_visible, G.tin_readonly, G.var_coltype, G.var_format, G.tin_button
+  FROM (SELECT 'Purchase Inventory' AS var_type, 15 AS int_order, 'Lot' AS var_name, 'Lot' AS var_header, 40 AS int_width, 0 AS tin_visible, 1 AS tin_readonly, 'INTEGER' AS var_coltype, NULL AS var_format, 0 AS tin_button
+        UNION ALL SELECT 'Purchase Inventory', 16, 'Lot Number', 'Lot Number', 90, 1, 0, 'TEXT', NULL, 0
+        UNION ALL SELECT 'Purchase Inventory', 17, 'Order Qty', 'Order Qty', 60, 0, 1, 'DOUBLE', 'N2', 0
+        UNION ALL SELECT 'Purchase Inventory', 18, 'Order FOC', 'Order FOC', 60, 0, 1, 'DOUBLE', 'N2', 0
+        UNION ALL SELECT 'Purchase Inventory', 19, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0
+        UNION ALL SELECT 'Purchase Inventory', 20, 'Num', 'Source', 80, 1, 1, 'TEXT', NULL, 0
+        UNION ALL SELECT 'Purchase Inventory', 21, 'NumType', 'Source Type', 60, 0, 1, 'TEXT', NULL, 0
+        UNION ALL SELECT 'Purchase Inventory', 22, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1
+        UNION ALL SELECT 'Purchase Inventory', 23, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1
+        UNION ALL SELECT 'Purchase Inventory', 24, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1
+        UNION ALL SELECT 'Apply to GL Account', 10, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0
+        UNION ALL SELECT 'Apply to GL Account', 11, 'Num', 'Source', 80, 1, 1, 'TEXT', NULL, 0
+        UNION ALL SELECT 'Apply to GL Account', 12, 'NumType', 'Source Type', 60, 0, 1, 'TEXT', NULL, 0
+        UNION ALL SELECT 'Apply to GL Account', 13, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1
+        UNION ALL SELECT 'Apply to GL Account', 14, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1
+        UNION ALL SELECT 'Apply to GL Account', 15, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1) G
+  CROSS JOIN (SELECT 'AP-IN' AS var_modid UNION SELECT 'AP-RET') M;
+
+-- The purchase forms in the rights catalogue, and every right of them for role 1 (ADMIN).
+INSERT IGNORE INTO `dorvolio_sys_per_frm` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_post`, `tin_repost`, `tin_delete_post`) VALUES
+  ('AP_PR', 'Account Payable', 'Purchase Request', '', 401, 0, 0, 0),
+  ('AP_PO', 'Account Payable', 'Purchase Order', '', 402, 0, 0, 0),
+  ('AP_IN', 'Account Payable', 'Purchase / Receive Inventory', '', 403, 1, 1, 1),
+  ('AP_RET', 'Account Payable', 'Purchase Return', '', 404, 1, 1, 1),
+  ('AP_DN', 'Account Payable', 'Debit Note', '', 405, 1, 1, 1),
+  ('AP_PY', 'Account Payable', 'Make Payment', '', 406, 1, 1, 1),
+  ('AP_RF', 'Account Payable', 'Receive Refund', '', 407, 1, 1, 1);
+INSERT IGNORE INTO `dorvolio_user_per_frm` (`int_id`, `var_modid`, `tin_view`, `tin_add`, `tin_edit`, `tin_delete`, `tin_preview`, `tin_post`, `tin_repost`, `tin_delete_post`, `tin_import`, `tin_export`)
+SELECT 1, var_modid, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1 FROM dorvolio_sys_per_frm WHERE var_modid IN ('AP_PR', 'AP_PO', 'AP_IN', 'AP_RET', 'AP_DN', 'AP_PY', 'AP_RF');
+
+-- The default accounts a purchase posting needs besides AP and IC, with the accounts they
+-- start on: VAT paid, withholding tax withheld, discount received on payments, cash paid.
+INSERT IGNORE INTO `dorvolio_sys_def_acc` (`var_id`, `var_name`, `var_sys_module`, `var_group`, `int_group_line`, `tin_req`, `int_sortor`) VALUES
+  ('VAT-AP', 'VAT Paid', 'AP', 'Purchases', 2, 0, 51), ('WHT-AP', 'Withholding Tax Payable', 'AP', 'Purchases', 3, 0, 52),
+  ('DISC-AP', 'Discount Received', 'AP', 'Purchases', 4, 0, 53), ('CASH-PMT', 'Cash Paid', 'AP', 'Purchases', 5, 0, 54);
+INSERT IGNORE INTO `dorvolio_mt_acc` (`var_id`, `var_name`, `int_typeid`, `var_cur`, `var_desc`, `tin_inactive`) VALUES
+  ('1300', 'VAT Paid', 4, 'USD', '', 0), ('2120', 'Withholding Tax Payable', 8, 'USD', '', 0), ('4300', 'Discount Received', 11, 'USD', '', 0);
+INSERT IGNORE INTO `dorvolio_mt_acc_set` (`var_type`, `var_groupid`, `var_subgroupid`, `var_accid`) VALUES
+  ('VAT-AP', 'DEFAULT', 'DEFAULT', '1300'), ('WHT-AP', 'DEFAULT', 'DEFAULT', '2120'), ('DISC-AP', 'DEFAULT', 'DEFAULT', '4300'),
+  ('CASH-PMT', 'DEFAULT', 'DEFAULT', '1000');
+
+DELIMITER $$
+
+-- The account of kind P1 (AP, IC, VAT-AP, WHT-AP, DISC-AP, CASH-PMT ...) for record P2 (vendor,
+-- item) of group P3: the record's own (P2, 'NA'), else its group's (P1-GRO, P3), else the
+-- default (DEFAULT, DEFAULT) of dorvolio_mt_acc_set. NULL when none is set.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_ACC`$$
+CREATE FUNCTION `DORVOLIO_FUN_AP_ACC`(P1 VARCHAR(50), P2 VARCHAR(50), P3 VARCHAR(50)) RETURNS VARCHAR(50)
+BEGIN
+  RETURN COALESCE(
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = COALESCE(P2, '') AND var_subgroupid = 'NA' LIMIT 1),
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = CONCAT(P1, '-GRO') AND var_groupid = COALESCE(P3, '') AND var_subgroupid = 'NA' LIMIT 1),
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = 'DEFAULT' AND var_subgroupid = 'DEFAULT' LIMIT 1));
+END$$
+
+-- Currency P1 ('' = the home currency) of area P2 (AP, AR, GL) on date P3: the rate in force
+-- (C_RATE multiplies document amounts into home amounts, C_VALUE is the rate as typed), its
+-- direction (C_TYPE), whether it is the home currency (C_DEF) and its decimals.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`(IN P1 VARCHAR(10), IN P2 VARCHAR(10), IN P3 VARCHAR(20))
+BEGIN
+  DECLARE V_CUR VARCHAR(10);
+  DECLARE V_HOME VARCHAR(10);
+  DECLARE V_DEF TINYINT(1);
+  SELECT var_id INTO V_HOME FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1;
+  SET V_CUR = IF(COALESCE(P1, '') = '', V_HOME, P1);
+  SET V_DEF = (V_CUR = V_HOME);
+  SELECT C.var_id AS C_CUR,
+         IF(C.var_id = V_HOME, 1, COALESCE((SELECT R.dou_rate FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_RATE,
+         IF(C.var_id = V_HOME, 1, COALESCE((SELECT R.dou_rate1 FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_VALUE,
+         COALESCE(C.var_type, '') AS C_TYPE, V_DEF AS C_DEF,
+         COALESCE(H.int_qty, 2) AS C_DEC_QTY, COALESCE(D.int_cost, 2) AS C_DEC_UC, COALESCE(D.int_price, 2) AS C_DEC_UP,
+         COALESCE(D.int_amt, 2) AS C_DEC_AMT, COALESCE(D.int_per, 2) AS C_DEC_PER, COALESCE(D.int_rate, 4) AS C_DEC_RATE
+    FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id LEFT JOIN dorvolio_sys_decimal H ON H.var_id = V_HOME
+   WHERE C.var_id = V_CUR;
+END$$
+
+-- Lookups of the purchase documents: P1 part of the number, reference or vendor ('' = all).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_DOC_LIST`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_DOC_LIST`(IN P_TABLE VARCHAR(30), IN P_WHO VARCHAR(20), IN P1 VARCHAR(255))
+BEGIN
+  SET @SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
+    IF(P_WHO = 'var_empid', 'COALESCE(T1.var_empid, '''') AS `Employee Id`, COALESCE(T2.var_name, '''') AS `Employee Name`, ',
+                            'COALESCE(T1.var_venid, '''') AS `Vendor Id`, COALESCE(T2.var_name, '''') AS `Vendor Name`, '),
+    'COALESCE(T1.var_type, '''') AS `Type`, T1.var_status AS `Status`, COALESCE(T1.var_cur, '''') AS `Currency`, ',
+    'T1.dou_net AS `Amount` ',
+    'FROM ', P_TABLE, ' T1 LEFT JOIN ', IF(P_WHO = 'var_empid', 'dorvolio_mt_emp', 'dorvolio_mt_ven'), ' T2 ON T2.var_id = T1.', P_WHO,
+    ' WHERE (? = '''' OR T1.var_id LIKE ? OR T1.var_ref LIKE ? OR T1.', P_WHO, ' LIKE ? OR T2.var_name LIKE ?) ORDER BY T1.var_id');
+  SET @P = COALESCE(P1, ''), @L = CONCAT('%', COALESCE(P1, ''), '%');
+  PREPARE S FROM @SQL;
+  EXECUTE S USING @P, @L, @L, @L, @L;
+  DEALLOCATE PREPARE S;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PR`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_pr', 'var_empid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PO`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PO`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_po', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_IN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_IN`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_in', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_RET`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_RET`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_ret', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_DN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_DN`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_dn', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PY`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_py', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_RF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_RF`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_rf', 'var_venid', P1);
+END$$
+
+-- Shipping addresses of P3, a vendor (P2 'MT-VEN') or customer (P2 'MT-CUS').
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR`(IN P1 VARCHAR(255), IN P2 VARCHAR(20), IN P3 VARCHAR(50))
+BEGIN
+  SELECT var_id AS `Address Id`, COALESCE(var_name, '') AS `Name`, COALESCE(var_addr, '') AS `Address`, tin_default AS `Default`
+    FROM dorvolio_mt_ship_addr
+   WHERE var_type = P2 AND var_num = P3
+     AND (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
+   ORDER BY var_id;
+END$$
+
+-- Kinds of additional cost.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SYS_ADD_COST`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SYS_ADD_COST`(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
+BEGIN
+  SELECT var_id AS `AC Id`, COALESCE(var_name, '') AS `AC Name`
+    FROM dorvolio_sys_add_cost
+   WHERE (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
+     AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0)
+   ORDER BY int_line, var_id;
+END$$
+
+-- Batches of item P2 on hand (P1 part of the batch number).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SL_IC_BATCH`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SL_IC_BATCH`(IN P1 VARCHAR(255), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  SELECT int_batchno AS `Batch No`, var_locid AS `Location Id`, SUM(dou_qty) AS `Quantity`, MAX(dou_cost) AS `Unit Cost`
+    FROM dorvolio_sl_ic_batch
+   WHERE var_itemid = P2 AND dou_qty > 0 AND (COALESCE(P1, '') = '' OR int_batchno LIKE CONCAT('%', P1, '%'))
+   GROUP BY int_batchno, var_locid
+   ORDER BY int_batchno;
+END$$
+
+-- Lots of item P3 on hand at location P2.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SL_IC_LOT`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SL_IC_LOT`(IN P1 VARCHAR(255), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  SELECT L.int_lotid AS `Lot`, L.var_name AS `Lot Number`, SUM(B.dou_qty) AS `Quantity`
+    FROM dorvolio_sl_ic_batch B INNER JOIN dorvolio_sys_lot L ON L.int_lotid = B.int_lotid
+   WHERE B.var_locid = P2 AND B.var_itemid = P3 AND B.dou_qty > 0
+     AND (COALESCE(P1, '') = '' OR L.var_name LIKE CONCAT('%', P1, '%'))
+   GROUP BY L.int_lotid, L.var_name
+   ORDER BY L.var_name;
+END$$
+
+-- The last batch of item P1 and its location (additional costs are added to it).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_BATCH`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_BATCH`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT COALESCE(MAX(B.int_batchno), 0) AS `Batch No`,
+         COALESCE((SELECT B2.var_locid FROM dorvolio_sl_ic_batch B2 WHERE B2.var_itemid = P1 ORDER BY B2.int_batchno DESC LIMIT 1), '') AS `Location Id`
+    FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = P1;
+END$$
+
+-- Defaults of item P3 on a purchase line of vendor P2 in currency P6: T0 the unit (P4, or the
+-- item's purchase unit), description and VAT/WHT ticks; T1 the unit cost, the last one paid for
+-- the item in that unit and currency (that vendor's first).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM_AP`(IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P6 VARCHAR(50))
+BEGIN
+  DECLARE V_UOM VARCHAR(50);
+  SET V_UOM = COALESCE(NULLIF(P4, ''),
+                       (SELECT var_uomid FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_pur = 1 ORDER BY tin_def DESC, int_line LIMIT 1),
+                       (SELECT var_uomid FROM dorvolio_mt_ite WHERE var_id = P3), '');
+  SELECT V_UOM AS DEF_UOM, COALESCE(NULLIF(I.var_desc_pur, ''), I.var_name, '') AS DEF_DESC,
+         I.tin_vat AS DEF_VAT, I.tin_wht AS DEF_WHT
+    FROM dorvolio_mt_ite I WHERE I.var_id = P3;
+  SELECT D.dou_cost AS DEF_COST
+    FROM dorvolio_ap_in_det D INNER JOIN dorvolio_ap_in H ON H.var_id = D.var_id
+   WHERE D.var_itemid = P3 AND D.var_uomid = V_UOM AND H.var_cur = P6 AND H.var_status <> 'Deleted'
+     AND D.var_type = 'Purchase Inventory'
+   ORDER BY H.var_venid = P2 DESC, H.dat_date DESC, D.int_line DESC LIMIT 1;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The lines of purchase document P3 ('id' or 'id;user') of module P1 (AP-PR, AP-PO, AP-IN, AP-RET)
+-- and type P2, in the columns of its grid (dorvolio_sys_grid).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  IF P1 IN ('AP-PO', 'AP-PR') AND P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline,
+           IF(P1 = 'AP-PO', COALESCE(D.var_poid, ''), COALESCE(D.var_venid, ''))
+      FROM (SELECT T.*, NULL AS var_venid FROM dorvolio_ap_po_det T WHERE P1 = 'AP-PO' AND T.var_id = V_ID
+            UNION ALL SELECT T.var_id, T.var_type, T.int_line, T.var_itemid, T.txt_desc, T.var_locid, T.var_claid, T.var_uomid, T.dou_qty, T.dou_cost,
+                   T.dou_amt, T.dou_disper, T.dou_disdol, T.dou_taxper, T.dou_taxdol, T.dou_taxper1, T.dou_taxdol1, T.dou_net, T.dou_foc, T.tin_vat,
+                   T.tin_wht, T.dou_orderqty, T.dou_orderfoc, T.int_poline, T.dou_funcost, T.dou_funsub, T.dou_fundisdol, T.dou_funtaxdol,
+                   T.dou_funtaxdol1, T.dou_funnet, NULL, T.var_venid
+              FROM dorvolio_ap_pr_det T WHERE P1 = 'AP-PR' AND T.var_id = V_ID) D
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     ORDER BY D.int_line;
+  ELSEIF P1 = 'AP-PO' THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, COALESCE(D.var_poid, '')
+      FROM dorvolio_ap_po_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSEIF P1 = 'AP-PR' THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, COALESCE(D.var_venid, ''), COALESCE(V.var_name, '')
+      FROM dorvolio_ap_pr_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_mt_ven V ON V.var_id = D.var_venid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSEIF P1 IN ('AP-IN', 'AP-RET') AND P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline, COALESCE(D.var_poid, ''), COALESCE(D.var_potype, ''),
+           COALESCE(D.var_jobid, ''), D.int_taskid, D.int_planline
+      FROM (SELECT * FROM dorvolio_ap_in_det WHERE P1 = 'AP-IN' AND var_id = V_ID
+            UNION ALL SELECT * FROM dorvolio_ap_ret_det WHERE P1 = 'AP-RET' AND var_id = V_ID) D
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     ORDER BY D.int_line;
+  ELSEIF P1 IN ('AP-IN', 'AP-RET') THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, NULLIF(D.int_lotid, 0), COALESCE(L.var_name, ''), D.dou_orderqty, D.dou_orderfoc,
+           D.int_poline, COALESCE(D.var_poid, ''), COALESCE(D.var_potype, ''), COALESCE(D.var_jobid, ''), NULLIF(D.int_taskid, 0),
+           NULLIF(D.int_planline, 0)
+      FROM (SELECT * FROM dorvolio_ap_in_det WHERE P1 = 'AP-IN' AND var_id = V_ID
+            UNION ALL SELECT * FROM dorvolio_ap_ret_det WHERE P1 = 'AP-RET' AND var_id = V_ID) D
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     ORDER BY D.int_line;
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- What has been paid or applied so far on document P2 of type P1, in its own currency rounded
+-- to P3 decimals: on a purchase the cash, discount and credits of the payments that are not
+-- deleted; on a return, debit note or prepayment what payments applied of it and what
+-- refunds took back.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID_AP`$$
+CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  DECLARE V DOUBLE DEFAULT 0;
+  IF P1 = 'AP-IN' THEN
+    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
+  ELSE
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
+       AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
+  END IF;
+  RETURN ROUND(V, COALESCE(P3, 2));
+END$$
+
+-- Payment status of one document from what is paid on it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_PMT_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_NET DOUBLE;
+  DECLARE V_PAID DOUBLE;
+  DECLARE V_STATUS VARCHAR(30);
+  DECLARE V_DEC INT;
+  SET V_NET = CASE P1 WHEN 'AP-IN' THEN (SELECT dou_net FROM dorvolio_ap_in WHERE var_id = P2)
+                      WHEN 'AP-RET' THEN (SELECT dou_net FROM dorvolio_ap_ret WHERE var_id = P2)
+                      WHEN 'AP-DN' THEN (SELECT dou_net FROM dorvolio_ap_dn WHERE var_id = P2)
+                      ELSE (SELECT dou_net FROM dorvolio_ap_py WHERE var_id = P2) END;
+  SET V_DEC = COALESCE((SELECT D.int_amt FROM dorvolio_sys_decimal D WHERE D.var_id =
+                         CASE P1 WHEN 'AP-IN' THEN (SELECT var_cur FROM dorvolio_ap_in WHERE var_id = P2)
+                                 WHEN 'AP-RET' THEN (SELECT var_cur FROM dorvolio_ap_ret WHERE var_id = P2)
+                                 WHEN 'AP-DN' THEN (SELECT var_cur FROM dorvolio_ap_dn WHERE var_id = P2)
+                                 ELSE (SELECT var_cur FROM dorvolio_ap_py WHERE var_id = P2) END), 2);
+  SET V_PAID = DORVOLIO_FUN_AP_PY_PAID_AP(P1, P2, V_DEC);
+  SET V_STATUS = IF(V_PAID <= 0, 'Unpaid', IF(V_PAID >= ROUND(COALESCE(V_NET, 0), V_DEC), 'Fully Paid', 'Partially Paid'));
+  CASE P1
+    WHEN 'AP-IN' THEN UPDATE dorvolio_ap_in SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    WHEN 'AP-RET' THEN UPDATE dorvolio_ap_ret SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    WHEN 'AP-DN' THEN UPDATE dorvolio_ap_dn SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    ELSE UPDATE dorvolio_ap_py SET var_pmtstatus = V_STATUS WHERE var_id = P2 AND var_type = 'Prepayment';
+  END CASE;
+END$$
+
+-- Recomputes var_pmtstatus (Unpaid, Partially Paid, Fully Paid) of document P2 of type P1 and
+-- of the documents it pays or credits, and for a purchase or return the fulfilment of its
+-- sources (DORVOLIO_PRO_UPDATE_PMT_STATUS_1). P3 (currency) is not needed.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE VARCHAR(20);
+  DECLARE V_ID VARCHAR(50);
+  DECLARE C CURSOR FOR
+    SELECT 'AP-IN', D.var_docid FROM dorvolio_ap_py_det D WHERE D.var_id = P2 AND P1 IN ('AP-PY', 'AP-RF')
+    UNION SELECT CASE A.var_doctype WHEN 'Purchase Return' THEN 'AP-RET' WHEN 'Debit Note' THEN 'AP-DN' ELSE 'AP-PY' END, A.var_docid
+            FROM dorvolio_ap_py_app A WHERE A.var_id = P2 AND P1 = 'AP-PY' AND A.var_doctype <> 'Apply to GL Account'
+    UNION SELECT CASE H.var_type WHEN 'Purchase Return' THEN 'AP-RET' WHEN 'Debit Note' THEN 'AP-DN' ELSE 'AP-PY' END, R.var_refid
+            FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id WHERE R.var_id = P2 AND P1 = 'AP-RF'
+    UNION SELECT 'AP-IN', var_po FROM dorvolio_ap_ret WHERE var_id = P2 AND P1 = 'AP-RET' AND COALESCE(var_po, '') <> ''
+    UNION SELECT 'AP-IN', var_po FROM dorvolio_ap_dn WHERE var_id = P2 AND P1 = 'AP-DN' AND COALESCE(var_po, '') <> ''
+    UNION SELECT 'AP-IN', var_id FROM dorvolio_ap_in WHERE var_po = P2 AND P1 = 'AP-PO';
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  IF P1 IN ('AP-IN', 'AP-RET', 'AP-DN', 'AP-PY') THEN
+    CALL DORVOLIO_PRO_AP_PMT_STATUS(P1, P2);
+  END IF;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_TYPE, V_ID;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    CALL DORVOLIO_PRO_AP_PMT_STATUS(V_TYPE, V_ID);
+  END LOOP;
+  CLOSE C;
+  IF P1 IN ('AP-IN', 'AP-RET') THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP(P1, P2, P3);
+  END IF;
+  IF P1 = 'AP-PO' THEN
+    UPDATE dorvolio_ap_po H SET H.var_pmtstatus =
+      (SELECT IF(COUNT(*) = 0 OR SUM(I.var_pmtstatus = 'Unpaid') = COUNT(*), 'Unpaid', IF(SUM(I.var_pmtstatus = 'Fully Paid') = COUNT(*), 'Fully Paid', 'Partially Paid'))
+         FROM dorvolio_ap_in I WHERE I.var_po = H.var_id AND I.var_status <> 'Deleted')
+     WHERE H.var_id = P2;
+  END IF;
+END$$
+
+-- Received quantities of the lines of order or request P2 (P1 'AP-PO' or 'AP-PR') into their
+-- dou_orderqty/dou_orderfoc, and its status Open, Partially Received or Fully Received (a
+-- cancelled or deleted one keeps its status).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_ORDER_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_ORDER_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 = 'AP-PO' THEN
+    UPDATE dorvolio_ap_po_det D SET
+      D.dou_orderqty = COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, I.dou_qty)) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PO' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0),
+      D.dou_orderfoc = COALESCE((SELECT SUM(I.dou_foc) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PO' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0)
+     WHERE D.var_id = P2;
+    UPDATE dorvolio_ap_po H SET H.var_status =
+      (SELECT IF(SUM(D.dou_orderqty + D.dou_orderfoc) <= 0, 'Open', IF(SUM(D.dou_orderqty < D.dou_qty OR D.dou_orderfoc < D.dou_foc) = 0, 'Fully Received', 'Partially Received'))
+         FROM dorvolio_ap_po_det D WHERE D.var_id = H.var_id)
+     WHERE H.var_id = P2 AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
+       AND EXISTS (SELECT 1 FROM dorvolio_ap_po_det D WHERE D.var_id = H.var_id);
+  ELSEIF P1 = 'AP-PR' THEN
+    UPDATE dorvolio_ap_pr_det D SET
+      D.dou_orderqty = COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, O.dou_qty)) FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
+                                  WHERE H.var_status <> 'Deleted' AND O.var_poid = D.var_id AND O.int_poline = D.int_poline), 0)
+                     + COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, I.dou_qty)) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PR' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0),
+      D.dou_orderfoc = COALESCE((SELECT SUM(O.dou_foc) FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
+                                  WHERE H.var_status <> 'Deleted' AND O.var_poid = D.var_id AND O.int_poline = D.int_poline), 0)
+                     + COALESCE((SELECT SUM(I.dou_foc) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PR' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0)
+     WHERE D.var_id = P2;
+    UPDATE dorvolio_ap_pr H SET H.var_status =
+      (SELECT IF(SUM(D.dou_orderqty + D.dou_orderfoc) <= 0, 'Open', IF(SUM(D.dou_orderqty < D.dou_qty OR D.dou_orderfoc < D.dou_foc) = 0, 'Fully Received', 'Partially Received'))
+         FROM dorvolio_ap_pr_det D WHERE D.var_id = H.var_id)
+     WHERE H.var_id = P2 AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
+       AND EXISTS (SELECT 1 FROM dorvolio_ap_pr_det D WHERE D.var_id = H.var_id);
+  END IF;
+END$$
+
+-- Order fulfilment after document P2 of type P1 is saved, deleted, posted or unposted: an order
+-- or request itself and the requests its lines come from; a purchase (or 'AP-RET' with a
+-- purchase id) the orders and requests of its lines and the quantities returned of its lines
+-- (dou_orderqty/dou_orderfoc of the purchase lines).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE VARCHAR(20);
+  DECLARE V_ID VARCHAR(50);
+  DECLARE C CURSOR FOR
+    SELECT P1, P2 FROM DUAL WHERE P1 IN ('AP-PO', 'AP-PR')
+    UNION SELECT 'AP-PR', D.var_poid FROM dorvolio_ap_po_det D INNER JOIN dorvolio_ap_pr R ON R.var_id = D.var_poid WHERE D.var_id = P2 AND P1 = 'AP-PO'
+    UNION SELECT DISTINCT D.var_potype, D.var_poid FROM dorvolio_ap_in_det D WHERE D.var_id = P2 AND P1 IN ('AP-IN', 'AP-RET') AND D.var_potype IN ('AP-PO', 'AP-PR');
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_TYPE, V_ID;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    CALL DORVOLIO_PRO_AP_ORDER_STATUS(V_TYPE, V_ID);
+  END LOOP;
+  CLOSE C;
+  IF P1 IN ('AP-IN', 'AP-RET') THEN
+    UPDATE dorvolio_ap_in_det D SET
+      D.dou_orderqty = COALESCE((SELECT SUM(R.dou_qty) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
+                                  WHERE H.var_status <> 'Deleted' AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0),
+      D.dou_orderfoc = COALESCE((SELECT SUM(R.dou_foc) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
+                                  WHERE H.var_status <> 'Deleted' AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0)
+     WHERE D.var_id IN (SELECT P2 FROM DUAL WHERE P1 = 'AP-IN' UNION SELECT var_po FROM dorvolio_ap_ret WHERE var_id = P2 AND P1 = 'AP-RET');
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The documents that use purchase document P2 of type P1, one a line ('' when none): with
+-- P4 = 0 only when its vendor would change from the stored one to P3 (a change is then
+-- refused), with P4 = 1 in any case (its posting can then not be deleted).
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS_AP`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  DECLARE V_VEN VARCHAR(50);
+  DECLARE V TEXT;
+  SET V_VEN = CASE P1 WHEN 'AP-IN' THEN (SELECT var_venid FROM dorvolio_ap_in WHERE var_id = P2)
+                      WHEN 'AP-RET' THEN (SELECT var_venid FROM dorvolio_ap_ret WHERE var_id = P2)
+                      WHEN 'AP-DN' THEN (SELECT var_venid FROM dorvolio_ap_dn WHERE var_id = P2)
+                      ELSE (SELECT var_venid FROM dorvolio_ap_py WHERE var_id = P2) END;
+  IF V_VEN IS NULL OR (P4 = 0 AND V_VEN = COALESCE(P3, '')) THEN
+    RETURN '';
+  END IF;
+  SELECT GROUP_CONCAT(X.var_doc ORDER BY X.var_doc SEPARATOR '\n') INTO V
+    FROM (SELECT CONCAT('Purchase Return ', var_id) AS var_doc FROM dorvolio_ap_ret WHERE P1 = 'AP-IN' AND var_po = P2 AND var_status <> 'Deleted'
+          UNION SELECT CONCAT('Debit Note ', var_id) FROM dorvolio_ap_dn WHERE P1 = 'AP-IN' AND var_po = P2 AND var_status <> 'Deleted'
+          UNION SELECT CONCAT('Payment ', H.var_id) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                 WHERE P1 = 'AP-IN' AND D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.var_id <> P2
+          UNION SELECT CONCAT('Payment ', H.var_id) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+                 WHERE P1 IN ('AP-RET', 'AP-DN', 'AP-PY') AND A.var_docid = P2 AND A.var_doctype <> 'Apply to GL Account' AND H.var_status <> 'Deleted' AND H.var_id <> P2
+          UNION SELECT CONCAT('Refund ', H.var_id) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                 WHERE P1 IN ('AP-RET', 'AP-DN', 'AP-PY') AND R.var_refid = P2 AND H.var_status <> 'Deleted') X;
+  RETURN COALESCE(V, '');
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The lines of the source documents P2 (a quoted list such as 'PO00001','PO00002') still open
+-- for document P3 ('id', 'id;user' or 'id;vendor'; its own lines do not count as taken), in
+-- currency P4. Modes P1:
+--  AP-IN-PO-PI, AP-IN-PR-PI  order or request lines to receive, in the purchase grid's columns;
+--                            the open quantity and FOC are dou_orderqty and dou_orderfoc, the
+--                            source NumType, var_id and int_poline (the save checks read these)
+--  AP-IN-PO-GL, AP-IN-PR-GL  account lines not yet on a purchase, in the account grid's columns
+--  AP-PR-PI, AP-PR-GL        request lines not yet ordered for an order of vendor P3 (second part)
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AP`(IN P1 VARCHAR(30), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  DECLARE V_LIST TEXT DEFAULT REPLACE(COALESCE(P2, ''), '''', '');
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DECLARE V_VEN VARCHAR(50) DEFAULT IF(LOCATE(';', COALESCE(P3, '')) > 0, SUBSTRING_INDEX(P3, ';', -1), '');
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_src;
+  CREATE TEMPORARY TABLE tmp_ap_src LIKE dorvolio_ap_po_det;
+  ALTER TABLE tmp_ap_src ADD COLUMN NumType VARCHAR(10) NOT NULL DEFAULT 'AP-PO' FIRST, DROP PRIMARY KEY;
+  INSERT INTO tmp_ap_src
+  SELECT 'AP-PO', D.* FROM dorvolio_ap_po_det D INNER JOIN dorvolio_ap_po H ON H.var_id = D.var_id
+   WHERE P1 LIKE 'AP-IN-PO-%' AND FIND_IN_SET(D.var_id, V_LIST) AND H.var_status IN ('Open', 'Partially Received', 'Fully Received');
+  INSERT INTO tmp_ap_src
+  SELECT 'AP-PR', D.* FROM dorvolio_ap_pr_det D INNER JOIN dorvolio_ap_pr H ON H.var_id = D.var_id
+   WHERE (P1 LIKE 'AP-IN-PR-%' OR P1 LIKE 'AP-PR-%') AND FIND_IN_SET(D.var_id, V_LIST) AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
+     AND (V_VEN = '' OR P1 LIKE 'AP-IN-%' OR COALESCE(D.var_venid, '') = V_VEN);
+  -- What other documents took of each line: purchases (and, for requests, orders).
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_taken;
+  CREATE TEMPORARY TABLE tmp_ap_taken AS
+    SELECT I.var_potype AS NumType, I.var_poid, I.int_poline, SUM(I.dou_qty) AS dou_qty, SUM(I.dou_foc) AS dou_foc, COUNT(*) AS int_count
+      FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+     WHERE H.var_status <> 'Deleted' AND I.var_id <> V_ID AND FIND_IN_SET(I.var_poid, V_LIST)
+     GROUP BY I.var_potype, I.var_poid, I.int_poline
+    UNION ALL
+    SELECT 'AP-PR', O.var_poid, O.int_poline, SUM(O.dou_qty), SUM(O.dou_foc), COUNT(*)
+      FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
+     WHERE H.var_status <> 'Deleted' AND O.var_id <> V_ID AND FIND_IN_SET(O.var_poid, V_LIST)
+     GROUP BY O.var_poid, O.int_poline;
+  -- The open quantity and FOC of each source line, and how many lines took of it.
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_open;
+  CREATE TEMPORARY TABLE tmp_ap_open AS
+    SELECT S.NumType, S.var_id, S.int_line, GREATEST(S.dou_qty - COALESCE(SUM(T.dou_qty), 0), 0) AS dou_orderqty,
+           GREATEST(S.dou_foc - COALESCE(SUM(T.dou_foc), 0), 0) AS dou_orderfoc, COUNT(T.int_count) AS int_taken
+      FROM tmp_ap_src S LEFT JOIN tmp_ap_taken T ON T.NumType = S.NumType AND T.var_poid = S.var_id AND T.int_poline = S.int_poline
+     GROUP BY S.NumType, S.var_id, S.int_line;
+  IF P1 IN ('AP-IN-PO-PI', 'AP-IN-PR-PI') THEN
+    SELECT S.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(S.txt_desc, '') AS txt_desc, COALESCE(S.var_locid, '') AS var_locid,
+           COALESCE(S.var_claid, '') AS var_claid, COALESCE(S.var_uomid, '') AS var_uomid, Q.dou_orderqty, S.dou_cost,
+           ROUND(Q.dou_orderqty * S.dou_cost, 6) AS dou_amt, S.dou_disper, ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2) AS dou_disdol,
+           ROUND(Q.dou_orderqty * S.dou_cost, 6) - ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2) AS dou_net, Q.dou_orderfoc,
+           S.tin_vat, S.tin_wht, NULL AS int_lotid, '' AS var_lotname, 0 AS dou_retqty, 0 AS dou_retfoc, S.int_poline, S.var_id, S.NumType,
+           '' AS var_jobid, NULL AS int_taskid, NULL AS int_planline
+      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = S.var_itemid
+     WHERE S.var_type = 'Purchase Inventory' AND (Q.dou_orderqty > 0 OR Q.dou_orderfoc > 0 OR V_ID IN (SELECT var_id FROM dorvolio_ap_in))
+     ORDER BY S.var_id, S.int_line;
+  ELSEIF P1 IN ('AP-IN-PO-GL', 'AP-IN-PR-GL') THEN
+    SELECT S.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(S.txt_desc, '') AS txt_desc, COALESCE(S.var_claid, '') AS var_claid,
+           S.dou_amt, S.dou_disper, S.dou_disdol, S.dou_net, S.tin_vat, S.tin_wht, S.int_poline, S.var_id, S.NumType,
+           '' AS var_jobid, NULL AS int_taskid, NULL AS int_planline
+      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_itemid
+     WHERE S.var_type = 'Apply to GL Account' AND Q.int_taken = 0
+     ORDER BY S.var_id, S.int_line;
+  ELSEIF P1 IN ('AP-PR-PI', 'AP-PR-GL') THEN
+    SELECT S.var_itemid AS P_INVENTID, COALESCE(I.var_name, A.var_name, '') AS P_INVENTNAME, COALESCE(S.txt_desc, '') AS P_INVENTDESC,
+           IF(S.var_type = 'Apply to GL Account', S.dou_amt, ROUND(Q.dou_orderqty * S.dou_cost, 6)) AS P_AMOUNT, S.dou_disper AS P_DIS_PER,
+           Q.dou_orderqty AS P_QTY, S.dou_cost AS P_COST,
+           IF(S.var_type = 'Apply to GL Account', S.dou_disdol, ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2)) AS P_DIS_DOL,
+           COALESCE(S.var_locid, '') AS P_LOC, COALESCE(S.var_claid, '') AS P_CLA, COALESCE(S.var_uomid, '') AS P_UOM, Q.dou_orderfoc AS P_FOC,
+           S.tin_vat AS P_VAT, S.tin_wht AS P_WHT,
+           S.var_id, S.int_poline, S.var_itemid, COALESCE(S.var_locid, '') AS var_locid, COALESCE(S.var_uomid, '') AS var_uomid
+      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = S.var_itemid AND S.var_type <> 'Apply to GL Account'
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_itemid AND S.var_type = 'Apply to GL Account'
+     WHERE S.var_type = IF(P1 = 'AP-PR-GL', 'Apply to GL Account', 'Purchase Inventory')
+       AND IF(S.var_type = 'Apply to GL Account', Q.int_taken = 0, Q.dou_orderqty > 0 OR Q.dou_orderfoc > 0)
+     ORDER BY S.var_id, S.int_line;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_src;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_taken;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_open;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Writes the journal of document P2 of module P1 from the lines the posting put in the
+-- temporary table tmp_ap_je (account, class, description, debit, credit; home currency), one
+-- line per account and class, as dorvolio_gl_je shows a posted document's journal (var_id =
+-- int_jid, status Posted), and gives its int_jid in P_JID. A line without an account, or
+-- debits that differ from credits, refuse the posting.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_JOURNAL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_JOURNAL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P_DATE DATETIME, IN P_REF VARCHAR(255),
+                                          IN P_DESC VARCHAR(2000), IN P_UID VARCHAR(50), OUT P_JID INT)
+BEGIN
+  DECLARE V_MISSING VARCHAR(100);
+  DECLARE V_MSG VARCHAR(255);
+  SELECT var_desc INTO V_MISSING FROM tmp_ap_je WHERE COALESCE(var_accid, '') = '' AND ROUND(dou_debit - dou_credit, 6) <> 0 LIMIT 1;
+  IF V_MISSING IS NOT NULL THEN
+    SET V_MSG = CONCAT('No account is set for ', V_MISSING, '.');
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = V_MSG;
+  END IF;
+  IF (SELECT ROUND(COALESCE(SUM(dou_debit) - SUM(dou_credit), 0), 4) FROM tmp_ap_je) <> 0 THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'The journal of the posting is not in balance.';
+  END IF;
+  INSERT INTO dorvolio_gl_je (var_id, var_modid, var_docid, dat_date, var_ref, var_desc, var_cur, var_status, var_create, dat_create, var_post, dat_post)
+  VALUES (CONCAT('#', UUID_SHORT()), P1, P2, P_DATE, P_REF, P_DESC, (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1),
+          'Posted', P_UID, NOW(), P_UID, NOW());
+  SET P_JID = LAST_INSERT_ID();
+  UPDATE dorvolio_gl_je SET var_id = CAST(P_JID AS CHAR) WHERE int_jid = P_JID;
+  SET @AP_LINE = 0;
+  INSERT INTO dorvolio_gl_je_det (int_jid, int_line, var_accid, var_desc, dou_debit, dou_credit, var_claid)
+  SELECT P_JID, (@AP_LINE := @AP_LINE + 1), var_accid, var_desc, IF(dou_net > 0, dou_net, 0), IF(dou_net < 0, -dou_net, 0), var_claid
+    FROM (SELECT var_accid, COALESCE(var_claid, '') AS var_claid, MIN(var_desc) AS var_desc, ROUND(SUM(dou_debit) - SUM(dou_credit), 6) AS dou_net, MIN(int_sort) AS int_sort
+            FROM tmp_ap_je GROUP BY var_accid, COALESCE(var_claid, '')) J
+   WHERE dou_net <> 0
+   ORDER BY int_sort, dou_net DESC;
+END$$
+
+-- Takes journal P1 of a posting away.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_JOURNAL_DEL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_JOURNAL_DEL`(IN P1 INT)
+BEGIN
+  DELETE FROM dorvolio_gl_je_det WHERE int_jid = P1;
+  DELETE FROM dorvolio_gl_je WHERE int_jid = P1;
+END$$
+
+-- Undoes the stock movements of document P2 of module P1 (sl_ic_tran) on the batches.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_STOCK_DEL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_STOCK_DEL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  UPDATE dorvolio_sl_ic_batch B INNER JOIN
+         (SELECT var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0) AS int_lotid, SUM(dou_qty) AS dou_qty
+            FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 GROUP BY var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0)) T
+      ON T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno AND T.int_lotid = COALESCE(B.int_lotid, 0)
+     SET B.dou_qty = B.dou_qty - T.dou_qty;
+  DELETE B FROM dorvolio_sl_ic_batch B
+   WHERE ROUND(B.dou_qty, 6) = 0 AND EXISTS (SELECT 1 FROM dorvolio_sl_ic_tran T WHERE T.var_modid = P1 AND T.var_docid = P2
+                                                AND T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno);
+  DELETE FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2;
+END$$
+
+-- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
+-- and FOC (in base units) at location into a new batch at their net home cost. The journal
+-- debits inventory (item lines), the lines' accounts (account lines) and VAT input, and credits
+-- WHT and the vendor's payables. The purchase becomes Posted with its journal in int_jid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  DECLARE V_BATCH INT;
+  DECLARE V_JID INT;
+  DECLARE V_VEN VARCHAR(50);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_CLA VARCHAR(50);
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_in WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open purchase can be posted.';
+  END IF;
+  SELECT var_venid, dat_date, var_ref, var_desc, var_claid INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA FROM dorvolio_ap_in WHERE var_id = P1;
+  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
+  -- Stock in.
+  UPDATE dorvolio_ap_in_det SET int_batchno = V_BATCH WHERE var_id = P1 AND var_type = 'Purchase Inventory';
+  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
+  SELECT 'AP-IN', D.var_id, D.int_line, D.var_itemid, D.var_locid, V_BATCH, NULLIF(D.int_lotid, 0), V_DATE,
+         (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1),
+         IF((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) = 0, 0, D.dou_funnet / ((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)))
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '';
+  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+  SELECT var_itemid, var_locid, int_batchno, int_lotid, SUM(dou_qty), IF(SUM(dou_qty) = 0, 0, SUM(dou_qty * dou_cost) / SUM(dou_qty)), V_DATE
+    FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-IN' AND var_docid = P1
+   GROUP BY var_itemid, var_locid, int_batchno, int_lotid;
+  -- Journal.
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  INSERT INTO tmp_ap_je
+  SELECT 1, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
+         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
+         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))), D.dou_funnet, 0
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+   WHERE D.var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 2, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', SUM(dou_funtaxdol), 0 FROM dorvolio_ap_in_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', 0, SUM(dou_funtaxdol1) FROM dorvolio_ap_in_det WHERE var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')), 0,
+         (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
+    FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-IN', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+END$$
+
+-- Takes the posting of purchase P1 away (user P2): its journal and its stock; P3 = 1 posts it
+-- again (the caller has saved it back as Open), P3 = 0 leaves it Open.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_in WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  CALL DORVOLIO_PRO_AP_STOCK_DEL('AP-IN', P1);
+  UPDATE dorvolio_ap_in SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AP_IN_1(P1, P2, -1, -1, -1, -1, -1);
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Stock that action P3 (SAVE, POST, REPOST, DELETEPOST) on purchase document P2 of module P1
+-- (AP-IN, AP-RET, AP-DN) would take below zero, as item, location and the quantity after (base
+-- unit). A purchase's repost counts the lines the form staged in dorvolio_sys_tem_ap_in (and
+-- empties it), a return or debit note its stored lines going out; REPOST and DELETEPOST first
+-- give back what the document's posting moved. Nothing when the setting STOCK_NEGATIVE allows it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  SELECT M.var_itemid AS `Item Id`, M.var_locid AS `Location Id`,
+         ROUND(COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = M.var_itemid AND B.var_locid = M.var_locid), 0) + SUM(M.dou_qty), 6) AS `Quantity After`
+    FROM (SELECT T.var_itemid, T.var_locid, T.dou_qty * COALESCE(U.dou_con, 1) AS dou_qty
+            FROM dorvolio_sys_tem_ap_in T LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = T.var_itemid AND U.var_uomid = T.var_uomid
+           WHERE P1 = 'AP-IN' AND P3 = 'REPOST' AND T.var_id = P2
+          UNION ALL
+          SELECT D.var_itemid, D.var_locid, -(D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
+            FROM dorvolio_ap_ret_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+           WHERE P1 = 'AP-RET' AND P3 <> 'DELETEPOST' AND D.var_id = P2 AND D.var_type = 'Purchase Inventory'
+          UNION ALL
+          SELECT D.var_itemid, D.var_locid, -(D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
+            FROM dorvolio_ap_dn_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+           WHERE P1 = 'AP-DN' AND P3 <> 'DELETEPOST' AND D.var_id = P2 AND D.var_type = 'Purchase Inventory'
+          UNION ALL
+          SELECT var_itemid, var_locid, -dou_qty FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 AND P3 IN ('REPOST', 'DELETEPOST')) M
+   WHERE COALESCE(M.var_itemid, '') <> '' AND COALESCE((SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'STOCK_NEGATIVE'), 'FALSE') <> 'TRUE'
+   GROUP BY M.var_itemid, M.var_locid
+  HAVING SUM(M.dou_qty) < 0 AND `Quantity After` < -0.0000001;
+  DELETE FROM dorvolio_sys_tem_ap_in WHERE var_id = P2;
+END$$
+
+DELIMITER ;
+
+-- Payment grids: the purchases open for payment (amount due is what other payments left,
+-- remaining what this one leaves), and the accounts of a prepayment.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AP-PY', 'Apply to Purchase Invoice', 0, 'Entry No', 'Purchase No', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 1, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 2, 'Date', 'Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 3, 'Amount', 'Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 4, 'Due Date', 'Due Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 5, 'Amount Due', 'Amount Due', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 6, 'Remaining', 'Remaining', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 7, 'Description', 'Description', 150, 1, 0, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 8, 'Discount', 'Discount', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 9, 'Payment', 'Payment', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 10, 'Pay', 'Pay', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 11, 'Credit Applied', 'Credit Applied', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Prepayment', 0, 'Account Id', 'Account Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 1, 'Account Name', 'Account Name', 180, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Prepayment', 2, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 3, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 4, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0);
+
+DELIMITER $$
+
+-- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
+-- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
+-- AP_PY). P3 'AP-PY'; P4 amount decimals.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+  INSERT INTO tmp_ap_press
+  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
+         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
+         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
+    FROM dorvolio_ap_in I
+    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
+                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
+   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
+  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
+  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
+  SET @AP_LINE = 0;
+  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
+  SELECT * FROM tmp_ap_press ORDER BY `Line`;
+  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+END$$
+
+-- Payment P1 of type P2 (P3 'AP-PY'): T0 the header, T1 its lines in the grid's columns (the
+-- purchases paid, or the accounts of a prepayment), T2 how it was made (tin_paid).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
+BEGIN
+  DECLARE V_VEN VARCHAR(50);
+  SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
+  SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
+  IF P2 = 'Apply to Purchase Invoice' THEN
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+    CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+      `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+    INSERT INTO tmp_ap_press
+    SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
+           I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
+                                  WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
+           0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
+     WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
+    UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
+    SELECT * FROM tmp_ap_press ORDER BY `Line`;
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  ELSE
+    SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
+           COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
+      FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
+     WHERE D.var_id = P1 ORDER BY D.int_line;
+  END IF;
+  SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
+END$$
+
+-- Credits of vendor P1 that payment P2 can apply to purchase P3 (P4 'AP-PY'; P5 decimals):
+-- posted returns, debit notes and prepayments with what other payments and refunds left of them.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
+BEGIN
+  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
+         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
+                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                                      WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
+    FROM (SELECT 'Purchase Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ap_ret WHERE var_venid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Debit Note', var_id, dou_net, dat_date FROM dorvolio_ap_dn WHERE var_venid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Prepayment', var_id, dou_net, dat_date FROM dorvolio_ap_py WHERE var_venid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
+   HAVING `Balance` > 0
+   ORDER BY C.dat_date, C.var_id;
+END$$
+
+-- Payments and refunds made on purchase document P2 of type P1: for a purchase (AP-IN) each
+-- payment with the credits it applied, the discount and the cash; for a return, debit note or
+-- prepayment (AP-RET, AP-DN, AP-PY) the payments that applied it and the refunds of it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 = 'AP-IN' THEN
+    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
+           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status
+     ORDER BY H.dat_date, H.var_id;
+  ELSE
+    SELECT 'AP-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, H.var_status AS `Status`,
+           SUM(A.dou_app) AS `Amount`
+      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
+    UNION ALL
+    SELECT 'AP-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, SUM(R.dou_amt + R.dou_app)
+      FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+     WHERE R.var_refid = P2
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
+     ORDER BY 3, 2;
+  END IF;
+END$$
+
+-- Posts the Open payment P1 for user P2 (P3, P4 -1). Paying purchases: debit the vendor's
+-- payables with what the lines clear, credit the cash account with the cash, the discount
+-- received (DISC-AP) with the discount, and for the credits applied the account of each: a GL
+-- account itself, the account a prepayment was paid to, the payables for a return or debit
+-- note. A prepayment: debit its accounts, credit the cash account. The payment becomes Posted.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
+BEGIN
+  DECLARE V_JID INT;
+  DECLARE V_VEN, V_ACC, V_CLA, V_TYPE, V_AP VARCHAR(50);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_RATE DOUBLE;
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_py WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open payment can be posted.';
+  END IF;
+  SELECT H.var_venid, H.var_accid, H.var_claid, H.var_type, H.dat_date, H.var_ref, H.var_desc, IF(H.dou_rate > 0, H.dou_rate, 1)
+    INTO V_VEN, V_ACC, V_CLA, V_TYPE, V_DATE, V_REF, V_DESC, V_RATE FROM dorvolio_ap_py H WHERE H.var_id = P1;
+  SET V_AP = DORVOLIO_FUN_AP_ACC('AP', V_VEN, (SELECT var_groupid FROM dorvolio_mt_ven WHERE var_id = V_VEN));
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  IF V_TYPE = 'Apply to Purchase Invoice' THEN
+    INSERT INTO tmp_ap_je
+    SELECT 1, V_AP, COALESCE(NULLIF(D.var_claid, ''), V_CLA), CONCAT('payables of vendor ', V_VEN), D.dou_funamt + D.dou_fundisc + D.dou_funapp, 0
+      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 3, DORVOLIO_FUN_AP_ACC('DISC-AP', '', ''), V_CLA, 'discount received (DISC-AP)', 0, SUM(D.dou_fundisc) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 4, CASE A.var_doctype WHEN 'Apply to GL Account' THEN A.var_docid
+                                 WHEN 'Prepayment' THEN (SELECT X.var_docid FROM dorvolio_ap_py_det X WHERE X.var_id = A.var_docid ORDER BY X.int_line LIMIT 1)
+                                 ELSE V_AP END,
+           COALESCE(NULLIF(A.var_claid, ''), V_CLA), CONCAT(A.var_doctype, ' ', COALESCE(A.var_docid, '')), 0, A.dou_funapp
+      FROM dorvolio_ap_py_app A WHERE A.var_id = P1;
+  ELSE
+    INSERT INTO tmp_ap_je
+    SELECT 1, D.var_docid, COALESCE(NULLIF(D.var_claid, ''), V_CLA), COALESCE(NULLIF(D.var_desc, ''), 'prepayment'), D.dou_funamt, 0
+      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1;
+  END IF;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-PY', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
+END$$
+
+-- Takes the posting of payment P1 away (user P2); P3 = 1 posts it again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_py WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  UPDATE dorvolio_ap_py SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AP_PY_1(P1, P2, -1, -1);
+  ELSE
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Defaults of a refund or a payment made from document P3 of type P1 (AP-IN, AP-RET, AP-DN,
+-- AP-PY) of vendor P2: T0 the vendor's payment method, T1 the cash account (CASH-PMT to pay a
+-- purchase, CASH-RCP to receive a refund), T2 what is still to pay on a purchase, T3 what is
+-- still to refund of a credit.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  DECLARE V_TYPE VARCHAR(20) DEFAULT IF(P1 = 'AP-IN', 'CASH-PMT', 'CASH-RCP');
+  SELECT COALESCE(var_pmttype, '') FROM dorvolio_mt_ven WHERE var_id = P2;
+  SELECT A.var_id, COALESCE(A.var_name, '') FROM dorvolio_mt_acc A
+   WHERE A.var_id = DORVOLIO_FUN_AP_ACC(V_TYPE, '', '');
+  SELECT ROUND(I.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP('AP-IN', I.var_id, 6), 6) FROM dorvolio_ap_in I WHERE I.var_id = P3 AND P1 = 'AP-IN';
+  SELECT ROUND(C.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP(P1, C.var_id, 6), 6)
+    FROM (SELECT var_id, dou_net FROM dorvolio_ap_ret WHERE var_id = P3 AND P1 = 'AP-RET'
+          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_dn WHERE var_id = P3 AND P1 = 'AP-DN'
+          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_py WHERE var_id = P3 AND P1 = 'AP-PY') C;
+END$$
+
+DELIMITER ;
+
+-- Routines the purchase, sales and inventory sides share: the purchase modules (AP-...) go to
+-- their _AP routine, the others as before.
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 IN ('AR-QUO', 'AR-SO', 'AR-IN') THEN
+        CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_ORDER_AP(P1, P2, P3, P4);
+  ELSE
+    BEGIN
+      IF P1 IN ('AR-IN-QUO', 'AR-IN-SO', 'AR-SO') THEN
+        CALL DORVOLIO_PRO_LOAD_ORDER_AR(P1, P2, P3, P4);
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(255))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_DEF_UOM_AP(P2, P3, P4, SUBSTRING_INDEX(COALESCE(P6, ''), ';', 1));
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_LOAD_DEF_UOM_AR(P2, P3, P4, P5, P6);
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(P1, P2);
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 IN ('AR-QUO', 'AR-SO') THEN
+        CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR(P1, P2);
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_SYS_NEGATIVE_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_SYS_NEGATIVE_AR(P1, P2, P3);
+      ELSE
+        SELECT NULL AS `Item`, NULL AS `Location`, NULL AS `Short` FROM DUAL WHERE FALSE;
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_HIS_AP(P1, P2);
+  ELSE
+    BEGIN
+      DECLARE V_INV VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_in', 'dorvolio_ar_in');
+      DECLARE V_PY VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_py', 'dorvolio_ar_py');
+      DECLARE V_COL VARCHAR(20) DEFAULT CASE P1 WHEN 'MT-VEN' THEN 'var_venid' WHEN 'MT-EMP' THEN 'var_empid' ELSE 'var_cusid' END;
+      IF P1 IN ('MT-CUS', 'MT-EMP', 'MT-VEN') THEN
+        SET @DORVOLIO_P2 = P2;
+        IF (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = V_INV
+              AND C.column_name IN ('var_id', 'dat_date', 'dat_due', 'var_ref', 'var_status', 'dou_net', V_COL)) = 7 THEN
+          SET @DORVOLIO_SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, T1.dat_due AS `Due Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
+            'CAST(COALESCE(T1.dou_net, 0) AS DECIMAL(20, 6)) AS `Original Amount`, CAST(', 
+            IF((SELECT COUNT(*) FROM information_schema.tables T WHERE T.table_schema = DATABASE() AND T.table_name IN (V_PY, CONCAT(V_PY, '_det'))) = 2,
+               CONCAT('COALESCE((SELECT SUM(COALESCE(D.dou_amt, 0) + COALESCE(D.dou_app, 0) + COALESCE(D.dou_disc, 0)) FROM ', V_PY, '_det D INNER JOIN ', V_PY,
+                      ' P ON P.var_id = D.var_id WHERE D.var_docid = T1.var_id AND P.var_status <> ''Deleted''), 0)'), '0'),
+            ' AS DECIMAL(20, 6)) AS `Payment to Date` FROM ', V_INV, ' T1 WHERE T1.', V_COL, ' = @DORVOLIO_P2 AND T1.var_status = ''Posted'' ORDER BY T1.dat_date, T1.var_id');
+        ELSE
+          SET @DORVOLIO_SQL = 'SELECT NULL AS `Entry No`, NULL AS `Date`, NULL AS `Due Date`, NULL AS `Reference`, CAST(0 AS DECIMAL(20, 6)) AS `Original Amount`, CAST(0 AS DECIMAL(20, 6)) AS `Payment to Date` FROM DUAL WHERE 1 = 0';
+        END IF;
+        PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
+        EXECUTE DORVOLIO_STMT;
+        DEALLOCATE PREPARE DORVOLIO_STMT;
+      ELSE
+        SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '') AS `Reference`,
+               COALESCE(T1.var_desc, '') AS `Description`, T1.var_status AS `Status`, SUM(T2.dou_amount) AS `Amount`
+          FROM dorvolio_cb_cac T1 INNER JOIN dorvolio_cb_cac_det T2 ON T2.var_id = T1.var_id
+         WHERE P1 = 'CB-CAR' AND T2.var_doc = P2
+         GROUP BY T1.var_id, T1.dat_date, T1.var_ref, T1.var_desc, T1.var_status
+         ORDER BY T1.dat_date, T1.var_id;
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_REFUND_DEF_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+
+    END;
+  END IF;
+END$$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID`$$
+CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    RETURN DORVOLIO_FUN_AP_PY_PAID_AP(P1, P2, P3);
+  END IF;
+  BEGIN
+    IF P1 LIKE 'AR-%' THEN
+      RETURN DORVOLIO_FUN_AR_PY_PAID(P1, P2, P3);
+    END IF;
+    RETURN 0;
+  END;
+END$$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    RETURN DORVOLIO_FUN_EDIT_VEN_CUS_AP(P1, P2, P3, P4);
+  END IF;
+  BEGIN
+    IF P1 LIKE 'AR-%' THEN
+      RETURN DORVOLIO_FUN_EDIT_CUS(P1, P2, P3, P4);
+    END IF;
+    RETURN '';
+  END;
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Import and export (005_ImportExport: SYS_IE, SYS_IE_ITE). P1 of DORVOLIO_PRO_IMP_EXP_1/_2 is
+-- FormName.ToString; the names of one FORM_NAME value are one mode (ToString may give any of
+-- them), which DORVOLIO_FUN_IMP_EXP_MODE returns.
+-- ---------------------------------------------------------------------------------------------
+
+DELIMITER $$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_IMP_EXP_MODE`$$
+CREATE FUNCTION `DORVOLIO_FUN_IMP_EXP_MODE`(P1 VARCHAR(100)) RETURNS VARCHAR(50) DETERMINISTIC
+RETURN CASE
+  WHEN P1 IN ('MT_PMT_TERM', 'Payment_Term', 'SYS_PMT_TERM_IMP') THEN 'MT_PMT_TERM'
+  WHEN P1 IN ('MT_PMT_METH', 'Master', 'SYS_PMT_METH_IMP') THEN 'MT_PMT_METH'
+  WHEN P1 IN ('Account', 'MT_ACC', 'GL_ACC_IMP') THEN 'MT_ACC'
+  WHEN P1 IN ('UnitOfMeasure', 'UM', 'MT_UOM_IMP') THEN 'MT_UOM'
+  WHEN P1 IN ('Location', 'MT_LOC_IMP') THEN 'MT_LOC'
+  WHEN P1 IN ('Class', 'MT_CLA_IMP') THEN 'MT_CLA'
+  WHEN P1 IN ('MT_CUR', 'MT_CUR_IMP') THEN 'MT_CUR'
+  WHEN P1 IN ('MT_POS', 'MT_POS_IMP') THEN 'MT_POS'
+  WHEN P1 IN ('PriceCode', 'MT_PRI_COD_IMP') THEN 'MT_PRI_COD'
+  WHEN P1 IN ('EmployeeGroup', 'MT_EMP_GRO', 'MT_EMP_GRO_IMP') THEN 'MT_EMP_GRO'
+  WHEN P1 IN ('Employee', 'MT_EMP', 'MT_EMP_IMP') THEN 'MT_EMP'
+  WHEN P1 IN ('VendorGroup', 'VEN_GRO', 'MT_VEN_GRO', 'MT_VEN_GRO_IMP') THEN 'MT_VEN_GRO'
+  WHEN P1 IN ('Vendor', 'M_VEN', 'MT_VEN', 'MT_VEN_IMP') THEN 'MT_VEN'
+  WHEN P1 IN ('CustomerGroup', 'MT_CUS_GRO', 'MT_CUS_GRO_IMP') THEN 'MT_CUS_GRO'
+  WHEN P1 IN ('MT_CUS_ZONE', 'CT_CUS_ZONE', 'MT_CUS_ZONE_IMP') THEN 'MT_CUS_ZONE'
+  WHEN P1 IN ('Customer', 'MT_CUS_IMP') THEN 'MT_CUS'
+  WHEN P1 IN ('ItemImport', 'MT_ITE', 'MT_ITE_MAIN') THEN 'MT_ITE'
+  WHEN P1 IN ('ItemImport_1', 'MT_ITE_1', 'MT_ITE_MAIN_1') THEN 'MT_ITE_1'
+  WHEN P1 IN ('Holiday', 'MT_HOL_IMP') THEN 'MT_HOL'
+  WHEN P1 IN ('MT_USER_LOG', 'FL_USER_LOG') THEN 'FL_USER_LOG'
+  WHEN P1 IN ('ApPurchaseRequest', 'AP_PR', 'AP_PR_IMP') THEN 'AP_PR'
+  WHEN P1 IN ('ApPurchaseOrder', 'AP_PO', 'AP_PO_IMP') THEN 'AP_PO'
+  WHEN P1 IN ('ApInvoice', 'AP_IN', 'AP_IN_IMP') THEN 'AP_IN'
+  WHEN P1 IN ('ApDebitNote', '_AP_DN', 'AP_DN', 'AP_DN_IMP') THEN 'AP_DN'
+  WHEN P1 IN ('ArQuotation', 'QUO', 'AR_QUO', 'AR_QUO_IMP') THEN 'AR_QUO'
+  WHEN P1 IN ('ArSalesOrder', 'AR_SO', 'AR_SO_IMP') THEN 'AR_SO'
+  WHEN P1 IN ('ArInvoice', 'AR_AR_IN', 'AR_IN', 'AR_IN_IMP') THEN 'AR_IN'
+  WHEN P1 IN ('ArCreditNote', 'AR_CN', 'AR_CN_IMP') THEN 'AR_CN'
+  WHEN P1 IN ('InventoryTransfer', 'IC_TF', 'IC_TF_IMP') THEN 'IC_TF'
+  WHEN P1 IN ('JournalEntryImport', 'GL_JE', 'GL_JE_IMP') THEN 'GL_JE'
+  WHEN P1 IN ('ItemGroup', 'MT_ITE_GRO', 'MT_ITE_GRO_IMP') THEN 'MT_ITE_GRO'
+  WHEN P1 IN ('AR_IN_POS', 'POS_ARIN_IMP') THEN 'AR_IN_POS'
+  WHEN P1 IN ('FixedAssetItem', 'FA_ITE', 'MT_LOC_ITE_IMP') THEN 'FA_ITE'
+  WHEN P1 LIKE '%\_IMP' THEN LEFT(P1, CHAR_LENGTH(P1) - 4)
+  ELSE P1
+END$$
+
+-- The masters whose import copies the sheet into the table as it is (SYS_IE.IMP_GENERAL): the
+-- table of mode P1, or NULL.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_IMP_EXP_TABLE`$$
+CREATE FUNCTION `DORVOLIO_FUN_IMP_EXP_TABLE`(P1 VARCHAR(50)) RETURNS VARCHAR(64) DETERMINISTIC
+RETURN IF(P1 IN ('MT_CUR', 'MT_CLA', 'MT_LOC', 'MT_PRI_COD', 'MT_UOM', 'MT_CUS_ZONE', 'MT_POS', 'MT_EMP_GRO',
+                 'MT_PMT_TERM', 'MT_PMT_METH', 'MT_HOL'), CONCAT('dorvolio_', LOWER(P1)), NULL)$$
+
+-- What an import checks against (P1 = FormName.ToString).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  IF T IS NOT NULL THEN
+    -- T0: the ids there are (the first column of the table).
+    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
+    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
+    -- ('GL_ACCOUNT', P1, account).
+    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
+    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
+    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+  ELSEIF M = 'AP_PO' THEN
+    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
+    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
+    -- the home currency, T9 payment terms.
+    SELECT var_id, var_status FROM dorvolio_ap_po;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  END IF;
+END$$
+
+-- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
+-- end): one table per sheet, with the columns the same form's import reads.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
+  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
+  IF T IS NOT NULL THEN
+    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                         AND table_name = T AND ordinal_position = 1);
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
+                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_VEN_GRO' THEN
+    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Payable Account`
+      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'MT_CUS_GRO' THEN
+    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Receivable Account`
+      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'AP_PO' THEN
+    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
+           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
+           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Excel reports of the report selector that SYS_IE writes itself (005_ImportExport
+-- ImportExportForm.3/.4): the profit and loss by class of a month (M005D012) and of a range of
+-- months (M005D013), from the posted journal lines.
+-- ---------------------------------------------------------------------------------------------
+
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M005D012', 'General Ledger', 'Profit and Loss by Class (Month)', 'Income statement of a month, one column per class', 412, 1, 'M005D012_M1', 'Profit and Loss by Class', 'Account'),
+  ('M005D013', 'General Ledger', 'Profit and Loss by Class (Months)', 'Income statement of a range of months, one column per class', 413, 1, 'M005D013_M1', 'Profit and Loss by Class', 'Account')
+ON DUPLICATE KEY UPDATE `tin_exc` = VALUES(`tin_exc`), `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES (1, 'M005D012', 1), (1, 'M005D013', 1);
+
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M005D012', 0, 'C_Year', '2020;2021;2022;2023;2024;2025;2026;2027;2028;2029;2030', 0, 0, 0),
+  ('M005D012', 1, 'C_Month', 'January;February;March;April;May;June;July;August;September;October;November;December', 0, 0, 0),
+  ('M005D012', 2, 'T_Account', NULL, 1, 1, 0),
+  ('M005D012', 3, 'T_Class', NULL, 1, 1, 0),
+  ('M005D013', 0, 'C_Year', '2020;2021;2022;2023;2024;2025;2026;2027;2028;2029;2030', 0, 0, 0),
+  ('M005D013', 1, 'C_From Month', 'January;February;March;April;May;June;July;August;September;October;November;December', 0, 0, 0),
+  ('M005D013', 2, 'C_To Month', 'January;February;March;April;May;June;July;August;September;October;November;December', 0, 0, 0),
+  ('M005D013', 3, 'T_Account', NULL, 1, 1, 0),
+  ('M005D013', 4, 'T_Class', NULL, 1, 1, 0);
+
+DELIMITER $$
+
+-- The income statement of year P1, months P2..P3 (names), accounts P4..P5 and classes P6..P7
+-- (blank or "All" = no bound). T0: per account with posted lines, the section it adds to
+-- (var_group1: Gross Profit, Other Revenues, Total Expenses, Total Tax on Profit), its account
+-- type (var_type_name), R for revenue or E for expense (var_group5), then one column per class
+-- (a line without class in "(No Class)" when the classes are not bounded) with the amount in the
+-- home currency, revenue as credit less debit and expense as debit less credit. T1: the company.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_PL_CLASS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_PL_CLASS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50),
+  IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50))
+BEGIN
+  DECLARE V_YEAR INT DEFAULT IF(P1 REGEXP '^[0-9]{4}$', CAST(P1 AS SIGNED), YEAR(CURDATE()));
+  DECLARE V_FROM INT DEFAULT COALESCE(MONTH(STR_TO_DATE(CONCAT('1 ', P2, ' 2000'), '%e %M %Y')), 1);
+  DECLARE V_TO INT DEFAULT COALESCE(MONTH(STR_TO_DATE(CONCAT('1 ', P3, ' 2000'), '%e %M %Y')), 12);
+  DECLARE V_COLS TEXT;
+  SELECT GROUP_CONCAT(CONCAT('SUM(IF(COALESCE(X.var_claid, '''') = ', QUOTE(var_id), ', X.amt * IF(S.var_group5 = ''R'', 1, -1), 0)) AS `', REPLACE(var_id, '`', ''), '`')
+                      ORDER BY var_id SEPARATOR ', ')
+    INTO V_COLS FROM dorvolio_mt_cla WHERE DORVOLIO_FUN_REP_RANGE(var_id, P6, P7);
+  IF COALESCE(P6, '') IN ('', 'All') AND COALESCE(P7, '') IN ('', 'All') THEN
+    SET V_COLS = CONCAT_WS(', ', V_COLS, 'SUM(IF(COALESCE(X.var_claid, '''') = '''', X.amt * IF(S.var_group5 = ''R'', 1, -1), 0)) AS `(No Class)`');
+  END IF;
+  SET @PL_SQL = CONCAT(
+    'SELECT A.var_id, A.var_name, S.var_group1, T.var_name AS var_type_name, S.var_group5, A.int_typeid, ', V_COLS,
+    ' FROM dorvolio_mt_acc A INNER JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid',
+    ' INNER JOIN (SELECT 11 AS id, ''Gross Profit'' AS var_group1, ''R'' AS var_group5, 1 AS ord UNION ALL SELECT 12, ''Gross Profit'', ''E'', 2',
+    ' UNION ALL SELECT 14, ''Other Revenues'', ''R'', 3 UNION ALL SELECT 13, ''Total Expenses'', ''E'', 4',
+    ' UNION ALL SELECT 15, ''Total Tax on Profit'', ''E'', 5) S ON S.id = A.int_typeid',
+    ' INNER JOIN (SELECT D.var_accid, D.var_claid, D.dou_credit - D.dou_debit AS amt FROM dorvolio_gl_je_det D',
+    ' INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid WHERE H.var_status = ''Posted'' AND YEAR(H.dat_date) = ?',
+    ' AND MONTH(H.dat_date) BETWEEN ? AND ?) X ON X.var_accid = A.var_id',
+    ' WHERE DORVOLIO_FUN_REP_RANGE(A.var_id, ?, ?)',
+    ' GROUP BY A.var_id, A.var_name, S.var_group1, T.var_name, S.var_group5, A.int_typeid, S.ord',
+    ' ORDER BY S.ord, A.int_typeid, A.var_id');
+  SET @PL_Y = V_YEAR, @PL_F = V_FROM, @PL_T = V_TO, @PL_A1 = P4, @PL_A2 = P5;
+  PREPARE S FROM @PL_SQL; EXECUTE S USING @PL_Y, @PL_F, @PL_T, @PL_A1, @PL_A2; DEALLOCATE PREPARE S;
+  SELECT COALESCE(var_name1, var_id) AS `Company` FROM dorvolio_mt_com LIMIT 1;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D012_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D012_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_PL_CLASS(P1, P2, P2, P3, P4, P5, P6);
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D013_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D013_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_PL_CLASS(P1, P2, P3, P4, P5, P6, P7);
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Inventory control of 008_Lib3 (transfer IC_TF, internal usage IC_IU and its templates, UOM
+-- conversion IC_ICUOM, production IC_IP, adjustment IC_IA) and the cash book of 009_Lib4 (cash
+-- advance request CB_CAR, clearance CB_CAC): documents, stock moves at cost and their journals
+-- ---------------------------------------------------------------------------------------------
+
+-- Unit cost (base unit, home currency) of the stock a batch holds, and when it came in.
+ALTER TABLE `dorvolio_sl_ic_batch` ADD COLUMN IF NOT EXISTS `dou_cost` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `dat_date` datetime DEFAULT NULL;
+
+-- Stock ledger: every move a posting made, in the base unit (dou_qty > 0 in, < 0 out), from or
+-- into batch int_batchno, at unit cost dou_cost. Unposting gives the moves back to the batches.
+CREATE TABLE IF NOT EXISTS `dorvolio_sl_ic_tran` (
+  `int_id` int NOT NULL AUTO_INCREMENT,
+  `var_modid` varchar(20) NOT NULL,
+  `var_docid` varchar(50) NOT NULL,
+  `int_line` int NOT NULL DEFAULT 0,
+  `var_itemid` varchar(50) NOT NULL,
+  `var_locid` varchar(50) NOT NULL,
+  `int_batchno` int NOT NULL DEFAULT 0,
+  `int_lotid` int DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  `dat_date` datetime DEFAULT NULL,
+  PRIMARY KEY (`int_id`),
+  KEY `var_docid` (`var_modid`, `var_docid`),
+  KEY `var_itemid` (`var_itemid`, `var_locid`)
+);
+
+-- Lot numbers (AP_IN creates them as it receives stock).
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_lot` (
+  `int_lotid` int NOT NULL,
+  `var_name` varchar(100) DEFAULT NULL,
+  PRIMARY KEY (`int_lotid`)
+);
+
+-- Document headers of inventory control; var_status Open, Posted or Deleted; int_jid the
+-- journal of a posted document.
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_tf` (
+  `var_id` varchar(50) NOT NULL,
+  `var_type` varchar(100) DEFAULT NULL,
+  `var_ref` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `var_status` varchar(20) NOT NULL DEFAULT 'Open',
+  `dat_date` datetime DEFAULT NULL,
+  `int_jid` int DEFAULT NULL,
+  `var_create` varchar(50) DEFAULT NULL,
+  `dat_create` datetime DEFAULT NULL,
+  `var_modify` varchar(50) DEFAULT NULL,
+  `dat_modify` datetime DEFAULT NULL,
+  `var_post` varchar(50) DEFAULT NULL,
+  `dat_post` datetime DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_iu` LIKE `dorvolio_ic_tf`;
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_icuom` LIKE `dorvolio_ic_tf`;
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_ip` LIKE `dorvolio_ic_tf`;
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_ia` LIKE `dorvolio_ic_tf`;
+
+-- Transfer lines, in the order IC_TF.Insert_Detail fills them: item (grid column 0), quantity
+-- (8), unit (3), lot (4), lot number (5), item name (6), description (7), the highest line, the
+-- locations to (1) and from (2) and the class (9).
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_tf_det` (
+  `var_id` varchar(50) NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `int_lotid` int DEFAULT NULL,
+  `var_lotname` varchar(100) DEFAULT NULL,
+  `var_itemname` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `int_maxline` int DEFAULT NULL,
+  `var_tolocid` varchar(50) DEFAULT NULL,
+  `var_fromlocid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`int_line`),
+  KEY `var_id` (`var_id`)
+);
+
+-- The lines a transfer is about to issue (item, location, quantity, unit), written by
+-- IC_TF.Permission_Save for DORVOLIO_PRO_SYS_NEGATIVE, which empties it.
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ic` (
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `dou_qty` double DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`int_line`)
+);
+
+-- Transfer grid (GridProperty "IC-TF"); the column positions are the ones IC_TF's checks use.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('IC-TF', '', 0, 'Item Id', 'Item Id', 110, 1, 0, 'TEXT', NULL, 1),
+  ('IC-TF', '', 1, 'To Location Id', 'To Location', 110, 1, 0, 'TEXT', NULL, 1),
+  ('IC-TF', '', 2, 'From Location Id', 'From Location', 110, 1, 0, 'TEXT', NULL, 1),
+  ('IC-TF', '', 3, 'Uom Id', 'UOM', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-TF', '', 4, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-TF', '', 5, 'Lot Number', 'Lot Number', 100, 1, 0, 'TEXT', NULL, 1),
+  ('IC-TF', '', 6, 'Item Name', 'Item Name', 200, 1, 1, 'TEXT', NULL, 0),
+  ('IC-TF', '', 7, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('IC-TF', '', 8, 'Quantity', 'Quantity', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-TF', '', 9, 'Class Id', 'Class', 90, 1, 0, 'TEXT', NULL, 1);
+
+INSERT IGNORE INTO `dorvolio_sys_type` (`var_id`, `var_name`, `int_sortor`) VALUES
+  ('CB_CAR', 'Cash Advance Request', 1), ('CB_CAC', 'Apply to Cash Advance', 1);
+
+DELIMITER $$
+
+-- Base quantity of one unit P2 of item P1 (1 when the unit is not the item's).
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_IC_CON`$$
+CREATE FUNCTION `DORVOLIO_FUN_IC_CON`(P1 VARCHAR(50), P2 VARCHAR(50)) RETURNS DOUBLE
+BEGIN
+  RETURN COALESCE((SELECT NULLIF(dou_con, 0) FROM dorvolio_mt_ite_uom WHERE var_id = P1 AND var_uomid = P2 LIMIT 1), 1);
+END$$
+
+-- Unit cost (base unit) of item P1 at location P2: the average of its batches there that hold
+-- stock, else of every location, else the cost of its last move, else 0.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_IC_COST`$$
+CREATE FUNCTION `DORVOLIO_FUN_IC_COST`(P1 VARCHAR(50), P2 VARCHAR(50)) RETURNS DOUBLE
+BEGIN
+  RETURN COALESCE(
+    (SELECT SUM(dou_qty * dou_cost) / SUM(dou_qty) FROM dorvolio_sl_ic_batch WHERE var_itemid = P1 AND var_locid = P2 AND dou_qty > 0 HAVING SUM(dou_qty) > 0),
+    (SELECT SUM(dou_qty * dou_cost) / SUM(dou_qty) FROM dorvolio_sl_ic_batch WHERE var_itemid = P1 AND dou_qty > 0 HAVING SUM(dou_qty) > 0),
+    (SELECT dou_cost FROM dorvolio_sl_ic_tran WHERE var_itemid = P1 ORDER BY int_id DESC LIMIT 1), 0);
+END$$
+
+-- Account of kind P1 (IC, IC-IA, IC-IU, COGS ...) for item P2: the item's own, else its
+-- group's, else the default one of the general settings.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_IC_ACC`$$
+CREATE FUNCTION `DORVOLIO_FUN_IC_ACC`(P1 VARCHAR(50), P2 VARCHAR(50)) RETURNS VARCHAR(50)
+BEGIN
+  RETURN COALESCE(
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = P2 LIMIT 1),
+    (SELECT NULLIF(S.var_accid, '') FROM dorvolio_mt_acc_set S INNER JOIN dorvolio_mt_ite I ON I.var_groupid = S.var_groupid
+      WHERE I.var_id = P2 AND S.var_type = CONCAT(P1, '-GRO') LIMIT 1),
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = 'DEFAULT' LIMIT 1));
+END$$
+
+-- Takes P7 base units of item P4 out of location P5 (lot P6 when not 0) for line P3 of document
+-- P2 of module P1 dated P8: first in, first out over the batches that hold stock; what they
+-- lack takes batch 0 of the location below zero at the item's cost. P9 returns the cost.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IC_OUT`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IC_OUT`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 INT, IN P4 VARCHAR(50), IN P5 VARCHAR(50),
+  IN P6 INT, IN P7 DOUBLE, IN P8 DATETIME, OUT P9 DOUBLE)
+BEGIN
+  DECLARE V_LEFT DOUBLE DEFAULT P7;
+  DECLARE V_BATCH INT;
+  DECLARE V_HAVE, V_COST, V_TAKE DOUBLE;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_BATCH = NULL;
+  SET P9 = 0;
+  WHILE V_LEFT > 0.0000001 DO
+    SET V_BATCH = NULL;
+    SELECT int_batchno, dou_qty, dou_cost INTO V_BATCH, V_HAVE, V_COST FROM dorvolio_sl_ic_batch
+     WHERE var_itemid = P4 AND var_locid = P5 AND dou_qty > 0 AND (COALESCE(P6, 0) = 0 OR int_lotid = P6)
+     ORDER BY int_batchno LIMIT 1;
+    IF V_BATCH IS NULL THEN
+      SET V_COST = DORVOLIO_FUN_IC_COST(P4, P5), V_TAKE = V_LEFT;
+      IF NOT EXISTS (SELECT 1 FROM dorvolio_sl_ic_batch WHERE var_itemid = P4 AND var_locid = P5 AND int_batchno = 0) THEN
+        INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date) VALUES (P4, P5, 0, NULLIF(P6, 0), 0, V_COST, P8);
+      END IF;
+      UPDATE dorvolio_sl_ic_batch SET dou_qty = dou_qty - V_TAKE WHERE var_itemid = P4 AND var_locid = P5 AND int_batchno = 0 LIMIT 1;
+      INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+      VALUES (P1, P2, P3, P4, P5, 0, NULLIF(P6, 0), -V_TAKE, V_COST, P8);
+    ELSE
+      SET V_TAKE = LEAST(V_HAVE, V_LEFT);
+      UPDATE dorvolio_sl_ic_batch SET dou_qty = dou_qty - V_TAKE
+       WHERE var_itemid = P4 AND var_locid = P5 AND int_batchno = V_BATCH AND dou_qty > 0 AND (COALESCE(P6, 0) = 0 OR int_lotid = P6) LIMIT 1;
+      INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+      VALUES (P1, P2, P3, P4, P5, V_BATCH, NULLIF(P6, 0), -V_TAKE, V_COST, P8);
+    END IF;
+    SET P9 = P9 + V_TAKE * V_COST, V_LEFT = V_LEFT - V_TAKE;
+  END WHILE;
+END$$
+
+-- Puts P7 base units of item P4 at unit cost P8 into location P5 (lot P6) for line P3 of
+-- document P2 of module P1 dated P9, as a new batch.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IC_IN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IC_IN`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 INT, IN P4 VARCHAR(50), IN P5 VARCHAR(50),
+  IN P6 INT, IN P7 DOUBLE, IN P8 DOUBLE, IN P9 DATETIME)
+BEGIN
+  DECLARE V_BATCH INT;
+  IF P7 > 0 THEN
+    SET V_BATCH = GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0),
+                           COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1;
+    INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date) VALUES (P4, P5, V_BATCH, NULLIF(P6, 0), P7, P8, P9);
+    INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+    VALUES (P1, P2, P3, P4, P5, V_BATCH, NULLIF(P6, 0), P7, P8, P9);
+  END IF;
+END$$
+
+-- A posted journal of document P2 of module P1 (dated P3, reference P4, memo P5, user P6);
+-- P7 returns int_jid, which is also its var_id.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_GL_JE_ADD`$$
+CREATE PROCEDURE `DORVOLIO_PRO_GL_JE_ADD`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(2000),
+  IN P6 VARCHAR(50), OUT P7 INT)
+BEGIN
+  INSERT INTO dorvolio_gl_je (var_id, var_modid, var_docid, dat_date, var_ref, var_desc, var_cur, var_status, var_create, dat_create, var_post, dat_post)
+  VALUES (CONCAT('~', P1, '~', P2), P1, P2, P3, P4, P5, (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1), 'Posted', P6, NOW(), P6, NOW());
+  SET P7 = LAST_INSERT_ID();
+  UPDATE dorvolio_gl_je SET var_id = CAST(P7 AS CHAR) WHERE int_jid = P7;
+END$$
+
+-- A line of journal P1: account P2, memo P3, amount P4 (above 0 debit, below 0 credit), class
+-- P5. A zero amount writes nothing; an amount without an account is refused.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_GL_JE_LINE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_GL_JE_LINE`(IN P1 INT, IN P2 VARCHAR(50), IN P3 VARCHAR(2000), IN P4 DOUBLE, IN P5 VARCHAR(50))
+BEGIN
+  DECLARE V_MSG VARCHAR(255);
+  IF ROUND(COALESCE(P4, 0), 6) <> 0 THEN
+    IF COALESCE(P2, '') = '' THEN
+      SET V_MSG = CONCAT('No account is set for: ', COALESCE(P3, ''));
+      SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = V_MSG;
+    END IF;
+    INSERT INTO dorvolio_gl_je_det (int_jid, int_line, var_accid, var_desc, dou_debit, dou_credit, var_claid)
+    VALUES (P1, (SELECT COALESCE(MAX(D.int_line), 0) + 1 FROM dorvolio_gl_je_det D WHERE D.int_jid = P1), P2, P3,
+            IF(P4 > 0, P4, 0), IF(P4 < 0, -P4, 0), NULLIF(P5, ''));
+  END IF;
+END$$
+
+-- Removes the journals of document P2 of module P1.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_GL_JE_DEL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_GL_JE_DEL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DELETE D FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je J ON J.int_jid = D.int_jid WHERE J.var_modid = P1 AND J.var_docid = P2;
+  DELETE FROM dorvolio_gl_je WHERE var_modid = P1 AND var_docid = P2;
+END$$
+
+-- Lookups of the documents: P1 part of the number, reference or memo ('' = all).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_IC_TF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_IC_TF`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Entry No`, dat_date AS `Date`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Memo`, var_status AS `Status`
+    FROM dorvolio_ic_tf
+   WHERE COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_ref LIKE CONCAT('%', P1, '%') OR var_desc LIKE CONCAT('%', P1, '%')
+   ORDER BY var_id;
+END$$
+
+-- Posts the Open transfer P1 for user P2: each line leaves its From location at cost and comes
+-- into its To location at the same cost. Transfers write no journal.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_TF_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_TF_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_LINE, V_LOT INT;
+  DECLARE V_ITEM, V_FROM, V_TO VARCHAR(50);
+  DECLARE V_QTY, V_AMT DOUBLE;
+  DECLARE V_DATE DATETIME;
+  DECLARE C CURSOR FOR SELECT int_line, var_itemid, var_fromlocid, var_tolocid, NULLIF(int_lotid, 0), dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid)
+                         FROM dorvolio_ic_tf_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  SELECT dat_date INTO V_DATE FROM dorvolio_ic_tf WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
+  IF V_DONE = 0 THEN
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_FROM, V_TO, V_LOT, V_QTY;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      IF V_QTY > 0 THEN
+        CALL DORVOLIO_PRO_IC_OUT('IC-TF', P1, V_LINE, V_ITEM, V_FROM, V_LOT, V_QTY, V_DATE, V_AMT);
+        CALL DORVOLIO_PRO_IC_IN('IC-TF', P1, V_LINE, V_ITEM, V_TO, V_LOT, V_QTY, V_AMT / V_QTY, V_DATE);
+      END IF;
+    END LOOP;
+    CLOSE C;
+    UPDATE dorvolio_ic_tf SET var_status = 'Posted', var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  END IF;
+  COMMIT;
+END$$
+
+-- P3 = 1 posts the Posted transfer P1 again from its lines as they are now; P3 = 0 takes its
+-- posting back and leaves it Open.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_TF_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_TF_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_IC_UNDO('IC-TF', P1);
+  UPDATE dorvolio_ic_tf SET var_status = 'Open', var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status = 'Posted';
+  IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_IC_TF_1(P1, P2, -1, -1, -1); END IF;
+END$$
+
+DELIMITER ;
+
+-- Cash advance clearance grid (GridProperty "CB-CAC"); CB_CAC reads the request (0), the date (2),
+-- the balance (5), the cash returned (6), the amount spent (8) and the tick (9) by position.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('CB-CAC', 'Apply to Cash Advance', 0, 'COL_NUMA', 'Cash Advance No', 110, 1, 1, 'TEXT', NULL, 0),
+  ('CB-CAC', 'Apply to Cash Advance', 1, 'COL_EMP', 'Employee Id', 90, 1, 1, 'TEXT', NULL, 0),
+  ('CB-CAC', 'Apply to Cash Advance', 2, 'COL_DATE', 'Date', 90, 1, 1, 'TEXT', NULL, 0),
+  ('CB-CAC', 'Apply to Cash Advance', 3, 'COL_REF', 'Reference', 100, 1, 1, 'TEXT', NULL, 0),
+  ('CB-CAC', 'Apply to Cash Advance', 4, 'COL_DESC', 'Description', 180, 1, 1, 'TEXT', NULL, 0),
+  ('CB-CAC', 'Apply to Cash Advance', 5, 'COL_BAL', 'Balance', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('CB-CAC', 'Apply to Cash Advance', 6, 'COL_AMOUNT', 'Cash Returned', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('CB-CAC', 'Apply to Cash Advance', 7, 'COL_TRANS_NO', 'Cash Advance', 60, 0, 1, 'TEXT', NULL, 0),
+  ('CB-CAC', 'Apply to Cash Advance', 8, 'COL_SPENT', 'Spent', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('CB-CAC', 'Apply to Cash Advance', 9, 'COL_INDICATOR', 'Clear', 50, 1, 0, 'CHECK', NULL, 0);
+
+DELIMITER $$
+
+-- Rate and decimals of currency P1 ('' = the home currency) for buying (P2 'AP') or selling
+-- ('AR') on date P3: C_RATE turns its amounts into home amounts, C_VALUE is the rate as
+-- entered, C_TYPE the way it reads, C_DEF whether it is the home currency.
+CREATE PROCEDURE IF NOT EXISTS `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`(IN P1 VARCHAR(10), IN P2 VARCHAR(10), IN P3 VARCHAR(20))
+BEGIN
+  DECLARE V_CUR VARCHAR(10) DEFAULT COALESCE(NULLIF(P1, ''), (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1));
+  SELECT C.var_id AS C_CUR,
+         IF(C.tin_default = 1, 1, COALESCE((SELECT R.dou_rate FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_RATE,
+         IF(C.tin_default = 1, 1, COALESCE((SELECT R.dou_rate1 FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_VALUE,
+         COALESCE(C.var_type, 'Home To Foreign') AS C_TYPE, (C.tin_default = 1) AS C_DEF,
+         COALESCE(D.int_qty, 2) AS C_DEC_QTY, COALESCE(D.int_cost, 2) AS C_DEC_UC, COALESCE(D.int_price, 2) AS C_DEC_UP,
+         COALESCE(D.int_amt, 2) AS C_DEC_AMT, COALESCE(D.int_per, 2) AS C_DEC_PER, COALESCE(D.int_rate, 4) AS C_DEC_RATE
+    FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id
+   WHERE C.var_id = V_CUR;
+END$$
+
+-- What cash advance request P1 has been spent on: the purchase invoices paid from it
+-- (dorvolio_ap_in.var_carid), in its currency.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_CB_CAR_SPENT`$$
+CREATE FUNCTION `DORVOLIO_FUN_CB_CAR_SPENT`(P1 VARCHAR(50)) RETURNS DOUBLE
+BEGIN
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'dorvolio_ap_in' AND column_name = 'var_carid') THEN
+    RETURN COALESCE((SELECT SUM(dou_net) FROM dorvolio_ap_in WHERE var_carid = P1 AND var_status <> 'Deleted'), 0);
+  END IF;
+  RETURN 0;
+END$$
+
+-- What is left of cash advance request P1 once its purchases and the clearances other than P2
+-- (not deleted) are taken off.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_CB_CAR_BAL`$$
+CREATE FUNCTION `DORVOLIO_FUN_CB_CAR_BAL`(P1 VARCHAR(50), P2 VARCHAR(50)) RETURNS DOUBLE
+BEGIN
+  RETURN COALESCE((SELECT dou_amt FROM dorvolio_cb_car WHERE var_id = P1), 0) - DORVOLIO_FUN_CB_CAR_SPENT(P1)
+       - COALESCE((SELECT SUM(D.dou_amount) FROM dorvolio_cb_cac_det D INNER JOIN dorvolio_cb_cac C ON C.var_id = D.var_id
+                    WHERE D.var_doc = P1 AND C.var_status <> 'Deleted' AND C.var_id <> COALESCE(P2, '')), 0);
+END$$
+
+-- The documents that use cash advance request P2 (employee P3 on it; P4 = 1 to take its posting
+-- back): its clearances and the purchases paid from it, or '' when none.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS_CB`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS_CB`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  DECLARE V_LIST TEXT DEFAULT '';
+  IF P4 = 1 OR EXISTS (SELECT 1 FROM dorvolio_cb_car WHERE var_id = P2 AND COALESCE(var_empid, '') <> COALESCE(P3, '')) THEN
+    SET V_LIST = COALESCE((SELECT GROUP_CONCAT(DISTINCT CONCAT('Cash Advance Clearance ', C.var_id) ORDER BY C.var_id SEPARATOR '\n')
+                             FROM dorvolio_cb_cac_det D INNER JOIN dorvolio_cb_cac C ON C.var_id = D.var_id
+                            WHERE D.var_doc = P2 AND C.var_status <> 'Deleted'), '');
+    IF DORVOLIO_FUN_CB_CAR_SPENT(P2) <> 0 THEN
+      SET V_LIST = CONCAT(V_LIST, IF(V_LIST = '', '', '\n'), 'Purchases paid from it');
+    END IF;
+  END IF;
+  RETURN V_LIST;
+END$$
+
+-- Clearing status of the cash advance requests of document P2 (P1 CB-CAR: the request; CB-CAC:
+-- those the clearance clears): Unpaid, Partially Paid or Fully Paid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_CB`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_CB`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  UPDATE dorvolio_cb_car R
+     SET R.var_pmtstatus = CASE WHEN ROUND(DORVOLIO_FUN_CB_CAR_BAL(R.var_id, ''), 6) <= 0 AND R.dou_amt > 0 THEN 'Fully Paid'
+                                WHEN ROUND(DORVOLIO_FUN_CB_CAR_BAL(R.var_id, ''), 6) < R.dou_amt THEN 'Partially Paid' ELSE 'Unpaid' END
+   WHERE (P1 = 'CB-CAR' AND R.var_id = P2)
+      OR (P1 = 'CB-CAC' AND R.var_id IN (SELECT var_doc FROM dorvolio_cb_cac_det WHERE var_id = P2));
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_CB_CAR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_CB_CAR`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT R.var_id AS `Entry No`, R.dat_date AS `Date`, COALESCE(R.var_empid, '') AS `Employee Id`, COALESCE(E.var_name, '') AS `Employee Name`,
+         COALESCE(R.var_ref, '') AS `Reference`, R.dou_amt AS `Amount`, R.var_status AS `Status`
+    FROM dorvolio_cb_car R LEFT JOIN dorvolio_mt_emp E ON E.var_id = R.var_empid
+   WHERE COALESCE(P1, '') = '' OR R.var_id LIKE CONCAT('%', P1, '%') OR R.var_ref LIKE CONCAT('%', P1, '%') OR E.var_name LIKE CONCAT('%', P1, '%')
+   ORDER BY R.var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_CB_CAC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_CB_CAC`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT C.var_id AS `Entry No`, C.dat_date AS `Date`, COALESCE(C.var_empid, '') AS `Employee Id`, COALESCE(E.var_name, '') AS `Employee Name`,
+         COALESCE(C.var_ref, '') AS `Reference`, C.dou_amt AS `Amount`, C.var_status AS `Status`
+    FROM dorvolio_cb_cac C LEFT JOIN dorvolio_mt_emp E ON E.var_id = C.var_empid
+   WHERE COALESCE(P1, '') = '' OR C.var_id LIKE CONCAT('%', P1, '%') OR C.var_ref LIKE CONCAT('%', P1, '%') OR E.var_name LIKE CONCAT('%', P1, '%')
+   ORDER BY C.var_id;
+END$$
+
+-- The purchase invoices paid from the cash advance request P2 of the clearance P1.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_IN_CB_CAC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_IN_CB_CAC`(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
+BEGIN
+  IF EXISTS (SELECT 1 FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'dorvolio_ap_in' AND column_name = 'var_carid') THEN
+    SELECT var_id AS `Entry No`, dat_date AS `Date`, COALESCE(var_ref, '') AS `Reference`, dou_net AS `Amount`, var_status AS `Status`
+      FROM dorvolio_ap_in WHERE var_carid = P2 AND var_status <> 'Deleted' ORDER BY var_id;
+  ELSE
+    SELECT '' AS `Entry No`, NULL AS `Date`, '' AS `Reference`, 0 AS `Amount`, '' AS `Status` FROM DUAL WHERE FALSE;
+  END IF;
+END$$
+
+-- Posts the Open cash advance request P1 for user P2: the advance account takes the cash paid
+-- out (home amount).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_CB_CAR_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_CB_CAR_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  IF EXISTS (SELECT 1 FROM dorvolio_cb_car WHERE var_id = P1 AND var_status = 'Open') THEN
+    BEGIN
+      DECLARE V_DATE DATETIME; DECLARE V_REF VARCHAR(255); DECLARE V_DESC VARCHAR(2000); DECLARE V_ACC, V_PRE, V_CLA VARCHAR(50); DECLARE V_AMT DOUBLE;
+      SELECT dat_date, var_ref, var_desc, var_accid, var_preaccid, var_claid, dou_funamt INTO V_DATE, V_REF, V_DESC, V_ACC, V_PRE, V_CLA, V_AMT
+        FROM dorvolio_cb_car WHERE var_id = P1;
+      CALL DORVOLIO_PRO_GL_JE_ADD('CB-CAR', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+      CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, V_PRE, CONCAT('Cash advance ', P1), V_AMT, V_CLA);
+      CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, V_ACC, CONCAT('Cash advance ', P1), -V_AMT, V_CLA);
+      UPDATE dorvolio_cb_car SET var_status = 'Posted', int_jid = V_JID WHERE var_id = P1;
+    END;
+  END IF;
+  COMMIT;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_CB('CB-CAR', P1);
+END$$
+
+-- P3 = 1 posts the Posted request P1 again as it is now; P3 = 0 takes its journal back and
+-- leaves it Open.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_CB_CAR_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_CB_CAR_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_GL_JE_DEL('CB-CAR', P1);
+  UPDATE dorvolio_cb_car SET var_status = 'Open', int_jid = NULL WHERE var_id = P1 AND var_status = 'Posted';
+  IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_CB_CAR_1(P1, P2, -1); END IF;
+END$$
+
+-- Posts the Open clearance P1 for user P2: the cash account takes the cash returned, and the
+-- advance account of each request cleared gives its part (home amounts at the clearance rate).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_CB_CAC_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_CB_CAC_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  IF EXISTS (SELECT 1 FROM dorvolio_cb_cac WHERE var_id = P1 AND var_status = 'Open') THEN
+    BEGIN
+      DECLARE V_DATE DATETIME; DECLARE V_REF VARCHAR(255); DECLARE V_DESC VARCHAR(2000); DECLARE V_ACC, V_CLA VARCHAR(50); DECLARE V_RATE, V_AMT DOUBLE;
+      DECLARE V_DONE INT DEFAULT 0; DECLARE V_DOC, V_PRE VARCHAR(50);
+      DECLARE C CURSOR FOR SELECT D.var_doc, R.var_preaccid, SUM(D.dou_amount) FROM dorvolio_cb_cac_det D LEFT JOIN dorvolio_cb_car R ON R.var_id = D.var_doc
+                            WHERE D.var_id = P1 GROUP BY D.var_doc, R.var_preaccid;
+      DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+      SELECT dat_date, var_ref, var_desc, var_accid, var_claid, IF(dou_rate > 0, dou_rate, 1) INTO V_DATE, V_REF, V_DESC, V_ACC, V_CLA, V_RATE
+        FROM dorvolio_cb_cac WHERE var_id = P1;
+      CALL DORVOLIO_PRO_GL_JE_ADD('CB-CAC', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+      OPEN C;
+      L: LOOP
+        FETCH C INTO V_DOC, V_PRE, V_AMT;
+        IF V_DONE = 1 THEN LEAVE L; END IF;
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, V_ACC, CONCAT('Clearance of ', V_DOC), ROUND(V_AMT * V_RATE, 6), V_CLA);
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, V_PRE, CONCAT('Clearance of ', V_DOC), -ROUND(V_AMT * V_RATE, 6), V_CLA);
+      END LOOP;
+      CLOSE C;
+      UPDATE dorvolio_cb_cac SET var_status = 'Posted', int_jid = V_JID WHERE var_id = P1;
+    END;
+  END IF;
+  COMMIT;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_CB('CB-CAC', P1);
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_CB_CAC_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_CB_CAC_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_GL_JE_DEL('CB-CAC', P1);
+  UPDATE dorvolio_cb_cac SET var_status = 'Open', int_jid = NULL WHERE var_id = P1 AND var_status = 'Posted';
+  IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_CB_CAC_1(P1, P2, -1); END IF;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_CB('CB-CAC', P1);
+END$$
+
+-- The grid rows of clearance P1 (P3 CB-CAC): each request it clears, with the balance left
+-- before it, the cash returned, the request, the amount spent and the tick.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_CB`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_CB`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT D.var_doc AS var_doc, R.dat_date AS dat_post, COALESCE(R.var_empid, '') AS var_tag, COALESCE(R.var_ref, '') AS var_note,
+         COALESCE(R.var_desc, '') AS var_decs, ROUND(DORVOLIO_FUN_CB_CAR_BAL(D.var_doc, P1), 6) AS int_num, D.dou_amount AS dou_amount,
+         D.var_doc AS var_id, ROUND(DORVOLIO_FUN_CB_CAR_BAL(D.var_doc, P1) - D.dou_amount, 6) AS dou_spent, TRUE AS tin_clear
+    FROM dorvolio_cb_cac_det D LEFT JOIN dorvolio_cb_car R ON R.var_id = D.var_doc
+   WHERE D.var_id = P1 ORDER BY D.int_line;
+END$$
+
+-- The posted requests of employee P1 that still have something left (clearance P2 not counted),
+-- as the clearance grid shows them; nothing is cleared yet.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS_CB`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS_CB`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P4 INT)
+BEGIN
+  SELECT R.var_id AS var_doc, R.dat_date AS dat_post, COALESCE(R.var_empid, '') AS var_tag, COALESCE(R.var_ref, '') AS var_note,
+         COALESCE(R.var_desc, '') AS var_decs, ROUND(DORVOLIO_FUN_CB_CAR_BAL(R.var_id, P2), COALESCE(P4, 2)) AS int_num, 0 AS dou_amount,
+         R.var_id AS var_id, 0 AS dou_spent, FALSE AS tin_clear
+    FROM dorvolio_cb_car R
+   WHERE R.var_empid = P1 AND R.var_status = 'Posted' AND ROUND(DORVOLIO_FUN_CB_CAR_BAL(R.var_id, P2), 6) > 0
+   ORDER BY R.dat_date, R.var_id;
+END$$
+
+DELIMITER ;
+
+-- Internal usage lines, in the order IC_IU.Insert_Detail fills them.
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_iu_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `var_app_batchno` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_loc` varchar(50) DEFAULT NULL,
+  `var_app_locid` varchar(50) DEFAULT NULL,
+  `var_lotname` varchar(100) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_quantity` double NOT NULL DEFAULT 0,
+  `var_type` varchar(100) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_accid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_itemname` varchar(255) DEFAULT NULL,
+  `var_cur` varchar(10) DEFAULT NULL,
+  `dou_cost` double DEFAULT NULL,
+  `dou_sub` double DEFAULT NULL,
+  `var_app_acname` varchar(255) DEFAULT NULL,
+  `var_app_itemid` varchar(50) DEFAULT NULL,
+  `var_app_acid` varchar(50) DEFAULT NULL,
+  `var_app_itemname` varchar(255) DEFAULT NULL,
+  `var_accname` varchar(255) DEFAULT NULL,
+  `int_lotid` int DEFAULT NULL,
+  `var_jobid` varchar(50) DEFAULT NULL,
+  `var_taskid` varchar(50) DEFAULT NULL,
+  `var_planline` varchar(50) DEFAULT NULL,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- UOM conversion lines, in the order IC_ICUOM.Insert_Detail fills them (int_key: its
+-- transaction key).
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_icuom_det` (
+  `var_id` varchar(50) NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_itemname` varchar(255) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `var_toitemid` varchar(50) DEFAULT NULL,
+  `var_tolocid` varchar(50) DEFAULT NULL,
+  `var_touomid` varchar(50) DEFAULT NULL,
+  `var_contype` varchar(50) DEFAULT NULL,
+  `dou_factor` double NOT NULL DEFAULT 1,
+  `var_toitemname` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `int_lotid` int DEFAULT NULL,
+  `var_lotname` varchar(100) DEFAULT NULL,
+  `dou_fromcon` double DEFAULT NULL,
+  `dou_tocon` double DEFAULT NULL,
+  `dou_toqty` double DEFAULT NULL,
+  `dou_cost` double DEFAULT NULL,
+  `int_key` int DEFAULT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`int_line`),
+  KEY `var_id` (`var_id`)
+);
+
+-- Production lines: int_man = 1 a component (the first grid), int_grd = 1 a product (the
+-- second); then the columns of the grids, in their order.
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_ip_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `int_grd` tinyint NOT NULL DEFAULT 0,
+  `int_man` tinyint NOT NULL DEFAULT 0,
+  `var_type` varchar(20) DEFAULT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double DEFAULT NULL,
+  `var_itemname` varchar(255) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `dou_outqty` double DEFAULT NULL,
+  `var_accid` varchar(50) DEFAULT NULL,
+  `var_accname` varchar(255) DEFAULT NULL,
+  `dou_costper` double DEFAULT NULL,
+  `dou_cost` double DEFAULT NULL,
+  `int_lotid` int DEFAULT NULL,
+  `dou_amt` double DEFAULT NULL,
+  `dou_outcost` double DEFAULT NULL,
+  `var_lotname` varchar(100) DEFAULT NULL,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Adjustment lines, in the order IC_IA.f.hf adds them.
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_ia_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_type` varchar(20) DEFAULT NULL,
+  `var_batchno` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  `int_poline` int DEFAULT NULL,
+  `int_lotid` int DEFAULT NULL,
+  `int_tempbatch` int DEFAULT NULL,
+  `var_itemname` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_lotname` varchar(100) DEFAULT NULL,
+  `dou_amt` double DEFAULT NULL,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Material-usage templates (IC_IU_TEM) and their lines as IC_IU_TEM.Insert_Detail adds them.
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_iu_form_1` (
+  `var_id` varchar(50) NOT NULL,
+  `var_name` varchar(255) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_create` varchar(50) DEFAULT NULL,
+  `dat_create` datetime DEFAULT NULL,
+  PRIMARY KEY (`var_id`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_ic_iu_form_2` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_desc` varchar(2000) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `int_poline` int DEFAULT NULL,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Lines staged for DORVOLIO_PRO_SYS_NEGATIVE by the forms' checks (emptied as it reads them).
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ic_iu` (
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double DEFAULT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`int_line`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ic_icuom` (
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `var_lot` varchar(100) DEFAULT NULL,
+  `dou_qty` double DEFAULT NULL,
+  `var_toitemid` varchar(50) DEFAULT NULL,
+  `var_tolocid` varchar(50) DEFAULT NULL,
+  `dat_date` datetime DEFAULT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`int_line`)
+);
+-- dou_qty signed: below 0 taken out, above 0 put in.
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ic_ip` (
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `dou_qty` double DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`int_line`)
+);
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ic_ia` LIKE `dorvolio_sys_tem_ic_ip`;
+
+-- Job planning lines: what they are (var_desc, unit, quantity, cost, price) and whether they
+-- are costs (var_linetype BUDGET) or sales (BILLABLE).
+ALTER TABLE `dorvolio_jc_job_2` ADD COLUMN IF NOT EXISTS `var_desc` varchar(2000) DEFAULT NULL,
+  ADD COLUMN IF NOT EXISTS `var_uomid` varchar(50) DEFAULT NULL, ADD COLUMN IF NOT EXISTS `dou_qty` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `dou_cost` double NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS `dou_price` double NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS `var_linetype` varchar(20) NOT NULL DEFAULT 'BUDGET';
+
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('IC-IU', '', 0, 'Item Id', 'Item Id', 100, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 1, 'Item Name', 'Item Name', 160, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IU', '', 2, 'Description', 'Description', 160, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 3, 'Usage Type', 'Usage Type', 140, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 4, 'Location Id', 'Location', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 5, 'Uom Id', 'UOM', 70, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 6, 'Quantity', 'Quantity', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IU', '', 7, 'Class Id', 'Class', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 8, 'Usage Acc. Id', 'Usage Acc. Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 9, 'Usage Acc. Name', 'Usage Acc. Name', 140, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IU', '', 10, 'Apply to Item Id', 'Apply to Item Id', 100, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 11, 'Apply to Item Name', 'Apply to Item Name', 140, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IU', '', 12, 'Apply to AC Id', 'Apply to AC Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 13, 'Apply to AC Name', 'Apply to AC Name', 120, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IU', '', 14, 'Apply to Batch No', 'Apply to Batch No', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 15, 'Apply to Location Id', 'Apply to Location', 90, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IU', '', 16, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-IU', '', 17, 'Lot Number', 'Lot Number', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 18, 'Job No.', 'Job No.', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 19, 'Job Task No.', 'Job Task No.', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 20, 'Job Planning Line No.', 'Job Planning Line No.', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU', '', 21, 'Unit Cost', 'Unit Cost', 80, 1, 1, 'DOUBLE', 'N2', 0),
+  ('IC-IU', '', 22, 'Amount', 'Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('IC-IU', '', 23, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-IU', '', 24, 'Currency', 'Currency', 40, 0, 1, 'TEXT', NULL, 0),
+  ('IC-IU-TEM', '', 0, 'Item Id', 'Item Id', 110, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU-TEM', '', 1, 'Item Name', 'Item Name', 200, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IU-TEM', '', 2, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU-TEM', '', 3, 'Uom Id', 'UOM', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IU-TEM', '', 4, 'Quantity', 'Quantity', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IU-TEM', '', 5, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-ICUOM', '', 0, 'From Item Id', 'From Item Id', 100, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 1, 'From Item Name', 'From Item Name', 150, 1, 1, 'TEXT', NULL, 0),
+  ('IC-ICUOM', '', 2, 'From Location Id', 'From Location', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 3, 'Class Id', 'Class', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 4, 'From Uom Id', 'From UOM', 70, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 5, 'To Item Id', 'To Item Id', 100, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 6, 'To Location Id', 'To Location', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 7, 'To Uom Id', 'To UOM', 70, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 8, 'To Item Name', 'To Item Name', 150, 1, 1, 'TEXT', NULL, 0),
+  ('IC-ICUOM', '', 9, 'From Uom Conversion', 'From UOM Conversion', 80, 1, 1, 'DOUBLE', 'N2', 0),
+  ('IC-ICUOM', '', 10, 'To Uom Conversion', 'To UOM Conversion', 80, 1, 1, 'DOUBLE', 'N2', 0),
+  ('IC-ICUOM', '', 11, 'Description', 'Description', 150, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 12, 'Quantity', 'Quantity', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-ICUOM', '', 13, 'Conversion Type', 'Conversion Type', 110, 1, 0, 'TEXT', NULL, 1),
+  ('IC-ICUOM', '', 14, 'Conversion Factor', 'Conversion Factor', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-ICUOM', '', 15, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-ICUOM', '', 16, 'Lot Number', 'Lot Number', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 0, 'Type', 'Type', 70, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 1, 'Item Id', 'Item Id', 100, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 2, 'Location Id', 'Location', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 3, 'Uom Id', 'UOM', 70, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 4, 'Quantity', 'Component Qty', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IP', '', 5, 'Item Name', 'Item Name', 150, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IP', '', 6, 'Class Id', 'Class', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 7, 'Description', 'Description', 150, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 8, 'Output Qty', 'Produced Qty', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IP', '', 9, 'Account Id', 'Account Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IP', '', 10, 'Account Name', 'Account Name', 130, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IP', '', 11, 'Cost %', 'Cost %', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IP', '', 12, 'Unit Cost', 'Unit Cost', 80, 1, 1, 'DOUBLE', 'N2', 0),
+  ('IC-IP', '', 13, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-IP', '', 14, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IP', '', 15, 'Output Cost', 'Produced Cost', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('IC-IP', '', 16, 'Lot Number', 'Lot Number', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 0, 'Item Id', 'Item Id', 100, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 1, 'Item Name', 'Item Name', 160, 1, 1, 'TEXT', NULL, 0),
+  ('IC-IA', '', 2, 'Adjustment Type', 'Adjustment Type', 110, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 3, 'Batch No', 'Batch No', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 4, 'Class Id', 'Class', 80, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 5, 'Uom Id', 'UOM', 70, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 6, 'Location Id', 'Location', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 7, 'Quantity', 'Quantity (+/-)', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IA', '', 8, 'Cost', 'Cost', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('IC-IA', '', 9, 'Description', 'Description', 160, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 10, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-IA', '', 11, 'Lot Number', 'Lot Number', 90, 1, 0, 'TEXT', NULL, 1),
+  ('IC-IA', '', 12, 'Temporary Batch No', 'Temporary Batch No', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('IC-IA', '', 13, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0);
+
+DELIMITER $$
+
+-- Gives back to the batches every move of document P2 of module P1 (quantities, and the value
+-- a cost move added to a batch) and forgets the moves; batches its receipts made go when
+-- nothing else moved them.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IC_UNDO`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IC_UNDO`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  UPDATE dorvolio_sl_ic_batch B
+   INNER JOIN (SELECT var_itemid, var_locid, int_batchno, SUM(dou_qty) AS dou_qty, SUM(IF(dou_qty = 0, dou_cost, 0)) AS dou_value
+                 FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 GROUP BY var_itemid, var_locid, int_batchno) T
+      ON T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno
+     SET B.dou_qty = B.dou_qty - T.dou_qty, B.dou_cost = B.dou_cost - T.dou_value;
+  DELETE B FROM dorvolio_sl_ic_batch B
+   INNER JOIN dorvolio_sl_ic_tran T ON T.var_modid = P1 AND T.var_docid = P2 AND T.dou_qty > 0
+          AND T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno
+   WHERE ABS(B.dou_qty) < 0.0000001
+     AND NOT EXISTS (SELECT 1 FROM dorvolio_sl_ic_tran O WHERE O.int_batchno = B.int_batchno AND NOT (O.var_modid = P1 AND O.var_docid = P2));
+  DELETE FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2;
+END$$
+
+-- Adds the value P6 to batch P5 of item P3 at location P4 (the first batch there holding stock
+-- when P5 is empty) for line of document P2 of module P1: its unit cost grows by P6 over its
+-- quantity; the move keeps that growth (dou_qty 0). P7 returns the batch ('' or 0 for P5: the first).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IC_VALUE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IC_VALUE`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50),
+  IN P6 DOUBLE, IN P8 DATETIME, OUT P7 INT)
+BEGIN
+  DECLARE V_QTY DOUBLE;
+  DECLARE V_MSG VARCHAR(255);
+  SET P7 = NULL;
+  SELECT int_batchno, dou_qty INTO P7, V_QTY FROM dorvolio_sl_ic_batch
+   WHERE var_itemid = P3 AND var_locid = P4 AND dou_qty > 0 AND (COALESCE(NULLIF(P5, '0'), '') = '' OR int_batchno = P5)
+   ORDER BY int_batchno LIMIT 1;
+  IF P7 IS NULL THEN
+    SET V_MSG = CONCAT('No stock of ', P3, ' at ', COALESCE(P4, ''), ' takes the cost.');
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = V_MSG;
+  END IF;
+  UPDATE dorvolio_sl_ic_batch SET dou_cost = dou_cost + P6 / V_QTY WHERE var_itemid = P3 AND var_locid = P4 AND int_batchno = P7;
+  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, dou_qty, dou_cost, dat_date)
+  VALUES (P1, P2, 0, P3, P4, P7, 0, P6 / V_QTY, P8);
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_IC_IU`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_IC_IU`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Entry No`, dat_date AS `Date`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Memo`, var_status AS `Status`
+    FROM dorvolio_ic_iu
+   WHERE COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_ref LIKE CONCAT('%', P1, '%') OR var_desc LIKE CONCAT('%', P1, '%')
+   ORDER BY var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_IC_ICUOM`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_IC_ICUOM`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Entry No`, dat_date AS `Date`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Memo`, var_status AS `Status`
+    FROM dorvolio_ic_icuom
+   WHERE COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_ref LIKE CONCAT('%', P1, '%') OR var_desc LIKE CONCAT('%', P1, '%')
+   ORDER BY var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_IC_IP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_IC_IP`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Entry No`, dat_date AS `Date`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Memo`, var_status AS `Status`
+    FROM dorvolio_ic_ip
+   WHERE COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_ref LIKE CONCAT('%', P1, '%') OR var_desc LIKE CONCAT('%', P1, '%')
+   ORDER BY var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_IC_IA`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_IC_IA`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Entry No`, dat_date AS `Date`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Memo`, var_status AS `Status`
+    FROM dorvolio_ic_ia
+   WHERE COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_ref LIKE CONCAT('%', P1, '%') OR var_desc LIKE CONCAT('%', P1, '%')
+   ORDER BY var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_IC_IU_TEM`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_IC_IU_TEM`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Template No`, COALESCE(var_name, '') AS `Name`, COALESCE(var_desc, '') AS `Description`
+    FROM dorvolio_ic_iu_form_1
+   WHERE COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%')
+   ORDER BY var_id;
+END$$
+
+-- Templates to pick from (IC_IU_TEM_GEN): a tick, then the template.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_TEMPLATE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_TEMPLATE`(IN P1 VARCHAR(20))
+BEGIN
+  SELECT 0 AS `Select`, var_id AS `Template No`, COALESCE(var_name, '') AS `Name`, COALESCE(var_desc, '') AS `Description`
+    FROM dorvolio_ic_iu_form_1 WHERE P1 = 'IC-IU' ORDER BY var_id;
+END$$
+
+-- The usage account of item P2 (P1 IC-IU): id and name, empty when none is set.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ACC_DEF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ACC_DEF`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  DECLARE V_ACC VARCHAR(50) DEFAULT COALESCE(DORVOLIO_FUN_IC_ACC(P1, P2), '');
+  SELECT V_ACC AS var_accid, COALESCE((SELECT var_name FROM dorvolio_mt_acc WHERE var_id = V_ACC), '') AS var_name;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_JC_JOB`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_JC_JOB`(IN P1 VARCHAR(255))
+BEGIN
+  SELECT var_id AS `Job No.`, COALESCE(var_name, '') AS `Job Name`, COALESCE(var_desc, '') AS `Description`, var_status AS `Status`
+    FROM dorvolio_jc_job
+   WHERE var_status <> 'Deleted' AND (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
+   ORDER BY var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_JC_TASK`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_JC_TASK`(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
+BEGIN
+  SELECT int_taskid AS `Job Task No.`, MIN(COALESCE(var_desc, '')) AS `Description`
+    FROM dorvolio_jc_job_2
+   WHERE var_jobid = P2 AND (COALESCE(P1, '') = '' OR CAST(int_taskid AS CHAR) LIKE CONCAT('%', P1, '%'))
+   GROUP BY int_taskid ORDER BY int_taskid;
+END$$
+
+-- Planning lines of task P3 of job P2: P4 BUDGET (costs) or BILLABLE (sales).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_JC_JPL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_JC_JPL`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20))
+BEGIN
+  SELECT int_planline AS `Job Planning Line No.`, COALESCE(var_type, '') AS `Type`, COALESCE(var_itemid, '') AS `No.`,
+         COALESCE(var_desc, '') AS `Description`, dou_qty AS `Quantity`
+    FROM dorvolio_jc_job_2
+   WHERE var_jobid = P2 AND CAST(int_taskid AS CHAR) = P3 AND var_linetype = COALESCE(NULLIF(P4, ''), var_linetype)
+     AND (COALESCE(P1, '') = '' OR CAST(int_planline AS CHAR) LIKE CONCAT('%', P1, '%'))
+   ORDER BY int_planline;
+END$$
+
+-- Default unit of item P3 for the inventory documents (P4 when given, else the item's default
+-- unit) and, in T1, its unit cost in that unit.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM_IC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM_IC`(IN P3 VARCHAR(50), IN P4 VARCHAR(50))
+BEGIN
+  DECLARE V_UOM VARCHAR(50) DEFAULT COALESCE(NULLIF(P4, ''), (SELECT var_uomid FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_def = 1 LIMIT 1),
+                                            (SELECT var_uomid FROM dorvolio_mt_ite WHERE var_id = P3), '');
+  SELECT V_UOM AS DEF_UOM, COALESCE((SELECT var_desc FROM dorvolio_mt_ite WHERE var_id = P3), '') AS DEF_DESC;
+  SELECT ROUND(DORVOLIO_FUN_IC_COST(P3, '') * DORVOLIO_FUN_IC_CON(P3, V_UOM), 6) AS DEF_COST;
+END$$
+
+-- Usage lines generated from templates P6 (a quoted list 'T1','T2') with class P2, location P3,
+-- job P4 and task P5, in the order of the internal usage grid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_GEN_TEM`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_GEN_TEM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 TEXT)
+BEGIN
+  SELECT T.var_itemid, COALESCE(I.var_name, '') AS var_itemname, T.var_desc, 'Apply to GL Account' AS var_type, NULLIF(P3, '') AS var_locid,
+         T.var_uomid, T.dou_qty, NULLIF(P2, '') AS var_claid, DORVOLIO_FUN_IC_ACC('IC-IU', T.var_itemid) AS var_accid,
+         (SELECT A.var_name FROM dorvolio_mt_acc A WHERE A.var_id = DORVOLIO_FUN_IC_ACC('IC-IU', T.var_itemid)) AS var_accname,
+         NULL AS var_app_itemid, NULL AS var_app_itemname, NULL AS var_app_acid, NULL AS var_app_acname, NULL AS var_app_batchno,
+         NULL AS var_app_locid, NULL AS int_lotid, NULL AS var_lotname, NULLIF(P4, '') AS var_jobid, NULLIF(P5, '') AS var_taskid,
+         NULL AS var_planline, NULL AS dou_cost, NULL AS dou_sub, NULL AS int_line
+    FROM dorvolio_ic_iu_form_2 T LEFT JOIN dorvolio_mt_ite I ON I.var_id = T.var_itemid
+   WHERE P1 = 'IC-IU' AND FIND_IN_SET(T.var_id, REPLACE(REPLACE(COALESCE(P6, ''), '''', ''), ' ', '')) > 0
+   ORDER BY T.var_id, T.int_line;
+END$$
+
+-- Lines of the inventory documents (P1 IC-...) and of job P3 (P1 JC-JOB: every line charged to
+-- it), in the order of their grids.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_IC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_IC`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 = 'IC-TF' THEN
+    SELECT var_itemid, var_tolocid, var_fromlocid, var_uomid, int_lotid, var_lotname, var_itemname, var_desc, dou_qty, var_claid
+      FROM dorvolio_ic_tf_det WHERE var_id = P3 ORDER BY int_line;
+  ELSEIF P1 = 'IC-IU' THEN
+    SELECT var_itemid, var_itemname, var_desc, var_type, var_locid, var_uomid, dou_qty, var_claid, var_accid, var_accname,
+           NULLIF(var_app_itemid, '0') AS var_app_itemid, var_app_itemname, var_app_acid, var_app_acname, var_app_batchno, var_app_locid,
+           int_lotid, var_lotname, var_jobid, var_taskid, var_planline, dou_cost, dou_sub, int_line, var_cur
+      FROM dorvolio_ic_iu_det WHERE var_id = P3 ORDER BY int_line;
+  ELSEIF P1 = 'IC-IU-TEM' THEN
+    SELECT T.var_itemid, COALESCE(I.var_name, ''), T.var_desc, T.var_uomid, T.dou_qty, T.int_poline
+      FROM dorvolio_ic_iu_form_2 T LEFT JOIN dorvolio_mt_ite I ON I.var_id = T.var_itemid WHERE T.var_id = P3 ORDER BY T.int_line;
+  ELSEIF P1 = 'IC-ICUOM' THEN
+    SELECT var_itemid, var_itemname, var_locid, var_claid, var_uomid, var_toitemid, var_tolocid, var_touomid, var_toitemname,
+           dou_fromcon, dou_tocon, var_desc, dou_qty, var_contype, dou_factor, int_lotid, var_lotname
+      FROM dorvolio_ic_icuom_det WHERE var_id = P3 ORDER BY int_line;
+  ELSEIF P1 = 'IC-IP' THEN
+    SELECT int_grd, int_man, var_type, var_itemid, var_locid, var_uomid, dou_qty, var_itemname, var_claid, var_desc, dou_outqty,
+           var_accid, var_accname, dou_costper, dou_cost, int_lotid, dou_amt, dou_outcost, var_lotname
+      FROM dorvolio_ic_ip_det WHERE var_id = P3 ORDER BY int_line;
+  ELSEIF P1 = 'IC-IA' THEN
+    SELECT var_itemid, var_itemname, var_type, var_batchno, var_claid, var_uomid, var_locid, dou_qty, dou_cost, var_desc,
+           int_lotid, var_lotname, int_tempbatch, int_poline
+      FROM dorvolio_ic_ia_det WHERE var_id = P3 ORDER BY int_line;
+  ELSEIF P1 = 'JC-JOB' THEN
+    BEGIN
+      DECLARE V_SQL TEXT DEFAULT '';
+      DECLARE V_DONE INT DEFAULT 0;
+      DECLARE V_MOD, V_TBL, V_DESC, V_AMT VARCHAR(100);
+      DECLARE C CURSOR FOR
+        SELECT M.var_modid, M.var_tbl,
+               (SELECT MIN(CONCAT('D.', X.column_name)) FROM information_schema.columns X WHERE X.table_schema = DATABASE()
+                 AND X.table_name = CONCAT(M.var_tbl, '_det') AND X.column_name IN ('txt_desc', 'var_desc')),
+               (SELECT MIN(CONCAT('D.', X.column_name)) FROM information_schema.columns X WHERE X.table_schema = DATABASE()
+                 AND X.table_name = CONCAT(M.var_tbl, '_det') AND X.column_name IN ('dou_funnet', 'dou_sub'))
+          FROM (SELECT 'AP-IN' AS var_modid, 'dorvolio_ap_in' AS var_tbl UNION ALL SELECT 'AP-RET', 'dorvolio_ap_ret'
+                UNION ALL SELECT 'AP-DN', 'dorvolio_ap_dn' UNION ALL SELECT 'AR-IN', 'dorvolio_ar_in' UNION ALL SELECT 'AR-RET', 'dorvolio_ar_ret'
+                UNION ALL SELECT 'AR-CN', 'dorvolio_ar_cn' UNION ALL SELECT 'IC-IU', 'dorvolio_ic_iu') M
+         WHERE EXISTS (SELECT 1 FROM information_schema.columns X WHERE X.table_schema = DATABASE() AND X.table_name = CONCAT(M.var_tbl, '_det') AND X.column_name = 'var_jobid')
+           AND EXISTS (SELECT 1 FROM information_schema.columns X WHERE X.table_schema = DATABASE() AND X.table_name = M.var_tbl AND X.column_name = 'dat_date');
+      DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+      OPEN C;
+      L: LOOP
+        FETCH C INTO V_MOD, V_TBL, V_DESC, V_AMT;
+        IF V_DONE = 1 THEN LEAVE L; END IF;
+        SET V_SQL = CONCAT(V_SQL, IF(V_SQL = '', '', ' UNION ALL '),
+          'SELECT ''', V_MOD, ''' AS `Module ID`, H.var_id AS `Document No`, H.dat_date AS `Date`, H.var_status AS `Status`, ',
+          'COALESCE(D.var_itemid, '''') AS `No.`, COALESCE(', COALESCE(V_DESC, 'NULL'), ', '''') AS `Description`, D.dou_qty AS `Quantity`, ',
+          'COALESCE(', COALESCE(V_AMT, 'NULL'), ', 0) AS `Amount`, COALESCE(CAST(D.', IF(V_MOD = 'IC-IU', 'var_taskid', 'int_taskid'), ' AS CHAR), '''') AS `Job Task No.` ',
+          'FROM ', V_TBL, '_det D INNER JOIN ', V_TBL, ' H ON H.var_id = D.var_id WHERE D.var_jobid = ', QUOTE(P3), ' AND H.var_status <> ''Deleted''');
+      END LOOP;
+      CLOSE C;
+      IF V_SQL = '' THEN
+        SELECT '' AS `Module ID`, '' AS `Document No` FROM DUAL WHERE FALSE;
+      ELSE
+        SET @JC_SQL = CONCAT(V_SQL, ' ORDER BY `Date`, `Document No`');
+        PREPARE S FROM @JC_SQL;
+        EXECUTE S;
+        DEALLOCATE PREPARE S;
+      END IF;
+    END;
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Posts the Open internal usage P1 for user P2: each line leaves its location at cost; "Apply to
+-- GL Account" charges the usage account (the line's, else the item's IC-IU account), "Apply to
+-- Item Costing" adds the cost to the batch of the item it applies to. The journal credits the
+-- inventory account of the item used.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_IU_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_IU_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_JID, V_LINE, V_LOT, V_BATCH INT;
+  DECLARE V_ITEM, V_LOC, V_UOM, V_ACC, V_CLA, V_APP, V_APPLOC, V_APPBAT VARCHAR(50);
+  DECLARE V_TYPE VARCHAR(100);
+  DECLARE V_NAME VARCHAR(255);
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_QTY, V_AMT DOUBLE;
+  DECLARE V_DATE DATETIME;
+  DECLARE C CURSOR FOR SELECT int_line, var_itemid, COALESCE(var_itemname, var_itemid), var_locid, var_uomid, dou_qty, var_type, var_accid, var_claid,
+                              NULLIF(NULLIF(var_app_itemid, ''), '0'), var_app_locid, var_app_batchno, NULLIF(int_lotid, 0)
+                         FROM dorvolio_ic_iu_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_iu WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
+  IF V_DONE = 0 THEN
+    CALL DORVOLIO_PRO_GL_JE_ADD('IC-IU', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_NAME, V_LOC, V_UOM, V_QTY, V_TYPE, V_ACC, V_CLA, V_APP, V_APPLOC, V_APPBAT, V_LOT;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      SET V_AMT = 0;
+      IF V_QTY > 0 THEN
+        CALL DORVOLIO_PRO_IC_OUT('IC-IU', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_DATE, V_AMT);
+        SET V_AMT = ROUND(V_AMT, 6);
+      END IF;
+      UPDATE dorvolio_ic_iu_det SET dou_cost = IF(V_QTY > 0, V_AMT / V_QTY, 0), dou_sub = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
+      IF V_TYPE = 'Apply to Item Costing' AND V_APP IS NOT NULL THEN
+        IF V_AMT <> 0 THEN CALL DORVOLIO_PRO_IC_VALUE('IC-IU', P1, V_APP, V_APPLOC, V_APPBAT, V_AMT, V_DATE, V_BATCH); END IF;
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_APP), CONCAT('Inventory of ', V_APP), V_AMT, V_CLA);
+      ELSE
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, COALESCE(NULLIF(V_ACC, ''), DORVOLIO_FUN_IC_ACC('IC-IU', V_ITEM)), CONCAT('Usage of ', V_NAME), V_AMT, V_CLA);
+      END IF;
+      CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Inventory of ', V_NAME), -V_AMT, V_CLA);
+    END LOOP;
+    CLOSE C;
+    UPDATE dorvolio_ic_iu SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
+           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
+    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
+  END IF;
+  COMMIT;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_IU_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_IU_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_IC_UNDO('IC-IU', P1);
+  CALL DORVOLIO_PRO_GL_JE_DEL('IC-IU', P1);
+  UPDATE dorvolio_ic_iu SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status = 'Posted';
+  IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_IC_IU_1(P1, P2, -1, -1, -1); END IF;
+END$$
+
+-- Posts the Open UOM conversion P1: each line takes its quantity of the From item out of the From
+-- location at cost and puts the converted quantity (Big To Small: times the factor; Small To
+-- Big: divided by it) of the To item into the To location at the same cost.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_JID, V_LINE, V_LOT INT;
+  DECLARE V_ITEM, V_LOC, V_UOM, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_CLA VARCHAR(50);
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_QTY, V_FACTOR, V_TQTY, V_AMT DOUBLE;
+  DECLARE V_DATE DATETIME;
+  DECLARE C CURSOR FOR SELECT int_line, var_itemid, var_locid, var_uomid, dou_qty, var_toitemid, var_tolocid, var_touomid, var_contype,
+                              IF(dou_factor > 0, dou_factor, 1), NULLIF(int_lotid, 0), var_claid
+                         FROM dorvolio_ic_icuom_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_icuom WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
+  IF V_DONE = 0 THEN
+    CALL DORVOLIO_PRO_GL_JE_ADD('IC-ICUOM', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_LOC, V_UOM, V_QTY, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_FACTOR, V_LOT, V_CLA;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      IF V_QTY > 0 THEN
+        CALL DORVOLIO_PRO_IC_OUT('IC-ICUOM', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_DATE, V_AMT);
+        SET V_AMT = ROUND(V_AMT, 6), V_TQTY = IF(V_TYPE = 'Small To Big', V_QTY / V_FACTOR, V_QTY * V_FACTOR);
+        CALL DORVOLIO_PRO_IC_IN('IC-ICUOM', P1, V_LINE, V_TITEM, V_TLOC, NULL, V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM),
+                                V_AMT / (V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM)), V_DATE);
+        UPDATE dorvolio_ic_icuom_det SET dou_toqty = V_TQTY, dou_cost = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
+        IF COALESCE(DORVOLIO_FUN_IC_ACC('IC', V_TITEM), '') <> COALESCE(DORVOLIO_FUN_IC_ACC('IC', V_ITEM), '') THEN
+          CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_TITEM), CONCAT('Inventory of ', V_TITEM), V_AMT, V_CLA);
+          CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Inventory of ', V_ITEM), -V_AMT, V_CLA);
+        END IF;
+      END IF;
+    END LOOP;
+    CLOSE C;
+    UPDATE dorvolio_ic_icuom SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
+           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
+    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
+  END IF;
+  COMMIT;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_IC_UNDO('IC-ICUOM', P1);
+  CALL DORVOLIO_PRO_GL_JE_DEL('IC-ICUOM', P1);
+  UPDATE dorvolio_ic_icuom SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status = 'Posted';
+  IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_IC_ICUOM_1(P1, P2, -1, -1, -1, -1); END IF;
+END$$
+
+-- Posts the Open production P1: the components (item lines at cost, account lines at their
+-- amount) make its cost, which goes to the products by their Cost %; the journal debits the
+-- products' inventory and credits the components' inventory and accounts.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_IP_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_IP_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_JID, V_LINE, V_LOT, V_GRD, V_LEFT INT;
+  DECLARE V_TYPE, V_ITEM, V_LOC, V_UOM, V_ACC, V_CLA VARCHAR(50);
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_QTY, V_OUTQTY, V_PER, V_AMT, V_TOTAL, V_SHARE, V_GIVEN DOUBLE DEFAULT 0;
+  DECLARE V_DATE DATETIME;
+  DECLARE C CURSOR FOR SELECT int_line, int_grd, var_type, var_itemid, var_locid, var_uomid, COALESCE(dou_qty, 0), COALESCE(dou_outqty, 0),
+                              var_accid, COALESCE(dou_costper, 0), COALESCE(dou_amt, 0), var_claid, NULLIF(int_lotid, 0)
+                         FROM dorvolio_ic_ip_det WHERE var_id = P1 ORDER BY int_grd, int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_ip WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
+  IF V_DONE = 0 THEN
+    SET V_LEFT = (SELECT COUNT(*) FROM dorvolio_ic_ip_det WHERE var_id = P1 AND int_grd = 1 AND var_type = 'Item');
+    CALL DORVOLIO_PRO_GL_JE_ADD('IC-IP', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_GRD, V_TYPE, V_ITEM, V_LOC, V_UOM, V_QTY, V_OUTQTY, V_ACC, V_PER, V_AMT, V_CLA, V_LOT;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      IF V_GRD = 0 AND V_TYPE = 'Item' AND V_QTY > 0 THEN
+        CALL DORVOLIO_PRO_IC_OUT('IC-IP', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_DATE, V_AMT);
+        SET V_AMT = ROUND(V_AMT, 6), V_TOTAL = V_TOTAL + V_AMT;
+        UPDATE dorvolio_ic_ip_det SET dou_cost = V_AMT / V_QTY, dou_amt = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Component ', V_ITEM), -V_AMT, V_CLA);
+      ELSEIF V_GRD = 0 AND V_TYPE = 'Account' THEN
+        SET V_TOTAL = V_TOTAL + V_AMT;
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, V_ACC, CONCAT('Production ', P1), -V_AMT, V_CLA);
+      ELSEIF V_GRD = 1 AND V_TYPE = 'Item' THEN
+        SET V_LEFT = V_LEFT - 1;
+        SET V_SHARE = IF(V_LEFT = 0, V_TOTAL - V_GIVEN, ROUND(V_TOTAL * V_PER / 100, 6)), V_GIVEN = V_GIVEN + V_SHARE;
+        IF V_OUTQTY > 0 THEN
+          CALL DORVOLIO_PRO_IC_IN('IC-IP', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_OUTQTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM),
+                                  V_SHARE / (V_OUTQTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM)), V_DATE);
+        END IF;
+        UPDATE dorvolio_ic_ip_det SET dou_cost = IF(V_OUTQTY > 0, V_SHARE / V_OUTQTY, 0), dou_outcost = V_SHARE WHERE var_id = P1 AND int_line = V_LINE;
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Product ', V_ITEM), V_SHARE, V_CLA);
+      END IF;
+    END LOOP;
+    CLOSE C;
+    UPDATE dorvolio_ic_ip SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
+           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
+    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
+  END IF;
+  COMMIT;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_IP_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_IP_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_IC_UNDO('IC-IP', P1);
+  CALL DORVOLIO_PRO_GL_JE_DEL('IC-IP', P1);
+  UPDATE dorvolio_ic_ip SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status = 'Posted';
+  IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_IC_IP_1(P1, P2, -1, -1, -1, -1); END IF;
+END$$
+
+-- Posts the Open adjustment P1: a Quantity (or Both) line puts its quantity in at its Cost (the
+-- item's cost when none) or, below zero, takes it out at cost; a Cost line adds its Cost to the
+-- value of the batch. The difference goes to the item's IC-IA account.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_IA_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_IA_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_JID, V_LINE, V_LOT, V_BATCH INT;
+  DECLARE V_ITEM, V_TYPE, V_BAT, V_UOM, V_LOC, V_CLA VARCHAR(50);
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_QTY, V_COST, V_CON, V_UNIT, V_AMT DOUBLE;
+  DECLARE V_DATE DATETIME;
+  DECLARE C CURSOR FOR SELECT int_line, var_itemid, COALESCE(var_type, 'Quantity'), var_batchno, var_uomid, var_locid, dou_qty, dou_cost, NULLIF(int_lotid, 0), var_claid
+                         FROM dorvolio_ic_ia_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_ia WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
+  IF V_DONE = 0 THEN
+    CALL DORVOLIO_PRO_GL_JE_ADD('IC-IA', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_TYPE, V_BAT, V_UOM, V_LOC, V_QTY, V_COST, V_LOT, V_CLA;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      SET V_CON = DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_AMT = 0;
+      IF V_TYPE = 'Cost' THEN
+        IF V_COST <> 0 THEN
+          CALL DORVOLIO_PRO_IC_VALUE('IC-IA', P1, V_ITEM, V_LOC, V_BAT, V_COST, V_DATE, V_BATCH);
+          SET V_AMT = V_COST;
+        END IF;
+      ELSEIF V_QTY > 0 THEN
+        SET V_UNIT = IF(V_COST > 0, V_COST / V_CON, DORVOLIO_FUN_IC_COST(V_ITEM, V_LOC));
+        CALL DORVOLIO_PRO_IC_IN('IC-IA', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * V_CON, V_UNIT, V_DATE);
+        SET V_AMT = ROUND(V_QTY * V_CON * V_UNIT, 6);
+      ELSEIF V_QTY < 0 THEN
+        CALL DORVOLIO_PRO_IC_OUT('IC-IA', P1, V_LINE, V_ITEM, V_LOC, V_LOT, -V_QTY * V_CON, V_DATE, V_AMT);
+        SET V_AMT = -ROUND(V_AMT, 6);
+      END IF;
+      UPDATE dorvolio_ic_ia_det SET dou_amt = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
+      CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Inventory of ', V_ITEM), V_AMT, V_CLA);
+      CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC-IA', V_ITEM), CONCAT('Adjustment of ', V_ITEM), -V_AMT, V_CLA);
+    END LOOP;
+    CLOSE C;
+    UPDATE dorvolio_ic_ia SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
+           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
+    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
+  END IF;
+  COMMIT;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_IA_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_IA_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_IC_UNDO('IC-IA', P1);
+  CALL DORVOLIO_PRO_GL_JE_DEL('IC-IA', P1);
+  UPDATE dorvolio_ic_ia SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status = 'Posted';
+  IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_IC_IA_1(P1, P2, -1, -1, -1, -1); END IF;
+END$$
+
+-- The IC-... branches of DORVOLIO_PRO_SYS_NEGATIVE (see there): item, location and the quantity
+-- after, in the base unit.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE_IC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE_IC`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  DECLARE V_STAGED INT DEFAULT P3 IN ('SAVE', 'REPOST');
+  SELECT M.var_itemid AS `Item Id`, M.var_locid AS `Location Id`,
+         ROUND(COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = M.var_itemid AND B.var_locid = M.var_locid), 0) + SUM(M.dou_qty), 6) AS `Quantity After`
+    FROM (SELECT var_itemid, var_locid, -dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) AS dou_qty FROM dorvolio_sys_tem_ic WHERE P1 = 'IC-TF' AND V_STAGED
+          UNION ALL SELECT var_itemid, var_fromlocid, -dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_ic_tf_det WHERE P1 = 'IC-TF' AND P3 = 'POST' AND var_id = P2
+          UNION ALL SELECT var_itemid, var_locid, -dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_sys_tem_ic_iu WHERE P1 = 'IC-IU' AND V_STAGED
+          UNION ALL SELECT var_itemid, var_locid, -dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_ic_iu_det WHERE P1 = 'IC-IU' AND P3 = 'POST' AND var_id = P2
+          UNION ALL SELECT var_itemid, var_locid, -dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_sys_tem_ic_icuom WHERE P1 = 'IC-ICUOM' AND V_STAGED
+          UNION ALL SELECT var_itemid, var_locid, -dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_ic_icuom_det WHERE P1 = 'IC-ICUOM' AND P3 = 'POST' AND var_id = P2
+          UNION ALL SELECT var_itemid, var_locid, dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_sys_tem_ic_ip WHERE P1 = 'IC-IP' AND V_STAGED
+          UNION ALL SELECT var_itemid, var_locid, IF(int_grd = 1, dou_outqty, -dou_qty) * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_ic_ip_det
+                     WHERE P1 = 'IC-IP' AND P3 = 'POST' AND var_id = P2 AND var_type = 'Item'
+          UNION ALL SELECT var_itemid, var_locid, dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_sys_tem_ic_ia WHERE P1 = 'IC-IA' AND V_STAGED
+          UNION ALL SELECT var_itemid, var_locid, dou_qty * DORVOLIO_FUN_IC_CON(var_itemid, var_uomid) FROM dorvolio_ic_ia_det
+                     WHERE P1 = 'IC-IA' AND P3 = 'POST' AND var_id = P2 AND COALESCE(var_type, '') <> 'Cost'
+          UNION ALL SELECT var_itemid, var_locid, -dou_qty FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 AND P3 IN ('REPOST', 'DELETEPOST')) M
+   WHERE COALESCE(M.var_itemid, '') <> '' AND COALESCE(M.var_locid, '') <> ''
+   GROUP BY M.var_itemid, M.var_locid
+  HAVING SUM(M.dou_qty) < 0 AND `Quantity After` < -0.0000001;
+  IF V_STAGED THEN
+    CASE P1
+      WHEN 'IC-TF' THEN DELETE FROM dorvolio_sys_tem_ic;
+      WHEN 'IC-IU' THEN DELETE FROM dorvolio_sys_tem_ic_iu;
+      WHEN 'IC-ICUOM' THEN DELETE FROM dorvolio_sys_tem_ic_icuom;
+      WHEN 'IC-IP' THEN DELETE FROM dorvolio_sys_tem_ic_ip;
+      WHEN 'IC-IA' THEN DELETE FROM dorvolio_sys_tem_ic_ia;
+      ELSE BEGIN END;
+    END CASE;
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- The shared routines, with the inventory (IC-..., JC-JOB) and cash book (CB-...) branches in
+-- front of the branches they had.
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 LIKE 'IC-%' OR P1 = 'JC-JOB' THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_IC(P1, P2, P3);
+  ELSE
+    BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 IN ('AR-QUO', 'AR-SO', 'AR-IN') THEN
+        CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
+      END IF;
+    END;
+  END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(255))
+BEGIN
+  IF P1 LIKE 'IC-%' THEN
+    CALL DORVOLIO_PRO_LOAD_DEF_UOM_IC(P3, P4);
+  ELSE
+    BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_DEF_UOM_AP(P2, P3, P4, SUBSTRING_INDEX(COALESCE(P6, ''), ';', 1));
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_LOAD_DEF_UOM_AR(P2, P3, P4, P5, P6);
+      END IF;
+    END;
+  END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'CB-%' THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_CB(P1, P2);
+  ELSE
+    BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(P1, P2);
+      END IF;
+    END;
+  END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  IF P1 LIKE 'IC-%' THEN
+    CALL DORVOLIO_PRO_SYS_NEGATIVE_IC(P1, P2, P3);
+  ELSE
+    BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_SYS_NEGATIVE_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_SYS_NEGATIVE_AR(P1, P2, P3);
+      ELSE
+        SELECT NULL AS `Item`, NULL AS `Location`, NULL AS `Short` FROM DUAL WHERE FALSE;
+      END IF;
+    END;
+  END IF;
+    END;
+  END IF;
+END$$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  IF P1 LIKE 'CB-%' THEN
+    RETURN DORVOLIO_FUN_EDIT_VEN_CUS_CB(P1, P2, P3, P4);
+  END IF;
+  BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    RETURN DORVOLIO_FUN_EDIT_VEN_CUS_AP(P1, P2, P3, P4);
+  END IF;
+  BEGIN
+    IF P1 LIKE 'AR-%' THEN
+      RETURN DORVOLIO_FUN_EDIT_CUS(P1, P2, P3, P4);
+    END IF;
+    RETURN '';
+  END;
+  END;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
+BEGIN
+  IF P3 = 'CB-CAC' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_CB(P1);
+  ELSE
+    BEGIN
+  DECLARE V_VEN VARCHAR(50);
+  SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
+  SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
+  IF P2 = 'Apply to Purchase Invoice' THEN
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+    CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+      `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+    INSERT INTO tmp_ap_press
+    SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
+           I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
+                                  WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
+           0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
+     WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
+    UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
+    SELECT * FROM tmp_ap_press ORDER BY `Line`;
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  ELSE
+    SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
+           COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
+      FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
+     WHERE D.var_id = P1 ORDER BY D.int_line;
+  END IF;
+  SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
+BEGIN
+  IF P3 = 'CB-CAC' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_PRESS_CB(P1, P2, P4);
+  ELSE
+    BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+  INSERT INTO tmp_ap_press
+  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
+         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
+         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
+    FROM dorvolio_ap_in I
+    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
+                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
+   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
+  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
+  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
+  SET @AP_LINE = 0;
+  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
+  SELECT * FROM tmp_ap_press ORDER BY `Line`;
+  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+    END;
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- Sales documents, continued: invoice lines written without a cost, school-fee or job value keep
+-- them empty; an order line names its quotation (Num) while it is being made from one.
+ALTER TABLE `dorvolio_ar_in_det` MODIFY COLUMN `dou_funcost` double DEFAULT NULL,
+  MODIFY COLUMN `int_sequence` int DEFAULT NULL, MODIFY COLUMN `int_numterm` int DEFAULT NULL;
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AR-SO', 'General Item Sale', 19, 'Num', 'Quotation', 80, 0, 1, 'TEXT', NULL, 0),
+  ('AR-SO', 'Apply to GL Account', 11, 'Num', 'Quotation', 80, 0, 1, 'TEXT', NULL, 0);
+
+-- Receipts name their cash account CASH-REC (AR_PY); job planning lines the invoice checks (the
+-- same definition as the purchase side's).
+INSERT IGNORE INTO `dorvolio_mt_acc_set` (`var_type`, `var_groupid`, `var_subgroupid`, `var_accid`) VALUES ('CASH-REC', 'DEFAULT', 'DEFAULT', '1000');
+CREATE TABLE IF NOT EXISTS `dorvolio_jc_job_2` (
+  `var_jobid` varchar(50) NOT NULL,
+  `int_taskid` int NOT NULL,
+  `int_planline` int NOT NULL,
+  `var_type` varchar(20) DEFAULT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  PRIMARY KEY (`var_jobid`, `int_taskid`, `int_planline`)
+);
+
+DELIMITER $$
+
+-- The lines of sales document P3 ('id' or 'id;user') of module P1 (AR-QUO, AR-SO, AR-IN) and type
+-- P2 in the columns of its grid (dorvolio_sys_grid: a quotation's 19 or 11, an order's 20 or 12,
+-- an invoice's 37 or 16), then its ship-to address name.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  IF P1 IN ('AR-QUO', 'AR-SO') AND P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_claid, '') AS var_claid,
+           D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline
+      FROM (SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
+            UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID) D
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     ORDER BY D.int_line;
+  ELSEIF P1 IN ('AR-QUO', 'AR-SO') THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
+           COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty, D.dou_price, D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, D.dou_comprice
+      FROM (SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
+            UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID) D
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     ORDER BY D.int_line;
+  ELSEIF P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_claid, '') AS var_claid,
+           D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline,
+           COALESCE(D.var_poid, '') AS var_poid, COALESCE(D.var_potype, '') AS var_potype, COALESCE(D.var_jobid, '') AS var_jobid,
+           NULLIF(D.int_taskid, 0) AS int_taskid, NULLIF(D.int_planline, 0) AS int_planline
+      FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSE
+    SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
+           COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty, D.dou_price, D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, D.dou_comprice,
+           COALESCE(D.var_poid, '') AS var_poid, COALESCE(D.var_potype, '') AS var_potype, NULLIF(D.int_lotid, 0) AS int_lotid,
+           COALESCE(L.var_name, '') AS var_lot, COALESCE(D.var_jobid, '') AS var_jobid, NULLIF(D.int_taskid, 0) AS int_taskid,
+           NULLIF(D.int_planline, 0) AS int_planline, COALESCE(D.var_progtype, '') AS var_progtype, COALESCE(D.var_grade, '') AS var_grade,
+           COALESCE(D.var_session, '') AS var_session, NULLIF(D.int_sequence, 0) AS int_sequence, COALESCE(D.var_termstart, '') AS var_termstart,
+           DATE_FORMAT(D.dat_start, '%Y-%m-%d') AS dat_start, DATE_FORMAT(D.dat_accstart, '%Y-%m-%d') AS dat_accstart,
+           COALESCE(D.var_termend, '') AS var_termend, DATE_FORMAT(D.dat_end, '%Y-%m-%d') AS dat_end,
+           DATE_FORMAT(D.dat_accend, '%Y-%m-%d') AS dat_accend, NULLIF(D.int_numterm, 0) AS int_numterm
+      FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  END IF;
+  SELECT COALESCE(S.var_name, '')
+    FROM (SELECT var_cusid, var_shipid FROM dorvolio_ar_quo WHERE P1 = 'AR-QUO' AND var_id = V_ID
+          UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_so WHERE P1 = 'AR-SO' AND var_id = V_ID
+          UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_in WHERE P1 = 'AR-IN' AND var_id = V_ID) H
+         INNER JOIN dorvolio_mt_ship_addr S ON S.var_type = 'MT-CUS' AND S.var_num = H.var_cusid AND S.var_id = H.var_shipid;
+END$$
+
+-- Invoiced status of quotation or order P2 (P1 AR-QUO, AR-SO): Fully Received when nothing is
+-- left to invoice (or, for a quotation, to order), Partially Received when some is; an order
+-- passes the question on to its quotation.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_LEFT, V_ALL DOUBLE;
+  DECLARE V_QUO VARCHAR(50);
+  SET @@SESSION.max_sp_recursion_depth = 4;
+  CALL DORVOLIO_PRO_AR_ORDER_OPEN(P1, P2, '');
+  SELECT COALESCE(SUM(GREATEST(dou_orderqty, 0) + GREATEST(dou_orderfoc, 0)), 0), COALESCE(SUM(dou_qty + dou_foc), 0)
+    INTO V_LEFT, V_ALL FROM dorvolio_tmp_ar_open;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
+  SET @S = IF(V_ALL = 0 OR V_LEFT >= V_ALL, NULL, IF(V_LEFT <= 0, 'Fully Received', 'Partially Received'));
+  IF P1 = 'AR-QUO' THEN
+    UPDATE dorvolio_ar_quo SET var_pmtstatus = @S WHERE var_id = P2;
+  ELSE
+    UPDATE dorvolio_ar_so SET var_pmtstatus = @S WHERE var_id = P2;
+    SELECT NULLIF(var_so, '') INTO V_QUO FROM dorvolio_ar_so WHERE var_id = P2;
+    IF V_QUO IS NOT NULL THEN
+      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR('AR-QUO', V_QUO);
+    END IF;
+  END IF;
+END$$
+
+-- Payment status of sales document P2 of type P1 (AR-IN, AR-RET, AR-CN; AR-PY: the invoices and
+-- credits receipt P2 touches): Unpaid, Partially Paid or Fully Paid against its total. An invoice
+-- also updates the invoiced status of the quotations and orders its lines come from.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE VARCHAR(20);
+  DECLARE V_DOC VARCHAR(50);
+  DECLARE C CURSOR FOR
+    SELECT 'AR-IN', var_docid FROM dorvolio_ar_py_det WHERE P1 = 'AR-PY' AND var_id = P2 AND COALESCE(var_docid, '') <> ''
+    UNION SELECT IF(var_doctype = 'Sales Return', 'AR-RET', 'AR-CN'), var_docid FROM dorvolio_ar_py_app
+     WHERE P1 = 'AR-PY' AND var_id = P2 AND var_doctype IN ('Sales Return', 'Credit Note')
+    UNION SELECT 'AR-IN', var_num FROM dorvolio_ar_py_app WHERE P1 = 'AR-PY' AND var_id = P2 AND COALESCE(var_num, '') <> ''
+    UNION SELECT CONCAT('#', var_potype), var_poid FROM dorvolio_ar_in_det
+     WHERE P1 = 'AR-IN' AND var_id = P2 AND var_potype IN ('AR-QUO', 'AR-SO') AND COALESCE(var_poid, '') <> '';
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SET @@SESSION.max_sp_recursion_depth = 4;
+  IF P1 <> 'AR-PY' THEN
+    SET @PAID = DORVOLIO_FUN_AR_PY_PAID(P1, P2, 6);
+    SET @S = NULL;
+    SET @SQL = CONCAT('SELECT IF(? <= 0, ''Unpaid'', IF(? >= ROUND(dou_net, 6) - 0.000001, ''Fully Paid'', ''Partially Paid'')) INTO @S FROM ',
+                      IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')), ' WHERE var_id = ?');
+    SET @ID = P2;
+    PREPARE S FROM @SQL;
+    EXECUTE S USING @PAID, @PAID, @ID;
+    DEALLOCATE PREPARE S;
+    SET @SQL = CONCAT('UPDATE ', IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')),
+                      ' SET var_pmtstatus = @S WHERE var_id = ?');
+    PREPARE S FROM @SQL;
+    EXECUTE S USING @ID;
+    DEALLOCATE PREPARE S;
+  END IF;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_TYPE, V_DOC;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    IF V_TYPE LIKE '#%' THEN
+      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR(SUBSTRING(V_TYPE, 2), V_DOC);
+    ELSE
+      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(V_TYPE, V_DOC);
+    END IF;
+  END LOOP;
+  CLOSE C;
+END$$
+
+DELIMITER ;
+
+-- Receipts of customers (AR_PY, AR_PY_APP, AR_PY_HIS_1/2): the grids, the invoices open for a
+-- receipt, the credits a receipt can apply, its posting.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AR-PY', 'Apply to Sale Invoice', 0, 'Entry No', 'Invoice No', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AR-PY', 'Apply to Sale Invoice', 1, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-PY', 'Apply to Sale Invoice', 2, 'Date', 'Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AR-PY', 'Apply to Sale Invoice', 3, 'Amount', 'Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-PY', 'Apply to Sale Invoice', 4, 'Due Date', 'Due Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AR-PY', 'Apply to Sale Invoice', 5, 'Amount Due', 'Amount Due', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-PY', 'Apply to Sale Invoice', 6, 'Remaining', 'Remaining', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-PY', 'Apply to Sale Invoice', 7, 'Description', 'Description', 150, 1, 0, 'TEXT', NULL, 0),
+  ('AR-PY', 'Apply to Sale Invoice', 8, 'Discount', 'Discount', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-PY', 'Apply to Sale Invoice', 9, 'Payment', 'Payment', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-PY', 'Apply to Sale Invoice', 10, 'Pay', 'Pay', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AR-PY', 'Apply to Sale Invoice', 11, 'Credit Applied', 'Credit Applied', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-PY', 'Prepayment', 0, 'Num', 'Num', 40, 0, 1, 'TEXT', NULL, 0),
+  ('AR-PY', 'Prepayment', 1, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-PY', 'Prepayment', 2, 'Account Id', 'Account Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AR-PY', 'Prepayment', 3, 'Account Name', 'Account Name', 180, 1, 1, 'TEXT', NULL, 0),
+  ('AR-PY', 'Prepayment', 4, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-PY', 'Prepayment', 5, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('AR-PY', 'Prepayment', 6, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0);
+
+DELIMITER $$
+
+-- What receipts other than P2 left open of the invoices of customer P1 (posted, or those on
+-- receipt P2), and what P2 takes of them, in the grid's columns of AR_PY.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_PY_OPEN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_PY_OPEN`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P4 INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_press;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+  INSERT INTO dorvolio_tmp_ar_press
+  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
+         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
+                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
+         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
+    FROM dorvolio_ar_in I
+    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
+                 FROM dorvolio_ar_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
+   WHERE I.var_cusid = P1 AND (I.var_status = 'Posted' OR M.var_docid IS NOT NULL);
+  UPDATE dorvolio_tmp_ar_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
+  DELETE FROM dorvolio_tmp_ar_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
+  SET @AR_LINE = 0;
+  UPDATE dorvolio_tmp_ar_press SET `Line` = (@AR_LINE := @AR_LINE + 1) ORDER BY `Date`, `Entry No`;
+END$$
+
+-- The invoices customer P1 has open for receipt P2 (or ***NEW***), oldest first, in the receipt
+-- grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of AR_PY).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS_AR`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P4 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AR_PY_OPEN(P1, P2, P4);
+  SELECT * FROM dorvolio_tmp_ar_press ORDER BY `Line`;
+  SELECT * FROM dorvolio_ar_py_app WHERE var_id = P2 ORDER BY int_line;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_press;
+END$$
+
+-- Receipt P1 of type P2: T0 its lines in the grid's columns (the invoices it pays, or the accounts
+-- of a prepayment), T1 the credits and accounts it applies, T2 the document that made it
+-- (tin_paid: 1 an invoice, 2 a return, 3 a credit note).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_AR`(IN P1 VARCHAR(50), IN P2 VARCHAR(100))
+BEGIN
+  DECLARE V_CUS VARCHAR(50);
+  SELECT var_cusid INTO V_CUS FROM dorvolio_ar_py WHERE var_id = P1;
+  IF P2 = 'Apply to Sale Invoice' THEN
+    CALL DORVOLIO_PRO_AR_PY_OPEN(V_CUS, P1, 6);
+    SELECT P.* FROM dorvolio_tmp_ar_press P
+     WHERE EXISTS (SELECT 1 FROM dorvolio_ar_py_det D WHERE D.var_id = P1 AND D.var_docid = P.`Entry No`)
+     ORDER BY P.`Line`;
+    DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_press;
+  ELSE
+    SELECT P1 AS `Num`, D.int_line AS `Line`, D.var_accid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`,
+           COALESCE(D.var_claid, '') AS `Class Id`, COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
+      FROM dorvolio_ar_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid
+     WHERE D.var_id = P1 ORDER BY D.int_line;
+  END IF;
+  SELECT * FROM dorvolio_ar_py_app WHERE var_id = P1 ORDER BY int_line;
+  SELECT tin_paid FROM dorvolio_ar_py WHERE var_id = P1 AND tin_paid <> 0;
+END$$
+
+-- Credits of customer P1 that receipt P2 can apply to invoice P3 (P5 decimals): posted returns,
+-- credit notes and prepayments with what other receipts and refunds left of them.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P5 INT)
+BEGIN
+  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
+         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
+                         - COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                                      WHERE R.var_docid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
+    FROM (SELECT 'Sales Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ar_ret WHERE var_cusid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Credit Note', var_id, dou_net, dat_date FROM dorvolio_ar_cn WHERE var_cusid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Prepayment', var_id, dou_amt, dat_date FROM dorvolio_ar_py WHERE var_cusid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
+   HAVING `Balance` > 0
+   ORDER BY C.dat_date, C.var_id;
+END$$
+
+-- Receipts and refunds made on sales document P2 of type P1: for an invoice (AR-IN) each receipt
+-- with the credits it applied, the discount and the cash; for a return, credit note or
+-- prepayment (AR-RET, AR-CN, AR-PY) the receipts that applied it and the refunds of it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 = 'AR-IN' THEN
+    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
+           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
+      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted'
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status ORDER BY H.dat_date, H.var_id;
+  ELSE
+    SELECT 'AR-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`,
+           H.var_status AS `Status`, A.dou_app AS `Amount`
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype <> 'Apply to GL Account' AND H.var_status <> 'Deleted'
+    UNION ALL
+    SELECT 'AR-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, R.dou_amt
+      FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+     WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'
+     ORDER BY 3, 2;
+  END IF;
+END$$
+
+-- Posts the Open receipt P1 for user P2: the cash account (and the discount allowed, and the
+-- account of each GL application) against the customer's receivable; a prepayment puts its cash
+-- lines against its prepayment account. Applying a credit note or return moves receivable to
+-- receivable; a prepayment applied comes off its prepayment account.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_PY_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
+BEGIN
+  DECLARE V_TYPE, V_CUS, V_CUSGRO, V_ACC, V_CLA VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_JID INT;
+  SELECT H.var_type, H.var_cusid, COALESCE(C.var_groupid, ''), H.var_accid, COALESCE(H.var_claid, ''), H.dat_date
+    INTO V_TYPE, V_CUS, V_CUSGRO, V_ACC, V_CLA, V_DATE
+    FROM dorvolio_ar_py H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_id = P1 AND H.var_status = 'Open';
+  IF V_CUS IS NULL THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open receipt can be posted.';
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
+  IF V_TYPE = 'Apply to Sale Invoice' THEN
+    INSERT INTO dorvolio_tmp_ar_je
+    SELECT 1, V_ACC, CONCAT('Receipt ', P1), V_CLA, SUM(dou_funamt), 0 FROM dorvolio_ar_py_det WHERE var_id = P1
+    UNION ALL SELECT 2, DORVOLIO_FUN_AR_ACC('DISC-AR', '', ''), 'Discount allowed', V_CLA, SUM(dou_fundisc), 0 FROM dorvolio_ar_py_det WHERE var_id = P1
+    UNION ALL SELECT 3, IF(A.var_doctype = 'Apply to GL Account', A.var_docid,
+                           IF(A.var_doctype = 'Prepayment', (SELECT var_accid FROM dorvolio_ar_py WHERE var_id = A.var_docid), DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO))),
+                     CONCAT(A.var_doctype, ' ', A.var_docid), COALESCE(A.var_claid, V_CLA), A.dou_funapp, 0
+                FROM dorvolio_ar_py_app A WHERE A.var_id = P1
+    UNION ALL SELECT 4, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Receipt ', P1), V_CLA, 0, SUM(dou_funnet) FROM dorvolio_ar_py_det WHERE var_id = P1;
+  ELSE
+    INSERT INTO dorvolio_tmp_ar_je
+    SELECT 1, var_accid, COALESCE(NULLIF(var_desc, ''), CONCAT('Receipt ', P1)), var_claid, dou_funamt, 0 FROM dorvolio_ar_py_det WHERE var_id = P1
+    UNION ALL SELECT 2, V_ACC, CONCAT('Prepayment ', P1), V_CLA, 0, SUM(dou_funamt) FROM dorvolio_ar_py_det WHERE var_id = P1;
+  END IF;
+  CALL DORVOLIO_PRO_AR_JOURNAL('AR-PY', P1, V_DATE, CONCAT('Receipt ', P1, ' from ', V_CUS), P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  UPDATE dorvolio_ar_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR('AR-PY', P1);
+END$$
+
+-- Posted receipt P1: P3 = 1 posts it again as it now stands, P3 = 0 deletes the posting.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_PY_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_PY_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AR_UNPOST('AR-PY', P1);
+  UPDATE dorvolio_ar_py SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AR_PY_1(P1, P2, -1, -1);
+  ELSE
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR('AR-PY', P1);
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
+BEGIN
+  IF P3 = 'AR-PY' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_AR(P1, P2);
+  ELSE
+    BEGIN
+      IF P3 = 'CB-CAC' THEN
+        CALL DORVOLIO_PRO_LOAD_PY_CB(P1);
+      ELSE
+        BEGIN
+      DECLARE V_VEN VARCHAR(50);
+      SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
+      SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
+      IF P2 = 'Apply to Purchase Invoice' THEN
+        DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+        CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+          `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+        INSERT INTO tmp_ap_press
+        SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
+               I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
+                                      WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
+               0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
+          FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
+         WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
+        UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
+        SELECT * FROM tmp_ap_press ORDER BY `Line`;
+        DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+      ELSE
+        SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
+               COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
+          FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
+         WHERE D.var_id = P1 ORDER BY D.int_line;
+      END IF;
+      SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
+        END;
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
+BEGIN
+  IF P3 = 'AR-PY' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_PRESS_AR(P1, P2, P4);
+  ELSE
+    BEGIN
+      IF P3 = 'CB-CAC' THEN
+        CALL DORVOLIO_PRO_LOAD_PY_PRESS_CB(P1, P2, P4);
+      ELSE
+        BEGIN
+      DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+      CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+        `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+      INSERT INTO tmp_ap_press
+      SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
+             ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                                          WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
+             0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
+        FROM dorvolio_ap_in I
+        LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
+                     FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
+       WHERE I.var_venid = P1 AND I.var_status = 'Posted';
+      UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
+      DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
+      SET @AP_LINE = 0;
+      UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
+      SELECT * FROM tmp_ap_press ORDER BY `Line`;
+      SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
+      DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+        END;
+      END IF;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
+BEGIN
+  IF P4 = 'AR-PY' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR(P1, P2, P3, P5);
+  ELSE
+    BEGIN
+      SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
+             ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+                                          WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
+                             - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                                          WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
+        FROM (SELECT 'Purchase Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ap_ret WHERE var_venid = P1 AND var_status = 'Posted'
+              UNION ALL SELECT 'Debit Note', var_id, dou_net, dat_date FROM dorvolio_ap_dn WHERE var_venid = P1 AND var_status = 'Posted'
+              UNION ALL SELECT 'Prepayment', var_id, dou_net, dat_date FROM dorvolio_ap_py WHERE var_venid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
+       HAVING `Balance` > 0
+       ORDER BY C.dat_date, C.var_id;
+    END;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 IN ('AR-IN', 'AR-RET', 'AR-CN', 'AR-PY') THEN
+    CALL DORVOLIO_PRO_LOAD_PY_HIS_AR(P1, P2);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AP-%' THEN
+        CALL DORVOLIO_PRO_LOAD_PY_HIS_AP(P1, P2);
+      ELSE
+        BEGIN
+          DECLARE V_INV VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_in', 'dorvolio_ar_in');
+          DECLARE V_PY VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_py', 'dorvolio_ar_py');
+          DECLARE V_COL VARCHAR(20) DEFAULT CASE P1 WHEN 'MT-VEN' THEN 'var_venid' WHEN 'MT-EMP' THEN 'var_empid' ELSE 'var_cusid' END;
+          IF P1 IN ('MT-CUS', 'MT-EMP', 'MT-VEN') THEN
+            SET @DORVOLIO_P2 = P2;
+            IF (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = V_INV
+                  AND C.column_name IN ('var_id', 'dat_date', 'dat_due', 'var_ref', 'var_status', 'dou_net', V_COL)) = 7 THEN
+              SET @DORVOLIO_SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, T1.dat_due AS `Due Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
+                'CAST(COALESCE(T1.dou_net, 0) AS DECIMAL(20, 6)) AS `Original Amount`, CAST(', 
+                IF((SELECT COUNT(*) FROM information_schema.tables T WHERE T.table_schema = DATABASE() AND T.table_name IN (V_PY, CONCAT(V_PY, '_det'))) = 2,
+                   CONCAT('COALESCE((SELECT SUM(COALESCE(D.dou_amt, 0) + COALESCE(D.dou_app, 0) + COALESCE(D.dou_disc, 0)) FROM ', V_PY, '_det D INNER JOIN ', V_PY,
+                          ' P ON P.var_id = D.var_id WHERE D.var_docid = T1.var_id AND P.var_status <> ''Deleted''), 0)'), '0'),
+                ' AS DECIMAL(20, 6)) AS `Payment to Date` FROM ', V_INV, ' T1 WHERE T1.', V_COL, ' = @DORVOLIO_P2 AND T1.var_status = ''Posted'' ORDER BY T1.dat_date, T1.var_id');
+            ELSE
+              SET @DORVOLIO_SQL = 'SELECT NULL AS `Entry No`, NULL AS `Date`, NULL AS `Due Date`, NULL AS `Reference`, CAST(0 AS DECIMAL(20, 6)) AS `Original Amount`, CAST(0 AS DECIMAL(20, 6)) AS `Payment to Date` FROM DUAL WHERE 1 = 0';
+            END IF;
+            PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
+            EXECUTE DORVOLIO_STMT;
+            DEALLOCATE PREPARE DORVOLIO_STMT;
+          ELSE
+            SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '') AS `Reference`,
+                   COALESCE(T1.var_desc, '') AS `Description`, T1.var_status AS `Status`, SUM(T2.dou_amount) AS `Amount`
+              FROM dorvolio_cb_cac T1 INNER JOIN dorvolio_cb_cac_det T2 ON T2.var_id = T1.var_id
+             WHERE P1 = 'CB-CAR' AND T2.var_doc = P2
+             GROUP BY T1.var_id, T1.dat_date, T1.var_ref, T1.var_desc, T1.var_status
+             ORDER BY T1.dat_date, T1.var_id;
+          END IF;
+        END;
+      END IF;
+    END;
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Import and export (005_ImportExport), continued: the procedures with the modes of the items
+-- (SYS_IE_ITE sheet 1, Item List and Inventory Balance), the vendors and the purchase orders.
+-- ---------------------------------------------------------------------------------------------
+
+DELIMITER $$
+
+-- What an import checks against (P1 = FormName.ToString).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  IF T IS NOT NULL THEN
+    -- T0: the ids there are (the first column of the table).
+    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
+    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
+    -- ('GL_ACCOUNT', P1, account).
+    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
+    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
+    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+  ELSEIF M = 'AP_PO' THEN
+    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
+    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
+    -- the home currency, T9 payment terms.
+    SELECT var_id, var_status FROM dorvolio_ap_po;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Items (SYS_IE_ITE, SHEET1): T0 the items, T1 their base units, T2 the account mappings,
+    -- T3 units, T4 item groups, T5 accounts, T6 vendors, T7 the additional costs (their names
+    -- head the extra COGS columns), T8 the numbering formats of items by format id ('DEFAULT' the
+    -- module's own), T9 price codes, T10 currencies, T11 the default accounts of the groups.
+    SELECT var_id AS `Item ID`, var_itemcode AS `Item Code`, var_barcode AS `Barcode`, var_create, dat_create FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid, tin_pur, tin_sal FROM dorvolio_mt_ite_uom WHERE tin_def = 1;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_uom;
+    SELECT var_id, var_name FROM dorvolio_mt_ite_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_id, var_name FROM dorvolio_sys_add_cost ORDER BY int_line;
+    SELECT IF(var_modid = 'MT-ITE', 'DEFAULT', var_modid) AS `Prefix ID`, var_id, int_length, int_lastid
+      FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE';
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
+  ELSEIF M = 'MT_VEN' THEN
+    -- Vendors: T0 vendors, T1 account mappings, T2 currencies, T3 terms, T4 payment methods,
+    -- T5 vendor groups, T6 accounts, T7 the MT-VEN numbering, T8 the vendors' optional fields
+    -- (id, name), T9 their values (field, vendor).
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
+    SELECT var_id, var_name FROM dorvolio_mt_ven_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
+  END IF;
+END$$
+
+-- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
+-- end): one table per sheet, with the columns the same form's import reads.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
+  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
+  IF T IS NOT NULL THEN
+    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                         AND table_name = T AND ordinal_position = 1);
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
+                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_VEN_GRO' THEN
+    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Payable Account`
+      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'MT_CUS_GRO' THEN
+    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Receivable Account`
+      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'AP_PO' THEN
+    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
+           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
+           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
+    -- the additional costs AC1..AC5.
+    SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
+        I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
+        I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
+        I.var_desc_pur AS `Purchase Description`, I.var_desc_sal AS `Sales Description`, I.var_desc AS `Additional Information`,
+        CAST(I.tin_no_disc AS SIGNED) AS `No Sales Discount`, CAST(I.tin_no_sal AS SIGNED) AS `No Sellable`, CAST(I.tin_vat AS SIGNED) AS `VAT`,
+        CAST(I.tin_wht AS SIGNED) AS `WHT`, CAST(I.tin_sct AS SIGNED) AS `SCT`, CAST(I.tin_lot AS SIGNED) AS `Require Lot Number`,
+        CAST(I.tin_inactive AS SIGNED) AS `Inactive`, I.var_venid AS `Preffered Vendor ID`,
+        IF(COALESCE(I.var_prefix, '''') IN ('''', ''MT-ITE''), ''DEFAULT'', I.var_prefix) AS `Prefix ID`, I.var_leasing_1 AS `Project`,
+        I.var_leasing_2 AS `House Type`, I.var_leasing_3 AS `House No`, I.var_leasing_4 AS `Street No`';
+    SET @IMP_EXP_SQL = CONCAT(@IMP_EXP_SQL, (SELECT GROUP_CONCAT(CONCAT(', (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = ', QUOTE(T.t),
+        ' AND var_groupid = I.var_id AND var_subgroupid = ', QUOTE(T.s), ') AS `', REPLACE(T.c, '`', ''), '`') ORDER BY T.o SEPARATOR '')
+      FROM (SELECT 1 AS o, 'IC' AS t, 'NA' AS s, 'Inventory (Asset)' AS c UNION ALL SELECT 2, 'REVENUE', 'NA', 'Sale'
+            UNION ALL SELECT 3, 'REVENUE_RETURN', 'NA', 'Sale Return' UNION ALL SELECT 4, 'COGS', 'NA', 'Cost of Goods Sold (COGS)'
+            UNION ALL SELECT 4 + int_line, 'COGS', var_id, var_name FROM dorvolio_sys_add_cost WHERE var_id IN ('AC1', 'AC2', 'AC3', 'AC4', 'AC5')
+            UNION ALL SELECT 10, 'IC-IU', 'NA', 'Internal Usage Expense' UNION ALL SELECT 11, 'IC-IA', 'NA', 'Inventory Adjustment Expense'
+            UNION ALL SELECT 12, 'UNEARNED_REVENUE', 'NA', 'Unearned Revenue' UNION ALL SELECT 13, 'DEFERRED_DISCOUNT', 'NA', 'Deferred Discount'
+            UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
+      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_ITE_1' THEN
+    -- Inventory Balance: the stock on hand of each item by location, in its base unit.
+    SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`, I.var_uomid AS `UOM Code`, B.var_locid AS `Location ID`,
+           SUM(B.dou_qty) AS `Quantity`, SUM(B.dou_qty * B.dou_cost) AS `Cost`
+      FROM dorvolio_mt_ite I INNER JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id
+     WHERE (F IS NULL OR I.var_id >= F) AND (L IS NULL OR I.var_id <= L)
+     GROUP BY I.var_id, I.var_name, I.var_uomid, B.var_locid HAVING SUM(B.dou_qty) <> 0 ORDER BY I.var_id, B.var_locid;
+  ELSEIF M = 'MT_VEN' THEN
+    -- SHEET1 the vendors (New = 1 asks the import for a new Vendor ID), SHEET2 the values of
+    -- their optional fields, one column per field.
+    SELECT 0 AS `New`, V.var_id AS `Vendor ID`, V.var_name AS `Name`, V.var_name_other AS `Name (Second Language)`,
+           V.var_name_con AS `Contact Person`, V.var_tel1 AS `Phone`, V.var_tel2 AS `Phone 2`, V.var_fax AS `Fax`, V.var_web AS `Website`,
+           V.var_email AS `Email`, V.var_addr AS `Address`, V.var_desc AS `Description`, V.var_groupid AS `Vendor Group Code`,
+           COALESCE(A.var_accid, V.var_accid) AS `Payable Account`, V.var_tax AS `Tax ID`, V.var_term AS `Payment Term Code`,
+           V.var_pmttype AS `Payment Method Code`, V.var_cur AS `Currency Code`, V.dou_limit AS `Credit Limit`, V.tin_inactive AS `Inactive`
+      FROM dorvolio_mt_ven V LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP' AND A.var_groupid = V.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR V.var_id >= F) AND (L IS NULL OR V.var_id <= L) ORDER BY V.var_id;
+    SET @IMP_EXP_SQL = CONCAT('SELECT V.var_id AS `Vendor ID`',
+      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
+        ' AND var_modid = ''MT_VEN'' AND var_num = V.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
+        FROM dorvolio_mt_of WHERE tin_ven = 1), ''),
+      ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  END IF;
+END$$
+
+DELIMITER ;

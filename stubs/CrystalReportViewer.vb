@@ -1,8 +1,8 @@
 ' Stand-in for SAP Crystal Reports' Windows Forms viewer (CrystalDecisions.Windows.Forms,
 ' CrystalReportViewer), which 013_Reports' CrystalView puts on its form. It is a real control:
 ' it shows its ReportSource (a ReportDocument): the report's title and its rows in read-only
-' grids, one tab per result table; a double-click on a row raises DoubleClickPage with that row's
-' fields.
+' grids, one per result table from top to bottom on a page that scrolls; a double-click on a row
+' raises DoubleClickPage with that row's fields.
 
 Imports CrystalDecisions.CrystalReports.Engine
 
@@ -38,7 +38,7 @@ Namespace CrystalDecisions.Windows.Forms
     Public Class CrystalReportViewer
         Inherits UserControl
 
-        Private ReadOnly Pages As New TabControl With {.Dock = DockStyle.Fill}
+        Private ReadOnly Page As New Panel With {.Dock = DockStyle.Fill, .AutoScroll = True, .BackColor = Color.White}
         Private ReadOnly Title As New Label With {.Dock = DockStyle.Top, .Height = 32, .TextAlign = ContentAlignment.MiddleLeft,
             .Font = New Font(SystemFonts.DefaultFont.FontFamily, 12, FontStyle.Bold)}
         Private _ReportSource As Object
@@ -47,7 +47,7 @@ Namespace CrystalDecisions.Windows.Forms
         Public Event DoubleClickPage As PageMouseEventHandler
 
         Public Sub New()
-            Controls.Add(Pages)
+            Controls.Add(Page)
             Controls.Add(Title)
         End Sub
 
@@ -70,17 +70,19 @@ Namespace CrystalDecisions.Windows.Forms
         Private Sub ShowReport()
             Cursor = Cursors.WaitCursor
             Try
-                Pages.TabPages.Clear()
+                Page.Controls.Clear()
                 Dim doc As ReportDocument = TryCast(_ReportSource, ReportDocument)
                 Title.Text = If(doc Is Nothing, "", doc.Title)
                 If doc Is Nothing Then Return
-                For Each table As DataTable In doc.GetData().Tables
-                    Dim grid As New DataGridView With {.Dock = DockStyle.Fill, .DataSource = table, .ReadOnly = True,
-                        .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersVisible = False}
+                ' Docked controls stack from the last added, so the tables go in from the last one.
+                For Each table As DataTable In doc.GetData().Tables.Cast(Of DataTable).Reverse()
+                    Dim grid As New DataGridView With {.Dock = DockStyle.Top, .DataSource = table, .ReadOnly = True,
+                        .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .BackgroundColor = Color.White,
+                        .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells, .ScrollBars = ScrollBars.Horizontal}
+                    grid.Height = grid.ColumnHeadersHeight + table.Rows.Count * grid.RowTemplate.Height + SystemInformation.HorizontalScrollBarHeight + 4
                     AddHandler grid.CellDoubleClick, AddressOf Grid_CellDoubleClick
-                    Dim page As New TabPage(If(Pages.TabCount = 0, doc.Title, doc.Title & " (" & Pages.TabCount + 1 & ")"))
-                    page.Controls.Add(grid)
-                    Pages.TabPages.Add(page)
+                    Page.Controls.Add(grid)
+                    Page.Controls.Add(New Panel With {.Dock = DockStyle.Top, .Height = 8})
                 Next
             Finally
                 If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() Cursor = Cursors.Default)) Else Cursor = Cursors.Default

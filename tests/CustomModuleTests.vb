@@ -150,4 +150,31 @@ Public Class CustomModuleTests
             Assert.Equal("lab_dorvolio", Con.Database)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Grid_Save_Updates_The_Keyed_Row_And_Keeps_The_Columns_Not_Given()
+        Dim Ds As DataSet = Nothing
+        Try
+            CustomModule.InsertTable("dorvolio_sys_add_cost", "var_id", "T_AC", "var_name", "Old", "var_desc", "D", "int_line", 9)
+            Dim Da = CustomModule.MySqlDataAdapter({"dorvolio_sys_add_cost"}, "FL_COST_SET", {"var_id = @var_id"}, Ds)
+            Ds.Tables(0).Rows.Add("T_AC", "Freight", "D", 1)("var_desc") = Nothing
+            Ds.Tables(0).AcceptChanges() : Ds.Tables(0).Rows(0).SetModified()
+            Dim Cb As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0)) : Da(0).Update(Ds.Tables(0))
+            Dim Row As DataRow = CustomModule.GetTable("dorvolio_sys_add_cost", "var_name, var_desc, tin_inactive, int_line", Nothing, {"var_id", "=", "T_AC"}, Nothing, Nothing).Rows(0)
+            Assert.Equal({"Freight", "", "True", "9"}, Row.ItemArray.Select(Function(V) V.ToString).ToArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_sys_add_cost", "var_id", "=", "T_AC")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Procedures_Get_The_Declared_Number_Of_Arguments()
+        Try
+            CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "T_ITE_ARG", "var_name", "Arg item")
+            Assert.Equal(1, CustomModule.GetProcedure("DORVOLIO_PRO_DIALOG_MT_ITE_IN_MAIN", "P1", "T_ITE_ARG", "P2", "FALSE", "P3", "FALSE", "P4", "", "P5", "").Tables(0).Rows.Count)
+            Assert.Equal(1, CustomModule.GetProcedure("DORVOLIO_PRO_DIALOG_MT_ITE", "P1", "T_ITE_ARG", "P2", "FALSE", "P3", "").Tables(0).Rows.Count)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_ite", "var_id", "=", "T_ITE_ARG")
+        End Try
+    End Sub
 End Class

@@ -26,7 +26,7 @@ Public Class Lib2Tests
         Assert.Equal(0.0, Balance(0))
     End Sub
 
-    ''' <summary>A quotation of "General Item Sale" lines (amount, discount, and the tags of the VAT and ST columns).</summary>
+    ''' <summary>A quotation of "General Item Sale" lines (amount, discount, and whether VAT and ST are ticked).</summary>
     Private Shared Function Quotation(ParamArray Lines()() As Object) As Lib2.AR_QUO
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         TestDb.Connect()
@@ -36,13 +36,13 @@ Public Class Lib2Tests
         Type.Items.Add("General Item Sale") : Type.Text = "General Item Sale"
         SetField(Q, "P_DEC_AMT_FOR", 2) : SetField(Q, "P_DEC_AMT_FUN", 2)
         SetField(Q, "Tax_Bf_Disc", False)
-        For Each Name As String In {"Item Id", "Item Name", "C2", "C3", "C4", "C5", "Qty", "Price", "Amount", "Disc %", "Disc", "Net", "C12", "VAT", "WHT", "VAT1"}
+        For Each Name As String In {"Item Id", "Item Name", "C2", "C3", "C4", "C5", "Qty", "Price", "Amount", "Disc %", "Disc", "Net", "C12", "VAT", "WHT"}
             Q.DGV.Columns.Add(Name, Name)
         Next
         For Each L As Object() In Lines
             Dim R As DataGridViewRow = Q.DGV.Rows(Q.DGV.Rows.Add())
             R.Cells("Item Id").Value = L(0) : R.Cells("Amount").Value = L(1) : R.Cells("Disc").Value = L(2)
-            R.Cells("VAT").Tag = L(3) : R.Cells("VAT1").Tag = L(4)
+            R.Cells("VAT").Value = L(3) IsNot Nothing : R.Cells("WHT").Value = L(4) IsNot Nothing
         Next
         Return Q
     End Function

@@ -901,7 +901,7 @@ Partial Public Module CustomModule
 
     ''' <summary>Form id of each ModuleType value (2 = AP_IN and 35 = MT_CUS are called by number).</summary>
     Private ReadOnly ModuleForms As String() = {"AP_PY", "FL_USER_PRO_PRI_1", "AP_IN", "AP_DN", "AP_RET", "AR_PY_SD_LIS2", "AP_PO", "AR_CN", "AR_RET", "AR_IN",
-        "AR_PY_SD_LIS1", "AR_QUO", "AR_SO", "CB_CAC", "CB_CAR", "FL_CHA_PWD", "MT_CUR", "FL_USER_LIST", "MT_ACC", "IC_IU",
+        "AR_PY_SD", "AR_QUO", "AR_SO", "CB_CAC", "CB_CAR", "FL_CHA_PWD", "MT_CUR", "FL_USER_LIST", "MT_ACC", "IC_IU",
         "IC_IA", "AR_PY", "IC_ICUOM", "IC_IP", "IC_IU_TEM", "IC_TF", "MT_PMT_METH", "POS_CARD_TYPE", "MT_EMP", "MT_CLA",
         "MT_CUS_GRO", "MT_CUS_ZONE", "MT_EMP_GRO", "MT_ITE", "MT_ITE_GRO", "MT_CUS", "MT_PMT_TERM", "MT_PENALTY", "MT_POS", "MT_VEN",
         "MT_VEN_GRO", "AP_PR", "FL_USER_PER", "FL_USER_PRO", "MT_UOM", "MT_LOC", "MT_PRI_COD"}

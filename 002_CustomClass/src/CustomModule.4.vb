@@ -167,17 +167,17 @@ Partial Public Module CustomModule
 
     ''' <summary>
     ''' Rebuilds the columns of Grid from dorvolio_sys_grid for the document ModuleCode and its type
-    ''' TypeName (rows of type "" serve every type): name, caption, width, visibility, read-only,
-    ''' check box, number format and lookup button.
+    ''' TypeName (rows of type "" serve a type without rows of its own): name, caption, width,
+    ''' visibility, read-only, check box, number format and lookup button.
     ''' </summary>
     Public Sub GridProperty(ModuleCode As String, TypeName As String, Grid As Object)
-        Dim Dt As DataTable = GetTable("dorvolio_sys_grid", "var_name, var_header, int_width, tin_visible, tin_readonly, var_coltype, var_format, tin_button", "int_order",
+        Dim Dt As DataTable = GetTable("dorvolio_sys_grid", "var_type, var_name, var_header, int_width, tin_visible, tin_readonly, var_coltype, var_format, tin_button", "int_order",
                                        New Object() {"var_modid", "=", ModuleCode, "AND", "var_type", "IN", New String() {TypeName, ""}}, Nothing, Nothing)
         Dim Typed = Dt.Rows.Cast(Of DataRow).Where(Function(R) NullOK(R("var_type")) <> "").ToList
         Dim G As DataGridView = CType(Grid, DataGridView)
         G.Columns.Clear()
         Dim Buttons As New List(Of Integer), Doubles As New List(Of Integer), DoubleFormats As New List(Of String), Ints As New List(Of Integer), IntFormats As New List(Of String)
-        For Each R As DataRow In Dt.Rows
+        For Each R As DataRow In If(Typed.Count > 0, Typed, Dt.Rows.Cast(Of DataRow).ToList)
             Dim Col As DataGridViewColumn = If(NullOK(R("var_coltype")).ToUpper = "CHECK", CType(New DataGridViewCheckBoxColumn, DataGridViewColumn), New DataGridViewTextBoxColumn)
             Col.Name = NullOK(R("var_name"))
             Col.HeaderText = NullOK(R("var_header"))
@@ -225,7 +225,10 @@ Partial Public Module CustomModule
         End Select
         Grid.Rows.Clear()
         For Each R As DataRow In Dt.Rows.Cast(Of DataRow).Skip((Page - 1) * PageSize).Take(PageSize)
-            Grid.Rows.Add(R.ItemArray.Take(Grid.ColumnCount).ToArray)
+            ' The row is filled before it joins the grid, so loading raises no CellValueChanged.
+            Dim Row As DataGridViewRow = CType(Grid.RowTemplate.Clone, DataGridViewRow)
+            Row.CreateCells(Grid, R.ItemArray.Take(Grid.ColumnCount).ToArray)
+            Grid.Rows.Add(Row)
         Next
         PageBox.Text = Page.ToString
         PageLabel.Text = "of " & Pages

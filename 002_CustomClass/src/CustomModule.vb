@@ -295,7 +295,8 @@ Partial Public Module CustomModule
     ''' <summary>
     ''' One adapter per table, selecting the table's rows that match its key template
     ''' ("var_id = @var_id ..."; no template gives the empty shape). Ds gets one table each, named
-    ''' after the table, for the caller to fill and write back with a MySqlCommandBuilder.
+    ''' after the table, for the caller to fill and write back with a MySqlCommandBuilder. Rows
+    ''' updated or deleted are found by the key template (see KeyedCommand).
     ''' </summary>
     Public Function MySqlDataAdapter(Tables As String(), FormName As String, KeyWhere As String(), ByRef Ds As DataSet) As MySql.Data.MySqlClient.MySqlDataAdapter()
         Ds = New DataSet(FormName)
@@ -307,22 +308,73 @@ Partial Public Module CustomModule
                 If Not Cmd.Parameters.Contains(M.Value) Then Cmd.Parameters.AddWithValue(M.Value, DBNull.Value)
             Next
             Result(i) = New MySql.Data.MySqlClient.MySqlDataAdapter(Cmd)
+            If Key <> "" Then AddHandler Result(i).RowUpdating, KeyedCommand(Tables(i), Key)
             Result(i).Fill(Ds, Tables(i))
+            ' An empty cell of an unbound grid is Nothing; its column takes NULL.
+            AddHandler Ds.Tables(Tables(i)).ColumnChanging, Sub(s, e) If e.ProposedValue Is Nothing Then e.ProposedValue = DBNull.Value
         Next
         Return Result
+    End Function
+
+    ''' <summary>
+    ''' The UPDATE or DELETE of one row, WHERE the key template holds for the row's original values
+    ''' (a MySqlCommandBuilder leaves a command already given alone, so rows the caller re-adds and
+    ''' marks modified are written). UPDATE sets the columns up to the last one the row holds a value
+    ''' in: Rows.Add fills by position, and the columns after those the caller gave keep their values.
+    ''' </summary>
+    Private Function KeyedCommand(TBL As String, Key As String) As MySql.Data.MySqlClient.MySqlRowUpdatingEventHandler
+        Return Sub(sender As Object, e As MySql.Data.MySqlClient.MySqlRowUpdatingEventArgs)
+                   If e.StatementType <> StatementType.Update AndAlso e.StatementType <> StatementType.Delete Then Exit Sub
+                   Dim Cols As DataColumnCollection = e.Row.Table.Columns
+                   Dim Cmd As New MySql.Data.MySqlClient.MySqlCommand("DELETE FROM " & TBL, CType(sender, MySql.Data.MySqlClient.MySqlDataAdapter).SelectCommand.Connection)
+                   If e.StatementType = StatementType.Update Then
+                       Dim Last As Integer = Cols.Count - 1
+                       While Last > 0 AndAlso IsDBNull(e.Row(Last))
+                           Last -= 1
+                       End While
+                       Cmd.CommandText = "UPDATE " & TBL & " SET " & String.Join(", ", Enumerable.Range(0, Last + 1).Select(Function(c) "`" & Cols(c).ColumnName & "` = @set_" & c))
+                       For c As Integer = 0 To Last
+                           Cmd.Parameters.AddWithValue("@set_" & c, e.Row(c))
+                       Next
+                   End If
+                   Cmd.CommandText &= " WHERE " & Key
+                   For Each P As String In System.Text.RegularExpressions.Regex.Matches(Key, "@(\w+)").Cast(Of System.Text.RegularExpressions.Match).Select(Function(M) M.Groups(1).Value).Distinct
+                       Cmd.Parameters.AddWithValue("@" & P, If(Cols.Contains(P), e.Row(P, DataRowVersion.Original), DBNull.Value))
+                   Next
+                   e.Command = Cmd
+               End Sub
     End Function
 #End Region
 
 #Region "Procedures"
-    ''' <summary>Name/value pairs, flat or in one array, as parameters in the order given.</summary>
+    Private ParameterCounts As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+
+    ''' <summary>How many parameters routine Name of the company database declares; -1 when it is not found.</summary>
+    Private Function ParameterCount(Name As String) As Integer
+        Dim Db As String = Builder(CompanyConString).Database, Key As String = Db & "." & Name
+        If ParameterCounts.ContainsKey(Key) Then Return ParameterCounts(Key)
+        Dim Dt As DataTable = GetTable("information_schema.routines R", "(SELECT COUNT(*) FROM information_schema.parameters P WHERE P.specific_schema = R.routine_schema AND P.specific_name = R.specific_name AND P.ordinal_position > 0)", Nothing, {"R.routine_schema", "=", Db, "AND", "R.routine_name", "=", Name}, Nothing, Nothing)
+        If Dt.Rows.Count = 0 Then Return -1
+        ParameterCounts(Key) = CInt(Dt.Rows(0)(0))
+        Return ParameterCounts(Key)
+    End Function
+
+    ''' <summary>
+    ''' Name/value pairs, flat or in one array, as parameters in the order given. The server takes
+    ''' only the declared count, so extra values are dropped and missing trailing ones sent as NULL.
+    ''' </summary>
     Private Function ProcedureCall(Name As String, Args() As Object, Pars As List(Of MySql.Data.MySqlClient.MySqlParameter)) As String
         Dim A() As Object = Unwrap(Args)
-        Dim Names As New List(Of String)
+        Dim Names As New List(Of String), Count As Integer = ParameterCount(Name)
         For i As Integer = 0 To A.Length - 2 Step 2
+            If Names.Count = Count Then Exit For
             Dim P As String = "@" & CStr(A(i)).TrimStart("@"c)
             Pars.Add(New MySql.Data.MySqlClient.MySqlParameter(P, If(A(i + 1) Is Nothing, DBNull.Value, A(i + 1))))
             Names.Add(P)
         Next
+        While Names.Count < Count
+            Names.Add("NULL")
+        End While
         Return Name & "(" & String.Join(", ", Names) & ")"
     End Function
 

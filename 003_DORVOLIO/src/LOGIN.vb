@@ -11,6 +11,15 @@ Public Class LOGIN
     Private ReadOnly SettingFile As String = IO.Path.Combine(Application.StartupPath, "DORVOLIO.xml")
     Private Setting As XElement
 
+    ''' <summary>
+    ''' Under Mono the finalizer of a form never disposed (the dialogs shown with ShowDialog) lays
+    ''' out the form that owned it, whose fonts may be finalized already: GDI+ InvalidParameter
+    ''' ends the program. A form once open is therefore left out of finalization.
+    ''' </summary>
+    Shared Sub New()
+        AddHandler Application.Idle, Sub() Application.OpenForms.Cast(Of Form).ToList.ForEach(AddressOf GC.SuppressFinalize)
+    End Sub
+
     Public Sub LOGIN_Load(sender As Object, e As EventArgs) Handles Me.Load
         MyIcon(Me)
         Setting = XElement.Load(SettingFile)
@@ -93,6 +102,9 @@ Public Class LOGIN
         DT = GetTable("dorvolio_sys_config", "var_desc", Nothing, {"var_id", "=", "DEFAULT_VAT", "AND", "var_name", "=", "TRUE"}, Nothing, Nothing)
         System_DefaultVAT = If(DT.Rows.Count > 0, ToDouble(DT.Rows(0)(0), P_DEC_PER_SYS), 0)
         System_EnableLotNumber = GetTable("dorvolio_sys_config", "var_id", Nothing, {"var_id", "=", "LOT_NUMBER", "AND", "var_name", "=", "TRUE"}, Nothing, Nothing).Rows.Count > 0
+        ' A relative IMG_PATH (the seeded File\IMG_STORE) becomes that folder beside the program, made if missing.
+        Dim Img As String = NullOK(GetTable("dorvolio_sys_config", "var_name", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).FirstOrDefault)
+        If Img <> "" AndAlso Not IO.Path.IsPathRooted(Img) Then UpdateTable("dorvolio_sys_config", {"var_id", "=", "IMG_PATH"}, "var_name", IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, Img.Replace("\", IO.Path.DirectorySeparatorChar))).FullName)
 
         F = New MT.MAIN
         F.Show()

@@ -183,9 +183,11 @@ Partial Public Class SYS_IE
 
                     End If
 
-                    ' Values are positional, so this order must match the ImportLines column
-                    ' order. The last value is the base sub total less the base discount.
-                    Context.ImportLines.Rows.Add({r1("Entry No"), RowWrapper.Row("Type"), RowNumber, "", r1("Item ID"), r1("Description"), r1("Location ID"), r1("Class ID"), r1("Uom ID"), CustomModule.ToDouble(r1("Quantity"), Context.QuantityDecimals), cost, subTotal, discountPercent, discountAmount, vatDiscountPercent, vatDiscountAmount, whtDiscountPercent, whtDiscountAmount, grandTotal, CustomModule.ToDouble(r1("FOC"), Context.QuantityDecimals), CustomModule.ToBoolean(r1("VAT (0 OR 1)")), CustomModule.ToBoolean(r1("WHT (0 OR 1)")), CustomModule.ToDouble(r1("PO Line No"), 0), baseCost, baseSubTotal, baseDiscount, baseVatDiscount, baseWhtDiscount, CustomModule.ToDouble(baseSubTotal - baseDiscount, Context.BaseAmountDecimals)})
+                    ' Values go to the ImportLines columns by name. The last value is the base sub
+                    ' total less the base discount.
+                    Dim Line As DataRow = Context.ImportLines.NewRow()
+                    SetColumns(Line, "var_id", r1("Entry No"), "var_type", RowWrapper.Row("Type"), "int_line", RowNumber, "var_itemid", r1("Item ID"), "txt_desc", r1("Description"), "var_locid", r1("Location ID"), "var_claid", r1("Class ID"), "var_uomid", r1("Uom ID"), "dou_qty", CustomModule.ToDouble(r1("Quantity"), Context.QuantityDecimals), "dou_cost", cost, "dou_amt", subTotal, "dou_disper", discountPercent, "dou_disdol", discountAmount, "dou_taxper", vatDiscountPercent, "dou_taxdol", vatDiscountAmount, "dou_taxper1", whtDiscountPercent, "dou_taxdol1", whtDiscountAmount, "dou_net", grandTotal, "dou_foc", CustomModule.ToDouble(r1("FOC"), Context.QuantityDecimals), "tin_vat", CustomModule.ToBoolean(r1("VAT (0 OR 1)")), "tin_wht", CustomModule.ToBoolean(r1("WHT (0 OR 1)")), "dou_orderqty", 0, "dou_orderfoc", 0, "int_poline", CustomModule.ToDouble(r1("PO Line No"), 0), "dou_funcost", baseCost, "dou_funsub", baseSubTotal, "dou_fundisdol", baseDiscount, "dou_funtaxdol", baseVatDiscount, "dou_funtaxdol1", baseWhtDiscount, "dou_funnet", CustomModule.ToDouble(baseSubTotal - baseDiscount, Context.BaseAmountDecimals))
+                    Context.ImportLines.Rows.Add(Line)
                     ' The number advances for every row added, including zero-total rows.
                     RowNumber += 1
                 End Sub

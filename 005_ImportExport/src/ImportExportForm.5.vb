@@ -177,7 +177,7 @@ Partial Public Class SYS_IE
             End If
 
             'ADD VALUE TO TABLE
-            Dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) _dataSet.Tables(0).ImportRow(r))
+            Dt.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportVendorGroupRows)
             Dim drc As Integer = _dataSet.Tables(0).Rows.Count : Dim dri As Integer = 1
             Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "LOADING...", drc, False, True)))
 
@@ -196,7 +196,7 @@ Partial Public Class SYS_IE
                     If IsNothing(Ds.Tables(0).Rows.Find(r(0))) Then r.SetAdded() 'ADD
                 End If
                 Thread.Sleep(1)
-            Next : _dataSet.Tables(1).AcceptChanges() : _dataSet.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) If Not Ds.Tables(0).Rows.Contains(r(0)) Then r.Delete()) : IsUpdateDatabase = True
+            Next : _dataSet.Tables(1).AcceptChanges() : _dataSet.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) If _dataSet.Tables(0).Rows(_dataSet.Tables(1).Rows.IndexOf(r)).RowState <> DataRowState.Unchanged Then If Ds.Tables(1).Rows.Contains(r(1)) Then r.SetModified() Else r.SetAdded()) : IsUpdateDatabase = True
             ' The group table is saved before the dependent table, and each adapter gets its own
             ' command builder so Update has generated INSERT, UPDATE and DELETE commands.
             Dim cmb As New MySqlCommandBuilder(_dataAdapters(0)) : _dataAdapters(0).Update(_dataSet.Tables(0)) : cmb = New MySqlCommandBuilder(_dataAdapters(1)) : _dataAdapters(1).Update(_dataSet.Tables(1))
@@ -248,7 +248,7 @@ Partial Public Class SYS_IE
             End If
 
             'ADD VALUE TO TABLE
-            Dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) _dataSet.Tables(0).ImportRow(r))
+            Dt.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportCustomerGroupRows)
             Dim drc As Integer = _dataSet.Tables(0).Rows.Count : Dim dri As Integer = 1
             Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "LOADING...", drc, False, True)))
 
@@ -267,7 +267,7 @@ Partial Public Class SYS_IE
                     If IsNothing(Ds.Tables(0).Rows.Find(r(0))) Then r.SetAdded() 'ADD
                 End If
                 Thread.Sleep(1)
-            Next : _dataSet.Tables(1).AcceptChanges() : _dataSet.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) If Not Ds.Tables(0).Rows.Contains(r(0)) Then r.Delete()) : IsUpdateDatabase = True
+            Next : _dataSet.Tables(1).AcceptChanges() : _dataSet.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) If _dataSet.Tables(0).Rows(_dataSet.Tables(1).Rows.IndexOf(r)).RowState <> DataRowState.Unchanged Then If Ds.Tables(1).Rows.Contains(r(1)) Then r.SetModified() Else r.SetAdded()) : IsUpdateDatabase = True
             Dim cmb As New MySqlCommandBuilder(_dataAdapters(0)) : _dataAdapters(0).Update(_dataSet.Tables(0)) : cmb = New MySqlCommandBuilder(_dataAdapters(1)) : _dataAdapters(1).Update(_dataSet.Tables(1))
             Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "COMPLETED", _dataSet.Tables(0).Rows.Count, True, False)))
             CloseForm("import")

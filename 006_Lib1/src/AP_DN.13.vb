@@ -82,18 +82,18 @@ Partial Class AP_DN
                 tf.sz = CustomModule.ToDouble(tf.sz - whtFun, CInt(tf.ta.P_DEC_AMT_FUN))
 
                 ' The stored sequence is the grid position plus one, independent of the Line
-                ' column.
+                ' column; the values line up with the item lines (no location, unit, FOC or lot).
                 tf.ta.Ds.Tables(0).Rows.Add(tf.sr, "Apply to GL Account", r.Index + 1,
-                    r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, 1,
+                    r.Cells(0).Value, r.Cells(2).Value, "", r.Cells(3).Value, "", 1,
                     amountFor, amountFor,
                     CustomModule.ToDouble(r.Cells(5).Value, CustomModule.P_DEC_PER_SYS),
                     CustomModule.ToDouble(r.Cells(6).Value, CInt(tf.ta.P_DEC_AMT_FOR)),
                     vatPercent, vatAmount, whtPercent, whtAmount,
-                    CustomModule.ToDouble(r.Cells(7).Value, CInt(tf.ta.P_DEC_AMT_FOR)),
+                    CustomModule.ToDouble(r.Cells(7).Value, CInt(tf.ta.P_DEC_AMT_FOR)), 0,
                     CustomModule.ToBoolean(r.Cells(8).Value),
                     CustomModule.ToBoolean(r.Cells(9).Value),
                     amountFun, amountFun, discountFun, vatFun, whtFun,
-                    CustomModule.ToDouble(amountFun - discountFun, CInt(tf.ta.P_DEC_AMT_FUN)),
+                    CustomModule.ToDouble(amountFun - discountFun, CInt(tf.ta.P_DEC_AMT_FUN)), 0,
                     CustomModule.NullOK(r.Cells(10).Value),
                     CustomModule.ToDouble(r.Cells(11).Value, 0),
                     r.Cells("Line").Value,

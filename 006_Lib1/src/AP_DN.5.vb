@@ -107,7 +107,7 @@ Partial Public Class AP_DN
                                            "COALESCE(T1.dou_disper, 0) AS P_DISC_PER, COALESCE(T1.dou_disdol, 0) AS P_DISC_DOL, COALESCE(T1.dou_taxper, 0) AS P_TAX_PER, " &
                                            "COALESCE(T1.dou_taxdol, 0) AS P_TAX_DOL, COALESCE(T1.dou_taxper1, 0) AS P_TAX_PER_1, COALESCE(T1.dou_taxdol1, 0) AS P_TAX_DOL_1, " &
                                            "COALESCE(T1.var_venid, '') AS P_CUS, COALESCE(T2.var_name, '') AS P_CUS_NAME, COALESCE(T1.var_claid, '') AS P_CLA, " &
-                                           "COALESCE(T4.var_name, '') AS P_CLA_NAME, COALESCE(T1.var_po, '') AS P_PO",
+                                           "COALESCE(T4.var_name, '') AS P_CLA_NAME, T1.var_id AS P_PO",
                                            Nothing, New Object() {"T1.var_id", "=", P1}, Nothing, Nothing)
             If DT.Rows.Count > 0 Then
 
@@ -145,24 +145,8 @@ Partial Public Class AP_DN
 
                 ' The invoice ID is passed wrapped in single quotes.
                 DS = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", P, "P2", "'" & P1 & "'", "P3", UID, "P4", T_CUR.Text.Trim)
-                DS.Tables(0).Rows.Cast(Of DataRow)().ToList().ForEach(Sub(iRow As DataRow)
-                                                                          ' The eleven values must stay in the grid's column
-                                                                          ' order; money columns are formatted with
-                                                                          ' P_DEC_AMT_FOR, while rates and quantities are kept
-                                                                          ' as returned.
-                                                                          DGV.Rows.Add(New Object() {
-                                                                                                iRow("NAME"),
-                                                                                                iRow("memo"),
-                                                                                                iRow("QTY"),
-                                                                                                iRow("OU"),
-                                                                                                ToDoubleFormat(iRow("UPRICE"), P_DEC_AMT_FOR),
-                                                                                                iRow("DISC_PER"),
-                                                                                                ToDoubleFormat(iRow("DISC_DOL"), P_DEC_AMT_FOR),
-                                                                                                iRow("VAT_PER"),
-                                                                                                ToDoubleFormat(iRow("VAT_DOL"), P_DEC_AMT_FOR),
-                                                                                                ToDoubleFormat(iRow("TOTAL_EX_VAT"), P_DEC_AMT_FOR),
-                                                                                                ToDoubleFormat(iRow("TOTAL_INC_VAT"), P_DEC_AMT_FOR)})
-                                                                      End Sub)
+                ' The purchase's lines come in the grid's column order.
+                DS.Tables(0).Rows.Cast(Of DataRow)().ToList().ForEach(Sub(iRow As DataRow) DGV.Rows.Add(iRow.ItemArray))
 
                 ' Tax is calculated before the master totals; keep this order.
                 Calculate_Tax()

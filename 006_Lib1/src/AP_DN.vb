@@ -53,12 +53,12 @@ Partial Public Class AP_DN
     Friend WithEvents M_T1 As System.Windows.Forms.ToolStripMenuItem
 
     ''' <summary>
-    ''' CTRL and Ds start as Nothing, and Changed and Tax_Bf_Disc start False, until code assigns
-    ''' them. Reading them earlier sees those defaults.
+    ''' CTRL and Ds start as Nothing and Changed False until code assigns them; Tax_Bf_Disc is the
+    ''' setting TAX_BF_DISC (tax on the amount before the discount).
     ''' </summary>
     Dim CTRL As CTRL_KEYPRESS
     Dim Changed As Boolean
-    Dim Tax_Bf_Disc As Boolean
+    Dim Tax_Bf_Disc As Boolean = ToBoolean(GetTable("dorvolio_sys_config", "MAX(var_name)", Nothing, {"var_id", "=", "TAX_BF_DISC"}, Nothing, Nothing).Rows(0)(0))
 
     Dim Da() As MySqlDataAdapter
     Dim Ds As DataSet

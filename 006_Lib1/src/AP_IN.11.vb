@@ -103,9 +103,10 @@ Partial Public Class AP_IN
                 wl.wc = ToDouble(wl.wc - funDisc, wl.wf.P_DEC_AMT_FUN)
                 wl.wd = ToDouble(wl.wd - funVat, wl.wf.P_DEC_AMT_FUN)
                 wl.we = ToDouble(wl.we - funWht, wl.wf.P_DEC_AMT_FUN)
-                ' The order of values must match the column order of Ds.Tables(0).
+                ' The order of values must match the column order of Ds.Tables(0), that of the
+                ' inventory lines: no location, unit, FOC, open quantities or lot.
                 wl.wf.Ds.Tables(0).Rows.Add(
-                                       {wl.vw, "Apply to GL Account", r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value,
+                                       {wl.vw, "Apply to GL Account", r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, "", r.Cells(3).Value, "",
                                         1,
                                         amount,
                                         amount,
@@ -116,16 +117,20 @@ Partial Public Class AP_IN
                                         whtPer,
                                         whtAmt,
                                         ToDouble(r.Cells(7).Value, wl.wf.P_DEC_AMT_FOR),
+                                        0,
                                         ToBoolean(r.Cells(8).Value),
                                         ToBoolean(r.Cells(9).Value),
+                                        ToDouble(r.Cells("Line").Value, 2),
+                                        NullOK(r.Cells("Num").Value),
+                                        0,
+                                        0,
                                         funAmt,
                                         funAmt,
                                         funDisc,
                                         funVat,
                                         funWht,
                                         ToDouble(funAmt - funDisc, wl.wf.P_DEC_AMT_FUN),
-                                        ToDouble(r.Cells("Line").Value, 2),
-                                        NullOK(r.Cells("Num").Value),
+                                        0,
                                         NullOK(r.Cells("NumType").Value),
                                         NullOK(r.Cells(13).Value),
                                         ToDouble(r.Cells(14).Value, 0),

@@ -144,73 +144,17 @@ Partial Public Class AP_IN
                     ' The chosen PO ids are sent as one quoted SQL list. {"PO1","PO2"} becomes
                     ' "'PO1','PO2'", and an empty selection becomes "''". P3 packs the invoice id
                     ' and user as "id;uid".
-                    Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AP-PO", _
+                    ' The open lines of the chosen orders, in the grid's columns of the order type.
+                    Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", If(C_TYPE.Text.Trim = "Apply to GL Account", "AP-IN-PO-GL", "AP-IN-PO-PI"), _
                         "P2", String.Concat("'", String.Join("','", L_PO), "'"), _
                         "P3", String.Concat(T_ID.Text.Trim(), ";", UID), "P4", _
                         T_CUR.Text.Trim())
 
-                    ' Existing lines are removed only when at least one PO was chosen, so
-                    ' confirming with nothing ticked keeps the current grid. T_PO shows only the
-                    ' first PO.
                     If L_PO.Count > 0 Then
                         T_PO.Text = L_PO(0)
                         DGV_ROW.ForEach(AddressOf DGV.Rows.Remove)
 
-                        DS.Tables(1).Rows.Cast(Of DataRow)().ToList().ForEach( _
-                         Sub(i As DataRow)
-                             Dim R As Integer = DGV.Rows.Add()
-                             DGV(F_CO, R).Value = i(0)
-                             DGV(F_ITED, R).Value = i(3)
-                             DGV(F_ITED, R).Tag = i(1)
-                             DGV(F_DESC, R).Value = i(4)
-                             DGV(F_ACC, R).Value = i(7)
-                             DGV(F_CURR, R).Value = i(8)
-
-                             'currency support
-                             DGV(F_RAT, R).Tag = ToDbl(DGV(F_RAT, R).Value)
-
-                             DGV(F_RAT, R).Value = FormatNumber( _
-                                     ToDbl(i(9)), P_DEC_AMT_FUN)
-                             DGV(F_QTY, R).Value = FormatNumber( _
-                                     ToDbl(i(5)), P_DEC_QTY_FUN)
-                             DGV(F_PRICE, R).Value = FormatNumber( _
-                                     ToDbl(i(6)), P_DEC_AMT_FUN)
-                             ' Gross uses the price after it was rounded and formatted, not the
-                             ' raw i(6). With qty 3, a price of 1.2345 and 2 decimals, this gives
-                             ' 3 * 1.23 = 3.69.
-                             DGV(F_GROSS, R).Value = FormatNumber( _
-                                     (ToDbl(i(5)) * RemoveComma(DGV(F_PRICE, R).Value)), P_DEC_AMT_FUN)
-                             DGV(F_TYPE_DISC, R).Value = i(26)
-                             MyDisType(F_DISC_PER, F_DISC_AMT, F_NET, R)
-
-                             DGV(F_TYPE_VAT, R).Value = i(12)
-                             DGV(F_TAX_PER, R).Value = FormatNumber( _
-                                     ToDbl(i(10)), P_DEC_AMT_FUN)
-                             DGV(F_TAX_AMT, R).Value = FormatNumber( _
-                                     ToDbl(i(11)), P_DEC_AMT_FUN)
-                             Cal_Foot(F_NET, F_FOOT)
-
-                             '' CLASS
-                             DGV(F_CLA, R).Value = i(13)
-                             DGV(F_CLA_NAME, R).Value = i(14)
-                             '' END CLASS
-
-                             DGV(F_DEPID, R).Value = i(15)
-                             DGV(F_DEPNAME, R).Value = i(16)
-                             For index As Integer = 0 To DGV.ColumnCount - 1
-                                 Select Case DGV.Columns(index).Name
-                                     Case F_TAG, F_TAG_NAME
-                                         ' Tag columns are read by grid position: the value comes
-                                         ' from i(index + 17) and the tag from a second block one
-                                         ' ColumnCount further on. With 60 columns, column 40
-                                         ' reads i(57) and i(117). The procedure's column order
-                                         ' must follow the grid's column order.
-                                         DGV(index, R).Value = i(index + 17)
-                                         DGV(index, R).Tag = i(index + 17 + DGV.ColumnCount)
-                                 End Select
-                             Next
-
-                         End Sub)
+                        DS.Tables(0).Rows.Cast(Of DataRow)().ToList().ForEach(Sub(i As DataRow) DGV.Rows.Add(i.ItemArray))
                         Calculate_Master()
                     End If
 
@@ -280,53 +224,8 @@ Partial Public Class AP_IN
                             "P4", T_CUR.Text.Trim())
 
                 ''DETAIL
-                DS.Tables(0).Rows.Cast(Of DataRow)().ToList().ForEach( _
-                 Sub(i As DataRow)
-                     Dim R As Integer = DGV.Rows.Add()
-                     DGV(F_PO, R).Value = i(0)
-                     DGV(F_ITED, R).Value = i(1)
-                     DGV(F_DESC, R).Value = i(4)
-                     DGV(F_UNIT, R).Value = i(5)
-                     DGV(F_QTY, R).Value = FormatNumber(ToDbl(i(6)), P_DEC_QTY_FUN)
-                     DGV(F_PRICE, R).Value = FormatNumber(ToDbl(i(7)), P_DEC_AMT_FUN)
-                     DGV(F_TYPE_DISC, R).Value = i(8)
-                     DGV(F_DISC_PER, R).Tag = ToDbl(i(9))
-                     DGV(F_DISC_PER, R).Value = FormatNumber(ToDbl(i(9)), P_DEC_AMT_FUN)
-
-                     DGV(F_GROSS, R).Value = FormatNumber( _
-                             (DGV(F_QTY, R).Value * DGV(F_PRICE, R).Value), P_DEC_AMT_FUN)
-
-                     'currency support
-                     DGV(F_CURR, R).Value = i(14)
-                     DGV(F_RAT, R).Tag = ToDbl(i(16))
-                     DGV(F_RAT, R).Value = FormatNumber(ToDbl(DGV(F_PRICE, R).Tag), P_DEC_AMT_FUN)
-                     DGV(F_PRICE_CUR, R).Value = FormatNumber((ToDbl(i(7)) * ToDbl(i(16))), P_DEC_AMT_FUN)
-                     DGV(F_PRICE_CUR, R).Tag = ToDbl(i(17))
-                     DGV(F_PRICE, R).Tag = ToDbl(i(7))
-
-
-                     DGV(F_TYPE_VAT, R).Value = i(12)
-                     DGV(F_TAX_PER, R).Value = FormatNumber( _
-                             ToDbl(i(10)), P_DEC_AMT_FUN)
-                     DGV(F_TAX_AMT, R).Value = FormatNumber( _
-                             ToDbl(i(11)), P_DEC_AMT_FUN)
-
-                     Cal_Foot(F_NET, F_FOOT)
-
-                     DGV(F_TYPE_WHT, R).Value = i(28)
-                     ' The WHT percent is always shown with 3 decimals, not the amount setting.
-                     DGV(F_WHT_PER, R).Value = FormatNumber(ToDbl(i(25)), 3)
-                     DGV(F_WHT_AMT, R).Value = FormatNumber(ToDbl(i(26)), P_DEC_AMT_FUN)
-                     DGV(F_CLA, R).Value = i(18)
-                     DGV(F_CLA_NAME, R).Value = i(19)
-                     DGV(F_ACC, R).Value = i(22)
-                     DGV(F_CLA_CODE, R).Value = i(23)
-                     DGV(F_CLA_CODE, R).Tag = i(24)
-                     DGV(F_CLI_CODE, R).Value = i(20)
-                     DGV(F_CLI_CODE, R).Tag = i(21)
-                     DGV(F_DEPID, R).Value = i(27)
-
-                 End Sub)
+                ' The request's open lines come in the grid's column order.
+                DS.Tables(0).Rows.Cast(Of DataRow)().ToList().ForEach(Sub(i As DataRow) DGV.Rows.Add(i.ItemArray))
                 ' Tax is calculated before the master totals, which are built from the line taxes.
                 Calculate_Tax()
                 Calculate_Master()

@@ -48,9 +48,10 @@ Partial Public Class AP_IN
 
     Dim CTRL As CTRL_KEYPRESS
     ''' <summary>
-    ''' In VB.NET the As clause covers every name in the list, so both are Boolean and start False.
+    ''' Changed starts False; Tax_Bf_Disc is the setting TAX_BF_DISC (tax on the amount before the
+    ''' discount).
     ''' </summary>
-    Dim Changed, Tax_Bf_Disc As Boolean
+    Dim Changed As Boolean, Tax_Bf_Disc As Boolean = ToBoolean(GetTable("dorvolio_sys_config", "MAX(var_name)", Nothing, {"var_id", "=", "TAX_BF_DISC"}, Nothing, Nothing).Rows(0)(0))
 
     Dim Da() As MySqlDataAdapter
     Dim Ds As DataSet

@@ -145,15 +145,15 @@ Partial Public Class AP_PO
                 aaw.aao = ToDouble(aaw.aao - discountFun, aaw.aar.P_DEC_AMT_FUN)
                 aaw.aap = ToDouble(aaw.aap - vatFun, aaw.aar.P_DEC_AMT_FUN)
                 aaw.aaq = ToDouble(aaw.aaq - whtFun, aaw.aar.P_DEC_AMT_FUN)
-                ' GL rows post quantity 1 and use the amount as both cost and amount, so they line
-                ' up with the inventory row layout.
-                aaw.aar.Ds.Tables(0).Rows.Add(aaw.aai, "Apply to GL Account", r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, 1 _
+                ' GL rows post quantity 1, the amount as both cost and amount, and empty location,
+                ' unit, FOC and order quantities, so they line up with the inventory row layout.
+                aaw.aar.Ds.Tables(0).Rows.Add(aaw.aai, "Apply to GL Account", r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, "", r.Cells(3).Value, "", 1 _
                                               , amount, amount _
                                               , ToDouble(r.Cells(5).Value, P_DEC_PER_SYS), ToDouble(r.Cells(6).Value, aaw.aar.P_DEC_AMT_FOR) _
                                               , vatPercent, vatAmount, whtPercent _
-                                              , whtAmount, ToDouble(r.Cells(7).Value, aaw.aar.P_DEC_AMT_FOR) _
-                                              , ToBoolean(r.Cells(8).Value), ToBoolean(r.Cells(9).Value) _
-                                              , amountFun, amountFun, discountFun, vatFun, whtFun, ToDouble(amountFun - discountFun, aaw.aar.P_DEC_AMT_FUN), ToDouble(r.Cells("Line").Value, 2), NullOK(r.Cells("Num").Value))
+                                              , whtAmount, ToDouble(r.Cells(7).Value, aaw.aar.P_DEC_AMT_FOR), 0 _
+                                              , ToBoolean(r.Cells(8).Value), ToBoolean(r.Cells(9).Value), 0, 0, ToDouble(r.Cells("Line").Value, 2) _
+                                              , amountFun, amountFun, discountFun, vatFun, whtFun, ToDouble(amountFun - discountFun, aaw.aar.P_DEC_AMT_FUN), NullOK(r.Cells("Num").Value))
             End Sub
         End Class
     End Class

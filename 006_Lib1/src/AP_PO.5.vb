@@ -51,8 +51,8 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_loc", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullOK(My_Line.Cells(1).Value))
-                            Select My_Line.Cells(1)).FirstOrDefault
+                            Where Not My_Line.IsNewRow And Not MyDT.Rows.Contains(NullOK(My_Line.Cells(3).Value))
+                            Select My_Line.Cells(3)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Location"})
                     DGV.CurrentCell = D_Result
@@ -62,8 +62,8 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(2).Value))
-                            Select My_Line.Cells(2)).FirstOrDefault
+                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(4).Value))
+                            Select My_Line.Cells(4)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     ' A class not found among active classes blocks the save only when SysClass
                     ' returns True for that value.
@@ -88,37 +88,38 @@ Partial Public Class AP_PO
                 End If
 
                 Dim O_List As List(Of DataGridViewRow)
-                ' Only rows with a value in cell 0 take part in the order check, and it is skipped
-                ' when none do.
+                ' Only rows copied from a request (a source in Num) take part in the order check, and
+                ' it is skipped when none are.
                 O_List = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                          Where Not My_Line.IsNewRow AndAlso Not String.IsNullOrEmpty(My_Line.Cells(0).Value)
+                          Where Not My_Line.IsNewRow AndAlso Not String.IsNullOrEmpty(NullOK(My_Line.Cells("Num").Value))
                           ).ToList
                 If O_List.Count > 0 Then
                     ' The order and line checks run only when dorvolio_sys_config has a row with var_id
                     ' RECEIVE and var_name FALSE.
                     MyDT = GetTable("dorvolio_sys_config T1", "T1.var_id", , {"T1.var_id", "=", "RECEIVE", "AND", "T1.var_name", "=", "FALSE"})
                     If MyDT.Rows.Count > 0 Then
-                        ' Distinct cell 0 values are quoted and escaped. For example, A1, A1 and
+                        ' Distinct sources are quoted and escaped. For example, A1, A1 and
                         ' B2 become 'A1','B2'. The PO id and currency are passed along with them.
-                        MyDT = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AP-PR-PI", "P2", QuotedList((From My_Data In O_List Select My_Data.Cells(0).Value).Distinct.Select(Function(v) Convert.ToString(v))), "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim).Tables(0)
+                        MyDT = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AP-PR-PI", "P2", QuotedList((From My_Data In O_List Select My_Data.Cells("Num").Value).Distinct.Select(Function(v) Convert.ToString(v))), "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim).Tables(0)
                         ' The lookup arrays below must list their cells in this column order:
-                        ' cells 0, 19, 1, 11 and 5.
+                        ' source, line, item, location and unit.
                         MyDT.PrimaryKey = {MyDT.Columns("var_id"), MyDT.Columns("int_poline"), MyDT.Columns("var_itemid"), MyDT.Columns("var_locid"), MyDT.Columns("var_uomid")}
 
                         Dim Q_List = (From My_Line In O_List
-                                     Where Not MyDT.Rows.Contains({My_Line.Cells(0).Value, My_Line.Cells(19).Value, My_Line.Cells(1).Value, My_Line.Cells(11).Value, My_Line.Cells(5).Value})).ToList
-                        ' No message is shown here. Focus moves to cell 19 of the first row that
-                        ' has no match.
-                        D_Result = (From My_Line In Q_List
-                                    Where Not MyDT.Rows.Contains({My_Line.Cells(0).Value, My_Line.Cells(19).Value, My_Line.Cells(1).Value, My_Line.Cells(11).Value, My_Line.Cells(5).Value})
-                                    Select My_Line.Cells(19)).FirstOrDefault
+                                     Where MyDT.Rows.Contains({My_Line.Cells("Num").Value, ToInt(My_Line.Cells("Line").Value), My_Line.Cells(0).Value, NullOK(My_Line.Cells(3).Value), NullOK(My_Line.Cells(5).Value)})).ToList
+                        ' No message is shown here. Focus moves to the Line cell of the first row
+                        ' whose request line is no longer open.
+                        D_Result = (From My_Line In O_List
+                                    Where Not MyDT.Rows.Contains({My_Line.Cells("Num").Value, ToInt(My_Line.Cells("Line").Value), My_Line.Cells(0).Value, NullOK(My_Line.Cells(3).Value), NullOK(My_Line.Cells(5).Value)})
+                                    Select My_Line.Cells("Line")).FirstOrDefault
                         If Not IsNothing(D_Result) Then
                             DGV.CurrentCell = D_Result
                             Return True
                         End If
+                        ' Then to the Qty of the first row that orders more than is open.
                         D_Result = (From My_Line In Q_List
-                                    Where Not MyDT.Rows.Contains({My_Line.Cells(0).Value, My_Line.Cells(19).Value, My_Line.Cells(1).Value, My_Line.Cells(11).Value, My_Line.Cells(5).Value})
-                                    Select My_Line.Cells(9)).FirstOrDefault
+                                    Where ToDouble(My_Line.Cells(6).Value) > ToDouble(MyDT.Rows.Find({My_Line.Cells("Num").Value, ToInt(My_Line.Cells("Line").Value), My_Line.Cells(0).Value, NullOK(My_Line.Cells(3).Value), NullOK(My_Line.Cells(5).Value)})("P_QTY"))
+                                    Select My_Line.Cells(6)).FirstOrDefault
                         If Not IsNothing(D_Result) Then
                             DGV.CurrentCell = D_Result
                             Return True
@@ -127,23 +128,23 @@ Partial Public Class AP_PO
                 End If
                 MyDT = GetTable("dorvolio_sys_config T1", "T1.var_id", , {"T1.var_id", "=", "RECEIVE", "AND", "T1.var_name", "=", "FALSE"})
                 If MyDT.Rows.Count > 0 Then
-                    ' Loads the saved detail lines of this PO. Each grid row must match one of
-                    ' them by cell 19, then 0, 1 and 5, in the key order set below.
+                    ' Loads the saved detail lines of this PO with what invoices received of them. A
+                    ' saved line (by line, item, location and unit) may not drop below that.
                     MyDT = GetTable("dorvolio_ap_po_det T1", "T1.int_poline, T1.var_itemid, T1.var_locid, T1.var_uomid, T1.dou_orderqty, T1.dou_orderfoc", "T1.int_line", {"var_id", "=", T_ID.Text.Trim})
                     MyDT.PrimaryKey = {MyDT.Columns(0), MyDT.Columns(1), MyDT.Columns(2), MyDT.Columns(3)}
                     Dim M_List As List(Of DataGridViewRow)
                     M_List = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
                               Where Not My_Line.IsNewRow).ToList
                     D_Result = (From My_Line In M_List
-                                Where Not MyDT.Rows.Contains({My_Line.Cells(19).Value, My_Line.Cells(0).Value, My_Line.Cells(1).Value, My_Line.Cells(5).Value})
-                                Select My_Line.Cells(19)).FirstOrDefault
+                                Where MyDT.Rows.Contains({ToInt(My_Line.Cells("Line").Value), NullOK(My_Line.Cells(0).Value), NullOK(My_Line.Cells(3).Value), NullOK(My_Line.Cells(5).Value)}) AndAlso ToDouble(My_Line.Cells(6).Value) < ToDouble(MyDT.Rows.Find({ToInt(My_Line.Cells("Line").Value), NullOK(My_Line.Cells(0).Value), NullOK(My_Line.Cells(3).Value), NullOK(My_Line.Cells(5).Value)})("dou_orderqty"))
+                                Select My_Line.Cells(6)).FirstOrDefault
                     If Not IsNothing(D_Result) Then
                         DGV.CurrentCell = D_Result
                         Return True
                     End If
                     D_Result = (From My_Line In M_List
-                                Where Not MyDT.Rows.Contains({My_Line.Cells(19).Value, My_Line.Cells(0).Value, My_Line.Cells(1).Value, My_Line.Cells(5).Value})
-                                Select My_Line.Cells(9)).FirstOrDefault
+                                Where MyDT.Rows.Contains({ToInt(My_Line.Cells("Line").Value), NullOK(My_Line.Cells(0).Value), NullOK(My_Line.Cells(3).Value), NullOK(My_Line.Cells(5).Value)}) AndAlso ToDouble(My_Line.Cells(12).Value) < ToDouble(MyDT.Rows.Find({ToInt(My_Line.Cells("Line").Value), NullOK(My_Line.Cells(0).Value), NullOK(My_Line.Cells(3).Value), NullOK(My_Line.Cells(5).Value)})("dou_orderfoc"))
+                                Select My_Line.Cells(12)).FirstOrDefault
                     If Not IsNothing(D_Result) Then
                         DGV.CurrentCell = D_Result
                         Return True
@@ -166,8 +167,8 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(2).Value))
-                            Select My_Line.Cells(2)).FirstOrDefault
+                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(3).Value))
+                            Select My_Line.Cells(3)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     If SysClass(NullOK(D_Result.Value)) Then
                         Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Class"})

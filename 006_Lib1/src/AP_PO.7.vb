@@ -234,7 +234,7 @@ Partial Public Class AP_PO
                      .Where(Function(X) X.IsNewRow = False).ToList _
                      .ForEach(Sub(DgvRow)
                                   SUBTOT += ToDouble(DgvRow.Cells(4).Value, P_DEC_AMT_FOR)
-                                  SUBTOT_VAT += ToDouble(DgvRow.Cells(6).Value, P_DEC_AMT_FOR)
+                                  SUBTOT_DISC += ToDouble(DgvRow.Cells(6).Value, P_DEC_AMT_FOR)
                               End Sub)
         End Select
         T_SUB.T_1.Text = ToDoubleFormat(SUBTOT, P_DEC_AMT_FOR)
@@ -306,21 +306,33 @@ Partial Public Class AP_PO
                 Dim DT2 As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", PRO, "P2", "'" & P1 & "'", "P3", T_ID.Text.Trim & ";" & P2, "P4", T_CUR.Text.Trim)
                 ' Purchase-request lines come from the first result table, while sales-order lines
                 ' come from the second.
+                ' Item lines fill location, class, unit, quantity to net and FOC; account lines
+                ' class, amount, discount and net. Line and Num keep the request line it comes from.
                 DT2.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(row)
                                                                        Dim DGV_ROW As DataGridViewRow = Me.DGV.Rows(Me.DGV.Rows.Add())
                                                                        DGV_ROW.Cells(0).Value = row("P_INVENTID")
                                                                        DGV_ROW.Cells(1).Value = row("P_INVENTNAME")
                                                                        DGV_ROW.Cells(2).Value = row("P_INVENTDESC")
-                                                                       ' The amount is written to both column 4 and column
-                                                                       ' 8, so both grid layouts show a value.
-                                                                       DGV_ROW.Cells(4).Value = ToDouble(row("P_AMOUNT"))
-                                                                       DGV_ROW.Cells(5).Value = ToDouble(row("P_DIS_PER"))
-                                                                       DGV_ROW.Cells(6).Value = ToDouble(row("P_QTY"))
-                                                                       DGV_ROW.Cells(7).Value = ToDouble(row("P_COST"))
-                                                                       DGV_ROW.Cells(8).Value = ToDouble(row("P_AMOUNT"))
-                                                                       DGV_ROW.Cells(9).Value = ToDouble(row("P_DIS_PER"))
-                                                                       DGV_ROW.Cells(10).Value = ToDouble(row("P_DIS_DOL"))
-                                                                       DGV_ROW.Cells(11).Value = ToDouble(row("P_AMOUNT"))
+                                                                       If PRO = "AP-PR-GL" Then
+                                                                           DGV_ROW.Cells(3).Value = row("P_CLA")
+                                                                           DGV_ROW.Cells(4).Value = ToDouble(row("P_AMOUNT"))
+                                                                           DGV_ROW.Cells(5).Value = ToDouble(row("P_DIS_PER"))
+                                                                           DGV_ROW.Cells(6).Value = ToDouble(row("P_DIS_DOL"))
+                                                                           DGV_ROW.Cells(7).Value = ToDouble(row("P_AMOUNT")) - ToDouble(row("P_DIS_DOL"))
+                                                                       Else
+                                                                           DGV_ROW.Cells(3).Value = row("P_LOC")
+                                                                           DGV_ROW.Cells(4).Value = row("P_CLA")
+                                                                           DGV_ROW.Cells(5).Value = row("P_UOM")
+                                                                           DGV_ROW.Cells(6).Value = ToDouble(row("P_QTY"))
+                                                                           DGV_ROW.Cells(7).Value = ToDouble(row("P_COST"))
+                                                                           DGV_ROW.Cells(8).Value = ToDouble(row("P_AMOUNT"))
+                                                                           DGV_ROW.Cells(9).Value = ToDouble(row("P_DIS_PER"))
+                                                                           DGV_ROW.Cells(10).Value = ToDouble(row("P_DIS_DOL"))
+                                                                           DGV_ROW.Cells(11).Value = ToDouble(row("P_AMOUNT")) - ToDouble(row("P_DIS_DOL"))
+                                                                           DGV_ROW.Cells(12).Value = ToDouble(row("P_FOC"))
+                                                                       End If
+                                                                       DGV_ROW.Cells("VAT").Value = row("P_VAT") : DGV_ROW.Cells("WHT").Value = row("P_WHT")
+                                                                       DGV_ROW.Cells("Line").Value = row("int_poline") : DGV_ROW.Cells("Num").Value = row("var_id")
                                                                    End Sub)
                 Calculate_Tax()
                 Calculate_Master()

@@ -9,80 +9,14 @@ Partial Public Class AP_PO
     ''' Fills T_VAT and T_WHT from the visible order lines, then refreshes the master totals.
     ''' </summary>
     Public Sub Calculate_Tax()
-        Dim P_DEC_BASE As Double, P_DEC_VAT As Double, P_DEC_WHT As Double, P_DEC_DIS As Double, P_DEC_NBT As Double, P_DEC_VALUE As Double
-        Dim FilteredList1 As New List(Of DataGridViewRow)
-        ' Lines with I_EXCL set to YES feed the VAT base, and lines with I_EXCL set to NO feed the
-        ' withholding base. Rows whose I_TYPE is True count toward neither. Each cell must convert
-        ' with CInt and CBool, so an empty or DBNull cell throws here.
-        FilteredList1 = (From row As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)()
-                         Where CInt(row.Cells("I_EXCL").Value) = CInt(CHECKED.YES) _
-                         AndAlso CBool(row.Cells("I_TYPE").Value) = False _
-                       Select row).ToList
-        Dim FilteredList2 As New List(Of DataGridViewRow)
-        FilteredList2 = (From row As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)()
-                         Where CInt(row.Cells("I_EXCL").Value) = CInt(CHECKED.NO) _
-                         AndAlso CBool(row.Cells("I_TYPE").Value) = False _
-                       Select row).ToList
-        ' VAT is charged on the gross line amount when Tax_Bf_Disc is True. Otherwise each line is
-        ' reduced by its P0 percent first. For example, C_QTY 10, E_QTY 4, C_AMT 5 and P0 10 give
-        ' (10 - 4) * 5 * 0.9 = 27 here, against 30 in the Tax_Bf_Disc branch.
-        If Tax_Bf_Disc = True Then
-            ' Only these three C_TYPE texts add anything. For any other type, both totals stay 0,
-            ' so VAT and WHT are shown as 0.
-            Select Case C_TYPE.Text.Trim
-                Case "Purchase Inventory", "Additional Costing"
-                    FilteredList1.ForEach(Sub(row As DataGridViewRow)
-                                              ' Only the open quantity (C_QTY - E_QTY) is priced
-                                              ' while C_QTY differs from D_QTY. When they match,
-                                              ' D_AMT is added as it stands and P0 is not applied
-                                              ' to it.
-                                              If CDbl(row.Cells("C_QTY").Value) <> CDbl(row.Cells("D_QTY").Value) Then
-                                                  P_DEC_BASE = P_DEC_BASE + (CDbl(row.Cells("C_QTY").Value) - CDbl(row.Cells("E_QTY").Value)) * CDbl(row.Cells("C_AMT").Value)
-                                              Else
-                                                  P_DEC_BASE = P_DEC_BASE + CDbl(row.Cells("D_AMT").Value)
-                                              End If
-                                          End Sub)
-                    FilteredList2.ForEach(Sub(row As DataGridViewRow)
-                                              If CDbl(row.Cells("C_QTY").Value) <> CDbl(row.Cells("D_QTY").Value) Then
-                                                  P_DEC_VALUE = P_DEC_VALUE + (CDbl(row.Cells("C_QTY").Value) - CDbl(row.Cells("E_QTY").Value)) * CDbl(row.Cells("C_AMT").Value)
-                                              Else
-                                                  P_DEC_VALUE = P_DEC_VALUE + CDbl(row.Cells("D_AMT").Value)
-                                              End If
-                                          End Sub)
-                Case "Apply to GL Account"
-                    FilteredList1.ForEach(Sub(row As DataGridViewRow)
-                                              P_DEC_BASE = P_DEC_BASE + CDbl(row.Cells("X_AMT").Value)
-                                          End Sub)
-                    FilteredList2.ForEach(Sub(row As DataGridViewRow)
-                                              P_DEC_VALUE = P_DEC_VALUE + CDbl(row.Cells("X_AMT").Value)
-                                          End Sub)
-            End Select
-        Else
-            Select Case C_TYPE.Text.Trim
-                Case "Purchase Inventory", "Additional Costing"
-                    FilteredList1.ForEach(Sub(row As DataGridViewRow)
-                                              If CDbl(row.Cells("C_QTY").Value) <> CDbl(row.Cells("D_QTY").Value) Then
-                                                  P_DEC_BASE = P_DEC_BASE + (CDbl(row.Cells("C_QTY").Value) - CDbl(row.Cells("E_QTY").Value)) * CDbl(row.Cells("C_AMT").Value) * (1 - (CDbl(row.Cells("P0").Value) / 100))
-                                              Else
-                                                  P_DEC_BASE = P_DEC_BASE + CDbl(row.Cells("D_AMT").Value)
-                                              End If
-                                          End Sub)
-                    FilteredList2.ForEach(Sub(row As DataGridViewRow)
-                                              If CDbl(row.Cells("C_QTY").Value) <> CDbl(row.Cells("D_QTY").Value) Then
-                                                  P_DEC_VALUE = P_DEC_VALUE + (CDbl(row.Cells("C_QTY").Value) - CDbl(row.Cells("E_QTY").Value)) * CDbl(row.Cells("C_AMT").Value) * (1 - (CDbl(row.Cells("P0").Value) / 100))
-                                              Else
-                                                  P_DEC_VALUE = P_DEC_VALUE + CDbl(row.Cells("D_AMT").Value)
-                                              End If
-                                          End Sub)
-                Case "Apply to GL Account"
-                    FilteredList1.ForEach(Sub(row As DataGridViewRow)
-                                              P_DEC_BASE = P_DEC_BASE + (CDbl(row.Cells("X_AMT").Value) * (1 - (CDbl(row.Cells("P0").Value) / 100)))
-                                          End Sub)
-                    FilteredList2.ForEach(Sub(row As DataGridViewRow)
-                                              P_DEC_VALUE = P_DEC_VALUE + (CDbl(row.Cells("X_AMT").Value) * (1 - (CDbl(row.Cells("P0").Value) / 100)))
-                                          End Sub)
-            End Select
-        End If
+        Dim P_DEC_BASE As Double, P_DEC_VAT As Double, P_DEC_WHT As Double, P_DEC_VALUE As Double
+        ' Lines ticked VAT feed the VAT base and lines ticked WHT the withholding base: their gross
+        ' amount when tax comes before discount, otherwise the amount less the line discount.
+        Dim G As Integer = If(C_TYPE.Text.Trim = "Apply to GL Account", 4, 8)
+        Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(row) Not row.IsNewRow).ToList
+        Dim Base As Func(Of DataGridViewRow, Double) = Function(row) ToDouble(row.Cells(G).Value, P_DEC_AMT_FOR) - If(Tax_Bf_Disc, 0, ToDouble(row.Cells(G + 2).Value, P_DEC_AMT_FOR))
+        P_DEC_BASE = Lines.Where(Function(row) ToBoolean(row.Cells("VAT").Value)).Sum(Base)
+        P_DEC_VALUE = Lines.Where(Function(row) ToBoolean(row.Cells("WHT").Value)).Sum(Base)
         ' Each rate is a percentage in a hidden text box, and the tax is taken to P_DEC_AMT_FOR
         ' decimals. For example, a base of 1000 at 7 gives 70.
         P_DEC_VAT = ToDouble(P_DEC_BASE * (ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS) / 100), CInt(P_DEC_AMT_FOR))

@@ -53,9 +53,9 @@ Partial Public Class AP_PO
     ''' </summary>
     Dim Changed As Boolean
     ''' <summary>
-    ''' Tax_Bf_Disc starts as False until code sets it.
+    ''' Tax_Bf_Disc is the setting TAX_BF_DISC: tax on the amount before the discount.
     ''' </summary>
-    Dim Tax_Bf_Disc As Boolean
+    Dim Tax_Bf_Disc As Boolean = ToBoolean(GetTable("dorvolio_sys_config", "MAX(var_name)", Nothing, {"var_id", "=", "TAX_BF_DISC"}, Nothing, Nothing).Rows(0)(0))
 
 #Region "Process"
     ''' <summary>

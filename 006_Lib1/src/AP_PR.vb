@@ -41,7 +41,7 @@ Partial Public Class AP_PR
 
     Private CTRL As CTRL_KEYPRESS
     Private Changed As Boolean
-    Private Tax_Bf_Disc As Boolean ' ---------- Flag Tax_Bf_Disc --???-- (General Concept : If True >>> the VAT must be calculated before the Deduct Discount. If False >>> after)
+    Private Tax_Bf_Disc As Boolean = ToBoolean(GetTable("dorvolio_sys_config", "MAX(var_name)", Nothing, {"var_id", "=", "TAX_BF_DISC"}, Nothing, Nothing).Rows(0)(0)) ' ---------- Flag Tax_Bf_Disc --???-- (General Concept : If True >>> the VAT must be calculated before the Deduct Discount. If False >>> after)
 #Region "------ Form and Buttons------"
 #End Region
 #Region "------ Data and Parameters------"

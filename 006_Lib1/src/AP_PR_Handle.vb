@@ -349,15 +349,17 @@ Partial Public Class AP_PR
                 State.RemainingVatFun = ToDouble(State.RemainingVatFun - VatFun, CInt(State.Owner.P_DEC_AMT_FUN))
                 State.RemainingWhtFun = ToDouble(State.RemainingWhtFun - WhtFun, CInt(State.Owner.P_DEC_AMT_FUN))
 
-                ' This writes to the same table as inventory lines, but with a different value
-                ' order and count. Quantity is fixed at 1, the amount doubles as unit cost,
-                ' and AmountFun is likewise repeated.
+                ' This writes to the same table as inventory lines, in the same order: no location,
+                ' unit, FOC or received quantities. Quantity is fixed at 1, the amount doubles as
+                ' unit cost, and AmountFun is likewise repeated.
                 State.Owner.Ds.Tables(0).Rows.Add(State.VoucherNo, _
                     "Apply to GL Account", _
                     r.Index + 1, _
                     r.Cells(0).Value, _
                     r.Cells(2).Value, _
+                    "", _
                     r.Cells(3).Value, _
+                    "", _
                     1, _
                     Amount, _
                     Amount, _
@@ -368,15 +370,18 @@ Partial Public Class AP_PR
                     WhtPercent, _
                     WhtAmount, _
                     ToDouble(r.Cells(7).Value, CInt(State.Owner.P_DEC_AMT_FOR)), _
+                    0, _
                     ToBoolean(r.Cells(8).Value), _
                     ToBoolean(r.Cells(9).Value), _
+                    0, _
+                    0, _
+                    ToDouble(r.Cells("Line").Value, 2), _
                     AmountFun, _
                     AmountFun, _
                     DiscountFun, _
                     VatFun, _
                     WhtFun, _
                     ToDouble(AmountFun - DiscountFun, CInt(State.Owner.P_DEC_AMT_FUN)), _
-                    ToDouble(r.Cells("Line").Value, 2), _
                     NullOK(r.Cells(11).Value))
             End Sub
         End Class

@@ -35,9 +35,11 @@ Partial Public Class AP_PY
 
                 If InvalidLineNumber(DGV, 0) = True Then Return True
 
+                ' The lines that pay something: cash (9), discount (8) or credits applied (11).
+                Dim Paying As Func(Of DataGridViewRow, Boolean) = Function(R) Not R.IsNewRow AndAlso ToDouble(R.Cells(8).Value) + ToDouble(R.Cells(9).Value) + ToDouble(R.Cells(11).Value) <> 0
                 Dim ListINV = (From R As DataGridViewRow In DGV.Rows
-                               Where R.Cells(9).Value IsNot Nothing
-                               Select R.Cells(9).Value).ToArray
+                               Where Paying(R)
+                               Select NullOK(R.Cells(0).Value)).ToArray
 
                 Dim Dt_INV = GetTable("dorvolio_ap_in T1", "T1.var_id, T1.var_venid", Nothing, {"T1.var_id", "IN", ListINV}, Nothing, Nothing)
 
@@ -46,8 +48,8 @@ Partial Public Class AP_PY
                 Dt_INV.PrimaryKey = {Dt_INV.Columns(0), Dt_INV.Columns(1)}
 
                 Dim ER = (From R As DataGridViewRow In DGV.Rows
-                          Where Not (Dt_INV.Rows.Contains({Nz(R.Cells(9).Value), T_VEN.Text.Trim}))
-                          Select R.Cells(9)).FirstOrDefault
+                          Where Paying(R) AndAlso Not (Dt_INV.Rows.Contains({NullOK(R.Cells(0).Value), T_VEN.Text.Trim}))
+                          Select R.Cells(0)).FirstOrDefault
 
                 If IsNothing(ER) = False Then
                     MsgBox("The vendor you chosen is not exist invoice: '" & ER.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
@@ -56,13 +58,13 @@ Partial Public Class AP_PY
                 End If
 
                 Dt_INV = GetProcedure("DORVOLIO_PRO_LOAD_PY_PRESS", "P1", T_VEN.Text.Trim, "P2", T_ID.Text.Trim, "P3", "AP-PY", "P4", P_DEC_AMT_FOR).Tables(0)
-                ' Dt_INV is reused for the procedure result. Any grid row whose column 1 value
-                ' appears in its first column blocks the save.
+                ' Dt_INV is reused for the procedure result, the invoices still open for this
+                ' payment. A paying line whose invoice is not among them blocks the save.
                 Dt_INV.PrimaryKey = {Dt_INV.Columns(0)}
 
                 Dim ER2 = (From R As DataGridViewRow In DGV.Rows
-                          Where Dt_INV.Rows.Contains(CInt(Nz(R.Cells(1).Value))) = True
-                          Select R.Cells(1)).FirstOrDefault
+                          Where Paying(R) AndAlso Not Dt_INV.Rows.Contains(NullOK(R.Cells(0).Value))
+                          Select R.Cells(0)).FirstOrDefault
 
                 If IsNothing(ER2) = False Then
                     Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text13)
@@ -70,11 +72,10 @@ Partial Public Class AP_PY
                     Return True
                 End If
 
-                ' CInt rounds both sides to whole numbers before comparing. For example, 10.4
-                ' against 10 passes.
+                ' A line may not pay more than its amount due (5).
                 Dim ER3 = (From R As DataGridViewRow In DGV.Rows
-                           Where CInt(Nz(R.Cells(14).Value)) > CInt(Nz(R.Cells(20).Value))
-                           Select R.Cells(14)).FirstOrDefault
+                           Where Paying(R) AndAlso ToDouble(ToDouble(R.Cells(8).Value) + ToDouble(R.Cells(9).Value) + ToDouble(R.Cells(11).Value), P_DEC_AMT_FOR) > ToDouble(R.Cells(5).Value, P_DEC_AMT_FOR)
+                           Select R.Cells(9)).FirstOrDefault
 
                 If IsNothing(ER3) = False Then
                     Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text15, "payment", "purchase")
@@ -84,16 +85,9 @@ Partial Public Class AP_PY
 
                 'Check Amount Cash
                 '---------------------------
-                Dim RowL = (From R As DataGridViewRow In DGV.Rows
-                           Where R.Cells(1).Value Is Nothing = False).ToList
-
-                ER = (From R As DataGridViewRow In RowL
-                      Where Nz(R.Cells(14).Value) = 0
-                      Select R.Cells(14)).FirstOrDefault
-
                 ER = (From R As DataGridViewRow In DGV.Rows
-                      Where CInt(Nz(R.Cells(14).Value)) > CInt(Nz(R.Cells(19).Value()))
-                      Select R.Cells(14)).FirstOrDefault
+                      Where Not R.IsNewRow AndAlso (ToDouble(R.Cells(9).Value) < 0 OrElse ToDouble(R.Cells(8).Value) < 0)
+                      Select R.Cells(9)).FirstOrDefault
 
                 If IsNothing(ER) = False Then
                     Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text14)
@@ -105,7 +99,7 @@ Partial Public Class AP_PY
                 'Check Amount Cash
                 '---------------------------
                 Dim Cash = (From R As DataGridViewRow In DGV.Rows
-                            Where (R.Cells(1).Value IsNot Nothing)).Sum(Function(R As DataGridViewRow) ToDoubleNoRound(R.Cells(14).Value()))
+                            Where Paying(R)).Sum(Function(R As DataGridViewRow) ToDoubleNoRound(R.Cells(8).Value()) + ToDoubleNoRound(R.Cells(9).Value()) + ToDoubleNoRound(R.Cells(11).Value()))
 
                 If Cash = 0 Then
                     Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text23) : Return True
@@ -119,8 +113,8 @@ Partial Public Class AP_PY
                 Dt_ACCOUNT.PrimaryKey = {Dt_ACCOUNT.Columns(0)}
 
                 Dim ER1 = (From R As DataGridViewRow In DGV.Rows
-                           Where Dt_ACCOUNT.Rows.Contains(Nz(R.Cells(2).Value)) = False
-                           Select R.Cells(2)).FirstOrDefault
+                           Where Not R.IsNewRow AndAlso Dt_ACCOUNT.Rows.Contains(Nz(R.Cells(0).Value, "")) = False
+                           Select R.Cells(0)).FirstOrDefault
 
                 If IsNothing(ER1) = False Then
                     Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text11, "Account")
@@ -134,8 +128,8 @@ Partial Public Class AP_PY
                 ' Only the first row not found among active classes is tested with SysClass. Rows
                 ' after it are not examined.
                 ER1 = (From R As DataGridViewRow In DGV.Rows
-                        Where Dt_ACCOUNT.Rows.Contains(Nz(R.Cells(4).Value)) = False
-                        Select R.Cells(4)).FirstOrDefault
+                        Where Not R.IsNewRow AndAlso Dt_ACCOUNT.Rows.Contains(Nz(R.Cells(2).Value, "")) = False
+                        Select R.Cells(2)).FirstOrDefault
 
                 If IsNothing(ER1) = False Then
                     If SysClass(NullOK(ER1.Value)) = True Then
@@ -148,16 +142,16 @@ Partial Public Class AP_PY
                 'Check Acount in Cur
                 '---------------------------
                 Dim ListACC = (From R As DataGridViewRow In DGV.Rows
-                               Where R.Cells(2).Value Is Nothing = False
-                               Select MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(R.Cells(2).Value))).ToList
+                               Where R.Cells(0).Value Is Nothing = False
+                               Select MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(R.Cells(0).Value))).ToList
 
                 If MyDisallowMultiCurrency(Enum_People.Vendor, T_CUR.Text.Trim, "'" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(T_ACC.Text.Trim) & "','" & String.Join("','", ListACC) & "'") = True Then Return True
 
                 'Check Amount Cash
                 '---------------------------
                 Dim ER = (From R As DataGridViewRow In DGV.Rows
-                          Where ToDouble(Nz(R.Cells(16).Value), P_DEC_AMT_FUN) <= 0
-                          Select R.Cells(16)).FirstOrDefault
+                          Where Not R.IsNewRow AndAlso ToDouble(Nz(R.Cells(4).Value), P_DEC_AMT_FUN) <= 0
+                          Select R.Cells(4)).FirstOrDefault
 
                 If IsNothing(ER) = False Then
                     Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text23)
@@ -205,29 +199,17 @@ Partial Public Class AP_PY
         ' earlier save.
         FUN_AR_NET = 0
 
+        ' The lines go in through br: the invoices paid (FUN_AR_NET adds the payables they clear
+        ' at their own rates) or the accounts of a prepayment (at the payment's rate).
+        Dim Lines As New br With {.ads = Num, .adt = RATE, .adu = Me}
         Select Case C_TYPE.Text.Trim
-            '//-- Apply to purchase inovice
-            '//-----------------------------
             Case "Apply to Purchase Invoice"
-
-                ' Rows are filtered on column 15 but summed on column 14. An empty cell compares
-                ' equal to 0 under late binding, so blank rows are left out.
-                Dim DgvEx = (From R As DataGridViewRow In DGV.Rows Where R.Cells(15).Value <> 0).ToList
-
-                Dim Dt_INV = GetTable("dorvolio_ap_in T1", "T1.var_id, T1.dou_rate", "T1.var_id", {"T1.var_id", "IN", (From R As DataGridViewRow In DgvEx Select R.Cells(9).Value).ToArray}, Nothing, Nothing)
+                Dim DgvEx = (From R As DataGridViewRow In DGV.Rows Where Not R.IsNewRow AndAlso ToDouble(R.Cells(8).Value) + ToDouble(R.Cells(9).Value) + ToDouble(R.Cells(11).Value) <> 0).ToList
+                Dim Dt_INV = GetTable("dorvolio_ap_in T1", "T1.var_id, T1.dou_rate", "T1.var_id", {"T1.var_id", "IN", (From R As DataGridViewRow In DgvEx Select NullOK(R.Cells(0).Value)).ToArray}, Nothing, Nothing)
                 Dt_INV.PrimaryKey = {Dt_INV.Columns(0)}
-
-                DgvEx.ForEach(Sub(R As DataGridViewRow)
-                                  FUN_AR_NET += ToDoubleNoRound(R.Cells(14).Value())
-                              End Sub)
-
+                DgvEx.ForEach(AddressOf New br.bs With {.aeh = Lines, .adw = Dt_INV}.aei)
             Case Else
-
-                Dim DgvEx = (From R As DataGridViewRow In DGV.Rows Where R.Cells(16).Value <> 0).ToList
-
-                DgvEx.ForEach(Sub(R As DataGridViewRow)
-                                  FUN_AR_NET += ToDoubleNoRound(R.Cells(16).Value())
-                              End Sub)
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow AndAlso ToDouble(R.Cells(4).Value) <> 0).ToList.ForEach(AddressOf New br.bt With {.ael = Lines}.aem)
                 ' Example: lines of 40 and 60 at rate 1.5 give 150, rounded to P_DEC_AMT_FUN
                 ' decimals.
                 FUN_AR_NET = ToDouble(FUN_AR_NET * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
@@ -253,13 +235,12 @@ Partial Public Class AP_PY
                 DT_TEMP.AcceptChanges()
 
                 DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R As DataRow)
-                                                                  R("var_pre") = C_PREFIX.Text
                                                                   ' Written as new rows: the stored ones were deleted above.
                                                                   R.AcceptChanges() : R.SetAdded()
                                                               End Sub)
 
                 ' Application rows in DT_TEMP are written only for these two types, each now
-                ' carrying payment number Num and the chosen prefix.
+                ' carrying payment number Num.
                 CMDB = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(1))
                 Da(1).Update(DT_TEMP)
         End Select

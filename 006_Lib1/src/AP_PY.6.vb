@@ -147,7 +147,7 @@ Partial Public Class AP_PY
                 DGV.Columns(2).DefaultCellStyle.Format = "dd-MMM-yyyy"
                 ' Auto-pay and GL credit apply only to payments not created from another document.
                 If L_PMT.Text.Trim = "" Then EnableCtrl(True, M_AUTO, M_CREDIT_GLACC)
-                If DGV.RowCount > 0 Then DGV.CurrentCell = DGV.Rows(0).Cells("")
+                If DGV.RowCount > 0 Then DGV.CurrentCell = DGV.Rows(0).Cells(9)
             End If
             ' Runs for every payment type, not only invoice payments.
             DirectCast(DGV, Control).Controls.Cast(Of Control).Where(Function(X) TypeOf X Is CheckBox).ToList.ForEach(AddressOf Load_Checkbox)
@@ -222,7 +222,7 @@ Partial Public Class AP_PY
                                                                                                        End Sub)
             Case Else
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.IsNewRow = False).ToList.ForEach(Sub(Rows As DataGridViewRow)
-                                                                                                           Cash = Cash + ToDouble(Rows.Cells(6).Value, P_DEC_AMT_FOR)
+                                                                                                           Cash = Cash + ToDouble(Rows.Cells(4).Value, P_DEC_AMT_FOR)
                                                                                                        End Sub)
         End Select
         ' Example: cash 750, discount 50, applied 200 gives a total of 1000. With 300 already
@@ -245,30 +245,17 @@ Partial Public Class AP_PY
 
         'Calculate Balance
         DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(R) R.Cells(9).Value = 0.0)
-        ' After zeroing, this finds the first line whose remaining amount is not zero. If one
-        ' exists, the whole amount goes to that line.
-        Dim Grid As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.IsNewRow = False AndAlso ToDouble(X.Cells(9).Value, P_DEC_AMT_FOR) <> ToDouble(X.Cells(6).Value, P_DEC_AMT_FOR)).Select(Function(X) X.Cells(9)).FirstOrDefault()
-
-        If IsNothing(Grid) Then
-            For Each Rows As DataGridViewRow In DGV.Rows
-                Changed = False
-                Dim Balance_Amount As Double = ToDouble(ToDouble(Rows.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(Rows.Cells(8).Value, P_DEC_AMT_FOR) - ToDouble(Rows.Cells(11).Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-                ' Otherwise the amount is spread in grid order. Each line takes its open balance
-                ' until the rest fits. Example: 1000 over lines open 600 and 700 gives 600, then
-                ' 400, leaving Balance(0) at 400.
-                If Balance_Amount >= ToDouble(Balance(0), P_DEC_AMT_FOR) Then
-                    Rows.Cells(9).Value = Balance(0)
-                    Exit For
-                Else
-                    Dim CashAmt As Double = Balance_Amount
-                    Rows.Cells(9).Value = CashAmt
-                    Balance(0) = ToDouble(Balance(0) - CashAmt, P_DEC_AMT_FOR)
-                End If
-            Next
-        Else
+        ' The amount is spread in grid order, the oldest purchase first. Each line takes its open
+        ' balance until the rest fits. Example: 1000 over lines open 600 and 700 gives 600, then
+        ' 400; what no line takes stays in Balance(0).
+        For Each Rows As DataGridViewRow In DGV.Rows
+            If Rows.IsNewRow OrElse ToDouble(Balance(0), P_DEC_AMT_FOR) <= 0 Then Exit For
             Changed = False
-            Grid.Value = Balance(0)
-        End If
+            Dim Balance_Amount As Double = ToDouble(ToDouble(Rows.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(Rows.Cells(8).Value, P_DEC_AMT_FOR) - ToDouble(Rows.Cells(11).Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+            Rows.Cells(9).Value = Math.Min(Balance_Amount, ToDouble(Balance(0), P_DEC_AMT_FOR))
+            Balance(0) = ToDouble(Balance(0) - Rows.Cells(9).Value, P_DEC_AMT_FOR)
+            Calculate_Detail(9, Rows.Index)
+        Next
     End Sub
 
     Sub Pagination_Click(sender As Object, e As EventArgs) Handles B_L.Click, B_F.Click, B_P.Click, B_N.Click

@@ -56,7 +56,7 @@ Partial Public Class AP_RET
                                            "COALESCE(T2.var_name, '') AS P_CUS_NAME, " &
                                            "COALESCE(T1.var_claid, '') AS P_CLA, " &
                                            "COALESCE(T4.var_name, '') AS P_CLA_NAME, " &
-                                           "COALESCE(T1.var_po, '') AS P_PO", Nothing, New Object() {"T1.var_id", "=", P1}, Nothing, Nothing)
+                                           "T1.var_id AS P_PO", Nothing, New Object() {"T1.var_id", "=", P1}, Nothing, Nothing)
             ' If no invoice matches P1, the header keeps its current values, but lines are still
             ' loaded.
             If DT.Rows.Count > 0 Then

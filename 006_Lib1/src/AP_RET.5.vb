@@ -29,12 +29,12 @@ Partial Public Class AP_RET
         Select Case Type
             Case ("Purchase Inventory")
                 Dim DT As DataTable, Drow As DataGridViewCell
-                Dim List_ID = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) Not IsNothing(F.Cells(0).Value)).Select(Function(S) S.Cells(1).Value).ToArray
+                Dim List_ID = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) NullOK(F.Cells("Num").Value) <> "").Select(Function(S) S.Cells("Num").Value).ToArray
                 DT = GetTable("dorvolio_ap_in T1", "T1.var_id, T1.var_venid", , {"T1.var_id", "IN", List_ID})
                 DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
                 ' Invoices are keyed on invoice id plus vendor, so a line whose invoice belongs to
                 ' a different vendor than the header is refused just like a missing invoice.
-                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(0).Value) AndAlso DT.Rows.Find({A.Cells(1).Value, T_VEN.Text.Trim}) Is Nothing).Select(Function(S) S.Cells(0)).FirstOrDefault
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) NullOK(A.Cells("Num").Value) <> "" AndAlso DT.Rows.Find({A.Cells("Num").Value, T_VEN.Text.Trim}) Is Nothing).Select(Function(S) S.Cells(0)).FirstOrDefault
                 If Not IsNothing(Drow) Then
                     MsgBox("The vendor you chosen is not exist invoice: '" & Drow.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
                     DGV.CurrentCell = DGV.Rows(Drow.RowIndex).Cells(0)
@@ -42,7 +42,7 @@ Partial Public Class AP_RET
                 End If
                 DT = GetTable("dorvolio_mt_ite", "var_id", , {"tin_inactive", "=", 0})
                 DT.PrimaryKey = {DT.Columns(0)}
-                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(3).Value) AndAlso DT.Rows.Find(A.Cells(3).Value) Is Nothing).Select(Function(S) S.Cells(3)).FirstOrDefault
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(0).Value) AndAlso DT.Rows.Find(A.Cells(0).Value) Is Nothing).Select(Function(S) S.Cells(0)).FirstOrDefault
                 If Not IsNothing(Drow) Then
                     Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Item")
                     DGV.CurrentCell = Drow
@@ -50,7 +50,7 @@ Partial Public Class AP_RET
                 End If
                 DT = GetTable("dorvolio_mt_loc", "var_id", , {"tin_inactive", "=", 0})
                 DT.PrimaryKey = {DT.Columns(0)}
-                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(4).Value) AndAlso DT.Rows.Find(A.Cells(4).Value) Is Nothing).Select(Function(S) S.Cells(4)).FirstOrDefault
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(3).Value) AndAlso DT.Rows.Find(A.Cells(3).Value) Is Nothing).Select(Function(S) S.Cells(3)).FirstOrDefault
                 If Not IsNothing(Drow) Then
                     Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Location")
                     DGV.CurrentCell = Drow
@@ -58,7 +58,7 @@ Partial Public Class AP_RET
                 End If
                 DT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
                 DT.PrimaryKey = {DT.Columns(0)}
-                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not IsNothing(A.Cells(17).Value) AndAlso DT.Rows.Find(A.Cells(17).Value) Is Nothing).Select(Function(S) S.Cells(17)).FirstOrDefault
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) NullOK(A.Cells(4).Value) <> "" AndAlso DT.Rows.Find(A.Cells(4).Value) Is Nothing).Select(Function(S) S.Cells(4)).FirstOrDefault
                 If Not IsNothing(Drow) Then
                     ' An unknown or inactive line class is refused only when SysClass accepts that
                     ' value.
@@ -72,30 +72,30 @@ Partial Public Class AP_RET
                 DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
                 ' A row is flagged only when its item and unit pair is found and differs from cell
                 ' 21, so pairs missing from the table pass this check.
-                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not DT.Rows.Find({A.Cells(3).Value, A.Cells(5).Value}) Is Nothing AndAlso DT.Rows.Find({A.Cells(3).Value, A.Cells(5).Value}).Item(2) <> A.Cells(21).Value).Select(Function(S) S.Cells(5)).FirstOrDefault
+                Drow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow AndAlso DT.Rows.Find({NullOK(A.Cells(0).Value), NullOK(A.Cells(5).Value)}) Is Nothing).Select(Function(S) S.Cells(5)).FirstOrDefault
                 If Not IsNothing(Drow) Then
                     Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Unit of Measure")
                     DGV.CurrentCell = Drow
                     Return True
                 End If
 
-                ' Only rows where SysClass rejects the cell 3 value are matched against the
+                ' Only rows taken from a purchase (a source in Num) are matched against the
                 ' purchase invoices. If there are none, the save is refused.
                 Dim lstDgv = Me.DGV.Rows.Cast(Of DataGridViewRow) _
-                .Where(Function(F) Not SysClass(NullOK(F.Cells(3).Value))).ToList
+                .Where(Function(F) NullOK(F.Cells("Num").Value) <> "").ToList
 
                 If lstDgv.Count > 0 Then
                     ' P2 is one quoted, comma-joined list of distinct invoice ids, for example
                     ' 'INV1','INV2', and only the second result table is used.
                     DT = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AP-IN", "P2", _
-                      "'" & String.Join("','", lstDgv.Select(Function(Fv) Fv.Cells(1).Value).Distinct.ToList) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim).Tables(1)
+                      "'" & String.Join("','", lstDgv.Select(Function(Fv) Fv.Cells("Num").Value).Distinct.ToList) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim).Tables(1)
 
                     DT.PrimaryKey = {DT.Columns("var_id"), DT.Columns("int_poline"), DT.Columns("var_itemid"), DT.Columns("var_locid"), DT.Columns("var_uomid")}
 
-                    Dim lstExist = lstDgv.Where(Function(Fv) Not DT.Rows.Find({Fv.Cells(1).Value, Fv.Cells(2).Value, Fv.Cells(3).Value, Fv.Cells(4).Value, Fv.Cells(5).Value}) Is Nothing).ToList
+                    Dim lstExist = lstDgv.Where(Function(Fv) Not DT.Rows.Find({Fv.Cells("Num").Value, ToInt(Fv.Cells("Line").Value), Fv.Cells(0).Value, NullOK(Fv.Cells(3).Value), NullOK(Fv.Cells(5).Value)}) Is Nothing).ToList
 
                     If lstExist.Count > 0 Then
-                        Drow = lstDgv.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells(1).Value, 1, Fv1.Cells(3).Value, Fv1.Cells(4).Value, Fv1.Cells(5).Value}) Is Nothing).Select(Function(Sv) Sv.Cells(3)).FirstOrDefault
+                        Drow = lstDgv.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells("Num").Value, ToInt(Fv1.Cells("Line").Value), Fv1.Cells(0).Value, NullOK(Fv1.Cells(3).Value), NullOK(Fv1.Cells(5).Value)}) Is Nothing).Select(Function(Sv) Sv.Cells(0)).FirstOrDefault
 
                         If Not IsNothing(Drow) Then
                             MsgBox("The item with record id: '" & Drow.Value & "' is not exist in purchase." & vbNewLine & "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
@@ -103,14 +103,14 @@ Partial Public Class AP_RET
                             Return True
                         End If
 
-                        Drow = lstExist.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells(1).Value, 1, Fv1.Cells(3).Value, Fv1.Cells(4).Value, Fv1.Cells(5).Value}).Item(12) = 1).Select(Function(Sv) Sv.Cells(1)).FirstOrDefault
+                        Drow = lstExist.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells("Num").Value, ToInt(Fv1.Cells("Line").Value), Fv1.Cells(0).Value, NullOK(Fv1.Cells(3).Value), NullOK(Fv1.Cells(5).Value)}).Item(6) < ToDouble(Fv1.Cells(6).Value)).Select(Function(Sv) Sv.Cells(6)).FirstOrDefault
 
                         If Not IsNothing(Drow) Then
                             DGV.CurrentCell = Drow
                             Return True
                         End If
 
-                        Drow = lstExist.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells(1).Value, 1, Fv1.Cells(3).Value, Fv1.Cells(4).Value, Fv1.Cells(5).Value}).Item(13) = 1).Select(Function(Sv) Sv.Cells(1)).FirstOrDefault()
+                        Drow = lstExist.Where(Function(Fv1) DT.Rows.Find({Fv1.Cells("Num").Value, ToInt(Fv1.Cells("Line").Value), Fv1.Cells(0).Value, NullOK(Fv1.Cells(3).Value), NullOK(Fv1.Cells(5).Value)}).Item(12) < ToDouble(Fv1.Cells(12).Value)).Select(Function(Sv) Sv.Cells(12)).FirstOrDefault()
 
                         If Not IsNothing(Drow) Then
                             DGV.CurrentCell = Drow
@@ -129,11 +129,11 @@ Partial Public Class AP_RET
                 ' True result there blocks the save after that write has already been made.
                 If (SysNegative() Or Action = "REPOST") Then
                     Ds.Tables(1).Rows.Clear()
-                    DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) Not SysClass(NullOK(F.Cells(3).Value))).ToList.ForEach(Sub(F)
+                    DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F) NullOK(F.Cells("Num").Value) <> "").ToList.ForEach(Sub(F)
                                                                                                                                    Dim Nrow = Ds.Tables(1).NewRow
                                                                                                                                    Nrow("var_id") = T_ID.Text.Trim
-                                                                                                                                   Nrow("int_poline") = F.Cells(1).Value
-                                                                                                                                   Nrow("var_taxid") = F.Cells(19).Value
+                                                                                                                                   Nrow("int_poline") = ToInt(F.Cells("Line").Value)
+                                                                                                                                   Nrow("var_taxid") = F.Cells("Num").Value
                                                                                                                                    Ds.Tables(1).Rows.Add(Nrow)
                                                                                                                                End Sub)
                     ' The command builder derives the insert, update and delete commands from the
@@ -174,16 +174,27 @@ Partial Public Class AP_RET
         Dim TGH = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN)
         Select Case C_TYPE.Text.Trim
             Case ("Purchase Inventory")
-                Dim MaxItem As Integer = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(F) F.Cells(0).Value)
-                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F2) Not SysClass(NullOK(F2.Cells(3).Value))).ToList.ForEach(Sub(F)
-                                                                                                                             End Sub)
+                ' Each line in the column order of the purchase lines, VAT and WHT at the header
+                ' rates; the header discount, VAT and WHT in home currency go to the last line below.
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F2) Not F2.IsNewRow AndAlso NullOK(F2.Cells(0).Value) <> "").ToList.ForEach(Sub(F)
+                                                                                                                             Dim Base As Double = ToDouble(F.Cells(8).Value, P_DEC_AMT_FOR) - If(Tax_Bf_Disc, 0, ToDouble(F.Cells(10).Value, P_DEC_AMT_FOR))
+                                                                                                                             Dim Vat As Double = If(ToBoolean(F.Cells(13).Value), ToDouble(Base * ToDouble(TXT_HIDE(1).Text, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), 0)
+                                                                                                                             Dim Wht As Double = If(ToBoolean(F.Cells(14).Value), ToDouble(Base * ToDouble(TXT_HIDE(2).Text, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), 0)
+                                                                                                                             Dim AmtFun As Double = ToDouble(ToDouble(F.Cells(8).Value, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN)
+                                                                                                                             Ds.Tables(0).Rows.Add(Num, "Purchase Inventory", F.Index + 1, F.Cells(0).Value, F.Cells(2).Value, F.Cells(3).Value, F.Cells(4).Value, F.Cells(5).Value,
+                                                                                                                                 ToDouble(F.Cells(6).Value, P_DEC_QTY_FUN), ToDouble(F.Cells(7).Value, P_DEC_COST_FOR), ToDouble(F.Cells(8).Value, P_DEC_AMT_FOR), ToDouble(F.Cells(9).Value, P_DEC_PER_SYS), ToDouble(F.Cells(10).Value, P_DEC_AMT_FOR),
+                                                                                                                                 If(Vat = 0, 0, ToDouble(TXT_HIDE(1).Text, P_DEC_PER_SYS)), Vat, If(Wht = 0, 0, ToDouble(TXT_HIDE(2).Text, P_DEC_PER_SYS)), Wht, ToDouble(F.Cells(11).Value, P_DEC_AMT_FOR),
+                                                                                                                                 ToDouble(F.Cells(12).Value, P_DEC_QTY_FUN), ToBoolean(F.Cells(13).Value), ToBoolean(F.Cells(14).Value), ToInt(F.Cells("Line").Value), NullOK(F.Cells("Num").Value),
+                                                                                                                                 ToDouble(F.Cells(17).Value, P_DEC_QTY_FUN), ToDouble(F.Cells(18).Value, P_DEC_QTY_FUN), ToDouble(ToDouble(F.Cells(7).Value, P_DEC_COST_FOR) * R1, P_DEC_COST_FUN), AmtFun, 0, 0, 0, AmtFun,
+                                                                                                                                 ToDouble(F.Cells("Lot").Value, 0), "AP-IN", NullOK(F.Cells(22).Value), ToDouble(F.Cells(23).Value, 0), ToDouble(F.Cells(24).Value, 0), 0)
+                                                                                                                         End Sub)
         End Select
         '-(ITEM AMOUNT)______________________________________________________________________
         If TGD <> 0 Then 'Add Discount to last row
-            ' The whole header discount goes to the last row whose var_lotvar SysClass rejects,
-            ' and that row's net is recalculated. For example, sub 500 with discount 20 plus 10
+            ' The whole header discount goes to the last row, and that row's net is recalculated.
+            ' For example, sub 500 with discount 20 plus 10
             ' gives discount 30 and net 470. If no row matches, the discount is not applied.
-            Dim Drow = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(F) Not SysClass(NullOK(F.Item("var_lotvar")))).LastOrDefault, DataRow)
+            Dim Drow = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault, DataRow)
             If Not IsNothing(Drow) Then
                 Drow.Item("dou_fundisdol") = ToDouble(Drow.Item("dou_fundisdol") + TGD, P_DEC_AMT_FUN)
                 Drow.Item("dou_funnet") = ToDouble(Drow.Item("dou_funsub") - Drow.Item("dou_fundisdol"), P_DEC_AMT_FUN)
@@ -192,15 +203,13 @@ Partial Public Class AP_RET
 
         '-(TAX)______________________________________________________________________________
         If TGV <> 0 Then 'Add VAT
-            ' Header VAT is added to the last row whose tax code SysClass rejects. Net amounts are
-            ' not changed here.
-            Dim Drow1 = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(F) Not SysClass(NullOK(F.Item("var_tax")))).LastOrDefault, DataRow)
+            ' Header VAT is added to the last row. Net amounts are not changed here.
+            Dim Drow1 = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault, DataRow)
             If Not IsNothing(Drow1) Then Drow1.Item("dou_funtaxdol") = ToDouble(Drow1.Item("dou_funtaxdol") + TGV, P_DEC_AMT_FUN)
         End If
         If TGH <> 0 Then 'Add WHT
-            ' Withholding tax is placed the same way, on the last row whose var_tax1 SysClass
-            ' rejects.
-            Dim Drow2 = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(F) Not SysClass(NullOK(F.Item("var_tax1")))).LastOrDefault, DataRow)
+            ' Withholding tax is placed the same way, on the last row.
+            Dim Drow2 = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault, DataRow)
             If Not IsNothing(Drow2) Then Drow2.Item("dou_funtaxdol1") = ToDouble(Drow2.Item("dou_funtaxdol1") + TGH, P_DEC_AMT_FUN)
         End If
 

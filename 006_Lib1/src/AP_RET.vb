@@ -40,7 +40,7 @@ Partial Public Class AP_RET
     Private Property ModuleID As String
     Private CTRL As CTRL_KEYPRESS
     Private Changed As Boolean
-    Private Tax_Bf_Disc As Boolean
+    Private Tax_Bf_Disc As Boolean = ToBoolean(GetTable("dorvolio_sys_config", "MAX(var_name)", Nothing, {"var_id", "=", "TAX_BF_DISC"}, Nothing, Nothing).Rows(0)(0))
 
     Private Da() As MySqlDataAdapter
     Private Ds As DataSet

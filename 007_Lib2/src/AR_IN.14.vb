@@ -129,6 +129,29 @@ Partial Public Class AR_IN
                 End With
             End Sub
 
+            ''' <summary>
+            ''' An "Apply to GL Account" line (account 0, description 2, class 3, amount 4, discount
+            ''' 5-6, net 7, VAT 8, ST 9, Line, source, job line 13-15) in the same columns, as one
+            ''' unit of its amount; the rounding left of the header VAT and ST goes to the last row.
+            ''' </summary>
+            Public Sub tu(ByVal r As DataGridViewRow)
+                With ts.tp
+                    Dim Base As Double = ToDouble(ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR) - ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR), .P_DEC_AMT_FOR)
+                    Dim WhtPer As Double = If(ToBoolean(r.Cells(9).Value), ToDouble(.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS), 0)
+                    Dim WhtAmt As Double = ToDouble(WhtPer / 100 * Base, .P_DEC_AMT_FOR)
+                    Dim VatPer As Double = If(ToBoolean(r.Cells(8).Value), ToDouble(.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS), 0)
+                    Dim VatAmt As Double = ToDouble(VatPer / 100 * (Base + WhtAmt), .P_DEC_AMT_FOR)
+                    If ToDouble(r.Cells("Line").Value, 0) = 0 Then tr += 1 : r.Cells("Line").Value = tr
+                    Dim AmtFun As Double = ToDouble(ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR) * ts.tl, .P_DEC_AMT_FUN)
+                    Dim DiscFun As Double = ToDouble(ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR) * ts.tl, .P_DEC_AMT_FUN)
+                    Dim VatFun As Double = ToDouble(VatAmt * ts.tl, .P_DEC_AMT_FUN), WhtFun As Double = ToDouble(WhtAmt * ts.tl, .P_DEC_AMT_FUN)
+                    ts.tm = ToDouble(ts.tm - DiscFun, .P_DEC_AMT_FUN) : ts.tn = ToDouble(ts.tn - VatFun, .P_DEC_AMT_FUN) : ts.[to] = ToDouble(ts.[to] - WhtFun, .P_DEC_AMT_FUN)
+                    .Ds.Tables(0).Rows.Add(ts.tg, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, "", r.Cells(3).Value, "", 1, ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR), ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR),
+                                           ToDouble(r.Cells(5).Value, P_DEC_PER_SYS), ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR), VatPer, VatAmt, WhtPer, WhtAmt, ToDouble(r.Cells(7).Value, .P_DEC_AMT_FOR), 0,
+                                           ToBoolean(r.Cells(8).Value), ToBoolean(r.Cells(9).Value), 0, 0, r.Cells("Line").Value, r.Cells("Num").Value, r.Cells("NumType").Value, 0,
+                                           AmtFun, 0, AmtFun, DiscFun, VatFun, WhtFun, ToDouble(AmtFun - DiscFun, .P_DEC_AMT_FUN), 0, NullOK(r.Cells(13).Value), ToDouble(r.Cells(14).Value, 0), ToDouble(r.Cells(15).Value, 0))
+                End With
+            End Sub
 
         End Class
 

@@ -9,15 +9,16 @@ Partial Public Class AR_IN
 
     ''' <summary>
     ''' A line of the quotation (DORVOLIO_PRO_LOAD_ORDER "AR-IN-QUO") into the grid. The procedure
-    ''' returns the lines in the grid's column order, so the row goes in by position.
+    ''' returns the lines in the grid's column order, so the row goes in by position (the keys
+    ''' after the grid's columns stay out).
     ''' </summary>
     Sub fm(ByVal R As DataRow)
-        DGV.Rows.Add(R.ItemArray)
+        DGV.Rows.Add(R.ItemArray.Take(DGV.ColumnCount).ToArray)
     End Sub
 
     ''' <summary>A line of the sales order ("AR-IN-SO") into the grid, by position as fm.</summary>
     Sub fn(ByVal R As DataRow)
-        DGV.Rows.Add(R.ItemArray)
+        DGV.Rows.Add(R.ItemArray.Take(DGV.ColumnCount).ToArray)
     End Sub
 
     ''' <summary>

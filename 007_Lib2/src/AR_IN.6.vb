@@ -85,12 +85,8 @@ Partial Public Class AR_IN
                                          DGV.Rows.Remove(oLine)
                                      End Sub)
 
-                        ' Loaded lines start with column 0 False, so none of them counts as picked
-                        ' on the next load.
-                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(oline As DataRow)
-                                                                              Dim NR As Integer = DGV.Rows.Add
-                                                                              DGV.Item(0, NR).Value = False
-                                                                          End Sub)
+                        ' The loaded lines come in the grid's column order.
+                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf fm)
 
                         Calculate_Master()
                     End If
@@ -140,10 +136,7 @@ Partial Public Class AR_IN
                                          DGV.Rows.Remove(oLine)
                                      End Sub)
 
-                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(oline As DataRow)
-                                                                              Dim NR As Integer = DGV.Rows.Add
-                                                                              DGV.Item(0, NR).Value = False
-                                                                          End Sub)
+                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf fn)
 
                         Calculate_Master()
                     End If

@@ -147,9 +147,9 @@ Partial Public Class AR_IN
                 Dim DtVsd2 As DataTable
                 'Looping Item Table
                 Dim DeactiveItemID As String() = (From DGVRow As DataGridViewRow In DGV.Rows
-                                                  Where Not DGVRow.Cells(0).IsDBNull _
-                                                      AndAlso Not DGVRow.Cells(0).Value.ToString.Trim = ""
-                                                  Select DGVRow.Cells(0).Value.ToString.Trim).ToArray
+                                                  Where Not DGVRow.Cells("Item Id").IsDBNull _
+                                                      AndAlso Not DGVRow.Cells("Item Id").Value.ToString.Trim = ""
+                                                  Select DGVRow.Cells("Item Id").Value.ToString.Trim).ToArray
                 ' Only active items that are not excluded from sale (tin_no_sal = 0) are loaded.
                 ' Any non-blank item missing from the result fails.
                 DtVsd = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`, COALESCE(tin_sch_item, 0) AS `tin_sch_item`",
@@ -161,29 +161,28 @@ Partial Public Class AR_IN
                 ' FirstOrDefault reports and focuses only the first failing line, so the user
                 ' corrects one line per save attempt.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                Where Not IsDBNull(DGVRow.Cells(0).Value) AndAlso
-                       (Not DGVRow.Cells(0).Value.ToString.Trim = "" AndAlso
-                      IsNothing(DtVsd.Rows.Find(DGVRow.Cells(0).Value.ToString.Trim)))
-                      Select DGVRow.Cells(0)).FirstOrDefault
+                Where Not DGVRow.Cells("Item Id").IsDBNull AndAlso
+                       (Not DGVRow.Cells("Item Id").Value.ToString.Trim = "" AndAlso
+                      IsNothing(DtVsd.Rows.Find(DGVRow.Cells("Item Id").Value.ToString.Trim)))
+                      Select DGVRow.Cells("Item Id")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Item")
                     DGV.CurrentCell = FindCell
                     Return True
                 ElseIf System_EnableLotNumber Then
                     ' Batch rows with lot 0 or no lot are excluded. Every line with an item must
-                    ' therefore match a non-zero lot for that item and location, in columns 0, 1
-                    ' and 2.
+                    ' therefore match a non-zero lot for that item and location.
                     Dim DtBatch As DataTable = GetTable("dorvolio_sl_ic_batch", "var_itemid, var_locid, COALESCE(int_lotid, 0) AS `int_lotid`", Nothing,
                                                         {"COALESCE(int_lotid, 0)", "<>", "0", "AND", "var_itemid",
                                                         "IN", DeactiveItemID}, Nothing, "var_itemid, var_locid, COALESCE(int_lotid, 0)")
                     DtBatch.PrimaryKey = {DtBatch.Columns(0), DtBatch.Columns(1), DtBatch.Columns(2)}
 
                     FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                    Where Not IsDBNull(DGVRow.Cells(0).Value) AndAlso
-                           (Not DGVRow.Cells(0).Value.ToString.Trim = "" AndAlso
-                           IsNothing(DtBatch.Rows.Find({DGVRow.Cells(0).Value.ToString.Trim,
-                                                        DGVRow.Cells(1).Value.ToString.Trim, DGVRow.Cells(2).Value.ToString.Trim})))
-                           Select DGVRow.Cells(0)).FirstOrDefault
+                    Where Not DGVRow.Cells("Item Id").IsDBNull AndAlso
+                           (Not DGVRow.Cells("Item Id").Value.ToString.Trim = "" AndAlso
+                           IsNothing(DtBatch.Rows.Find({DGVRow.Cells("Item Id").Value.ToString.Trim,
+                                                        DGVRow.Cells("Location Id").Value.ToString.Trim, NullOK(DGVRow.Cells("Lot").Value)})))
+                           Select DGVRow.Cells("Item Id")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Lot Number")
                         DGV.CurrentCell = FindCell
@@ -198,9 +197,9 @@ Partial Public Class AR_IN
                 DtVsd.PrimaryKey = {DtVsd.Columns(0)}
                 ' A blank location is allowed; a non-blank one must be active.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                    Where Not IsDBNull(DGVRow.Cells(1).Value) AndAlso (Not DGVRow.Cells(1).Value.ToString.Trim = "" AndAlso
-                          IsNothing(DtVsd.Rows.Find(DGVRow.Cells(1).Value.ToString.Trim)))
-                          Select DGVRow.Cells(1)).FirstOrDefault
+                    Where Not DGVRow.Cells("Location Id").IsDBNull AndAlso (Not DGVRow.Cells("Location Id").Value.ToString.Trim = "" AndAlso
+                          IsNothing(DtVsd.Rows.Find(DGVRow.Cells("Location Id").Value.ToString.Trim)))
+                          Select DGVRow.Cells("Location Id")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Location")
                     DGV.CurrentCell = FindCell
@@ -213,10 +212,10 @@ Partial Public Class AR_IN
                 ' An unknown class on a line blocks the save only when SysClass returns True for
                 ' that value.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                Where Not DGVRow.Cells(2).IsDBNull _
-                AndAlso (Not DGVRow.Cells(2).Value.ToString.Trim = "") AndAlso
-                      IsNothing(DtVsd.Rows.Find(DGVRow.Cells(2).Value.ToString.Trim))
-                      Select DGVRow.Cells(2)).FirstOrDefault
+                Where Not DGVRow.Cells("Class Id").IsDBNull _
+                AndAlso (Not DGVRow.Cells("Class Id").Value.ToString.Trim = "") AndAlso
+                      IsNothing(DtVsd.Rows.Find(DGVRow.Cells("Class Id").Value.ToString.Trim))
+                      Select DGVRow.Cells("Class Id")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     If SysClass(NullOK(FindCell.Value)) = True Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Class")
@@ -229,13 +228,13 @@ Partial Public Class AR_IN
                 'Validasi For UOM (Line4)
                 DtVsd = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid")
                 DtVsd.PrimaryKey = {DtVsd.Columns(0), DtVsd.Columns(1)}
-                ' Each non-blank UOM must be registered for the line's item; the pair (column 0,
-                ' column 3) is the key.
+                ' Each non-blank UOM must be registered for the line's item; the pair (item, UOM)
+                ' is the key.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                Where Not IsDBNull(DGVRow.Cells(3).Value) AndAlso (Not DGVRow.Cells(3).Value.ToString.Trim = "" _
-                      AndAlso IsNothing(DtVsd.Rows.Find({DGVRow.Cells(0).Value.ToString.Trim,
-                                                         DGVRow.Cells(3).Value.ToString.Trim})))
-                      Select DGVRow.Cells(3)).FirstOrDefault
+                Where Not DGVRow.Cells("Uom Id").IsDBNull AndAlso (Not DGVRow.Cells("Uom Id").Value.ToString.Trim = "" _
+                      AndAlso IsNothing(DtVsd.Rows.Find({DGVRow.Cells("Item Id").Value.ToString.Trim,
+                                                         DGVRow.Cells("Uom Id").Value.ToString.Trim})))
+                      Select DGVRow.Cells("Uom Id")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Unit of Measure")
                     DGV.CurrentCell = FindCell
@@ -248,18 +247,18 @@ Partial Public Class AR_IN
                 DtVsd2.PrimaryKey = {DtVsd2.Columns(0), DtVsd2.Columns(2)}
                 'Step2 FILTER DGV GRID DATA NO 7-14
                 Dim CheckGridSch As List(Of DataGridViewRow) = (From DGVRow As DataGridViewRow In DGV.Rows Where _
-                                                      Not DGVRow.Cells(7).IsDBNull AndAlso
-                                                      DGVRow.Cells(7).Value.ToString.Trim <> "").ToList
-                ' Schedule checks apply only to lines with a program type in column 7. Other lines
+                                                      Not DGVRow.Cells("Program Type").IsDBNull AndAlso
+                                                      DGVRow.Cells("Program Type").Value.ToString.Trim <> "").ToList
+                ' Schedule checks apply only to lines with a program type. Other lines
                 ' skip every check down to the end of this block.
                 If CheckGridSch.Count > 0 Then
                     'Step3 Program Type
                     DtVsd = GetTable("sch_prog_type", "var_id", Nothing, {"COALESCE(tin_inactive, 0)", "=", 0})
                     DtVsd.PrimaryKey = {DtVsd.Columns(0)}
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch
-                        Where (Not IsNothing(DGVRow.Cells(7).Value) AndAlso
-                               IsNothing(DtVsd.Rows.Find(DGVRow.Cells(7).Value.ToString.Trim)))
-                        Select DGVRow.Cells(7)).FirstOrDefault
+                        Where (Not IsNothing(DGVRow.Cells("Program Type").Value) AndAlso
+                               IsNothing(DtVsd.Rows.Find(DGVRow.Cells("Program Type").Value.ToString.Trim)))
+                        Select DGVRow.Cells("Program Type")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Program Type")
                         DGV.CurrentCell = FindCell
@@ -273,9 +272,9 @@ Partial Public Class AR_IN
                     ' another program type fails. Null columns are loaded as empty strings so the
                     ' key can be built.
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch
-                       Where (Not IsNothing(DGVRow.Cells(8).Value) AndAlso
-                              IsNothing(DtVsd.Rows.Find({DGVRow.Cells(7).Value.ToString.Trim, DGVRow.Cells(8).Value.ToString.Trim})))
-                       Select DGVRow.Cells(8)).FirstOrDefault
+                       Where (Not IsNothing(DGVRow.Cells("Grade").Value) AndAlso
+                              IsNothing(DtVsd.Rows.Find({DGVRow.Cells("Program Type").Value.ToString.Trim, DGVRow.Cells("Grade").Value.ToString.Trim})))
+                       Select DGVRow.Cells("Grade")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Grade")
                         DGV.CurrentCell = FindCell
@@ -288,8 +287,8 @@ Partial Public Class AR_IN
                     ' Unlike program type and grade, the session is not filtered for blanks. Every
                     ' schedule line needs a session found among active sessions.
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch
-                        Where IsNothing(DtVsd.Rows.Find(DGVRow.Cells(9).Value.ToString.Trim))
-                        Select DGVRow.Cells(9)).FirstOrDefault
+                        Where IsNothing(DtVsd.Rows.Find(DGVRow.Cells("Session").Value.ToString.Trim))
+                        Select DGVRow.Cells("Session")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Session")
                         DGV.CurrentCell = FindCell
@@ -298,9 +297,9 @@ Partial Public Class AR_IN
 
                     'No Mandatory Col Start Cols 10 -11
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        DGVRow.Cells(10).Value.ToString.Trim = "" OrElse DGVRow.Cells(11).Value.ToString.Trim = ""
-                        Select DGVRow.Cells(10)).FirstOrDefault
-                    ' Both term start (column 10) and term end (column 11) must be filled before
+                        DGVRow.Cells("Term Start").Value.ToString.Trim = "" OrElse DGVRow.Cells("Term End").Value.ToString.Trim = ""
+                        Select DGVRow.Cells("Term Start")).FirstOrDefault
+                    ' Both term start and term end must be filled before
                     ' the term lookups below.
                     If Not IsNothing(FindCell) Then
                         MsgBox("The number of term must be positive value.", vbExclamation, AppMsg)
@@ -315,8 +314,8 @@ Partial Public Class AR_IN
                     ' Terms are reached through their term type, so a term is valid only for
                     ' program types sharing that term type. The key is (program type, term).
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch
-                        Where IsNothing(DtVsd.Rows.Find({DGVRow.Cells(7).Value.ToString.Trim, DGVRow.Cells(10).Value.ToString.Trim}))
-                        Select DGVRow.Cells(10)).FirstOrDefault
+                        Where IsNothing(DtVsd.Rows.Find({DGVRow.Cells("Program Type").Value.ToString.Trim, DGVRow.Cells("Term Start").Value.ToString.Trim}))
+                        Select DGVRow.Cells("Term Start")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Term Start")
                         DGV.CurrentCell = FindCell
@@ -324,8 +323,8 @@ Partial Public Class AR_IN
                     End If
                     'Step7 Term End Primary Key Session
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch
-                        Where IsNothing(DtVsd.Rows.Find({DGVRow.Cells(7).Value.ToString.Trim, DGVRow.Cells(11).Value.ToString.Trim}))
-                        Select DGVRow.Cells(11)).FirstOrDefault
+                        Where IsNothing(DtVsd.Rows.Find({DGVRow.Cells("Program Type").Value.ToString.Trim, DGVRow.Cells("Term End").Value.ToString.Trim}))
+                        Select DGVRow.Cells("Term End")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Term End")
                         DGV.CurrentCell = FindCell
@@ -333,8 +332,8 @@ Partial Public Class AR_IN
                     End If
 
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        CDate(DGVRow.Cells(12).Value).Date > CDate(DGVRow.Cells(13).Value).Date
-                        Select DGVRow.Cells(12)).FirstOrDefault
+                        CDate(DGVRow.Cells("Start Date").Value).Date > CDate(DGVRow.Cells("Acc. Start Date").Value).Date
+                        Select DGVRow.Cells("Start Date")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Start Date")
                         DGV.CurrentCell = FindCell
@@ -342,8 +341,8 @@ Partial Public Class AR_IN
                     End If
 
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        CDate(DGVRow.Cells(14).Value).Date > CDate(DGVRow.Cells(15).Value).Date
-                        Select DGVRow.Cells(13)).FirstOrDefault
+                        CDate(DGVRow.Cells("End Date").Value).Date > CDate(DGVRow.Cells("Acc. End Date").Value).Date
+                        Select DGVRow.Cells("Acc. Start Date")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Accounting Start Date")
                         DGV.CurrentCell = FindCell
@@ -351,8 +350,8 @@ Partial Public Class AR_IN
                     End If
 
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        CDate(DGVRow.Cells(12).Value).Date > CDate(DGVRow.Cells(13).Value).Date
-                        Select DGVRow.Cells(14)).FirstOrDefault
+                        CDate(DGVRow.Cells("Start Date").Value).Date > CDate(DGVRow.Cells("Acc. Start Date").Value).Date
+                        Select DGVRow.Cells("End Date")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "End Date")
                         DGV.CurrentCell = FindCell
@@ -360,8 +359,8 @@ Partial Public Class AR_IN
                     End If
 
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        CDate(DGVRow.Cells(14).Value).Date > CDate(DGVRow.Cells(15).Value).Date
-                        Select DGVRow.Cells(15)).FirstOrDefault
+                        CDate(DGVRow.Cells("End Date").Value).Date > CDate(DGVRow.Cells("Acc. End Date").Value).Date
+                        Select DGVRow.Cells("Acc. End Date")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Accounting End Date")
                         DGV.CurrentCell = FindCell
@@ -369,30 +368,30 @@ Partial Public Class AR_IN
                     End If
 
                     ' Only the date part is compared, so the same day with different times passes.
-                    ' Column 12 must not fall after column 14.
+                    ' The start date must not fall after the end date.
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        CDate(DGVRow.Cells(12).Value).Date > CDate(DGVRow.Cells(14).Value).Date
-                        Select DGVRow.Cells(12)).FirstOrDefault
+                        CDate(DGVRow.Cells("Start Date").Value).Date > CDate(DGVRow.Cells("End Date").Value).Date
+                        Select DGVRow.Cells("Start Date")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         MsgBox("Start Date must be equal to or earlier than End Date.", vbExclamation, AppMsg)
                         DGV.CurrentCell = FindCell
                         Return True
                     End If
 
-                    ' Same rule for the accounting dates: column 13 must not fall after column 15.
+                    ' Same rule for the accounting dates: the start must not fall after the end.
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        CDate(DGVRow.Cells(13).Value).Date > CDate(DGVRow.Cells(15).Value).Date
-                        Select DGVRow.Cells(13)).FirstOrDefault
+                        CDate(DGVRow.Cells("Acc. Start Date").Value).Date > CDate(DGVRow.Cells("Acc. End Date").Value).Date
+                        Select DGVRow.Cells("Acc. Start Date")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         MsgBox("Accounting Start Date must be equal to or earlier than Accounting End Date.", vbExclamation, AppMsg)
                         DGV.CurrentCell = FindCell
                         Return True
                     End If
 
-                    ' A blank column 16 is refused with the term-count message.
+                    ' A blank number of terms is refused with the term-count message.
                     FindCell = (From DGVRow As DataGridViewRow In CheckGridSch Where
-                        DGVRow.Cells(16).Value.ToString.Trim = ""
-                        Select DGVRow.Cells(16)).FirstOrDefault
+                        DGVRow.Cells("Num. of Term").Value.ToString.Trim = ""
+                        Select DGVRow.Cells("Num. of Term")).FirstOrDefault
                     If Not IsNothing(FindCell) Then
                         MsgBox("The number of term must be positive value.", vbExclamation, AppMsg)
                         DGV.CurrentCell = FindCell
@@ -402,38 +401,38 @@ Partial Public Class AR_IN
                 End If
                 'For DISALLOW TO CHECK PO NUMBER and Ship to address
                 CheckGridSch = (From DGVRow As DataGridViewRow In DGV.Rows Where _
-                                                    Not DGVRow.Cells(17).IsDBNull AndAlso
-                                                    DGVRow.Cells(17).Value.ToString.Trim <> "").ToList
+                                                    Not DGVRow.Cells("Num").IsDBNull AndAlso
+                                                    DGVRow.Cells("Num").Value.ToString.Trim <> "").ToList
                 ' Linked quotation and order lines are checked only when dorvolio_sys_config has a row
-                ' with var_id ISSUE and var_name FALSE. Otherwise column 17 goes unchecked.
+                ' with var_id ISSUE and var_name FALSE. Otherwise the source goes unchecked.
                 If CheckGridSch.Count > 0 Then
                     DtVsd = GetTable("dorvolio_sys_config T1", "T1.var_id", Nothing, {"T1.var_id", "=", "ISSUE",
                                                    "AND", "T1.var_name", "=", "FALSE"})
                     If DtVsd.Rows.Count > 0 Then
-                        ' Each distinct column 17 value is escaped and wrapped in single quotes,
+                        ' Each distinct source (Num) is escaped and wrapped in single quotes,
                         ' then joined. For example, Q1 and Q2 become 'Q1','Q2'. The whole list
                         ' goes into P2 as one string, and only the second result set is used.
                         DtVsd2 = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-IN-QUO", "P2", "'" & String.Join("','",
                                               (From GRow In CheckGridSch
-                                               Select MySqlHelper.EscapeString(GRow.Cells(17).Value.ToString)).Distinct.ToList) & "'", "P3", T_ID.Text.Trim,
+                                               Select MySqlHelper.EscapeString(GRow.Cells("Num").Value.ToString)).Distinct.ToList) & "'", "P3", T_ID.Text.Trim,
                                               "P4", T_CUR.Text.Trim).Tables(1)
                         ' The lookup key is (NumType, var_id, int_poline, var_itemid, var_locid,
-                        ' var_uomid), matched against grid columns 18, 17, 19, 20, 21 and 22 in
-                        ' that order. Only lines whose column 18 is AR-IN are checked against this
-                        ' result.
+                        ' var_uomid), matched against the grid's NumType, Num, Line, Item Id, Location
+                        ' Id and Uom Id in that order. Only lines whose NumType is AR-QUO are checked
+                        ' against this result.
                         DtVsd2.PrimaryKey = {DtVsd2.Columns("NumType"), DtVsd2.Columns("var_id"), DtVsd2.Columns("int_poline"),
                                           DtVsd2.Columns("var_itemid"), DtVsd2.Columns("var_locid"), DtVsd2.Columns("var_uomid")}
                         'GCL-PO
                         Dim NewCheckGridSch As List(Of DataGridViewRow) = (From DGVRow As DataGridViewRow In CheckGridSch
-                                                                           Where DGVRow.Cells(18).Value = "AR-IN").ToList
+                                                                           Where DGVRow.Cells("NumType").Value = "AR-QUO").ToList
                         'CHECK PO NUMBER INVALID
                         FindCell = (From DGVRow As DataGridViewRow In NewCheckGridSch Where
-                                 Not IsNothing(DtVsd2.Rows.Find({DGVRow.Cells(17).Value.ToString.Trim, DGVRow.Cells(18).Value.ToString.Trim,
-                                                                 DGVRow.Cells(19).Value.ToString.Trim,
-                                                                 DGVRow.Cells(20).Value.ToString.Trim,
-                                                                 DGVRow.Cells(21).Value.ToString.Trim,
-                                                                 DGVRow.Cells(22).Value.ToString.Trim})) = False
-                                 Select DGVRow.Cells(17)).FirstOrDefault
+                                 Not IsNothing(DtVsd2.Rows.Find({DGVRow.Cells("NumType").Value.ToString.Trim, DGVRow.Cells("Num").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Line").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Item Id").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Location Id").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Uom Id").Value.ToString.Trim})) = False
+                                 Select DGVRow.Cells("Num")).FirstOrDefault
                         ' Lines whose six-part key is missing from the result are stopped here
                         ' first. The quantity check below indexes Find's result directly and would
                         ' fail on a missing row, so this order must stay.
@@ -443,12 +442,12 @@ Partial Public Class AR_IN
                         End If
                         'CHECK PO NUMBER NOT LATEST
                         FindCell = (From DGVRow As DataGridViewRow In NewCheckGridSch Where
-                                 Not CDec(DtVsd2.Rows.Find({DGVRow.Cells(17).Value.ToString.Trim, DGVRow.Cells(18).Value.ToString.Trim,
-                                           DGVRow.Cells(19).Value.ToString.Trim, DGVRow.Cells(20).Value.ToString.Trim,
-                                           DGVRow.Cells(21).Value.ToString.Trim,
-                                           DGVRow.Cells(22).Value.ToString.Trim})("QtyMaxPO")) >= CDec(DGVRow.Cells(23).Value)
-                                 Select DGVRow.Cells(23)).FirstOrDefault
-                        ' A line is stopped when its column 23 quantity is greater than QtyMaxPO.
+                                 Not CDec(DtVsd2.Rows.Find({DGVRow.Cells("NumType").Value.ToString.Trim, DGVRow.Cells("Num").Value.ToString.Trim,
+                                           DGVRow.Cells("Line").Value.ToString.Trim, DGVRow.Cells("Item Id").Value.ToString.Trim,
+                                           DGVRow.Cells("Location Id").Value.ToString.Trim,
+                                           DGVRow.Cells("Uom Id").Value.ToString.Trim})("QtyMaxPO")) >= CDec(DGVRow.Cells("Qty").Value)
+                                 Select DGVRow.Cells("Qty")).FirstOrDefault
+                        ' A line is stopped when its quantity is greater than QtyMaxPO.
                         ' With QtyMaxPO 10, a quantity of 10 passes and 10.5 is stopped. No
                         ' message is shown; only the cell gets focus.
                         If Not IsNothing(FindCell) Then
@@ -458,34 +457,34 @@ Partial Public Class AR_IN
 
                         DtVsd2 = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-IN-SO", "P2", "'" & String.Join("','",
                                               (From GRow In CheckGridSch
-                                               Select MySqlHelper.EscapeString(GRow.Cells(17).Value.ToString)).Distinct.ToList) & "'", "P3", T_ID.Text.Trim,
+                                               Select MySqlHelper.EscapeString(GRow.Cells("Num").Value.ToString)).Distinct.ToList) & "'", "P3", T_ID.Text.Trim,
                                               "P4", T_CUR.Text.Trim).Tables(1)
                         DtVsd2.PrimaryKey = {DtVsd2.Columns("NumType"), DtVsd2.Columns("var_id"), DtVsd2.Columns("int_poline"),
                                           DtVsd2.Columns("var_itemid"), DtVsd2.Columns("var_locid"), DtVsd2.Columns("var_uomid")}
                         'GCL-SO
-                        NewCheckGridSch = (From DGVRow As DataGridViewRow In CheckGridSch Where DGVRow.Cells(18).Value = "AR-SO").ToList
+                        NewCheckGridSch = (From DGVRow As DataGridViewRow In CheckGridSch Where DGVRow.Cells("NumType").Value = "AR-SO").ToList
                         'CHECK SO NUMBER INVALID
                         FindCell = (From DGVRow As DataGridViewRow In NewCheckGridSch Where
-                                 Not IsNothing(DtVsd2.Rows.Find({DGVRow.Cells(17).Value.ToString.Trim, DGVRow.Cells(18).Value.ToString.Trim,
-                                                                 DGVRow.Cells(19).Value.ToString.Trim,
-                                                                 DGVRow.Cells(20).Value.ToString.Trim,
-                                                                 DGVRow.Cells(21).Value.ToString.Trim,
-                                                                 DGVRow.Cells(22).Value.ToString.Trim})) = False
-                                 Select DGVRow.Cells(17)).FirstOrDefault
+                                 Not IsNothing(DtVsd2.Rows.Find({DGVRow.Cells("NumType").Value.ToString.Trim, DGVRow.Cells("Num").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Line").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Item Id").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Location Id").Value.ToString.Trim,
+                                                                 DGVRow.Cells("Uom Id").Value.ToString.Trim})) = False
+                                 Select DGVRow.Cells("Num")).FirstOrDefault
                         ' Same missing-key-first order as the quotation checks, here for lines
-                        ' whose column 18 is AR-SO.
+                        ' whose NumType is AR-SO.
                         If Not IsNothing(FindCell) Then
                             DGV.CurrentCell = FindCell
                             Return True
                         End If
                         'CHECK SO NUMBER NOT LATEST
                         FindCell = (From DGVRow As DataGridViewRow In NewCheckGridSch Where
-                                 Not CDec(DtVsd2.Rows.Find({DGVRow.Cells(17).Value.ToString.Trim, DGVRow.Cells(18).Value.ToString.Trim,
-                                           DGVRow.Cells(19).Value.ToString.Trim, DGVRow.Cells(20).Value.ToString.Trim,
-                                           DGVRow.Cells(21).Value.ToString.Trim,
-                                           DGVRow.Cells(22).Value.ToString.Trim})("QtyMaxSO")) >= CDec(DGVRow.Cells(23).Value)
-                                 Select DGVRow.Cells(23)).FirstOrDefault
-                        ' A line is stopped when column 23 is greater than QtyMaxSO. Equal values
+                                 Not CDec(DtVsd2.Rows.Find({DGVRow.Cells("NumType").Value.ToString.Trim, DGVRow.Cells("Num").Value.ToString.Trim,
+                                           DGVRow.Cells("Line").Value.ToString.Trim, DGVRow.Cells("Item Id").Value.ToString.Trim,
+                                           DGVRow.Cells("Location Id").Value.ToString.Trim,
+                                           DGVRow.Cells("Uom Id").Value.ToString.Trim})("QtyMaxSO")) >= CDec(DGVRow.Cells("Qty").Value)
+                                 Select DGVRow.Cells("Qty")).FirstOrDefault
+                        ' A line is stopped when its quantity is greater than QtyMaxSO. Equal values
                         ' pass, and no message is shown.
                         If Not IsNothing(FindCell) Then
                             DGV.CurrentCell = FindCell
@@ -499,29 +498,29 @@ Partial Public Class AR_IN
                                  {"var_id", "=", T_ID.Text.Trim})
                 DtVsd.PrimaryKey = {DtVsd.Columns(0), DtVsd.Columns(1), DtVsd.Columns(2), DtVsd.Columns(3)}
 
-                ' Only lines whose (poline, item, location, UOM) key in columns 2 to 5 is not
+                ' Only lines from a quotation or order whose (line, item, location, UOM) key is not
                 ' already in dorvolio_ar_in_det under this invoice id are checked by the two quantity
                 ' rules below. Lines already saved with the same key are skipped.
                 Dim NewCheckGridSch2 As List(Of DataGridViewRow) = (From DGVRow As DataGridViewRow In DGV.Rows
-                                                                    Where DGVRow.Cells(2).Value.ToString <> "" AndAlso
-                                                             IsNothing(DtVsd.Rows.Find({DGVRow.Cells(2).Value.ToString.Trim,
-                                                                                             DGVRow.Cells(3).Value.ToString.Trim,
-                                                                                             DGVRow.Cells(4).Value.ToString.Trim,
-                                                                                             DGVRow.Cells(5).Value.ToString.Trim}))).ToList
+                                                                    Where NullOK(DGVRow.Cells("Num").Value) <> "" AndAlso
+                                                             IsNothing(DtVsd.Rows.Find({DGVRow.Cells("Line").Value.ToString.Trim,
+                                                                                             DGVRow.Cells("Item Id").Value.ToString.Trim,
+                                                                                             DGVRow.Cells("Location Id").Value.ToString.Trim,
+                                                                                             DGVRow.Cells("Uom Id").Value.ToString.Trim}))).ToList
                 'UNDELIVERED IN THE LAST GRID
                 FindCell = (From DGVRow As DataGridViewRow In NewCheckGridSch2 Where
-                                 (CDec(DGVRow.Cells(7).Value)) > CDec(DGVRow.Cells(24).Value)
-                                 Select DGVRow.Cells(7)).FirstOrDefault
-                ' A line is stopped when column 7 is greater than column 24, for example 12
-                ' against 10. Equal values pass, and no message is shown.
+                                 (CDec(DGVRow.Cells("Qty").Value)) > CDec(DGVRow.Cells("Order Qty").Value)
+                                 Select DGVRow.Cells("Qty")).FirstOrDefault
+                ' A line is stopped when its quantity is greater than what is left on its source, for
+                ' example 12 against 10. Equal values pass, and no message is shown.
                 If Not IsNothing(FindCell) Then
                     DGV.CurrentCell = FindCell
                     Return True
                 End If
                 'Quantity (Order FOC)
                 FindCell = (From DGVRow As DataGridViewRow In NewCheckGridSch2 Where
-                                 Math.Round(CDec(DGVRow.Cells(6).Value), P_DEC_QTY_FOR) < Math.Round(CDec(DGVRow.Cells(25).Value), P_DEC_QTY_FOR)
-                                 Select DGVRow.Cells(6)).FirstOrDefault
+                                 Math.Round(CDec(DGVRow.Cells("Order FOC").Value), P_DEC_QTY_FOR) < Math.Round(CDec(DGVRow.Cells("FOC").Value), P_DEC_QTY_FOR)
+                                 Select DGVRow.Cells("FOC")).FirstOrDefault
                 ' Both sides are rounded to P_DEC_QTY_FOR places first. With 2 places, 4.996 rounds to
                 ' 5.00 and passes against 5.00. Math.Round on Decimal rounds half to even, so
                 ' 2.345 becomes 2.34.
@@ -537,8 +536,8 @@ Partial Public Class AR_IN
                     'Afterempty the Dt1 for stok negative 
                     'if true then delete 
                     CheckGridSch = (From DGVRow As DataGridViewRow In DGV.Rows
-                                    Where (Not DGVRow.Cells(2).IsDBNull OrElse
-                                     (Not DGVRow.Cells(2).Value.ToString.Trim = ""))).ToList
+                                    Where (Not DGVRow.Cells("Item Id").IsDBNull AndAlso
+                                     (Not DGVRow.Cells("Item Id").Value.ToString.Trim = ""))).ToList
                     ' Rows.Clear above removes the rows outright rather than marking them Deleted,
                     ' so the update below sends only the rows rebuilt here. Inside this lambda DGV
                     ' is the grid row, not the form's grid.
@@ -560,10 +559,10 @@ Partial Public Class AR_IN
                 DtVsd.PrimaryKey = {DtVsd.Columns(0)}
                 ' A job is valid unless its status is Deleted; a blank job column is allowed.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                    Where Not DGVRow.Cells(26).IsDBNull AndAlso
-                      Not DGVRow.Cells(26).Value.ToString.Trim = "" AndAlso
-                      IsNothing(DtVsd.Rows.Find(DGVRow.Cells(26).Value.ToString.Trim))
-                      Select DGVRow.Cells(26)).FirstOrDefault
+                    Where Not DGVRow.Cells("Job No.").IsDBNull AndAlso
+                      Not DGVRow.Cells("Job No.").Value.ToString.Trim = "" AndAlso
+                      IsNothing(DtVsd.Rows.Find(DGVRow.Cells("Job No.").Value.ToString.Trim))
+                      Select DGVRow.Cells("Job No.")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Job")
                     DGV.CurrentCell = FindCell
@@ -578,21 +577,20 @@ Partial Public Class AR_IN
                 'Validasi Job Planning Date
                 DtVsd2.PrimaryKey = {DtVsd2.Columns(0), DtVsd2.Columns(1), DtVsd2.Columns(2)}
 
-                ' Checked only when a task is entered in column 27, using the job in column 26 and
-                ' the planning line in column 28.
+                ' Checked only when a task is entered, using the job and the planning line.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                Where Not DGVRow.Cells(27).IsDBNull AndAlso (Not DGVRow.Cells(27).Value.ToString.Trim = "" AndAlso
-                                IsNothing(DtVsd2.Rows.Find({DGVRow.Cells(26).Value.ToString.Trim,
-                                                       DGVRow.Cells(27).Value.ToString.Trim,
-                                                       DGVRow.Cells(28).Value.ToString.Trim})))
-                      Select DGVRow.Cells(27)).FirstOrDefault
+                Where Not DGVRow.Cells("Job Task No.").IsDBNull AndAlso (Not DGVRow.Cells("Job Task No.").Value.ToString.Trim = "" AndAlso
+                                IsNothing(DtVsd2.Rows.Find({DGVRow.Cells("Job No.").Value.ToString.Trim,
+                                                       DGVRow.Cells("Job Task No.").Value.ToString.Trim,
+                                                       DGVRow.Cells("Job Planning Line No.").Value.ToString.Trim})))
+                      Select DGVRow.Cells("Job Task No.")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Job Planning Line")
                     DGV.CurrentCell = FindCell
                     Return True
                 End If
             Case "Apply to GL Account"
-                ' Each non-blank account in column 4 must be active; blank accounts are caught by
+                ' Each non-blank account must be active; blank accounts are caught by
                 ' the amount check further down.
                 Dim DtAcc As DataTable = GetTable("dorvolio_mt_acc", "var_id", Nothing, {"tin_inactive", "=", 0})
                 DtAcc.PrimaryKey = {DtAcc.Columns(0)}
@@ -600,9 +598,9 @@ Partial Public Class AR_IN
                 '1. Validasi  DGV 4= Nothing
 
                 Dim FindCell As DataGridViewCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                    Where Not DGVRow.Cells(4).IsDBNull AndAlso Not DGVRow.Cells(4).Value.ToString.Trim = "" AndAlso
-                      IsNothing(DtAcc.Rows.Find(DGVRow.Cells(4).Value.ToString.Trim))
-                      Select DGVRow.Cells(4)).FirstOrDefault
+                    Where Not DGVRow.Cells("Account Id").IsDBNull AndAlso Not DGVRow.Cells("Account Id").Value.ToString.Trim = "" AndAlso
+                      IsNothing(DtAcc.Rows.Find(DGVRow.Cells("Account Id").Value.ToString.Trim))
+                      Select DGVRow.Cells("Account Id")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Account")
                     DGV.CurrentCell = FindCell
@@ -614,11 +612,11 @@ Partial Public Class AR_IN
                 DtAcc = GetTable("dorvolio_mt_cla", "var_id", Nothing, {"tin_inactive", "=", 0})
                 DtAcc.PrimaryKey = {DtAcc.Columns(0)}
 
-                'Column 5 CLass Validate
+                'CLass Validate
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                Where Not DGVRow.Cells(5).IsDBNull AndAlso Not DGVRow.Cells(5).Value.ToString.Trim = "" AndAlso
-                      IsNothing(DtAcc.Rows.Find(DGVRow.Cells(5).Value.ToString.Trim))
-                      Select DGVRow.Cells(5)).FirstOrDefault
+                Where Not DGVRow.Cells("Class Id").IsDBNull AndAlso Not DGVRow.Cells("Class Id").Value.ToString.Trim = "" AndAlso
+                      IsNothing(DtAcc.Rows.Find(DGVRow.Cells("Class Id").Value.ToString.Trim))
+                      Select DGVRow.Cells("Class Id")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     'Untuk Type General Item ,Apply to GL ACCOUNT and jika DTVSD 
                     If SysClass(NullOK(FindCell.Value)) = True Then
@@ -631,18 +629,18 @@ Partial Public Class AR_IN
                 'Mandatory multicurrency for apply if COA can use aptohype
                 Dim DtInAll As List(Of String) = (From DGVRow As DataGridViewRow In DGV.Rows
                                             Where _
-                                                Not DGVRow.Cells(4).IsDBNull AndAlso
-                                                Not DGVRow.Cells(4).Value.ToString.Trim = ""
-                                            Select DGVRow.Cells(4).Value.ToString.Trim).ToList
+                                                Not DGVRow.Cells("Account Id").IsDBNull AndAlso
+                                                Not DGVRow.Cells("Account Id").Value.ToString.Trim = ""
+                                            Select DGVRow.Cells("Account Id").Value.ToString.Trim).ToList
                 ' The account list is escaped and quoted the same way as the order numbers, for
                 ' example 'A1','A2'. A True result from MyDisallowMultiCurrency blocks the save.
                 If MyDisallowMultiCurrency(Enum_People.Account, T_CUR.Text.Trim,
                                            "'" & String.Join("','", DtInAll.Select(Function(V) MySqlHelper.EscapeString(V))) & "'") = True Then Return True
 
                 'BACKUP FOR COA CAN APPLY BUDGET
-                FindCell = (From DGVRow As DataGridViewRow In DGV.Rows Where DGVRow.Cells(6).Value.ToString.Trim <> "0.00" _
-                    AndAlso (DGVRow.Cells(4).Value.ToString.Trim = "")
-                    Select DGVRow.Cells(4)).FirstOrDefault
+                FindCell = (From DGVRow As DataGridViewRow In DGV.Rows Where DGVRow.Cells("Amount").Value.ToString.Trim <> "0.00" _
+                    AndAlso (DGVRow.Cells("Account Id").Value.ToString.Trim = "")
+                    Select DGVRow.Cells("Account Id")).FirstOrDefault
                 ' Only the exact text 0.00 counts as a zero amount. A blank account next to 0,
                 ' 0.000 or any other amount is rejected.
                 If Not IsNothing(FindCell) Then
@@ -654,12 +652,12 @@ Partial Public Class AR_IN
                 'VALIDASI Job
                 DtAcc = GetTable("dorvolio_jc_job T1", "T1.var_id", Nothing, {"T1.var_status", "<>", "Deleted"})
                 DtAcc.PrimaryKey = {DtAcc.Columns(0)}
-                ' A job is valid unless its status is Deleted; a blank job in column 8 is allowed.
+                ' A job is valid unless its status is Deleted; a blank job is allowed.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                    Where Not DGVRow.Cells(8).IsDBNull AndAlso
-                      Not DGVRow.Cells(8).Value.ToString.Trim = "" AndAlso
-                      IsNothing(DtAcc.Rows.Find(DGVRow.Cells(8).Value.ToString.Trim))
-                      Select DGVRow.Cells(8)).FirstOrDefault
+                    Where Not DGVRow.Cells("Job No.").IsDBNull AndAlso
+                      Not DGVRow.Cells("Job No.").Value.ToString.Trim = "" AndAlso
+                      IsNothing(DtAcc.Rows.Find(DGVRow.Cells("Job No.").Value.ToString.Trim))
+                      Select DGVRow.Cells("Job No.")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Job")
                     DGV.CurrentCell = FindCell
@@ -671,13 +669,13 @@ Partial Public Class AR_IN
                 'Validasi Job Planning Date
                 DtAcc.PrimaryKey = {DtAcc.Columns(0), DtAcc.Columns(1), DtAcc.Columns(2)}
                 ' Here planning lines of type Account or Text are accepted; the key is job, task
-                ' and line from columns 8, 9 and 10.
+                ' and planning line.
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows
-                Where Not DGVRow.Cells(9).IsDBNull AndAlso (Not DGVRow.Cells(9).Value.ToString.Trim = "" AndAlso
-                                IsNothing(DtAcc.Rows.Find({DGVRow.Cells(8).Value.ToString.Trim,
-                                                       DGVRow.Cells(9).Value.ToString.Trim,
-                                                       DGVRow.Cells(10).Value.ToString.Trim})))
-                      Select DGVRow.Cells(9)).FirstOrDefault
+                Where Not DGVRow.Cells("Job Task No.").IsDBNull AndAlso (Not DGVRow.Cells("Job Task No.").Value.ToString.Trim = "" AndAlso
+                                IsNothing(DtAcc.Rows.Find({DGVRow.Cells("Job No.").Value.ToString.Trim,
+                                                       DGVRow.Cells("Job Task No.").Value.ToString.Trim,
+                                                       DGVRow.Cells("Job Planning Line No.").Value.ToString.Trim})))
+                      Select DGVRow.Cells("Job Task No.")).FirstOrDefault
                 If Not IsNothing(FindCell) Then
                     Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.InvalidOrEmptyField, "Job Planning Line")
                     DGV.CurrentCell = FindCell

@@ -31,155 +31,43 @@ Partial Public Class AR_IN
         Return False
     End Function
 
+    ''' <summary>
+    ''' Writes the lines of invoice Num: each line with its share of the header VAT and ST (the last
+    ''' ticked line takes what is left) and its home amounts; what the rounding of the lines leaves of
+    ''' the home discount, VAT and ST goes to the last line.
+    ''' </summary>
     Public Sub Insert_Detail(Num As String)
-        Dim Trans_Id As String = Num
         ' Clear removes the rows outright instead of marking them Deleted, so Update issues no
         ' DELETE for them; stored rows are removed separately just before saving.
         Ds.Tables(0).Rows.Clear()
-        Dim VAT As Double = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), WHT As Double = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
-        ' Last grid row whose VAT percent equals the header VAT percent; Nothing when no row
-        ' matches.
-        Dim Det_VAT_Amt As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(13).Value = TXT_HIDE(1).Text.Trim).LastOrDefault
-        ' Same lookup for the ST percent, taken from cell 28.
-        Dim Det_WHT_Amt As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(28).Value = TXT_HIDE(2).Text.Trim).LastOrDefault
         ' A non-positive rate is treated as 1, so home-currency amounts equal invoice amounts
         ' rather than becoming zero or negative.
         Dim Rate_1 As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
-
+        Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow).ToList
         ' Invoice amounts are converted to home currency and rounded to home decimals, e.g. a
         ' discount of 10.00 at rate 4100 gives 41000.
-        Dim Dis As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)
-        Dim Tax As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)
-        Dim Tax1 As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)
-
-        Dim cb As MySqlCommandBuilder
-        Select Case C_TYPE.Text.Trim
-            Case "General Item Sale"
-                ' Insert detail apply to transaction
-                Dim MaxVAT As Integer = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(A) A.Cells(13).Value)
-                ' Only lines with a non-empty dimension string not ending in ";" are processed.
-                Dim Det_Sub_Amt As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(5).Value.ToString <> "" And Not A.Cells(5).Value.ToString.EndsWith(";")).ToList
-                Det_Sub_Amt.ForEach(Sub(A)
-                                        ' Get current detail line
-                                        Dim V_Ord As Integer = A.Cells(1).Value
-                                        Dim V_Item As String = A.Cells(6).Value
-                                        Dim V_Dep As String = A.Cells(16).Value.ToString
-                                        Dim V_Loc As String = A.Cells(21).Value.ToString
-                                        Dim V_Emp As String = A.Cells(26).Value.ToString
-                                        Dim V_Qty As Double = A.Cells(9).Value
-                                        Dim V_Amt As Double = A.Cells(23).Value
-                                        Dim V_VAT As Double = A.Cells(13).Value
-                                        Dim V_Dimen() As String = A.Cells(5).Value.ToString.Split(";")
-                                        ' With no VAT-matching row, the first processed line
-                                        ' becomes the row that collects VAT.
-                                        If Det_VAT_Amt Is Nothing Then Det_VAT_Amt = A
-                                        With Det_VAT_Amt
-                                            ' Update VAT amount
-                                            If .Cells(6).Value.ToString = V_Item And .Cells(23).Value.ToString = V_Amt And
-                                                .Cells(16).Value.ToString = V_Dep And .Cells(21).Value.ToString = V_Loc And .Cells(26).Value.ToString = V_Emp Then
-                                                .Cells(23).Value += VAT
-                                                ' Cell 25 is recomputed as the sum of cells 23, 24,
-                                                ' 15, 18, 20 and 14 after every change to cell 23.
-                                                .Cells(25).Value = .Cells(23).Value + .Cells(24).Value + .Cells(15).Value + .Cells(18).Value + .Cells(20).Value + .Cells(14).Value
-                                            Else
-                                                ' Insert new VAT amount
-                                                Det_VAT_Amt = A
-                                                Det_VAT_Amt.Cells(23).Value = VAT
-                                                Det_VAT_Amt.Cells(25).Value = Det_VAT_Amt.Cells(23).Value + Det_VAT_Amt.Cells(24).Value + Det_VAT_Amt.Cells(15).Value + Det_VAT_Amt.Cells(18).Value + Det_VAT_Amt.Cells(20).Value + Det_VAT_Amt.Cells(14).Value
-                                                ' Use max to enable insert multi row
-                                                MaxVAT = Det_VAT_Amt.Cells(0).Value
-
-                                                ' Update to accounting
-                                                V_Dep = CType(Det_VAT_Amt.Cells(16).Value, String).Split(vbNewLine)(0).Trim
-                                                V_Loc = CType(Det_VAT_Amt.Cells(21).Value, String).Split(vbNewLine)(0).Trim
-                                            End If
-                                        End With
-                                    End Sub)
-            Case "Apply to GL Account"
-                ' Insert detail apply to GL account
-                Dim Det_Acc_Amt As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(4).Value.ToString <> "" And Not A.Cells(4).Value.ToString.EndsWith(";")).ToList
-                Det_Acc_Amt.ForEach(Sub(A)
-                                        Dim V_Ord As Integer = A.Cells(1).Value
-                                        Dim V_Group As String = A.Cells(4).Value
-                                        Dim V_Dem As String = A.Cells(3).Value
-                                        Dim V_Dep As String = A.Cells(8).Value
-                                        Dim V_Loc As String = A.Cells(9).Value
-                                        Dim V_Emp As String = A.Cells(10).Value
-                                        Dim V_Cur As String = A.Cells(11).Value
-                                        Dim V_Rate1 As Double = ToDoubleNoRound(A.Cells(15).Value)
-                                        Dim V_Rate2 As Double = ToDoubleNoRound(A.Cells(16).Value)
-                                        Dim V_Amt As Double = A.Cells(5).Value
-                                        Dim V_Disc As Double = A.Cells(6).Value
-                                        Dim V_VAT As Double = A.Cells(12).Value
-                                        Dim V_Dimen(3) As String
-                                        For L = 0 To 3
-                                            ' Four dimension values come from cells 17 to 20.
-                                            V_Dimen(L) = A.Cells(17 + L).Value.ToString
-                                        Next
-                                    End Sub)
-            Case Else
-        End Select
-
-        ' Insert discount
-        If Dis <> 0 Then
-            ' Picks the last DIS row whose link, reference and dimension fields are blank and
-            ' whose tax currency value equals the header VAT.
-            Dim Det_Dis_Amt As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(A) A.Item("ven_model") = "DIS" _
-                                            And A.Item("var_link").ToString.Trim = "" And A.Item("var_ref").ToString.Trim = "" And A.Item("var_group2").ToString.Trim = "" _
-                                            And A.Item("var_dem2").ToString.Trim = "" And A.Item("var_dim1").ToString.Trim = "" And A.Item("var_dim2").ToString.Trim = "" _
-                                            And A.Item("var_dim3").ToString.Trim = "" And A.Item("dou_cost").ToString.Trim = "" And A.Item("dou_qty").ToString.Trim = "" _
-                                            And A.Item("dou_costdol").ToString.Trim = "" And A.Item("dou_amtdol").ToString.Trim = "" And A.Item("dou_fundisdol").Length <> 0 _
-                                            And A.Item("dou_fundis").ToString.Trim = "" And A.Item("var_taxitem").ToString.Trim = "" And A.Item("var_taxgrp").ToString.Trim = "" _
-                                            And A.Item("dou_amtdis").ToString.Trim = "" And A.Item("dou_taxdis").ToString.Trim = "" And A.Item("dou_taxcur").ToString.Trim = VAT And A.Item("dou_tax").ToString.Trim = "" _
-                                            And A.Item("dou_secure").ToString.Trim = "").LastOrDefault ' Get lastest row has same group, dem
-            If Not IsNothing(Det_Dis_Amt) Then
-                ' Example: existing 20000 plus Dis 41000 gives 61000; with funsub 500000 the net
-                ' becomes 439000.
-                Det_Dis_Amt.Item("dou_fundisdol") = ToDouble(Det_Dis_Amt.Item("dou_fundisdol") + Dis, P_DEC_AMT_FUN)
-                Det_Dis_Amt.Item("dou_funnet") = ToDouble(Det_Dis_Amt.Item("dou_funsub") - Det_Dis_Amt.Item("dou_fundisdol"), P_DEC_AMT_FUN)
-            End If
-        End If
-
-        ' Insert tax
-        If Tax <> 0 Then
-            Dim Det_Tax_Amt As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(A) A.Item("ven_model") = "TAX" _
-                                            And A.Item("var_link").ToString.Trim = "" And A.Item("var_ref").ToString.Trim = "" And A.Item("var_group2").ToString.Trim = "" _
-                                            And A.Item("var_dem2").ToString.Trim = "" And A.Item("var_dim1").ToString.Trim = "" And A.Item("var_dim2").ToString.Trim = "" _
-                                            And A.Item("var_dim3").ToString.Trim = "" And A.Item("dou_cost").ToString.Trim = "" And A.Item("dou_qty").ToString.Trim = "" _
-                                            And A.Item("dou_costdol").ToString.Trim = "" And A.Item("dou_amtdol").ToString.Trim = "" And A.Item("dou_fundisdol").ToString.Trim = "" _
-                                            And A.Item("dou_fundis").ToString.Trim = "" And A.Item("var_taxitem").ToString.Trim = "" And A.Item("var_taxgrp").ToString.Trim = "" _
-                                            And A.Item("dou_amtdis").ToString.Trim = "" And A.Item("dou_taxdis").ToString.Trim = "" And A.Item("dou_taxcur").ToString.Trim = VAT And A.Item("dou_tax").ToString.Trim = "" _
-                                            And A.Item("dou_secure").ToString.Trim = "").LastOrDefault ' Get lastest row has same group, dem
-            If Not IsNothing(Det_Tax_Amt) Then
-                ' Adds home-currency VAT to the matching TAX row; nothing is added when no row
-                ' matches.
-                Det_Tax_Amt.Item("dou_funtaxdol") = ToDouble(Det_Tax_Amt.Item("dou_funtaxdol") + Tax, P_DEC_AMT_FUN)
-            End If
-        End If
-
-        ' Insert taxdol
-        If Tax1 <> 0 Then
-            Dim Det_Tax1_Amt As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(A) A.Item("ven_model") = "TAX1" _
-                                            And A.Item("var_link").ToString.Trim = "" And A.Item("var_ref").ToString.Trim = "" And A.Item("var_group2").ToString.Trim = "" _
-                                            And A.Item("var_dem2").ToString.Trim = "" And A.Item("var_dim1").ToString.Trim = "" And A.Item("var_dim2").ToString.Trim = "" _
-                                            And A.Item("var_dim3").ToString.Trim = "" And A.Item("dou_cost").ToString.Trim = "" And A.Item("dou_qty").ToString.Trim = "" _
-                                            And A.Item("dou_costdol").ToString.Trim = "" And A.Item("dou_amtdol").ToString.Trim = "" And A.Item("dou_fundisdol").ToString.Trim = "" _
-                                            And A.Item("dou_fundis").ToString.Trim = "" And A.Item("var_taxitem").ToString.Trim = "" And A.Item("var_taxgrp").ToString.Trim = "" _
-                                            And A.Item("dou_amtdis").ToString.Trim = "" And A.Item("dou_taxdis").ToString.Trim = "" And A.Item("dou_taxcur").ToString.Trim = VAT And A.Item("dou_tax").ToString.Trim = "" _
-                                            And A.Item("dou_secure").ToString.Trim = "").LastOrDefault ' Get lastest row has same group, dem
-            If Not IsNothing(Det_Tax1_Amt) Then
-                ' Adds home-currency ST to the matching TAX1 row; nothing is added when no row
-                ' matches.
-                Det_Tax1_Amt.Item("dou_funtaxdol1") = ToDouble(Det_Tax1_Amt.Item("dou_funtaxdol1") + Tax1, P_DEC_AMT_FUN)
-            End If
+        Dim S As New i With {.tp = Me, .tg = Num, .tl = Rate_1,
+                             .th = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .ti = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                             .tj = Lines.Where(Function(A) ToBoolean(A.Cells("VAT").Value)).LastOrDefault, .tk = Lines.Where(Function(A) ToBoolean(A.Cells("WHT").Value)).LastOrDefault,
+                             .tm = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN),
+                             .tn = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN),
+                             .[to] = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)}
+        Dim P As New i.j With {.ts = S, .tr = CInt(Lines.Select(Function(A) ToDouble(A.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
+        Lines.ForEach(If(C_TYPE.Text.Trim = "Apply to GL Account", New Action(Of DataGridViewRow)(AddressOf P.tu), AddressOf P.tt))
+        Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
+        If Last IsNot Nothing Then
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.tm, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.tn, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.[to], P_DEC_AMT_FUN)
+            Last("dou_funnet") = ToDouble(ToDouble(Last("dou_funsub")) - ToDouble(Last("dou_fundisdol")), P_DEC_AMT_FUN)
         End If
 
         ' Stored detail rows for this id are deleted before Update so the database ends up holding
         ' exactly the rows now in the table, with no leftovers from an earlier save.
-        DeleteTable("dorvolio_ar_in_det", {"var_id", "=", Trans_Id})
+        DeleteTable("dorvolio_ar_in_det", {"var_id", "=", Num})
         ' The builder generates the insert, update and delete commands from the adapter's select,
         ' so it must exist before Update is called.
-        cb = New MySqlCommandBuilder(Da(0))
+        Dim cb As New MySqlCommandBuilder(Da(0))
         Da(0).Update(Ds.Tables(0))
     End Sub
 
@@ -187,11 +75,9 @@ Partial Public Class AR_IN
     Public Sub Pagination(Num As String, Type As String)
         If Exist("dorvolio_ar_in", "var_id", {"var_id", "=", Num}, New String() {}, False) Then
             Dim Ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", {"P1", "AR-IN", "P2", Type, "P3", Num})
-            ' Detail
-            Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(F)
-                                                                  With F
-                                                                  End With
-                                                              End Sub)
+            ' Detail, in the grid's column order
+            DGV.Rows.Clear()
+            Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(F) DGV.Rows.Add(F.ItemArray))
             ' Calculate remaining amount
             T_SA.Text = ""
             ' Remaining amount stays blank when the second result table is empty.
@@ -347,17 +233,11 @@ Partial Public Class AR_IN
     End Sub
 
     Public Sub Calculate_Detail_Again_Disc(Type As String, DisPer As Double, DisDol As Double, DT As DataTable)
-        ' Re calculate if had change discount
-        Dim Det As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(6).Value IsNot Nothing AndAlso
-                                                                                A.Cells(6).Value.ToString = "N").ToList
-        Det.ForEach(Sub(A)
-                        Dim R = DT.Rows(A.Index)
-                        With R
-                            Select Case Type
-                                Case Else ' Dollar
-                            End Select
-                        End With
-                    End Sub)
+        ' Re calculate if had change discount: the header discount spread over the lines, the last
+        ' line taking what is left
+        Dim K As New k With {.tu = DisPer, .ty = DisDol, .tv = DT, .tz = Type, .ua = Me,
+                             .tx = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow).ToList}
+        K.tx.ForEach(AddressOf K.ub)
     End Sub
 
     ''' <summary>
@@ -367,31 +247,13 @@ Partial Public Class AR_IN
     Public Sub Calculate_Master()
         Dim Sub_Amt As Double, Dis_Amt As Double
         Dim Tot As Double
+        Dim M As New l With {.ue = Me}
+        Dim Det As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow).ToList
         Select Case C_TYPE.Text.Trim
-            Case "General Item Sale"
-                Dim Det As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(13).Value <> "").ToList
-                Det.ForEach(Sub(A)
-                                With A
-                                    Dim VAT_Pct As Double = ToDouble(.Cells(13).Value, 2)
-                                    Dim F_Amt As Double = ToDouble(.Cells(5).Value, P_DEC_AMT_FOR)
-                                    Dim F_Dis As Double = ToDouble(.Cells(6).Value, P_DEC_AMT_FOR)
-                                    Dim F_VAT As Double = ToDouble(.Cells(7).Value, P_DEC_AMT_FOR)
-                                    ' Only lines whose VAT percent rounds to 0 add to the
-                                    ' subtotal.
-                                    If VAT_Pct = 0 Then Sub_Amt += F_Amt - F_Dis
-                                End With
-                            End Sub)
-            Case "Apply to GL Account"
-                Dim Det As List(Of DataGridViewRow) =
-                    DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) A.Cells(4).Value <> "").ToList
-                Det.ForEach(Sub(A)
-                                Dim F_Amt As Double = ToDouble(A.Cells(4).Value, P_DEC_AMT_FOR)
-                                Dim F_Dis As Double = 0
-                                Dim F_VAT As Double = 0
-                                Sub_Amt += F_Amt
-                            End Sub)
-            Case Else
+            Case "General Item Sale" : Det.ForEach(AddressOf M.uf)
+            Case "Apply to GL Account" : Det.ForEach(AddressOf M.ug)
         End Select
+        Sub_Amt = M.ud : Dis_Amt = M.uc
         T_SUB.T_1.Text = ToDoubleFormat(Sub_Amt, P_DEC_AMT_FOR)
         T_DISC.T_1.Text = ToDoubleFormat(Dis_Amt, P_DEC_AMT_FOR)
         T_VAT.T_1.Text = ToDoubleFormat(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)

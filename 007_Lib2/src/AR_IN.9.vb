@@ -8,45 +8,43 @@ Partial Public Class AR_IN
     ''' </summary>
     Sub Calculate_Tax()
         Dim TOTAL_PT, TOTAL_VAT As Double
-        ' A row with an empty Amount cell, such as the blank new row, is left out of both lists,
-        ' even though the sums read other columns.
-        Dim List As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not IsNothing(r.Cells("Amount").Value) AndAlso r.Cells("VAT").Value = 1).ToList
-        ' The grid column is still named WHT even though its header reads "ST". Rows flagged here
-        ' feed the TXT_HIDE(1) rate below.
-        Dim List2 As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not IsNothing(r.Cells("Amount").Value) AndAlso r.Cells("WHT").Value = 1).ToList
-        ' Tax_Bf_Disc picks the tax base: the pre-discount columns when True, AFTER_DISC when
-        ' False. A C_TYPE text that matches neither case leaves both totals at 0, so both taxes
+        ' A row with an empty Amount cell, such as the blank new row, is left out of both lists.
+        ' The grid column is still named WHT even though its header reads "ST"; rows ticked there
+        ' feed the ST rate TXT_HIDE(2), rows ticked VAT the TXT_HIDE(1) rate below.
+        Dim List As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not IsNothing(r.Cells("Amount").Value) AndAlso ToBoolean(r.Cells("WHT").Value)).ToList
+        Dim List2 As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not IsNothing(r.Cells("Amount").Value) AndAlso ToBoolean(r.Cells("VAT").Value)).ToList
+        ' Tax_Bf_Disc picks the tax base: the amount when True, the net when False. A C_TYPE text that matches neither case leaves both totals at 0, so both taxes
         ' come out 0.
         If Tax_Bf_Disc Then
             With C_TYPE
                 Select Case .Text.Trim
                     Case "General Item Sale"
-                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("S_AMOUNT").Value, P_DEC_AMT_FOR))
-                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("C_PRICE").Value, P_DEC_AMT_FOR))
+                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("Amount").Value, P_DEC_AMT_FOR))
+                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("Amount").Value, P_DEC_AMT_FOR))
                     Case "Apply to GL Account"
-                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("AMOUNT").Value, P_DEC_AMT_FOR))
-                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("AMOUNT").Value, P_DEC_AMT_FOR))
+                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("Amount").Value, P_DEC_AMT_FOR))
+                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("Amount").Value, P_DEC_AMT_FOR))
                 End Select
             End With
         Else
             With C_TYPE
                 Select Case .Text.Trim
                     Case "General Item Sale"
-                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("AFTER_DISC").Value, P_DEC_AMT_FOR))
-                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("AFTER_DISC").Value, P_DEC_AMT_FOR))
+                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("Net").Value, P_DEC_AMT_FOR))
+                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("Net").Value, P_DEC_AMT_FOR))
                     Case "Apply to GL Account"
-                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("AFTER_DISC").Value, P_DEC_AMT_FOR))
-                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("AFTER_DISC").Value, P_DEC_AMT_FOR))
+                        List.ForEach(Sub(s) TOTAL_VAT += ToDouble(s.Cells("Net").Value, P_DEC_AMT_FOR))
+                        List2.ForEach(Sub(s) TOTAL_PT += ToDouble(s.Cells("Net").Value, P_DEC_AMT_FOR))
                 End Select
             End With
         End If
 
         Dim c_wht, c_vat As Double
-        ' The rate in TXT_HIDE(2) applies to the total of the VAT-flagged rows, and the result
+        ' The rate in TXT_HIDE(2) applies to the total of the ST-flagged rows, and the result
         ' goes to T_WHT. For example, 1000 flagged at a rate of 3 gives 30.
         c_wht = ToDouble(TOTAL_VAT * (ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS) / 100), P_DEC_AMT_FOR)
-        ' The rate in TXT_HIDE(1) applies to the ST-flagged total plus c_wht, and the result goes
-        ' to T_VAT. For example, (500 + 30) at 7 gives 37.10. With no positive ST-flagged total
+        ' The rate in TXT_HIDE(1) applies to the VAT-flagged total plus c_wht, and the result goes
+        ' to T_VAT. For example, (500 + 30) at 7 gives 37.10. With no positive VAT-flagged total
         ' the whole value is 0, so c_wht is not carried over.
         c_vat = ToDouble(If(TOTAL_PT > 0, (TOTAL_PT + c_wht) * (ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS) / 100), 0), P_DEC_AMT_FOR)
         T_VAT.T_1.Text = ToDoubleFormat(c_vat, P_DEC_AMT_FOR)
@@ -141,9 +139,6 @@ Partial Public Class AR_IN
         If sender Is C_TYPE Then
             F.Tag = ModuleID
             GridProperty("AR-IN", TryCast(sender, ComboBox).Text.Trim, DGV)
-            ' Runs after GridProperty, so the read-only rule covers the columns it just set. Only
-            ' "Item Brief" and "Line Memo" stay editable.
-            DGV.Columns.Cast(Of DataGridViewColumn)().Where(Function(col) col.HeaderText <> "Item Brief" And col.HeaderText <> "Line Memo").ToList.ForEach(Sub(AA) AA.ReadOnly = True)
             Select Case C_TYPE.SelectedIndex
                 Case 0
                     M_GEN.Enabled = True

@@ -351,7 +351,7 @@ Public Class AR_IN_PY_SD : Inherits Form
                     T_ID.Text = PYID
 
                     ' UPDATE SD WAVE
-                    Call UpdateTable("dorvolio_ar_py_sd_det", New Object() {"int_line", "=", ToDouble(T_NUM.T_1.Text.Trim, 0)}, "*dou_wave", ToDouble(T_AMT_WAVE.T_1.Text.Trim, P_DEC_AMT_FOR))
+                    Call UpdateTable("dorvolio_ar_py_sd_det", New Object() {"var_id", "=", Param(0), "AND", "int_line", "=", ToDouble(T_NUM.T_1.Text.Trim, 0)}, "dou_wave", ToDouble(GetTable("dorvolio_ar_py_sd_det", "COALESCE(SUM(dou_wave), 0)", Nothing, {"var_id", "=", Param(0), "AND", "int_line", "=", ToDouble(T_NUM.T_1.Text.Trim, 0)}, Nothing, Nothing)(0)(0)) + ToDouble(T_AMT_WAVE.T_1.Text.Trim, P_DEC_AMT_FOR))
 
                     ' Runs after the waiver update and only for a new receipt. It receives the
                     ' invoice, the decimals, the new payment id and the waiver.

@@ -151,6 +151,29 @@ Partial Public Class AR_QUO
                                                         ToDouble(r.Cells(16).Value, FRM.FRM.P_DEC_QTY_FOR), ToDouble(r.Cells("Line").Value, 2), ToDouble(r.Cells(18).Value, FRM.FRM.P_DEC_COST_FOR), costFun, otherCostFun, amtFun, discFun, vatAmtFun, whtAmtFun, ToDouble(amtFun - discFun, CInt(FRM.FRM.P_DEC_AMT_FUN))})
 
             End Sub
+
+            ''' <summary>
+            ''' An "Apply to GL Account" line (account 0, description 2, class 3, amount 4, discount
+            ''' 5-6, net 7, VAT 8, ST 9) in the same columns, as one unit of its amount: what the
+            ''' rounding leaves of the header VAT and ST goes to the last row as for item lines.
+            ''' </summary>
+            Sub clsARQuoDetailGL(ByVal r As DataGridViewRow)
+                With FRM.FRM
+                    Dim Base As Double = ToDouble(ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR) - ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR), .P_DEC_AMT_FOR)
+                    Dim WhtPct As Double = If(ToBoolean(r.Cells(9).Value), ToDouble(.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS), 0)
+                    Dim WhtAmt As Double = ToDouble(WhtPct / 100 * Base, .P_DEC_AMT_FOR)
+                    Dim VatPct As Double = If(ToBoolean(r.Cells(8).Value), ToDouble(.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS), 0)
+                    Dim VatAmt As Double = ToDouble(VatPct / 100 * (Base + WhtAmt), .P_DEC_AMT_FOR)
+                    If ToDouble(r.Cells("Line").Value, 0) = 0 Then BIL += 1 : r.Cells("Line").Value = BIL
+                    Dim AmtFun As Double = ToDouble(ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR) * FRM.DIS_RATE, .P_DEC_AMT_FUN)
+                    Dim DiscFun As Double = ToDouble(ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR) * FRM.DIS_RATE, .P_DEC_AMT_FUN)
+                    Dim VatFun As Double = ToDouble(VatAmt * FRM.DIS_RATE, .P_DEC_AMT_FUN), WhtFun As Double = ToDouble(WhtAmt * FRM.DIS_RATE, .P_DEC_AMT_FUN)
+                    FRM.DISC = ToDouble(FRM.DISC - DiscFun, .P_DEC_AMT_FUN) : FRM.VAT = ToDouble(FRM.VAT - VatFun, .P_DEC_AMT_FUN) : FRM.WHT = ToDouble(FRM.WHT - WhtFun, .P_DEC_AMT_FUN)
+                    .Ds.Tables(0).Rows.Add(New Object() {FRM.ID, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, "", r.Cells(3).Value, "", 1, ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR), ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR),
+                                                        ToDouble(r.Cells(5).Value, P_DEC_PER_SYS), ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR), VatPct, VatAmt, WhtPct, WhtAmt, ToDouble(r.Cells(7).Value, .P_DEC_AMT_FOR), 0,
+                                                        ToBoolean(r.Cells(8).Value), ToBoolean(r.Cells(9).Value), 0, 0, ToDouble(r.Cells("Line").Value, 0), 0, AmtFun, 0, AmtFun, DiscFun, VatFun, WhtFun, ToDouble(AmtFun - DiscFun, .P_DEC_AMT_FUN)})
+                End With
+            End Sub
         End Class
 
     ''' <summary>

@@ -54,9 +54,9 @@ Partial Public Class AR_QUO
                 ' Takes the first offending cell in grid order and moves the current cell to it,
                 ' so the user lands on the value to correct.
                 C = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(T2)
-                                                                Return Not SysClass(NullOK(T2.Cells("VAR_ITEMID").Value)) AndAlso
-                                                                    IsNothing(_TABLE.Rows.Find(T2.Cells("VAR_ITEMID").Value))
-                                                            End Function).Select(Function(T) T.Cells("VAR_ITEMID")).FirstOrDefault()
+                                                                Return Not T2.IsNewRow AndAlso
+                                                                    IsNothing(_TABLE.Rows.Find(T2.Cells("Item Id").Value))
+                                                            End Function).Select(Function(T) T.Cells("Item Id")).FirstOrDefault()
                 If Not IsNothing(C) Then
                     Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Item")
                     DGV.CurrentCell = C
@@ -66,9 +66,9 @@ Partial Public Class AR_QUO
                 _TABLE = GetTable("dorvolio_mt_loc", "var_id", Nothing, New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
                 _TABLE.PrimaryKey = New DataColumn() {_TABLE.Columns(0)}
                 C = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(T2)
-                                                                Return Not SysClass(NullOK(T2.Cells("VAR_LOCID").Value)) AndAlso
-                                                                    IsNothing(_TABLE.Rows.Find(T2.Cells("VAR_LOCID").Value))
-                                                            End Function).Select(Function(T) T.Cells("VAR_LOCID")).FirstOrDefault()
+                                                                Return Not T2.IsNewRow AndAlso
+                                                                    IsNothing(_TABLE.Rows.Find(T2.Cells("Location Id").Value))
+                                                            End Function).Select(Function(T) T.Cells("Location Id")).FirstOrDefault()
                 If Not IsNothing(C) Then
                     Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Location")
                     DGV.CurrentCell = C
@@ -78,9 +78,9 @@ Partial Public Class AR_QUO
                 _TABLE = GetTable("dorvolio_mt_cla", "var_id", Nothing, New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
                 _TABLE.PrimaryKey = New DataColumn() {_TABLE.Columns(0)}
                 C = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(T2)
-                                                                Return Not SysClass(NullOK(T2.Cells("COL_CLA").Value)) AndAlso
-                                                                    IsNothing(_TABLE.Rows.Find(T2.Cells("COL_CLA").Value))
-                                                            End Function).Select(Function(T) T.Cells("COL_CLA")).FirstOrDefault()
+                                                                Return Not T2.IsNewRow AndAlso SysClass(NullOK(T2.Cells("Class Id").Value)) AndAlso
+                                                                    IsNothing(_TABLE.Rows.Find(T2.Cells("Class Id").Value))
+                                                            End Function).Select(Function(T) T.Cells("Class Id")).FirstOrDefault()
                 If Not IsNothing(C) Then
                     If SysClass(NullOK(C.Value)) Then
                         Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Class")
@@ -94,9 +94,9 @@ Partial Public Class AR_QUO
                 ' id. A unit is only accepted for the item on the same row.
                 _TABLE.PrimaryKey = New DataColumn() {_TABLE.Columns(0), _TABLE.Columns(1)}
                 C = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(T2)
-                                                                Return Not SysClass(NullOK(T2.Cells("VAR_UOMID").Value)) AndAlso
-                                                                    IsNothing(_TABLE.Rows.Find(New String() {T2.Cells("VAR_ITEMID").Value, T2.Cells("VAR_UOMID").Value}))
-                                                            End Function).Select(Function(T) T.Cells("VAR_UOMID")).FirstOrDefault()
+                                                                Return Not T2.IsNewRow AndAlso
+                                                                    IsNothing(_TABLE.Rows.Find(New String() {T2.Cells("Item Id").Value, T2.Cells("Uom Id").Value}))
+                                                            End Function).Select(Function(T) T.Cells("Uom Id")).FirstOrDefault()
                 If Not IsNothing(C) Then
                     Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Unit of Measure")
                     DGV.CurrentCell = C
@@ -108,13 +108,13 @@ Partial Public Class AR_QUO
                     _TABLE = GetTable("dorvolio_ar_quo_det T1", "T1.int_poline, T1.var_itemid, T1.var_locid, T1.var_uomid, T1.dou_orderqty, T1.dou_orderfoc", "T1.int_line", New Object() {"var_id", "=", T_ID.Text.Trim}, Nothing, Nothing)
                     _TABLE.PrimaryKey = New DataColumn() {_TABLE.Columns(0), _TABLE.Columns(1), _TABLE.Columns(2), _TABLE.Columns(3)}
                     ' Rows whose item id is empty are left out of both quantity checks.
-                    Dim LST_DGV As List(Of DataGridViewRow) = (From DGV_LST As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where DGV_LST.Cells("VAR_ITEMID").Value <> "").ToList
+                    Dim LST_DGV As List(Of DataGridViewRow) = (From DGV_LST As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where DGV_LST.Cells("Item Id").Value <> "").ToList
                     C = LST_DGV.Where(Function(T2)
-                                          Return (Not SysClass(NullOK(T2.Cells("VAR_ITEMID").Value)) AndAlso
-                                                      Not SysClass(NullOK(T2.Cells("VAR_LOCID").Value)) AndAlso
-                                                      Not SysClass(NullOK(T2.Cells("VAR_UOMID").Value)) AndAlso
-                                                       T2.Cells("DOU_ORDERQTY").Value + T2.Cells("DOU_ORDERFOC").Value > 0)
-                                      End Function).Select(Function(T) T.Cells("DOU_ORDERQTY")).FirstOrDefault()
+                                          Return (Not SysClass(NullOK(T2.Cells("Item Id").Value)) AndAlso
+                                                      Not SysClass(NullOK(T2.Cells("Location Id").Value)) AndAlso
+                                                      Not SysClass(NullOK(T2.Cells("Uom Id").Value)) AndAlso
+                                                       T2.Cells("Order Qty").Value + T2.Cells("Order FOC").Value > 0)
+                                      End Function).Select(Function(T) T.Cells("Order Qty")).FirstOrDefault()
                     If Not IsNothing(C) Then
                         DGV.CurrentCell = C
                         Return True
@@ -123,12 +123,12 @@ Partial Public Class AR_QUO
                     ' zero or less. For example, quantity 0 with free 0 is flagged, while quantity
                     ' 0 with free 2 passes. Focus goes to the free-quantity cell.
                     C = LST_DGV.Where(Function(T2)
-                                          Return (Not SysClass(NullOK(T2.Cells("VAR_ITEMID").Value)) AndAlso
-                                                      Not SysClass(NullOK(T2.Cells("VAR_LOCID").Value)) AndAlso
-                                                      Not SysClass(NullOK(T2.Cells("VAR_UOMID").Value)) AndAlso
-                                                       T2.Cells("DOU_ORDERQTY").Value <= 0 AndAlso
-                                                      T2.Cells("DOU_ORDERFOC").Value <= 0)
-                                      End Function).Select(Function(T) T.Cells("DOU_ORDERFOC")).FirstOrDefault()
+                                          Return (Not SysClass(NullOK(T2.Cells("Item Id").Value)) AndAlso
+                                                      Not SysClass(NullOK(T2.Cells("Location Id").Value)) AndAlso
+                                                      Not SysClass(NullOK(T2.Cells("Uom Id").Value)) AndAlso
+                                                       T2.Cells("Order Qty").Value <= 0 AndAlso
+                                                      T2.Cells("Order FOC").Value <= 0)
+                                      End Function).Select(Function(T) T.Cells("Order FOC")).FirstOrDefault()
                     If Not IsNothing(C) Then
                         DGV.CurrentCell = C
                         Return True
@@ -141,9 +141,9 @@ Partial Public Class AR_QUO
                     _TABLE = GetTable("dorvolio_mt_acc", "var_id", Nothing, New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
                     _TABLE.PrimaryKey = New DataColumn() {_TABLE.Columns(0)}
                     C = .DGV.Rows.Cast(Of DataGridViewRow).Where(Function(T2)
-                                                                     Return Not SysClass(NullOK(T2.Cells("VAR_ACCID").Value)) AndAlso
-                                                                         IsNothing(_TABLE.Rows.Find(T2.Cells("VAR_ACCID").Value))
-                                                                 End Function).Select(Function(T) T.Cells("VAR_ACCID")).FirstOrDefault()
+                                                                     Return Not T2.IsNewRow AndAlso
+                                                                         IsNothing(_TABLE.Rows.Find(T2.Cells("Account Id").Value))
+                                                                 End Function).Select(Function(T) T.Cells("Account Id")).FirstOrDefault()
                     If Not IsNothing(C) Then
                         Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Account")
                         .DGV.CurrentCell = C
@@ -153,20 +153,20 @@ Partial Public Class AR_QUO
                     _TABLE = GetTable("dorvolio_mt_cla", "var_id", Nothing, New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
                     _TABLE.PrimaryKey = New DataColumn() {_TABLE.Columns(0)}
                     C = .DGV.Rows.Cast(Of DataGridViewRow).Where(Function(T2)
-                                                                     Return Not SysClass(NullOK(T2.Cells("COL_GL_CLA").Value)) AndAlso
-                                                                         IsNothing(_TABLE.Rows.Find(T2.Cells("COL_GL_CLA").Value))
-                                                                 End Function).Select(Function(T) T.Cells("COL_GL_CLA")).FirstOrDefault()
+                                                                     Return Not T2.IsNewRow AndAlso SysClass(NullOK(T2.Cells("Class Id").Value)) AndAlso
+                                                                         IsNothing(_TABLE.Rows.Find(T2.Cells("Class Id").Value))
+                                                                 End Function).Select(Function(T) T.Cells("Class Id")).FirstOrDefault()
                     If Not IsNothing(C) Then
                         Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, "Class")
                         .DGV.CurrentCell = C
                         Return True
                     End If
-                    ' Flags a row where SysClass holds for the account cell but not for VAR_CONID,
+                    ' Flags a row where SysClass holds for the account cell but not for its Description,
                     ' and shows the "required" message on the account cell.
                     C = .DGV.Rows.Cast(Of DataGridViewRow).Where(Function(T2)
-                                                                     Return SysClass(NullOK(T2.Cells("VAR_ACCID").Value)) AndAlso
-                                                                        Not SysClass(NullOK(T2.Cells("VAR_CONID").Value))
-                                                                 End Function).Select(Function(T) T.Cells("VAR_ACCID")).FirstOrDefault()
+                                                                     Return Not T2.IsNewRow AndAlso SysClass(NullOK(T2.Cells("Account Id").Value)) AndAlso
+                                                                        Not SysClass(NullOK(T2.Cells("Description").Value))
+                                                                 End Function).Select(Function(T) T.Cells("Account Id")).FirstOrDefault()
                     If Not IsNothing(C) Then
                         Loading_Message(MSG_TYPE.Warning, MSG_KEY.Required)
                         .DGV.CurrentCell = C

@@ -43,6 +43,9 @@ Partial Public Class AR_QUO
                 DETAIL.BIL = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(r) ToDouble(r.Cells("Line").Value, 0))
 
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.IsNewRow = False).ToList.ForEach(AddressOf DETAIL.clsARQuoDetail)
+            Case "Apply to GL Account"
+                Dim DETAIL As New clsARQuoDetail With {.FRM = qINSERT, .BIL = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(r) ToDouble(r.Cells("Line").Value, 0))}
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.IsNewRow = False).ToList.ForEach(AddressOf DETAIL.clsARQuoDetailGL)
         End Select
 
         '-------------------------------------------
@@ -102,6 +105,7 @@ Partial Public Class AR_QUO
 
         Dim Ds_Load As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", {"P1", "AR-QUO", "P2", Type, "P3", Num})
 
+        DGV.Rows.Clear()
         Ds_Load.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetDefaultValueGrid)
         '---------------------------------
         'set sales amt
@@ -382,10 +386,9 @@ Partial Public Class AR_QUO
         Dim CLS As New clsCalculateTax
         CLS.FRM = Me
 
-        ' Only rows whose VAT cell (or VAT1 cell for WHT) carries a non-empty Tag take part in
-        ' tax.
-        Dim DGVRowVAT As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.IsNewRow = False AndAlso r.Cells("VAT").Tag IsNot Nothing AndAlso r.Cells("VAT").Tag.ToString <> String.Empty).ToList
-        Dim DGVRowWHT As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.IsNewRow = False AndAlso r.Cells("VAT1").Tag IsNot Nothing AndAlso r.Cells("VAT1").Tag.ToString <> String.Empty).ToList
+        ' Only rows whose VAT (or WHT) box is ticked take part in tax.
+        Dim DGVRowVAT As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.IsNewRow = False AndAlso ToBoolean(r.Cells("VAT").Value)).ToList
+        Dim DGVRowWHT As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.IsNewRow = False AndAlso ToBoolean(r.Cells("WHT").Value)).ToList
         Dim VAT As Double
         Dim WHT As Double
 

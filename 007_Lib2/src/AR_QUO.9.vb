@@ -267,15 +267,15 @@ Partial Public Class AR_QUO
                     ' Whether the VAT flag is set depends on Tax_Bf_Disc and on whether the line's
                     ' discount cell holds a value.
                     If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = Not row.Cells("Disc").Value.HasValue)
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = Not row.Cells("Disc").Value IsNot Nothing)
                     Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = row.Cells("Disc").Value.HasValue)
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = row.Cells("Disc").Value IsNot Nothing)
                     End If
                 Case "Apply to GL Account"
                     If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = Not row.Cells(AR_COL_DIS_DOL).Value.HasValue)
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = Not row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
                     Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = row.Cells(AR_COL_DIS_DOL).Value.HasValue)
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
                     End If
             End Select
             ' The VAT base is Grand_Discount plus the specific tax amount. For example, 900 + 50 =
@@ -318,15 +318,15 @@ Partial Public Class AR_QUO
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
                     If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = Not row.Cells(AR_COL_DIS_DOL).Value.HasValue)
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = Not row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
                     Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = row.Cells(AR_COL_DIS_DOL).Value.HasValue) 'ถ้า ลด ก่อน ให้ลด
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing) 'ถ้า ลด ก่อน ให้ลด
                     End If
                 Case "Apply to GL Account"
                     If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = Not row.Cells(AR_COL_DIS_DOL).Value.HasValue)
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = Not row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
                     Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = row.Cells(AR_COL_DIS_DOL).Value.HasValue) 'ถ้า ลด ก่อน ให้ลด
+                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing) 'ถ้า ลด ก่อน ให้ลด
                     End If
             End Select
             Dim frm As New CustomClass.SYS_DISC

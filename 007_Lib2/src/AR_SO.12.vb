@@ -62,6 +62,28 @@ Partial Public Class AR_SO
                                                      ToDouble(r.Cells(18).Value, .P_DEC_COST_FOR), CostFun, Cost2Fun, AmtFun, DiscFun, VatFun, WhtFun, ToDouble(AmtFun - DiscFun, .P_DEC_AMT_FUN)})
             End With
         End Sub
+
+        ''' <summary>
+        ''' An "Apply to GL Account" line (account 0, description 2, class 3, amount 4, discount 5-6,
+        ''' net 7, VAT 8, ST 9) in the same columns, as one unit of its amount.
+        ''' </summary>
+        Sub GL(ByVal r As DataGridViewRow)
+            With Master.FRM
+                Dim Base As Double = ToDouble(ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR) - ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR), .P_DEC_AMT_FOR)
+                Dim WhtPer As Double = If(ToBoolean(r.Cells(9).Value), ToDouble(.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS), 0)
+                Dim WhtAmt As Double = ToDouble(WhtPer / 100 * Base, .P_DEC_AMT_FOR)
+                Dim VatPer As Double = If(ToBoolean(r.Cells(8).Value), ToDouble(.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS), 0)
+                Dim VatAmt As Double = ToDouble(VatPer / 100 * (Base + WhtAmt), .P_DEC_AMT_FOR)
+                If ToDouble(r.Cells("Line").Value, 0) = 0 Then Master.Seq += 1 : r.Cells("Line").Value = Master.Seq
+                Dim AmtFun As Double = ToDouble(ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR) * Master.Rate, .P_DEC_AMT_FUN)
+                Dim DiscFun As Double = ToDouble(ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR) * Master.Rate, .P_DEC_AMT_FUN)
+                Dim VatFun As Double = ToDouble(VatAmt * Master.Rate, .P_DEC_AMT_FUN), WhtFun As Double = ToDouble(WhtAmt * Master.Rate, .P_DEC_AMT_FUN)
+                Master.Disc = ToDouble(Master.Disc - DiscFun, .P_DEC_AMT_FUN) : Master.VAT = ToDouble(Master.VAT - VatFun, .P_DEC_AMT_FUN) : Master.WHT = ToDouble(Master.WHT - WhtFun, .P_DEC_AMT_FUN)
+                .Ds.Tables(0).Rows.Add(New Object() {Master.ID, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, "", r.Cells(3).Value, "", 1, ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR), ToDouble(r.Cells(4).Value, .P_DEC_AMT_FOR),
+                                                     ToDouble(r.Cells(5).Value, P_DEC_PER_SYS), ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR), VatPer, VatAmt, WhtPer, WhtAmt, ToDouble(r.Cells(7).Value, .P_DEC_AMT_FOR), 0,
+                                                     ToBoolean(r.Cells(8).Value), ToBoolean(r.Cells(9).Value), 0, 0, ToDouble(r.Cells("Line").Value, 0), 0, AmtFun, 0, AmtFun, DiscFun, VatFun, WhtFun, ToDouble(AmtFun - DiscFun, .P_DEC_AMT_FUN)})
+            End With
+        End Sub
     End Class
 
     ''' <summary>
@@ -120,14 +142,6 @@ Partial Public Class AR_SO
             total += ToDouble(r.Cells(4).Value) - ToDouble(r.Cells(6).Value)
         End Sub
     End Class
-
-    ''' <summary>
-    ''' Sum of the given columns over every line of Grid (callers pass Mode "T", the total).
-    ''' </summary>
-    Private Function SUM_GRID(ByVal Cols() As Integer, ByVal Grid As DataGridView, ByVal Mode As String) As Double
-        Dim Rows = Grid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow)
-        Return Rows.Sum(Function(r) Cols.Sum(Function(c) ToDouble(r.Cells(c).Value)))
-    End Function
 
     ''' <summary>
     ''' One line of the loaded order into the grid. DORVOLIO_PRO_LOAD_DETAIL returns the columns in

@@ -117,7 +117,7 @@ Partial Public Class AR_SO
             ' the form's previous currency is used.
             OBJSYS = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-IN-QUO", "P2", "'" & MySqlHelper.EscapeString(P1) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim)
             Call (From DR As DataRow In OBJSYS.Tables(1).Rows).ToList.ForEach(Sub(DR As DataRow)
-
+                                                                             DGV.Rows.Add(DR.ItemArray.Take(DGV.ColumnCount).ToArray)
                                                                          End Sub)
             ' Tax is calculated before the master totals.
             Calculate_Tax()

@@ -31,6 +31,10 @@ Partial Public Class AR_SO
                 Dim Detail As New DcDefTrans With {.Master = Trans}
                 Detail.Master.Seq = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(x) ToDouble(x.Cells("Line").Value, 0)))
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList.ForEach(AddressOf Detail.INV)
+            Case "Apply to GL Account"
+                Dim Detail As New DcDefTrans With {.Master = Trans}
+                Detail.Master.Seq = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(x) ToDouble(x.Cells("Line").Value, 0)))
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList.ForEach(AddressOf Detail.GL)
         End Select
         ' Order-level discount, VAT and WHT are added to the last row that is not deleted, so
         ' the saved lines add up to the header amounts. With no rows, these amounts are not
@@ -72,6 +76,7 @@ Partial Public Class AR_SO
                                                    "P1", "AR-SO",
                                                    "P2", Type,
                                                    "P3", Num)
+            DGV.Rows.Clear()
             Ds_Pagin.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf MyDefGrid)
             T_SA.Text = ""
             ' Table 1 is optional, and an empty result clears T_SA.
@@ -209,19 +214,21 @@ Partial Public Class AR_SO
     End Sub
 
     Public Sub Calculate_Master()
-        Dim Net As Double
+        Dim Net, Amt, Disc As Double
         Select Case C_TYPE.Text.Trim
             Case "General Item Sale"
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList.ForEach(Sub(Row As DataGridViewRow)
+                                                                                                       Amt += ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR) : Disc += ToDouble(Row.Cells(10).Value, P_DEC_AMT_FOR)
                                                                                                    End Sub)
             Case "Apply to GL Account"
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList.ForEach(Sub(Row As DataGridViewRow)
+                                                                                                       Amt += ToDouble(Row.Cells(4).Value, P_DEC_AMT_FOR) : Disc += ToDouble(Row.Cells(6).Value, P_DEC_AMT_FOR)
                                                                                                    End Sub)
         End Select
 
-        ' The header subtotal and discount are summed from grid columns 4 and 5.
-        T_SUB.T_1.Text = ToDoubleFormat(SUM_GRID({4}, DGV, "T"), P_DEC_AMT_FOR)
-        T_DISC.T_1.Text = ToDoubleFormat(SUM_GRID({5}, DGV, "T"), P_DEC_AMT_FOR)
+        ' The header subtotal and discount are the line amounts and discounts.
+        T_SUB.T_1.Text = ToDoubleFormat(Amt, P_DEC_AMT_FOR)
+        T_DISC.T_1.Text = ToDoubleFormat(Disc, P_DEC_AMT_FOR)
         T_VAT.T_1.Text = ToDoubleFormat(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)
         T_WHT.T_1.Text = ToDoubleFormat(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
 
@@ -248,28 +255,36 @@ Partial Public Class AR_SO
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
                     ROW_AMT.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT PER ROW OF AMT
+                                        Vat_Mast += If(ToBoolean(Row.Cells("WHT").Value), ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
 
                     ROW_TXN.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT OF TXN
+                                        WHT_Mast += If(ToBoolean(Row.Cells("VAT").Value), ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
                 Case "Apply to GL Account"
                     ROW_AMT.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT PER ROW OF AMT
+                                        Vat_Mast += If(ToBoolean(Row.Cells("WHT").Value), ToDouble(Row.Cells(4).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
 
                     ROW_TXN.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT OF TXN
+                                        WHT_Mast += If(ToBoolean(Row.Cells("VAT").Value), ToDouble(Row.Cells(4).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
             End Select
         Else
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
                     ROW_AMT.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT PER ROW OF AMT
+                                        Vat_Mast += If(ToBoolean(Row.Cells("WHT").Value), ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR) - ToDouble(Row.Cells(10).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
                     ROW_TXN.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT OF TXN
+                                        WHT_Mast += If(ToBoolean(Row.Cells("VAT").Value), ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR) - ToDouble(Row.Cells(10).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
                 Case "Apply to GL Account"
                     ROW_AMT.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT PER ROW OF AMT
+                                        Vat_Mast += If(ToBoolean(Row.Cells("WHT").Value), ToDouble(Row.Cells(4).Value, P_DEC_AMT_FOR) - ToDouble(Row.Cells(6).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
                     ROW_TXN.ForEach(Sub(Row As DataGridViewRow) ' GET TOTAL VAT AND WHT OF TXN
+                                        WHT_Mast += If(ToBoolean(Row.Cells("VAT").Value), ToDouble(Row.Cells(4).Value, P_DEC_AMT_FOR) - ToDouble(Row.Cells(6).Value, P_DEC_AMT_FOR), 0)
                                     End Sub)
             End Select
         End If

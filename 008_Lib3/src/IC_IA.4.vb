@@ -112,44 +112,44 @@ Partial Public Class IC_IA
         DGV.EndEdit() : DGV.Select()
         Dim DT As DataTable, E As DataGridViewCell
         ' Only item cells that are not empty are sent in the IN list.
-        Dim A As String() = (From R1 As DataGridViewRow In DGV.Rows Where Not IsNothing(R1.Cells(2).Value) Select CStr(R1.Cells(2).Value)).ToArray
+        Dim A As String() = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso Not IsNothing(R1.Cells(0).Value) Select CStr(R1.Cells(0).Value)).ToArray
         DT = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", Nothing, {"tin_inactive", "=", 0, "AND", "var_id", "IN", A}, Nothing, Nothing)
         ' A primary key is needed for Rows.Find.
         DT.PrimaryKey = {DT.Columns(0)}
-        E = (From R1 As DataGridViewRow In DGV.Rows Where DT.Rows.Find(R1.Cells(2).Value) Is Nothing Select R1.Cells(2)).FirstOrDefault
+        E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find(R1.Cells(0).Value) Is Nothing Select R1.Cells(0)).FirstOrDefault
         If IsNothing(E) = False Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Item") : DGV.CurrentCell = E : Return True
         If System_EnableLotNumber Then
             ' Only batches with a non-zero lot are loaded. The key order is item, location, lot,
             ' and the Find below must follow the same order.
             DT = GetTable("dorvolio_sl_ic_batch", "var_itemid, var_locid, COALESCE(int_lotid, 0) AS `int_lotid`", Nothing, {"COALESCE(int_lotid, 0)", "<>", "0", "AND", "var_itemid", "IN", A}, Nothing, "var_itemid, var_locid, COALESCE(int_lotid, 0)")
             DT.PrimaryKey = {DT.Columns(0), DT.Columns(1), DT.Columns(2)}
-            E = (From R1 As DataGridViewRow In DGV.Rows Where DT.Rows.Find({R1.Cells(2).Value, R1.Cells(1).Value, R1.Cells(3).Value}) Is Nothing Select R1.Cells(3)).FirstOrDefault
+            E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find({R1.Cells(0).Value, R1.Cells(6).Value, R1.Cells(10).Value}) Is Nothing Select R1.Cells(11)).FirstOrDefault
             If IsNothing(E) = False Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Lot Number") : DGV.CurrentCell = E : Return True
         End If
         DT = GetTable("dorvolio_mt_cla", "var_id", Nothing, {"tin_inactive", "=", 0}, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0)}
-        E = (From R1 As DataGridViewRow In DGV.Rows Where DT.Rows.Find(R1.Cells(4).Value) Is Nothing Select R1.Cells(4)).FirstOrDefault
+        E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find(R1.Cells(4).Value) Is Nothing Select R1.Cells(4)).FirstOrDefault
         ' An unknown class is rejected only when SysClass requires a class for that value.
         If IsNothing(E) = False Then If SysClass(NullOK(E.Value)) = True Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Class") : DGV.CurrentCell = E : Return True
         DT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
-        E = (From R1 As DataGridViewRow In DGV.Rows Where DT.Rows.Find({R1.Cells(2).Value, R1.Cells(5).Value}) Is Nothing Select R1.Cells(5)).FirstOrDefault
+        E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find({R1.Cells(0).Value, R1.Cells(5).Value}) Is Nothing Select R1.Cells(5)).FirstOrDefault
         If IsNothing(E) = False Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Unit of Measure") : DGV.CurrentCell = E : Return True
-        ' A row with cell 8 set and cell 6 clear is rejected.
-        E = (From R1 As DataGridViewRow In DGV.Rows Where R1.Cells(6).Value = False AndAlso R1.Cells(8).Value = True Select R1.Cells(6)).FirstOrDefault
+        ' A line that takes stock out (quantity below zero) and has a cost is rejected.
+        E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso ToDouble(R1.Cells(7).Value) < 0 AndAlso ToDouble(R1.Cells(8).Value) <> 0 Select R1.Cells(8)).FirstOrDefault
         If IsNothing(E) = False Then MsgBox("You cannot use difference arithmetic operators between qauntity and cost.", MsgBoxStyle.Exclamation, AppMsg) : DGV.CurrentCell = E : Return True
-        ' The location, negative and zero checks apply only to rows where cell 6 or cell 8 is set.
-        Dim DR = (From R1 As DataGridViewRow In DGV.Rows Where R1.Cells(6).Value = True OrElse R1.Cells(8).Value = True).ToList
+        ' The location, negative and zero checks apply only to lines with a quantity or a cost.
+        Dim DR = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso (ToDouble(R1.Cells(7).Value) <> 0 OrElse ToDouble(R1.Cells(8).Value) <> 0)).ToList
         If DR.Count > 0 Then
             DT = GetTable("dorvolio_mt_loc", "var_id", Nothing, {"tin_inactive", "=", 0}, Nothing, Nothing)
             DT.PrimaryKey = {DT.Columns(0)}
-            E = (From R1 As DataGridViewRow In DR Where DT.Rows.Find(R1.Cells(1).Value) Is Nothing Select R1.Cells(1)).FirstOrDefault
+            E = (From R1 As DataGridViewRow In DR Where DT.Rows.Find(R1.Cells(6).Value) Is Nothing Select R1.Cells(6)).FirstOrDefault
             If IsNothing(E) = False Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Location") : DGV.CurrentCell = E : Return True
-            ' Negative values are allowed only on rows with cell 8 set.
-            E = (From R1 As DataGridViewRow In DR Where R1.Cells(8).Value = False AndAlso R1.Cells(7).Value < 0 Select R1.Cells(7)).FirstOrDefault
+            ' A cost below zero is rejected (stock goes out with a quantity below zero).
+            E = (From R1 As DataGridViewRow In DR Where ToDouble(R1.Cells(8).Value) < 0 Select R1.Cells(8)).FirstOrDefault
             If IsNothing(E) = False Then MsgBox("You cannot enter quantity or cost less than zero.", MsgBoxStyle.Exclamation, AppMsg) : DGV.CurrentCell = E : Return True
-            ' When cell 6 is set, a zero in cell 7 is rejected.
-            E = (From R1 As DataGridViewRow In DR Where R1.Cells(6).Value = True AndAlso R1.Cells(7).Value = 0 Select R1.Cells(7)).FirstOrDefault
+            ' A cost on a line that is not a Cost adjustment needs a quantity.
+            E = (From R1 As DataGridViewRow In DR Where NullOK(R1.Cells(2).Value) <> "Cost" AndAlso ToDouble(R1.Cells(7).Value) = 0 Select R1.Cells(7)).FirstOrDefault
             If IsNothing(E) = False Then MsgBox("You cannot enter cost when quantity on hand is zero.", MsgBoxStyle.Exclamation, AppMsg) : DGV.CurrentCell = E : Return True
         End If
         ' The negative-stock check always runs on repost, even when SysNegative is off. The
@@ -157,7 +157,7 @@ Partial Public Class IC_IA
         ' this ID.
         If SysNegative() Or Action = "REPOST" Then
             Ds.Tables(1).Rows.Clear()
-            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A1) A1.Cells(8).Value = True).ToList.ForEach(Sub(R) Insert_Exceed_Detail(R))
+            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A1) Not A1.IsNewRow AndAlso NullOK(A1.Cells(2).Value) <> "Cost" AndAlso ToDouble(A1.Cells(7).Value) < 0).ToList.ForEach(Sub(R) Insert_Exceed_Detail(R))
             ' The command builder must exist before Update so that Da(1) has insert commands for
             ' the rows added above.
             Dim CMB As New MySqlCommandBuilder(Da(1)) : Da(1).Update(Ds.Tables(1))

@@ -11,76 +11,11 @@ Partial Public Class IC_IA
         With Ds.Tables(0)
             ' The table is emptied first so Update sends only the rows built below.
             .Rows.Clear()
-            ' New line numbers continue from the highest int_num in the grid, counting rows that
-            ' will be skipped. Every saved row is renumbered, not only new ones: kept rows
-            ' numbered 1, 2, 3 are saved as 4, 5, 6. On an empty grid Max yields Nothing and CInt
-            ' gives 0, so numbering starts at 1.
-            Dim _Cells_27 As Integer = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(x) x.Cells(27).Value))
-            ' Only rows with a nonzero quantity in column 6 are saved. An empty cell converts to 0
-            ' and is skipped as well.
-            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) CDec(x.Cells(6).Value) <> 0).ToList.ForEach(Sub(xRow)
-                                                                                                                With .NewRow
-                                                                                                                    _Cells_27 += 1
-                                                                                                                    ' Column indexes here must match those Pagination
-                                                                                                                    ' writes, or a field is stored from the wrong cell.
-                                                                                                                    ' Columns 0, 7, 38, 40 and 41 are loaded but never
-                                                                                                                    ' saved.
-                                                                                                                    .Item("var_id") = Num
-                                                                                                                    .Item("var_enid") = xRow.Cells(1).Value
-                                                                                                                    .Item("var_class") = T_CLA.Text.Trim
-                                                                                                                    .Item("int_num") = _Cells_27
-                                                                                                                    .Item("var_loc") = xRow.Cells(4).Value
-                                                                                                                    .Item("var_batch") = xRow.Cells(5).Value
-                                                                                                                    .Item("dec_qty") = xRow.Cells(6).Value
-                                                                                                                    .Item("var_uom") = xRow.Cells(8).Value
-                                                                                                                    .Item("dec_price") = xRow.Cells(9).Value
-                                                                                                                    .Item("dec_total") = xRow.Cells(11).Value
-                                                                                                                    .Item("var_note") = xRow.Cells(12).Value
-                                                                                                                    .Item("var_acc_wh") = xRow.Cells(33).Value
-                                                                                                                    .Item("var_acc_inv") = xRow.Cells(34).Value
-                                                                                                                    .Item("var_resour") = xRow.Cells(22).Value
-                                                                                                                    .Item("var_aru_sou") = xRow.Cells(35).Value
-                                                                                                                    .Item("var_type") = xRow.Cells(39).Value
-                                                                                                                    .Item("var_cur") = T_CUR.Text.Trim
-                                                                                                                    .Item("dec_ex") = xRow.Cells(18).Value
-                                                                                                                    .Item("dec_ctn") = xRow.Cells(13).Value
-                                                                                                                    .Item("dec_pcs") = xRow.Cells(14).Value
-                                                                                                                    .Item("dec_unit") = xRow.Cells(15).Value
-                                                                                                                    .Item("dec_unit2") = xRow.Cells(16).Value
-                                                                                                                    .Item("dec_unit3") = xRow.Cells(17).Value
-                                                                                                                    .Item("var_aru") = xRow.Cells(24).Value
-                                                                                                                    .Item("var_aru_type") = xRow.Cells(25).Value
-                                                                                                                    .Item("dec_price2") = xRow.Cells(28).Value
-                                                                                                                    .Item("dec_total2") = xRow.Cells(19).Value
-                                                                                                                    .Item("var_si") = xRow.Cells(29).Value
-                                                                                                                    .Item("var_si_type") = xRow.Cells(30).Value
-                                                                                                                    .Item("var_si_rela") = xRow.Cells(31).Value
-                                                                                                                    ' Adding to 0 forces a late-bound numeric
-                                                                                                                    ' conversion, so an empty cell is stored as 0.
-                                                                                                                    .Item("dec_order") = 0 + xRow.Cells(32).Value
-                                                                                                                    .Item("var_cus_ord") = xRow.Cells(20).Value
-                                                                                                                    .Item("int_num_order") = xRow.Cells(3).Value
-                                                                                                                    .Item("int_code_class_order") = xRow.Cells(2).Value
-                                                                                                                    .Item("var_sub") = xRow.Cells(21).Value
-                                                                                                                    .Item("var_structure") = xRow.Cells(23).Value
-                                                                                                                    .Item("dec_qty2") = xRow.Cells(10).Value
-                                                                                                                    .Item("dec_local_total") = xRow.Cells(26).Value
-                                                                                                                    ' This is always saved as 0, whatever the grid
-                                                                                                                    ' holds.
-                                                                                                                    .Item("dec_local_total2") = 0
-                                                                                                                    .Item("dec_tax") = xRow.Cells(36).Value
-                                                                                                                    .Item("dec_tax_am") = xRow.Cells(37).Value
-                                                                                                                    .Item("dec_discount") = xRow.Cells(42).Value
-                                                                                                                    .Item("dec_discount_am") = xRow.Cells(43).Value
-                                                                                                                    .Item("int_cn") = xRow.Cells(44).Value
-                                                                                                                    .Item("int_cn_det") = xRow.Cells(45).Value
-                                                                                                                    .Item("var_ship_map") = xRow.Cells(46).Value
-                                                                                                                    ' Rows.Add with an object array adds a new row built
-                                                                                                                    ' from these values. The row returned by NewRow is
-                                                                                                                    ' not itself added.
-                                                                                                                    .Table.Rows.Add(.ItemArray)
-                                                                                                                End With
-                                                                                                            End Sub)
+            ' New line numbers continue from the highest Line in the grid; f.hf adds each filled
+            ' line (the placeholder row is skipped) in the order of dorvolio_ic_ia_det.
+            Dim _Cells_27 As Integer = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(x) x.Cells("Line").Value))
+            Dim F As New f With {.hd = Num, .he = Me, .hc = _Cells_27}
+            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso NullOK(x.Cells(0).Value) <> "").ToList.ForEach(AddressOf F.hf)
             ' The stored lines for Num are deleted before Update, and every row in Ds.Tables(0) is
             ' newly added, so a save replaces the whole detail set rather than merging with it.
             DeleteTable("dorvolio_ic_ia_det", "var_id", "=", Num)
@@ -97,62 +32,9 @@ Partial Public Class IC_IA
         ' left as they were.
         If Exist("dorvolio_ic_ia", "var_id", New Object() {"var_id", "=", Num}, New String() {}, False) Then
             With GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", "P1", "IC-IA", "P2", Type, "P3", Num)
-                .Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(xRow)
-                                                                    ' Cell positions must mirror Insert_Detail. int_num
-                                                                    ' goes to both column 27 and column 41, but only
-                                                                    ' column 27 is read when saving.
-                                                                    With DGV.Rows(DGV.Rows.Add())
-                                                                        .Cells(0).Value = xRow.Item("Status")
-                                                                        .Cells(1).Value = xRow.Item("var_enid")
-                                                                        .Cells(2).Value = xRow.Item("int_code_class_order")
-                                                                        .Cells(3).Value = xRow.Item("int_num_order")
-                                                                        .Cells(4).Value = xRow.Item("var_loc")
-                                                                        .Cells(5).Value = xRow.Item("var_batch")
-                                                                        .Cells(6).Value = xRow.Item("dec_qty")
-                                                                        .Cells(7).Value = xRow.Item("QTY_BASE_UNIT")
-                                                                        .Cells(8).Value = xRow.Item("var_uom")
-                                                                        .Cells(9).Value = xRow.Item("dec_price")
-                                                                        .Cells(10).Value = xRow.Item("dec_qty2")
-                                                                        .Cells(11).Value = xRow.Item("dec_total")
-                                                                        .Cells(12).Value = xRow.Item("var_note")
-                                                                        .Cells(13).Value = xRow.Item("dec_ctn")
-                                                                        .Cells(14).Value = xRow.Item("dec_pcs")
-                                                                        .Cells(15).Value = xRow.Item("dec_unit")
-                                                                        .Cells(16).Value = xRow.Item("dec_unit2")
-                                                                        .Cells(17).Value = xRow.Item("dec_unit3")
-                                                                        .Cells(18).Value = xRow.Item("dec_ex")
-                                                                        .Cells(19).Value = xRow.Item("dec_total2")
-                                                                        .Cells(20).Value = xRow.Item("var_cus_ord")
-                                                                        .Cells(21).Value = xRow.Item("var_sub")
-                                                                        .Cells(22).Value = xRow.Item("var_resour")
-                                                                        .Cells(23).Value = xRow.Item("var_structure")
-                                                                        .Cells(24).Value = xRow.Item("var_aru")
-                                                                        .Cells(25).Value = xRow.Item("var_aru_type")
-                                                                        .Cells(26).Value = xRow.Item("dec_local_total")
-                                                                        .Cells(27).Value = xRow.Item("int_num")
-                                                                        .Cells(28).Value = xRow.Item("dec_price2")
-                                                                        .Cells(29).Value = xRow.Item("var_si")
-                                                                        .Cells(30).Value = xRow.Item("var_si_type")
-                                                                        .Cells(31).Value = xRow.Item("var_si_rela")
-                                                                        .Cells(32).Value = xRow.Item("dec_order")
-                                                                        .Cells(33).Value = xRow.Item("var_acc_wh")
-                                                                        .Cells(34).Value = xRow.Item("var_acc_inv")
-                                                                        .Cells(35).Value = xRow.Item("var_aru_sou")
-                                                                        .Cells(36).Value = xRow.Item("dec_tax")
-                                                                        .Cells(37).Value = xRow.Item("dec_tax_am")
-                                                                        .Cells(38).Value = xRow.Item("int_no_order")
-                                                                        .Cells(39).Value = xRow.Item("var_type")
-                                                                        .Cells(40).Value = xRow.Item("var_cur")
-                                                                        .Cells(41).Value = xRow.Item("int_num")
-                                                                        .Cells(42).Value = xRow.Item("dec_discount")
-                                                                        .Cells(43).Value = xRow.Item("dec_discount_am")
-                                                                        .Cells(44).Value = xRow.Item("int_cn")
-                                                                        .Cells(45).Value = xRow.Item("int_cn_det")
-                                                                        .Cells(46).Value = xRow.Item("var_ship_map")
-                                                                        ' Row colour follows the Status value in column 0.
-                                                                        Call AddColorRow(DGV, .Index, .Cells(0).Value)
-                                                                    End With
-                                                                End Sub)
+                DGV.Rows.Clear()
+                ' The lines come in the order of the grid's columns.
+                .Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(xRow) DGV.Rows.Add(xRow.ItemArray))
                 M_SAVE.Tag = "SAVE"
                 BTN_GRID.Visible = False
                 Enable(True)

@@ -40,7 +40,7 @@ Partial Public Class IC_IA
             End If
             ' Lot is stored as 0 whenever "Lot Number" is blank. Values must follow the table's
             ' column order, and grid row index 0 is stored as 1.
-            he.Ds.Tables(0).Rows.Add(Me.hd, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, r.Cells(5).Value, ToDouble(r.Cells(6).Value, 0), ToDouble(r.Cells(7).Value, he.P_DEC_QTY_FUN), ToDouble(r.Cells(8).Value, he.P_DEC_COST_FUN), r.Cells("Line").Value, If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), ToDouble(r.Cells("Temporary Batch No").Value, 0))
+            he.Ds.Tables(0).Rows.Add(Me.hd, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, r.Cells(5).Value, r.Cells(6).Value, ToDouble(r.Cells(7).Value, he.P_DEC_QTY_FUN), ToDouble(r.Cells(8).Value, he.P_DEC_COST_FUN), r.Cells("Line").Value, If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), ToDouble(r.Cells("Temporary Batch No").Value, 0), r.Cells(1).Value, r.Cells(9).Value, r.Cells("Lot Number").Value)
 
         End Sub
 

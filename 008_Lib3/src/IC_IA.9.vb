@@ -9,25 +9,16 @@ Partial Public Class IC_IA
     End Function
 
     ''' <summary>
-    ''' One line for the negative-stock check (Ds.Tables(1)), as IC_TF writes them: item, location and
-    ''' the quantity the line changes.
+    ''' One line for the negative-stock check (Ds.Tables(1)), as IC_TF writes them: item, location, the
+    ''' quantity the line changes and its unit.
     ''' </summary>
     Sub Insert_Exceed_Detail(ByVal Row As DataGridViewRow)
         Dim R1 As DataRow = Ds.Tables(1).NewRow
         R1(0) = Row.Cells("Item Id").Value
         R1(1) = Row.Cells("Location Id").Value
         R1(2) = ToDouble(Row.Cells(7).Value, P_DEC_QTY_FUN)
+        R1(3) = Row.Cells("Uom Id").Value
         Ds.Tables(1).Rows.Add(R1)
-    End Sub
-
-    ''' <summary>Colours a loaded line by its status: deleted lines red, closed ones grey.</summary>
-    Sub AddColorRow(ByVal Grid As DataGridView, ByVal Index As Integer, ByVal Status As Object)
-        Select Case NullOK(Status).ToUpper
-            Case "DELETED"
-                Grid.Rows(Index).DefaultCellStyle.ForeColor = Color.Red
-            Case "CLOSED"
-                Grid.Rows(Index).DefaultCellStyle.ForeColor = Color.Gray
-        End Select
     End Sub
 
 End Class

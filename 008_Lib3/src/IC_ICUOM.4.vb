@@ -21,7 +21,7 @@ Partial Public Class IC_ICUOM
         DGV.Select()
 
         'item inactive
-        Dim Item = (From r As DataGridViewRow In DGV.Rows Where r.Cells(0).Value.ToString <> "" _
+        Dim Item = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso r.Cells(0).Value.ToString <> "" _
                    Select ID = r.Cells(0).Value.ToString).ToArray
 
         DT = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", Nothing, _
@@ -30,7 +30,7 @@ Partial Public Class IC_ICUOM
 
         ' Rows.Find needs a primary key on the table, so the key is set before any lookup.
         DT.PrimaryKey = {DT.Columns(0)}
-        Dim C As DataGridViewCell = (From r As DataGridViewRow In DGV.Rows Where DT.Rows.Find(r.Cells(1).Value) Is Nothing Select r.Cells(1)).FirstOrDefault
+        Dim C As DataGridViewCell = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(r.Cells(0).Value) Is Nothing Select r.Cells(0)).FirstOrDefault
 
         If IsNothing(C) = False Then
             Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "Item")
@@ -49,7 +49,7 @@ Partial Public Class IC_ICUOM
             ' The key column order (item, location, lot) must match the order of the values passed
             ' to Find below.
             DT_Lot.PrimaryKey = {DT_Lot.Columns(0), DT_Lot.Columns(1), DT_Lot.Columns(2)}
-            C = (From r As DataGridViewRow In DGV.Rows Where DT_Lot.Rows.Find(New Object() {r.Cells(1).Value, r.Cells(2).Value, r.Cells(4).Value}) Is Nothing _
+            C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT_Lot.Rows.Find(New Object() {r.Cells(1).Value, r.Cells(2).Value, r.Cells(4).Value}) Is Nothing _
                                                 Select r.Cells(4)).FirstOrDefault
             If IsNothing(C) = False Then
                 Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "Lot Number")
@@ -61,7 +61,7 @@ Partial Public Class IC_ICUOM
         DT = GetTable("dorvolio_mt_loc", "var_id", Nothing, _
             New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0)}
-        C = (From r As DataGridViewRow In DGV.Rows Where DT.Rows.Find(r.Cells(2).Value) Is Nothing Select r.Cells(2)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(r.Cells(2).Value) Is Nothing Select r.Cells(2)).FirstOrDefault
         If IsNothing(C) = False Then
             Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "Location")
             DGV.CurrentCell = C
@@ -73,7 +73,7 @@ Partial Public Class IC_ICUOM
         DT.PrimaryKey = {DT.Columns(0)}
         ' FormattedValue.ToString turns an empty class cell into an empty string, so Find gets no
         ' DBNull.
-        C = (From r As DataGridViewRow In DGV.Rows Where DT.Rows.Find(r.Cells(3).FormattedValue.ToString) Is Nothing Select r.Cells(3)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(r.Cells(3).FormattedValue.ToString) Is Nothing Select r.Cells(3)).FirstOrDefault
 
         If IsNothing(C) = False Then
             ' A class that is not in the active list only blocks the save when SysClass returns
@@ -88,7 +88,7 @@ Partial Public Class IC_ICUOM
         DT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing, Nothing, Nothing)
         ' The key is the (item, unit) pair, so the Find array must list the item before the unit.
         DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
-        C = (From r As DataGridViewRow In DGV.Rows Where DT.Rows.Find(New Object() {r.Cells(0).Value, r.Cells(4).Value}) Is Nothing Select r.Cells(4)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(New Object() {r.Cells(0).Value, r.Cells(4).Value}) Is Nothing Select r.Cells(4)).FirstOrDefault
         If IsNothing(C) = False Then
             Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "Unit of Measure")
             DGV.CurrentCell = C
@@ -97,7 +97,7 @@ Partial Public Class IC_ICUOM
 
 
         ' Only negative quantities are rejected, and zero passes.
-        C = (From r As DataGridViewRow In DGV.Rows Where r.Cells(12).Value < 0 Select r.Cells(12)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso r.Cells(12).Value < 0 Select r.Cells(12)).FirstOrDefault
         If IsNothing(C) = False Then
             MsgBox("You cannot input negative quantity.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
             DGV.CurrentCell = C
@@ -108,7 +108,7 @@ Partial Public Class IC_ICUOM
         DT = GetTable("dorvolio_mt_ite", "var_id", Nothing, _
             New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0)}
-        C = (From r As DataGridViewRow In DGV.Rows Where DT.Rows.Find(r.Cells(5).Value) Is Nothing Select r.Cells(5)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(r.Cells(5).Value) Is Nothing Select r.Cells(5)).FirstOrDefault
         If IsNothing(C) = False Then
             Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "To Item")
             DGV.CurrentCell = C
@@ -119,7 +119,7 @@ Partial Public Class IC_ICUOM
         DT = GetTable("dorvolio_mt_loc", "var_id", Nothing, _
             New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0)}
-        C = (From r As DataGridViewRow In DGV.Rows Where DT.Rows.Find(r.Cells(6).Value) Is Nothing Select r.Cells(6)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(r.Cells(6).Value) Is Nothing Select r.Cells(6)).FirstOrDefault
         If IsNothing(C) = False Then
             Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "To Location")
             DGV.CurrentCell = C
@@ -130,7 +130,7 @@ Partial Public Class IC_ICUOM
         'TO ITEM UOM
         DT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
-        C = (From r As DataGridViewRow In DGV.Rows Where DT.Rows.Find(New Object() {r.Cells(5).Value, r.Cells(7).Value}) Is Nothing Select r.Cells(7)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(New Object() {r.Cells(5).Value, r.Cells(7).Value}) Is Nothing Select r.Cells(7)).FirstOrDefault
         If IsNothing(C) = False Then
             Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "To Unit of Measure")
             DGV.CurrentCell = C
@@ -138,8 +138,8 @@ Partial Public Class IC_ICUOM
         End If
 
         'Conversion Type
-        C = (From r As DataGridViewRow In DGV.Rows Where r.Cells(13).Value <> "Operator" _
-            And r.Cells(13).Value <> "Division" Select r.Cells(13)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso r.Cells(13).Value <> "Small To Big" _
+            And r.Cells(13).Value <> "Big To Small" Select r.Cells(13)).FirstOrDefault
         If IsNothing(C) = False Then
             Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "Conversion Type")
             DGV.CurrentCell = C
@@ -148,15 +148,15 @@ Partial Public Class IC_ICUOM
 
 
         ' The factor must be strictly positive, so zero is rejected as well as negative values.
-        C = (From r As DataGridViewRow In DGV.Rows Where r.Cells(14).Value <= 0 Select r.Cells(14)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso r.Cells(14).Value <= 0 Select r.Cells(14)).FirstOrDefault
         If IsNothing(C) = False Then
             MsgBox("You cannot input negative or zero conversion factor.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
             DGV.CurrentCell = C
             Return True
         End If
 
-        C = (From r As DataGridViewRow In DGV.Rows Where r.Cells(0).Value = r.Cells(5).Value _
-                And r.Cells(3).Value = r.Cells(6).Value Select r.Cells(5)).FirstOrDefault
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso r.Cells(0).Value = r.Cells(5).Value _
+                And r.Cells(4).Value = r.Cells(7).Value Select r.Cells(5)).FirstOrDefault
         If IsNothing(C) = False Then
             MsgBox("You cannot convert inventory to the same item.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
             DGV.CurrentCell = C
@@ -174,7 +174,7 @@ Partial Public Class IC_ICUOM
                     DR.Item(0) = r.Cells(0).Value
                     DR.Item(1) = r.Cells(2).Value
                     DR.Item(4) = Val(r.Cells(12).Value)
-                    DR.Item(7) = CDate(r.Cells(7).Value)
+                    DR.Item(2) = r.Cells(4).Value
                     Ds.Tables(1).Rows.Add(DR)
                 End Sub)
             ' The command builder gives the adapter the insert commands that Update needs for the
@@ -196,6 +196,8 @@ Partial Public Class IC_ICUOM
         'TBL DETAIL
         Ds.Tables(0).Rows.Clear()
         Dim Row As Integer = CInt(Aggregate r As DataGridViewRow In DGV.Rows Into Max(Val(r.Cells(0).Value)))
+        ' Empty cells go to the table as NULL, since a DataRow takes no Nothing.
+        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(f) Not f.IsNewRow).SelectMany(Function(f) f.Cells.Cast(Of DataGridViewCell)).Where(Function(c) c.Value Is Nothing).ToList.ForEach(Sub(c) c.Value = DBNull.Value)
         Call (From r As DataGridViewRow In DGV.Rows Where r.Cells(1).Value <> "").ToList.ForEach( _
             Sub(r As DataGridViewRow)
                 With r
@@ -212,6 +214,7 @@ Partial Public Class IC_ICUOM
                     DR.Item(9) = NullOK(.Cells(7).Value)
                     DR.Item(10) = .Cells(13).Value
                     DR.Item(11) = Val(.Cells(14).Value)
+                    DR.Item(12) = .Cells(8).Value : DR.Item(13) = .Cells(11).Value : DR.Item(14) = .Cells(15).Value : DR.Item(15) = .Cells(16).Value : DR.Item(16) = .Cells(9).Value : DR.Item(17) = .Cells(10).Value
                     ' The key is shared across calls and only increases, so each detail row gets a
                     ' key that no earlier row had. For example, if it was 10, three lines get 11,
                     ' 12 and 13.
@@ -235,8 +238,10 @@ Partial Public Class IC_ICUOM
                                             "P1", "IC-ICUOM", _
                                             "P2", Type, _
                                             "P3", Num)
+            DGV.Rows.Clear()
             Dt.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach( _
                 Sub(Dr As DataRow)
+                    DGV.Rows.Add(Dr.ItemArray)
                 End Sub)
             With Me
                 .M_SAVE.Tag = "SAVE"

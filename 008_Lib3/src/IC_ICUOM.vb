@@ -48,7 +48,7 @@ Partial Public Class IC_ICUOM
                                                 "dorvolio_sys_tem_ic_icuom"}, _
                                   "IC_ICUOM_ICUOM", _
                                   New String() {"var_id = @var_id", _
-                                                "int_line = @int_line"}, Ds)
+                                                "int_line = @int_line"}, Me.Ds)
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Err, MSG_KEY.Message, ex.Message)
         End Try

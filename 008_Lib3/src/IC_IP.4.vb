@@ -36,14 +36,14 @@ Partial Public Class IC_IP
         Dim Row1 As List(Of DataGridViewRow) = (From Row As DataGridViewRow In DGV1.Rows Where Row.Cells(0).Value IsNot Nothing Select Row).ToList
         Dim Row2 As List(Of DataGridViewRow) = (From Row As DataGridViewRow In DGV2.Rows Where Row.Cells(0).Value IsNot Nothing Select Row).ToList
         If Row1.Count > 0 Or Row2.Count > 0 Then
-            Cell = (From Row As DataGridViewRow In DGV1.Rows Where Row.Cells(0).Value IsNot Nothing Select Row.Cells(0)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In DGV1.Rows Where Not Row.IsNewRow AndAlso Row.Cells(0).Value Is Nothing Select Row.Cells(0)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Type")
                 TC.SelectedIndex = 0
                 DGV1.CurrentCell = Cell
                 Return True
             End If
-            Cell = (From Row As DataGridViewRow In DGV2.Rows Where Row.Cells(0).Value IsNot Nothing Select Row.Cells(0)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In DGV2.Rows Where Not Row.IsNewRow AndAlso Row.Cells(0).Value Is Nothing Select Row.Cells(0)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Type")
                 TC.SelectedIndex = 1
@@ -56,7 +56,7 @@ Partial Public Class IC_IP
             With Table
                 .PrimaryKey = {Table.Columns(0)}
             End With
-            Cell = (From Row As DataGridViewRow In Row1 Where InvalidLineCode(Table, Row.Cells(1).Value, False) Select Row.Cells(1)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In Row1 Where NullOK(Row.Cells(0).Value) = "Item" AndAlso InvalidLineCode(Table, Row.Cells(1).Value, False) Select Row.Cells(1)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Item in Component Table")
                 TC.SelectedIndex = 0
@@ -81,7 +81,7 @@ Partial Public Class IC_IP
                 End If
             End If
 
-            Cell = (From Row As DataGridViewRow In Row2 Where InvalidLineCode(Table, Row.Cells(1).Value, False) Select Row.Cells(1)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In Row2 Where NullOK(Row.Cells(0).Value) = "Item" AndAlso InvalidLineCode(Table, Row.Cells(1).Value, False) Select Row.Cells(1)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Item in Production Table")
                 TC.SelectedIndex = 1
@@ -101,14 +101,14 @@ Partial Public Class IC_IP
             With Table
                 .PrimaryKey = {Table.Columns(0)}
             End With
-            Cell = (From Row As DataGridViewRow In Row1 Where InvalidLineCode(Table, Row.Cells(2).Value, False) Select Row.Cells(2)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In Row1 Where NullOK(Row.Cells(0).Value) = "Item" AndAlso InvalidLineCode(Table, Row.Cells(2).Value, False) Select Row.Cells(2)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Location in Component Table")
                 TC.SelectedIndex = 0
                 DGV1.CurrentCell = Cell
                 Return True
             End If
-            Cell = (From Row As DataGridViewRow In Row2 Where InvalidLineCode(Table, Row.Cells(2).Value, False) Select Row.Cells(2)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In Row2 Where NullOK(Row.Cells(0).Value) = "Item" AndAlso InvalidLineCode(Table, Row.Cells(2).Value, False) Select Row.Cells(2)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Location Production Table")
                 TC.SelectedIndex = 1
@@ -145,14 +145,14 @@ Partial Public Class IC_IP
             With Table
                 .PrimaryKey = {Table.Columns(0), Table.Columns(1)}
             End With
-            Cell = (From Row As DataGridViewRow In Row1 Where InvalidLineCode(Table, {Row.Cells(1).Value, Row.Cells(3).Value}, False) Select Row.Cells(3)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In Row1 Where NullOK(Row.Cells(0).Value) = "Item" AndAlso InvalidLineCode(Table, {Row.Cells(1).Value, Row.Cells(3).Value}, False) Select Row.Cells(3)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Unit of Measure in Component Table")
                 TC.SelectedIndex = 0
                 DGV1.CurrentCell = Cell
                 Return True
             End If
-            Cell = (From Row As DataGridViewRow In Row2 Where InvalidLineCode(Table, {Row.Cells(1).Value, Row.Cells(3).Value}, False) Select Row.Cells(3)).FirstOrDefault
+            Cell = (From Row As DataGridViewRow In Row2 Where NullOK(Row.Cells(0).Value) = "Item" AndAlso InvalidLineCode(Table, {Row.Cells(1).Value, Row.Cells(3).Value}, False) Select Row.Cells(3)).FirstOrDefault
             If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Unit of Measure in Component Table")
                 TC.SelectedIndex = 1

@@ -15,37 +15,22 @@ Partial Public Class IC_IP
         '-------------------------DGV1-------------------------
         Ds.Tables(0).Rows.Clear()
         Dim C As MySqlCommandBuilder
-        ' Only rows with both column 0 and the quantity column filled are written. A Nothing cell
-        ' compares equal to "" here, so unset cells count as blank.
-        For Each nRow As DataGridViewRow In DGV1.Rows.Cast(Of DataGridViewRow)().Where(Function(X) X.Cells(0).Value <> "" And X.Cells(2).Value <> "")
-            With nRow
-                .Cells(6).Value = Val(.Cells(2).Value) * Val(.Cells(5).Value)
-                .Cells(8).Value = Val(.Cells(2).Value) * Val(.Cells(7).Value)
-                ' This divides the line total by the quantity, giving back the unit value from
-                ' cell 7. For example, qty 4 and cell 7 at 2.5 give cell 8 = 10 and cell 10 = 2.5.
-                ' Val gives 0 for non-numeric text, and Double division by 0 gives Infinity or NaN
-                ' instead of an exception.
-                .Cells(10).Value = Val(.Cells(8).Value) / Val(.Cells(2).Value)
-            End With
+        ' The lines that have a type are written after their number and the flags int_grd and
+        ' int_man, with the cells of the grid in order: components (int_man = 1) from this grid.
+        For Each nRow As DataGridViewRow In DGV1.Rows.Cast(Of DataGridViewRow)().Where(Function(X) X.Cells(0).Value <> "")
+            Ds.Tables(0).Rows.Add({Num, Ds.Tables(0).Rows.Count + 1, 0, 1}.Concat(nRow.Cells.Cast(Of DataGridViewCell).Select(Function(K) K.Value)).ToArray)
+        Next
+        '-------------------------DGV2-------------------------
+        ' Products (int_grd = 1) from the second grid.
+        For Each nRow As DataGridViewRow In DGV2.Rows.Cast(Of DataGridViewRow)().Where(Function(X) X.Cells(0).Value <> "")
+            Ds.Tables(0).Rows.Add({Num, Ds.Tables(0).Rows.Count + 1, 1, 0}.Concat(nRow.Cells.Cast(Of DataGridViewCell).Select(Function(K) K.Value)).ToArray)
         Next
         ' The stored detail lines for this document are removed before Update, so the grid
         ' contents replace them rather than add to them.
         DeleteTable("dorvolio_ic_ip_det", {"var_id", "=", Num})
-        ' The command builder must exist before Update so that Da(0) has generated insert, update
-        ' and delete commands.
+        ' The command builder must exist before Update so that Da(0) has its insert command.
         C = New MySqlCommandBuilder(Da(0))
         Da(0).Update(Ds.Tables(0))
-        '-------------------------DGV2-------------------------
-        Ds.Tables(0).Rows.Clear()
-        ' The second grid reuses Ds.Tables(0) but writes through Da(1). Only rows with column 0
-        ' filled are kept, and column 9 is quantity times column 8.
-        For Each nRow As DataGridViewRow In DGV2.Rows.Cast(Of DataGridViewRow)().Where(Function(X) X.Cells(0).Value <> "")
-            With nRow
-                .Cells(9).Value = Val(.Cells(2).Value) * Val(.Cells(8).Value)
-            End With
-        Next
-        C = New MySqlCommandBuilder(Da(1))
-        Da(1).Update(Ds.Tables(0))
     End Sub
     '================================PAGINATION
     Sub Pagination(ByVal Num As String, Type As String)
@@ -56,23 +41,19 @@ Partial Public Class IC_IP
         End If
         Ds = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", "P1", "IC-IP", "P2", Type, "P3", Num)
 
-        ' ToList copies the matching rows first, so the rows appended inside ForEach are not
-        ' enumerated again and the collection is not changed mid-enumeration. Each row with
-        ' int_grd = 1 gets one appended copy.
+        ' Products (int_grd = 1) go to the second grid and components (int_man = 1) to the first,
+        ' each with the columns after the two flags.
+        DGV1.Rows.Clear() : DGV2.Rows.Clear()
         Ds.Tables(0).Rows.Cast(Of DataRow)().Where(Function(X) X("int_grd") = 1).ToList().ForEach(
             Sub(Dr)
                 With Dr
-                    Dim DrD As DataRow = .Table.Rows.Add()
-                    DrD.ItemArray = .ItemArray
+                    DGV2.Rows.Add(.ItemArray.Skip(2).ToArray)
                 End With
             End Sub)
-        ' This pass also sees the copies added above, so a row with both int_grd and int_man at 1
-        ' ends up with more than one copy.
         Ds.Tables(0).Rows.Cast(Of DataRow)().Where(Function(X) X("int_man") = 1).ToList().ForEach(
             Sub(Dr)
                 With Dr
-                    Dim DrD As DataRow = .Table.Rows.Add()
-                    DrD.ItemArray = .ItemArray
+                    DGV1.Rows.Add(.ItemArray.Skip(2).ToArray)
                 End With
             End Sub)
         '-----------------------

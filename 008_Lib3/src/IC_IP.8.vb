@@ -30,8 +30,8 @@ Partial Public Class IC_IP
     End Property
 
     ''' <summary>
-    ''' One line for the negative-stock check (Ds.Tables(1)): item, location and quantity, taken out
-    ''' for a component (DGV1, quantity in column 4) and put in for a product (DGV2, column 8).
+    ''' One line for the negative-stock check (Ds.Tables(1)): item, location, quantity and unit, taken
+    ''' out for a component (DGV1, quantity in column 4) and put in for a product (DGV2, column 8).
     ''' </summary>
     Sub Record_Component(ByVal Row As DataGridViewRow)
         If NullOK(Row.Cells(1).Value) = "" Then Exit Sub
@@ -40,6 +40,7 @@ Partial Public Class IC_IP
         R1(0) = Row.Cells(1).Value
         R1(1) = Row.Cells(2).Value
         R1(2) = If(Row.DataGridView Is DGV1, -QTY, QTY)
+        R1(3) = Row.Cells(3).Value
         Ds.Tables(1).Rows.Add(R1)
     End Sub
 

@@ -135,6 +135,7 @@ Partial Public Class IC_IU
                 Dim ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_GEN_TEM", "P1", "IC-IU", "P2", .T_CLA.Text.Trim, "P3", .T_LOC.Text.Trim, "P4", .T_JOB.Text.Trim, "P5", .T_TASK.Text.Trim, "P6", "'" & String.Join("','", ((From DR As DataGridViewRow In .DGV.Rows Where CBool(DR.Cells(0).Value) = True).Select(Function(K) CStr(K.Cells(1).Value))).ToArray) & "'")
                 ds.Tables(0).Rows.Cast(Of DataRow).ToList().ForEach(Sub(DR)
                                                                         With DR
+                                                                            VIEW_DETAIL(DR)
                                                                         End With
                                                                     End Sub)
                 T_CLA.Text = .T_CLA.Text.Trim

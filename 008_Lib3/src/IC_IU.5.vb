@@ -35,7 +35,7 @@ Partial Public Class IC_IU
         ' the last committed value.
         Dim ItemID() As String = (From DRow As DataGridViewRow In DGV.Rows _
                                   Where Not DRow.IsNewRow _
-                                  Select CStr(DRow.Cells("Footer_Item").Value)).ToArray
+                                  Select CStr(DRow.Cells("Item Id").Value)).ToArray
 
         ' Lot flag per active item, keyed by item id. COALESCE turns a null flag into 0, so such
         ' items do not require a lot.
@@ -46,9 +46,9 @@ Partial Public Class IC_IU
         ' The first line with no lot whose item has a nonzero lot flag.
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
-               AndAlso IsNothing(DRow.Cells("Footer_Lot").Value) _
-               AndAlso CBool(Dt.Rows.Find(DRow.Cells("Footer_Item").Value)(1)) = True _
-               Select DRow.Cells("Footer_Lot")).FirstOrDefault
+               AndAlso IsNothing(DRow.Cells("Lot").Value) _
+               AndAlso CBool(Dt.Rows.Find(DRow.Cells("Item Id").Value)(1)) = True _
+               Select DRow.Cells("Lot")).FirstOrDefault
 
         If Not IsNothing(Row) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Item")
@@ -64,8 +64,8 @@ Partial Public Class IC_IU
             ' With lot numbers enabled, every line needs a lot, whatever its item's flag.
             Row = (From DRow As DataGridViewRow In DGV.Rows _
                    Where Not DRow.IsNewRow _
-                   AndAlso IsNothing(DRow.Cells("Footer_Lot").Value) _
-                   Select DRow.Cells("Footer_Lot")) _
+                   AndAlso IsNothing(DRow.Cells("Lot").Value) _
+                   Select DRow.Cells("Lot")) _
                   .FirstOrDefault
 
             If Not IsNothing(Row) Then
@@ -77,8 +77,8 @@ Partial Public Class IC_IU
 
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
-               AndAlso IsNothing(DRow.Cells("Footer_TP").Value) _
-               Select DRow.Cells("Footer_TP")) _
+               AndAlso IsNothing(DRow.Cells("Usage Type").Value) _
+               Select DRow.Cells("Usage Type")) _
               .FirstOrDefault
 
         If Not IsNothing(Row) Then
@@ -92,8 +92,8 @@ Partial Public Class IC_IU
 
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
-               AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Footer_Loc").Value)) _
-               Select DRow.Cells("Footer_Loc")) _
+               AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Location Id").Value)) _
+               Select DRow.Cells("Location Id")) _
               .FirstOrDefault
 
         If Not IsNothing(Row) Then
@@ -108,8 +108,8 @@ Partial Public Class IC_IU
 
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
-               AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Footer_Class").Value)) _
-               Select DRow.Cells("Footer_Class")) _
+               AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Class Id").Value)) _
+               Select DRow.Cells("Class Id")) _
               .FirstOrDefault
 
         If Not IsNothing(Row) Then
@@ -129,8 +129,8 @@ Partial Public Class IC_IU
         ' The unit must be defined for that same item, so the key is the pair (item, unit).
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
-               AndAlso IsNothing(Dt.Rows.Find({DRow.Cells("Footer_Item").Value, DRow.Cells("Footer_UOM").Value})) _
-               Select DRow.Cells("Footer_UOM")) _
+               AndAlso IsNothing(Dt.Rows.Find({DRow.Cells("Item Id").Value, DRow.Cells("Uom Id").Value})) _
+               Select DRow.Cells("Uom Id")) _
               .FirstOrDefault
 
         If Not IsNothing(Row) Then
@@ -144,8 +144,8 @@ Partial Public Class IC_IU
         ' blank quantity also passes.
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                            Where Not DRow.IsNewRow _
-                           AndAlso CInt(DRow.Cells("Footer_Quantity").Value) < 0 _
-                           Select DRow.Cells("Footer_Quantity")).FirstOrDefault
+                           AndAlso CInt(DRow.Cells("Quantity").Value) < 0 _
+                           Select DRow.Cells("Quantity")).FirstOrDefault
 
         If Not IsNothing(Row) Then
             MsgBox("You cannot input negative quantity.", MsgBoxStyle.Exclamation, AppMsg)
@@ -159,8 +159,8 @@ Partial Public Class IC_IU
 
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
-               AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Footer_Acc").Value)) _
-               Select DRow.Cells("Footer_Acc")) _
+               AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Usage Acc. Id").Value)) _
+               Select DRow.Cells("Usage Acc. Id")) _
               .FirstOrDefault
 
         If Not IsNothing(Row) Then
@@ -178,7 +178,7 @@ Partial Public Class IC_IU
         ' cost, and a batch that still holds stock.
         Dim DR As List(Of DataGridViewRow) = (From DRow As DataGridViewRow In DGV.Rows _
             Where Not DRow.IsNewRow _
-            AndAlso CBool(DRow.Cells("Footer_App_Item").Value) = True _
+            AndAlso NullOK(DRow.Cells("Apply to Item Id").Value) <> "" _
             Select DRow).ToList
 
         If DR.Count > 0 Then
@@ -186,8 +186,8 @@ Partial Public Class IC_IU
             Dt.PrimaryKey = {Dt.Columns(0)}
 
             Row = (From DRow As DataGridViewRow In DR _
-                    Where IsNothing(Dt.Rows.Find(DRow.Cells("Footer_Item").Value)) _
-                    Select DRow.Cells("Footer_Item")) _
+                    Where IsNothing(Dt.Rows.Find(DRow.Cells("Apply to Item Id").Value)) _
+                    Select DRow.Cells("Apply to Item Id")) _
                   .FirstOrDefault
 
             If Not IsNothing(Row) Then
@@ -201,8 +201,8 @@ Partial Public Class IC_IU
             Dt.PrimaryKey = {Dt.Columns(0)}
 
             Row = (From DRow As DataGridViewRow In DR _
-                    Where IsNothing(Dt.Rows.Find(DRow.Cells("Footer_Add").Value)) _
-                    Select DRow.Cells("Footer_Add")) _
+                    Where IsNothing(Dt.Rows.Find(DRow.Cells("Apply to AC Id").Value)) _
+                    Select DRow.Cells("Apply to AC Id")) _
                   .FirstOrDefault
 
             If Not IsNothing(Row) Then
@@ -214,7 +214,7 @@ Partial Public Class IC_IU
 
             Dim ItemIDinBatch() As Object = (From DRow As DataGridViewRow In DGV.Rows _
                                             Where Not DRow.IsNewRow _
-                                            Select DRow.Cells("Footer_Item").Value).ToArray
+                                            Select DRow.Cells("Apply to Item Id").Value).ToArray
 
             ' Only batches with a quantity above zero count, so a batch that is used up fails. The
             ' key is (location, item, batch).
@@ -222,8 +222,8 @@ Partial Public Class IC_IU
             Dt.PrimaryKey = {Dt.Columns(0), Dt.Columns(1), Dt.Columns(2)}
 
             Row = (From DRow As DataGridViewRow In DR _
-                    Where IsNothing(Dt.Rows.Find({DRow.Cells("Footer_Loc").Value, DRow.Cells("Footer_Item").Value, DRow.Cells("Footer_Batch").Value})) _
-                    Select DRow.Cells("Footer_Batch")) _
+                    Where IsNothing(Dt.Rows.Find({DRow.Cells("Apply to Location Id").Value, DRow.Cells("Apply to Item Id").Value, DRow.Cells("Apply to Batch No").Value})) _
+                    Select DRow.Cells("Apply to Batch No")) _
                   .FirstOrDefault
 
             If Not IsNothing(Row) Then
@@ -256,9 +256,9 @@ Partial Public Class IC_IU
         Dt.PrimaryKey = {Dt.Columns(0)}
 
         Row = (From DRow As DataGridViewRow In DGV.Rows _
-            Where Not DRow.IsNewRow _
-            AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Footer_Job").Value)) _
-            Select DRow.Cells("Footer_Job")) _
+            Where Not DRow.IsNewRow AndAlso NullOK(DRow.Cells("Job No.").Value) <> "" _
+            AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Job No.").Value)) _
+            Select DRow.Cells("Job No.")) _
               .FirstOrDefault
 
         If Not IsNothing(Row) Then
@@ -273,9 +273,9 @@ Partial Public Class IC_IU
         Dt.PrimaryKey = {Dt.Columns(0), Dt.Columns(1), Dt.Columns(2)}
 
         Row = (From DRow As DataGridViewRow In DGV.Rows _
-            Where Not DRow.IsNewRow _
-            AndAlso IsNothing(Dt.Rows.Find({DRow.Cells("Footer_Job").Value, DRow.Cells("Footer_Task").Value, DRow.Cells("Footer_Line").Value})) _
-            Select DRow.Cells("Footer_Line")) _
+            Where Not DRow.IsNewRow AndAlso NullOK(DRow.Cells("Job Planning Line No.").Value) <> "" _
+            AndAlso IsNothing(Dt.Rows.Find({DRow.Cells("Job No.").Value, DRow.Cells("Job Task No.").Value, DRow.Cells("Job Planning Line No.").Value})) _
+            Select DRow.Cells("Job Planning Line No.")) _
               .FirstOrDefault
 
         If Not IsNothing(Row) Then
@@ -293,10 +293,12 @@ Partial Public Class IC_IU
     ''' </summary>
     Public Sub Insert_Detail(ByVal Num As String)
         Ds.Tables(0).Rows.Clear()
-        ' Numbering starts above the highest Footer_ID in the grid. For example, with a highest ID
+        ' Numbering starts above the highest Line in the grid. For example, with a highest ID
         ' of 5 and three lines, the lines get 6, 7 and 8. Empty IDs count as 0, so a fresh grid
         ' starts at 1.
-        Dim Cnt As Integer = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(DRow) DRow.Cells("Footer_ID").Value))
+        Dim Cnt As Integer = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(DRow) DRow.Cells("Line").Value))
+        ' Empty cells go to the table as NULL, since a DataRow takes no Nothing.
+        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(f) Not f.IsNewRow).SelectMany(Function(f) f.Cells.Cast(Of DataGridViewCell)).Where(Function(c) c.Value Is Nothing).ToList.ForEach(Sub(c) c.Value = DBNull.Value)
 
         DGV.Rows.Cast(Of DataGridViewRow).Where(Function(f) Not f.IsNewRow).ToList.ForEach( _
             Sub(r)
@@ -305,34 +307,34 @@ Partial Public Class IC_IU
                 Dim Dr As DataRow = Ds.Tables(0).NewRow
                 Dr(0) = Num
                 Dr(1) = Cnt
-                Dr(2) = r.Cells("Footer_Item").Value
-                Dr(3) = r.Cells("Footer_UOM").Value
-                Dr(4) = r.Cells("Footer_Batch").Value
-                Dr(5) = r.Cells("Footer_Location").Value
-                Dr(6) = r.Cells("Footer_Loc").Value
-                Dr(7) = r.Cells("Footer_Local").Value
-                Dr(8) = r.Cells("Footer_Tracking").Value
-                Dr(9) = r.Cells("Footer_Qty").Value
-                Dr(10) = r.Cells("Footer_Quantity").Value
-                Dr(11) = r.Cells("Footer_TP").Value
-                Dr(12) = r.Cells("Footer_Class").Value
-                Dr(13) = r.Cells("Footer_Acc").Value
-                Dr(14) = r.Cells("Footer_Remark").Value
-                Dr(15) = r.Cells("Footer_Sign").Value
-                Dr(16) = r.Cells("Footer_Cur").Value
-                Dr(17) = r.Cells("Footer_Cost").Value
-                Dr(18) = r.Cells("Footer_Sub").Value
-                Dr(19) = r.Cells("Footer_Additional").Value
+                Dr(2) = r.Cells("Item Id").Value
+                Dr(3) = r.Cells("Uom Id").Value
+                Dr(4) = r.Cells("Apply to Batch No").Value
+                Dr(5) = r.Cells("Location Id").Value
+                Dr(6) = r.Cells("Location Id").Value
+                Dr(7) = r.Cells("Apply to Location Id").Value
+                Dr(8) = r.Cells("Lot Number").Value
+                Dr(9) = r.Cells("Quantity").Value
+                Dr(10) = r.Cells("Quantity").Value
+                Dr(11) = r.Cells("Usage Type").Value
+                Dr(12) = r.Cells("Class Id").Value
+                Dr(13) = r.Cells("Usage Acc. Id").Value
+                Dr(14) = r.Cells("Description").Value
+                Dr(15) = r.Cells("Item Name").Value
+                Dr(16) = r.Cells("Currency").Value
+                Dr(17) = r.Cells("Unit Cost").Value
+                Dr(18) = r.Cells("Amount").Value
+                Dr(19) = r.Cells("Apply to AC Name").Value
 
                 ' An unset apply-to-item flag is stored as 0 rather than null.
-                Dr(20) = IIf(r.Cells("Footer_App_Item").Value Is Nothing, 0, r.Cells("Footer_App_Item").Value)
-                Dr(21) = r.Cells("Footer_Add").Value
-                Dr(22) = r.Cells("Footer_App_Cost").Value
-                Dr(23) = r.Cells("Footer_Value").Value
-                Dr(24) = r.Cells("Footer_Lot").Value
-                Dr(25) = r.Cells("Footer_Job").Value
-                Dr(26) = r.Cells("Footer_Task").Value
-                Dr(27) = r.Cells("Footer_Line").Value
+                Dr(20) = IIf(r.Cells("Apply to Item Id").Value Is Nothing, 0, r.Cells("Apply to Item Id").Value)
+                Dr(21) = r.Cells("Apply to AC Id").Value
+                Dr(22) = r.Cells("Apply to Item Name").Value
+                Dr(23) = r.Cells("Usage Acc. Name").Value
+                Dr(24) = r.Cells("Lot").Value
+                Dr(25) = r.Cells("Job No.").Value
+                Dr(26) = r.Cells("Job Task No.").Value
+                Dr(27) = r.Cells("Job Planning Line No.").Value
                 Ds.Tables(0).Rows.Add(Dr)
             End Sub)
 

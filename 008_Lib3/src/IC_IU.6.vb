@@ -18,6 +18,7 @@ Partial Public Class IC_IU
                                              "P3", Num)
 
             ' Each detail row is passed to VIEW_DETAIL in the order the procedure returns them.
+            DGV.Rows.Clear()
             DS.Tables(0).Rows.Cast(Of DataRow).ToList().ForEach(Sub(r)
                                                                     VIEW_DETAIL(r)
                                                                 End Sub)

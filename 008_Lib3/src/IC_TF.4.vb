@@ -90,10 +90,10 @@ Partial Public Class IC_TF
         ' Rows with an empty first cell are skipped.
         DGV.Rows.Cast(Of DataGridViewRow).Where(Function(ROWS) ROWS.Cells(0).Value IsNot Nothing).ToList.ForEach(Sub(ROWS)
                                Dim R1 As DataRow = Ds.Tables(0).NewRow
-                               ' The grid and table columns differ: cell 8 goes to column 2, and
-                               ' cells 3 to 7 keep their positions.
-                               R1(0) = Num : R1(1) = ROWS.Cells(0).Value : R1(2) = ROWS.Cells(8).Value : R1(3) = ROWS.Cells(3).Value : R1(4) = ROWS.Cells(4).Value
-                               R1(5) = ROWS.Cells(5).Value : R1(6) = ROWS.Cells(6).Value : R1(7) = ROWS.Cells(7).Value : R1(8) = MaxLine
+                               ' The grid and table columns differ: cell 8 goes to column 2, cells 3 to 7 keep
+                               ' their positions, and the locations (cells 1, 2) and class (9) follow MaxLine.
+                               R1.ItemArray = {Num, ROWS.Cells(0).Value, ROWS.Cells(8).Value, ROWS.Cells(3).Value, ROWS.Cells(4).Value,
+                                               ROWS.Cells(5).Value, ROWS.Cells(6).Value, ROWS.Cells(7).Value, MaxLine, ROWS.Cells(1).Value, ROWS.Cells(2).Value, ROWS.Cells(9).Value}
                                Ds.Tables(0).Rows.Add(R1)
                            End Sub)
         ' Old lines are deleted first because the new rows are all in Added state, and Update only
@@ -196,7 +196,7 @@ Partial Public Class IC_TF
             Return True
         End If
         '################# 6 ##################
-        objCell = (From row As DataGridViewRow In DGV.Rows Where NullOK(row.Cells(8).Value) < 0 AndAlso row.Cells(8).Value IsNot Nothing Select row.Cells(8)).FirstOrDefault
+        objCell = (From row As DataGridViewRow In DGV.Rows Where row.Cells(8).Value IsNot Nothing AndAlso NullOK(row.Cells(8).Value) < 0 Select row.Cells(8)).FirstOrDefault
         If IsNothing(objCell) = False Then
             MsgBox("You cannot input negative quantity.", MsgBoxStyle.Exclamation, AppMsg)
             DGV.CurrentCell = objCell
@@ -206,7 +206,7 @@ Partial Public Class IC_TF
         If SysNegative() Or Action = "REPOST" Then
             Ds.Tables(1).Rows.Clear()
             DGV.Rows.Cast(Of DataGridViewRow).Where(Function(row) row.Cells(8).Value IsNot Nothing).ToList.ForEach(Sub(row)
-                                   Dim R1 As DataRow = Ds.Tables(1).NewRow : R1(0) = row.Cells(0).Value : R1(1) = row.Cells(2).Value : R1(2) = row.Cells(7).Value
+                                   Dim R1 As DataRow = Ds.Tables(1).NewRow : R1.ItemArray = {row.Cells(0).Value, row.Cells(2).Value, row.Cells(8).Value, row.Cells(3).Value}
                                    Ds.Tables(1).Rows.Add(R1)
                                End Sub)
             Dim daS As New MySqlCommandBuilder(Da(1))
@@ -220,6 +220,7 @@ Partial Public Class IC_TF
         ' Does nothing when the transfer id does not exist.
         If Exist("dorvolio_ic_tf", "var_id", New Object() {"var_id", "=", Num}, New String() {}, False) Then
             Dim ds1 As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", "P1", "IC-TF", "P2", Type, "P3", Num)
+            DGV.Rows.Clear()
             ds1.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(row) Set_Data(row))
             ' A loaded transfer saves as an existing record, and the grid button is hidden.
             M_SAVE.Tag = "SAVE" : BTN_GRID.Visible = False

@@ -129,7 +129,7 @@ Partial Public Class CB_CAC
 
                     ' A grid row whose number and employee pair is not among the fetched advances
                     ' blocks the save and gets focus.
-                    Dim row As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) Not dtX.Rows.Contains({row_val.Cells("COL_NUMA").Value, row_val.Cells("COL_EMP").Value})).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
+                    Dim row As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) ToBoolean(row_val.Cells("COL_INDICATOR").Value) AndAlso Not dtX.Rows.Contains({row_val.Cells("COL_NUMA").Value, row_val.Cells("COL_EMP").Value})).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
                     If Not IsNothing(row) Then
 
                         MsgBox("The employee you chosen is not exist cash advance: '" & row.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
@@ -213,6 +213,7 @@ Partial Public Class CB_CAC
 
                 list_rows.ForEach(Sub(row)
                                       Dim numA As String = row.Cells("COL_NUMA").Value
+                                      Ds.Tables(0).Rows.Add(Num, row.Index + 1, numA, ToDouble(row.Cells("COL_AMOUNT").Value, P_DEC_AMT_FOR))
                                   End Sub)
             End If
             ' Saved lines for Num are deleted before the adapter writes Ds.Tables(0), so a save
@@ -269,9 +270,9 @@ Partial Public Class CB_CAC
 
             DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(
                 Sub(r)
-                    ' Values follow the grid column order. Saved lines carry var_id in the last
-                    ' column, where Load_Press puts an empty string.
-                    DGV.Rows.Add(False, r("var_tag"), r("dat_post"), r("var_doc"), r("var_decs"), r("var_note"), r("int_num"), r("dou_amount"), r("var_id"))
+                    ' Values follow the grid column order: the request, its employee, date, reference
+                    ' and description, the balance, the cash returned, the request, the amount spent and the tick.
+                    DGV.Rows.Add(r("var_doc"), r("var_tag"), r("dat_post"), r("var_note"), r("var_decs"), r("int_num"), r("dou_amount"), r("var_id"), r("dou_spent"), ToBoolean(r("tin_clear")))
                 End Sub)
 
             DGV.Columns(2).DefaultCellStyle.Format = "dd-MMM-yyyy"
@@ -310,11 +311,11 @@ Partial Public Class CB_CAC
                 DGV.Rows.Clear()
                 dt.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(
                     Sub(r)
-                        DGV.Rows.Add(False, r("var_tag"), r("dat_post"), r("var_doc"), r("var_decs"), r("var_note"), r("int_num"), r("dou_amount"), "")
+                        DGV.Rows.Add(r("var_doc"), r("var_tag"), r("dat_post"), r("var_note"), r("var_decs"), r("int_num"), r("dou_amount"), r("var_id"), r("dou_spent"), False)
                     End Sub)
 
                 DGV.Columns(2).DefaultCellStyle.Format = "dd-MMM-yyyy"
-                If DGV.RowCount > 0 Then DGV.CurrentCell = DGV.Rows(0).Cells("")
+                If DGV.RowCount > 0 Then DGV.CurrentCell = DGV.Rows(0).Cells("COL_INDICATOR")
             End If
 
             ' Child controls that cover the grid's whole client area are removed and disposed.

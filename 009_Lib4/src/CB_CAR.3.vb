@@ -37,7 +37,7 @@ Partial Public Class CB_CAR
             T_RF.T_1.Focus() : T_RF.T_1.SelectAll() : Return True
         End If
         Dim DBL_TOTAL_CLEAR As Double
-        Dim DT As DataTable = GetTable("dorvolio_cb_cac_det T1 LEFT JOIN dorvolio_cb_cac T2 ON T1.var_id = T2.var_id", "COALESCE(SUM(T1.dou_amt), 0)", Nothing, {"T1.var_docid", "=", T_ID.Text.Trim, "AND", "T2.var_status", "<>", "Deleted"}, Nothing, Nothing)
+        Dim DT As DataTable = GetTable("dorvolio_cb_cac_det T1 LEFT JOIN dorvolio_cb_cac T2 ON T1.var_id = T2.var_id", "COALESCE(SUM(T1.dou_amount), 0)", Nothing, {"T1.var_doc", "=", T_ID.Text.Trim, "AND", "T2.var_status", "<>", "Deleted"}, Nothing, Nothing)
         If DT.Rows.Count > 0 Then
             DBL_TOTAL_CLEAR = ToDouble(DT(0)(0), P_DEC_AMT_FOR)
             If DBL_TOTAL_CLEAR > 0 And DBL_TOTAL_CLEAR > DBL_T_AMT Then

@@ -22,6 +22,8 @@ Public Class FL_USER
         ' An edited user shows its own roles and templates, a copy those of the user copied
         ' (T_ID.Tag), a new one none.
         Dim Source As String = If(Action = Mode.EDIT, T_ID.Text.Trim, If(Action = Mode.DUP, NullOK(T_ID.Tag), ""))
+        ' The list passes the stored password decoded, "[user]" and all: the boxes show the password.
+        For Each Box As TextBox In {T_PWD, T_PWD_CON} : Box.Text = Box.Text.Replace("[" & Source & "]", "") : Next
         DT_ROLE = GetTable("dorvolio_sys_role", "int_id, COALESCE(var_name, '')", "var_name", {"tin_inactive", "=", 0}, Nothing, Nothing)
         DT_PRI = GetTable("dorvolio_sys_pro_pri", "int_id, COALESCE(var_name, '')", "var_name", {"tin_inactive", "=", 0}, Nothing, Nothing)
         Dim Roles = GetTable("dorvolio_user_role", "int_id", Nothing, {"var_id", "=", Source}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) ToInt(r(0))).ToList

@@ -41,12 +41,17 @@ Public Class MAIN
         For Each mChild As ToolStripItem In IC.DropDownItems
             AddHandler mChild.Click, AddressOf IC_Click
         Next
-        ' These items sit directly under Report and Transaction, so they are wired one by one.
+        ' These items sit directly under Report, Transaction and Help, so they are wired one by one.
         ' Year End Closing is not wired here.
         AddHandler RPT_CTRL.Click, AddressOf RPT_Click
         AddHandler REFUND.Click, AddressOf REFUND_Click
         AddHandler GL_JE.Click, AddressOf GL_Click
         AddHandler POST.Click, AddressOf PT_Click
+        AddHandler MH_1.Click, Sub()
+                                   Using About As New DORVOLIO.H_ABOUT_US
+                                       About.ShowDialog()
+                                   End Using
+                               End Sub
     End Sub
 
     ''' <summary>
@@ -271,6 +276,7 @@ Public Class MAIN
         If IsNothing(ChildForm) Then
             Select Case UCase(sender.Name)
                 Case "REFUND"
+                    Exit Sub ' The refund forms (AP_RF, AR_RF) open from the payment, return or note they refund.
                 Case Else
                     Exit Sub
             End Select

@@ -347,6 +347,7 @@ Partial Public Class POS_SALE_RES
         T_OTL.Text = TAKE_AWAY.OTL_SELECTED.DS.Tables(0)(0)("var_otlid")
         T_OTL.Tag = "EDIT"
         T_CUS.Text = TAKE_AWAY.OTL_SELECTED.DS.Tables(0)(0)("var_cusname")
+        With TAKE_AWAY.OTL_SELECTED.DS.Tables(0)(0) : TEMP_CUS_ID = NullOK(!var_cusid) : TEMP_CUS_NAME = NullOK(!var_cusname) : TEMP_PRICE_CODE = NullOK(!var_pricecode) : TEMP_CUR = NullOK(!var_cur) : End With
         T_CARD.Text = ""
 
         TBL_TAKE_AWAY.Visible = False

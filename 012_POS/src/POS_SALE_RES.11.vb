@@ -156,6 +156,8 @@ Partial Public Class POS_SALE_RES
             GenerateBill()
         Else
             L_BACK_Click(L_DONE, EventArgs.Empty)
+            LOAD_DATA_TO_DGV()
+            SetTotalToTextbox()
         End If
     End Sub
 

@@ -229,14 +229,14 @@ Partial Public Class POS_SALE_RES
         GenerateBill()
     End Sub
     Public Sub LOAD_DATA_TO_DGV()
-        ' The grid is rebuilt from the selected order each time.
+        ' The grid is rebuilt from the selected bill of the order each time.
         DGV.Rows.Clear()
         Dim I As Integer = 1
         If SALE_STATUS = "Dine In" Then
             If Not IsNothing(OTL.OTL_SELECTED) Then
                 ' Add-on lines get no number and a "     +" prefix, and they do not advance I. For
                 ' example, item, add-on, item shows as 1, blank, 2.
-                For Each row As DataRow In OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p("var_itemid") IsNot Nothing).ToList
+                For Each row As DataRow In OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p("var_itemid") IsNot Nothing AndAlso p("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED).ToList
                     DGV.Rows.Add(row("int_line"), row("int_line_main"),
                                                                       If(ToBoolean(row("tin_addon")), "", I.ToString), row("var_itemid"),
                                                                       If(ToBoolean(row("tin_addon")), "     +", "") & row("var_itemname"), row("var_uomid"),
@@ -248,7 +248,7 @@ Partial Public Class POS_SALE_RES
         ElseIf SALE_STATUS = "Take Away" Then
             If Not IsNothing(TAKE_AWAY.OTL_SELECTED) Then
                 ' Take-away lines use the same numbering rule as dine-in lines.
-                For Each row As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p("var_itemid") IsNot Nothing).ToList
+                For Each row As DataRow In TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p("var_itemid") IsNot Nothing AndAlso p("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).ToList
                     DGV.Rows.Add(row("int_line"), row("int_line_main"),
                                               If(ToBoolean(row("tin_addon")), "", I.ToString), row("var_itemid"),
                                               If(ToBoolean(row("tin_addon")), "     +", "") & row("var_itemname"), row("var_uomid"),

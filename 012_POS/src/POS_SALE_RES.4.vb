@@ -124,6 +124,8 @@ Partial Public Class POS_SALE_RES
             T_COUNT.Text = ToDouble(RW("int_cus_count"), 0)
             T_CUS.Text = NullOK(RW("var_cusname"))
             T_CARD.Text = NullOK(RW("var_cardid"))
+            ' The bill keeps its customer when lines are added (UpdateDT_BILL_OTL writes TEMP_CUS_*).
+            TEMP_CUS_ID = NullOK(RW("var_cusid")) : TEMP_CUS_NAME = NullOK(RW("var_cusname")) : TEMP_PRICE_CODE = NullOK(RW("var_pricecode")) : TEMP_CUR = NullOK(RW("var_cur"))
         Else
             T_COUNT.Text = 1
             T_CUS.Text = POS_DEF_CUS_NAME

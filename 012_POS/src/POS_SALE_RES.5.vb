@@ -185,7 +185,7 @@ Partial Public Class POS_SALE_RES
         SetTotalToTextbox()
     End Sub
     Private Sub UPDATE_OTL()
-        Dim TXT_OTL As CustomClass.MyOtl = OTL.TBL.Controls.Cast(Of CustomClass.MyOtl).Where(Function(x) x.BILL_SELECTED = OTL.OTL_SELECTED.BILL_SELECTED).FirstOrDefault
+        Dim TXT_OTL As CustomClass.MyOtl = OTL.TBL.Controls.Cast(Of CustomClass.MyOtl).Where(Function(x) x.Name = OTL.OTL_SELECTED.Name).FirstOrDefault
         If IsNothing(TXT_OTL) = False Then
             TXT_OTL.CUS_COUNT = OTL.OTL_SELECTED.CUS_COUNT
             TXT_OTL.DAT_START = OTL.OTL_SELECTED.DAT_START
@@ -196,8 +196,8 @@ Partial Public Class POS_SALE_RES
         End If
     End Sub
     Private Sub UPDATE_TAKE_AWAY()
-        ' This finds the tile showing the current bill. If no tile matches, nothing is refreshed.
-        Dim TXT_Take_Away As CustomClass.MyTakeAway = TAKE_AWAY.TBL.Controls.Cast(Of CustomClass.MyTakeAway).Where(Function(x) x.BILL_SELECTED = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).FirstOrDefault
+        ' This finds the tile of the current order. If no tile matches, nothing is refreshed.
+        Dim TXT_Take_Away As CustomClass.MyTakeAway = TAKE_AWAY.TBL.Controls.Cast(Of CustomClass.MyTakeAway).Where(Function(x) x.Name = TAKE_AWAY.OTL_SELECTED.Name).FirstOrDefault
         If IsNothing(TXT_Take_Away) = False Then
             TXT_Take_Away.CUS_ID = TAKE_AWAY.OTL_SELECTED.CUS_ID
             TXT_Take_Away.CUS_NAME = TAKE_AWAY.OTL_SELECTED.CUS_NAME

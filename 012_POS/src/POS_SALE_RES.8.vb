@@ -266,6 +266,8 @@ Partial Public Class POS_SALE_RES
 
                     ROW.Item("dou_net") = ToDouble(SUM.dbTotal2, POS_DEC_AMT)
                 End If
+                ' Lines that do not take the charge still count in the bill's totals.
+                INV_SUM.BILL_TOTAL(ROW, CUR_LINES())
 
                 If SALE_STATUS = "Dine In" Then
                     ' The header is saved by deleting the stored row and inserting it again, not

@@ -288,15 +288,15 @@ Partial Public Class POS_SALE_RES
             Sub(t)
                 DS_BILL.Tables(1).ImportRow(t)
 
-                If t.Item("bit_void") = True Then
+                If ToBoolean(t.Item("bit_void")) Then
                     int_qty_void += ToDouble(t.Item("int_qty"))
                 End If
 
-                If t.Item("int_qty_print") > 0 Then
+                If ToDouble(t.Item("int_qty_print")) > 0 Then
                     int_qty_print += ToDouble(t.Item("int_qty_print"))
                 End If
 
-                If t.Item("bit_change_item") = True Then
+                If ToBoolean(t.Item("bit_change_item")) Then
                     int_qty_change += ToDouble(t.Item("int_qty"))
                 End If
 

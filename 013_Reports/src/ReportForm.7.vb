@@ -128,8 +128,8 @@ Partial Public Class RPT_CTRL
             Me.FlatAppearance.MouseDownBackColor = Drawing.SystemColors.Control
             Me.FlatAppearance.MouseOverBackColor = Drawing.SystemColors.Control
             Me.BackColor = Drawing.SystemColors.Control
-            ' Image.FromFile throws if the file is missing under the startup folder.
-            Me.Image = Image.FromFile(Application.StartupPath & "\" & "File\IMG\Search.png")
+            ' A missing file under the startup folder leaves the button without its picture.
+            Me.Image = CustomClass.CustomModule.SafeImageFromFile(Application.StartupPath & "\" & "File\IMG\Search.png")
         End Sub
 
     End Class

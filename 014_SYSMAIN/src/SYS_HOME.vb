@@ -11,7 +11,30 @@ Public Class SYS_HOME
     Public Sub SYS_HOME_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.ControlBox = False
         MyIcon(Me)
+        ' The tiles under the headings: the windows the menu does not open (full names in the program).
+        AddTiles(0, 1, "MT.MT_EXC_RAT_LIS|Exchange Rates")
+        AddTiles(0, 3, "Lib1.AP_PR|Purchase Request", "Lib4.CB_CAR|Cash Advance", "Lib2.AR_PY_SD_PAY|Due Instalments", "POS.POS_SALE_RES|POS Sale")
         IS_LOAD = True
+    End Sub
+
+    ''' <summary>Puts a MyHome tile (no picture) per "Form|Text" into the cell Column, Row of TBL.</summary>
+    Private Sub AddTiles(Column As Integer, Row As Integer, ParamArray Tiles As String())
+        Dim Area As New FlowLayoutPanel With {.Dock = DockStyle.Fill}
+        For Each T As String In Tiles
+            Dim Tile As New MyHome With {.Tag = T.Split("|"c)(0), .Text = T.Split("|"c)(1)}
+            AddHandler Tile.Click, AddressOf Tile_Click
+            Area.Controls.Add(Tile)
+        Next
+        TBL.Controls.Add(Area, Column, Row)
+    End Sub
+
+    ''' <summary>Brings the tile's form to the front as a window of F, made by its name when not open.</summary>
+    Private Sub Tile_Click(sender As Object, e As EventArgs)
+        Dim Name As String = sender.Tag.Split("."c)(1)
+        Dim Frm As Form = If(GetChild(Name, Name), CreateObject(sender.Tag))
+        Frm.MdiParent = F
+        Frm.Show()
+        Frm.BringToFront()
     End Sub
 
     Private Sub SYS_HOME_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged

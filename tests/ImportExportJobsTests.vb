@@ -1,0 +1,160 @@
+Imports System.IO
+Imports System.Reflection
+Imports OfficeOpenXml
+Imports Xunit
+Imports ImportExport
+
+''' <summary>
+''' The import and export jobs of SYS_IE, run as OK runs them after the file dialog: the dialog is
+''' shown (Form_Load), FilePath set, then its worker; imports keep the dialog's default, Override
+''' Existing.
+''' </summary>
+Public Class ImportExportJobsTests
+
+    Private Shared Sub Run(Dialog As Form, FilePath As String, Work As String, ParamArray Range() As String)
+        Using F As Form = Dialog
+            F.Show()
+            F.GetType().GetField("FilePath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, FilePath)
+            If Range.Length = 2 Then
+                F.GetType().GetField("RangeFrom", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, Range(0))
+                F.GetType().GetField("RangeTo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, Range(1))
+            End If
+            TestDb.CloseMessages(Sub()
+                                     CallByName(F, Work, CallType.Method)
+                                     Dim Until As Date = Now.AddSeconds(10)
+                                     While F.Visible AndAlso Now < Until
+                                         Application.DoEvents()
+                                     End While
+                                 End Sub)
+        End Using
+    End Sub
+
+    Private Shared Function Name(Table As String, Id As String) As Object
+        Dim Rows As DataTable = CustomModule.GetTable(Table, "var_name", Nothing, {"var_id", "=", Id}, Nothing, Nothing)
+        Return If(Rows.Rows.Count = 0, Nothing, Rows.Rows(0)(0))
+    End Function
+
+    ' Currency: the export's sheet goes back in through the import; a deleted row comes back, and
+    ' in update mode a name changed in the sheet replaces the stored one.
+    <Fact>
+    Public Sub Currency_Export_Then_Import_Brings_Rows_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "IN", New String() {"IEA", "IEB"}})
+        CustomModule.InsertTable("dorvolio_mt_cur", "var_id", "IEA", "var_name", "Test A", "var_type", "Home To Foreign", "tin_inactive", 1)
+        CustomModule.InsertTable("dorvolio_mt_cur", "var_id", "IEB", "var_name", "Test B", "var_type", "Home To Foreign")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.MT_CUR, "currency"), FilePath, "EXP_GENERAL", "IEA", "IEB")
+            CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "=", "IEA"})
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets("SHEET1")
+                Assert.Equal("IEB", Sheet.Cells(3, 1).Value)
+                Sheet.Cells(3, 2).Value = "Renamed B"
+                Book.Save()
+            End Using
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.MT_CUR, "currency"), FilePath, "IMP_GENERAL")
+            Assert.Equal("Test A", Name("dorvolio_mt_cur", "IEA"))
+            Assert.Equal(True, CustomModule.GetTable("dorvolio_mt_cur", "tin_inactive", Nothing, {"var_id", "=", "IEA"}, Nothing, Nothing).Rows(0)(0))
+            Assert.Equal("Renamed B", Name("dorvolio_mt_cur", "IEB"))
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "IN", New String() {"IEA", "IEB"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Purchase order: the export's two sheets go back in through the import; the deleted order
+    ' and its line come back with the totals the import works out.
+    <Fact>
+    Public Sub Purchase_Order_Export_Then_Import_Brings_The_Order_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV", "var_name", "IE Vendor", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL", "var_name", "IE Store")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI", "var_name", "IE Item", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_ap_po", "var_id", "IEPO1", "var_type", "Purchase Inventory", "var_venid", "IEV", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 4, 4), "var_cur", "USD", "dou_taxper", 10)
+        CustomModule.InsertTable("dorvolio_ap_po_det", "var_id", "IEPO1", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI", "var_locid", "IEL", "var_uomid", "PCS", "dou_qty", 4, "dou_cost", 2.5, "dou_amt", 10, "dou_net", 10, "tin_vat", 1)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "EXP_GENERAL", "IEPO1", "IEPO1")
+            CustomModule.DeleteTable("dorvolio_ap_po_det", {"var_id", "=", "IEPO1"})
+            CustomModule.DeleteTable("dorvolio_ap_po", {"var_id", "=", "IEPO1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "ImportPurchaseOrders")
+            Dim Order As DataRow = CustomModule.GetTable("dorvolio_ap_po", "var_venid, dou_sub, dou_taxdol, dou_net, dat_due", Nothing, {"var_id", "=", "IEPO1"}, Nothing, Nothing).Rows(0)
+            Assert.Equal({"IEV", 10.0, 1.0, 11.0, New Date(2024, 4, 4)}, Order.ItemArray)
+            Dim Line As DataRow = CustomModule.GetTable("dorvolio_ap_po_det", "var_itemid, var_locid, dou_qty, dou_cost, dou_taxdol", Nothing, {"var_id", "=", "IEPO1"}, Nothing, Nothing).Rows(0)
+            Assert.Equal({"IEI", "IEL", 4.0, 2.5, 1.0}, Line.ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_po_det", {"var_id", "=", "IEPO1"})
+            CustomModule.DeleteTable("dorvolio_ap_po", {"var_id", "=", "IEPO1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "IEL"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Profit and loss by class (Excel report M005D012 of the report selector): the month's posted
+    ' lines of the class, with the gross and net profit worked out by the sheet's formulas.
+    <Fact>
+    Public Sub Profit_And_Loss_By_Class_Sheet_Sums_The_Month_Of_The_Class()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cla", "var_id", "IEC", "var_name", "IE Class")
+        CustomModule.InsertTable("dorvolio_gl_je", "int_jid", 99901, "var_id", "IEJE1", "dat_date", New Date(2024, 3, 10), "var_cur", "USD", "var_status", "Posted")
+        Dim Lines(,) As Object = {{"1000", 150, 0}, {"4000", 0, 150}, {"5000", 60, 0}, {"1200", 0, 60}, {"6100", 15, 0}, {"1000", 0, 15}}
+        For i As Integer = 0 To 5
+            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99901, "int_line", i + 1, "var_accid", Lines(i, 0), "dou_debit", Lines(i, 1), "dou_credit", Lines(i, 2), "var_claid", "IEC")
+        Next
+        Try
+            Dim Report As New SYS_IE(SYS_IE.IMP_EXP.Excel_Report, SYS_IE.FORM_NAME.XLS_SHW_REP, "profit and loss") With {
+                .RPT_ID = "M005D012", .RPT_NAME = 0, .RPT_TYPE = 0,
+                .RPT_PARAM = {"D1", "ADMIN", "D2", 0, "D3", "USD", "D4", "Account", "D5", "A-Z", "P1", "2024", "P2", "March", "P3", "", "P4", "", "P5", "IEC", "P6", "IEC"}}
+            Run(Report, FilePath, "EXP_RPT_M005D012_M1")
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets("SHEET1")
+                Book.Workbook.Calculate()
+                Dim Labels As List(Of String) = Enumerable.Range(1, Sheet.Dimension.End.Row).Select(Function(r) CStr(Sheet.Cells(r, 1).Value)).ToList
+                Assert.Equal("IEC", Sheet.Cells(3, 2).Value)
+                Assert.Equal(90.0, CDbl(Sheet.Cells(Labels.IndexOf("Gross Profit") + 1, 2).Value))
+                Assert.Equal(75.0, CDbl(Sheet.Cells(Labels.IndexOf("Net Profit ( Loss )") + 1, 2).Value))
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", 99901})
+            CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", 99901})
+            CustomModule.DeleteTable("dorvolio_mt_cla", {"var_id", "=", "IEC"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Items: the Item List the item form exports (SYS_IE) goes back in through the item import
+    ' (SYS_IE_ITE, Item only); the deleted item comes back with its base unit and its accounts.
+    <Fact>
+    Public Sub Item_List_Export_Then_Item_Import_Brings_The_Item_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "IEU", "var_name", "IE Unit")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI2", "var_name", "IE Item 2", "var_type", "Inventory Part", "var_uomid", "IEU", "tin_vat", 1)
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI2", "var_uomid", "IEU", "int_line", 1, "dou_con", 1, "tin_pur", 1, "tin_sal", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_mt_acc_set", "var_type", "IC", "var_groupid", "IEI2", "var_subgroupid", "NA", "var_accid", "1200")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.MT_ITE, "item"), FilePath, "EXP_GENERAL", "IEI2", "IEI2")
+            CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", "IEI2"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI2"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI2"})
+            Dim Import As New SYS_IE_ITE(SYS_IE_ITE.IMP_EXP.IMP, SYS_IE_ITE.FORM_NAME.MT_ITE, "item")
+            CType(Import.Controls.Find("K_LIST", True)(0), CheckedListBox).SetItemChecked(1, True)
+            Run(Import, FilePath, "ImportItems")
+            Assert.Equal({"IE Item 2", "Inventory Part", "IEU", True}, CustomModule.GetTable("dorvolio_mt_ite", "var_name, var_type, var_uomid, tin_vat", Nothing, {"var_id", "=", "IEI2"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal(1, CustomModule.GetTable("dorvolio_mt_ite_uom", "var_uomid", Nothing, {"var_id", "=", "IEI2", "AND", "tin_def", "=", 1}, Nothing, Nothing).Rows.Count)
+            Assert.Equal("1200", CustomModule.GetTable("dorvolio_mt_acc_set", "var_accid", Nothing, {"var_type", "=", "IC", "AND", "var_groupid", "=", "IEI2"}, Nothing, Nothing).Rows(0)(0))
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", "IEI2"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI2"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI2"})
+            CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "=", "IEU"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+End Class
