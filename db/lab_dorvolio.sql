@@ -8497,3 +8497,2436 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- ===== AR jobs helper (issue 13), block 4: sales return lines, refunds, instalment schedules, shared dispatchers =====
+
+-- Lines of sales returns, in the order AR_RET adds them (AR_RET_F bz.AddReturnRow): the unit cost
+-- of the invoice line before the line number, the invoice line (int_poline) and invoice
+-- (var_poid) it returns, home-currency amounts, lot and job line last.
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_ret_det` (
+  `var_id` varchar(50) NOT NULL,
+  `dou_cost` double NOT NULL DEFAULT 0,
+  `int_line` int NOT NULL,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `txt_desc` text DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_price` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `tin_vat` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_wht` tinyint(1) NOT NULL DEFAULT 0,
+  `dou_orderqty` double DEFAULT NULL,
+  `int_poline` int NOT NULL DEFAULT 0,
+  `var_poid` varchar(50) DEFAULT NULL,
+  `dou_funprice` double NOT NULL DEFAULT 0,
+  `dou_funcost` double NOT NULL DEFAULT 0,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  `var_jobid` varchar(50) DEFAULT NULL,
+  `int_taskid` int NOT NULL DEFAULT 0,
+  `int_planline` int NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Refunds to customers (AR_RF, AR_RF_APP), as the purchase side's: the credits refunded
+-- (var_refid: return, credit note or prepayment) and the GL accounts a line applies part of its
+-- credit to.
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_rf` LIKE `dorvolio_ap_rf`;
+ALTER TABLE `dorvolio_ar_rf` CHANGE COLUMN IF EXISTS `var_venid` `var_cusid` varchar(50) DEFAULT NULL;
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_rf_1` LIKE `dorvolio_ap_rf_1`;
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_rf_2` LIKE `dorvolio_ap_rf_2`;
+DELETE FROM `dorvolio_sys_type` WHERE `var_id` = 'AR_RF' AND `var_name` = 'Sales Return';
+INSERT IGNORE INTO `dorvolio_sys_type` (`var_id`, `var_name`, `int_sortor`) VALUES ('AR_RF', 'Sale Return', 1);
+
+DELIMITER $$
+
+-- Instalment schedules of invoice P3: P1 'AR-PY-SD1' (AR_PY_SD_LIS1): T0 the instalments (Line,
+-- Date, the eight amounts, Status and the schedule Code), T1 the settings, T2 the holidays;
+-- P1 'AR-PY-SD' (AR_PY_SD_LIS2): T0 one row a schedule in its grid's columns, T1 the principal,
+-- interest and total of all instalments, T2 the settings, T3 the holidays.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR_SD`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR_SD`(IN P1 VARCHAR(20), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 = 'AR-PY-SD1' THEN
+    SELECT D.int_line AS `Line`, D.dat_date AS `Date`, D.dou_principal AS `Principal (P)`, D.dou_interest AS `Interest (I)`,
+           D.dou_total AS `Total Due`, D.dou_paid AS `Paid Amt`, D.dou_wave AS `Waived`,
+           ROUND(D.dou_total - D.dou_paid - D.dou_wave, 6) AS `Outstanding`, D.dou_balance AS `Principal Balance`,
+           D.dou_balance_after AS `Balance After`,
+           IF(D.dou_paid + D.dou_wave <= 0, 'Unpaid', IF(D.dou_paid + D.dou_wave >= D.dou_total - 0.000001, 'Fully Paid', 'Partially Paid')) AS `Status`,
+           D.int_id AS `Code`
+      FROM dorvolio_ar_py_sd_det D WHERE D.var_id = P3 ORDER BY D.dat_date, D.int_line;
+  ELSE
+    SELECT S.int_id AS `Num`, S.dat_start AS `Date`, COALESCE(S.var_desc, '') AS `Description`, COALESCE(S.var_pmttype, '') AS `Type`,
+           COALESCE(S.var_cal_type, '') AS `Payment Calculation Type`, COALESCE(S.var_period, '') AS `Installment Period`,
+           S.int_term AS `No. of Period (Term)`, COALESCE(S.var_per, '') AS `Payment Type`, S.dou_type_amt AS `Payment (Amount or %)`,
+           S.dou_rate AS `Interest Rate (p.a)`, COALESCE(S.var_method, '') AS `Interest Accrual Method`,
+           COALESCE(T.dou_total, 0) AS `Payment Amt`, COALESCE(T.dou_paid, 0) AS `Paid Amt`, ROUND(COALESCE(T.dou_total - T.dou_paid, 0), 6) AS `Balance Due`
+      FROM dorvolio_ar_py_sd S
+      LEFT JOIN (SELECT int_id, SUM(dou_total) AS dou_total, SUM(dou_paid) AS dou_paid FROM dorvolio_ar_py_sd_det WHERE var_id = P3 GROUP BY int_id) T ON T.int_id = S.int_id
+     WHERE S.var_id = P3 ORDER BY S.int_id;
+    SELECT COALESCE(SUM(dou_principal), 0), COALESCE(SUM(dou_interest), 0), COALESCE(SUM(dou_total), 0) FROM dorvolio_ar_py_sd_det WHERE var_id = P3;
+  END IF;
+  SELECT var_id, COALESCE(var_name, '') AS var_name FROM dorvolio_sys_config;
+  SELECT dat_date, COALESCE(var_name, '') AS var_name FROM dorvolio_mt_hol ORDER BY dat_date;
+END$$
+
+-- The lines of sales document P3 of module P1 and type P2 (see DORVOLIO_PRO_LOAD_DETAIL_AR_DOC);
+-- the schedules of an invoice (AR-PY-SD, AR-PY-SD1) from DORVOLIO_PRO_LOAD_DETAIL_AR_SD.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 IN ('AR-PY-SD', 'AR-PY-SD1') THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AR_SD(P1, P3);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
+  END IF;
+END$$
+
+-- Invoice P1's instalments again: the unpaid ones of each schedule are worked out anew from what
+-- is still owed (P2 decimals), equal principal over the same number of instalments.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_REGEN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_REGEN`(IN P1 VARCHAR(50), IN P2 INT)
+BEGIN
+  DECLARE V_LEFT DOUBLE;
+  DECLARE V_N, V_LAST INT;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_sd;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_sd AS
+    SELECT int_line, dou_principal FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line;
+  SELECT COALESCE(SUM(dou_principal), 0), COUNT(*), MAX(int_line) INTO V_LEFT, V_N, V_LAST FROM dorvolio_tmp_ar_sd;
+  IF V_N > 0 THEN
+    UPDATE dorvolio_ar_py_sd_det D INNER JOIN dorvolio_tmp_ar_sd T ON T.int_line = D.int_line
+       SET D.dou_principal = IF(D.int_line = V_LAST,
+                                ROUND(V_LEFT - ROUND(V_LEFT / V_N, P2) * (V_N - 1), P2), ROUND(V_LEFT / V_N, P2)),
+           D.dou_total = ROUND(D.dou_principal + D.dou_interest, P2)
+     WHERE D.var_id = P1;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_sd;
+END$$
+
+-- Rounds the unpaid instalments of invoice P1 (P2 0 up, 1 down, else nearest) to a multiple of
+-- P4, the last one taking the difference so the total stays; P3 decimals. Undo (P2 0 of
+-- DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO) spreads the principal evenly again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND`(IN P1 VARCHAR(50), IN P2 INT, IN P3 INT, IN P4 DOUBLE)
+BEGIN
+  DECLARE V_TOTAL DOUBLE;
+  DECLARE V_LAST INT;
+  DECLARE V_STEP DOUBLE DEFAULT IF(COALESCE(P4, 0) <= 0, 1, P4);
+  SELECT COALESCE(SUM(dou_principal), 0), MAX(int_line) INTO V_TOTAL, V_LAST
+    FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0;
+  UPDATE dorvolio_ar_py_sd_det
+     SET dou_principal = ROUND(CASE P2 WHEN 0 THEN CEILING(dou_principal / V_STEP) WHEN 1 THEN FLOOR(dou_principal / V_STEP)
+                                    ELSE ROUND(dou_principal / V_STEP) END * V_STEP, P3)
+   WHERE var_id = P1 AND dou_paid + dou_wave = 0 AND int_line <> V_LAST;
+  UPDATE dorvolio_ar_py_sd_det
+     SET dou_principal = ROUND(V_TOTAL - (SELECT * FROM (SELECT COALESCE(SUM(dou_principal), 0) FROM dorvolio_ar_py_sd_det
+                                                        WHERE var_id = P1 AND dou_paid + dou_wave = 0 AND int_line <> V_LAST) X), P3)
+   WHERE var_id = P1 AND int_line = V_LAST;
+  UPDATE dorvolio_ar_py_sd_det SET dou_total = ROUND(dou_principal + dou_interest, P3) WHERE var_id = P1 AND dou_paid + dou_wave = 0;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO`(IN P1 VARCHAR(50), IN P2 INT, IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_UPDATE_AR_PY_SD_REGEN(P1, P3);
+END$$
+
+-- What the instalment receipts (tin_paid_sd = 1) of invoice P1 paid, set on its instalments in date
+-- order (P2 decimals; P3, P4 the receipt just made and its waiver, already stored).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_PAY_ALL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_PAY_ALL`(IN P1 VARCHAR(50), IN P2 INT, IN P3 VARCHAR(50), IN P4 DOUBLE)
+BEGIN
+  DECLARE V_LEFT DOUBLE;
+  SELECT COALESCE(SUM(H.dou_net), 0) INTO V_LEFT FROM dorvolio_ar_py H
+   WHERE H.tin_paid_sd = 1 AND H.var_status <> 'Deleted' AND EXISTS (SELECT 1 FROM dorvolio_ar_py_det D WHERE D.var_id = H.var_id AND D.var_docid = P1);
+  UPDATE dorvolio_ar_py_sd_det SET dou_paid = 0 WHERE var_id = P1;
+  SET @AR_LEFT = V_LEFT;
+  UPDATE dorvolio_ar_py_sd_det
+     SET dou_paid = ROUND(LEAST(GREATEST(dou_total - dou_wave, 0), GREATEST(@AR_LEFT, 0)), P2),
+         dou_total = dou_total + 0 * (@AR_LEFT := @AR_LEFT - LEAST(GREATEST(dou_total - dou_wave, 0), GREATEST(@AR_LEFT, 0)))
+   WHERE var_id = P1 ORDER BY dat_date, int_line;
+END$$
+
+-- What has been received on sales document P2 of type P1 (AR-IN, AR-RET, AR-CN: by receipts,
+-- applied credits and discounts of receipts that are not deleted; AR-PY: the receipt's own
+-- applications and refunds), in P3 decimals. AR-PY-SD1: what an instalment schedule of invoice P2
+-- is to collect, its total less what receipts outside the schedule paid.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AR_PY_PAID`$$
+CREATE FUNCTION `DORVOLIO_FUN_AR_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  DECLARE V DOUBLE DEFAULT 0;
+  IF P1 = 'AR-IN' THEN
+    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
+      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
+  ELSEIF P1 IN ('AR-RET', 'AR-CN') THEN
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype IN ('Sale Return', 'Sales Return', 'Credit Note') AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
+  ELSEIF P1 = 'AR-PY' THEN
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = 'Prepayment' AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
+  ELSEIF P1 = 'AR-PY-SD1' THEN
+    SELECT COALESCE(MAX(I.dou_net), 0) - COALESCE(SUM(IF(H.tin_paid_sd = 1, 0, D.dou_amt + D.dou_app + D.dou_disc)), 0) INTO V
+      FROM dorvolio_ar_in I LEFT JOIN dorvolio_ar_py_det D ON D.var_docid = I.var_id
+      LEFT JOIN dorvolio_ar_py H ON H.var_id = D.var_id AND H.var_status <> 'Deleted'
+     WHERE I.var_id = P2 AND (D.var_id IS NULL OR H.var_id IS NOT NULL);
+  END IF;
+  RETURN ROUND(V, COALESCE(P3, 2));
+END$$
+
+-- Defaults of a receipt or refund of module P1 for customer P2 and document P3: T0 the customer's
+-- payment method, T1 the cash account (id, name), T2 what is still open on invoice P3 (AR-IN, for
+-- the receipt made at sale), T3 what return, credit note or prepayment P3 still has to refund.
+-- AR-PY-SD (P2 'instalment;customer;date'): T0 the method, T1 the accounts by TYPE (CASH-RCP and
+-- its -INTEREST, -PENALTY, -ROUNDING kinds), T2 the principal, interest, penalty and rounding
+-- due of that instalment; AR-PY-SD1: T0 the same amounts for every unpaid instalment.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(255), IN P3 VARCHAR(50))
+BEGIN
+  DECLARE V_CUS VARCHAR(50) DEFAULT IF(P1 LIKE 'AR-PY-SD%', SUBSTRING_INDEX(SUBSTRING_INDEX(P2, ';', 2), ';', -1), P2);
+  DECLARE V_LINE INT DEFAULT IF(P1 LIKE 'AR-PY-SD%', CAST(SUBSTRING_INDEX(P2, ';', 1) AS SIGNED), 0);
+  DECLARE V_KIND VARCHAR(20) DEFAULT IF(P1 IN ('AR-CN', 'AR-RET', 'AR-PY'), 'CASH-PMT', 'CASH-RCP');
+  IF P1 <> 'AR-PY-SD1' THEN
+    SELECT COALESCE(var_pmttype, '') FROM dorvolio_mt_cus WHERE var_id = V_CUS
+    UNION ALL SELECT '' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM dorvolio_mt_cus WHERE var_id = V_CUS) LIMIT 1;
+  END IF;
+  IF P1 = 'AR-PY-SD' THEN
+    SELECT K.TYPE, COALESCE(A.var_id, '') AS ID, COALESCE(A.var_name, '') AS NAME
+      FROM (SELECT 'CASH-RCP' AS TYPE UNION ALL SELECT 'CASH-RCP-INTEREST' UNION ALL SELECT 'CASH-RCP-PENALTY' UNION ALL SELECT 'CASH-RCP-ROUNDING') K
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = DORVOLIO_FUN_AR_ACC(K.TYPE, '', '');
+  ELSEIF P1 <> 'AR-PY-SD1' THEN
+    SELECT A.var_id, COALESCE(A.var_name, '') FROM dorvolio_mt_acc A
+     WHERE A.var_id = COALESCE(DORVOLIO_FUN_AR_ACC(V_KIND, '', ''), DORVOLIO_FUN_AR_ACC('CASH-RCP', '', ''));
+    SELECT ROUND(COALESCE((SELECT dou_net FROM dorvolio_ar_in WHERE var_id = P3), 0) - DORVOLIO_FUN_AR_PY_PAID('AR-IN', P3, 6), 6);
+    SELECT ROUND(COALESCE(CASE P1 WHEN 'AR-RET' THEN (SELECT dou_net FROM dorvolio_ar_ret WHERE var_id = P3)
+                                   WHEN 'AR-CN' THEN (SELECT dou_net FROM dorvolio_ar_cn WHERE var_id = P3)
+                                   WHEN 'AR-PY' THEN (SELECT dou_amt FROM dorvolio_ar_py WHERE var_id = P3) END, 0)
+                 - DORVOLIO_FUN_AR_PY_PAID(P1, P3, 6), 6);
+  END IF;
+  IF P1 LIKE 'AR-PY-SD%' THEN
+    SELECT COALESCE(ROUND(SUM(D.dou_principal - LEAST(D.dou_paid + D.dou_wave, D.dou_principal)), 6), 0) AS C_PRINCIPAL,
+           COALESCE(ROUND(SUM(GREATEST(D.dou_interest - GREATEST(D.dou_paid + D.dou_wave - D.dou_principal, 0), 0)), 6), 0) AS C_INTEREST,
+           0 AS C_PENALTY, 0 AS C_ROUNDING
+      FROM dorvolio_ar_py_sd_det D
+     WHERE D.var_id = P3 AND D.dou_paid + D.dou_wave < D.dou_total AND (P1 = 'AR-PY-SD1' OR D.int_line = V_LINE);
+  END IF;
+END$$
+
+-- The refund lines name the credit they refund in var_refid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P5 INT)
+BEGIN
+  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
+         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
+                         - COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                                      WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
+    FROM (SELECT 'Sales Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ar_ret WHERE var_cusid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Credit Note', var_id, dou_net, dat_date FROM dorvolio_ar_cn WHERE var_cusid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Prepayment', var_id, dou_amt, dat_date FROM dorvolio_ar_py WHERE var_cusid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
+   HAVING `Balance` > 0
+   ORDER BY C.dat_date, C.var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 = 'AR-IN' THEN
+    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
+           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
+      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted'
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status ORDER BY H.dat_date, H.var_id;
+  ELSE
+    SELECT 'AR-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`,
+           H.var_status AS `Status`, A.dou_app AS `Amount`
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype <> 'Apply to GL Account' AND H.var_status <> 'Deleted'
+    UNION ALL
+    SELECT 'AR-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, R.dou_amt
+      FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+     WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'
+     ORDER BY 3, 2;
+  END IF;
+END$$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_CUS`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  DECLARE V TEXT DEFAULT '';
+  DECLARE V_CUS VARCHAR(50);
+  IF P1 = 'AR-IN' THEN
+    SELECT var_cusid INTO V_CUS FROM dorvolio_ar_in WHERE var_id = P2;
+    IF P4 = 1 OR COALESCE(V_CUS, '') <> COALESCE(P3, '') THEN
+      SELECT COALESCE(GROUP_CONCAT(DISTINCT CONCAT('- Receive Payment: ', H.var_id) SEPARATOR '\n'), '') INTO V
+        FROM dorvolio_ar_py H INNER JOIN dorvolio_ar_py_det D ON D.var_id = H.var_id
+       WHERE D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid <> 1;
+      SET V = CONCAT(V, COALESCE((SELECT GROUP_CONCAT(DISTINCT CONCAT('\n- Sales Return: ', H.var_id) SEPARATOR '')
+                                    FROM dorvolio_ar_ret H WHERE H.var_po = P2 AND H.var_status <> 'Deleted'), ''));
+    END IF;
+  ELSEIF P1 IN ('AR-RET', 'AR-CN') AND P4 = 1 THEN
+    SELECT COALESCE(GROUP_CONCAT(DISTINCT CONCAT('- Receive Payment: ', H.var_id) SEPARATOR '\n'), '') INTO V
+      FROM dorvolio_ar_py H INNER JOIN dorvolio_ar_py_app A ON A.var_id = H.var_id
+     WHERE A.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid NOT IN (2, 3);
+    SET V = CONCAT(V, COALESCE((SELECT GROUP_CONCAT(DISTINCT CONCAT('\n- Refund: ', H.var_id) SEPARATOR '')
+                                  FROM dorvolio_ar_rf H INNER JOIN dorvolio_ar_rf_1 R ON R.var_id = H.var_id
+                                 WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), ''));
+  END IF;
+  RETURN TRIM(LEADING '\n' FROM V);
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 LIKE 'IC-%' OR P1 = 'JC-JOB' THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_IC(P1, P2, P3);
+  ELSE
+    BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AP(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_LOAD_DETAIL_AR_ALL(P1, P2, P3);
+      END IF;
+    END;
+  END IF;
+    END;
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  IF P1 LIKE 'AR-%' THEN
+    CALL DORVOLIO_PRO_LOAD_REFUND_DEF_AR(P1, P2, P3);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AP-%' THEN
+        CALL DORVOLIO_PRO_LOAD_REFUND_DEF_AP(P1, P2, P3);
+      ELSE
+        BEGIN
+
+        END;
+      END IF;
+    END;
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- ===== AR jobs helper (issue 13), block 5: credit notes (lines, grids, loading, posting), stock checks of notes and returns =====
+
+-- Lines of credit notes. The first 27 columns are in the order AR_CN writes an "Apply to GL
+-- Account" line (AR_CN.14 z.sub32, by position: account, description, class, one unit at the
+-- amount, taxes, home amounts, the line number kept in the grid and the job line); an item line
+-- ("General Item Sale") is written by name and also fills the item columns after them.
+CREATE TABLE IF NOT EXISTS `dorvolio_ar_cn_det` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL,
+  `var_accid` varchar(50) DEFAULT NULL,
+  `txt_desc` text DEFAULT NULL,
+  `var_claid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_price` double NOT NULL DEFAULT 0,
+  `dou_amt` double NOT NULL DEFAULT 0,
+  `dou_disper` double NOT NULL DEFAULT 0,
+  `dou_disdol` double NOT NULL DEFAULT 0,
+  `dou_taxper` double NOT NULL DEFAULT 0,
+  `dou_taxdol` double NOT NULL DEFAULT 0,
+  `dou_taxper1` double NOT NULL DEFAULT 0,
+  `dou_taxdol1` double NOT NULL DEFAULT 0,
+  `dou_net` double NOT NULL DEFAULT 0,
+  `tin_vat` tinyint(1) NOT NULL DEFAULT 0,
+  `tin_wht` tinyint(1) NOT NULL DEFAULT 0,
+  `dou_funprice` double NOT NULL DEFAULT 0,
+  `dou_funsub` double NOT NULL DEFAULT 0,
+  `dou_fundisdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol` double NOT NULL DEFAULT 0,
+  `dou_funtaxdol1` double NOT NULL DEFAULT 0,
+  `dou_funround` double NOT NULL DEFAULT 0,
+  `int_lineno` int NOT NULL DEFAULT 0,
+  `var_jobid` varchar(50) DEFAULT NULL,
+  `int_taskid` int NOT NULL DEFAULT 0,
+  `int_planline` int NOT NULL DEFAULT 0,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `dou_comprice` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  `dou_funcost` double NOT NULL DEFAULT 0,
+  `dou_funnet` double NOT NULL DEFAULT 0,
+  PRIMARY KEY (`var_id`, `int_line`)
+);
+
+-- Stock-check rows of credit notes and returns (AR_CN, AR_RET write them before a repost or the
+-- deletion of a posting; DORVOLIO_PRO_SYS_NEGATIVE reads and empties them): line, item, location,
+-- unit, quantity (with FOC), lot.
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ar_cn` (
+  `int_line` int NOT NULL DEFAULT 0,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `var_uomid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  `int_id` int NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`int_id`)
+);
+
+-- Prefix of credit notes (AR_CN numbers them CN00001 ...) is in block 1; their grids are the
+-- invoice's, without the source columns, the job line after the lot.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`)
+SELECT 'AR-CN', G.var_type, G.int_order, G.var_name, G.var_header, G.int_width, G.tin_visible, G.tin_readonly, G.var_coltype, G.var_format, G.tin_button
+  FROM dorvolio_sys_grid G
+ WHERE G.var_modid = 'AR-QUO';
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AR-CN', 'General Item Sale', 19, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-CN', 'General Item Sale', 20, 'Lot Number', 'Lot Number', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AR-CN', 'General Item Sale', 21, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-CN', 'General Item Sale', 22, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AR-CN', 'General Item Sale', 23, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AR-CN', 'Apply to GL Account', 11, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-CN', 'Apply to GL Account', 12, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AR-CN', 'Apply to GL Account', 13, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1);
+
+DELIMITER $$
+
+-- Lines of credit note P3 in the columns of its grid P2, then its ship-to address name.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR_CN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR_CN`(IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  IF P2 = 'Apply to GL Account' THEN
+    SELECT D.var_accid, COALESCE(A.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_claid, '') AS var_claid,
+           D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_lineno,
+           COALESCE(D.var_jobid, '') AS var_jobid, NULLIF(D.int_taskid, 0) AS int_taskid, NULLIF(D.int_planline, 0) AS int_planline
+      FROM dorvolio_ar_cn_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSE
+    SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
+           COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty, D.dou_price, D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, 0 AS dou_orderqty, 0 AS dou_orderfoc, D.int_lineno, D.dou_comprice,
+           NULLIF(D.int_lotid, 0) AS int_lotid, COALESCE(L.var_name, '') AS var_lot, COALESCE(D.var_jobid, '') AS var_jobid,
+           NULLIF(D.int_taskid, 0) AS int_taskid, NULLIF(D.int_planline, 0) AS int_planline
+      FROM dorvolio_ar_cn_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  END IF;
+  SELECT COALESCE(S.var_name, '') FROM dorvolio_ar_cn H
+         INNER JOIN dorvolio_mt_ship_addr S ON S.var_type = 'MT-CUS' AND S.var_num = H.var_cusid AND S.var_id = H.var_shipid
+   WHERE H.var_id = V_ID;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  IF P1 IN ('AR-PY-SD', 'AR-PY-SD1') THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AR_SD(P1, P3);
+  ELSEIF P1 = 'AR-CN' THEN
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AR_CN(P2, P3);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
+  END IF;
+END$$
+
+-- Puts quantity P_QTY (base unit) of item P_ITEM back into stock at location P_LOC (lot P_LOT) in
+-- new batch P_BATCH at home unit cost P_UNIT, for line P_LINE of document P_DOC of module P_MOD.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_STOCK_IN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_STOCK_IN`(IN P_MOD VARCHAR(20), IN P_DOC VARCHAR(50), IN P_LINE INT, IN P_ITEM VARCHAR(50),
+                                           IN P_LOC VARCHAR(50), IN P_LOT INT, IN P_QTY DOUBLE, IN P_UNIT DOUBLE, IN P_DATE DATETIME, IN P_BATCH INT)
+BEGIN
+  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+  VALUES (P_ITEM, P_LOC, P_BATCH, COALESCE(P_LOT, 0), P_QTY, P_UNIT, P_DATE);
+  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
+  VALUES (P_MOD, P_DOC, P_LINE, P_ITEM, P_LOC, P_BATCH, COALESCE(P_LOT, 0), P_DATE, P_QTY, P_UNIT);
+END$$
+
+-- Posts the Open credit note P1 for user P2 (P3..P7 -1). The customer's receivable goes down
+-- (credit) against the sales of each line (its item's revenue account, or the line's account on
+-- "Apply to GL Account" notes, net of discount), the VAT and specific tax given back; the stock of
+-- item lines comes back in at the item's cost, inventory against cost of goods sold.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_CN_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_CN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE, V_CUS, V_CUSGRO VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_LINE, V_LOT, V_JID, V_BATCH INT;
+  DECLARE V_ITEM, V_LOC, V_UOM, V_CLA, V_GRO VARCHAR(50);
+  DECLARE V_QTY, V_UNIT DOUBLE;
+  DECLARE C CURSOR FOR
+    SELECT D.int_line, D.var_itemid, COALESCE(D.var_locid, ''), COALESCE(D.var_uomid, ''), COALESCE(D.var_claid, ''),
+           (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1), D.int_lotid, COALESCE(I.var_groupid, '')
+      FROM dorvolio_ar_cn_det D INNER JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+      LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+     WHERE D.var_id = P1 AND D.dou_qty + D.dou_foc <> 0 AND COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part');
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SELECT H.var_type, H.var_cusid, COALESCE(C.var_groupid, ''), H.dat_date INTO V_TYPE, V_CUS, V_CUSGRO, V_DATE
+    FROM dorvolio_ar_cn H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_id = P1 AND H.var_status = 'Open';
+  IF V_CUS IS NULL THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open credit note can be posted.';
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
+  IF V_TYPE <> 'Apply to GL Account' THEN
+    SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_LOC, V_UOM, V_CLA, V_QTY, V_LOT, V_GRO;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      SET V_UNIT = DORVOLIO_FUN_ITEM_COST(V_ITEM, '', V_LOC, V_DATE);
+      CALL DORVOLIO_PRO_AR_STOCK_IN('AR-CN', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY, V_UNIT, V_DATE, V_BATCH);
+      UPDATE dorvolio_ar_cn_det SET dou_funcost = ROUND(V_QTY * V_UNIT, 6) WHERE var_id = P1 AND int_line = V_LINE;
+      INSERT INTO dorvolio_tmp_ar_je VALUES (4, DORVOLIO_FUN_AR_ACC('IC', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, V_QTY * V_UNIT, 0),
+                                            (5, DORVOLIO_FUN_AR_ACC('COGS', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, 0, V_QTY * V_UNIT);
+    END LOOP;
+    CLOSE C;
+  END IF;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 1, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Credit note ', P1), H.var_claid,
+         0, SUM(D.dou_funnet + D.dou_funtaxdol + D.dou_funtaxdol1)
+    FROM dorvolio_ar_cn H INNER JOIN dorvolio_ar_cn_det D ON D.var_id = H.var_id WHERE H.var_id = P1 GROUP BY H.var_claid;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 2, IF(V_TYPE = 'Apply to GL Account', D.var_accid, DORVOLIO_FUN_AR_ACC('REVENUE', D.var_itemid, I.var_groupid)),
+         COALESCE(NULLIF(D.txt_desc, ''), COALESCE(D.var_itemid, D.var_accid)), D.var_claid, D.dou_funnet, 0
+    FROM dorvolio_ar_cn_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid WHERE D.var_id = P1;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 3, DORVOLIO_FUN_AR_ACC('VAT-AR', '', ''), 'VAT', '', SUM(dou_funtaxdol), 0 FROM dorvolio_ar_cn_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AR_ACC('ST-AR', '', ''), 'Specific tax', '', SUM(dou_funtaxdol1), 0 FROM dorvolio_ar_cn_det WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AR_JOURNAL('AR-CN', P1, V_DATE, CONCAT('Credit note ', P1, ' to ', V_CUS), P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  UPDATE dorvolio_ar_cn SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW(),
+                            var_pmtstatus = COALESCE(var_pmtstatus, 'Unpaid')
+   WHERE var_id = P1;
+END$$
+
+-- Posted credit note P1: P3 = 1 posts it again as it now stands, P3 = 0 deletes the posting.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_CN_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_CN_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AR_UNPOST('AR-CN', P1);
+  UPDATE dorvolio_ar_cn_det SET dou_funcost = 0 WHERE var_id = P1;
+  UPDATE dorvolio_ar_cn SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AR_CN_1(P1, P2, -1, -1, -1, -1, -1);
+  END IF;
+END$$
+
+DELIMITER ;
+
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ar_ret` LIKE `dorvolio_sys_tem_ar_cn`;
+
+DELIMITER $$
+
+-- Items the posting (P3 POST, REPOST, SAVE, DELETEPOST) of sales document P2 of module P1 would
+-- take below zero: item, location and the quantity missing (base unit). An invoice takes its
+-- lines out (SAVE and REPOST: the lines the form has just written to dorvolio_sys_tem_ar_in). A
+-- credit note or return brought its lines in: deleting its posting takes them out again, and a
+-- repost takes out what the lines now in dorvolio_sys_tem_ar_cn / _ret no longer bring. The
+-- stock-check rows read are emptied.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_need;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_need AS
+    SELECT D.var_itemid, D.var_locid, (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) AS dou_qty
+      FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+     WHERE P1 = 'AR-IN' AND P3 = 'POST' AND D.var_id = P2
+    UNION ALL
+    SELECT T.var_itemid, T.var_locid, T.dou_qty + T.dou_foc
+      FROM dorvolio_sys_tem_ar_in T WHERE P1 = 'AR-IN' AND P3 <> 'POST' AND T.var_id = P2
+    UNION ALL
+    SELECT T.var_itemid, T.var_locid, T.dou_qty
+      FROM dorvolio_sl_ic_tran T WHERE P1 IN ('AR-CN', 'AR-RET') AND P3 IN ('REPOST', 'DELETEPOST') AND T.var_modid = P1 AND T.var_docid = P2
+    UNION ALL
+    SELECT T.var_itemid, T.var_locid, -T.dou_qty * COALESCE(U.dou_con, 1)
+      FROM (SELECT * FROM dorvolio_sys_tem_ar_cn WHERE P1 = 'AR-CN' UNION ALL SELECT * FROM dorvolio_sys_tem_ar_ret WHERE P1 = 'AR-RET') T
+      LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = T.var_itemid AND U.var_uomid = T.var_uomid
+     WHERE P3 = 'REPOST';
+  IF P1 = 'AR-IN' AND P3 <> 'POST' THEN
+    DELETE FROM dorvolio_sys_tem_ar_in WHERE var_id = P2;
+  ELSEIF P1 = 'AR-CN' THEN
+    DELETE FROM dorvolio_sys_tem_ar_cn;
+  ELSEIF P1 = 'AR-RET' THEN
+    DELETE FROM dorvolio_sys_tem_ar_ret;
+  END IF;
+  SELECT N.var_itemid AS `Item`, N.var_locid AS `Location`,
+         ROUND(SUM(N.dou_qty) - COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = N.var_itemid AND B.var_locid = N.var_locid), 0)
+               + IF(P1 = 'AR-IN', COALESCE((SELECT SUM(T.dou_qty) FROM dorvolio_sl_ic_tran T WHERE T.var_modid = P1 AND T.var_docid = P2 AND T.var_itemid = N.var_itemid
+                                             AND T.var_locid = N.var_locid), 0), 0), 6) AS `Short`
+    FROM dorvolio_tmp_ar_need N INNER JOIN dorvolio_mt_ite I ON I.var_id = N.var_itemid
+   WHERE COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part')
+   GROUP BY N.var_itemid, N.var_locid
+  HAVING `Short` > 0;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_need;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The account of kind P1 (AP, IC, VAT-AP, WHT-AP, DISC-AP, CASH-PMT ...) for record P2 (vendor,
+-- item) of group P3: the record's own (P2, 'NA'), else its group's (P1-GRO, P3), else the
+-- default (DEFAULT, DEFAULT) of dorvolio_mt_acc_set. NULL when none is set.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_ACC`$$
+CREATE FUNCTION `DORVOLIO_FUN_AP_ACC`(P1 VARCHAR(50), P2 VARCHAR(50), P3 VARCHAR(50)) RETURNS VARCHAR(50)
+BEGIN
+  RETURN COALESCE(
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = COALESCE(P2, '') AND var_subgroupid = 'NA' LIMIT 1),
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = CONCAT(P1, '-GRO') AND var_groupid = COALESCE(P3, '') AND var_subgroupid = 'NA' LIMIT 1),
+    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = 'DEFAULT' AND var_subgroupid = 'DEFAULT' LIMIT 1));
+END$$
+
+-- Currency P1 ('' = the home currency) of area P2 (AP, AR, GL) on date P3: the rate in force
+-- (C_RATE multiplies document amounts into home amounts, C_VALUE is the rate as typed), its
+-- direction (C_TYPE), whether it is the home currency (C_DEF) and its decimals.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`(IN P1 VARCHAR(10), IN P2 VARCHAR(10), IN P3 VARCHAR(20))
+BEGIN
+  DECLARE V_CUR VARCHAR(10);
+  DECLARE V_HOME VARCHAR(10);
+  DECLARE V_DEF TINYINT(1);
+  SELECT var_id INTO V_HOME FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1;
+  SET V_CUR = IF(COALESCE(P1, '') = '', V_HOME, P1);
+  SET V_DEF = (V_CUR = V_HOME);
+  SELECT C.var_id AS C_CUR,
+         IF(C.var_id = V_HOME, 1, COALESCE((SELECT R.dou_rate FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_RATE,
+         IF(C.var_id = V_HOME, 1, COALESCE((SELECT R.dou_rate1 FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_VALUE,
+         COALESCE(C.var_type, '') AS C_TYPE, V_DEF AS C_DEF,
+         COALESCE(H.int_qty, 2) AS C_DEC_QTY, COALESCE(D.int_cost, 2) AS C_DEC_UC, COALESCE(D.int_price, 2) AS C_DEC_UP,
+         COALESCE(D.int_amt, 2) AS C_DEC_AMT, COALESCE(D.int_per, 2) AS C_DEC_PER, COALESCE(D.int_rate, 4) AS C_DEC_RATE
+    FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id LEFT JOIN dorvolio_sys_decimal H ON H.var_id = V_HOME
+   WHERE C.var_id = V_CUR;
+END$$
+
+-- Lookups of the purchase documents: P1 part of the number, reference or vendor ('' = all).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_DOC_LIST`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_DOC_LIST`(IN P_TABLE VARCHAR(30), IN P_WHO VARCHAR(20), IN P1 VARCHAR(255))
+BEGIN
+  SET @SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
+    IF(P_WHO = 'var_empid', 'COALESCE(T1.var_empid, '''') AS `Employee Id`, COALESCE(T2.var_name, '''') AS `Employee Name`, ',
+                            'COALESCE(T1.var_venid, '''') AS `Vendor Id`, COALESCE(T2.var_name, '''') AS `Vendor Name`, '),
+    'COALESCE(T1.var_type, '''') AS `Type`, T1.var_status AS `Status`, COALESCE(T1.var_cur, '''') AS `Currency`, ',
+    'T1.dou_net AS `Amount` ',
+    'FROM ', P_TABLE, ' T1 LEFT JOIN ', IF(P_WHO = 'var_empid', 'dorvolio_mt_emp', 'dorvolio_mt_ven'), ' T2 ON T2.var_id = T1.', P_WHO,
+    ' WHERE (? = '''' OR T1.var_id LIKE ? OR T1.var_ref LIKE ? OR T1.', P_WHO, ' LIKE ? OR T2.var_name LIKE ?) ORDER BY T1.var_id');
+  SET @P = COALESCE(P1, ''), @L = CONCAT('%', COALESCE(P1, ''), '%');
+  PREPARE S FROM @SQL;
+  EXECUTE S USING @P, @L, @L, @L, @L;
+  DEALLOCATE PREPARE S;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PR`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_pr', 'var_empid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PO`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PO`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_po', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_IN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_IN`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_in', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_RET`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_RET`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_ret', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_DN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_DN`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_dn', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PY`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_py', 'var_venid', P1);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_RF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_RF`(IN P1 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_rf', 'var_venid', P1);
+END$$
+
+-- Shipping addresses of P3, a vendor (P2 'MT-VEN') or customer (P2 'MT-CUS').
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR`(IN P1 VARCHAR(255), IN P2 VARCHAR(20), IN P3 VARCHAR(50))
+BEGIN
+  SELECT var_id AS `Address Id`, COALESCE(var_name, '') AS `Name`, COALESCE(var_addr, '') AS `Address`, tin_default AS `Default`
+    FROM dorvolio_mt_ship_addr
+   WHERE var_type = P2 AND var_num = P3
+     AND (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
+   ORDER BY var_id;
+END$$
+
+-- Kinds of additional cost.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SYS_ADD_COST`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SYS_ADD_COST`(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
+BEGIN
+  SELECT var_id AS `AC Id`, COALESCE(var_name, '') AS `AC Name`
+    FROM dorvolio_sys_add_cost
+   WHERE (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
+     AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0)
+   ORDER BY int_line, var_id;
+END$$
+
+-- Batches of item P2 on hand (P1 part of the batch number).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SL_IC_BATCH`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SL_IC_BATCH`(IN P1 VARCHAR(255), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  SELECT int_batchno AS `Batch No`, var_locid AS `Location Id`, SUM(dou_qty) AS `Quantity`, MAX(dou_cost) AS `Unit Cost`
+    FROM dorvolio_sl_ic_batch
+   WHERE var_itemid = P2 AND dou_qty > 0 AND (COALESCE(P1, '') = '' OR int_batchno LIKE CONCAT('%', P1, '%'))
+   GROUP BY int_batchno, var_locid
+   ORDER BY int_batchno;
+END$$
+
+-- Lots of item P3 on hand at location P2.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SL_IC_LOT`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SL_IC_LOT`(IN P1 VARCHAR(255), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  SELECT L.int_lotid AS `Lot`, L.var_name AS `Lot Number`, SUM(B.dou_qty) AS `Quantity`
+    FROM dorvolio_sl_ic_batch B INNER JOIN dorvolio_sys_lot L ON L.int_lotid = B.int_lotid
+   WHERE B.var_locid = P2 AND B.var_itemid = P3 AND B.dou_qty > 0
+     AND (COALESCE(P1, '') = '' OR L.var_name LIKE CONCAT('%', P1, '%'))
+   GROUP BY L.int_lotid, L.var_name
+   ORDER BY L.var_name;
+END$$
+
+-- The last batch of item P1 and its location (additional costs are added to it).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_BATCH`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_BATCH`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT COALESCE(MAX(B.int_batchno), 0) AS `Batch No`,
+         COALESCE((SELECT B2.var_locid FROM dorvolio_sl_ic_batch B2 WHERE B2.var_itemid = P1 ORDER BY B2.int_batchno DESC LIMIT 1), '') AS `Location Id`
+    FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = P1;
+END$$
+
+-- Defaults of item P3 on a purchase line of vendor P2 in currency P6: T0 the unit (P4, or the
+-- item's purchase unit), description and VAT/WHT ticks; T1 the unit cost, the last one paid for
+-- the item in that unit and currency (that vendor's first).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM_AP`(IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P6 VARCHAR(50))
+BEGIN
+  DECLARE V_UOM VARCHAR(50);
+  SET V_UOM = COALESCE(NULLIF(P4, ''),
+                       (SELECT var_uomid FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_pur = 1 ORDER BY tin_def DESC, int_line LIMIT 1),
+                       (SELECT var_uomid FROM dorvolio_mt_ite WHERE var_id = P3), '');
+  SELECT V_UOM AS DEF_UOM, COALESCE(NULLIF(I.var_desc_pur, ''), I.var_name, '') AS DEF_DESC,
+         I.tin_vat AS DEF_VAT, I.tin_wht AS DEF_WHT
+    FROM dorvolio_mt_ite I WHERE I.var_id = P3;
+  SELECT D.dou_cost AS DEF_COST
+    FROM dorvolio_ap_in_det D INNER JOIN dorvolio_ap_in H ON H.var_id = D.var_id
+   WHERE D.var_itemid = P3 AND D.var_uomid = V_UOM AND H.var_cur = P6 AND H.var_status <> 'Deleted'
+     AND D.var_type = 'Purchase Inventory'
+   ORDER BY H.var_venid = P2 DESC, H.dat_date DESC, D.int_line DESC LIMIT 1;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The lines of purchase document P3 ('id' or 'id;user') of module P1 (AP-PR, AP-PO, AP-IN, AP-RET, AP-DN)
+-- and type P2, in the columns of its grid (dorvolio_sys_grid).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_det;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_podet;
+  -- The lines of either table in one (a copy of its shape keeps the ticks boolean).
+  CREATE TEMPORARY TABLE tmp_ap_podet LIKE dorvolio_ap_po_det;
+  INSERT INTO tmp_ap_podet SELECT * FROM dorvolio_ap_po_det WHERE P1 = 'AP-PO' AND var_id = V_ID;
+  INSERT INTO tmp_ap_podet SELECT * FROM dorvolio_ap_pr_det WHERE P1 = 'AP-PR' AND var_id = V_ID;
+  CREATE TEMPORARY TABLE tmp_ap_det LIKE dorvolio_ap_in_det;
+  INSERT INTO tmp_ap_det SELECT * FROM dorvolio_ap_in_det WHERE P1 = 'AP-IN' AND var_id = V_ID;
+  INSERT INTO tmp_ap_det SELECT * FROM dorvolio_ap_ret_det WHERE P1 = 'AP-RET' AND var_id = V_ID;
+  IF P1 IN ('AP-PO', 'AP-PR') AND P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline, COALESCE(D.var_poid, '')
+      FROM tmp_ap_podet D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     ORDER BY D.int_line;
+  ELSEIF P1 = 'AP-PO' THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, COALESCE(D.var_poid, '')
+      FROM dorvolio_ap_po_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSEIF P1 = 'AP-PR' THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, COALESCE(D.var_venid, ''), COALESCE(V.var_name, '')
+      FROM dorvolio_ap_pr_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_mt_ven V ON V.var_id = D.var_venid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSEIF P1 IN ('AP-IN', 'AP-RET') AND P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline, COALESCE(D.var_poid, ''), COALESCE(D.var_potype, ''),
+           COALESCE(D.var_jobid, ''), D.int_taskid, D.int_planline
+      FROM tmp_ap_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     ORDER BY D.int_line;
+  ELSEIF P1 = 'AP-DN' AND P2 = 'Apply to GL Account' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, COALESCE(D.var_jobid, ''), NULLIF(D.int_taskid, 0), D.int_poline, NULLIF(D.int_planline, 0)
+      FROM dorvolio_ap_dn_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSEIF P1 = 'AP-DN' THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, NULLIF(D.int_lotid, 0), COALESCE(L.var_name, ''), COALESCE(D.var_jobid, ''), NULLIF(D.int_taskid, 0),
+           D.int_poline, NULLIF(D.int_planline, 0)
+      FROM dorvolio_ap_dn_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSEIF P1 IN ('AP-IN', 'AP-RET') THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, NULLIF(D.int_lotid, 0), COALESCE(L.var_name, ''), D.dou_orderqty, D.dou_orderfoc,
+           D.int_poline, COALESCE(D.var_poid, ''), COALESCE(D.var_potype, ''), COALESCE(D.var_jobid, ''), NULLIF(D.int_taskid, 0),
+           NULLIF(D.int_planline, 0)
+      FROM tmp_ap_det D
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     ORDER BY D.int_line;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_det;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_podet;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- What has been paid or applied so far on document P2 of type P1, in its own currency rounded
+-- to P3 decimals: on a purchase the cash, discount and credits of the payments that are not
+-- deleted; on a return, debit note or prepayment what payments applied of it and what
+-- refunds took back.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID_AP`$$
+CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  DECLARE V DOUBLE DEFAULT 0;
+  IF P1 = 'AP-IN' THEN
+    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
+  ELSE
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
+       AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
+  END IF;
+  RETURN ROUND(V, COALESCE(P3, 2));
+END$$
+
+-- Payment status of one document from what is paid on it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_PMT_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_NET DOUBLE;
+  DECLARE V_PAID DOUBLE;
+  DECLARE V_STATUS VARCHAR(30);
+  DECLARE V_DEC INT;
+  SET V_NET = CASE P1 WHEN 'AP-IN' THEN (SELECT dou_net FROM dorvolio_ap_in WHERE var_id = P2)
+                      WHEN 'AP-RET' THEN (SELECT dou_net FROM dorvolio_ap_ret WHERE var_id = P2)
+                      WHEN 'AP-DN' THEN (SELECT dou_net FROM dorvolio_ap_dn WHERE var_id = P2)
+                      ELSE (SELECT dou_net FROM dorvolio_ap_py WHERE var_id = P2) END;
+  SET V_DEC = COALESCE((SELECT D.int_amt FROM dorvolio_sys_decimal D WHERE D.var_id =
+                         CASE P1 WHEN 'AP-IN' THEN (SELECT var_cur FROM dorvolio_ap_in WHERE var_id = P2)
+                                 WHEN 'AP-RET' THEN (SELECT var_cur FROM dorvolio_ap_ret WHERE var_id = P2)
+                                 WHEN 'AP-DN' THEN (SELECT var_cur FROM dorvolio_ap_dn WHERE var_id = P2)
+                                 ELSE (SELECT var_cur FROM dorvolio_ap_py WHERE var_id = P2) END), 2);
+  SET V_PAID = DORVOLIO_FUN_AP_PY_PAID_AP(P1, P2, V_DEC);
+  SET V_STATUS = IF(V_PAID <= 0, 'Unpaid', IF(V_PAID >= ROUND(COALESCE(V_NET, 0), V_DEC), 'Fully Paid', 'Partially Paid'));
+  CASE P1
+    WHEN 'AP-IN' THEN UPDATE dorvolio_ap_in SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    WHEN 'AP-RET' THEN UPDATE dorvolio_ap_ret SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    WHEN 'AP-DN' THEN UPDATE dorvolio_ap_dn SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    ELSE UPDATE dorvolio_ap_py SET var_pmtstatus = V_STATUS WHERE var_id = P2 AND var_type = 'Prepayment';
+  END CASE;
+END$$
+
+-- Recomputes var_pmtstatus (Unpaid, Partially Paid, Fully Paid) of document P2 of type P1 and
+-- of the documents it pays or credits, and for a purchase or return the fulfilment of its
+-- sources (DORVOLIO_PRO_UPDATE_PMT_STATUS_1). P3 (currency) is not needed.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE VARCHAR(20);
+  DECLARE V_ID VARCHAR(50);
+  DECLARE C CURSOR FOR
+    SELECT 'AP-IN', D.var_docid FROM dorvolio_ap_py_det D WHERE D.var_id = P2 AND P1 IN ('AP-PY', 'AP-RF')
+    UNION SELECT CASE A.var_doctype WHEN 'Purchase Return' THEN 'AP-RET' WHEN 'Debit Note' THEN 'AP-DN' ELSE 'AP-PY' END, A.var_docid
+            FROM dorvolio_ap_py_app A WHERE A.var_id = P2 AND P1 = 'AP-PY' AND A.var_doctype <> 'Apply to GL Account'
+    UNION SELECT CASE H.var_type WHEN 'Purchase Return' THEN 'AP-RET' WHEN 'Debit Note' THEN 'AP-DN' ELSE 'AP-PY' END, R.var_refid
+            FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id WHERE R.var_id = P2 AND P1 = 'AP-RF'
+    UNION SELECT 'AP-IN', var_po FROM dorvolio_ap_ret WHERE var_id = P2 AND P1 = 'AP-RET' AND COALESCE(var_po, '') <> ''
+    UNION SELECT 'AP-IN', var_po FROM dorvolio_ap_dn WHERE var_id = P2 AND P1 = 'AP-DN' AND COALESCE(var_po, '') <> ''
+    UNION SELECT 'AP-IN', var_id FROM dorvolio_ap_in WHERE var_po = P2 AND P1 = 'AP-PO';
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  IF P1 IN ('AP-IN', 'AP-RET', 'AP-DN', 'AP-PY') THEN
+    CALL DORVOLIO_PRO_AP_PMT_STATUS(P1, P2);
+  END IF;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_TYPE, V_ID;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    CALL DORVOLIO_PRO_AP_PMT_STATUS(V_TYPE, V_ID);
+  END LOOP;
+  CLOSE C;
+  IF P1 IN ('AP-IN', 'AP-RET') THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP(P1, P2, P3);
+  END IF;
+  IF P1 = 'AP-PO' THEN
+    UPDATE dorvolio_ap_po H SET H.var_pmtstatus =
+      (SELECT IF(COUNT(*) = 0 OR SUM(I.var_pmtstatus = 'Unpaid') = COUNT(*), 'Unpaid', IF(SUM(I.var_pmtstatus = 'Fully Paid') = COUNT(*), 'Fully Paid', 'Partially Paid'))
+         FROM dorvolio_ap_in I WHERE I.var_po = H.var_id AND I.var_status <> 'Deleted')
+     WHERE H.var_id = P2;
+  END IF;
+END$$
+
+-- Received quantities of the lines of order or request P2 (P1 'AP-PO' or 'AP-PR') into their
+-- dou_orderqty/dou_orderfoc, and its status Open, Partially Received or Fully Received (a
+-- cancelled or deleted one keeps its status).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_ORDER_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_ORDER_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 = 'AP-PO' THEN
+    UPDATE dorvolio_ap_po_det D SET
+      D.dou_orderqty = COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, I.dou_qty)) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PO' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0),
+      D.dou_orderfoc = COALESCE((SELECT SUM(I.dou_foc) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PO' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0)
+     WHERE D.var_id = P2;
+    UPDATE dorvolio_ap_po H SET H.var_status =
+      (SELECT IF(SUM(D.dou_orderqty + D.dou_orderfoc) <= 0, 'Open', IF(SUM(D.dou_orderqty < D.dou_qty OR D.dou_orderfoc < D.dou_foc) = 0, 'Fully Received', 'Partially Received'))
+         FROM dorvolio_ap_po_det D WHERE D.var_id = H.var_id)
+     WHERE H.var_id = P2 AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
+       AND EXISTS (SELECT 1 FROM dorvolio_ap_po_det D WHERE D.var_id = H.var_id);
+  ELSEIF P1 = 'AP-PR' THEN
+    UPDATE dorvolio_ap_pr_det D SET
+      D.dou_orderqty = COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, O.dou_qty)) FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
+                                  WHERE H.var_status <> 'Deleted' AND O.var_poid = D.var_id AND O.int_poline = D.int_poline), 0)
+                     + COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, I.dou_qty)) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PR' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0),
+      D.dou_orderfoc = COALESCE((SELECT SUM(O.dou_foc) FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
+                                  WHERE H.var_status <> 'Deleted' AND O.var_poid = D.var_id AND O.int_poline = D.int_poline), 0)
+                     + COALESCE((SELECT SUM(I.dou_foc) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PR' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0)
+     WHERE D.var_id = P2;
+    UPDATE dorvolio_ap_pr H SET H.var_status =
+      (SELECT IF(SUM(D.dou_orderqty + D.dou_orderfoc) <= 0, 'Open', IF(SUM(D.dou_orderqty < D.dou_qty OR D.dou_orderfoc < D.dou_foc) = 0, 'Fully Received', 'Partially Received'))
+         FROM dorvolio_ap_pr_det D WHERE D.var_id = H.var_id)
+     WHERE H.var_id = P2 AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
+       AND EXISTS (SELECT 1 FROM dorvolio_ap_pr_det D WHERE D.var_id = H.var_id);
+  END IF;
+END$$
+
+-- Order fulfilment after document P2 of type P1 is saved, deleted, posted or unposted: an order
+-- or request itself and the requests its lines come from; a purchase (or 'AP-RET' with a
+-- purchase id) the orders and requests of its lines and the quantities returned of its lines
+-- (dou_orderqty/dou_orderfoc of the purchase lines).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE VARCHAR(20);
+  DECLARE V_ID VARCHAR(50);
+  DECLARE C CURSOR FOR
+    SELECT P1, P2 FROM DUAL WHERE P1 IN ('AP-PO', 'AP-PR')
+    UNION SELECT 'AP-PR', D.var_poid FROM dorvolio_ap_po_det D INNER JOIN dorvolio_ap_pr R ON R.var_id = D.var_poid WHERE D.var_id = P2 AND P1 = 'AP-PO'
+    UNION SELECT DISTINCT D.var_potype, D.var_poid FROM dorvolio_ap_in_det D WHERE D.var_id = P2 AND P1 IN ('AP-IN', 'AP-RET') AND D.var_potype IN ('AP-PO', 'AP-PR');
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_TYPE, V_ID;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    CALL DORVOLIO_PRO_AP_ORDER_STATUS(V_TYPE, V_ID);
+  END LOOP;
+  CLOSE C;
+  IF P1 IN ('AP-IN', 'AP-RET') THEN
+    UPDATE dorvolio_ap_in_det D SET
+      D.dou_orderqty = COALESCE((SELECT SUM(R.dou_qty) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
+                                  WHERE H.var_status <> 'Deleted' AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0),
+      D.dou_orderfoc = COALESCE((SELECT SUM(R.dou_foc) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
+                                  WHERE H.var_status <> 'Deleted' AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0)
+     WHERE D.var_id IN (SELECT P2 FROM DUAL WHERE P1 = 'AP-IN' UNION SELECT var_po FROM dorvolio_ap_ret WHERE var_id = P2 AND P1 = 'AP-RET');
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The documents that use purchase document P2 of type P1 (but the payment made with a purchase),
+-- one a line ('' when none): with
+-- P4 = 0 only when its vendor would change from the stored one to P3 (a change is then
+-- refused), with P4 = 1 in any case (its posting can then not be deleted).
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS_AP`$$
+CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
+BEGIN
+  DECLARE V_VEN VARCHAR(50);
+  DECLARE V TEXT;
+  SET V_VEN = CASE P1 WHEN 'AP-IN' THEN (SELECT var_venid FROM dorvolio_ap_in WHERE var_id = P2)
+                      WHEN 'AP-RET' THEN (SELECT var_venid FROM dorvolio_ap_ret WHERE var_id = P2)
+                      WHEN 'AP-DN' THEN (SELECT var_venid FROM dorvolio_ap_dn WHERE var_id = P2)
+                      ELSE (SELECT var_venid FROM dorvolio_ap_py WHERE var_id = P2) END;
+  IF V_VEN IS NULL OR (P4 = 0 AND V_VEN = COALESCE(P3, '')) THEN
+    RETURN '';
+  END IF;
+  SELECT GROUP_CONCAT(X.var_doc ORDER BY X.var_doc SEPARATOR '\n') INTO V
+    FROM (SELECT CONCAT('Purchase Return ', var_id) AS var_doc FROM dorvolio_ap_ret WHERE P1 = 'AP-IN' AND var_po = P2 AND var_status <> 'Deleted'
+          UNION SELECT CONCAT('Debit Note ', var_id) FROM dorvolio_ap_dn WHERE P1 = 'AP-IN' AND var_po = P2 AND var_status <> 'Deleted'
+          UNION SELECT CONCAT('Payment ', H.var_id) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                 WHERE P1 = 'AP-IN' AND D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid <> 1
+          UNION SELECT CONCAT('Payment ', H.var_id) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+                 WHERE P1 IN ('AP-RET', 'AP-DN', 'AP-PY') AND A.var_docid = P2 AND A.var_doctype <> 'Apply to GL Account' AND H.var_status <> 'Deleted' AND H.var_id <> P2
+          UNION SELECT CONCAT('Refund ', H.var_id) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                 WHERE P1 IN ('AP-RET', 'AP-DN', 'AP-PY') AND R.var_refid = P2 AND H.var_status <> 'Deleted') X;
+  RETURN COALESCE(V, '');
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The lines of the source documents P2 (a quoted list such as 'PO00001','PO00002') still open
+-- for document P3 ('id', 'id;user' or 'id;vendor'; its own lines do not count as taken), in
+-- currency P4. Modes P1:
+--  AP-IN-PO-PI, AP-IN-PR-PI  order or request lines to receive, in the purchase grid's columns;
+--                            the open quantity and FOC are dou_orderqty and dou_orderfoc, the
+--                            source NumType, var_id and int_poline (the save checks read these)
+--  AP-IN-PO-GL, AP-IN-PR-GL  account lines not yet on a purchase, in the account grid's columns
+--  AP-PR-PI, AP-PR-GL        request lines not yet ordered for an order of vendor P3 (second part)
+--  AP-IN                     purchase lines to return (DORVOLIO_PRO_LOAD_ORDER_AP_IN)
+--  AP-DN-GS, AP-DN-GL        the item or account lines of the purchase a debit note is made from
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AP`(IN P1 VARCHAR(30), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  DECLARE V_LIST TEXT DEFAULT REPLACE(COALESCE(P2, ''), '''', '');
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DECLARE V_VEN VARCHAR(50) DEFAULT IF(LOCATE(';', COALESCE(P3, '')) > 0, SUBSTRING_INDEX(P3, ';', -1), '');
+  IF P1 = 'AP-IN' THEN
+    CALL DORVOLIO_PRO_LOAD_ORDER_AP_IN(P2, P3, P4);
+  ELSEIF P1 = 'AP-DN-GS' THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
+           D.tin_vat, D.tin_wht, NULLIF(D.int_lotid, 0), COALESCE(L.var_name, ''), COALESCE(D.var_jobid, ''), NULLIF(D.int_taskid, 0),
+           D.int_line, NULLIF(D.int_planline, 0)
+      FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE FIND_IN_SET(D.var_id, V_LIST) AND D.var_type = 'Purchase Inventory' ORDER BY D.var_id, D.int_line;
+  ELSEIF P1 = 'AP-DN-GL' THEN
+    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, COALESCE(D.var_jobid, ''), NULLIF(D.int_taskid, 0), D.int_line, NULLIF(D.int_planline, 0)
+      FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
+     WHERE FIND_IN_SET(D.var_id, V_LIST) AND D.var_type = 'Apply to GL Account' ORDER BY D.var_id, D.int_line;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_src;
+  CREATE TEMPORARY TABLE tmp_ap_src LIKE dorvolio_ap_po_det;
+  ALTER TABLE tmp_ap_src ADD COLUMN NumType VARCHAR(10) NOT NULL DEFAULT 'AP-PO' FIRST, DROP PRIMARY KEY;
+  INSERT INTO tmp_ap_src
+  SELECT 'AP-PO', D.* FROM dorvolio_ap_po_det D INNER JOIN dorvolio_ap_po H ON H.var_id = D.var_id
+   WHERE P1 LIKE 'AP-IN-PO-%' AND FIND_IN_SET(D.var_id, V_LIST) AND H.var_status IN ('Open', 'Partially Received', 'Fully Received');
+  INSERT INTO tmp_ap_src
+  SELECT 'AP-PR', D.* FROM dorvolio_ap_pr_det D INNER JOIN dorvolio_ap_pr H ON H.var_id = D.var_id
+   WHERE (P1 LIKE 'AP-IN-PR-%' OR P1 LIKE 'AP-PR-%') AND FIND_IN_SET(D.var_id, V_LIST) AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
+     AND (V_VEN = '' OR P1 LIKE 'AP-IN-%' OR COALESCE(D.var_venid, '') = V_VEN);
+  -- What other documents took of each line: purchases (and, for requests, orders).
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_taken;
+  CREATE TEMPORARY TABLE tmp_ap_taken AS
+    SELECT I.var_potype AS NumType, I.var_poid, I.int_poline, SUM(I.dou_qty) AS dou_qty, SUM(I.dou_foc) AS dou_foc, COUNT(*) AS int_count
+      FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
+     WHERE H.var_status <> 'Deleted' AND I.var_id <> V_ID AND FIND_IN_SET(I.var_poid, V_LIST)
+     GROUP BY I.var_potype, I.var_poid, I.int_poline
+    UNION ALL
+    SELECT 'AP-PR', O.var_poid, O.int_poline, SUM(O.dou_qty), SUM(O.dou_foc), COUNT(*)
+      FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
+     WHERE H.var_status <> 'Deleted' AND O.var_id <> V_ID AND FIND_IN_SET(O.var_poid, V_LIST)
+     GROUP BY O.var_poid, O.int_poline;
+  -- The open quantity and FOC of each source line, and how many lines took of it.
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_open;
+  CREATE TEMPORARY TABLE tmp_ap_open AS
+    SELECT S.NumType, S.var_id, S.int_line, GREATEST(S.dou_qty - COALESCE(SUM(T.dou_qty), 0), 0) AS dou_orderqty,
+           GREATEST(S.dou_foc - COALESCE(SUM(T.dou_foc), 0), 0) AS dou_orderfoc, COUNT(T.int_count) AS int_taken
+      FROM tmp_ap_src S LEFT JOIN tmp_ap_taken T ON T.NumType = S.NumType AND T.var_poid = S.var_id AND T.int_poline = S.int_poline
+     GROUP BY S.NumType, S.var_id, S.int_line;
+  IF P1 IN ('AP-IN-PO-PI', 'AP-IN-PR-PI') THEN
+    SELECT S.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(S.txt_desc, '') AS txt_desc, COALESCE(S.var_locid, '') AS var_locid,
+           COALESCE(S.var_claid, '') AS var_claid, COALESCE(S.var_uomid, '') AS var_uomid, Q.dou_orderqty, S.dou_cost,
+           ROUND(Q.dou_orderqty * S.dou_cost, 6) AS dou_amt, S.dou_disper, ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2) AS dou_disdol,
+           ROUND(Q.dou_orderqty * S.dou_cost, 6) - ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2) AS dou_net, Q.dou_orderfoc,
+           S.tin_vat, S.tin_wht, NULL AS int_lotid, '' AS var_lotname, 0 AS dou_retqty, 0 AS dou_retfoc, S.int_poline, S.var_id, S.NumType,
+           '' AS var_jobid, NULL AS int_taskid, NULL AS int_planline
+      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = S.var_itemid
+     WHERE S.var_type = 'Purchase Inventory' AND (Q.dou_orderqty > 0 OR Q.dou_orderfoc > 0 OR V_ID IN (SELECT var_id FROM dorvolio_ap_in))
+     ORDER BY S.var_id, S.int_line;
+  ELSEIF P1 IN ('AP-IN-PO-GL', 'AP-IN-PR-GL') THEN
+    SELECT S.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(S.txt_desc, '') AS txt_desc, COALESCE(S.var_claid, '') AS var_claid,
+           S.dou_amt, S.dou_disper, S.dou_disdol, S.dou_net, S.tin_vat, S.tin_wht, S.int_poline, S.var_id, S.NumType,
+           '' AS var_jobid, NULL AS int_taskid, NULL AS int_planline
+      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_itemid
+     WHERE S.var_type = 'Apply to GL Account' AND Q.int_taken = 0
+     ORDER BY S.var_id, S.int_line;
+  ELSEIF P1 IN ('AP-PR-PI', 'AP-PR-GL') THEN
+    SELECT S.var_itemid AS P_INVENTID, COALESCE(I.var_name, A.var_name, '') AS P_INVENTNAME, COALESCE(S.txt_desc, '') AS P_INVENTDESC,
+           IF(S.var_type = 'Apply to GL Account', S.dou_amt, ROUND(Q.dou_orderqty * S.dou_cost, 6)) AS P_AMOUNT, S.dou_disper AS P_DIS_PER,
+           Q.dou_orderqty AS P_QTY, S.dou_cost AS P_COST,
+           IF(S.var_type = 'Apply to GL Account', S.dou_disdol, ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2)) AS P_DIS_DOL,
+           COALESCE(S.var_locid, '') AS P_LOC, COALESCE(S.var_claid, '') AS P_CLA, COALESCE(S.var_uomid, '') AS P_UOM, Q.dou_orderfoc AS P_FOC,
+           S.tin_vat AS P_VAT, S.tin_wht AS P_WHT,
+           S.var_id, S.int_poline, S.var_itemid, COALESCE(S.var_locid, '') AS var_locid, COALESCE(S.var_uomid, '') AS var_uomid
+      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = S.var_itemid AND S.var_type <> 'Apply to GL Account'
+      LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_itemid AND S.var_type = 'Apply to GL Account'
+     WHERE S.var_type = IF(P1 = 'AP-PR-GL', 'Apply to GL Account', 'Purchase Inventory')
+       AND IF(S.var_type = 'Apply to GL Account', Q.int_taken = 0, Q.dou_orderqty > 0 OR Q.dou_orderfoc > 0)
+     ORDER BY S.var_id, S.int_line;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_src;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_taken;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_open;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The lines of purchases P2 (quoted list) a return takes back, in the return grid's columns (T1;
+-- T0 the purchases): for a saved return P3 ('id;user') its own lines, otherwise the item lines
+-- of the purchases with what other returns left of them (open quantity dou_orderqty and FOC
+-- dou_orderfoc, the purchase in var_id and its line in int_poline; the save checks read these).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AP_IN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AP_IN`(IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  DECLARE V_LIST TEXT DEFAULT REPLACE(COALESCE(P2, ''), '''', '');
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  SELECT H.var_id, H.var_venid, H.dat_date, H.var_cur, H.dou_net FROM dorvolio_ap_in H WHERE FIND_IN_SET(H.var_id, V_LIST);
+  IF LOCATE(';', COALESCE(P3, '')) > 0 AND EXISTS (SELECT 1 FROM dorvolio_ap_ret_det WHERE var_id = V_ID) THEN
+    SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
+           COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty AS dou_orderqty, D.dou_cost, D.dou_amt, D.dou_disper,
+           D.dou_disdol, D.dou_net, D.dou_foc AS dou_orderfoc, D.tin_vat, D.tin_wht, NULLIF(D.int_lotid, 0) AS int_lotid, COALESCE(L.var_name, '') AS var_lotname,
+           D.dou_orderqty AS dou_retqty, D.dou_orderfoc AS dou_retfoc, D.int_poline, COALESCE(D.var_poid, '') AS var_id, 'AP-IN' AS NumType,
+           COALESCE(D.var_jobid, '') AS var_jobid, NULLIF(D.int_taskid, 0) AS int_taskid, NULLIF(D.int_planline, 0) AS int_planline
+      FROM dorvolio_ap_ret_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+  ELSE
+    SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
+           COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, Q.dou_orderqty, D.dou_cost,
+           ROUND(Q.dou_orderqty * D.dou_cost, 6) AS dou_amt, D.dou_disper, ROUND(Q.dou_orderqty * D.dou_cost * D.dou_disper / 100, 2) AS dou_disdol,
+           ROUND(Q.dou_orderqty * D.dou_cost, 6) - ROUND(Q.dou_orderqty * D.dou_cost * D.dou_disper / 100, 2) AS dou_net, Q.dou_orderfoc, D.tin_vat, D.tin_wht,
+           NULLIF(D.int_lotid, 0) AS int_lotid, COALESCE(L.var_name, '') AS var_lotname, 0 AS dou_retqty, 0 AS dou_retfoc, D.int_line AS int_poline,
+           D.var_id, 'AP-IN' AS NumType, COALESCE(D.var_jobid, '') AS var_jobid, NULLIF(D.int_taskid, 0) AS int_taskid, NULLIF(D.int_planline, 0) AS int_planline
+      FROM (SELECT D.var_id, D.int_line,
+                   D.dou_qty - COALESCE((SELECT SUM(R.dou_qty) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
+                                          WHERE H.var_status <> 'Deleted' AND H.var_id <> V_ID AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0) AS dou_orderqty,
+                   D.dou_foc - COALESCE((SELECT SUM(R.dou_foc) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
+                                          WHERE H.var_status <> 'Deleted' AND H.var_id <> V_ID AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0) AS dou_orderfoc
+              FROM dorvolio_ap_in_det D WHERE FIND_IN_SET(D.var_id, V_LIST) AND D.var_type = 'Purchase Inventory') Q
+      INNER JOIN dorvolio_ap_in_det D ON D.var_id = Q.var_id AND D.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE Q.dou_orderqty > 0 OR Q.dou_orderfoc > 0
+     ORDER BY D.var_id, D.int_line;
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Writes the journal of document P2 of module P1 from the lines the posting put in the
+-- temporary table tmp_ap_je (account, class, description, debit, credit; home currency), one
+-- line per account and class, as dorvolio_gl_je shows a posted document's journal (var_id =
+-- int_jid, status Posted), and gives its int_jid in P_JID. A line without an account, or
+-- debits that differ from credits, refuse the posting.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_JOURNAL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_JOURNAL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P_DATE DATETIME, IN P_REF VARCHAR(255),
+                                          IN P_DESC VARCHAR(2000), IN P_UID VARCHAR(50), OUT P_JID INT)
+BEGIN
+  DECLARE V_MISSING VARCHAR(100);
+  DECLARE V_MSG VARCHAR(255);
+  SELECT var_desc INTO V_MISSING FROM tmp_ap_je WHERE COALESCE(var_accid, '') = '' AND ROUND(dou_debit - dou_credit, 6) <> 0 LIMIT 1;
+  IF V_MISSING IS NOT NULL THEN
+    SET V_MSG = CONCAT('No account is set for ', V_MISSING, '.');
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = V_MSG;
+  END IF;
+  IF (SELECT ROUND(COALESCE(SUM(dou_debit) - SUM(dou_credit), 0), 4) FROM tmp_ap_je) <> 0 THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'The journal of the posting is not in balance.';
+  END IF;
+  INSERT INTO dorvolio_gl_je (var_id, var_modid, var_docid, dat_date, var_ref, var_desc, var_cur, var_status, var_create, dat_create, var_post, dat_post)
+  VALUES (CONCAT('#', UUID_SHORT()), P1, P2, P_DATE, P_REF, P_DESC, (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1),
+          'Posted', P_UID, NOW(), P_UID, NOW());
+  SET P_JID = LAST_INSERT_ID();
+  UPDATE dorvolio_gl_je SET var_id = CAST(P_JID AS CHAR) WHERE int_jid = P_JID;
+  SET @AP_LINE = 0;
+  INSERT INTO dorvolio_gl_je_det (int_jid, int_line, var_accid, var_desc, dou_debit, dou_credit, var_claid)
+  SELECT P_JID, (@AP_LINE := @AP_LINE + 1), var_accid, var_desc, IF(dou_net > 0, dou_net, 0), IF(dou_net < 0, -dou_net, 0), var_claid
+    FROM (SELECT var_accid, COALESCE(var_claid, '') AS var_claid, MIN(var_desc) AS var_desc, ROUND(SUM(dou_debit) - SUM(dou_credit), 6) AS dou_net, MIN(int_sort) AS int_sort
+            FROM tmp_ap_je GROUP BY var_accid, COALESCE(var_claid, '')) J
+   WHERE dou_net <> 0
+   ORDER BY int_sort, dou_net DESC;
+END$$
+
+-- Takes journal P1 of a posting away.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_JOURNAL_DEL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_JOURNAL_DEL`(IN P1 INT)
+BEGIN
+  DELETE FROM dorvolio_gl_je_det WHERE int_jid = P1;
+  DELETE FROM dorvolio_gl_je WHERE int_jid = P1;
+END$$
+
+-- Undoes the stock movements of document P2 of module P1 (sl_ic_tran) on the batches.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_STOCK_DEL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_STOCK_DEL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  UPDATE dorvolio_sl_ic_batch B INNER JOIN
+         (SELECT var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0) AS int_lotid, SUM(dou_qty) AS dou_qty
+            FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 GROUP BY var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0)) T
+      ON T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno AND T.int_lotid = COALESCE(B.int_lotid, 0)
+     SET B.dou_qty = B.dou_qty - T.dou_qty;
+  DELETE B FROM dorvolio_sl_ic_batch B
+   WHERE ROUND(B.dou_qty, 6) = 0 AND EXISTS (SELECT 1 FROM dorvolio_sl_ic_tran T WHERE T.var_modid = P1 AND T.var_docid = P2
+                                                AND T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno);
+  DELETE FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2;
+END$$
+
+-- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
+-- and FOC (in base units) at location into a new batch at their net home cost. The journal
+-- debits inventory (item lines), the lines' accounts (account lines) and VAT input, and credits
+-- WHT and the vendor's payables. The purchase becomes Posted with its journal in int_jid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  DECLARE V_BATCH INT;
+  DECLARE V_JID INT;
+  DECLARE V_VEN VARCHAR(50);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_CLA VARCHAR(50);
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_in WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open purchase can be posted.';
+  END IF;
+  SELECT var_venid, dat_date, var_ref, var_desc, var_claid INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA FROM dorvolio_ap_in WHERE var_id = P1;
+  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
+  -- Stock in.
+  UPDATE dorvolio_ap_in_det SET int_batchno = V_BATCH WHERE var_id = P1 AND var_type = 'Purchase Inventory';
+  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
+  SELECT 'AP-IN', D.var_id, D.int_line, D.var_itemid, D.var_locid, V_BATCH, NULLIF(D.int_lotid, 0), V_DATE,
+         (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1),
+         IF((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) = 0, 0, D.dou_funnet / ((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)))
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '';
+  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+  SELECT var_itemid, var_locid, int_batchno, int_lotid, SUM(dou_qty), IF(SUM(dou_qty) = 0, 0, SUM(dou_qty * dou_cost) / SUM(dou_qty)), V_DATE
+    FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-IN' AND var_docid = P1
+   GROUP BY var_itemid, var_locid, int_batchno, int_lotid;
+  -- Journal.
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  INSERT INTO tmp_ap_je
+  SELECT 1, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
+         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
+         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))), D.dou_funnet, 0
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+   WHERE D.var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 2, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', SUM(dou_funtaxdol), 0 FROM dorvolio_ap_in_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', 0, SUM(dou_funtaxdol1) FROM dorvolio_ap_in_det WHERE var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')), 0,
+         (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
+    FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-IN', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  -- The payment made at the purchase (AP_IN_PY, tin_paid = 1) is posted with it.
+  BEGIN
+    DECLARE V_DONE INT DEFAULT 0;
+    DECLARE V_PY VARCHAR(50);
+    DECLARE C CURSOR FOR SELECT DISTINCT H.var_id FROM dorvolio_ap_py H INNER JOIN dorvolio_ap_py_det D ON D.var_id = H.var_id
+                          WHERE D.var_docid = P1 AND H.tin_paid = 1 AND H.var_status = 'Open';
+    DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_PY;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      CALL DORVOLIO_PRO_POST_AP_PY_1(V_PY, P2, -1, -1);
+    END LOOP;
+    CLOSE C;
+  END;
+END$$
+
+-- Takes the posting of purchase P1 away (user P2): its journal, its stock and the posting of the
+-- payment made at the purchase; P3 = 1 posts it again (the caller has saved it back as Open),
+-- P3 = 0 leaves it Open.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_in WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  CALL DORVOLIO_PRO_AP_STOCK_DEL('AP-IN', P1);
+  BEGIN
+    DECLARE V_DONE INT DEFAULT 0;
+    DECLARE V_PY VARCHAR(50);
+    DECLARE C CURSOR FOR SELECT DISTINCT H.var_id FROM dorvolio_ap_py H INNER JOIN dorvolio_ap_py_det D ON D.var_id = H.var_id
+                          WHERE D.var_docid = P1 AND H.tin_paid = 1 AND H.var_status = 'Posted';
+    DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_PY;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      CALL DORVOLIO_PRO_POST_AP_PY_2(V_PY, P2, 0);
+    END LOOP;
+    CLOSE C;
+  END;
+  UPDATE dorvolio_ap_in SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AP_IN_1(P1, P2, -1, -1, -1, -1, -1);
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Stock that action P3 (SAVE, POST, REPOST, DELETEPOST) on purchase document P2 of module P1
+-- (AP-IN, AP-RET, AP-DN) would take below zero, as item, location and the quantity after (base
+-- unit). A purchase's repost counts the lines the form staged in dorvolio_sys_tem_ap_in (and
+-- empties it), a return or debit note its stored lines going out; REPOST and DELETEPOST first
+-- give back what the document's posting moved. Nothing when the setting STOCK_NEGATIVE allows it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
+BEGIN
+  SELECT M.var_itemid AS `Item Id`, M.var_locid AS `Location Id`,
+         ROUND(COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = M.var_itemid AND B.var_locid = M.var_locid), 0) + SUM(M.dou_qty), 6) AS `Quantity After`
+    FROM (SELECT T.var_itemid, T.var_locid, T.dou_qty * COALESCE(U.dou_con, 1) AS dou_qty
+            FROM dorvolio_sys_tem_ap_in T LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = T.var_itemid AND U.var_uomid = T.var_uomid
+           WHERE P1 = 'AP-IN' AND P3 = 'REPOST' AND T.var_id = P2
+          UNION ALL
+          SELECT D.var_itemid, D.var_locid, -(D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
+            FROM dorvolio_ap_ret_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+           WHERE P1 = 'AP-RET' AND P3 <> 'DELETEPOST' AND D.var_id = P2 AND D.var_type = 'Purchase Inventory'
+          UNION ALL
+          SELECT D.var_itemid, D.var_locid, -(D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
+            FROM dorvolio_ap_dn_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+           WHERE P1 = 'AP-DN' AND P3 <> 'DELETEPOST' AND D.var_id = P2 AND D.var_type = 'Purchase Inventory'
+          UNION ALL
+          SELECT var_itemid, var_locid, -dou_qty FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 AND P3 IN ('REPOST', 'DELETEPOST')) M
+   WHERE COALESCE(M.var_itemid, '') <> '' AND COALESCE((SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'STOCK_NEGATIVE'), 'FALSE') <> 'TRUE'
+   GROUP BY M.var_itemid, M.var_locid
+  HAVING SUM(M.dou_qty) < 0 AND `Quantity After` < -0.0000001;
+  DELETE FROM dorvolio_sys_tem_ap_in WHERE var_id = P2;
+  DELETE FROM dorvolio_sys_tem_ap_ret WHERE var_id = P2;
+  DELETE FROM dorvolio_sys_tem_ap_dn WHERE var_id = P2;
+END$$
+
+DELIMITER ;
+
+-- Payment grids: the purchases open for payment (amount due is what other payments left,
+-- remaining what this one leaves), and the accounts of a prepayment.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AP-PY', 'Apply to Purchase Invoice', 0, 'Entry No', 'Purchase No', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 1, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 2, 'Date', 'Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 3, 'Amount', 'Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 4, 'Due Date', 'Due Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 5, 'Amount Due', 'Amount Due', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 6, 'Remaining', 'Remaining', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 7, 'Description', 'Description', 150, 1, 0, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 8, 'Discount', 'Discount', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 9, 'Payment', 'Payment', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 10, 'Pay', 'Pay', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 11, 'Credit Applied', 'Credit Applied', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Prepayment', 0, 'Account Id', 'Account Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 1, 'Account Name', 'Account Name', 180, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Prepayment', 2, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 3, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 4, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0);
+
+DELIMITER $$
+
+-- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
+-- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
+-- AP_PY). P3 'AP-PY'; P4 amount decimals.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+  INSERT INTO tmp_ap_press
+  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
+         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
+         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
+    FROM dorvolio_ap_in I
+    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
+                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
+   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
+  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
+  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
+  SET @AP_LINE = 0;
+  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
+  SELECT * FROM tmp_ap_press ORDER BY `Line`;
+  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+END$$
+
+-- Payment P1 of type P2 (P3 'AP-PY'): T0 the header, T1 its lines in the grid's columns (the
+-- purchases paid, or the accounts of a prepayment), T2 how it was made (tin_paid).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
+BEGIN
+  DECLARE V_VEN VARCHAR(50);
+  SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
+  SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
+  IF P2 = 'Apply to Purchase Invoice' THEN
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+    CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+      `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+    INSERT INTO tmp_ap_press
+    SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
+           I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
+                                  WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
+           0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
+     WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
+    UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
+    SELECT * FROM tmp_ap_press ORDER BY `Line`;
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  ELSE
+    SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
+           COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
+      FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
+     WHERE D.var_id = P1 ORDER BY D.int_line;
+  END IF;
+  SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
+END$$
+
+-- Credits of vendor P1 that payment P2 can apply to purchase P3 (P4 'AP-PY'; P5 decimals):
+-- posted returns, debit notes and prepayments with what other payments and refunds left of them.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
+BEGIN
+  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
+         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
+                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                                      WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
+    FROM (SELECT 'Purchase Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ap_ret WHERE var_venid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Debit Note', var_id, dou_net, dat_date FROM dorvolio_ap_dn WHERE var_venid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Prepayment', var_id, dou_net, dat_date FROM dorvolio_ap_py WHERE var_venid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
+   HAVING `Balance` > 0
+   ORDER BY C.dat_date, C.var_id;
+END$$
+
+-- Payments and refunds made on purchase document P2 of type P1: for a purchase (AP-IN) each
+-- payment with the credits it applied, the discount and the cash; for a return, debit note or
+-- prepayment (AP-RET, AP-DN, AP-PY) the payments that applied it and the refunds of it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 = 'AP-IN' THEN
+    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
+           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status
+     ORDER BY H.dat_date, H.var_id;
+  ELSE
+    SELECT 'AP-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, H.var_status AS `Status`,
+           SUM(A.dou_app) AS `Amount`
+      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
+    UNION ALL
+    SELECT 'AP-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, SUM(R.dou_amt + R.dou_app)
+      FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+     WHERE R.var_refid = P2
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
+     ORDER BY 3, 2;
+  END IF;
+END$$
+
+-- Posts the Open payment P1 for user P2 (P3, P4 -1). Paying purchases: debit the vendor's
+-- payables with what the lines clear, credit the cash account with the cash, the discount
+-- received (DISC-AP) with the discount, and for the credits applied the account of each: a GL
+-- account itself, the account a prepayment was paid to, the payables for a return or debit
+-- note. A prepayment: debit its accounts, credit the cash account. The payment becomes Posted.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
+BEGIN
+  DECLARE V_JID INT;
+  DECLARE V_VEN, V_ACC, V_CLA, V_TYPE, V_AP VARCHAR(50);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_RATE DOUBLE;
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_py WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open payment can be posted.';
+  END IF;
+  SELECT H.var_venid, H.var_accid, H.var_claid, H.var_type, H.dat_date, H.var_ref, H.var_desc, IF(H.dou_rate > 0, H.dou_rate, 1)
+    INTO V_VEN, V_ACC, V_CLA, V_TYPE, V_DATE, V_REF, V_DESC, V_RATE FROM dorvolio_ap_py H WHERE H.var_id = P1;
+  SET V_AP = DORVOLIO_FUN_AP_ACC('AP', V_VEN, (SELECT var_groupid FROM dorvolio_mt_ven WHERE var_id = V_VEN));
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  IF V_TYPE = 'Apply to Purchase Invoice' THEN
+    INSERT INTO tmp_ap_je
+    SELECT 1, V_AP, COALESCE(NULLIF(D.var_claid, ''), V_CLA), CONCAT('payables of vendor ', V_VEN), D.dou_funamt + D.dou_fundisc + D.dou_funapp, 0
+      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 3, DORVOLIO_FUN_AP_ACC('DISC-AP', '', ''), V_CLA, 'discount received (DISC-AP)', 0, SUM(D.dou_fundisc) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 4, CASE A.var_doctype WHEN 'Apply to GL Account' THEN A.var_docid
+                                 WHEN 'Prepayment' THEN (SELECT X.var_docid FROM dorvolio_ap_py_det X WHERE X.var_id = A.var_docid ORDER BY X.int_line LIMIT 1)
+                                 ELSE V_AP END,
+           COALESCE(NULLIF(A.var_claid, ''), V_CLA), CONCAT(A.var_doctype, ' ', COALESCE(A.var_docid, '')), 0, A.dou_funapp
+      FROM dorvolio_ap_py_app A WHERE A.var_id = P1;
+  ELSE
+    INSERT INTO tmp_ap_je
+    SELECT 1, D.var_docid, COALESCE(NULLIF(D.var_claid, ''), V_CLA), COALESCE(NULLIF(D.var_desc, ''), 'prepayment'), D.dou_funamt, 0
+      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1;
+  END IF;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-PY', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
+END$$
+
+-- Takes the posting of payment P1 away (user P2); P3 = 1 posts it again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_py WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  UPDATE dorvolio_ap_py SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AP_PY_1(P1, P2, -1, -1);
+  ELSE
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Defaults of a refund or a payment made from document P3 of type P1 (AP-IN, AP-RET, AP-DN,
+-- AP-PY) of vendor P2: T0 the vendor's payment method, T1 the cash account (CASH-PMT to pay a
+-- purchase, CASH-RCP to receive a refund), T2 what is still to pay on a purchase, T3 what is
+-- still to refund of a credit.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  DECLARE V_TYPE VARCHAR(20) DEFAULT IF(P1 = 'AP-IN', 'CASH-PMT', 'CASH-RCP');
+  SELECT COALESCE(var_pmttype, '') FROM dorvolio_mt_ven WHERE var_id = P2;
+  SELECT A.var_id, COALESCE(A.var_name, '') FROM dorvolio_mt_acc A
+   WHERE A.var_id = DORVOLIO_FUN_AP_ACC(V_TYPE, '', '');
+  SELECT ROUND(I.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP('AP-IN', I.var_id, 6), 6) FROM dorvolio_ap_in I WHERE I.var_id = P3 AND P1 = 'AP-IN';
+  SELECT ROUND(C.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP(P1, C.var_id, 6), 6)
+    FROM (SELECT var_id, dou_net FROM dorvolio_ap_ret WHERE var_id = P3 AND P1 = 'AP-RET'
+          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_dn WHERE var_id = P3 AND P1 = 'AP-DN'
+          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_py WHERE var_id = P3 AND P1 = 'AP-PY') C;
+END$$
+
+DELIMITER ;
+
+-- Lines a return would take out, staged by AP_RET while checking (its purchase line and source).
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ap_ret` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  `int_poline` int NOT NULL DEFAULT 0,
+  `var_taxid` varchar(50) DEFAULT NULL,
+  PRIMARY KEY (`int_line`),
+  KEY `var_id` (`var_id`)
+);
+
+-- Lines a debit note would take out, staged by AP_DN while checking.
+CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ap_dn` (
+  `var_id` varchar(50) NOT NULL,
+  `int_line` int NOT NULL AUTO_INCREMENT,
+  `var_itemid` varchar(50) DEFAULT NULL,
+  `var_locid` varchar(50) DEFAULT NULL,
+  `dou_qty` double NOT NULL DEFAULT 0,
+  `dou_foc` double NOT NULL DEFAULT 0,
+  `int_lotid` int NOT NULL DEFAULT 0,
+  PRIMARY KEY (`int_line`),
+  KEY `var_id` (`var_id`)
+);
+
+-- Debit notes in the grids: as purchases, with the job line after the lot and the line of the
+-- purchase (Line) before the planning line, as AP_DN saves them.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`)
+SELECT 'AP-DN', var_type, int_order, var_name, var_header, int_width, tin_visible, tin_readonly, var_coltype, var_format, tin_button
+  FROM dorvolio_sys_grid WHERE var_modid = 'AP-IN' AND (var_type = 'Purchase Inventory' AND int_order < 17 OR var_type = 'Apply to GL Account' AND int_order < 10);
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AP-DN', 'Purchase Inventory', 17, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AP-DN', 'Purchase Inventory', 18, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AP-DN', 'Purchase Inventory', 19, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AP-DN', 'Purchase Inventory', 20, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AP-DN', 'Apply to GL Account', 10, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AP-DN', 'Apply to GL Account', 11, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AP-DN', 'Apply to GL Account', 12, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AP-DN', 'Apply to GL Account', 13, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1);
+
+DELIMITER $$
+
+-- Posts the Open return (P_MOD 'AP-RET') or debit note ('AP-DN') P1 for user P2: its item lines
+-- (quantity and FOC in base units) leave stock at their location, oldest batch first
+-- (DORVOLIO_PRO_AR_STOCK_OUT); the journal debits the vendor's payables and WHT, and credits
+-- inventory (item lines, the value sent back) or the lines' accounts (account lines) and VAT
+-- input. The document becomes Posted with its journal in int_jid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_POST_CREDIT`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_POST_CREDIT`(IN P_MOD VARCHAR(20), IN P1 VARCHAR(50), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_LINE, V_LOT, V_JID INT;
+  DECLARE V_ITEM, V_LOC, V_VEN, V_CLA VARCHAR(50);
+  DECLARE V_QTY, V_COST DOUBLE;
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE C CURSOR FOR
+    SELECT D.int_line, D.var_itemid, D.var_locid, D.int_lotid, (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
+      FROM tmp_ap_lines D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+     WHERE D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '' AND D.dou_qty + D.dou_foc <> 0;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_head;
+  CREATE TEMPORARY TABLE tmp_ap_head AS
+    SELECT var_venid, dat_date, var_ref, var_desc, var_claid FROM dorvolio_ap_ret WHERE P_MOD = 'AP-RET' AND var_id = P1 AND var_status = 'Open'
+    UNION ALL SELECT var_venid, dat_date, var_ref, var_desc, var_claid FROM dorvolio_ap_dn WHERE P_MOD = 'AP-DN' AND var_id = P1 AND var_status = 'Open';
+  IF NOT EXISTS (SELECT 1 FROM tmp_ap_head) THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open document can be posted.';
+  END IF;
+  SELECT var_venid, dat_date, var_ref, var_desc, var_claid INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA FROM tmp_ap_head LIMIT 1;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_lines;
+  CREATE TEMPORARY TABLE tmp_ap_lines AS
+    SELECT var_type, int_line, var_itemid, var_locid, var_uomid, int_lotid, dou_qty, dou_foc, var_claid, txt_desc, dou_funnet, dou_funtaxdol, dou_funtaxdol1
+      FROM dorvolio_ap_ret_det WHERE P_MOD = 'AP-RET' AND var_id = P1
+    UNION ALL
+    SELECT var_type, int_line, var_itemid, var_locid, var_uomid, int_lotid, dou_qty, dou_foc, var_claid, txt_desc, dou_funnet, dou_funtaxdol, dou_funtaxdol1
+      FROM dorvolio_ap_dn_det WHERE P_MOD = 'AP-DN' AND var_id = P1;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    CALL DORVOLIO_PRO_AR_STOCK_OUT(P_MOD, P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY, V_DATE, V_COST);
+  END LOOP;
+  CLOSE C;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  INSERT INTO tmp_ap_je
+  SELECT 1, DORVOLIO_FUN_AP_ACC('AP', V_VEN, (SELECT var_groupid FROM dorvolio_mt_ven WHERE var_id = V_VEN)), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')),
+         SUM(dou_funnet + dou_funtaxdol - dou_funtaxdol1), 0 FROM tmp_ap_lines;
+  INSERT INTO tmp_ap_je
+  SELECT 2, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
+         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
+         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))), 0, D.dou_funnet
+    FROM tmp_ap_lines D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid;
+  INSERT INTO tmp_ap_je
+  SELECT 3, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', 0, SUM(dou_funtaxdol) FROM tmp_ap_lines
+  UNION ALL
+  SELECT 4, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', SUM(dou_funtaxdol1), 0 FROM tmp_ap_lines;
+  CALL DORVOLIO_PRO_AP_JOURNAL(P_MOD, P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_lines;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_head;
+  IF P_MOD = 'AP-RET' THEN
+    UPDATE dorvolio_ap_ret SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  ELSE
+    UPDATE dorvolio_ap_dn SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  END IF;
+END$$
+
+-- Posts return P1 (user P2; P3..P7 -1): DORVOLIO_PRO_AP_POST_CREDIT.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_RET_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_RET_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AP_POST_CREDIT('AP-RET', P1, P2);
+END$$
+
+-- Posts debit note P1 (user P2; P3..P7 -1): DORVOLIO_PRO_AP_POST_CREDIT.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_DN_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_DN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AP_POST_CREDIT('AP-DN', P1, P2);
+END$$
+
+-- Takes the posting of return P1 away (its stock comes back, its journal goes); P3 = 1 posts it again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_RET_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_RET_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_ret WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  CALL DORVOLIO_PRO_AP_STOCK_DEL('AP-RET', P1);
+  UPDATE dorvolio_ap_ret SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_AP_POST_CREDIT('AP-RET', P1, P2);
+  END IF;
+END$$
+
+-- Takes the posting of debit note P1 away; P3 = 1 posts it again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_DN_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_DN_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_dn WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  CALL DORVOLIO_PRO_AP_STOCK_DEL('AP-DN', P1);
+  UPDATE dorvolio_ap_dn SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_AP_POST_CREDIT('AP-DN', P1, P2);
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The item lines of purchase P1 with the additional costs AP_IN_COST spread over them (T0, the
+-- last six columns the purchase cost and AC1..AC5), and the names of the kinds of cost (T1).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_AP_IN_AC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_AP_IN_AC`(IN P1 VARCHAR(50))
+BEGIN
+  SELECT D.var_id AS `Entry No`, D.int_line AS `Key Number`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`,
+         COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.dou_qty + D.dou_foc AS `Quantity`,
+         D.dou_funnet AS `Purchase Cost`, COALESCE(A.dou_tac1, 0) AS `AC1`, COALESCE(A.dou_tac2, 0) AS `AC2`, COALESCE(A.dou_tac3, 0) AS `AC3`,
+         COALESCE(A.dou_tac4, 0) AS `AC4`, COALESCE(A.dou_tac5, 0) AS `AC5`
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+    LEFT JOIN dorvolio_ap_in_ac A ON A.var_id = D.var_id AND A.int_keyno = D.int_line
+   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory'
+   ORDER BY D.int_line;
+  SELECT var_id, COALESCE(var_name, '') FROM dorvolio_sys_add_cost ORDER BY int_line, var_id;
+END$$
+
+DELIMITER ;
+
+-- Routines the purchase, sales and inventory sides share: the purchase modules (AP-...) go to
+-- their _AP routine, the others as before.
+DELIMITER $$
+
+DELIMITER ;
+
+-- Payment grids: the purchases open for payment (amount due is what other payments left,
+-- remaining what this one leaves), and the accounts of a prepayment.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AP-PY', 'Apply to Purchase Invoice', 0, 'Entry No', 'Purchase No', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 1, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 2, 'Date', 'Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 3, 'Amount', 'Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 4, 'Due Date', 'Due Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 5, 'Amount Due', 'Amount Due', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 6, 'Remaining', 'Remaining', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 7, 'Description', 'Description', 150, 1, 0, 'TEXT', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 8, 'Discount', 'Discount', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 9, 'Payment', 'Payment', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 10, 'Pay', 'Pay', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AP-PY', 'Apply to Purchase Invoice', 11, 'Credit Applied', 'Credit Applied', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-PY', 'Prepayment', 0, 'Account Id', 'Account Id', 90, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 1, 'Account Name', 'Account Name', 180, 1, 1, 'TEXT', NULL, 0),
+  ('AP-PY', 'Prepayment', 2, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 3, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
+  ('AP-PY', 'Prepayment', 4, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0);
+
+DELIMITER $$
+
+-- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
+-- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
+-- AP_PY). P4 amount decimals.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P4 INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+  INSERT INTO tmp_ap_press
+  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
+         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
+         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
+    FROM dorvolio_ap_in I
+    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
+                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
+   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
+  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
+  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
+  SET @AP_LINE = 0;
+  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
+  SELECT * FROM tmp_ap_press ORDER BY `Line`;
+  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+END$$
+
+-- Payment P1 of type P2: T0 the header, T1 its lines in the grid's columns (the
+-- purchases paid, or the accounts of a prepayment), T2 how it was made (tin_paid).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(100))
+BEGIN
+  DECLARE V_VEN VARCHAR(50);
+  SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
+  SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
+  IF P2 = 'Apply to Purchase Invoice' THEN
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+    CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+      `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+    INSERT INTO tmp_ap_press
+    SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
+           I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
+                                  WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
+           0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
+     WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
+    UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
+    SELECT * FROM tmp_ap_press ORDER BY `Line`;
+    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  ELSE
+    SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
+           COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
+      FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
+     WHERE D.var_id = P1 ORDER BY D.int_line;
+  END IF;
+  SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
+END$$
+
+-- Credits of vendor P1 that payment P2 can apply to purchase P3 (P5 decimals):
+-- posted returns, debit notes and prepayments with what other payments and refunds left of them.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P5 INT)
+BEGIN
+  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
+         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
+                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                                      WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
+    FROM (SELECT 'Purchase Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ap_ret WHERE var_venid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Debit Note', var_id, dou_net, dat_date FROM dorvolio_ap_dn WHERE var_venid = P1 AND var_status = 'Posted'
+          UNION ALL SELECT 'Prepayment', var_id, dou_net, dat_date FROM dorvolio_ap_py WHERE var_venid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
+   HAVING `Balance` > 0
+   ORDER BY C.dat_date, C.var_id;
+END$$
+
+-- Payments and refunds made on purchase document P2 of type P1: for a purchase (AP-IN) each
+-- payment with the credits it applied, the discount and the cash; for a return, debit note or
+-- prepayment (AP-RET, AP-DN, AP-PY) the payments that applied it and the refunds of it.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  IF P1 = 'AP-IN' THEN
+    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
+           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status
+     ORDER BY H.dat_date, H.var_id;
+  ELSE
+    SELECT 'AP-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, H.var_status AS `Status`,
+           SUM(A.dou_app) AS `Amount`
+      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
+    UNION ALL
+    SELECT 'AP-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, SUM(R.dou_amt + R.dou_app)
+      FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+     WHERE R.var_refid = P2
+     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
+     ORDER BY 3, 2;
+  END IF;
+END$$
+
+-- Posts the Open payment P1 for user P2 (P3, P4 -1). Paying purchases: debit the vendor's
+-- payables with what the lines clear, credit the cash account with the cash, the discount
+-- received (DISC-AP) with the discount, and for the credits applied the account of each: a GL
+-- account itself, the account a prepayment was paid to, the payables for a return or debit
+-- note. A prepayment: debit its accounts, credit the cash account. The payment becomes Posted.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
+BEGIN
+  DECLARE V_JID INT;
+  DECLARE V_VEN, V_ACC, V_CLA, V_TYPE, V_AP VARCHAR(50);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_RATE DOUBLE;
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_py WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open payment can be posted.';
+  END IF;
+  SELECT H.var_venid, H.var_accid, H.var_claid, H.var_type, H.dat_date, H.var_ref, H.var_desc, IF(H.dou_rate > 0, H.dou_rate, 1)
+    INTO V_VEN, V_ACC, V_CLA, V_TYPE, V_DATE, V_REF, V_DESC, V_RATE FROM dorvolio_ap_py H WHERE H.var_id = P1;
+  SET V_AP = DORVOLIO_FUN_AP_ACC('AP', V_VEN, (SELECT var_groupid FROM dorvolio_mt_ven WHERE var_id = V_VEN));
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  IF V_TYPE = 'Apply to Purchase Invoice' THEN
+    INSERT INTO tmp_ap_je
+    SELECT 1, V_AP, COALESCE(NULLIF(D.var_claid, ''), V_CLA), CONCAT('payables of vendor ', V_VEN), D.dou_funamt + D.dou_fundisc + D.dou_funapp, 0
+      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 3, DORVOLIO_FUN_AP_ACC('DISC-AP', '', ''), V_CLA, 'discount received (DISC-AP)', 0, SUM(D.dou_fundisc) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 4, CASE A.var_doctype WHEN 'Apply to GL Account' THEN A.var_docid
+                                 WHEN 'Prepayment' THEN (SELECT X.var_docid FROM dorvolio_ap_py_det X WHERE X.var_id = A.var_docid ORDER BY X.int_line LIMIT 1)
+                                 ELSE V_AP END,
+           COALESCE(NULLIF(A.var_claid, ''), V_CLA), CONCAT(A.var_doctype, ' ', COALESCE(A.var_docid, '')), 0, A.dou_funapp
+      FROM dorvolio_ap_py_app A WHERE A.var_id = P1;
+  ELSE
+    INSERT INTO tmp_ap_je
+    SELECT 1, D.var_docid, COALESCE(NULLIF(D.var_claid, ''), V_CLA), COALESCE(NULLIF(D.var_desc, ''), 'prepayment'), D.dou_funamt, 0
+      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
+    UNION ALL
+    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1;
+  END IF;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-PY', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
+END$$
+
+-- Takes the posting of payment P1 away (user P2); P3 = 1 posts it again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_py WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  UPDATE dorvolio_ap_py SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AP_PY_1(P1, P2, -1, -1);
+  ELSE
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
+  END IF;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- Defaults of a refund or a payment made from document P3 of type P1 (AP-IN, AP-RET, AP-DN,
+-- AP-PY) of vendor P2: T0 the vendor's payment method, T1 the cash account (CASH-PMT to pay a
+-- purchase, CASH-RCP to receive a refund), T2 what is still to pay on a purchase, T3 what is
+-- still to refund of a credit.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  DECLARE V_TYPE VARCHAR(20) DEFAULT IF(P1 = 'AP-IN', 'CASH-PMT', 'CASH-RCP');
+  SELECT COALESCE(var_pmttype, '') FROM dorvolio_mt_ven WHERE var_id = P2;
+  SELECT A.var_id, COALESCE(A.var_name, '') FROM dorvolio_mt_acc A
+   WHERE A.var_id = DORVOLIO_FUN_AP_ACC(V_TYPE, '', '');
+  SELECT ROUND(I.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP('AP-IN', I.var_id, 6), 6) FROM dorvolio_ap_in I WHERE I.var_id = P3 AND P1 = 'AP-IN';
+  SELECT ROUND(C.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP(P1, C.var_id, 6), 6)
+    FROM (SELECT var_id, dou_net FROM dorvolio_ap_ret WHERE var_id = P3 AND P1 = 'AP-RET'
+          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_dn WHERE var_id = P3 AND P1 = 'AP-DN'
+          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_py WHERE var_id = P3 AND P1 = 'AP-PY') C;
+END$$
+
+DELIMITER ;
+
+-- Payment and refund procedures the purchase (AP), sales (AR) and cash book (CB) sides share:
+-- each side's rows come from its own procedure, chosen by the parameter naming the side.
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
+BEGIN
+  IF P3 = 'AR-PY' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_AR(P1, P2);
+  ELSEIF P3 = 'CB-CAC' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_CB(P1);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_PY_AP(P1, P2);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
+BEGIN
+  IF P3 = 'AR-PY' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_PRESS_AR(P1, P2, P4);
+  ELSEIF P3 = 'CB-CAC' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_PRESS_CB(P1, P2, P4);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_PY_PRESS_AP(P1, P2, P4);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
+BEGIN
+  IF P4 = 'AR-PY' THEN
+    CALL DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR(P1, P2, P3, P5);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_PY_APP_PRESS_AP(P1, P2, P3, P5);
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- Receive refund (AP_RF): the vendor pays back a posted purchase return, debit note or
+-- prepayment. Grid of AP_RF (and AR_RF, which uses the same): one line a credit.
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AP-RF', 'AP-RF', 0, 'Entry No', 'Entry No', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AP-RF', 'AP-RF', 1, 'Reference', 'Reference', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AP-RF', 'AP-RF', 2, 'Date', 'Date', 85, 1, 1, 'TEXT', NULL, 0),
+  ('AP-RF', 'AP-RF', 3, 'Amount', 'Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-RF', 'AP-RF', 4, 'Currency', 'Currency', 50, 1, 1, 'TEXT', NULL, 0),
+  ('AP-RF', 'AP-RF', 5, 'Balance', 'Balance', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-RF', 'AP-RF', 6, 'Remaining', 'Remaining', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-RF', 'AP-RF', 7, 'Description', 'Description', 150, 1, 0, 'TEXT', NULL, 0),
+  ('AP-RF', 'AP-RF', 8, 'Applied', 'Applied to GL', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AP-RF', 'AP-RF', 9, 'Refund Amount', 'Refund Amount', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AP-RF', 'AP-RF', 10, 'Refund', 'Refund', 45, 1, 0, 'CHECK', NULL, 0);
+
+DELIMITER $$
+
+-- The credits of type P_TYPE (Purchase Return, Debit Note, Prepayment) of vendor P_VEN in the
+-- grid's columns, oldest first: Balance what payments and other refunds than P_ID left of it,
+-- Description, Applied and Refund Amount what refund P_ID takes of it, Remaining what is left
+-- after that. P_ONLY 1: only the credits of refund P_ID, else also every posted credit still
+-- open. P_DEC amount decimals.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_RF_LINES`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_RF_LINES`(IN P_VEN VARCHAR(50), IN P_ID VARCHAR(50), IN P_TYPE VARCHAR(100), IN P_DEC INT, IN P_ONLY INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_rf;
+  CREATE TEMPORARY TABLE tmp_ap_rf (`Entry No` VARCHAR(50) PRIMARY KEY, `Reference` VARCHAR(255), `Date` DATETIME, `Amount` DOUBLE, `Currency` VARCHAR(10),
+    `Balance` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Applied` DOUBLE, `Refund Amount` DOUBLE, `Refund` TINYINT(1));
+  INSERT INTO tmp_ap_rf
+  SELECT C.var_id, COALESCE(C.var_ref, ''), C.dat_date, C.dou_net, COALESCE(C.var_cur, ''),
+         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+                                      WHERE A.var_docid = C.var_id AND A.var_doctype = P_TYPE AND H.var_status <> 'Deleted'), 0)
+                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                                      WHERE R.var_refid = C.var_id AND H.var_type = P_TYPE AND H.var_status <> 'Deleted' AND H.var_id <> P_ID), 0), COALESCE(P_DEC, 2)),
+         0, COALESCE(M.var_desc, ''), COALESCE(M.dou_app, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0
+    FROM (SELECT var_id, var_ref, dat_date, dou_net, var_cur, var_status FROM dorvolio_ap_ret WHERE var_venid = P_VEN AND P_TYPE = 'Purchase Return'
+          UNION ALL SELECT var_id, var_ref, dat_date, dou_net, var_cur, var_status FROM dorvolio_ap_dn WHERE var_venid = P_VEN AND P_TYPE = 'Debit Note'
+          UNION ALL SELECT var_id, var_ref, dat_date, dou_net, var_cur, var_status FROM dorvolio_ap_py
+                     WHERE var_venid = P_VEN AND var_type = 'Prepayment' AND P_TYPE = 'Prepayment') C
+    LEFT JOIN (SELECT var_refid, MIN(var_desc) AS var_desc, SUM(dou_app) AS dou_app, SUM(dou_amt) AS dou_amt
+                 FROM dorvolio_ap_rf_1 WHERE var_id = P_ID GROUP BY var_refid) M ON M.var_refid = C.var_id
+   WHERE M.var_refid IS NOT NULL OR (P_ONLY = 0 AND C.var_status = 'Posted');
+  UPDATE tmp_ap_rf SET `Remaining` = ROUND(`Balance` - `Applied` - `Refund Amount`, COALESCE(P_DEC, 2));
+  DELETE FROM tmp_ap_rf WHERE `Balance` <= 0 AND `Applied` + `Refund Amount` = 0;
+  SELECT * FROM tmp_ap_rf ORDER BY `Date`, `Entry No`;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_rf;
+END$$
+
+-- The credits of vendor P1 that refund P2 (or ***NEW***) of type P3 can take back (T0, P4
+-- decimals) and the accounts it applies them to (T1, dorvolio_ap_rf_2 rows: DT_TEMP of AP_RF).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_RF_PRESS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_RF_PRESS_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(100), IN P4 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AP_RF_LINES(P1, P2, P3, P4, 0);
+  SELECT * FROM dorvolio_ap_rf_2 WHERE var_id = P2 ORDER BY int_line;
+END$$
+
+-- Refund P1 (type P2): T0 its credits in the grid's columns, T1 its accounts.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_RF_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_RF_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(100))
+BEGIN
+  DECLARE V_VEN VARCHAR(50);
+  DECLARE V_TYPE VARCHAR(100);
+  DECLARE V_DEC INT;
+  SELECT H.var_venid, COALESCE(NULLIF(P2, ''), H.var_type), COALESCE(D.int_amt, 2) INTO V_VEN, V_TYPE, V_DEC
+    FROM dorvolio_ap_rf H LEFT JOIN dorvolio_sys_decimal D ON D.var_id = H.var_cur WHERE H.var_id = P1;
+  CALL DORVOLIO_PRO_AP_RF_LINES(V_VEN, P1, V_TYPE, V_DEC, 1);
+  SELECT * FROM dorvolio_ap_rf_2 WHERE var_id = P1 ORDER BY int_line;
+END$$
+
+-- Posts the Open refund P1 for user P2: debit the cash account with the refund and the accounts
+-- of dorvolio_ap_rf_2 with what they take, credit what each credit was booked to (the vendor's
+-- payables for a return or debit note, the account a prepayment was paid to) with both, all at
+-- the refund's rate. The refund becomes Posted and its credits Partially or Fully Paid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_RF_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_RF_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_JID INT;
+  DECLARE V_VEN, V_ACC, V_CLA, V_AP VARCHAR(50);
+  DECLARE V_TYPE VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_rf WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open refund can be posted.';
+  END IF;
+  SELECT H.var_venid, H.var_accid, COALESCE(H.var_claid, ''), H.var_type, H.dat_date, H.var_ref, H.var_desc
+    INTO V_VEN, V_ACC, V_CLA, V_TYPE, V_DATE, V_REF, V_DESC FROM dorvolio_ap_rf H WHERE H.var_id = P1;
+  SET V_AP = DORVOLIO_FUN_AP_ACC('AP', V_VEN, (SELECT var_groupid FROM dorvolio_mt_ven WHERE var_id = V_VEN));
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  INSERT INTO tmp_ap_je
+  SELECT 1, V_ACC, V_CLA, 'cash refunded', SUM(R.dou_funamt), 0 FROM dorvolio_ap_rf_1 R WHERE R.var_id = P1
+  UNION ALL
+  SELECT 2, G.var_accid, COALESCE(NULLIF(G.var_claid, ''), V_CLA), COALESCE(NULLIF(G.var_desc, ''), CONCAT('applied from ', G.var_refid)), G.dou_funamt, 0
+    FROM dorvolio_ap_rf_2 G WHERE G.var_id = P1
+  UNION ALL
+  SELECT 3, IF(V_TYPE = 'Prepayment', (SELECT X.var_docid FROM dorvolio_ap_py_det X WHERE X.var_id = R.var_refid ORDER BY X.int_line LIMIT 1), V_AP),
+         COALESCE(NULLIF(R.var_claid, ''), V_CLA), CONCAT(V_TYPE, ' ', R.var_refid), 0,
+         R.dou_funamt + COALESCE((SELECT SUM(G.dou_funamt) FROM dorvolio_ap_rf_2 G WHERE G.var_id = P1 AND G.var_refid = R.var_refid), 0)
+    FROM dorvolio_ap_rf_1 R WHERE R.var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-RF', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_rf SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-RF', P1, '');
+END$$
+
+-- Takes the posting of refund P1 away (user P2); P3 = 1 posts it again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_RF_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_RF_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  DECLARE V_JID INT;
+  SELECT int_jid INTO V_JID FROM dorvolio_ap_rf WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
+  UPDATE dorvolio_ap_rf SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AP_RF_1(P1, P2);
+  ELSE
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-RF', P1, '');
+  END IF;
+END$$
+
+-- The refund procedures AP_RF and AR_RF share: the sales side (P3/P5 1, P4 'AR-RF') goes to
+-- its _AR procedure, the purchase side to its _AP one.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_RF`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_RF`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 INT)
+BEGIN
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_LOAD_RF_AR(P1, P2);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_RF_AP(P1, P2);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_RF_PRESS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_RF_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(100), IN P4 INT, IN P5 INT)
+BEGIN
+  IF P5 = 1 THEN
+    CALL DORVOLIO_PRO_LOAD_RF_PRESS_AR(P1, P2, P3, P4);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_RF_PRESS_AP(P1, P2, P3, P4);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_REFUND_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_REFUND_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT)
+BEGIN
+  IF P5 = 1 THEN
+    CALL DORVOLIO_PRO_POST_REFUND_AR_1(P1, P2);
+  ELSE
+    CALL DORVOLIO_PRO_POST_AP_RF_1(P1, P2);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_REFUND_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_REFUND_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 VARCHAR(20))
+BEGIN
+  IF P4 = 'AR-RF' THEN
+    CALL DORVOLIO_PRO_POST_REFUND_AR_2(P1, P2, P3);
+  ELSE
+    CALL DORVOLIO_PRO_POST_AP_RF_2(P1, P2, P3);
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Due instalments to collect (007_Lib2/src/AR_PY_SD_PAY.vb, a tile of the home screen SYS_HOME):
+-- the unpaid instalments of the posted invoices due by P4, of customer P2 and invoice P3 ('' =
+-- all; P1 the user). In invoice and instalment order: the window refuses to pay an instalment
+-- while an earlier one of the same invoice is listed above it.
+-- ---------------------------------------------------------------------------------------------
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REMINDER_FOR_PAY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REMINDER_FOR_PAY`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 DATE)
+BEGIN
+  SELECT T.var_id AS `Invoice No`, D.int_line AS `Payment No`, D.dat_date AS `Due Date`, T.var_cusid AS `Customer ID`,
+         COALESCE(C.var_name, '') AS `Customer Name`, D.dou_total AS `Amount`, D.dou_paid + D.dou_wave AS `Paid`,
+         D.dou_total - D.dou_paid - D.dou_wave AS `Balance`
+    FROM dorvolio_ar_py_sd_det D INNER JOIN dorvolio_ar_in T ON T.var_id = D.var_id
+         LEFT JOIN dorvolio_mt_cus C ON C.var_id = T.var_cusid
+   WHERE T.var_status = 'Posted' AND D.dou_paid + D.dou_wave < D.dou_total AND DATE(D.dat_date) <= P4
+     AND D.int_id = (SELECT MAX(X.int_id) FROM dorvolio_ar_py_sd_det X WHERE X.var_id = D.var_id)
+     AND (COALESCE(P2, '') = '' OR T.var_cusid = P2) AND (COALESCE(P3, '') = '' OR T.var_id = P3)
+   ORDER BY T.var_id, D.dat_date, D.int_line;
+END$$
+DELIMITER ;
+
+-- ===== AR jobs helper (issue 13), block 6: receipts settle each line's cash, discount and credit applied =====
+
+DELIMITER $$
+
+-- Posts the Open receipt P1 for user P2 (P3, P4 -1) as before; the receivable settled is each line's
+-- cash, discount and credit applied (a receipt taken with the invoice, AR_IN_PY, keeps no net).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_PY_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
+BEGIN
+  DECLARE V_TYPE, V_CUS, V_CUSGRO, V_ACC, V_CLA VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_JID INT;
+  SELECT H.var_type, H.var_cusid, COALESCE(C.var_groupid, ''), H.var_accid, COALESCE(H.var_claid, ''), H.dat_date
+    INTO V_TYPE, V_CUS, V_CUSGRO, V_ACC, V_CLA, V_DATE
+    FROM dorvolio_ar_py H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_id = P1 AND H.var_status = 'Open';
+  IF V_CUS IS NULL THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open receipt can be posted.';
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
+  IF V_TYPE = 'Apply to Sale Invoice' THEN
+    INSERT INTO dorvolio_tmp_ar_je
+    SELECT 1, V_ACC, CONCAT('Receipt ', P1), V_CLA, SUM(dou_funamt), 0 FROM dorvolio_ar_py_det WHERE var_id = P1
+    UNION ALL SELECT 2, DORVOLIO_FUN_AR_ACC('DISC-AR', '', ''), 'Discount allowed', V_CLA, SUM(dou_fundisc), 0 FROM dorvolio_ar_py_det WHERE var_id = P1
+    UNION ALL SELECT 3, IF(A.var_doctype = 'Apply to GL Account', A.var_docid,
+                           IF(A.var_doctype = 'Prepayment', (SELECT var_accid FROM dorvolio_ar_py WHERE var_id = A.var_docid), DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO))),
+                     CONCAT(A.var_doctype, ' ', A.var_docid), COALESCE(A.var_claid, V_CLA), A.dou_funapp, 0
+                FROM dorvolio_ar_py_app A WHERE A.var_id = P1
+    UNION ALL SELECT 4, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Receipt ', P1), V_CLA, 0, SUM(dou_funamt + dou_fundisc + dou_funapp) FROM dorvolio_ar_py_det WHERE var_id = P1;
+  ELSE
+    INSERT INTO dorvolio_tmp_ar_je
+    SELECT 1, var_accid, COALESCE(NULLIF(var_desc, ''), CONCAT('Receipt ', P1)), var_claid, dou_funamt, 0 FROM dorvolio_ar_py_det WHERE var_id = P1
+    UNION ALL SELECT 2, V_ACC, CONCAT('Prepayment ', P1), V_CLA, 0, SUM(dou_funamt) FROM dorvolio_ar_py_det WHERE var_id = P1;
+  END IF;
+  CALL DORVOLIO_PRO_AR_JOURNAL('AR-PY', P1, V_DATE, CONCAT('Receipt ', P1, ' from ', V_CUS), P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  UPDATE dorvolio_ar_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR('AR-PY', P1);
+END$$
+
+DELIMITER ;
+
+-- ===== AR jobs helper (issue 13), block 7: pay refund (AR_RF) lines, loading and posting; refunds in payment status =====
+
+-- Pay refund (AR_RF): the customer is paid back a posted sales return, credit note or
+-- prepayment, or its credit is applied to GL accounts. AR_RF uses the grid of AP_RF
+-- (GridProperty "AP-RF": Entry No, Reference, Date, Amount, Currency, Balance, Remaining,
+-- Description, Applied, Refund Amount, Refund).
+
+DELIMITER $$
+
+-- The credits of type P_TYPE (Sale Return, Credit Note, Prepayment) of customer P_CUS in the
+-- grid's columns, oldest first: Balance what receipts and other refunds than P_ID left of it,
+-- Description, Applied and Refund Amount what refund P_ID takes of it, Remaining what is left
+-- after that. P_ONLY 1: only the credits of refund P_ID, else also every posted credit still
+-- open. P_DEC amount decimals.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_RF_LINES`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_RF_LINES`(IN P_CUS VARCHAR(50), IN P_ID VARCHAR(50), IN P_TYPE VARCHAR(100), IN P_DEC INT, IN P_ONLY INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_rf;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_rf (`Entry No` VARCHAR(50) PRIMARY KEY, `Reference` VARCHAR(255), `Date` DATETIME, `Amount` DOUBLE, `Currency` VARCHAR(10),
+    `Balance` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Applied` DOUBLE, `Refund Amount` DOUBLE, `Refund` TINYINT(1));
+  INSERT INTO dorvolio_tmp_ar_rf
+  SELECT C.var_id, COALESCE(C.var_ref, ''), C.dat_date, C.dou_net, COALESCE(C.var_cur, ''),
+         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+                                      WHERE A.var_docid = C.var_id AND A.var_doctype IN (P_TYPE, IF(P_TYPE = 'Sale Return', 'Sales Return', P_TYPE))
+                                        AND H.var_status <> 'Deleted'), 0)
+                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                                      WHERE R.var_refid = C.var_id AND H.var_type = P_TYPE AND H.var_status <> 'Deleted' AND H.var_id <> P_ID), 0), COALESCE(P_DEC, 2)),
+         0, COALESCE(M.var_desc, ''), COALESCE(M.dou_app, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0
+    FROM (SELECT var_id, var_ref, dat_date, dou_net, var_cur, var_status FROM dorvolio_ar_ret WHERE var_cusid = P_CUS AND P_TYPE = 'Sale Return'
+          UNION ALL SELECT var_id, var_ref, dat_date, dou_net, var_cur, var_status FROM dorvolio_ar_cn WHERE var_cusid = P_CUS AND P_TYPE = 'Credit Note'
+          UNION ALL SELECT var_id, var_ref, dat_date, COALESCE(NULLIF(dou_net, 0), dou_amt), var_cur, var_status FROM dorvolio_ar_py
+                     WHERE var_cusid = P_CUS AND var_type = 'Prepayment' AND P_TYPE = 'Prepayment') C
+    LEFT JOIN (SELECT var_refid, MIN(var_desc) AS var_desc, SUM(dou_app) AS dou_app, SUM(dou_amt) AS dou_amt
+                 FROM dorvolio_ar_rf_1 WHERE var_id = P_ID GROUP BY var_refid) M ON M.var_refid = C.var_id
+   WHERE M.var_refid IS NOT NULL OR (P_ONLY = 0 AND C.var_status = 'Posted');
+  UPDATE dorvolio_tmp_ar_rf SET `Remaining` = ROUND(`Balance` - `Applied` - `Refund Amount`, COALESCE(P_DEC, 2));
+  DELETE FROM dorvolio_tmp_ar_rf WHERE `Balance` <= 0 AND `Applied` + `Refund Amount` = 0;
+  SELECT * FROM dorvolio_tmp_ar_rf ORDER BY `Date`, `Entry No`;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_rf;
+END$$
+
+-- The credits of customer P1 that refund P2 (or ***NEW***) of type P3 can take back (T0, P4
+-- decimals) and the accounts it applies them to (T1, dorvolio_ar_rf_2 rows: DT_TEMP of AR_RF).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_RF_PRESS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_RF_PRESS_AR`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(100), IN P4 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AR_RF_LINES(P1, P2, P3, P4, 0);
+  SELECT * FROM dorvolio_ar_rf_2 WHERE var_id = P2 ORDER BY int_line;
+END$$
+
+-- Refund P1 (type P2): T0 its credits in the grid's columns, T1 its accounts.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_RF_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_RF_AR`(IN P1 VARCHAR(50), IN P2 VARCHAR(100))
+BEGIN
+  DECLARE V_CUS VARCHAR(50);
+  DECLARE V_TYPE VARCHAR(100);
+  DECLARE V_DEC INT;
+  SELECT H.var_cusid, COALESCE(NULLIF(P2, ''), H.var_type), COALESCE(D.int_amt, 2) INTO V_CUS, V_TYPE, V_DEC
+    FROM dorvolio_ar_rf H LEFT JOIN dorvolio_sys_decimal D ON D.var_id = H.var_cur WHERE H.var_id = P1;
+  CALL DORVOLIO_PRO_AR_RF_LINES(V_CUS, P1, V_TYPE, V_DEC, 1);
+  SELECT * FROM dorvolio_ar_rf_2 WHERE var_id = P1 ORDER BY int_line;
+END$$
+
+-- Posts the Open refund P1 for user P2: credit the cash account with the refund and the
+-- accounts of dorvolio_ar_rf_2 with what they take, debit what each credit was booked to (the
+-- customer's receivable for a return or credit note, the account a prepayment was received on)
+-- with both, all at the refund's rate. The refund becomes Posted and its credits Partially or
+-- Fully Paid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_REFUND_AR_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_REFUND_AR_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_JID INT;
+  DECLARE V_CUS, V_ACC, V_CLA, V_AR VARCHAR(50);
+  DECLARE V_TYPE VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ar_rf WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open refund can be posted.';
+  END IF;
+  SELECT H.var_cusid, H.var_accid, COALESCE(H.var_claid, ''), H.var_type, H.dat_date
+    INTO V_CUS, V_ACC, V_CLA, V_TYPE, V_DATE FROM dorvolio_ar_rf H WHERE H.var_id = P1;
+  SET V_AR = DORVOLIO_FUN_AR_ACC('AR', V_CUS, (SELECT var_groupid FROM dorvolio_mt_cus WHERE var_id = V_CUS));
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 1, IF(V_TYPE = 'Prepayment', (SELECT X.var_accid FROM dorvolio_ar_py X WHERE X.var_id = R.var_refid), V_AR),
+         CONCAT(V_TYPE, ' ', R.var_refid), COALESCE(NULLIF(R.var_claid, ''), V_CLA),
+         R.dou_funamt + COALESCE((SELECT SUM(G.dou_funamt) FROM dorvolio_ar_rf_2 G WHERE G.var_id = P1 AND G.var_refid = R.var_refid), 0), 0
+    FROM dorvolio_ar_rf_1 R WHERE R.var_id = P1
+  UNION ALL
+  SELECT 2, G.var_accid, COALESCE(NULLIF(G.var_desc, ''), CONCAT('applied from ', G.var_refid)), COALESCE(NULLIF(G.var_claid, ''), V_CLA), 0, G.dou_funamt
+    FROM dorvolio_ar_rf_2 G WHERE G.var_id = P1
+  UNION ALL
+  SELECT 3, V_ACC, CONCAT('Refund ', P1), V_CLA, 0, SUM(R.dou_funamt) FROM dorvolio_ar_rf_1 R WHERE R.var_id = P1;
+  CALL DORVOLIO_PRO_AR_JOURNAL('AR-RF', P1, V_DATE, CONCAT('Refund ', P1, ' to ', V_CUS), P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  UPDATE dorvolio_ar_rf SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR('AR-RF', P1);
+END$$
+
+-- Takes the posting of refund P1 away (user P2); P3 = 1 posts it again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_REFUND_AR_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_REFUND_AR_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  CALL DORVOLIO_PRO_AR_UNPOST('AR-RF', P1);
+  UPDATE dorvolio_ar_rf SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_REFUND_AR_1(P1, P2);
+  ELSE
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR('AR-RF', P1);
+  END IF;
+END$$
+
+-- Payment status of sales document P2 of module P1 as before; a refund (AR-RF) passes the
+-- question on to the returns and credit notes it pays back.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TYPE VARCHAR(20);
+  DECLARE V_DOC VARCHAR(50);
+  DECLARE C CURSOR FOR
+    SELECT 'AR-IN', var_docid FROM dorvolio_ar_py_det WHERE P1 = 'AR-PY' AND var_id = P2 AND COALESCE(var_docid, '') <> ''
+    UNION SELECT IF(var_doctype = 'Sales Return', 'AR-RET', 'AR-CN'), var_docid FROM dorvolio_ar_py_app
+     WHERE P1 = 'AR-PY' AND var_id = P2 AND var_doctype IN ('Sales Return', 'Credit Note')
+    UNION SELECT 'AR-IN', var_num FROM dorvolio_ar_py_app WHERE P1 = 'AR-PY' AND var_id = P2 AND COALESCE(var_num, '') <> ''
+    UNION SELECT CONCAT('#', var_potype), var_poid FROM dorvolio_ar_in_det
+     WHERE P1 = 'AR-IN' AND var_id = P2 AND var_potype IN ('AR-QUO', 'AR-SO') AND COALESCE(var_poid, '') <> ''
+    UNION SELECT CASE H.var_type WHEN 'Credit Note' THEN 'AR-CN' WHEN 'Prepayment' THEN '-' ELSE 'AR-RET' END, R.var_refid
+      FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id WHERE P1 = 'AR-RF' AND R.var_id = P2;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SET @@SESSION.max_sp_recursion_depth = 4;
+  IF P1 NOT IN ('AR-PY', 'AR-RF', '-') THEN
+    SET @PAID = DORVOLIO_FUN_AR_PY_PAID(P1, P2, 6);
+    SET @S = NULL;
+    SET @SQL = CONCAT('SELECT IF(? <= 0, ''Unpaid'', IF(? >= ROUND(dou_net, 6) - 0.000001, ''Fully Paid'', ''Partially Paid'')) INTO @S FROM ',
+                      IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')), ' WHERE var_id = ?');
+    SET @ID = P2;
+    PREPARE S FROM @SQL;
+    EXECUTE S USING @PAID, @PAID, @ID;
+    DEALLOCATE PREPARE S;
+    SET @SQL = CONCAT('UPDATE ', IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')),
+                      ' SET var_pmtstatus = @S WHERE var_id = ?');
+    PREPARE S FROM @SQL;
+    EXECUTE S USING @ID;
+    DEALLOCATE PREPARE S;
+  END IF;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_TYPE, V_DOC;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    IF V_TYPE = '-' THEN
+      ITERATE L;
+    ELSEIF V_TYPE LIKE '#%' THEN
+      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR(SUBSTRING(V_TYPE, 2), V_DOC);
+    ELSE
+      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(V_TYPE, V_DOC);
+    END IF;
+  END LOOP;
+  CLOSE C;
+END$$
+
+
+-- What has been received or applied on sales document P2 of module P1 as before; a refund's
+-- amount applied to accounts also uses up the credit it comes from.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AR_PY_PAID`$$
+CREATE FUNCTION `DORVOLIO_FUN_AR_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  DECLARE V DOUBLE DEFAULT 0;
+  IF P1 = 'AR-IN' THEN
+    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
+      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
+  ELSEIF P1 IN ('AR-RET', 'AR-CN') THEN
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype IN ('Sale Return', 'Sales Return', 'Credit Note') AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
+  ELSEIF P1 = 'AR-PY' THEN
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = 'Prepayment' AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
+  ELSEIF P1 = 'AR-PY-SD1' THEN
+    SELECT COALESCE(MAX(I.dou_net), 0) - COALESCE(SUM(IF(H.tin_paid_sd = 1, 0, D.dou_amt + D.dou_app + D.dou_disc)), 0) INTO V
+      FROM dorvolio_ar_in I LEFT JOIN dorvolio_ar_py_det D ON D.var_docid = I.var_id
+      LEFT JOIN dorvolio_ar_py H ON H.var_id = D.var_id AND H.var_status <> 'Deleted'
+     WHERE I.var_id = P2 AND (D.var_id IS NULL OR H.var_id IS NOT NULL);
+  END IF;
+  RETURN ROUND(V, COALESCE(P3, 2));
+END$$
+
+
+DELIMITER ;

@@ -177,4 +177,17 @@ Public Class CustomModuleTests
             CustomModule.DeleteTable("dorvolio_mt_ite", "var_id", "=", "T_ITE_ARG")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Grid_Bound_Before_Its_Handle_Keeps_What_The_Form_Set_On_Its_Columns()
+        Dim Dt As New DataTable
+        Dt.Columns.Add("var_type") : Dt.Columns.Add("tin_req") : Dt.Rows.Add("A", "1")
+        Using Frm As New Form, G As New CustomDataGridView
+            Frm.Controls.Add(G) : G.DataSource = Dt
+            G.Columns(0).Visible = False : G.Columns(1).HeaderText = "Mandatory"
+            Frm.Show()
+            Assert.Equal({False, True}, {G.Columns(0).Visible, G.Columns(1).Visible})
+            Assert.Equal("Mandatory", G.Columns(1).HeaderText)
+        End Using
+    End Sub
 End Class

@@ -15,12 +15,9 @@ Public Class JournalTests
         CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "IN", New String() {"TJE1", "TJE2"}})
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TJE1", "var_name", "TJE1")
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TJE2", "var_name", "TJE2")
-        CustomModule.DeleteTable("dorvolio_user_per_frm", {"int_id", "=", 1, "AND", "var_modid", "=", "GL_JE"})
-        CustomModule.InsertTable("dorvolio_user_per_frm", "int_id", 1, "var_modid", "GL_JE", "tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_post", 1)
         Try
-            Action()
+            TestDb.WithRights("GL_JE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_post", 1}, Action)
         Finally
-            CustomModule.DeleteTable("dorvolio_user_per_frm", {"int_id", "=", 1, "AND", "var_modid", "=", "GL_JE"})
             Dim Jids As Object() = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_desc", "=", "JournalTests"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
             CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "IN", Jids})
             CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "IN", Jids})

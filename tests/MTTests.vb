@@ -9,13 +9,7 @@ Public Class MTTests
 
     ''' <summary>Grants role 1 every right on form FormID while Action runs.</summary>
     Private Sub WithRights(FormID As String, Action As Action)
-        CustomModule.DeleteTable("dorvolio_user_per_frm", {"int_id", "=", 1, "AND", "var_modid", "=", FormID})
-        CustomModule.InsertTable("dorvolio_user_per_frm", "int_id", 1, "var_modid", FormID, "tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1)
-        Try
-            Action()
-        Finally
-            CustomModule.DeleteTable("dorvolio_user_per_frm", {"int_id", "=", 1, "AND", "var_modid", "=", FormID})
-        End Try
+        TestDb.WithRights(FormID, {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1}, Action)
     End Sub
 
     <Fact>

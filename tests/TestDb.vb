@@ -25,4 +25,20 @@ Public Module TestDb
         End Using
         Return Closed
     End Function
+
+    ''' <summary>Gives role 1 the rights Values on FormID while Action runs, then puts its seeded row back.</summary>
+    Public Sub WithRights(FormID As String, Values As Object(), Action As Action)
+        Dim Where As Object() = {"int_id", "=", 1, "AND", "var_modid", "=", FormID}
+        Dim Saved As DataTable = CustomModule.GetTable("dorvolio_user_per_frm", "*", Nothing, Where, Nothing, Nothing)
+        CustomModule.DeleteTable("dorvolio_user_per_frm", Where)
+        CustomModule.InsertTable("dorvolio_user_per_frm", New Object() {"int_id", 1, "var_modid", FormID}.Concat(Values).ToArray)
+        Try
+            Action()
+        Finally
+            CustomModule.DeleteTable("dorvolio_user_per_frm", Where)
+            For Each R As DataRow In Saved.Rows
+                CustomModule.InsertTable("dorvolio_user_per_frm", Saved.Columns.Cast(Of DataColumn).SelectMany(Function(C) {C.ColumnName, R(C)}).ToArray)
+            Next
+        End Try
+    End Sub
 End Module

@@ -335,6 +335,20 @@ Public Class CustomDataGridView
     End Sub
 #End Region
 
+    ''' <summary>
+    ''' Mono binds a grid again when its handle is made, which regenerates the columns of a grid bound
+    ''' in the form's constructor; what the form set on those columns is put back.
+    ''' </summary>
+    Protected Overrides Sub OnHandleCreated(e As EventArgs)
+        Dim Keep = Columns.Cast(Of DataGridViewColumn).Select(Function(C) New With {C.Name, C.Visible, C.HeaderText, C.ReadOnly, C.AutoSizeMode, C.Width, C.SortMode, C.DefaultCellStyle}).ToList
+        MyBase.OnHandleCreated(e)
+        For Each K In Keep.Where(Function(C) Columns.Contains(C.Name))
+            With Columns(K.Name)
+                .Visible = K.Visible : .HeaderText = K.HeaderText : .ReadOnly = K.ReadOnly : .AutoSizeMode = K.AutoSizeMode : .Width = K.Width : .SortMode = K.SortMode : .DefaultCellStyle = K.DefaultCellStyle
+            End With
+        Next
+    End Sub
+
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
         If e.KeyCode = Keys.Delete AndAlso _IsAllowUserToDeleteCells AndAlso Not [ReadOnly] AndAlso Not IsCurrentCellInEditMode Then
             Dim Lines As List(Of DataGridViewRow) = SelectedRows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList

@@ -240,10 +240,10 @@ Partial Public Module CustomModule
         Return GetTable(TBL, FLD, ORDER, Unwrap(WHERE), Nothing, Nothing)
     End Function
 
-    ''' <summary>True when SELECT FLD FROM TBL WHERE ... finds a row; then, with MSG, says it exists already.</summary>
+    ''' <summary>True when SELECT FLD FROM TBL WHERE ... finds a row; then, with MSG and ARRAY (what exists), says it exists already.</summary>
     Public Function Exist(TBL As String, FLD As String, WHERE As Object(), Optional ARRAY As Object() = Nothing, Optional MSG As Boolean = True) As Boolean
         Dim Found As Boolean = GetTable(TBL, FLD, Nothing, WHERE, Nothing, Nothing).Rows.Count > 0
-        If Found AndAlso MSG Then Loading_Message(MSG_TYPE.WARN, MSG_KEY.Already_Exist, If(ARRAY, New Object() {}))
+        If Found AndAlso MSG AndAlso ARRAY IsNot Nothing Then Loading_Message(MSG_TYPE.WARN, MSG_KEY.Already_Exist, ARRAY)
         Return Found
     End Function
 
@@ -353,9 +353,8 @@ Partial Public Module CustomModule
     Private Function ParameterCount(Name As String) As Integer
         Dim Db As String = Builder(CompanyConString).Database, Key As String = Db & "." & Name
         If ParameterCounts.ContainsKey(Key) Then Return ParameterCounts(Key)
-        Dim Dt As DataTable = GetTable("information_schema.routines R", "(SELECT COUNT(*) FROM information_schema.parameters P WHERE P.specific_schema = R.routine_schema AND P.specific_name = R.specific_name AND P.ordinal_position > 0)", Nothing, {"R.routine_schema", "=", Db, "AND", "R.routine_name", "=", Name}, Nothing, Nothing)
-        If Dt.Rows.Count = 0 Then Return -1
-        ParameterCounts(Key) = CInt(Dt.Rows(0)(0))
+        If GetTable("information_schema.routines", "1", Nothing, {"routine_schema", "=", Db, "AND", "routine_name", "=", Name}, Nothing, Nothing).Rows.Count = 0 Then Return -1
+        ParameterCounts(Key) = CInt(GetTable("information_schema.parameters", "COUNT(*)", Nothing, {"specific_schema", "=", Db, "AND", "specific_name", "=", Name, "AND", "ordinal_position", ">", 0}, Nothing, Nothing).Rows(0)(0))
         Return ParameterCounts(Key)
     End Function
 
@@ -461,6 +460,9 @@ Partial Public Module CustomModule
             End If
         ElseIf TypeOf C Is NumericUpDown Then
             CType(C, NumericUpDown).Value = CDec(ToDouble(Value))
+        ElseIf TypeOf C Is ComboBox AndAlso CType(C, ComboBox).DataSource IsNot Nothing AndAlso CType(C, ComboBox).ValueMember <> "" Then
+            ' A list box bound to its items shows the item whose value is stored.
+            CType(C, ComboBox).SelectedValue = Value
         Else
             C.Text = NullOK(Value)
         End If

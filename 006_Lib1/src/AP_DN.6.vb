@@ -53,13 +53,13 @@ Partial Public Class AP_DN
     ' The item list limits the item and batch queries to the items on visible rows. Empty item
     ' cells become "".
     Dim lItems As String() = System.Linq.Enumerable.ToArray(Of String)((From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True _
+    r.Visible = True AndAlso Not r.IsNewRow _
     Select CStr(IIf(r.Cells(COL_ITEM).Value Is Nothing, "", r.Cells(COL_ITEM).Value))))
     dtTable = CustomClass.CustomModule.GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", , New Object() {"tin_inactive", "=", 0, "AND", "var_id", "IN", lItems})
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0)}
 
     Dim rowError As DataGridViewCell = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_ITEM).Value Is Nothing, "", r.Cells(COL_ITEM).Value)) Is Nothing _
     Select r.Cells(COL_ITEM)).FirstOrDefault()
     If IsNothing(rowError) = False Then
@@ -78,7 +78,7 @@ Partial Public Class AP_DN
      ' This check assumes every visible row's item was already found by the item check above.
      ' Otherwise Find returns Nothing and reading "tin_lot" throws, so keep the item check first.
      rowError = (From r As DataGridViewRow In DGV.Rows Where _
-     r.Visible = True AndAlso _
+     r.Visible = True AndAlso Not r.IsNewRow AndAlso _
      CInt(dtTable.Rows.Find(IIf(r.Cells(COL_ITEM).Value Is Nothing, "", r.Cells(COL_ITEM).Value)).Item("tin_lot")) <> 0 AndAlso _
      dtBatch.Rows.Find(New Object() { _
      IIf(r.Cells(COL_ITEM).Value Is Nothing, "", r.Cells(COL_ITEM).Value), _
@@ -96,7 +96,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_LOCATION).Value Is Nothing, "", r.Cells(COL_LOCATION).Value)) Is Nothing _
     Select r.Cells(COL_LOCATION)).FirstOrDefault()
     If IsNothing(rowError) = False Then
@@ -109,7 +109,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_CLASS).Value Is Nothing, "", r.Cells(COL_CLASS).Value)) Is Nothing _
     Select r.Cells(COL_CLASS)).FirstOrDefault()
     ' A class missing from the active list is reported only when SysClass returns True for that
@@ -126,7 +126,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0), dtTable.Columns(1)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     dtTable.Rows.Find(New Object() { _
     IIf(r.Cells(COL_ITEM).Value Is Nothing, "", r.Cells(COL_ITEM).Value), _
     IIf(r.Cells(COL_UOM).Value Is Nothing, "", r.Cells(COL_UOM).Value)}) Is Nothing _
@@ -144,7 +144,7 @@ Partial Public Class AP_DN
      Ds.Tables(1).Rows.Clear()
 
      Call (From r As DataGridViewRow In DGV.Rows Where _
-     r.Visible = True Select r).ToList().ForEach( _
+     r.Visible = True AndAlso Not r.IsNewRow Select r).ToList().ForEach( _
      Sub(r As DataGridViewRow)
       Dim DRNew As DataRow = Ds.Tables(1).NewRow()
       DRNew.Item(COL_WRT_1) = T_ID.Text.Trim()
@@ -172,7 +172,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value).ToString <> "" AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value)) Is Nothing _
     Select r.Cells(COL_JOB)).FirstOrDefault()
@@ -189,7 +189,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0), dtTable.Columns(1), dtTable.Columns(2)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value).ToString <> "" AndAlso _
     dtTable.Rows.Find(New Object() { _
     IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value).ToString, _
@@ -208,7 +208,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0)}
 
     Dim rowError As DataGridViewCell = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_ACCOUNT).Value Is Nothing, "", r.Cells(COL_ACCOUNT).Value)) Is Nothing _
     Select r.Cells(COL_ACCOUNT)).FirstOrDefault()
     If IsNothing(rowError) = False Then
@@ -221,7 +221,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_CLASS).Value Is Nothing, "", r.Cells(COL_CLASS).Value)) Is Nothing _
     Select r.Cells(COL_CLASS)).FirstOrDefault()
     If IsNothing(rowError) = False Then
@@ -236,7 +236,7 @@ Partial Public Class AP_DN
     ' value is escaped and quoted into one list, for example {"V1","V2"} becomes 'V1','V2'. An
     ' empty list gives ''.
     Dim lMTCUR As List(Of String) = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     IIf(r.Cells(COL_ACCOUNT).Value Is Nothing, "", r.Cells(COL_ACCOUNT).Value).ToString <> "" AndAlso _
     IIf(r.Cells(COL_AMOUNT).Value Is Nothing, 0.0, CustomClass.CustomModule.ToDouble(r.Cells(COL_AMOUNT).Value)) <> 0.0 _
     Select CStr(IIf(r.Cells(COL_BUYER).Value Is Nothing, "", r.Cells(COL_BUYER).Value))).ToList()
@@ -247,7 +247,7 @@ Partial Public Class AP_DN
     ' Each line needs exactly one side non-zero. Debit 100 with credit 0 passes. Debit 0 with
     ' credit 0 fails, and so does debit 50 with credit 50.
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     ((CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_DEBIT).Value Is Nothing, 0.0, r.Cells(COL_DEBIT).Value)) = 0.0 And CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_CREDIT).Value Is Nothing, 0.0, r.Cells(COL_CREDIT).Value)) = 0.0) OrElse _
     (CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_DEBIT).Value Is Nothing, 0.0, r.Cells(COL_DEBIT).Value)) <> 0.0 And CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_CREDIT).Value Is Nothing, 0.0, r.Cells(COL_CREDIT).Value)) <> 0.0)) _
     Select r.Cells(COL_DEBIT)).FirstOrDefault()
@@ -261,7 +261,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value).ToString <> "" AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value)) Is Nothing _
     Select r.Cells(COL_JOB)).FirstOrDefault()
@@ -276,7 +276,7 @@ Partial Public Class AP_DN
     dtTable.PrimaryKey = New DataColumn() {dtTable.Columns(0), dtTable.Columns(1), dtTable.Columns(2)}
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
-    r.Visible = True AndAlso _
+    r.Visible = True AndAlso Not r.IsNewRow AndAlso _
     IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value).ToString <> "" AndAlso _
     dtTable.Rows.Find(New Object() { _
     IIf(r.Cells(COL_JOB).Value Is Nothing, "", r.Cells(COL_JOB).Value).ToString, _

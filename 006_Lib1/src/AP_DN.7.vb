@@ -201,47 +201,35 @@ Partial Public Class AP_DN
         End If
     End Sub
     ''' <summary>
-    ''' Applies DisPer to every row with a blank column 1 and a nonzero column 3. Only "By Line
-    ''' Amount" changes rows. Any other Type leaves them as they are.
+    ''' Spreads the header discount over the lines with a gross amount at DisPer; with DisDol the
+    ''' last line takes what is left, so the line discounts add up to DisDol exactly.
     ''' </summary>
     Public Sub Calculate_Detail_Again_Disc(ByVal Type As String, ByVal DisPer As Double, Optional ByVal DisDol As Double = 0)
-        Dim _MapCha As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Trim(row.Cells(1).Value) Is Nothing AndAlso ToDouble(row.Cells(3).Value, P_DEC_AMT_FOR) <> 0).ToList
+        ' The header discount spread over the lines with an amount (gross in 8 on item lines, 4 on
+        ' account lines) at DisPer, the last line taking what is left of DisDol.
+        Dim G As Integer = If(C_TYPE.Text.Trim = "Apply to GL Account", 4, 8)
+        Dim _MapCha As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Not row.IsNewRow AndAlso ToDouble(row.Cells(G).Value, P_DEC_AMT_FOR) <> 0).ToList
+        Dim Left As Double = ToDouble(DisDol, P_DEC_AMT_FOR)
         _MapCha.ForEach(Sub(MasterRow)
-                            Select Case Type
-                                Case "By Line Amount"
-                                    Dim amt As Double = ToDouble(MasterRow.Cells(14).Value, P_DEC_AMT_FOR)
-                                    Dim disc_dol As Double = 0, tax As Double = 0
-
-                                    If amt <> 0 Then
-                                        MasterRow.Cells(16).Value = DisPer
-                                        ' Discount is column 14 times the percent: 300 at 5% gives
-                                        ' 15.00, and column 18 becomes 285.00.
-                                        MasterRow.Cells(17).Value = ToDouble(amt * MasterRow.Cells(16).Value / 100, P_DEC_AMT_FOR)
-                                        disc_dol = ToDouble(MasterRow.Cells(17).Value, P_DEC_AMT_FOR)
-                                    Else
-                                        MasterRow.Cells(17).Value = 0
-                                    End If
-
-                                    MasterRow.Cells(18).Value = ToDouble(amt - disc_dol + tax, P_DEC_AMT_FOR)
-                            End Select
+                            Dim amt As Double = ToDouble(MasterRow.Cells(G).Value, P_DEC_AMT_FOR)
+                            Dim disc_dol As Double = If(MasterRow Is _MapCha.Last AndAlso DisDol <> 0, Left, ToDouble(amt * DisPer / 100, P_DEC_AMT_FOR))
+                            Left = ToDouble(Left - disc_dol, P_DEC_AMT_FOR)
+                            MasterRow.Cells(G + 1).Value = ToDouble(disc_dol * 100 / amt, P_DEC_PER_SYS)
+                            MasterRow.Cells(G + 2).Value = disc_dol
+                            MasterRow.Cells(G + 3).Value = ToDouble(amt - disc_dol, P_DEC_AMT_FOR)
                         End Sub)
+        Calculate_Master()
     End Sub
     ''' <summary>
-    ''' tong stays 0, so T_DISC shows 0 and the net is subtotal + VAT - WHT. For example 1000 + 100
-    ''' - 30 = 1070.00.
+    ''' Net is subtotal - line discounts + VAT - WHT. For example 1000 - 0 + 100 - 30 = 1070.00.
     ''' </summary>
     Public Sub Calculate_Master()
-        Dim tong As Double = 0, tong_tien As Double = 0
-        Select Case C_TYPE.Text.Trim
-            Case "Purchase Inventory", "Additional Costing"
-                DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Trim(row.Cells(1).Value) Is Nothing).ToList.ForEach(Sub(r)
-                                                                                                                                 tong_tien += ToDouble(r.Cells(12).Value, P_DEC_AMT_FOR)
-                                                                                                                             End Sub)
-            Case "Apply to GL Account"
-                DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Trim(row.Cells(0).Value) <> "").ToList.ForEach(Sub(r)
-                                                                                                                           tong_tien += ToDouble(r.Cells(3).Value, P_DEC_AMT_FOR)
-                                                                                                                       End Sub)
-        End Select
+        ' Sub total and discount from the lines: gross 8 and discount 10 on item lines, 4 and 6 on
+        ' account lines.
+        Dim G As Integer = If(C_TYPE.Text.Trim = "Apply to GL Account", 4, 8)
+        Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Not row.IsNewRow).ToList
+        Dim tong_tien As Double = Lines.Sum(Function(r) ToDouble(r.Cells(G).Value, P_DEC_AMT_FOR))
+        Dim tong As Double = Lines.Sum(Function(r) ToDouble(r.Cells(G + 2).Value, P_DEC_AMT_FOR))
         T_SUB.T_1.Text = ToDoubleFormat(tong_tien, P_DEC_AMT_FOR)
         T_DISC.T_1.Text = ToDoubleFormat(tong, P_DEC_AMT_FOR)
         ' VAT and WHT are rewritten in the standard format so they parse the same way in the net
@@ -263,49 +251,12 @@ Partial Public Class AP_DN
     ''' header percents in TXT_HIDE(1) and TXT_HIDE(2).
     ''' </summary>
     Public Sub Calculate_Tax()
-        Dim _MapVat As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Trim(r.Cells(1).Value) Is Nothing AndAlso ToDouble(r.Cells(13).Value, P_DEC_AMT_FOR) <> 0 AndAlso Trim(r.Cells(1).Value) Is Nothing).ToList
-        Dim _MapWht As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Trim(r.Cells(1).Value) Is Nothing AndAlso ToDouble(r.Cells(14).Value, P_DEC_AMT_FOR) <> 0 AndAlso Trim(r.Cells(1).Value) Is Nothing).ToList
-
-        Dim tong_tax_vat As Double = 0, tong_tax_wht As Double = 0
-        If Tax_Bf_Disc = True Then
-            Select Case C_TYPE.Text.Trim
-                Case "Purchase Inventory", "Additional Costing"
-                    _MapVat.ForEach(Sub(row) tong_tax_vat += ToDouble(ToDouble(row.Cells(12).Value, P_DEC_AMT_FOR) * ToDouble(row.Cells(13).Value, P_DEC_AMT_FOR) / 100, P_DEC_AMT_FOR))
-                    _MapWht.ForEach(Sub(row) tong_tax_wht += ToDouble(ToDouble(row.Cells(12).Value, P_DEC_AMT_FOR) * ToDouble(row.Cells(14).Value, P_DEC_AMT_FOR) / 100, P_DEC_AMT_FOR))
-                Case "Apply to GL Account"
-                    _MapVat.ForEach(Sub(row) tong_tax_vat += ToDouble(ToDouble(row.Cells(3).Value, P_DEC_AMT_FOR) * ToDouble(row.Cells(4).Value, P_DEC_AMT_FOR) / 100, P_DEC_AMT_FOR))
-                    _MapWht.ForEach(Sub(row) tong_tax_wht += ToDouble(ToDouble(row.Cells(3).Value, P_DEC_AMT_FOR) * ToDouble(row.Cells(5).Value, P_DEC_AMT_FOR) / 100, P_DEC_AMT_FOR))
-            End Select
-        Else
-            Select Case C_TYPE.Text.Trim
-                Case "Purchase Inventory", "Additional Costing"
-                    _MapVat.ForEach(Sub(row)
-                                        Dim tax_line As Double = ToDouble(row.Cells(13).Value, P_DEC_AMT_FOR)
-                                        If tax_line <> 0 Then
-                                            tong_tax_vat += ToDouble(ToDouble(row.Cells(12).Value, P_DEC_AMT_FOR) * row.Cells(9).Value / 100, P_DEC_AMT_FOR)
-                                        End If
-                                    End Sub)
-                    _MapWht.ForEach(Sub(row)
-                                        Dim tax_line As Double = ToDouble(row.Cells(13).Value, P_DEC_AMT_FOR)
-                                        If tax_line <> 0 Then
-                                            tong_tax_wht += ToDouble(ToDouble(row.Cells(12).Value, P_DEC_AMT_FOR) * row.Cells(9).Value / 100, P_DEC_AMT_FOR)
-                                        End If
-                                    End Sub)
-                Case "Apply to GL Account"
-                    _MapVat.ForEach(Sub(row)
-                                        Dim tax_line As Double = ToDouble(row.Cells(4).Value, P_DEC_AMT_FOR)
-                                        If tax_line <> 0 Then
-                                            tong_tax_vat += ToDouble(ToDouble(row.Cells(3).Value, P_DEC_AMT_FOR) * row.Cells(5).Value / 100, P_DEC_AMT_FOR)
-                                        End If
-                                    End Sub)
-                    _MapWht.ForEach(Sub(row)
-                                        Dim tax_line As Double = ToDouble(row.Cells(5).Value, P_DEC_AMT_FOR)
-                                        If tax_line <> 0 Then
-                                            tong_tax_wht += ToDouble(row.Cells(3).Value * row.Cells(7).Value / 100, P_DEC_AMT_FOR)
-                                        End If
-                                    End Sub)
-            End Select
-        End If
+        ' The lines ticked VAT (or WHT): their gross when tax comes before discount, else net.
+        Dim G As Integer = If(C_TYPE.Text.Trim = "Apply to GL Account", 4, 8)
+        Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Not row.IsNewRow).ToList
+        Dim Base As Func(Of DataGridViewRow, Double) = Function(row) ToDouble(row.Cells(G).Value, P_DEC_AMT_FOR) - If(Tax_Bf_Disc, 0, ToDouble(row.Cells(G + 2).Value, P_DEC_AMT_FOR))
+        Dim tong_tax_vat As Double = Lines.Where(Function(row) ToBoolean(row.Cells("VAT").Value)).Sum(Base)
+        Dim tong_tax_wht As Double = Lines.Where(Function(row) ToBoolean(row.Cells("WHT").Value)).Sum(Base)
 
         ' The line sum times the header percent: a sum of 200 at 10 gives 20.00.
         Dim tax_vat As Double = ToDouble(tong_tax_vat * (ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS) / 100), P_DEC_AMT_FOR)

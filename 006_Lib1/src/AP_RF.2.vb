@@ -238,7 +238,7 @@ Partial Public Class AP_RF
                 End With
                 ' Auto and GL allocation are enabled only when the grid has rows.
                 If DGV.RowCount > 0 Then
-                    DGV.CurrentCell = DGV.Rows(0).Cells("")
+                    DGV.CurrentCell = DGV.Rows(0).Cells(9)
                     EnableCtrl(True, M_AUTO, M_CREDIT_GLACC)
                 Else
                     EnableCtrl(False, M_AUTO, M_CREDIT_GLACC)
@@ -251,24 +251,11 @@ Partial Public Class AP_RF
     Sub Click_Auto()
         ' This commits a pending cell edit so the sums read the edited value.
         DGV.EndEdit()
-        Dim N As Double = 0
-        Dim T1 As Double = 0
-        Dim T2 As Double = 0
-        DGV.Rows.Cast(Of DataGridViewRow).ToList().ForEach(Sub(R)
-                                                               If R.Cells(6).Value <> 0 Then
-                                                                   N += ToDouble(R.Cells(6).Value, P_DEC_AMT_FOR)
-                                                               End If
-                                                               If R.Cells(7).Value <> 0 Then
-                                                                   N += ToDouble(R.Cells(7).Value, P_DEC_AMT_FOR)
-                                                               End If
-                                                               If R.Cells(9).Value <> 0 Then
-                                                                   T2 += ToDouble(R.Cells(9).Value, P_DEC_AMT_FOR)
-                                                               End If
-                                                           End Sub)
-        ' For example, cells 6, 7 and 9 of 100, 20 and 30 give N = 120 and T1 = 150, each rounded
-        ' to P_DEC_AMT_FOR.
-        T1 = ToDouble(N + T2, P_DEC_AMT_FOR)
-        Dim AUTO As New Lib2.AUTOPAY(T1, N, P_DEC_AMT_FOR)
+        ' What the credits still have to refund (5 the balance, 8 applied to accounts) and what is
+        ' refunded now (9): balances 100 and 50 with 20 applied give 130 that can be placed.
+        Dim Rows As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).ToList
+        Dim T1 As Double = ToDouble(Rows.Sum(Function(R) ToDouble(R.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR)), P_DEC_AMT_FOR)
+        Dim AUTO As New Lib2.AUTOPAY(T1, ToDouble(Rows.Sum(Function(R) ToDouble(R.Cells(9).Value, P_DEC_AMT_FOR)), P_DEC_AMT_FOR), P_DEC_AMT_FOR)
         If AUTO.ShowDialog = Windows.Forms.DialogResult.OK Then
             Calculate_AutoPay(AUTO.Balance)
             Calculate_Master()

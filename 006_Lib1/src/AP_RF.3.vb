@@ -77,10 +77,8 @@ Partial Public Class AP_RF
                 MyDefaultAccount()
                 MyCurrency(2)
                 Load_Press(T_CUS.Text.Trim, "***NEW***")
-                ' Picks the grid row for the source document, matched by id in column 1 with
-                ' column 7 set.
-                Dim dgvr As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(x) Not x.IsNewRow AndAlso x.Cells(7).Value = True _
-                                                                                            AndAlso x.Cells(1).Value = P1).FirstOrDefault
+                ' Picks the grid row for the source document, matched by id in column 0.
+                Dim dgvr As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(x) Not x.IsNewRow AndAlso NullOK(x.Cells(0).Value) = P1).FirstOrDefault
                 If Not IsNothing(dgvr) Then
 
                     '### add invoice
@@ -116,64 +114,17 @@ Partial Public Class AP_RF
         ' Commits the cell being edited, so the checks below read the value just typed.
         DGV.EndEdit()
         DGV.Select()
-        If InvalidLineNumber(DGV, MyOperator.Equal) Then Return True
+        If InvalidLineNumber(DGV) Then Return True
 
-        'invoice which check or manually select by user
-        Dim _rows As Object() = (From x As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)()
-                                 Where Not x.IsNewRow AndAlso Convert.ToDecimal(x.Cells(9).Value) <> 0
-                                 Select x.Cells(1).Value).ToArray
-
-        'invoice which expand by payment 
-        Dim _EXPAND_Tbl As DataTable = Nothing
-        Dim _type As String = C_TYPE.Text.Trim.ToLower
-        If _type = "purchase return" Then
-            _EXPAND_Tbl = GetTable("dorvolio_ap_ret T1", "T1.var_id, T1.var_venid", _
-                                   Nothing, New Object() {"T1.var_id", "IN", _rows}, Nothing, Nothing)
-        ElseIf _type = "debit note" Then
-            _EXPAND_Tbl = GetTable("dorvolio_ap_dn T1", "T1.var_id, T1.var_venid", _
-                                   Nothing, New Object() {"T1.var_id", "IN", _rows}, Nothing, Nothing)
-        ElseIf _type = "prepayment" Then
-            ' Prepayments are also limited to rows whose var_type is Prepayment.
-            _EXPAND_Tbl = GetTable("dorvolio_ap_py T1", "T1.var_id, T1.var_venid", _
-                                   Nothing, New Object() {"T1.var_type", "=", "Prepayment", "AND", "T1.var_id", "IN", _rows}, Nothing, Nothing)
-        End If
-        '### define primary key consist of var_id and var_venid
-        'is very important to compare condition "where", because invoice could hapend the same var_id but
-        ' the different vendor, please refer table "dorvolio_ap_pmt_inv" to understand more.
-        _EXPAND_Tbl.PrimaryKey = New DataColumn() {_EXPAND_Tbl.Columns(0), _EXPAND_Tbl.Columns(1)}
-        ' A paying row whose document id and vendor pair is not found belongs to another vendor,
-        ' so saving is refused and the cursor goes to it.
-        Dim _dgvc As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)() _
-                                     .Where(Function(x) Not x.IsNewRow AndAlso Val(x.Cells(9).Value) <> 0 AndAlso
-                                            _EXPAND_Tbl.Rows.Find(New Object() {x.Cells(1).Value, x.Cells(2).Value}) Is Nothing).Select(Function(x) x.Cells(1)).FirstOrDefault
-        If Not IsNothing(_dgvc) Then
-            MsgBox("The vendor you chosen is not exist document: '" & _dgvc.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
-            DGV.CurrentCell = _dgvc
-            Return True
-        End If
-
-        ' Reloads the open documents for this vendor, entry and type, keyed on the document id in
-        ' the first column.
+        ' Each credit refunded or applied (9, 8) must be an open credit of this vendor and type
+        ' (DORVOLIO_PRO_LOAD_RF_PRESS), with nothing less than 0 left of it (6).
         Dim _tbl As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_RF_PRESS", "P1", T_CUS.Text.Trim, "P2", T_ID.Text.Trim, "P3", C_TYPE.Text.Trim, "P4", P_DEC_AMT_FOR, "P5", 0).Tables(0)
-        '---get figure from data base
         _tbl.PrimaryKey = New DataColumn() {_tbl.Columns(0)}
-
-        'validate document should enter invoice number
-        _dgvc = DGV.Rows.Cast(Of DataGridViewRow)() _
-                                 .Where(Function(x) Not x.IsNewRow AndAlso x.Cells(1).Value > 0 AndAlso
-                                        _tbl.Rows.Find(New Object() {x.Cells(1).Value}) Is Nothing).Select(Function(x) x.Cells(1)).FirstOrDefault
+        Dim _dgvc As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)() _
+                                 .Where(Function(x) Not x.IsNewRow AndAlso ToDouble(x.Cells(9).Value) + ToDouble(x.Cells(8).Value) <> 0 AndAlso
+                                        (_tbl.Rows.Find(NullOK(x.Cells(0).Value)) Is Nothing OrElse ToDouble(x.Cells(6).Value, P_DEC_AMT_FOR) < 0)).Select(Function(x) x.Cells(9)).FirstOrDefault
         If Not IsNothing(_dgvc) Then
-            Loading_Message(MSG_TYPE.Warning, MSG_KEY.enterdoc)
-            DGV.CurrentCell = _dgvc
-            Return True
-        End If
-        ' A row whose column 7 is explicitly False but still names a document blocks the save.
-        _dgvc = DGV.Rows.Cast(Of DataGridViewRow)() _
-                 .Where(Function(x) Not x.IsNewRow AndAlso
-                        Not IsNothing(x.Cells(7).Value) AndAlso _
-                         x.Cells(7).Value = False AndAlso x.Cells(1).Value > 0).Select(Function(x) x.Cells(7)).FirstOrDefault
-        If Not IsNothing(_dgvc) Then
-            Loading_Message(MSG_TYPE.Warning, MSG_KEY.enterdoc_alert)
+            MsgBox("'" & NullOK(_dgvc.OwningRow.Cells(0).Value) & "' is not an open credit of this vendor, or more than its balance is refunded. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
             DGV.CurrentCell = _dgvc
             Return True
         End If
@@ -186,9 +137,9 @@ Partial Public Class AP_RF
     End Function
 
     ''' <summary>
-    ''' Column 9 is the amount paid now, 5 the document amount and 8 the amount already prepaid.
-    ''' Ticking column 10 pays the full open amount and unticking sets it to 0. Column 6 then keeps
-    ''' what stays open, e.g. 500 - 200 - 100 = 200.
+    ''' Column 9 is the refund now, 5 what is open of the credit and 8 the part applied to accounts.
+    ''' Ticking column 10 refunds the rest and unticking sets it to 0. Column 6 then keeps what stays
+    ''' open, e.g. 500 - 200 - 100 = 200.
     ''' </summary>
     Sub Calculate_Detail(ByVal ColInd As Integer, ByVal RowInd As Integer)
         Dim _row As DataGridViewRow = DGV.Rows(RowInd)
@@ -210,12 +161,12 @@ Partial Public Class AP_RF
 
     Sub Calculate_Master()
         Dim _appby, _pmtamt As Double
-        ' Only rows with column 7 set and a positive payment count toward the totals.
-        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso Val(x.Cells(7).Value()) = True AndAlso Val(x.Cells(9).Value()) > 0).ToList.ForEach(Sub(x)
-                                                                                                                                                                          _appby += Val(x.Cells(6).Value())
-                                                                                                                                                                          _pmtamt += Val(x.Cells(9).Value())
-                                                                                                                                                                      End Sub)
-        ' Total is payment plus the amount left open, e.g. 300 + 200 = 500. The functional total
+        ' The refund (9) and what is applied to accounts (8) of every line.
+        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList.ForEach(Sub(x)
+                                                                                              _appby += ToDouble(x.Cells(8).Value, P_DEC_AMT_FOR)
+                                                                                              _pmtamt += ToDouble(x.Cells(9).Value, P_DEC_AMT_FOR)
+                                                                                          End Sub)
+        ' Total is the refund plus what is applied, e.g. 300 + 200 = 500. The functional total
         ' multiplies that by the unrounded rate in T_RATE1.
         Dim _for As Double = ToDouble(_pmtamt + _appby, P_DEC_AMT_FOR)
         T_AMT.T_1.Text = ToDoubleFormat(_pmtamt, P_DEC_AMT_FOR)
@@ -226,7 +177,7 @@ Partial Public Class AP_RF
 
     ''' <summary>
     ''' Balance is an array, so the reduced Balance(0) written back here is also what the caller
-    ''' sees afterwards.
+    ''' sees afterwards (what no credit could take).
     ''' </summary>
     Sub Calculate_AutoPay(ByVal Balance As Double())
 
@@ -241,35 +192,17 @@ Partial Public Class AP_RF
                                                                x.Cells(10).ReadOnly = True
                                                            End Sub)
 
-        Dim _dgvc As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)() _
-                                    .Where(Function(x) IsNothing(x.Cells(10).Value) OrElse CBool(x.Cells(10).Value) = False) _
-                                    .Select(Function(x) x.Cells(10)).FirstOrDefault
-
-        ' Only when every row has column 10 ticked is the balance spread in grid order. Each row
-        ' takes its open amount until one row can cover the rest, and that row gets the remainder
-        ' and stops the loop. For example, 700 over open amounts 300 and 500 gives 300 and 400,
-        ' and later rows keep their values.
-        If IsNothing(_dgvc) Then
-
-            For Each ro As DataGridViewRow In DGV.Rows
-                Changed = False
-                Dim _amt As Double = ToDouble(ToDouble(ro.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(ro.Cells(8).Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-                If _amt >= ToDouble(Balance(0), P_DEC_AMT_FOR) Then
-                    ro.Cells(9).Value = Balance(0)
-                    Exit For
-                Else
-                    Dim t As Double = _amt
-                    ro.Cells(9).Value = t
-                    Balance(0) = ToDouble(Balance(0) - t, P_DEC_AMT_FOR)
-                End If
-            Next
-
-        Else
-
+        ' The amount is spread over the credits oldest first (AUTOPAY.Spread), each taking what it
+        ' has open (5 less 8): 700 over 300 and 500 gives 300 and 400. The tick (10) first, as it
+        ' sets the whole balance; CellValueChanged on 9 then keeps 6 the amount left.
+        Dim Rows As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList
+        Dim Share As Double() = Lib2.AUTOPAY.Spread(Balance, Rows.Select(Function(x) ToDouble(x.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(x.Cells(8).Value, P_DEC_AMT_FOR)).ToList,
+                                                    Rows.Select(Function(x) CDate(x.Cells(2).Value)).ToList, P_DEC_AMT_FOR)
+        For I As Integer = 0 To Rows.Count - 1
+            Rows(I).Cells(10).Value = Share(I) > 0
             Changed = False
-            _dgvc.Value = Balance(0)
-
-        End If
+            Rows(I).Cells(9).Value = Share(I)
+        Next
 
     End Sub
 

@@ -33,7 +33,17 @@ Partial Public Class AP_RF
         End Select
         ' A primary key on var_id lets rows be looked up by document ID.
         TB_DUMMY.PrimaryKey = New DataColumn() {TB_DUMMY.Columns(0)}
+        ' One dorvolio_ap_rf_1 row for each credit refunded (9) or applied to accounts (8), home
+        ' amounts at the refund's rate; FUN_AR_NET adds what the credits clear at their own rate.
+        Dim Line As Integer = 0
         List.ForEach(Sub(IT)
+                         Dim Amt As Double = ToDouble(IT.Cells(9).Value, P_DEC_AMT_FOR), App As Double = ToDouble(IT.Cells(8).Value, P_DEC_AMT_FOR)
+                         If Amt = 0 AndAlso App = 0 Then Exit Sub
+                         Dim Doc As DataRow = TB_DUMMY.Rows.Find(IT.Cells(C_NO.Name).Tag)
+                         Line += 1
+                         Ds.Tables(0).Rows.Add(Num, Line, IT.Cells(C_NO.Name).Tag, T_CLA.Text.Trim, NullOK(IT.Cells(7).Value), Amt, App,
+                                               ToDouble(Amt * DOU_RATE, P_DEC_AMT_FUN), ToDouble(App * DOU_RATE, P_DEC_AMT_FUN))
+                         FUN_AR_NET += ToDouble((Amt + App) * If(Doc Is Nothing, DOU_RATE, ToDoubleNoRound(Doc(1))), P_DEC_AMT_FUN)
                      End Sub)
         ' Old detail rows are removed before the new ones are written, so a save replaces the
         ' detail rather than adding to it. On a first save nothing matches.

@@ -26,7 +26,11 @@ Partial Public Class AP_RF
 
     ''' <summary>A refunded document of the stored refund (DORVOLIO_PRO_LOAD_RF table 0), in the grid's column order.</summary>
     Sub AddGrid1(ByVal R As DataRow)
-        DGV.Rows(DGV.Rows.Add(R.ItemArray)).Cells(C_NO.Index).Tag = R(0)
+        Dim Row As DataGridViewRow = DGV.Rows(DGV.Rows.Add(R.ItemArray))
+        Row.Cells(C_NO.Index).Tag = R(0)
+        ' A tick raises CellValueChanged, which sets the whole balance as refund (Calculate_Detail);
+        ' the stored refund and what it leaves are put back.
+        Row.Cells(9).Value = R(9) : Row.Cells(6).Value = R(6)
     End Sub
 
     ''' <summary>A GL line of the stored refund (table 1), kept in DT_TEMP.</summary>

@@ -62,17 +62,13 @@ Partial Public Class AR_CN
             ' placeholder is always skipped.
             Dim Row_Sale As List(Of DataGridViewRow) = (From Row As DataGridViewRow In DGV.Rows Where Row.IsNewRow = False AndAlso Row.Cells(2).Value IsNot Nothing).ToList
 
-            Select Case C_TYPE.Text.Trim
-                ' Line numbers are one-based; quantity is the sum of columns 6 and 12, and the lot
-                ' is zero whenever no lot number is set.
-                Case "General Item Sale" : Row_Sale.ForEach(Sub(r) Ds.Tables(1).Rows.Add(r.Index + 1, r.Cells(0).Value, r.Cells(3).Value, r.Cells(5).Value, ToDouble(r.Cells(6).Value, P_DEC_QTY_FUN) + ToDouble(r.Cells(12).Value, P_DEC_QTY_FUN), ToDouble(IIf(NullOK(r.Cells("Lot Number").Value) = "", 0, r.Cells("Lot").Value), 0)))
-                Case "Apply to GL Account" : Row_Sale.ForEach(Sub(r) Ds.Tables(1).Rows.Add(r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, Nothing, Nothing))
-            End Select
+            ' The discount is spread over the amounts of the lines whose item takes a discount.
+            Dim Base As Double = ToDouble(Row_Sale.Where(Function(r) Dt.Rows.Find(r.Cells(0).Value) Is Nothing).Sum(Function(r) ToDouble(r.Cells("Amount").Value, P_DEC_AMT_FOR)), P_DEC_AMT_FOR)
 
             Dim F2 As New SYS_DISC
             With F2
                 .Param.Add(DGV)
-                .Param.Add(Tax_Bf_Disc)
+                .Param.Add(Base)
                 .Param.Add(P_DEC_AMT_FOR)
                 .Param.Add(P_DEC_PER)
                 Dim Dis_Per As Double = ToDouble(TXT_HIDE(0).Text.Trim, P_DEC_PER)
@@ -82,7 +78,7 @@ Partial Public Class AR_CN
                 .T_DOL.Text = If(Dis_Dol = 0, "", Dis_Dol)
                 If .ShowDialog = DialogResult.OK Then
                     T_DISC.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                    Dim Disc_Per As Double = ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / Tax_Bf_Disc, P_DEC_PER_SYS)
+                    Dim Disc_Per As Double = If(Base = 0, 0, ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / Base, P_DEC_PER_SYS))
                     ' A percent that works out to zero falls back to whatever percent was typed in
                     ' the dialog.
                     If (Disc_Per = 0) Then Disc_Per = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
@@ -99,28 +95,9 @@ Partial Public Class AR_CN
         End If
 
         If (sender Is B_VAT) Then
-            Dim Row_Sale As List(Of DataGridViewRow) = (From Row As DataGridViewRow In DGV.Rows Where Row.IsNewRow = False AndAlso Row.Cells(2).Value IsNot Nothing).ToList
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    If (Tax_Bf_Disc = True) Then
-                        ' Column 11 carries the VAT flag for item lines and column 4 for GL lines;
-                        ' every line gets the same value.
-                        Row_Sale.ForEach(Sub(r) r.Cells(11).Value = True)
-                    Else
-                        Row_Sale.ForEach(Sub(r) r.Cells(11).Value = False)
-                    End If
-                Case "Apply to GL Account"
-                    If (Tax_Bf_Disc = True) Then
-                        Row_Sale.ForEach(Sub(r) r.Cells(4).Value = True)
-                    Else
-                        Row_Sale.ForEach(Sub(r) r.Cells(4).Value = False)
-                    End If
-            End Select
-
             Dim X As Double
-            ' X starts at zero, so the base handed to the VAT dialog and used for the VAT percent
-            ' is the specific tax amount alone, rounded to the foreign amount decimals.
-            X = ToDouble(X + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+            ' The VAT base is what the VAT lines are taxed on plus the specific tax.
+            X = ToDouble(TaxBase("VAT") + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
             Dim F2 As New SYS_DISC
             With F2
                 .Text = "Value Add Tax"
@@ -137,7 +114,7 @@ Partial Public Class AR_CN
                 If (Tax_Bf_Disc = False) Then .L_SUB.Text = "Total after Disc."
                 If .ShowDialog = DialogResult.OK Then
                     T_VAT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                    Dim New_Vat_Per As Double = ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / X, P_DEC_PER_SYS)
+                    Dim New_Vat_Per As Double = If(X = 0, 0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / X, P_DEC_PER_SYS))
                     ' As with discount, a zero derived VAT percent is replaced by the percent
                     ' typed in the dialog.
                     If (New_Vat_Per = 0) Then New_Vat_Per = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
@@ -149,29 +126,12 @@ Partial Public Class AR_CN
         End If
 
         If (sender Is B_WHT) Then
-            Dim Row_Sale As List(Of DataGridViewRow) = (From Row As DataGridViewRow In DGV.Rows Where Row.IsNewRow = False AndAlso Row.Cells(2).Value IsNot Nothing).ToList
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    If (Tax_Bf_Disc = True) Then
-                        ' Column 13 carries the specific tax flag for item lines and column 8 for
-                        ' GL lines.
-                        Row_Sale.ForEach(Sub(r) r.Cells(13).Value = True)
-                    Else
-                        Row_Sale.ForEach(Sub(r) r.Cells(13).Value = False)
-                    End If
-                Case "Apply to GL Account"
-                    If (Tax_Bf_Disc = True) Then
-                        Row_Sale.ForEach(Sub(r) r.Cells(8).Value = True)
-                    Else
-                        Row_Sale.ForEach(Sub(r) r.Cells(8).Value = False)
-                    End If
-            End Select
-
+            Dim Base As Double = TaxBase("WHT")
             Dim F2 As New SYS_DISC
             With F2
                 .Text = "Specific Tax"
                 .Param.Add(DGV)
-                .Param.Add(Tax_Bf_Disc)
+                .Param.Add(Base)
                 .Param.Add(P_DEC_AMT_FOR)
                 .Param.Add(P_DEC_PER)
                 Dim Wht_Per As Double = ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER)
@@ -183,7 +143,7 @@ Partial Public Class AR_CN
                 If (Tax_Bf_Disc = False) Then .L_SUB.Text = "Total after Disc."
                 If .ShowDialog = DialogResult.OK Then
                     T_WHT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                    Dim New_Wht_Per As Double = ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / Tax_Bf_Disc, P_DEC_PER_SYS)
+                    Dim New_Wht_Per As Double = If(Base = 0, 0, ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / Base, P_DEC_PER_SYS))
                     If (New_Wht_Per = 0) Then New_Wht_Per = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     L_WHT.Text = "ST (" & ToDouble(New_Wht_Per, P_DEC_PER) & "%)"
                     TXT_HIDE(2).Text = New_Wht_Per

@@ -131,6 +131,65 @@ Partial Public Class AR_CN
                 End With
             End Sub
 
+            ''' <summary>
+            ''' An item line ("General Item Sale") as sub32 writes an account line: its share of the
+            ''' header VAT and ST on its amount (cell 8, less its discount in cell 10 when tax comes
+            ''' after discount), its home amounts, then the item, location, unit, FOC, lot and job
+            ''' line, by column name.
+            ''' </summary>
+            Sub AddItemLine(ByVal r As DataGridViewRow)
+                Dim F As AR_CN = wn.wi
+                Dim Amt As Double = CtrlGrd.ToDouble(r.Cells(8).Value, F.P_DEC_AMT_FOR)
+                Dim Disc As Double = CtrlGrd.ToDouble(r.Cells(10).Value, F.P_DEC_AMT_FOR)
+                Dim Summ As Double = If(F.Tax_Bf_Disc, Amt, CtrlGrd.ToDouble(Amt - Disc, F.P_DEC_AMT_FOR))
+                Dim WhtPer, WhtAmt, VatPer, VatAmt As Double
+                ' As in sub32: each ticked line takes its share from what is left (wb, wa), the last
+                ' ticked line (wd, wc) all that is left.
+                If Summ <> 0 AndAlso wn.wd IsNot Nothing AndAlso CtrlGrd.ToBoolean(r.Cells("WHT").Value) Then
+                    If r.Index = wn.wd.Index Then
+                        WhtPer = CtrlGrd.ToDouble(wn.wb * 100 / Summ, CtrlGrd.P_DEC_PER_SYS) : WhtAmt = wn.wb
+                    Else
+                        WhtPer = CtrlGrd.ToDouble(F.TXT_HIDE(2).Text.Trim, CtrlGrd.P_DEC_PER_SYS)
+                        WhtAmt = CtrlGrd.ToDouble(WhtPer / 100 * Summ, F.P_DEC_AMT_FOR)
+                        wn.wb = CtrlGrd.ToDouble(wn.wb - WhtAmt, F.P_DEC_AMT_FOR)
+                    End If
+                End If
+                If Summ <> 0 AndAlso wn.wc IsNot Nothing AndAlso CtrlGrd.ToBoolean(r.Cells("VAT").Value) Then
+                    If r.Index = wn.wc.Index Then
+                        VatPer = CtrlGrd.ToDouble(wn.wa * 100 / (Summ + WhtAmt), CtrlGrd.P_DEC_PER_SYS) : VatAmt = wn.wa
+                    Else
+                        VatPer = CtrlGrd.ToDouble(F.TXT_HIDE(1).Text.Trim, CtrlGrd.P_DEC_PER_SYS)
+                        VatAmt = CtrlGrd.ToDouble(VatPer / 100 * (Summ + WhtAmt), F.P_DEC_AMT_FOR)
+                        wn.wa = CtrlGrd.ToDouble(wn.wa - VatAmt, F.P_DEC_AMT_FOR)
+                    End If
+                End If
+                If CtrlGrd.ToDouble(r.Cells("Line").Value, 2) = 0 Then wm += 1 : r.Cells("Line").Value = wm
+                Dim D As DataRow = F.Ds.Tables(0).NewRow
+                D("var_id") = wn.vz : D("int_line") = r.Index + 1 : D("int_lineno") = CtrlGrd.ToDouble(r.Cells("Line").Value, 0)
+                D("var_itemid") = CtrlGrd.NullOK(r.Cells(0).Value) : D("txt_desc") = CtrlGrd.NullOK(r.Cells(2).Value)
+                D("var_locid") = CtrlGrd.NullOK(r.Cells(3).Value) : D("var_claid") = CtrlGrd.NullOK(r.Cells(4).Value) : D("var_uomid") = CtrlGrd.NullOK(r.Cells(5).Value)
+                D("dou_qty") = CtrlGrd.ToDouble(r.Cells(6).Value, F.P_DEC_QTY_FOR) : D("dou_price") = CtrlGrd.ToDouble(r.Cells(7).Value, F.P_DEC_COST_FOR)
+                D("dou_amt") = Amt : D("dou_disper") = CtrlGrd.ToDouble(r.Cells(9).Value, CtrlGrd.P_DEC_PER_SYS) : D("dou_disdol") = Disc
+                D("dou_taxper") = VatPer : D("dou_taxdol") = VatAmt : D("dou_taxper1") = WhtPer : D("dou_taxdol1") = WhtAmt
+                D("dou_net") = CtrlGrd.ToDouble(r.Cells(11).Value, F.P_DEC_AMT_FOR) : D("dou_foc") = CtrlGrd.ToDouble(r.Cells(12).Value, F.P_DEC_QTY_FOR)
+                D("tin_vat") = CtrlGrd.ToBoolean(r.Cells("VAT").Value) : D("tin_wht") = CtrlGrd.ToBoolean(r.Cells("WHT").Value)
+                D("dou_comprice") = CtrlGrd.ToDouble(r.Cells("Comparative Price").Value, F.P_DEC_COST_FOR)
+                D("int_lotid") = If(CtrlGrd.NullOK(r.Cells("Lot Number").Value) = "", 0, CtrlGrd.ToDouble(r.Cells("Lot").Value, 0))
+                D("var_jobid") = CtrlGrd.NullOK(r.Cells("Job No.").Value) : D("int_taskid") = CtrlGrd.ToDouble(r.Cells("Job Task No.").Value, 0)
+                D("int_planline") = CtrlGrd.ToDouble(r.Cells("Job Planning Line No.").Value, 0)
+                ' Home amounts at rate we; wf, wg and wh count down the home discount, VAT and ST
+                ' still to place, which the last line takes (Insert_Detail).
+                D("dou_funprice") = CtrlGrd.ToDouble(CtrlGrd.ToDouble(r.Cells(7).Value, F.P_DEC_COST_FOR) * wn.we, F.P_DEC_COST_FUN)
+                D("dou_funsub") = CtrlGrd.ToDouble(Amt * wn.we, F.P_DEC_AMT_FUN)
+                D("dou_fundisdol") = CtrlGrd.ToDouble(Disc * wn.we, F.P_DEC_AMT_FUN)
+                D("dou_funtaxdol") = CtrlGrd.ToDouble(VatAmt * wn.we, F.P_DEC_AMT_FUN)
+                D("dou_funtaxdol1") = CtrlGrd.ToDouble(WhtAmt * wn.we, F.P_DEC_AMT_FUN)
+                wn.wf = CtrlGrd.ToDouble(wn.wf - D("dou_fundisdol"), F.P_DEC_AMT_FUN)
+                wn.wg = CtrlGrd.ToDouble(wn.wg - D("dou_funtaxdol"), F.P_DEC_AMT_FUN)
+                wn.wh = CtrlGrd.ToDouble(wn.wh - D("dou_funtaxdol1"), F.P_DEC_AMT_FUN)
+                F.Ds.Tables(0).Rows.Add(D)
+            End Sub
+
         End Class
 
     End Class

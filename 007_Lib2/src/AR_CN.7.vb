@@ -66,7 +66,7 @@ Partial Public Class AR_CN
                 Dim MyTable As DataTable
                 ' These are the item ids of the real lines, which exclude the new-row placeholder.
                 ' They limit the item and batch queries to what the grid uses.
-                Dim TMP_LIST As String() = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow Select CStr(DGVRow.Cells("Item").Value)).ToArray
+                Dim TMP_LIST As String() = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow Select CStr(DGVRow.Cells("Item Id").Value)).ToArray
 
                 ' A sale item must be active and must not be flagged tin_no_sal. A null tin_lot
                 ' counts as 0, which means no lot.
@@ -78,7 +78,7 @@ Partial Public Class AR_CN
 
                 ' Only the first line at fault is reported. It becomes the current cell so the
                 ' user lands on it.
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Item").Value)) Select DGVRow.Cells("Item")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Item Id").Value)) Select DGVRow.Cells("Item Id")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Item"})
@@ -101,9 +101,9 @@ Partial Public Class AR_CN
                     ' block above that check would raise an error on unknown items. Only items
                     ' whose tin_lot is 1 need an item, location and lot match.
                     ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow _
-                                AndAlso CInt(MyTable.Rows.Find(NullOK(DGVRow.Cells("Item").Value))("tin_lot")) = 1 _
-                                AndAlso Not LotTable.Rows.Contains(New Object() {DGVRow.Cells("Item").Value, DGVRow.Cells("Location").Value, DGVRow.Cells("Lot").Value}) _
-                                Select DGVRow.Cells("Item")).FirstOrDefault
+                                AndAlso CInt(MyTable.Rows.Find(NullOK(DGVRow.Cells("Item Id").Value))("tin_lot")) = 1 _
+                                AndAlso Not LotTable.Rows.Contains(New Object() {DGVRow.Cells("Item Id").Value, DGVRow.Cells("Location Id").Value, DGVRow.Cells("Lot").Value}) _
+                                Select DGVRow.Cells("Item Id")).FirstOrDefault
 
                     If Not IsNothing(ColIndex) Then
                         Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Lot Number"})
@@ -114,7 +114,7 @@ Partial Public Class AR_CN
                 MyTable = GetTable("dorvolio_mt_loc", "var_id", , New Object() {"tin_inactive", "=", 0})
                 MyTable.PrimaryKey = {MyTable.Columns(0)}
 
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Location").Value)) Select DGVRow.Cells("Location")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Location Id").Value)) Select DGVRow.Cells("Location Id")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Location"})
@@ -124,7 +124,7 @@ Partial Public Class AR_CN
                 MyTable = GetTable("dorvolio_mt_cla", "var_id", , New Object() {"tin_inactive", "=", 0})
                 MyTable.PrimaryKey = {MyTable.Columns(0)}
 
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Class").Value)) Select DGVRow.Cells("Class")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Class Id").Value)) Select DGVRow.Cells("Class Id")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     ' A class missing from the active list is refused only when SysClass returns
@@ -140,7 +140,7 @@ Partial Public Class AR_CN
 
                 ' The unit must be defined for that specific item, because the key is the pair of
                 ' item and unit.
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(New Object() {DGVRow.Cells("Item").Value, DGVRow.Cells("UnitM").Value}) Select DGVRow.Cells("UnitM")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(New Object() {DGVRow.Cells("Item Id").Value, DGVRow.Cells("Uom Id").Value}) Select DGVRow.Cells("Uom Id")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Unit of Measure"})
@@ -155,11 +155,7 @@ Partial Public Class AR_CN
                     Ds.Tables(1).Rows.Clear()
 
                     DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(MyRow As DataGridViewRow) Not MyRow.IsNewRow).ToList.ForEach( _
-                        Sub(DGVRow As DataGridViewRow)
-                            Dim myRowView As DataRowView = CType(DGV.Rows(DGVRow.Index).DataBoundItem, DataRowView)
-                            Ds.Tables(1).ImportRow(myRowView.Row)
-                            Ds.Tables(1).Rows(Ds.Tables(1).Rows.Count - 1)("int_line") = DGVRow.Index + 1
-                        End Sub)
+                        Sub(r) Ds.Tables(1).Rows.Add(r.Index + 1, r.Cells(0).Value, r.Cells(3).Value, r.Cells(5).Value, ToDouble(r.Cells(6).Value, P_DEC_QTY_FUN) + ToDouble(r.Cells(12).Value, P_DEC_QTY_FUN), ToDouble(IIf(NullOK(r.Cells("Lot Number").Value) = "", 0, r.Cells("Lot").Value), 0)))
 
                     ' The command builder supplies the insert, update and delete commands that
                     ' Da(1).Update needs. SysNegativeMsg runs after the write.
@@ -172,8 +168,8 @@ Partial Public Class AR_CN
 
                 ' Job is optional, and a blank cell skips the check. Any job whose status is
                 ' Deleted is refused.
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("Job").Value) <> String.Empty _
-                            AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Job").Value)) Select DGVRow.Cells("Job")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("Job No.").Value) <> String.Empty _
+                            AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Job No.").Value)) Select DGVRow.Cells("Job No.")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Job"})
@@ -187,9 +183,9 @@ Partial Public Class AR_CN
                                    New Object() {"T1.var_type", "IN", New String() {"Item", "Text"}.ToArray})
                 MyTable.PrimaryKey = {MyTable.Columns(0), MyTable.Columns(1), MyTable.Columns(2)}
 
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("PlanLine").Value) <> String.Empty _
-                            AndAlso Not MyTable.Rows.Contains(New Object() {NullOK(DGVRow.Cells("Job").Value), NullOK(DGVRow.Cells("Task").Value), NullOK(DGVRow.Cells("PlanLine").Value)}) _
-                            Select DGVRow.Cells("PlanLine")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("Job Planning Line No.").Value) <> String.Empty _
+                            AndAlso Not MyTable.Rows.Contains(New Object() {NullOK(DGVRow.Cells("Job No.").Value), NullOK(DGVRow.Cells("Job Task No.").Value), NullOK(DGVRow.Cells("Job Planning Line No.").Value)}) _
+                            Select DGVRow.Cells("Job Planning Line No.")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Job Planning Line"})
@@ -202,7 +198,7 @@ Partial Public Class AR_CN
                 MyTable = GetTable("dorvolio_mt_acc", "var_id", , New Object() {"tin_inactive", "=", 0})
                 MyTable.PrimaryKey = {MyTable.Columns(0)}
 
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Account").Value)) Select DGVRow.Cells("Account")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Account Id").Value)) Select DGVRow.Cells("Account Id")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Account"})
@@ -212,7 +208,7 @@ Partial Public Class AR_CN
                 MyTable = GetTable("dorvolio_mt_cla", "var_id", , New Object() {"tin_inactive", "=", 0})
                 MyTable.PrimaryKey = {MyTable.Columns(0)}
 
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Class").Value)) Select DGVRow.Cells("Class")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Class Id").Value)) Select DGVRow.Cells("Class Id")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     If SysClass(NullOK(ColIndex.Value)) Then
@@ -224,24 +220,16 @@ Partial Public Class AR_CN
                 ' Each account id is escaped because the list is joined into a quoted text list,
                 ' so A1 and B2 become 'A1','B2'.
                 MyList = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow _
-                          Select MySql.Data.MySqlClient.MySqlHelper.EscapeString(NullOK(DGVRow.Cells("Account").Value))).ToList
+                          Select MySql.Data.MySqlClient.MySqlHelper.EscapeString(NullOK(DGVRow.Cells("Account Id").Value))).ToList
 
                 'Disallow Multi Currency
                 If MyDisallowMultiCurrency(Enum_People.Account, T_CUR.Text.Trim, "'" & String.Join("','", MyList) & "'") Then Return True
 
-                ' Every GL line needs a LinkId.
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("LinkId").Value) = String.Empty Select DGVRow.Cells("LinkId")).FirstOrDefault
-
-                If Not IsNothing(ColIndex) Then
-                    Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Required, New String() {})
-                    DGV.CurrentCell = ColIndex : Return True
-                End If
-
                 MyTable = GetTable("dorvolio_jc_job T1", "T1.var_id", , New Object() {"T1.var_status", "<>", "Deleted"})
                 MyTable.PrimaryKey = {MyTable.Columns(0)}
 
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("Job").Value) <> String.Empty _
-                            AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Job").Value)) Select DGVRow.Cells("Job")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("Job No.").Value) <> String.Empty _
+                            AndAlso Not MyTable.Rows.Contains(NullOK(DGVRow.Cells("Job No.").Value)) Select DGVRow.Cells("Job No.")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Job"})
@@ -253,9 +241,9 @@ Partial Public Class AR_CN
                                    New Object() {"T1.var_type", "IN", New String() {"Account", "Text"}.ToArray})
                 MyTable.PrimaryKey = {MyTable.Columns(0), MyTable.Columns(1), MyTable.Columns(2)}
 
-                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("PlanLine").Value) <> String.Empty _
-                            AndAlso Not MyTable.Rows.Contains(New Object() {NullOK(DGVRow.Cells("Job").Value), NullOK(DGVRow.Cells("Task").Value), NullOK(DGVRow.Cells("PlanLine").Value)}) _
-                            Select DGVRow.Cells("PlanLine")).FirstOrDefault
+                ColIndex = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso NullOK(DGVRow.Cells("Job Planning Line No.").Value) <> String.Empty _
+                            AndAlso Not MyTable.Rows.Contains(New Object() {NullOK(DGVRow.Cells("Job No.").Value), NullOK(DGVRow.Cells("Job Task No.").Value), NullOK(DGVRow.Cells("Job Planning Line No.").Value)}) _
+                            Select DGVRow.Cells("Job Planning Line No.")).FirstOrDefault
 
                 If Not IsNothing(ColIndex) Then
                     Loading_Message(MSG_TYPE.Red_Exclamation, MSG_KEY.Is_Invalid, New String() {"Job Planning Line"})

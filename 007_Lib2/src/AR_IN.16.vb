@@ -13,12 +13,22 @@ Partial Public Class AR_IN
     ''' after the grid's columns stay out).
     ''' </summary>
     Sub fm(ByVal R As DataRow)
-        DGV.Rows.Add(R.ItemArray.Take(DGV.ColumnCount).ToArray)
+        AddLoaded(R.ItemArray.Take(DGV.ColumnCount).ToArray)
     End Sub
 
     ''' <summary>A line of the sales order ("AR-IN-SO") into the grid, by position as fm.</summary>
     Sub fn(ByVal R As DataRow)
-        DGV.Rows.Add(R.ItemArray.Take(DGV.ColumnCount).ToArray)
+        AddLoaded(R.ItemArray.Take(DGV.ColumnCount).ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' A stored or copied line into the grid as it is. Mono sets the cells of an added row one by
+    ''' one and raises CellValueChanged for each, which would reprice the line (DGV_CellValueChanged).
+    ''' </summary>
+    Sub AddLoaded(ByVal Values As Object())
+        RemoveHandler DGV.CellValueChanged, AddressOf DGV_CellValueChanged
+        DGV.Rows.Add(Values)
+        AddHandler DGV.CellValueChanged, AddressOf DGV_CellValueChanged
     End Sub
 
     ''' <summary>

@@ -77,7 +77,7 @@ Partial Public Class AR_IN
             Dim Ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", {"P1", "AR-IN", "P2", Type, "P3", Num})
             ' Detail, in the grid's column order
             DGV.Rows.Clear()
-            Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(F) DGV.Rows.Add(F.ItemArray))
+            Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(F) AddLoaded(F.ItemArray))
             ' Calculate remaining amount
             T_SA.Text = ""
             ' Remaining amount stays blank when the second result table is empty.

@@ -110,6 +110,9 @@ Public Class AR_IN_PY
 
         Call MyIcon(Me)
         Top = 0
+        ' Under Mono the prefix list binds only once the dialog is shown, so the default chosen in
+        ' the constructor is lost; it is chosen again here.
+        If C_PREFIX.SelectedIndex < 0 Then Prefix()
 
         Try
             ' Param layout expected from the caller: 0 invoice id, 1 invoice amount, 2 customer id,

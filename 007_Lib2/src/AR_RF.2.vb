@@ -201,52 +201,10 @@ Partial Public Class AR_RF
         ' If the number does not exist, the grid and detail table stay cleared and the header
         ' keeps its old values.
         If Exist("dorvolio_ar_rf", "var_id", New Object() {"var_id", "=", Num}, New String() {}, False) Then
+            ' Table 0: the credits of the refund in the grid's columns; table 1: its GL lines.
             Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_RF", "P1", Num, "P2", Type, "P3", 1)
-
-            ' Every header row is written in turn, so the last one returned wins.
-            DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW_H As DataRow)
-                                                                  T_ID.Text = ROW_H.Item("var_id")
-                                                                  C_TYPE.Text = ROW_H.Item("var_type")
-                                                                  T_CLA.Text = ROW_H.Item("var_claid")
-                                                                  T_CLA_NAME.Text = ROW_H.Item("var_name_1")
-                                                                  T_ACC.Text = ROW_H.Item("var_accid")
-                                                                  T_ACC_NAME.Text = ROW_H.Item("var_name")
-                                                                  T_CUS.Text = ROW_H.Item("var_cusid")
-                                                                  T_CUS_NAME.Text = ROW_H.Item("var_name_2")
-                                                                  T_REF.Text = ROW_H.Item("var_ref")
-                                                                  T_DESC.Text = ROW_H.Item("var_desc")
-                                                                  L_STATUS.Text = ROW_H.Item("var_status")
-                                                                  D_DATE.Value = ROW_H.Item("dat_date")
-                                                                  T_CUR.Text = ROW_H.Item("var_cur")
-                                                                  T_METH.Text = ROW_H.Item("var_pmttype")
-                                                                  T_PMT_REF.Text = ROW_H.Item("var_pmtref")
-
-                                                                  L_USER.Tag = ROW_H.Item("var_post")
-                                                                  L_USER.Text = GetUserFromDiary(ROW_H.Item("var_post"))
-                                                                  D_POST.Value = ROW_H.Item("dat_post")
-                                                                  L_USER_EDIT.Tag = ROW_H.Item("var_edit")
-                                                                  L_USER_EDIT.Text = GetUserFromDiary(ROW_H.Item("var_edit"))
-                                                                  D_EDIT.Value = ROW_H.Item("dat_edit")
-                                                              End Sub)
-
-            DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW As DataRow)
-                                                                  DGV.Rows.Add()
-                                                                  With DGV.Rows(DGV.RowCount - 1)
-                                                                      .Cells(0).Value = ROW.Item("var_refid")
-                                                                      .Cells(1).Value = ROW.Item("var_srcid")
-                                                                      .Cells(2).Value = ROW.Item("var_date")
-                                                                      ' The amount uses functional decimals, while the
-                                                                      ' balance and applied columns use foreign decimals.
-                                                                      .Cells(3).Value = ToDoubleFormat(ROW.Item("dou_amt"), P_DEC_AMT_FUN)
-                                                                      .Cells(4).Value = ROW.Item("var_cur")
-                                                                      .Cells(5).Value = ToDoubleFormat(ROW.Item("dou_bal"), P_DEC_AMT_FOR)
-                                                                      .Cells(6).Value = ToDoubleFormat(ROW.Item("dou_disc"), P_DEC_AMT_FOR)
-                                                                      .Cells(7).Value = ToDoubleFormat(ROW.Item("dou_due"), P_DEC_AMT_FOR)
-                                                                      .Cells(8).Value = ToDoubleFormat(ROW.Item("dou_app"), P_DEC_AMT_FOR)
-                                                                      .Cells(9).Value = ToDoubleFormat(ROW.Item("dou_discfor"), P_DEC_AMT_FOR)
-                                                                      .Cells(10).Value = ToDoubleFormat(ROW.Item("dou_duefor"), P_DEC_AMT_FOR)
-                                                                  End With
-                                                              End Sub)
+            DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddGrid1)
+            DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddGrid2)
 
             DGV.Columns(2).DefaultCellStyle.Format = "dd-MMM-yyyy"
             M_SAVE.Tag = "SAVE"
@@ -263,63 +221,24 @@ Partial Public Class AR_RF
         End If
     End Sub
 
+    ''' <summary>
+    ''' The credits of customer P1 that refund P2 can take back, in the grid, and the GL lines
+    ''' already applied in DT_TEMP. With no type selected the grid is only cleared.
+    ''' </summary>
     Sub Load_Press(ByVal P1 As String, ByVal P2 As String)
         Try
             DT_TEMP.Rows.Clear()
             DGV.Rows.Clear()
-            ' Clears any check box hosted on the grid so it matches the emptied rows.
-            DGV.Controls.Cast(Of Control).Where(Function(FIND As Control) TypeOf FIND Is CheckBox).ToList.ForEach(Sub(CHECK As CheckBox) CHECK.Checked = False)
-
-            ' With no type selected, the grid is only cleared and the action buttons keep their
-            ' previous state.
             If C_TYPE.SelectedIndex <> -1 Then
-
                 Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_RF_PRESS", "P1", P1, "P2", P2, "P3", C_TYPE.Text.Trim, "P4", P_DEC_AMT_FOR, "P5", 1)
-
-                DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW_H As DataRow)
-                                                                      T_ID.Text = ROW_H.Item("var_id")
-                                                                      T_CLA.Text = ROW_H.Item("var_claid")
-                                                                      T_CLA_NAME.Text = ROW_H.Item("var_name_1")
-                                                                      T_ACC.Text = ROW_H.Item("var_accid")
-                                                                      T_ACC_NAME.Text = ROW_H.Item("var_name")
-                                                                      T_CUS.Text = ROW_H.Item("var_cusid")
-                                                                      T_CUS_NAME.Text = ROW_H.Item("var_name_2")
-                                                                      T_REF.Text = ROW_H.Item("var_ref")
-                                                                      T_DESC.Text = ROW_H.Item("var_desc")
-                                                                      L_STATUS.Text = ROW_H.Item("var_status")
-                                                                      D_DATE.Value = ROW_H.Item("dat_date")
-                                                                      T_CUR.Text = ROW_H.Item("var_cur")
-                                                                      T_METH.Text = ROW_H.Item("var_pmttype")
-                                                                      T_PMT_REF.Text = ROW_H.Item("var_pmtref")
-
-                                                                      L_USER.Tag = ROW_H.Item("var_post")
-                                                                      D_POST.Value = ROW_H.Item("dat_post")
-                                                                      L_USER_EDIT.Tag = ROW_H.Item("var_edit")
-                                                                      D_EDIT.Value = ROW_H.Item("dat_edit")
-                                                                  End Sub)
-
-                DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW As DataRow)
-                                                                      DGV.Rows.Add()
-                                                                      With DGV.Rows(DGV.RowCount - 1)
-                                                                          .Cells(0).Value = ROW.Item("var_refid")
-                                                                          .Cells(1).Value = ROW.Item("var_trno")
-                                                                          .Cells(2).Value = ROW.Item("var_date")
-                                                                          .Cells(3).Value = ToDoubleFormat(ROW.Item("dou_amt"), P_DEC_AMT_FUN)
-                                                                          .Cells(4).Value = ROW.Item("var_cur")
-                                                                          .Cells(5).Value = ToDoubleFormat(ROW.Item("dou_bal"), P_DEC_AMT_FOR)
-                                                                          .Cells(6).Value = ToDoubleFormat(ROW.Item("dou_disc"), P_DEC_AMT_FOR)
-                                                                          .Cells(7).Value = ToDoubleFormat(ROW.Item("dou_due"), P_DEC_AMT_FOR)
-                                                                          .Cells(8).Value = ToDoubleFormat(ROW.Item("dou_app"), P_DEC_AMT_FOR)
-                                                                          .Cells(9).Value = ToDoubleFormat(ROW.Item("dou_discfor"), P_DEC_AMT_FOR)
-                                                                          .Cells(10).Value = ToDoubleFormat(ROW.Item("dou_duefor"), P_DEC_AMT_FOR)
-                                                                      End With
-                                                                  End Sub)
+                DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddGrid1Press)
+                DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddGrid2Press)
 
                 DGV.Columns(2).DefaultCellStyle.Format = "dd-MMM-yyyy"
 
-                ' Auto pay and credit to GL account only make sense with invoices loaded.
+                ' Auto pay and credit to GL account only make sense with documents loaded.
                 If DGV.RowCount > 0 Then
-                    DGV.CurrentCell = DGV.Rows(0).Cells("")
+                    DGV.CurrentCell = DGV.Rows(0).Cells(9)
                     EnableCtrl(True, M_AUTO, M_CREDIT_GLACC)
                 Else
                     EnableCtrl(False, M_AUTO, M_CREDIT_GLACC)
@@ -332,24 +251,19 @@ Partial Public Class AR_RF
     End Sub
 
     Sub Click_Auto()
-        ' Commits a pending cell edit so the sum below sees it.
+        ' Commits a pending cell edit so the sums below see it.
         DGV.EndEdit()
-        Dim T_AMABATE As Double = 0
-        DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(ROW As DataGridViewRow)
-                                                             ' The total already applied across all rows is the
-                                                             ' applied amount plus the foreign discount. For
-                                                             ' example, rows of 100 + 5 and 50 + 0 give 155.
-                                                             T_AMABATE += (ToDouble(ROW.Cells(8).Value, P_DEC_AMT_FOR) + ToDouble(ROW.Cells(9).Value, P_DEC_AMT_FOR))
-                                                         End Sub)
-
-        Dim FRM As AUTOPAY = New AUTOPAY(New Double() {ToDouble(T_AMT.T_1.Text.Trim, P_DEC_AMT_FOR), T_AMABATE, P_DEC_AMT_FOR})
+        ' What the credits still have to refund (5 the balance, 8 applied to accounts) and what is
+        ' refunded now (9).
+        Dim Rows As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).ToList
+        Dim T1 As Double = ToDouble(Rows.Sum(Function(R) ToDouble(R.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR)), P_DEC_AMT_FOR)
+        Dim FRM As New AUTOPAY(T1, ToDouble(Rows.Sum(Function(R) ToDouble(R.Cells(9).Value, P_DEC_AMT_FOR)), P_DEC_AMT_FOR), P_DEC_AMT_FOR)
         If FRM.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Spread the balance over the rows first, then recompute the header totals from the
             ' rows.
             Calculate_AutoPay(FRM.Balance())
             Calculate_Master()
         End If
-
     End Sub
 
     Sub Click_Credit_GLAcc()

@@ -78,11 +78,10 @@ Partial Public Class AR_RF
                 MyDefaultAccount()
                 MyCurrency(2)
 
-                ' The source document is matched on the id kept in the Tag of cell 1, not on the
-                ' shown value.
+                ' The source document is matched on its id in the first cell.
                 Load_Press(T_CUS.Text.Trim, "***NEW***")
                 Dim Row As DataGridViewRow = (From MyRow As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-                                             Where CStr(MyRow.Cells(1).Tag) = P1).FirstOrDefault
+                                             Where Not MyRow.IsNewRow AndAlso NullOK(MyRow.Cells(0).Value) = P1).FirstOrDefault
                 If Not IsNothing(Row) Then
                     DGV.CurrentCell = Row.Cells(10)
                     Row.Cells(10).Value = True
@@ -98,106 +97,39 @@ Partial Public Class AR_RF
     End Sub
 
     ''' <summary>
-    ''' Returns True to block the save, on the first failed check; False means every check passed.
+    ''' Returns True when saving must be blocked and False when the entry passes every check. Header
+    ''' fields are checked before the grid.
     ''' </summary>
     Public Function Permission_Save() As Boolean
-        Dim ChildDt As DataTable, Cell As DataGridViewCell
-        With C_TYPE
-            If InvalidComboBox(C_TYPE, "Type") Then Return True
-        End With
-
-        With T_CUS
-            If InvalidTextBoxDatabase(T_CUS, "Customer", "dorvolio_mt_cus", "var_id", "var_id", "=", T_CUS.Text.Trim _
-                                      , "AND", "tin_inactive", "=", 0) Then Return True
-        End With
-
-        With T_ACC
-            If InvalidTextBoxDatabase(T_ACC, "Account", "dorvolio_mt_acc", "var_id", "var_id", "=", T_ACC.Text.Trim _
-                                      , "AND", "tin_inactive", "=", 0) Then Return True
-        End With
-
-        ' Payment method is optional, so it is only checked when filled in.
+        If InvalidComboBox(C_TYPE, "Type") Then Return True
+        If InvalidTextBoxDatabase(T_CUS, "Customer", "dorvolio_mt_cus", "var_id", "var_id", "=", T_CUS.Text.Trim, "AND", "tin_inactive", "=", 0) Then Return True
+        If InvalidTextBoxDatabase(T_ACC, "Account", "dorvolio_mt_acc", "var_id", "var_id", "=", T_ACC.Text.Trim, "AND", "tin_inactive", "=", 0) Then Return True
         If Not T_METH.Text.Trim = "" Then
-            With T_METH
-                If InvalidTextBoxDatabase(T_METH, "Payment Method", "dorvolio_mt_pmt_meth", "var_id", "var_id", "=", T_METH.Text.Trim _
-                                          , "AND", "tin_inactive", "=", 0) Then Return True
-            End With
+            If InvalidTextBoxDatabase(T_METH, "Payment Method", "dorvolio_mt_pmt_meth", "var_id", "var_id", "=", T_METH.Text.Trim, "AND", "tin_inactive", "=", 0) Then Return True
         End If
-
-        ' The class is only checked against the database when SysClass accepts it.
         If SysClass(T_CLA.Text.Trim) Then
-            With T_CLA
-                If InvalidTextBoxDatabase(T_CLA, "Class", "dorvolio_mt_cla", "var_id", "var_id", "=", T_CLA.Text.Trim _
-                                          , "AND", "tin_inactive", "=", 0) Then Return True
-            End With
+            If InvalidTextBoxDatabase(T_CLA, "Class", "dorvolio_mt_cla", "var_id", "var_id", "=", T_CLA.Text.Trim, "AND", "tin_inactive", "=", 0) Then Return True
         End If
-
         If MyDisallowMultiCurrency(Enum_People.CUSTOMER, T_CUR.Text.Trim, "'" & T_ACC.Text.Trim & "'") Then Return True
 
-        ' Commits any pending checkbox edit, so column 10 is read with its latest value.
+        ' Commits the cell being edited, so the checks below read the value just typed.
         DGV.EndEdit()
         DGV.Select()
-        If InvalidLineNumber(DGV) Then
-            Return True
-        End If
+        If InvalidLineNumber(DGV) Then Return True
 
-        Dim MyArr() As Object = (From MyRow As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-                                         Where CBool(MyRow.Cells(10).Value) = True _
-                                         Select MyRow.Cells(1).Value).ToArray
-
-        ChildDt = Nothing
-        Select Case C_TYPE.Text.Trim.ToLower
-            Case "sale return"
-                ChildDt = GetTable("dorvolio_ar_ret T1", "T1.var_id, T1.var_cusid", Nothing, "T1.var_id", "IN", MyArr)
-            Case "credit note"
-                ChildDt = GetTable("dorvolio_ar_cn T1", "T1.var_id, T1.var_cusid", Nothing, "T1.var_id", "IN", MyArr)
-            Case "prepayment"
-                ' Prepayments are also limited to rows whose var_type is "Prepayment".
-                ChildDt = GetTable("dorvolio_ar_py T1", "T1.var_id, T1.var_cusid", Nothing, "T1.var_type", "=", "Prepayment" _
-                                   , "AND", "T1.var_id", "IN", MyArr)
-        End Select
-        ' The key is document id plus customer id. A ticked document that belongs to another
-        ' customer is therefore not found.
-        ChildDt.PrimaryKey = New DataColumn() {ChildDt.Columns(0), ChildDt.Columns(1)}
-
-        ' Rows with an empty Tag in cell 1 do not stand for a document and are skipped.
-        Cell = (From MyRow As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-                Where CStr(MyRow.Cells(1).Tag) <> "" And ChildDt.Rows.Find(New Object() {MyRow.Cells(1).Value, T_CUS.Text.Trim}) Is Nothing And MyRow.Cells(1).Value IsNot Nothing _
-                Select MyRow.Cells(1)).FirstOrDefault
-        If Not IsNothing(Cell) Then
-            MsgBox("The customer you chosen is not exist document: '" & Cell.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
-            DGV.CurrentCell = Cell
-            Return True
-        End If
-
-        ' Second check against the procedure's list for this customer, refund id and type. It is
-        ' keyed on document id alone.
-        ChildDt = GetProcedure("DORVOLIO_PRO_LOAD_RF_PRESS", "P1", T_CUS.Text.Trim, "P2", T_ID.Text.Trim _
-                               , "P3", C_TYPE.Text.Trim, "P4", P_DEC_AMT_FOR, "P5", 1).Tables(0)
+        ' Each credit refunded or applied (9, 8) must be an open credit of this customer and type
+        ' (DORVOLIO_PRO_LOAD_RF_PRESS), with nothing less than 0 left of it (6).
+        Dim ChildDt As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_RF_PRESS", "P1", T_CUS.Text.Trim, "P2", T_ID.Text.Trim, "P3", C_TYPE.Text.Trim, "P4", P_DEC_AMT_FOR, "P5", 1).Tables(0)
         ChildDt.PrimaryKey = New DataColumn() {ChildDt.Columns(0)}
-        Cell = (From MyRow As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-                Where CStr(MyRow.Cells(1).Tag) <> "" And ChildDt.Rows.Find(MyRow.Cells(1).Value) Is Nothing And MyRow.Cells(1).Value IsNot Nothing _
-                Select MyRow.Cells(1)).FirstOrDefault
+        Dim Cell As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)() _
+                                 .Where(Function(x) Not x.IsNewRow AndAlso ToDouble(x.Cells(9).Value) + ToDouble(x.Cells(8).Value) <> 0 AndAlso
+                                        (ChildDt.Rows.Find(NullOK(x.Cells(0).Value)) Is Nothing OrElse ToDouble(x.Cells(6).Value, P_DEC_AMT_FOR) < 0)).Select(Function(x) x.Cells(9)).FirstOrDefault
         If Not IsNothing(Cell) Then
-            Loading_Message(MSG_TYPE.WAR, MSG_KEY.NOT_EXIST_DOC)
+            MsgBox("'" & NullOK(Cell.OwningRow.Cells(0).Value) & "' is not an open credit of this customer, or more than its balance is refunded. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
             DGV.CurrentCell = Cell
             Return True
         End If
-
-        ' A document row whose id cell has been emptied blocks the save.
-        Cell = (From MyRow As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-                Where CStr(MyRow.Cells(1).Tag) <> "" And CStr(MyRow.Cells(1).Value) = "" _
-                Select MyRow.Cells(1)).FirstOrDefault
-        If Not IsNothing(Cell) Then
-            Loading_Message(MSG_TYPE.WAR, MSG_KEY.EMPTY_DOCU)
-            DGV.CurrentCell = Cell
-            Return True
-        End If
-
-        ' CDbl(True) is -1, so this sum is minus the number of ticked rows and is 0 only when none
-        ' is ticked.
-        If (From MyRow As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-            Where CStr(MyRow.Cells(1).Tag) <> "" Select CDbl(MyRow.Cells(10).Value)).Sum = 0 Then
+        If DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso Not IsNothing(x.Cells(3).Value)).Sum(Function(y) Val(y.Cells(9).Value)) = 0 Then
             Loading_Message(MSG_TYPE.WAR, MSG_KEY.ZERO_AMOUNT)
             Return True
         End If
@@ -231,55 +163,44 @@ Partial Public Class AR_RF
         Call Calculate_Master()
     End Sub
 
-    ''' <summary>
-    ''' Only ticked rows are summed, in document currency.
-    ''' </summary>
+    ''' <summary>Totals of every line: refunded (9), applied to accounts (8), and both.</summary>
     Public Sub Calculate_Master()
         Dim DblAmt, DblApp, DblPay As Double
-        Call (From MyRow As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-                        Where CDbl(MyRow.Cells(10).Value) = True).ToList.ForEach(Sub(Row As DataGridViewRow)
-                                                                                     DblAmt += ToDouble(Row.Cells(5).Value, P_DEC_AMT_FOR)
-                                                                                     DblApp += ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR)
-                                                                                 End Sub)
-
+        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList.ForEach(Sub(Row As DataGridViewRow)
+                                                                                           DblApp += ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR)
+                                                                                           DblAmt += ToDouble(Row.Cells(9).Value, P_DEC_AMT_FOR)
+                                                                                       End Sub)
         DblPay = ToDouble(DblAmt + DblApp, P_DEC_AMT_FOR)
         T_AMT.T_1.Text = ToDoubleFormat(DblAmt, P_DEC_AMT_FOR)
         T_APP.T_1.Text = ToDoubleFormat(DblApp, P_DEC_AMT_FOR)
         T_TOTAL.T_1.Text = ToDoubleFormat(DblPay, P_DEC_AMT_FUN)
-        ' The rate is read unrounded and only the product is rounded. For example, 150.00 at rate
-        ' 4.1 gives 615.00.
         T_TOTAL_FUN.T_1.Text = ToDoubleFormat(DblPay * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
     End Sub
 
-    ''' <summary>
-    ''' Spreads Balance(0) over the rows in grid order. Each row gets its full balance until one can
-    ''' take what is left, and that row gets the remainder. For example, 100 over balances 40 and 80
-    ''' gives 40, then 60. Balance(0) is decreased in place, so the caller sees what was not spread.
-    ''' </summary>
-    Public Sub Calculate_AutoPay(ByVal Balance() As Double)
-        Call (From Row As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-              ).ToList.ForEach(Sub(Row As DataGridViewRow)
-                                   Row.Cells(10).Value = False
-                               End Sub)
-        Dim Cell As DataGridViewCell = (From Row As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() _
-                                        Where CDbl(Row.Cells(10).Value) = True Select Row.Cells(9)).FirstOrDefault
-        If IsNothing(Cell) Then
-            For Each Row As DataGridViewRow In DGV.Rows
-                ' Changed is cleared before each write to column 9.
-                Changed = False
-                Dim DblBal As Double = ToDouble(ToDouble(Row.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-                ' A row whose balance equals the remainder also takes it and ends the loop.
-                If DblBal >= ToDouble(Balance(0), P_DEC_AMT_FOR) Then
-                    Row.Cells(9).Value = Balance(0)
-                    Exit Sub
-                End If
-                Dim Paid As Double = DblBal
-                Row.Cells(9).Value = Paid
-                Balance(0) = ToDouble(Balance(0) - Paid, P_DEC_AMT_FOR)
-            Next
-        Else
+    Public Sub Calculate_AutoPay(ByVal Balance As Double())
+
+        DGV.Rows.Cast(Of DataGridViewRow)().ToList.ForEach(Sub(x)
+                                                               x.Cells(1).ReadOnly = True
+                                                               x.Cells(2).ReadOnly = True
+                                                               x.Cells(3).ReadOnly = True
+                                                               x.Cells(4).ReadOnly = True
+                                                               x.Cells(5).ReadOnly = True
+                                                               x.Cells(6).ReadOnly = True
+                                                               x.Cells(8).ReadOnly = True
+                                                               x.Cells(10).ReadOnly = True
+                                                           End Sub)
+
+        ' The amount is spread over the credits oldest first (AUTOPAY.Spread), each taking what it
+        ' has open (5 less 8): 700 over 300 and 500 gives 300 and 400. The tick (10) first, as it
+        ' sets the whole balance; CellValueChanged on 9 then keeps 6 the amount left.
+        Dim Rows As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList
+        Dim Share As Double() = Lib2.AUTOPAY.Spread(Balance, Rows.Select(Function(x) ToDouble(x.Cells(5).Value, P_DEC_AMT_FOR) - ToDouble(x.Cells(8).Value, P_DEC_AMT_FOR)).ToList,
+                                                    Rows.Select(Function(x) CDate(x.Cells(2).Value)).ToList, P_DEC_AMT_FOR)
+        For I As Integer = 0 To Rows.Count - 1
+            Rows(I).Cells(10).Value = Share(I) > 0
             Changed = False
-            Cell.Value = Balance(0)
-        End If
+            Rows(I).Cells(9).Value = Share(I)
+        Next
+
     End Sub
 End Class

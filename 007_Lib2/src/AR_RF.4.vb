@@ -5,69 +5,77 @@ Partial Public Class AR_RF
 
 
     Sub Insert_Detail(ByVal Num As String)
+        ' Rows.Clear removes the rows outright instead of marking them Deleted, so the later
+        ' Update sends no DELETE for them.
         Ds.Tables(0).Rows.Clear()
-        ' The rate falls back to 1 here in the same way as in Click_Save.
-        Dim V_RATE As Double = If(ToDoubleNoRound(Me.T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(Me.T_RATE1.Text.Trim))
+        ' A rate of zero, a negative rate or text that parses to nothing counts as 1, so home
+        ' amounts equal foreign amounts. For example, 100.00 at rate 1.35 becomes 135.00 in the
+        ' home currency.
+        Dim DOU_RATE As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
+        ' Reset on every call. Click_Save and Click_Post read this total into dou_funar, so
+        ' Insert_Detail must run before the header insert or update.
         FUN_AR_NET = 0
-        Dim CB As MySqlCommandBuilder
-
-        ' Grid rows with a blank No cell are left out of the saved details.
-        With DGV.Rows.Cast(Of DataGridViewRow).Where(Function(ow) ow.Cells(DGV_No.Index).Value.ToString <> "").ToList
-            Dim _List As Object() = .Select(Function(Row) Row.Cells(DGV_No.Index).Value).ToArray
-
-            Dim _SELECT As DataTable = Nothing
-            ' The type text is matched ignoring case and surrounding spaces, and it must be one of
-            ' these three types.
-            Select Case Me.C_TYPE.Text.Trim.ToLower
-                Case "sale return"
-                    _SELECT = GetTable("dorvolio_ar_ret T1", "T1.var_id, T1.dou_rate", "T1.var_id", New Object() {"T1.var_id", "IN", _List}, Nothing, Nothing) 'Sale Return
-                Case "credit note"
-                    _SELECT = GetTable("dorvolio_ar_cn T1", "T1.var_id, T1.dou_rate", "T1.var_id", New Object() {"T1.var_id", "IN", _List}, Nothing, Nothing)
-                Case "prepayment"
-                    _SELECT = GetTable("dorvolio_ar_py T1", "T1.var_id, T1.dou_rate", "T1.var_id", New Object() {"T1.var_id", "IN", _List}, Nothing, Nothing)
-            End Select
-
-            ' Keying the table on var_id lets each referenced document's rate be found by its
-            ' number.
-            _SELECT.PrimaryKey = New DataColumn() {_SELECT.Columns(0)}
-
-            .ForEach(Sub(ow)
-
+        ' CStr of an empty cell gives "", so the grid's new row and rows without a number are left
+        ' out.
+        Dim List As List(Of DataGridViewRow) = (From IT As DataGridViewRow In DGV.Rows Where CStr(IT.Cells(C_NO.Name).Value) <> "").ToList
+        ' The number cell's Tag holds the source document ID used in the IN filter below.
+        Dim OB_LIST() As Object = (From IT In List Select CType(IT.Cells(C_NO.Name).Tag, Object)).ToArray
+        Dim TB_DUMMY As DataTable = Nothing
+        ' The type is matched trimmed and lower-cased. Each type reads its rates from its own
+        ' source table.
+        Select Case C_TYPE.Text.Trim.ToLower
+            Case "sale return"
+                TB_DUMMY = GetTable("dorvolio_ar_ret T1", "T1.var_id, T1.dou_rate", "T1.var_id", New Object() {"T1.var_id", "IN", OB_LIST}, Nothing, Nothing)
+            Case "credit note"
+                TB_DUMMY = GetTable("dorvolio_ar_cn T1", "T1.var_id, T1.dou_rate", "T1.var_id", New Object() {"T1.var_id", "IN", OB_LIST}, Nothing, Nothing)
+            Case "prepayment"
+                TB_DUMMY = GetTable("dorvolio_ar_py T1", "T1.var_id, T1.dou_rate", "T1.var_id", New Object() {"T1.var_id", "IN", OB_LIST}, Nothing, Nothing)
+        End Select
+        ' A primary key on var_id lets rows be looked up by document ID.
+        TB_DUMMY.PrimaryKey = New DataColumn() {TB_DUMMY.Columns(0)}
+        ' One dorvolio_ar_rf_1 row for each credit refunded (9) or applied to accounts (8), home
+        ' amounts at the refund's rate; FUN_AR_NET adds what the credits clear at their own rate.
+        Dim Line As Integer = 0
+        List.ForEach(Sub(IT)
+                         Dim Amt As Double = ToDouble(IT.Cells(9).Value, P_DEC_AMT_FOR), App As Double = ToDouble(IT.Cells(8).Value, P_DEC_AMT_FOR)
+                         If Amt = 0 AndAlso App = 0 Then Exit Sub
+                         Dim Doc As DataRow = TB_DUMMY.Rows.Find(IT.Cells(C_NO.Name).Tag)
+                         Line += 1
+                         Ds.Tables(0).Rows.Add(Num, Line, IT.Cells(C_NO.Name).Tag, T_CLA.Text.Trim, NullOK(IT.Cells(7).Value), Amt, App,
+                                               ToDouble(Amt * DOU_RATE, P_DEC_AMT_FUN), ToDouble(App * DOU_RATE, P_DEC_AMT_FUN))
+                         FUN_AR_NET += ToDouble((Amt + App) * If(Doc Is Nothing, DOU_RATE, ToDoubleNoRound(Doc(1))), P_DEC_AMT_FUN)
                      End Sub)
-
-            ' The existing detail rows for this refund are deleted before the new ones are
-            ' written, so saving again replaces the lines instead of adding to them.
-            DeleteTable("dorvolio_ar_rf_1", "var_id", "=", Num)
-            DeleteTable("dorvolio_ar_rf_2", "var_id", "=", Num)
-
-            ' The command builder creates the adapter's insert, update and delete commands from
-            ' its select, so it must exist before Update is called.
-            CB = New MySqlCommandBuilder(Da(0))
-            Da(0).Update(Ds.Tables(0))
-
-            ' AcceptChanges marks every row as Unchanged, so Da(1).Update below writes only rows
-            ' changed after this point.
-            DT_TEMP.AcceptChanges()
-            DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(DRO As DataRow)
-
-                                                         End Sub)
-
-            DT_TEMP.AcceptChanges()
-            DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(Row As DataRow)
-
-                                                         End Sub)
-
-            CB = New MySqlCommandBuilder(Da(1))
-            Da(1).Update(DT_TEMP)
-        End With
+        ' Old detail rows are removed before the new ones are written, so a save replaces the
+        ' detail rather than adding to it. On a first save nothing matches.
+        DeleteTable("dorvolio_ar_rf_1", "var_id", "=", Num)
+        DeleteTable("dorvolio_ar_rf_2", "var_id", "=", Num)
+        ' The builder gives the adapter its insert, update and delete commands. Without it, Update
+        ' fails for any row that has changes.
+        Dim BUILDER As New MySqlCommandBuilder(Da(0))
+        Da(0).Update(Ds.Tables(0))
+        'detail
+        DT_TEMP.AcceptChanges()
+        DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW)
+                                                         ROW("var_id") = Num
+                                                     End Sub)
+        DT_TEMP.AcceptChanges()
+        ' Written as new rows: the stored ones were deleted above.
+        DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(ROW)
+                                                         ROW.SetAdded()
+                                                     End Sub)
+        BUILDER = New MySqlCommandBuilder(Da(1))
+        Da(1).Update(DT_TEMP)
     End Sub
 
-    ''' <summary>
-    ''' This selects grid rows whose No value equals 0.
-    ''' </summary>
     Sub RemoveZero()
-        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(ROW) ROW.Cells(DGV_No.Index).Value = 0).ToList.ForEach(Sub(Row As DataGridViewRow)
-                                                                                                                    End Sub)
+        ' CBool of an empty cell is False, so rows with no adjust value are removed too.
+        Dim LIST As List(Of DataGridViewRow) = (From IT As DataGridViewRow In DGV.Rows Where Not CBool(IT.Cells(C_ADJUST.Name).Value)).ToList
+        LIST.ForEach(Sub(IT)
+                         Dim NO As Integer = IT.Index
+                         ' The grid's new row cannot be removed and is skipped. The index is read
+                         ' at removal time because earlier removals shift it.
+                         If Not NO = DGV.NewRowIndex Then DGV.Rows.RemoveAt(NO)
+                     End Sub)
     End Sub
 
     Sub Click_New()

@@ -547,8 +547,8 @@ Public Class FL_USER_PRO_PRI_2
         ' The procedure is filtered by module (P1) and role (P2). Only its first table is used.
         Dim Dt As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_FL_USER_PRI_PRO", "P1", ModuleID, "P2", RoleID).Tables(0)
         ' Rows are added by position from ItemArray, so the procedure's column order must match
-        ' the grid's column order.
-        Dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) DGV1.Rows.Add(r.ItemArray))
+        ' the grid's column order; tin_per, after the grid's columns, stays out of the grid.
+        Dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) DGV1.Rows.Add(r.ItemArray.Take(DGV1.ColumnCount).ToArray))
 
         ' Finds the row whose Line equals SelectedLine. When there is no match, the current cell
         ' stays wherever the grid put it.

@@ -627,7 +627,7 @@ Public Class MT_ACC
                                                         End Function)
             If IsNothing(Edited_Row) Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf Edited_Row IsNot DGV.Rows(e.RowIndex) Then
                 Dim Row As DataGridViewRow = DGV.Rows(e.RowIndex)
                 With Edited_Row
                     .Cells(1).Value = Row.Cells(1).Value

@@ -212,7 +212,7 @@ Public Class MT_CLA
             ' of being added a second time.
             Dim Row = Ls.Find(Function(r) r.Cells(0).Value = DGV.Item(0, e.RowIndex).Value)
             If IsNothing(Row) Then : Ls.Add(DGV.Rows(e.RowIndex))
-            Else : With DGV.Rows(e.RowIndex) : Row.Cells(1).Value = .Cells(1).Value : Row.Cells(2).Value = .Cells(2).Value : Row.Cells(3).Value = .Cells(3).Value : End With : End If
+            ElseIf Row IsNot DGV.Rows(e.RowIndex) Then : With DGV.Rows(e.RowIndex) : Row.Cells(1).Value = .Cells(1).Value : Row.Cells(2).Value = .Cells(2).Value : Row.Cells(3).Value = .Cells(3).Value : End With : End If
             Edited = True
         End If
     End Sub

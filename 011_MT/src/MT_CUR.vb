@@ -312,7 +312,7 @@ Public Class MT_CUR
             Dim ROW = Ls.Find(Function(r) r.Cells(0).Value = DGV(0, e.RowIndex).Value)
             If IsNothing(ROW) Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf ROW IsNot DGV.Rows(e.RowIndex) Then
                 Dim CUR_ROW As DataGridViewRow = DGV.Rows(e.RowIndex)
                 With ROW
                     .Cells(1).Value = CUR_ROW.Cells(1).Value

@@ -91,7 +91,7 @@ Partial Public Class MT_CUS
             DT_SHIP = DT.Tables(2)
             ' The first shipping row flagged as default fills the ship fields. With no such row,
             ' the ship controls are disabled and the fields are blank.
-            Dim Row = DT_SHIP.Rows.Cast(Of DataRow).Where(Function(X) X.Field(Of String)("tin_default") = 1).FirstOrDefault
+            Dim Row = DT_SHIP.Rows.Cast(Of DataRow).Where(Function(X) CBool(X("tin_default"))).FirstOrDefault
             Dim Def As Boolean = False
             Dim ID As String = ""
             Dim Detail As String = ""
@@ -169,6 +169,7 @@ Partial Public Class MT_CUS
                                                          For I As Integer = 1 To Ds.Tables(0).Columns.Count - 1
                                                              NewRow(I) = X(I - 1)
                                                          Next
+                                                         NewRow("var_num") = P1 : NewRow("var_type") = "MT-CUS"
                                                          Ds.Tables(0).Rows.Add(NewRow)
                                                      End Sub)
         ' SetAdded needs rows in the Unchanged state, so changes are accepted first. Marking every

@@ -258,7 +258,7 @@ Partial Public Class MT_EMP
                                                          Dim R As DataRow = Ds.Tables(0).NewRow
                                                          R("var_type") = "MT-EMP"
                                                          R("var_num") = P1
-                                                         R("var_main") = DtRow("int_main")
+                                                         R("var_main") = DtRow("tin_default") : R("tin_default") = DtRow("tin_default")
                                                          R("var_id") = DtRow("var_id")
                                                          R("var_name") = DtRow("var_name")
                                                          R("var_addr") = DtRow("var_addr")
@@ -266,7 +266,7 @@ Partial Public Class MT_EMP
                                                      End Sub)
         Ds.Tables(0).AcceptChanges()
         Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(dtRow)
-
+                                                              dtRow.SetAdded()
                                                           End Sub)
         Dim SB = New MySqlCommandBuilder(Da(0))
         Da(0).Update(Ds.Tables(0))

@@ -256,7 +256,7 @@ Public Class MT_EMP_GRO
             Dim iRow = Ls.Find(Function(r) r.Cells(0).Value = DGV(0, e.RowIndex).Value)
             If IsNothing(iRow) Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf iRow IsNot DGV.Rows(e.RowIndex) Then
                 Dim s_Row = DGV.Rows(e.RowIndex)
                 With iRow
                     .Cells(1).Value = NullOK(s_Row.Cells(1).Value)

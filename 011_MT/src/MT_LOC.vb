@@ -106,6 +106,7 @@ Public Class MT_LOC
             If DGV.CurrentCell IsNot Nothing Then
                 With New MT_LOC_POS_DEF_SET
                     .T_ID.Text = NullOK(DGV.Rows(DGV.CurrentCell.RowIndex).Cells(0).Value)
+                    .T_NAME.Text = NullOK(DGV.Rows(DGV.CurrentCell.RowIndex).Cells(1).Value)
                     .StartPosition = FormStartPosition.CenterScreen
                     .ShowDialog()
                 End With

@@ -207,7 +207,7 @@ Public Class MT_PENALTY
             Dim Dgv_Cell = Ls.Find(Function(r) r.Cells(0).Value = DGV.Item(0, e.RowIndex).Value)
             If IsNothing(Dgv_Cell) Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf Dgv_Cell IsNot DGV.Rows(e.RowIndex) Then
                 Dim Dgv_Row = DGV.Rows(e.RowIndex)
                 With Dgv_Cell
                     .Cells(1).Value = Dgv_Row.Cells(1).Value

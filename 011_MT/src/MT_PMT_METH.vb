@@ -218,7 +218,7 @@ Partial Public Class MT_PMT_METH
             Dim Row = Ls.Find(Function(r) r.Cells(0).Value = DGV.Item(0, e.RowIndex).Value)
             If IsNothing(Row) Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf Row IsNot DGV.Rows(e.RowIndex) Then
                 With DGV.Rows(e.RowIndex)
                     Row.Cells(1).Value = .Cells(1).Value
                     Row.Cells(2).Value = .Cells(2).Value

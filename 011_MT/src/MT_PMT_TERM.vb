@@ -417,7 +417,7 @@ Public Class MT_PMT_TERM
             Dim R = Ls.Find(Function(P) P.Cells(0).Value = DGV(0, e.RowIndex).Value)
             If IsNothing(R) Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf R IsNot DGV.Rows(e.RowIndex) Then
                 Dim DR = DGV.Rows(e.RowIndex)
                 With R
                     .Cells(1).Value = DR.Cells(1).Value

@@ -223,7 +223,7 @@ Public Class MT_POS
 
             If IsNothing(r) = True Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf r IsNot DGV.Rows(e.RowIndex) Then
                 Dim Row As DataGridViewRow = DGV.Rows(e.RowIndex)
                 With r
                     .Cells(1).Value = Row.Cells(1).Value

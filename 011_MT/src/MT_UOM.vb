@@ -274,7 +274,7 @@ Public Class MT_UOM
             If IsNothing(Old) Then
                 '------------------------------------------------------------- No Duplicate ------------------------------------
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf Old IsNot DGV.Rows(e.RowIndex) Then
                 '------------------------------------------------------------- With Duplicate ----------------------------------
                 Dim [New] As DataGridViewRow = DGV.Rows(e.RowIndex)
                 With Old

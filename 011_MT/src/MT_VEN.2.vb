@@ -74,9 +74,9 @@ Partial Public Class MT_VEN
             T_BAL.Text = ToDoubleFormat(Ds_ADDR.Tables(1)(0).Item(0), P_DEC_AMT)
             M_SAVE.Tag = "SAVE"
             DT_SHIP = Ds_ADDR.Tables(2)
-            ' The shipping address with int_num = 1 is the default one shown on the main tab.
+            ' The shipping address flagged tin_default is the default one shown on the main tab.
             ' Deleted rows are skipped.
-            Dim Rw As DataRow = DT_SHIP.Rows.Cast(Of DataRow).Where(Function(X) X.RowState <> DataRowState.Deleted AndAlso X.Item("int_num") = 1).FirstOrDefault
+            Dim Rw As DataRow = DT_SHIP.Rows.Cast(Of DataRow).Where(Function(X) X.RowState <> DataRowState.Deleted AndAlso CBool(X.Item("tin_default"))).FirstOrDefault
             Dim A As Boolean = False, C_ID As String = "", C_ADDRS As String = "", C_NAME As String = ""
             If Not IsNothing(Rw) Then
                 A = True : C_ID = Rw.Item("var_id") : C_NAME = Rw.Item("var_name") : C_ADDRS = Rw.Item("var_addr")
@@ -127,6 +127,7 @@ Partial Public Class MT_VEN
         DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(X)
                                                          Ds.Tables(0).Rows.Add()
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("int_num") = X.Item("int_num")
+                                                         Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("tin_default") = X.Item("tin_default")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_num") = P1
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_desc") = X.Item("var_name")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_id") = X.Item("var_id")
@@ -135,7 +136,7 @@ Partial Public Class MT_VEN
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_tel1") = X.Item("var_tel1")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_tel2") = X.Item("var_tel2")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_person") = X.Item("var_person")
-                                                         Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_type") = X.Item("var_type")
+                                                         Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_type") = "MT-VEN"
                                                      End Sub)
         ' AcceptChanges followed by SetAdded marks every row as new. Update then issues INSERTs
         ' only, matching the delete above.

@@ -1,0 +1,195 @@
+''' <summary>
+''' The accounts payable jobs through their forms and the company test database: an order saved,
+''' a purchase saved, posted and unposted, a payment spread over purchases and posted, a return
+''' posted and refunded, and the rules they rest on (totals, stock, journal balance, payment status).
+''' </summary>
+Public Class APJobsTests
+
+    Private Shared Function Ctl(F As Object, Name As String) As Object
+        Dim T As Type = F.GetType
+        Do While T IsNot Nothing
+            Dim P = T.GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly)
+            If P IsNot Nothing Then Return P.GetValue(F)
+            Dim Fi = T.GetField(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly)
+            If Fi IsNot Nothing Then Return Fi.GetValue(F)
+            T = T.BaseType
+        Loop
+        Return Nothing
+    End Function
+
+    Private Shared Function Txt(F As Object, Name As String) As String
+        Dim C As Object = Ctl(F, Name)
+        Return If(TypeOf C Is CustomClass.CustomTextBox, CType(C, CustomClass.CustomTextBox).T_1.Text, CType(C, Control).Text)
+    End Function
+
+    ''' <summary>Runs Action answering Yes (or OK) to each message box it shows.</summary>
+    Private Shared Sub Answered(Action As Action)
+        Using T As New Timer With {.Interval = 200}
+            AddHandler T.Tick, Sub()
+                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
+                                       Dim B = Box.Controls.OfType(Of Button).FirstOrDefault(Function(X) {"Yes", "OK"}.Contains(X.Text.Replace("&", "")))
+                                       If B IsNot Nothing Then B.PerformClick() Else Box.Close()
+                                   Next
+                               End Sub
+            T.Start()
+            Action()
+        End Using
+    End Sub
+
+    Private Shared Function Scalar(Sql As String) As Object
+        Return CustomModule.GetTable("(" & Sql & ") X", "*", Nothing, Nothing, Nothing, Nothing).Rows(0)(0)
+    End Function
+
+    Private Shared Sub Sql(Text As String)
+        Using Con As New MySql.Data.MySqlClient.MySqlConnection(CustomModule.CompanyConString()), Cmd As New MySql.Data.MySqlClient.MySqlCommand(Text, Con)
+            Con.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Sub Line(G As DataGridView, ParamArray V() As Object)
+        Dim R As DataGridViewRow = G.Rows(G.Rows.Add())
+        For i = 0 To V.Length - 1 Step 2
+            R.Cells(CStr(V(i))).Value = V(i + 1)
+        Next
+    End Sub
+
+    ''' <summary>A vendor, an item bought by the piece or the box of 12 and a location; Body runs, then everything they gave rise to goes.</summary>
+    Private Shared Sub WithMasters(Body As Action)
+        TestDb.Connect()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        If CustomModule.F Is Nothing Then CustomModule.F = New Form With {.IsMdiContainer = True}
+        Dim Cleanup As String() = {
+            "DELETE D FROM dorvolio_gl_je_det D JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid JOIN (SELECT var_id FROM dorvolio_ap_in WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_py WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
+            "DELETE H FROM dorvolio_gl_je H JOIN (SELECT var_id FROM dorvolio_ap_in WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_py WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
+            "DELETE D FROM dorvolio_gl_je_det D JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid JOIN (SELECT var_id FROM dorvolio_ap_ret WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_rf WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
+            "DELETE H FROM dorvolio_gl_je H JOIN (SELECT var_id FROM dorvolio_ap_ret WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_rf WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
+            "DELETE D FROM dorvolio_ap_rf_1 D JOIN dorvolio_ap_rf H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_rf WHERE var_venid = 'APT-V'",
+            "DELETE D FROM dorvolio_ap_ret_det D JOIN dorvolio_ap_ret H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_ret WHERE var_venid = 'APT-V'",
+            "DELETE FROM dorvolio_sl_ic_tran WHERE var_itemid = 'APT-I'", "DELETE FROM dorvolio_sl_ic_batch WHERE var_itemid = 'APT-I'",
+            "DELETE D FROM dorvolio_ap_py_det D JOIN dorvolio_ap_py H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_py WHERE var_venid = 'APT-V'",
+            "DELETE D FROM dorvolio_ap_in_det D JOIN dorvolio_ap_in H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_in WHERE var_venid = 'APT-V'",
+            "DELETE D FROM dorvolio_ap_po_det D JOIN dorvolio_ap_po H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_po WHERE var_venid = 'APT-V'",
+            "DELETE FROM dorvolio_mt_ven WHERE var_id = 'APT-V'", "DELETE FROM dorvolio_mt_ite WHERE var_id = 'APT-I'", "DELETE FROM dorvolio_mt_ite_uom WHERE var_id = 'APT-I'",
+            "DELETE FROM dorvolio_mt_loc WHERE var_id = 'APT-L'"}
+        Array.ForEach(Cleanup, AddressOf Sql)
+        Try
+            CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "APT-V", "var_name", "AP test vendor", "var_cur", "USD", "var_term", "", "tin_inactive", 0)
+            CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "APT-I", "var_name", "AP test item", "var_uomid", "PCS", "tin_vat", 1, "tin_inactive", 0)
+            CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "APT-I", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+            CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "APT-I", "var_uomid", "BOX", "int_line", 2, "dou_con", 12, "tin_def", 0)
+            CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "APT-L", "var_name", "AP test location")
+            Body()
+        Finally
+            Array.ForEach(Cleanup, AddressOf Sql)
+        End Try
+    End Sub
+
+    ''' <summary>A purchase of Qty pieces at Cost (10% VAT on the line) saved and posted through AP_IN; its number.</summary>
+    Private Shared Function PostedPurchase(Qty As Double, Cost As Double) As String
+        Using F As New Lib1.AP_IN
+            F.Show()
+            F.Click_New()
+            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+            CType(Ctl(F, "TXT_HIDE"), TextBox())(1).Text = "10"
+            Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Qty", Qty, "Unit Cost", Cost, "VAT", True)
+            F.Calculate_Detail(7, 0)
+            F.Calculate_Tax()
+            Answered(AddressOf F.Click_Save)
+            Answered(AddressOf F.Click_Post)
+            Return Txt(F, "T_ID")
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Purchase_Order_Saves_Its_Lines_Totals_And_Next_Number()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_PO
+                            F.Show()
+                            F.Click_New()
+                            Dim Id As String = CustomModule.GetFunction("DORVOLIO_FUN_PREFIX", "P1", "AP-PO", "P2", 0)
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            CType(Ctl(F, "TXT_HIDE"), TextBox())(1).Text = "10"
+                            Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "BOX", "Qty", 2, "Unit Cost", 50, "Disc %", 10, "VAT", True)
+                            F.Calculate_Detail(9, 0)
+                            F.Calculate_Tax()
+                            Answered(AddressOf F.Click_Save)
+                            Assert.Equal(Id, Txt(F, "T_ID"))
+                            Assert.NotEqual(Id, CustomModule.GetFunction("DORVOLIO_FUN_PREFIX", "P1", "AP-PO", "P2", 0))
+                            ' 2 boxes at 50 less 10% is 90; VAT 10% on 90 is 9.
+                            Assert.Equal("100|10|9|99|Open", String.Join("|", CustomModule.GetTable("dorvolio_ap_po", "dou_sub, dou_disdol, dou_taxdol, dou_net, var_status", Nothing, {"var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
+                            Assert.Equal("BOX|2|90", String.Join("|", CustomModule.GetTable("dorvolio_ap_po_det", "var_uomid, dou_qty, dou_net", Nothing, {"var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_Post_Receives_Stock_At_Cost_With_A_Balanced_Journal_And_Unpost_Undoes_It()
+        WithMasters(Sub()
+                        Dim Id As String = PostedPurchase(10, 5)
+                        Assert.Equal("Posted", Scalar("SELECT var_status FROM dorvolio_ap_in WHERE var_id = '" & Id & "'"))
+                        Assert.Equal("10|5", String.Join("|", CustomModule.GetTable("dorvolio_sl_ic_batch", "SUM(dou_qty), MAX(dou_cost)", Nothing, {"var_itemid", "=", "APT-I", "AND", "var_locid", "=", "APT-L"}, Nothing, Nothing).Rows(0).ItemArray.Select(Function(V) CDbl(V))))
+                        ' Inventory 50 and VAT 5 against payables 55, in the journal the purchase keeps.
+                        Assert.Equal("55|55|3", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_in H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit), COUNT(*)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
+                        Assert.ThrowsAny(Of Exception)(Sub() CustomModule.ExecuteProcedue("DORVOLIO_PRO_POST_AP_IN_1", "P1", Id, "P2", "ADMIN", "P3", -1, "P4", -1, "P5", -1, "P6", -1, "P7", -1))
+                        CustomModule.ExecuteProcedue("DORVOLIO_PRO_POST_AP_IN_2", "P1", Id, "P2", "ADMIN", "P3", 0)
+                        Assert.Equal("Open|0|0", Scalar("SELECT var_status FROM dorvolio_ap_in WHERE var_id = '" & Id & "'") & "|" &
+                                     Scalar("SELECT COUNT(*) FROM dorvolio_sl_ic_batch WHERE var_itemid = 'APT-I'") & "|" & Scalar("SELECT COUNT(*) FROM dorvolio_gl_je WHERE var_docid = '" & Id & "'"))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Payment_Auto_Pays_The_Oldest_Purchases_First_And_Posts_Against_Payables()
+        WithMasters(Sub()
+                        Dim First As String = PostedPurchase(10, 10), Second As String = PostedPurchase(10, 10)
+                        Using F As New Lib1.AP_PY
+                            F.Show()
+                            CType(Ctl(F, "M_NEW"), ToolStripMenuItem).PerformClick()
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            F.Load_Press("APT-V", "***NEW***")
+                            F.Calculate_AutoPay({150.0})
+                            Answered(AddressOf F.Click_Save)
+                            Dim Id As String = Txt(F, "T_ID")
+                            ' Each purchase is 110 (100 and VAT 10): the first is paid in full, the second 40.
+                            Assert.Equal({First & "|110", Second & "|40"}, CustomModule.GetTable("dorvolio_ap_py_det", "var_docid, dou_amt", "int_line", {"var_id", "=", Id}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
+                            F.Pagination(Id, "Apply to Purchase Invoice")
+                            Answered(AddressOf F.Click_Post)
+                            Assert.Equal("Fully Paid|Partially Paid", String.Join("|", CustomModule.GetTable("dorvolio_ap_in", "var_pmtstatus", "var_id", {"var_id", "IN", New String() {First, Second}}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0))))
+                            Assert.Equal("150|150", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_py H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Return_Takes_Stock_Back_Out_And_A_Refund_Clears_It_Against_Cash()
+        WithMasters(Sub()
+                        Dim Inv As String = PostedPurchase(10, 5), Ret As String
+                        Using R As New Lib1.AP_RET
+                            R.Show()
+                            CType(Ctl(R, "M_NEW"), ToolStripMenuItem).PerformClick()
+                            R.MyGenerateFromSales(Inv)
+                            CType(Ctl(R, "DGV"), DataGridView).Rows(0).Cells("Qty").Value = 4
+                            R.Calculate_Detail(6, 0)
+                            R.Calculate_Tax()
+                            Answered(AddressOf R.Click_Save)
+                            Answered(AddressOf R.Click_Post)
+                            Ret = Txt(R, "T_ID")
+                        End Using
+                        ' 4 of the 10 pieces go back: payables 22 against inventory 20 and VAT 2.
+                        Assert.Equal("Posted|6", Scalar("SELECT var_status FROM dorvolio_ap_ret WHERE var_id = '" & Ret & "'") & "|" & CDbl(Scalar("SELECT SUM(dou_qty) FROM dorvolio_sl_ic_batch WHERE var_itemid = 'APT-I'")))
+                        Assert.Equal("22|22|3", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_ret H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit), COUNT(*)", Nothing, {"H.var_id", "=", Ret}, Nothing, Nothing).Rows(0).ItemArray))
+                        Using F As New Lib1.AP_RF
+                            F.Show()
+                            F.Click_New()
+                            F.MyGenerateFromDocument(Ret, "dorvolio_ap_ret")
+                            Answered(AddressOf F.Click_Save)
+                            Dim Id As String = Txt(F, "T_ID")
+                            Answered(AddressOf F.Click_Post)
+                            ' The whole 22 comes back in cash, and the return is settled.
+                            Assert.Equal("Posted|22|Fully Paid", Scalar("SELECT var_status FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT dou_amt FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT var_pmtstatus FROM dorvolio_ap_ret WHERE var_id = '" & Ret & "'"))
+                            Assert.Equal("22|22", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_rf H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
+                        End Using
+                    End Sub)
+    End Sub
+
+End Class

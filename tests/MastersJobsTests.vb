@@ -1,0 +1,78 @@
+''' <summary>
+''' The masters jobs of issue 11 run through the forms' own save paths against the test company
+''' database, then read back by a fresh form as the user would reopen the record.
+''' </summary>
+Public Class MastersJobsTests
+    Public Sub New()
+        TestDb.Connect()
+    End Sub
+
+    ''' <summary>Runs Action; while it runs, the first open dialog of type T is filled by Fill.</summary>
+    Private Sub OnDialog(Of T As Form)(Fill As Action(Of T), Action As Action)
+        Using Tm As New Timer With {.Interval = 300}
+            AddHandler Tm.Tick, Sub()
+                                    Dim D As T = Application.OpenForms.OfType(Of T).FirstOrDefault
+                                    If D IsNot Nothing Then Tm.Stop() : Fill(D)
+                                End Sub
+            Tm.Start()
+            Action()
+        End Using
+    End Sub
+
+    ''' <summary>The control Name of form F (the designers declare them Friend).</summary>
+    Private Function C(F As Form, Name As String) As Control
+        Return F.Controls.Find(Name, True)(0)
+    End Function
+
+    ''' <summary>
+    ''' Adds a record on a new form of type TF (Fields typed in, one ship address through MT_SHIP_ADDR),
+    ''' saves it, reopens it on a fresh form as B_ID does (ARR_INDEX slot Slot) and checks what came back.
+    ''' </summary>
+    Private Sub AddWithShipAddressAndReopen(Of TF As {Form, New})(FormID As String, Table As String, Slot As Integer, NameBox As String, Fields As String())
+        Dim Id As String = ""
+        TestDb.WithRights(FormID, {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New TF
+                        Dim L As Object = F
+                        F.Show()
+                        L.M_NEW.PerformClick()
+                        C(F, NameBox).Text = "Test I11"
+                        For i As Integer = 0 To Fields.Length - 1 Step 2
+                            C(F, Fields(i)).Text = Fields(i + 1)
+                        Next
+                        OnDialog(Of MT.MT_SHIP_ADDR)(Sub(D)
+                                                         D.T_ADDR_NAME.Text = "Warehouse A" : D.T_ADDR.Text = "Street 271"
+                                                         D.B_OK.PerformClick()
+                                                     End Sub, Sub() CType(C(F, "B_SHIP_ADD"), Button).PerformClick())
+                        TestDb.CloseMessages(Sub() L.M_SAVE.PerformClick())
+                        Id = C(F, "T_ID").Text
+                    End Using
+                    Using F As New TF
+                        F.Show()
+                        CustomModule.ARR_INDEX(Slot) = CustomModule.INDEX_NUM(Table, Id, "")
+                        CType(C(F, "B_N"), Button).PerformClick()
+                        Assert.Equal({Id, "Test I11", "Warehouse A", "Street 271"}, {"T_ID", NameBox, "T_ADDR_NAME", "T_SHIP"}.Select(Function(N) C(F, N).Text))
+                    End Using
+                Finally
+                    CustomModule.DeleteTable(Table, {"var_id", "=", Id})
+                    CustomModule.DeleteTable("dorvolio_mt_ship_addr", {"var_num", "=", Id})
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MT_VEN_Saves_A_Vendor_With_Its_Ship_Address_And_Reopens_It()
+        AddWithShipAddressAndReopen(Of MT.MT_VEN)("MT_VEN", "dorvolio_mt_ven", 1, "T_NAME_EN", {"T_CUR", "USD"})
+    End Sub
+
+    <Fact>
+    Public Sub MT_CUS_Saves_A_Customer_With_Its_Ship_Address_And_Reopens_It()
+        AddWithShipAddressAndReopen(Of MT.MT_CUS)("MT_CUS", "dorvolio_mt_cus", 2, "T_NAME_EN", {"T_CUR", "USD", "T_PRICECODE", "RETAIL"})
+    End Sub
+
+    <Fact>
+    Public Sub MT_EMP_Saves_An_Employee_With_Its_Ship_Address_And_Reopens_It()
+        AddWithShipAddressAndReopen(Of MT.MT_EMP)("MT_EMP", "dorvolio_mt_emp", 0, "T_NAME_EN", {})
+    End Sub
+End Class

@@ -1,0 +1,185 @@
+Imports System.Reflection
+
+''' <summary>
+''' The POS jobs through their forms and the test database: a restaurant bill ordered, changed,
+''' discounted and tendered into a POS invoice; a bill split; a card type and a card transaction.
+''' </summary>
+Public Class POSJobsTests
+
+    Private Const Any As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Shared Function Member(O As Object, Name As String) As Object
+        Dim P As PropertyInfo = O.GetType.GetProperty(Name, Any)
+        Return If(P IsNot Nothing, P.GetValue(O), O.GetType.GetField(Name, Any).GetValue(O))
+    End Function
+
+    ''' <summary>A click as the mouse gives it (the control's OnClick).</summary>
+    Private Shared Sub Click(C As Control)
+        GetType(Control).GetMethod("OnClick", Any).Invoke(C, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Tile(Panel As Object, Name As String) As Control
+        Return CType(Member(Panel, "TBL"), Control).Controls(Name)
+    End Function
+
+    ''' <summary>Runs Act; each modal window it opens is handed once to Answer (a message box: Yes), then disposed.</summary>
+    Private Shared Sub Answering(Act As Action, Optional Answer As Action(Of Form) = Nothing)
+        Dim Seen As New HashSet(Of Form)
+        Using T As New Timer With {.Interval = 300}
+            AddHandler T.Tick, Sub()
+                                   For Each W As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not Seen.Contains(x)).ToList
+                                       Seen.Add(W)
+                                       Dim Yes As Button = W.Controls.OfType(Of Button).FirstOrDefault(Function(b) {"Yes", "OK"}.Contains(b.Text.Replace("&", "")))
+                                       If Yes IsNot Nothing Then Yes.PerformClick() Else If Answer IsNot Nothing Then Answer(W) Else W.Close()
+                                   Next
+                               End Sub
+            T.Start()
+            Act()
+        End Using
+        ' The code leaves its dialogs undisposed; disposed here, not by the finalizer at unload.
+        For Each W As Form In Seen
+            W.Dispose()
+        Next
+    End Sub
+
+    Private Shared Function Scalar(Sql As String) As Object
+        Return CustomModule.GetTable("(" & Sql & ") Q", "*", Nothing, Nothing, Nothing, Nothing)(0)(0)
+    End Function
+
+    ''' <summary>Table T-P1 of group T-PG; of group T-PIG at price code RETAIL, T-PA at 10 (VAT) and T-PB at 5 (no discount).</summary>
+    Private Shared Sub Seed()
+        TestDb.Connect()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        CustomModule.POS_DEF_PRICECODE = "RETAIL" : CustomModule.POS_DEF_CUR = "USD"
+        CustomModule.InsertTable("pos_otl_gro", {"var_id", "T-PG", "var_name", "Test tables"})
+        CustomModule.InsertTable("pos_otl", {"var_id", "T-P1", "var_groupid", "T-PG", "var_name", "Test table"})
+        CustomModule.InsertTable("dorvolio_mt_ite_gro", {"var_id", "T-PIG", "var_name", "Test menu", "tin_pos", 1})
+        For Each I As Object() In {New Object() {"T-PA", 10, 1}, New Object() {"T-PB", 5, 0}}
+            CustomModule.InsertTable("dorvolio_mt_ite", {"var_id", I(0), "var_name", I(0), "var_groupid", "T-PIG", "var_uomid", "EA", "tin_vat", I(2), "tin_no_disc", 1 - I(2)})
+            CustomModule.InsertTable("dorvolio_mt_ite_uom", {"var_id", I(0), "var_uomid", "EA", "tin_sal", 1, "tin_def", 1})
+            CustomModule.InsertTable("dorvolio_mt_ite_pri", {"var_id", I(0), "var_pricecode", "RETAIL", "var_uomid", "EA", "var_cur", "USD", "dou_price", I(1)})
+        Next
+    End Sub
+
+    Private Shared Sub CleanUp()
+        CustomModule.DeleteTable("pos_ar_in_det", "var_otlid", "=", "T-P1")
+        CustomModule.DeleteTable("pos_ar_in", "var_otlid", "=", "T-P1")
+        For Each T As String In {"pos_bill_det", "pos_bill"}
+            CustomModule.DeleteTable(T, "var_otlid", "=", "T-P1")
+        Next
+        For Each T As String In {"dorvolio_mt_ite_pri", "dorvolio_mt_ite_uom", "dorvolio_mt_ite"}
+            CustomModule.DeleteTable(T, "var_id", "IN", {"T-PA", "T-PB"})
+        Next
+        CustomModule.DeleteTable("dorvolio_mt_ite_gro", "var_id", "=", "T-PIG")
+        CustomModule.DeleteTable("pos_otl", "var_id", "=", "T-P1")
+        CustomModule.DeleteTable("pos_otl_gro", "var_id", "=", "T-PG")
+    End Sub
+
+    ''' <summary>The sale window on table T-P1 with T-PA once and T-PB twice (its plus button).</summary>
+    Private Shared Function Order() As POS.POS_SALE_RES
+        Dim P As New POS.POS_SALE_RES
+        P.Show()
+        CType(Tile(P.OTL_GRO, "T-PG"), MyOtlGroup).Performclick()
+        Click(Tile(P.OTL, "T-P1"))
+        CType(Tile(P.ITE_GRO, "T-PIG"), MyGroup).Performclick()
+        Click(Tile(P.ITE, "T-PA"))
+        Click(Tile(P.ITE, "T-PB"))
+        Dim G As DataGridView = Member(P, "DGV")
+        P.GetType.GetMethod("DGV_CellClick", Any).Invoke(P, {G, New DataGridViewCellEventArgs(G.Columns("QTY_PLUS").Index, 1)})
+        Return P
+    End Function
+
+    <Fact>
+    Public Sub Bill_Discounted_And_Tendered_Becomes_A_POS_Invoice_With_Its_Totals()
+        Seed()
+        Try
+            Using P As POS.POS_SALE_RES = Order()
+                ' 10% off the bill: only T-PA takes it (1), and VAT follows on its 9; T-PB's 10 stays in the totals.
+                Answering(Sub() Click(Member(P, "B_DIS")), Sub(W)
+                                                               Click(W.Controls.Find("L_10", True)(0))
+                                                               Click(W.Controls.Find("B_OK", True)(0))
+                                                           End Sub)
+                Assert.Equal("1.00", CType(Member(P, "T_DIS"), Label).Text)
+                Answering(Sub() Click(Member(P, "B_TENDER")))
+            End Using
+            Dim Vat As Double = Math.Round(9 * CDbl(Scalar("SELECT dou_vat FROM pos_tax LIMIT 1")) / 100, 2)
+            Dim Inv As DataTable = CustomModule.GetTable("pos_ar_in", "var_id, dou_sub, dou_disdol, dou_taxdol, dou_net", Nothing, {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
+            Assert.Equal(1, Inv.Rows.Count)
+            Assert.Equal({20.0, 1.0, Vat, 19 + Vat}, {Inv(0)(1), Inv(0)(2), Inv(0)(3), Inv(0)(4)}.Select(Function(x) CDbl(x)))
+            Assert.Equal({1.0, 2.0}, CustomModule.GetTable("pos_ar_in_det", "dou_qty", "int_line", {"var_id", "=", Inv(0)(0)}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(0))))
+            Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM pos_bill WHERE var_otlid = 'T-P1'")))
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Split_Bill_Moves_The_Ticked_Item_To_A_New_Bill_And_Totals_Both()
+        Seed()
+        Try
+            Using P As POS.POS_SALE_RES = Order()
+                Answering(Sub() Click(Member(P, "B_SPL_BILL")), Sub(W)
+                                                                    Dim G As DataGridView = Member(W, "DGV")
+                                                                    G.Rows(0).Cells("K").Value = True
+                                                                    Click(Member(W, "B_OK"))
+                                                                End Sub)
+            End Using
+            Dim Lines As DataTable = CustomModule.GetTable("pos_bill_det", "int_billid, var_itemid", "int_billid", {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
+            Assert.Equal({"1 T-PB", "2 T-PA"}, Lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)))
+            Dim Heads As DataTable = CustomModule.GetTable("pos_bill", "dou_sub", "int_billid", {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
+            Assert.Equal({10.0, 10.0}, Heads.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(0))))
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Card_Type_Saves_Its_Point_Conversion_And_Shows_It_Again()
+        TestDb.Connect()
+        Try
+            Using F As New POS.POS_CARD_TYPE
+                F.Show()
+                CType(Member(F, "M_NEW"), ToolStripMenuItem).PerformClick()
+                CType(Member(F, "T_ID"), TextBox).Text = "T-CT"
+                CType(Member(F, "T_NAME"), TextBox).Text = "Test card type"
+                CType(Member(F, "C_DIS_TYPE"), ComboBox).SelectedIndex = 0
+                CType(Member(F, "C_PMT_TYPE"), ComboBox).SelectedIndex = 0
+                CType(Member(F, "DGV_PC"), DataGridView).Rows.Add("USD", 1, 10)
+                TestDb.CloseMessages(Sub() CType(Member(F, "M_SAVE"), ToolStripMenuItem).PerformClick())
+            End Using
+            Using F As New POS.POS_CARD_TYPE
+                F.Show()
+                CustomModule.ARR_INDEX(38) = CustomModule.INDEX_NUM("pos_card_type", "T-CT", "")
+                CType(Member(F, "B_N"), Button).PerformClick()
+                Assert.Equal("Test card type", CType(Member(F, "T_NAME"), TextBox).Text)
+                Dim R As DataGridViewRow = CType(Member(F, "DGV_PC"), DataGridView).Rows(0)
+                Assert.Equal({"USD", "1", "10"}, {R.Cells(0).Value, R.Cells(1).Value, R.Cells(2).Value}.Select(Function(x) CStr(x)))
+            End Using
+        Finally
+            CustomModule.DeleteTable("pos_card_point_conv", "var_typeid", "=", "T-CT")
+            CustomModule.DeleteTable("dorvolio_mt_acc_set", "var_groupid", "=", "T-CT")
+            CustomModule.DeleteTable("pos_card_type", "var_id", "=", "T-CT")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Card_Transaction_Saves_A_Refill_Of_A_Card()
+        TestDb.Connect()
+        CustomModule.InsertTable("pos_card", {"var_id", "T-CARD", "var_cur", "USD"})
+        Try
+            Using F As New POS.POS_CARD_TRAN
+                F.Show()
+                CType(Member(F, "T_ID"), TextBox).Text = "T-TRAN"
+                CType(Member(F, "T_CARD"), TextBox).Text = "T-CARD"
+                CType(Member(F, "C_TYPE"), ComboBox).SelectedIndex = 0
+                CType(Member(F, "T_AMT"), TextBox).Text = "25"
+                TestDb.CloseMessages(Sub() CType(Member(F, "M_SAVE"), ToolStripMenuItem).PerformClick())
+            End Using
+            Dim T As DataTable = CustomModule.GetTable("pos_card_tran", "var_cardid, var_type, dou_amt", Nothing, {"var_id", "=", "T-TRAN"}, Nothing, Nothing)
+            Assert.Equal({"T-CARD", "Refill", "25"}, {T(0)(0), T(0)(1), T(0)(2)}.Select(Function(x) CStr(x)))
+        Finally
+            CustomModule.DeleteTable("pos_card_tran", "var_id", "=", "T-TRAN")
+            CustomModule.DeleteTable("pos_card", "var_id", "=", "T-CARD")
+        End Try
+    End Sub
+End Class

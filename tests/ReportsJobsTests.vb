@@ -1,0 +1,161 @@
+''' <summary>
+''' Reports shown in CrystalView from the report files the program ships (File\RPT beside the
+''' program; here beside the tests) and their procedures, against the test company database.
+''' </summary>
+Public Class ReportsJobsTests
+    Private Shared ReadOnly RptDir As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ReportsJobsTests).Assembly.Location), "File", "RPT")
+
+    ''' <summary>Shows V as a child of the main window as the print forms do; its grids, one per result set, from the top.</summary>
+    Private Shared Function Show(V As Reports.CrystalView) As DataGridView()
+        V.MdiParent = CustomModule.F
+        V.Show()
+        Application.DoEvents()
+        Dim Viewer As Control = V.Controls.OfType(Of CrystalDecisions.Windows.Forms.CrystalReportViewer).Single
+        Return Viewer.Controls.OfType(Of Panel).Single.Controls.OfType(Of DataGridView).OrderBy(Function(G) G.Top).ToArray
+    End Function
+
+    Private Shared Function Rows(G As DataGridView, ParamArray Columns() As String) As String()
+        Return G.Rows.Cast(Of DataGridViewRow).Select(Function(R) String.Join("|", Columns.Select(Function(C) Convert.ToString(R.Cells(C).Value)))).ToArray
+    End Function
+
+    ''' <summary>A double-click on cell Column of row Row, as the mouse gives it.</summary>
+    Private Shared Sub DoubleClick(G As DataGridView, Row As Integer, Column As String)
+        G.GetType.GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(G, {New DataGridViewCellEventArgs(G.Columns(Column).Index, Row)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Removes the rows these tests add (also what a broken run left).</summary>
+    Private Shared Sub Clean()
+        TestDb.Connect()
+        Dim Jids As Object() = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_desc", "=", "ReportsJobsTests"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+        CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "IN", Jids})
+        CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "IN", Jids})
+        CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "IN", New String() {"TRP1", "TRP2"}})
+        CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "TRP-IN"})
+        CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "TRP-IN"})
+        CustomModule.DeleteTable("dorvolio_ar_py_det", {"var_id", "=", "TRP-R1"})
+        CustomModule.DeleteTable("dorvolio_ar_py", {"var_id", "=", "TRP-R1"})
+        CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "IN", New String() {"TRP-I1", "TRP-I2"}})
+        CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "TRPC"})
+        CustomModule.DeleteTable("dorvolio_sys_sign", {"var_id", "=", "GL-JE", "AND", "var_desc1", "=", "Prepared by"})
+        CustomModule.DeleteTable("dorvolio_sys_pro_pri_2", {"var_modid", "=", "GL-JE", "AND", "var_name", "=", "TRP template"})
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_Invoice_Print_Shows_Its_Lines_And_Totals()
+        Clean()
+        CustomModule.InsertTable("dorvolio_ap_in", "var_id", "TRP-IN", "var_type", "Purchase Inventory", "var_venid", "TRPV", "dat_date", #3/5/2024#, "var_cur", "USD", "dou_sub", 30, "dou_net", 30, "var_status", "Open")
+        CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "TRP-IN", "int_line", 1, "var_itemid", "TRPA", "dou_qty", 2, "dou_amt", 20, "dou_net", 20)
+        CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "TRP-IN", "int_line", 2, "var_itemid", "TRPB", "dou_qty", 1, "dou_amt", 10, "dou_net", 10)
+        Try
+            Using Main As New MT.MAIN, F As New Reports.RPT_IN, V As New Reports.CrystalView
+                CustomModule.F = Main : Main.Show()
+                ' What AP_IN's Print passes: id, type, vendor, module, currency.
+                F.Param.AddRange({"TRP-IN", "Purchase Inventory", "TRPV", "AP-IN", "USD"})
+                F.Show()
+                Assert.True(F.MyReportParam(V))
+                V.RepPath = IO.Path.Combine(RptDir, V.RepPath.Split("\"c).Last)
+                Dim G As DataGridView() = Show(V)
+                Assert.Equal({"TRP-IN|TRPV|30"}, Rows(G(1), "var_id", "var_venid", "dou_net"))
+                Assert.Equal({"1|TRPA|20", "2|TRPB|10"}, Rows(G(2), "int_line", "var_itemid", "dou_net"))
+            End Using
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GL_Summary_Opens_Its_Detail_And_The_Detail_Opens_The_Journal()
+        Clean()
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP1", "var_name", "TRP cash")
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP2", "var_name", "TRP sales")
+        Dim Dates As Date() = {#3/5/2024#, #4/5/2024#, #5/5/2024#}, Amounts As Double() = {100, 50, 7}
+        For i As Integer = 0 To 2
+            CustomModule.InsertTable("dorvolio_gl_je", "var_id", "TRP-J" & i + 1, "dat_date", Dates(i), "var_status", "Posted", "var_desc", "ReportsJobsTests")
+            Dim Jid As Object = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", "TRP-J" & i + 1}, Nothing, Nothing)(0)(0)
+            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 1, "var_accid", "TRP1", "dou_debit", Amounts(i))
+            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 2, "var_accid", "TRP2", "dou_credit", Amounts(i))
+        Next
+        Try
+            Using Main As New MT.MAIN, V As New Reports.CrystalView With {.Name = "M004D001", .Text = "General Ledger Summary", .RepPath = RptDir & "\M004D001_M1.RPT"}
+                CustomModule.F = Main : Main.Show()
+                ' As the report selector passes them: user, currency flag, home currency, sort, order;
+                ' then the dates (a range that leaves out the last journal) and the accounts.
+                V.ValueDefault.AddRange(New Object() {"ADMIN", 0S, "USD", "Account", "A-Z"})
+                V.Value.AddRange(New Object() {"Range", #3/1/2024#, #4/30/2024#, "TRP1", "TRP2"})
+                Dim Summary As DataGridView = Show(V)(0)
+                Assert.Equal({"TRP1|150|0", "TRP2|0|150"}, Rows(Summary, "P_ACC", "Debit", "Credit"))
+                DoubleClick(Summary, 1, "P_ACC")
+                Dim Detail As Reports.CrystalView = Main.MdiChildren.OfType(Of Reports.CrystalView).Single(Function(W) W IsNot V)
+                Assert.EndsWith("M004D001_D1.RPT", Detail.RepPath)
+                Dim Lines As DataGridView = Show(Detail)(0)
+                Assert.Equal({"TRP2|TRP-J1|-100", "TRP2|TRP-J2|-150"}, Rows(Lines, "P_ACC", "P_ID", "Balance"))
+                DoubleClick(Lines, 1, "Debit")
+                Dim Journal As GL_JE = Main.MdiChildren.OfType(Of GL_JE).Single
+                Assert.Equal("TRP-J2", Journal.T_ID.Text)
+                Journal.Close()
+                Detail.Close()
+            End Using
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Print_Form_Saves_A_Template_With_Its_Signatures()
+        Clean()
+        Try
+            ' As FL_USER_PRO_PRI_2's New opens the journal's print form.
+            Using F As New Reports.RPT_JE With {.Tag = "ADD"}
+                F.C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple
+                F.Param.AddRange({"", "GL-JE"})
+                F.Show()
+                F.C_PRO_PRINT.Text = "TRP template"
+                F.DGV.Rows.Add(True, "Prepared by", "Accountant", "", False, False, False, 0)
+                F.M_SAVE.PerformClick()
+            End Using
+            Dim T As DataTable = CustomModule.GetTable("dorvolio_sys_pro_pri_2 T INNER JOIN dorvolio_sys_sign S ON S.var_id = T.var_modid AND S.int_line = T.int_line", "T.var_desc, S.var_desc1, S.tin_display", Nothing, {"T.var_modid", "=", "GL-JE", "AND", "T.var_name", "=", "TRP template"}, Nothing, Nothing)
+            Assert.Equal("Prepared by|True", T(0)(1) & "|" & T(0)(2))
+            Assert.NotEqual("", CStr(T(0)(0)))
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Report_Selector_Lists_No_Report_Without_A_Licence_And_Builds_A_Reports_Criteria()
+        TestDb.Connect()
+        Using F As New Reports.RPT_CTRL
+            F.Show()
+            Assert.Equal(0, F.MyTotalIndex())
+            F.MyReportOption("M004D001", 0)
+            F.MyInitializeCriteria("M004D001", 0)
+            Dim V As ArrayList = F.MyParamValue("M004D001")
+            Assert.Equal(New Object() {"All", "All", "All"}, New Object() {V(0), V(3), V(4)})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Customer_Statement_Shows_The_Running_Balance_And_What_Is_Left_On_Each_Invoice()
+        Clean()
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "TRPC", "var_name", "TRP customer")
+        CustomModule.InsertTable("dorvolio_ar_in", "var_id", "TRP-I1", "var_cusid", "TRPC", "dat_date", #1/10/2024#, "dat_due", #2/10/2024#, "dou_net", 100, "var_status", "Posted")
+        CustomModule.InsertTable("dorvolio_ar_in", "var_id", "TRP-I2", "var_cusid", "TRPC", "dat_date", #3/10/2024#, "dat_due", #4/10/2024#, "dou_net", 40, "var_status", "Posted")
+        CustomModule.InsertTable("dorvolio_ar_py", "var_id", "TRP-R1", "var_cusid", "TRPC", "dat_date", #3/20/2024#, "dou_amt", 60, "var_status", "Posted")
+        CustomModule.InsertTable("dorvolio_ar_py_det", "var_id", "TRP-R1", "int_line", 1, "var_docid", "TRP-I1", "dou_amt", 60)
+        Try
+            Using Main As New MT.MAIN, V As New Reports.CrystalView With {.RepPath = RptDir & "\DORVOLIO_AR_CS.RPT"}
+                CustomModule.F = Main : Main.Show()
+                ' As RPT_CS passes them: customer, header, logo, currency, statement date, period
+                ' (0: all as of the statement date), range, from, to, opening balance, symbol, template.
+                V.Value.AddRange(New Object() {"TRPC", 0, "", "USD", #4/30/2024#, 0S, "All", #1/1/2024#, #4/30/2024#, 0S, 0S, ""})
+                Dim G As DataGridView() = Show(V)
+                Assert.Equal({"TRP-I1|100", "TRP-I2|140", "TRP-R1|80"}, Rows(G(1), "Document No", "Balance"))
+                Assert.Equal({"TRP-I1|40", "TRP-I2|40"}, Rows(G(2), "Document No", "Balance"))
+            End Using
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+End Class

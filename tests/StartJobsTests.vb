@@ -1,0 +1,88 @@
+''' <summary>
+''' The File menu jobs behind the start (issue 9), through their forms: the rights a role is given
+''' in FL_USER_PER, then enforced; the user list's copy, delete and protected Administrator.
+''' </summary>
+Public Class StartJobsTests
+    Public Sub New()
+        TestDb.Connect()
+    End Sub
+
+    <Fact>
+    Public Sub FL_USER_PER_Rights_Are_Enforced_By_MyPermission()
+        Dim Role As Object = 0
+        InsertTable("dorvolio_user", "var_id", "T_CLERK", "var_name", "Clerk", "tin_inactive", 0)
+        Try
+            Using P As New MT.FL_USER_PER With {.Action = MT.FL_USER_PER.Mode.ADD}
+                Find(P, "T_NAME").Tag = 0 : Find(P, "T_NAME").Text = "T_ROLE"
+                P.Show()
+                CType(Find(P, "DGV1"), DataGridView).Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_modid").Value = "FL_USER_LIST").Cells(4).Value = True
+                Modal(Sub() Menu(P, "M_SAVE"))
+                Role = Find(P, "T_NAME").Tag
+            End Using
+            InsertTable("dorvolio_user_role", "var_id", "T_CLERK", "int_id", Role)
+            CustomModule.UID = "T_CLERK"
+            Assert.False(MyPermission(FrmRep.Frm, Permission.Display, "FL_USER_LIST"))
+            Modal(Sub() Assert.True(MyPermission(FrmRep.Frm, Permission.Add, "FL_USER_LIST")))
+        Finally
+            TestDb.Connect()
+            ExecuteProcedue("DORVOLIO_PRO_EXC_FL_USER_DEL", "P1", "USER", "P2", "T_CLERK")
+            ExecuteProcedue("DORVOLIO_PRO_EXC_FL_USER_DEL", "P1", "ROLE", "P2", Role)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FL_USER_LIST_Copies_With_The_Password_And_Deletes_But_Not_ADMIN()
+        InsertTable("dorvolio_user", "var_id", "T_SRC", "var_name", "Source", "var_pwd", New DORVOLIOSecurity().MyEnc("[T_SRC]pw1"), "tin_inactive", 0)
+        Try
+            Using L As New MT.FL_USER_LIST
+                L.Show()
+                Dim Grid As DataGridView = Find(L, "DGV1")
+                Dim Pick = Sub(ID As String) Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = ID).Cells(1)
+                Pick("ADMIN")
+                Modal(Sub() Menu(L, "M_DELETE"))
+                Pick("T_SRC")
+                Modal(Sub() Menu(L, "M_DUP"), Sub(U As MT.FL_USER)
+                                                  U.T_ID.Text = "T_COPY"
+                                                  U.M_SAVE.PerformClick()
+                                              End Sub)
+                Using Login As New DORVOLIO.LOGIN
+                    Modal(Sub() Assert.True(Login.CheckUser("T_COPY", "pw1")))
+                End Using
+                TestDb.Connect()
+                Pick("T_COPY")
+                Modal(Sub() Menu(L, "M_DELETE"))
+            End Using
+            Assert.True(Exist("dorvolio_user", "var_id", {"var_id", "=", "ADMIN"}, Nothing, False))
+            Assert.False(Exist("dorvolio_user", "var_id", {"var_id", "=", "T_COPY"}, Nothing, False))
+        Finally
+            TestDb.Connect()
+            ExecuteProcedue("DORVOLIO_PRO_EXC_FL_USER_DEL", "P1", "USER", "P2", "T_SRC")
+            ExecuteProcedue("DORVOLIO_PRO_EXC_FL_USER_DEL", "P1", "USER", "P2", "T_COPY")
+        End Try
+    End Sub
+
+    Private Function Find(Frm As Form, Name As String) As Control
+        Return Frm.Controls.Find(Name, True)(0)
+    End Function
+
+    Private Sub Menu(Frm As Form, Item As String)
+        CType(Find(Frm, "MAIN"), MenuStrip).Items(Item).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Runs Action; a user dialog it opens is handed to OnUser once, every other modal window
+    ''' (message boxes) is answered Yes.
+    ''' </summary>
+    Private Sub Modal(Action As Action, Optional OnUser As Action(Of MT.FL_USER) = Nothing)
+        Dim Done As New List(Of Form)
+        Using T As New Timer With {.Interval = 300}
+            AddHandler T.Tick, Sub()
+                                   For Each W As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal AndAlso Not Done.Contains(X)).ToList
+                                       If TypeOf W Is MT.FL_USER Then Done.Add(W) : W.BeginInvoke(Sub() OnUser(W)) Else W.DialogResult = DialogResult.Yes
+                                   Next
+                               End Sub
+            T.Start()
+            Action()
+        End Using
+    End Sub
+End Class
