@@ -10930,3 +10930,94 @@ END$$
 
 
 DELIMITER ;
+
+-- ===== AR jobs helper (issue 13), block 8: shipments (AR_SM, AR_SM_LIS): documents to ship, their lines; LOAD_ORDER sends every AR-% to _LOAD_ORDER_AR_ALL =====
+
+DELIMITER $$
+
+-- The item lines of the posted sales documents (P_TYPE AR-IN, AR-RET or AR-CN) listed in P_IDS
+-- ('A','B', or one id) in the columns of the shipment grid (AR_SM): document, line, item,
+-- description, unit, quantity (with FOC), shipped by other shipments than P_SM, and to ship now
+-- (what is left).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_SM_LINES`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_SM_LINES`(IN P_TYPE VARCHAR(20), IN P_IDS TEXT, IN P_SM VARCHAR(50))
+BEGIN
+  DECLARE V_IDS TEXT DEFAULT REPLACE(REPLACE(COALESCE(P_IDS, ''), '''', ''), ' ', '');
+  SELECT L.var_id AS `Document`, L.int_line AS `Line`, L.var_itemid AS `Item Id`, COALESCE(L.txt_desc, '') AS `Description`,
+         COALESCE(L.var_uomid, '') AS `Uom Id`, L.dou_qty AS `Qty`,
+         COALESCE(S.dou_qty, 0) AS `Shipped`, GREATEST(ROUND(L.dou_qty - COALESCE(S.dou_qty, 0), 6), 0) AS `Ship Now`
+    FROM (SELECT D.var_id, D.int_line, D.var_itemid, D.txt_desc, D.var_uomid, D.dou_qty + D.dou_foc AS dou_qty
+            FROM dorvolio_ar_in_det D WHERE P_TYPE = 'AR-IN' AND FIND_IN_SET(D.var_id, V_IDS) AND COALESCE(D.var_uomid, '') <> ''
+          UNION ALL
+          SELECT D.var_id, D.int_line, D.var_itemid, D.txt_desc, D.var_uomid, D.dou_qty + D.dou_foc
+            FROM dorvolio_ar_ret_det D WHERE P_TYPE = 'AR-RET' AND FIND_IN_SET(D.var_id, V_IDS)
+          UNION ALL
+          SELECT D.var_id, D.int_line, D.var_itemid, D.txt_desc, D.var_uomid, D.dou_qty + D.dou_foc
+            FROM dorvolio_ar_cn_det D WHERE P_TYPE = 'AR-CN' AND FIND_IN_SET(D.var_id, V_IDS) AND COALESCE(D.var_itemid, '') <> '') L
+    LEFT JOIN (SELECT T.var_poid, T.int_poline, SUM(T.dou_qty) AS dou_qty
+                 FROM dorvolio_ar_sm_det T INNER JOIN dorvolio_ar_sm H ON H.var_id = T.var_id
+                WHERE H.var_type = P_TYPE AND H.var_status <> 'Deleted' AND H.var_id <> COALESCE(P_SM, '')
+                GROUP BY T.var_poid, T.int_poline) S ON S.var_poid = L.var_id AND S.int_poline = L.int_line
+   ORDER BY L.var_id, L.int_line;
+END$$
+
+-- The sales lines a form loads from other documents: shipments (P1 AR-SM-IN, AR-SM-RET,
+-- AR-SM-CN: the lines of documents P2 for shipment P3) here, the rest in _LOAD_ORDER_AR.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'AR-SM-%' THEN
+    CALL DORVOLIO_PRO_AR_SM_LINES(CONCAT('AR-', SUBSTRING(P1, 7)), P2, P3);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_ORDER_AR(P1, P2, P3, P4);
+  END IF;
+END$$
+
+-- Documents to ship (AR_SM_LIS; P1 'AR-SM'): the posted sales invoices, returns and credit notes
+-- with item lines, of customer P2 (all when blank), dated between dat_df and dat_dt unless the
+-- range var_range is All, whose shipping is P3 (All, Unshipped, Partially Shipped, Fully
+-- Shipped): type, number, reference, date, customer, amount and shipping status.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_ORDER`$$
+CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_ORDER`(IN var_column VARCHAR(100), IN var_range VARCHAR(50), IN dat_df DATETIME, IN dat_dt DATETIME,
+                                            IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(255))
+BEGIN
+  SELECT X.* FROM (
+    SELECT D.typ AS `Type`, D.var_id AS `Entry No`, COALESCE(D.var_ref, '') AS `Reference`, D.dat_date AS `Date`,
+           D.var_cusid AS `Customer Id`, COALESCE(C.var_name, '') AS `Customer Name`, D.dou_net AS `Amount`,
+           CASE WHEN COALESCE(S.dou_qty, 0) <= 0 THEN 'Unshipped' WHEN S.dou_qty >= Q.dou_qty - 0.000001 THEN 'Fully Shipped' ELSE 'Partially Shipped' END AS `Ship Status`
+      FROM (SELECT 'AR-IN' AS typ, var_id, var_ref, dat_date, var_cusid, dou_net FROM dorvolio_ar_in WHERE var_status = 'Posted' AND var_type <> 'Apply to GL Account'
+            UNION ALL SELECT 'AR-RET', var_id, var_ref, dat_date, var_cusid, dou_net FROM dorvolio_ar_ret WHERE var_status = 'Posted'
+            UNION ALL SELECT 'AR-CN', var_id, var_ref, dat_date, var_cusid, dou_net FROM dorvolio_ar_cn WHERE var_status = 'Posted' AND var_type <> 'Apply to GL Account') D
+      INNER JOIN (SELECT 'AR-IN' AS typ, var_id, SUM(dou_qty + dou_foc) AS dou_qty FROM dorvolio_ar_in_det GROUP BY var_id
+                  UNION ALL SELECT 'AR-RET', var_id, SUM(dou_qty + dou_foc) FROM dorvolio_ar_ret_det GROUP BY var_id
+                  UNION ALL SELECT 'AR-CN', var_id, SUM(dou_qty + dou_foc) FROM dorvolio_ar_cn_det WHERE COALESCE(var_itemid, '') <> '' GROUP BY var_id) Q
+              ON Q.typ = D.typ AND Q.var_id = D.var_id AND Q.dou_qty > 0
+      LEFT JOIN (SELECT H.var_type, T.var_poid, SUM(T.dou_qty) AS dou_qty FROM dorvolio_ar_sm_det T INNER JOIN dorvolio_ar_sm H ON H.var_id = T.var_id
+                  WHERE H.var_status <> 'Deleted' GROUP BY H.var_type, T.var_poid) S ON S.var_type = D.typ AND S.var_poid = D.var_id
+      LEFT JOIN dorvolio_mt_cus C ON C.var_id = D.var_cusid
+     WHERE COALESCE(P1, 'AR-SM') = 'AR-SM' AND (COALESCE(P2, '') = '' OR D.var_cusid = P2)
+       AND (COALESCE(var_range, 'All') IN ('All', '') OR DATE(D.dat_date) BETWEEN DATE(dat_df) AND DATE(dat_dt))) X
+   WHERE COALESCE(P3, 'All') IN ('All', '') OR X.`Ship Status` = P3
+   ORDER BY X.`Date`, X.`Entry No`;
+END$$
+
+DELIMITER ;
+
+DELIMITER $$
+
+-- The purchase branch first as before; every sales P1 goes to _LOAD_ORDER_AR_ALL.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    CALL DORVOLIO_PRO_LOAD_ORDER_AP(P1, P2, P3, P4);
+  ELSE
+    BEGIN
+      IF P1 LIKE 'AR-%' THEN
+        CALL DORVOLIO_PRO_LOAD_ORDER_AR_ALL(P1, P2, P3, P4);
+      END IF;
+    END;
+  END IF;
+END$$
+
+DELIMITER ;

@@ -353,11 +353,10 @@ Public Class AR_IN_PY_SD : Inherits Form
                     ' UPDATE SD WAVE
                     Call UpdateTable("dorvolio_ar_py_sd_det", New Object() {"var_id", "=", Param(0), "AND", "int_line", "=", ToDouble(T_NUM.T_1.Text.Trim, 0)}, "dou_wave", ToDouble(GetTable("dorvolio_ar_py_sd_det", "COALESCE(SUM(dou_wave), 0)", Nothing, {"var_id", "=", Param(0), "AND", "int_line", "=", ToDouble(T_NUM.T_1.Text.Trim, 0)}, Nothing, Nothing)(0)(0)) + ToDouble(T_AMT_WAVE.T_1.Text.Trim, P_DEC_AMT_FOR))
 
-                    ' Runs after the waiver update and only for a new receipt. It receives the
-                    ' invoice, the decimals, the new payment id and the waiver.
-                    If K_PAY.Checked Then
-                        ExecuteProcedue("DORVOLIO_PRO_UPDATE_AR_PY_SD_PAY_ALL", "P1", Param(0), "P2", P_DEC_AMT_FOR, "P3", PYID, "P4", ToDouble(T_AMT_WAVE.T_1.Text.Trim, P_DEC_AMT_FOR))
-                    End If
+                    ' Runs after the waiver update and only for a new receipt: the instalments'
+                    ' paid amounts are worked out again from the schedule's receipts, this one
+                    ' included, whether it pays one instalment or (K_PAY) all of them.
+                    ExecuteProcedue("DORVOLIO_PRO_UPDATE_AR_PY_SD_PAY_ALL", "P1", Param(0), "P2", P_DEC_AMT_FOR, "P3", PYID, "P4", ToDouble(T_AMT_WAVE.T_1.Text.Trim, P_DEC_AMT_FOR))
                 End If
 
                 MsgBox("The sale invoice record with id: '" & Param(0) & "' was successfully paid.", vbInformation + vbOKOnly, AppMsg)

@@ -128,7 +128,8 @@ Partial Public Class AR_PY
                 DT_TEMP.AcceptChanges()
                 DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R As DataRow)
                                                                   R("var_id") = Num
-                                                                  R.SetAdded()
+                                                                  ' Written as new rows: the stored ones were deleted above.
+                                                                  R.AcceptChanges() : R.SetAdded()
                                                               End Sub)
                 CMDB = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(1))
                 Da(1).Update(DT_TEMP)

@@ -290,43 +290,10 @@ Partial Public Class AR_PY
                                 Changed = False
                                 RowsIndex.Cells(11).Value = ToDouble(.L_8.Text, P_DEC_AMT_FOR)
 
-                                Dim MyArray As List(Of DataRow) = (From MyRow As DataRow In DT_TEMP.Rows
-                                                                   Where MyRow.Item(0) = RowsIndex.Cells(0).Value).ToList
-
-                                MyArray.ForEach(Sub(MyRow)
-                                                    MyRow.Item(4) = ToDouble(MyRow.Item(4), P_DEC_AMT_FOR)
-                                                    MyRow.Item(7) = ToDouble(MyRow.Item(7), P_DEC_AMT_FOR)
-                                                    MyRow.Item(10) = ToDouble(MyRow.Item(10), P_DEC_AMT_FOR)
-                                                    MyRow.Item(11) = ToDouble(MyRow.Item(11), P_DEC_AMT_FOR)
-                                                    ' Columns 12 to 15 are the rounded values of columns
-                                                    ' 4, 7, 10 and 11 times the rate the dialog left in
-                                                    ' L_CUR7. CDbl throws if L_CUR7 is empty.
-                                                    MyRow.Item(12) = ToDouble(MyRow.Item(4), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-                                                    MyRow.Item(13) = ToDouble(MyRow.Item(7), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-                                                    MyRow.Item(14) = ToDouble(MyRow.Item(10), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-                                                    MyRow.Item(15) = ToDouble(MyRow.Item(11), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-
-                                                End Sub)
-
-                                'Update DT_TEMP
-                                Dim MyArr_DT As List(Of DataRow) = (From MyRow As DataRow In .DT_TEMP.Rows).ToList
-                                ' The rows are iterated from a list snapshot because Delete
-                                ' changes the dialog table's Rows while the loop runs.
-                                MyArr_DT.ForEach(Sub(MyRow)
-
-                                                     Dim Arr0 = New Object
-                                                     ' Each row is copied with columns 9, 8, 10 and 11
-                                                     ' moved into 14, 13, 12 and 15. The copy is then
-                                                     ' added to this form's DT_TEMP.
-                                                     Arr0 = MyRow.ItemArray.Clone
-                                                     Arr0.SetValue(MyRow.Item(9), 14)
-                                                     Arr0.SetValue(MyRow.Item(8), 13)
-                                                     Arr0.SetValue(MyRow.Item(10), 12)
-                                                     Arr0.SetValue(MyRow.Item(11), 15)
-
-                                                     MyRow.Delete()
-                                                     Me.DT_TEMP.Rows.Add(Arr0)
-                                                 End Sub)
+                                ' The application rows of this invoice are replaced by those the
+                                ' dialog leaves (its copy holds only them).
+                                Call (From MyRow As DataRow In DT_TEMP.Rows Where NullOK(MyRow.Item("var_num")) = NullOK(RowsIndex.Cells(0).Value)).ToList.ForEach(Sub(MyRow) DT_TEMP.Rows.Remove(MyRow))
+                                .DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(MyRow) DT_TEMP.LoadDataRow(MyRow.ItemArray, True))
 
 
                             End If
@@ -380,35 +347,10 @@ Partial Public Class AR_PY
 
                         If .ShowDialog = DialogResult.OK Then
 
-                            ' Unlike the invoice path, every temp row is recalculated, not only
-                            ' the rows for one document.
-                            Dim MyArray As List(Of DataRow) = (From MyRow As DataRow In DT_TEMP.Rows).ToList
-
-                            MyArray.ForEach(Sub(MyRow)
-                                                MyRow.Item(4) = ToDouble(MyRow.Item(4), P_DEC_AMT_FOR)
-                                                MyRow.Item(7) = ToDouble(MyRow.Item(7), P_DEC_AMT_FOR)
-                                                MyRow.Item(10) = ToDouble(MyRow.Item(10), P_DEC_AMT_FOR)
-                                                MyRow.Item(11) = ToDouble(MyRow.Item(11), P_DEC_AMT_FOR)
-                                                MyRow.Item(12) = ToDouble(MyRow.Item(4), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-                                                MyRow.Item(13) = ToDouble(MyRow.Item(7), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-                                                MyRow.Item(14) = ToDouble(MyRow.Item(10), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-                                                MyRow.Item(15) = ToDouble(MyRow.Item(11), P_DEC_AMT_FOR) * CDbl(.L_CUR7.Text.Trim)
-
-                                            End Sub)
-
-                            Dim MyArr_DT As List(Of DataRow) = (From MyRow As DataRow In .DT_TEMP.Rows).ToList
-                            MyArr_DT.ForEach(Sub(MyRow)
-
-                                                 Dim Arr0 = New Object
-                                                 Arr0 = MyRow.ItemArray.Clone
-                                                 Arr0.SetValue(MyRow.Item(9), 14)
-                                                 Arr0.SetValue(MyRow.Item(8), 13)
-                                                 Arr0.SetValue(MyRow.Item(10), 12)
-                                                 Arr0.SetValue(MyRow.Item(11), 15)
-
-                                                 MyRow.Delete()
-                                                 Me.DT_TEMP.Rows.Add(Arr0)
-                                             End Sub)
+                            ' Unlike the invoice path, every application row is replaced by those
+                            ' the dialog leaves.
+                            DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(MyRow) DT_TEMP.Rows.Remove(MyRow))
+                            .DT_TEMP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(MyRow) DT_TEMP.LoadDataRow(MyRow.ItemArray, True))
 
                         End If
 

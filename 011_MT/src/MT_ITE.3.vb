@@ -67,39 +67,10 @@ Partial Public Class MT_ITE
                 K_LOT.Enabled = False
             End If
             M_SAVE.Tag = "SAVE"
-            ' Column positions are fixed by the procedure's result order; CBool and CDec throw if
-            ' a value is DBNull.
-            Ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(
-                Sub(N)
-                    DGV1.Rows.Add()
-                    Dim I As Integer = DGV1.Rows.Count - 1
-                    DGV1.Item(0, I).Value = CBool(N(0))
-                    DGV1.Item(1, I).Value = N(1)
-                    DGV1.Item(2, I).Value = CDec(N(2))
-                    DGV1.Item(3, I).Value = CDec(N(3))
-                    DGV1.Item(4, I).Value = CDec(N(4))
-                    DGV1.Item(5, I).Value = N(5)
-                    DGV1.Item(6, I).Value = N(6)
-                End Sub)
-            Ds.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(
-                Sub(N)
-                    DGV2.Rows.Add()
-                    Dim I As Integer = DGV2.Rows.Count - 1
-                    DGV2.Item(0, I).Value = N(0)
-                    DGV2.Item(1, I).Value = N(1)
-                    DGV2.Item(2, I).Value = CDec(N(2))
-                End Sub)
-            Ds.Tables(3).Rows.Cast(Of DataRow).ToList.ForEach(
-                Sub(N)
-                    DGV3.Rows.Add()
-                    Dim I As Integer = DGV3.Rows.Count - 1
-                    DGV3.Item(0, I).Value = CDate(N(0))
-                    DGV3.Item(1, I).Value = CDate(N(1))
-                    DGV3.Item(2, I).Value = CDec(N(2))
-                    DGV3.Item(3, I).Value = CDec(N(3))
-                    DGV3.Item(4, I).Value = CDec(N(4))
-                    DGV3.Item(5, I).Value = CDec(N(5))
-                End Sub)
+            ' Each grid takes the procedure's columns in its own column order.
+            Ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(N) DGV1.Rows.Add(N.ItemArray.Take(DGV1.ColumnCount).ToArray))
+            Ds.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(Sub(N) DGV2.Rows.Add(N.ItemArray.Take(DGV2.ColumnCount).ToArray))
+            Ds.Tables(3).Rows.Cast(Of DataRow).ToList.ForEach(Sub(N) DGV3.Rows.Add(N.ItemArray.Take(DGV3.ColumnCount).ToArray))
             Ds.Tables(4).Rows.Cast(Of DataRow).ToList.ForEach(
                 Sub(N)
                     DGV4.Rows.Add()
@@ -208,41 +179,26 @@ Partial Public Class MT_ITE
         If T_DE.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("FA_DEPRE_EXP", Num, "NA", T_DE.Text.Trim)
 
         '2
-        If DGV1.Rows.Count > 1 Then
-            ' Commits a pending cell edit so the checkbox and flag values read below are current.
-            DGV1.EndEdit()
-            Dim Content As Boolean
-            Dim Code As Boolean
-            DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(
-            Sub(R)
-                If R.Cells(6).Value = 1 Then Content = True
-                If R.Cells(5).Value = 1 Then Code = True
-            End Sub)
-            ' Each flag is negated: if any checked unit row has 1 in column 6, the base unit's
-            ' content flag is saved as False, likewise column 5 for code. An empty grid saves both
-            ' as 1.
-            Ds.Tables(1).Rows.Add(Num, T_UOM.Text.Trim, 0, 1, Not Content, Not Code, 1, 0)
-        Else
-            Ds.Tables(1).Rows.Add(Num, T_UOM.Text.Trim, 0, 1, 1, 1, 1, 0)
-        End If
+        ' The base unit first (line 0, factor 1, default), then each unit of the grid in its order.
+        DGV1.EndEdit()
+        Ds.Tables(1).Rows.Add(Num, T_UOM.Text.Trim, 0, 1, 1, 1, 1, 0)
+        DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList.ForEach(Sub(R) Ds.Tables(1).Rows.Add(Num, R.Cells(0).Value, R.Index + 1, CDec(R.Cells(1).Value), CBool(R.Cells(2).Value), CBool(R.Cells(3).Value), 0, CInt(R.Cells(4).Value)))
 
         '3
-        If DGV2.Rows.Count > 1 Then DGV2.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(Sub(R) Ds.Tables(2).Rows.Add(Num, R.Cells(1).Value, CDec(R.Cells(2).Value)))
+        DGV2.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList.ForEach(Sub(R) Ds.Tables(2).Rows.Add(Num, R.Cells(0).Value, R.Cells(2).Value, R.Cells(3).Value, R.Index + 1, CDec(R.Cells(4).Value)))
 
         '4
         If DGV3.Rows.Count > 1 And K_SCH.Checked = False Then
             Dim DT As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_MT_ITE_PRI_HIS", "P1", Num).Tables(0)
-            ' The key on the first four columns lets Rows.Find match a grid row on cells 1 to 4.
-            ' Only new rows and rows whose column 5 value differs are queued.
+            ' The key (item, price code, UOM, currency) finds the stored price of a grid row. A new
+            ' price, or one that differs from the stored one, also goes to the price history.
             DT.PrimaryKey = {DT.Columns(0), DT.Columns(1), DT.Columns(2), DT.Columns(3)}
-            DGV3.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(
+            DGV3.EndEdit()
+            DGV3.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList.ForEach(
                 Sub(R)
-                    Dim FR As DataRow = DT.Rows.Find({R.Cells(1).Value, R.Cells(2).Value, R.Cells(3).Value, R.Cells(4).Value})
-                    If IsNothing(FR) Then
-                        Ds.Tables(3).Rows.Add(Num, R.Cells(1).Value, CDec(R.Cells(2).Value), CDec(R.Cells(3).Value), R.Cells(4).Value, CDec(R.Cells(5).Value))
-                    Else
-                        If FR(5) <> CDec(R.Cells(5).Value) Then Ds.Tables(3).Rows.Add(Num, R.Cells(1).Value, CDec(R.Cells(2).Value), CDec(R.Cells(3).Value), R.Cells(4).Value, CDec(R.Cells(5).Value))
-                    End If
+                    Ds.Tables(3).Rows.Add(Num, R.Cells(0).Value, R.Cells(1).Value, R.Cells(2).Value, R.Index + 1, CDec(R.Cells(3).Value))
+                    Dim FR As DataRow = DT.Rows.Find({Num, R.Cells(0).Value, R.Cells(1).Value, R.Cells(2).Value})
+                    If IsNothing(FR) OrElse FR(5) <> CDec(R.Cells(3).Value) Then Ds.Tables(4).Rows.Add(Num, R.Cells(0).Value, R.Cells(1).Value, R.Cells(2).Value, Now, CDec(R.Cells(3).Value), R.Index + 1)
                 End Sub)
         End If
 

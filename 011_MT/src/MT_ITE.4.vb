@@ -190,7 +190,7 @@ Partial Public Class MT_ITE
             ' Blank cells are not skipped here, so a row with an empty id is reported by this
             ' check as not found.
             Dim rowdatabase = (From X As DataGridViewRow In DGV1.Rows
-                               Where Not TBL.Rows.Contains(X.Cells(0).Value)
+                               Where Not X.IsNewRow AndAlso Not TBL.Rows.Contains(X.Cells(0).Value)
                                Select X.Cells(0)).FirstOrDefault
 
             If IsNothing(rowdatabase) = False Then
@@ -222,7 +222,7 @@ Partial Public Class MT_ITE
 
             '--> Check Empty
             Dim rowempty = (From X As DataGridViewRow In DGV1.Rows
-                            Where X.Cells(0).Value = ""
+                            Where Not X.IsNewRow AndAlso X.Cells(0).Value = ""
                             Select X.Cells(0)).FirstOrDefault
 
             If IsNothing(rowempty) = False Then
@@ -269,7 +269,7 @@ Partial Public Class MT_ITE
                 TBL.PrimaryKey = {TBL.Columns(0)}
 
                 Dim rowinvalid = (From X As DataGridViewRow In DGV2.Rows
-                                  Where Not TBL.Rows.Contains(X.Cells(0).Value)
+                                  Where Not X.IsNewRow AndAlso Not TBL.Rows.Contains(X.Cells(0).Value)
                                   Select X.Cells(0)).FirstOrDefault
 
                 If IsNothing(rowinvalid) = False Then
@@ -370,7 +370,7 @@ Partial Public Class MT_ITE
 
                 '--> Check Empty
                 Dim rowempty = (From X As DataGridViewRow In DGV2.Rows
-                                Where X.Cells(0).Value = ""
+                                Where Not X.IsNewRow AndAlso X.Cells(0).Value = ""
                                 Select X.Cells(0)).FirstOrDefault
 
                 If IsNothing(rowempty) = False Then
@@ -418,7 +418,7 @@ Partial Public Class MT_ITE
                 TBL.PrimaryKey = {TBL.Columns(0)}
 
                 Dim rowinvalid = (From X As DataGridViewRow In DGV3.Rows
-                                  Where Not TBL.Rows.Contains(X.Cells(1).Value)
+                                  Where Not X.IsNewRow AndAlso Not TBL.Rows.Contains(X.Cells(1).Value)
                                   Select X.Cells(1)).FirstOrDefault
 
                 If IsNothing(rowinvalid) = False Then
@@ -492,7 +492,7 @@ Partial Public Class MT_ITE
 
                 '--> Check Empty
                 Dim rowempty = (From X As DataGridViewRow In DGV3.Rows
-                                Where X.Cells(1).Value = ""
+                                Where Not X.IsNewRow AndAlso X.Cells(1).Value = ""
                                 Select X.Cells(1)).FirstOrDefault
 
                 If IsNothing(rowempty) = False Then
@@ -550,7 +550,7 @@ Partial Public Class MT_ITE
                 TBL.PrimaryKey = {TBL.Columns(0)}
 
                 Dim rowinvalid = (From X As DataGridViewRow In DGV_ADDON.Rows
-                                  Where Not TBL.Rows.Contains(X.Cells(0).Value)
+                                  Where Not X.IsNewRow AndAlso Not TBL.Rows.Contains(X.Cells(0).Value)
                                   Select X.Cells(0)).FirstOrDefault
 
                 If IsNothing(rowinvalid) = False Then

@@ -80,6 +80,8 @@ Public Class MT_PMT_TERM_SD
         ' with var_amt_per '%' shows as "1,500.00 %".
         Dim DT As DataTable = CustomClass.CustomModule.GetTable("dorvolio_mt_pmt_term_sd T1", "COALESCE(T1.int_id, 0), COALESCE(T1.var_desc, ''), COALESCE(T1.var_term_type, ''), COALESCE(T1.var_period, ''), COALESCE(T1.int_term, 0), COALESCE(T1.var_type, ''), IF(COALESCE(T1.dou_type_per, 0) = '', '', CONCAT(FORMAT(COALESCE(T1.dou_type_per, 0), 2), ' ', COALESCE(T1.var_amt_per, ''))), IF(COALESCE(T1.int_period_num, 0) = 0, '', CONCAT(COALESCE(T1.int_period_num, 0), ' ', COALESCE(T1.var_period_type, ''))), COALESCE(T1.dou_rate_per, 0), COALESCE(T1.var_method, ''), COALESCE(T1.var_cal_type, '')", "T1.int_id", {"T1.var_id", "=", Param(0)}, Nothing, Nothing)
         DT.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) DGV.Rows.Add(r.ItemArray))
+        ' Filling the grid is no edit (Mono raises CellValueChanged for rows added with values).
+        Edited = False
     End Sub
 
     Sub AR_IN_SCH_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
