@@ -11021,3 +11021,42 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Settings jobs (issue 10). General Setting's default-account grid: the account column is named
+-- `Account Id`, the name its lookup button and F12 list answer to (MT_GEN_SET, FL_ACC_SET_DEF).
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_MT_GEN_SET`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_MT_GEN_SET`()
+BEGIN
+  SELECT COALESCE(D.var_name, D.var_id) AS `Account Setting`, COALESCE(S.var_accid, '') AS `Account Id`,
+         COALESCE(A.var_name, '') AS `Account Name`, D.var_id AS `Type`, COALESCE(D.var_sys_module, '') AS var_sys_module,
+         COALESCE(D.var_group, '') AS var_group, D.int_group_line, D.tin_req
+    FROM dorvolio_sys_def_acc D
+         LEFT JOIN dorvolio_mt_acc_set S ON S.var_type = D.var_id AND S.var_groupid = 'DEFAULT' AND S.var_subgroupid = 'DEFAULT'
+         LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_accid
+   ORDER BY D.int_sortor, D.var_id;
+  SELECT var_id AS `ID`, COALESCE(var_name, '') AS `Type of Additional COGS`, COALESCE(var_desc, '') AS `Description`, tin_inactive AS `Inactive`
+    FROM dorvolio_sys_add_cost ORDER BY int_line, var_id;
+  SELECT var_id, COALESCE(var_name, '') AS var_name FROM dorvolio_sys_config ORDER BY var_id;
+  SELECT int_id, COALESCE(var_name, '') AS var_name, (COALESCE(tin_inactive, 1) = 1) AS tin_inactive, int_line
+    FROM dorvolio_sys_pro_hie ORDER BY int_line;
+  SELECT var_group FROM dorvolio_sys_def_acc GROUP BY var_group ORDER BY MIN(int_sortor);
+END$$
+DELIMITER ;
+
+-- Where each master is used (SysInUsed), run again now that the document tables of the later
+-- blocks exist (same statement as the masters block).
+INSERT IGNORE INTO `dorvolio_sys_in_used` (`var_modid`, `var_table`, `var_column`)
+SELECT M.var_modid, C.table_name, C.column_name
+  FROM (SELECT 'MT_ACC' AS var_modid, 'var_accid' AS col, 'dorvolio_mt_acc' AS own UNION ALL SELECT 'MT_ACC', 'var_preaccid', 'dorvolio_mt_acc'
+        UNION ALL SELECT 'MT_CLA', 'var_claid', 'dorvolio_mt_cla' UNION ALL SELECT 'MT_CUR', 'var_cur', 'dorvolio_mt_cur'
+        UNION ALL SELECT 'MT_UOM', 'var_uomid', 'dorvolio_mt_uom' UNION ALL SELECT 'MT_LOC', 'var_locid', 'dorvolio_mt_loc'
+        UNION ALL SELECT 'MT_PRI_COD', 'var_pricecode', 'dorvolio_mt_pri_cod' UNION ALL SELECT 'MT_PMT_TERM', 'var_term', 'dorvolio_mt_pmt_term'
+        UNION ALL SELECT 'MT_PMT_METH', 'var_pmttype', 'dorvolio_mt_pmt_meth' UNION ALL SELECT 'MT_CUS', 'var_cusid', 'dorvolio_mt_cus'
+        UNION ALL SELECT 'MT_VEN', 'var_venid', 'dorvolio_mt_ven' UNION ALL SELECT 'MT_EMP', 'var_empid', 'dorvolio_mt_emp'
+        UNION ALL SELECT 'MT_ITE', 'var_itemid', 'dorvolio_mt_ite' UNION ALL SELECT 'MT_POS', 'var_posid', 'dorvolio_mt_pos'
+        UNION ALL SELECT 'MT_CUS_ZONE', 'var_cus_zone', 'dorvolio_mt_cus_zone') M
+       INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
+ WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
+   AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));

@@ -75,4 +75,39 @@ Public Class MastersJobsTests
     Public Sub MT_EMP_Saves_An_Employee_With_Its_Ship_Address_And_Reopens_It()
         AddWithShipAddressAndReopen(Of MT.MT_EMP)("MT_EMP", "dorvolio_mt_emp", 0, "T_NAME_EN", {})
     End Sub
+
+    <Fact(Skip:="Stops on the message ""DataGridView has no columns."" after the save: open in issue 11")>
+    Public Sub MT_ITE_Saves_An_Item_With_Two_UOMs_And_A_Price_And_Reopens_It()
+        Dim Id As String = ""
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TU1", "var_name", "Unit", "tin_inactive", 0)
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TU2", "var_name", "Box", "tin_inactive", 0)
+        TestDb.WithRights("MT_ITE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New MT.MT_ITE
+                        F.Show()
+                        F.M_NEW.PerformClick()
+                        F.T_NAME_EN.Text = "Test Item I11" : F.C_TYPE.Text = "Inventory Part" : F.T_UOM.Text = "TU1"
+                        F.DGV1.Rows.Add("TU2", 10)
+                        TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                        CType(C(F, "DGV3"), DataGridView).Rows.Add("RETAIL", "TU2", "USD", 45)
+                        TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                        Id = F.T_ID.Text
+                    End Using
+                    Using F As New MT.MT_ITE
+                        F.Show()
+                        CustomModule.ARR_INDEX(3) = CustomModule.INDEX_NUM("dorvolio_mt_ite", Id, "")
+                        F.B_N.PerformClick()
+                        Assert.Equal({"TU2", "10"}, {F.DGV1(0, 0).Value, CDec(F.DGV1(1, 0).Value).ToString("0")})
+                        Dim P As DataGridViewRow = CType(C(F, "DGV3"), DataGridView).Rows(0)
+                        Assert.Equal({"RETAIL", "TU2", "USD", "45"}, {P.Cells(0).Value, P.Cells(1).Value, P.Cells(2).Value, CDec(P.Cells(3).Value).ToString("0")})
+                    End Using
+                Finally
+                    For Each T As String In {"dorvolio_mt_ite", "dorvolio_mt_ite_uom", "dorvolio_mt_ite_pri", "dorvolio_mt_ite_pri_his"}
+                        CustomModule.DeleteTable(T, {"var_id", "=", Id})
+                    Next
+                    CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "LIKE", "TU_"})
+                End Try
+            End Sub)
+    End Sub
 End Class

@@ -8,6 +8,7 @@ Public Module TestDb
         CustomModule.ConString = "server=127.0.0.1; port=" & Port & ";uid=dorvolio;pwd='dorvolio';CharacterSet=utf8;CheckParameters=False;UseProcedureBodies=False;convert zero datetime=True;"
         CustomModule.Custom_Database = "lab_dorvolio"
         CustomModule.UID = "ADMIN"
+        If CustomModule.F IsNot Nothing AndAlso CType(CustomModule.F, Form).IsDisposed Then CustomModule.F = Nothing
     End Sub
 
     ''' <summary>Runs Action and closes the message boxes it shows; returns how many it closed.</summary>

@@ -67,16 +67,12 @@ Partial Public Class MT_ITE
                 K_LOT.Enabled = False
             End If
             M_SAVE.Tag = "SAVE"
-            ' Each grid takes the procedure's columns in its own column order.
-            Ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(N) DGV1.Rows.Add(N.ItemArray.Take(DGV1.ColumnCount).ToArray))
+            ' Each grid takes the procedure's columns in its own column order; the base unit (Default)
+            ' stays out of the unit grid, as the save writes it from T_UOM.
+            Ds.Tables(1).Rows.Cast(Of DataRow).Where(Function(N) Not CBool(N("Default"))).ToList.ForEach(Sub(N) DGV1.Rows.Add(N.ItemArray.Take(DGV1.ColumnCount).ToArray))
             Ds.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(Sub(N) DGV2.Rows.Add(N.ItemArray.Take(DGV2.ColumnCount).ToArray))
             Ds.Tables(3).Rows.Cast(Of DataRow).ToList.ForEach(Sub(N) DGV3.Rows.Add(N.ItemArray.Take(DGV3.ColumnCount).ToArray))
-            Ds.Tables(4).Rows.Cast(Of DataRow).ToList.ForEach(
-                Sub(N)
-                    DGV4.Rows.Add()
-                    Dim I As Integer = DGV4.Rows.Count - 1
-                    DGV4.Item(0, I).Value = N(0)
-                End Sub)
+            If Ds.Tables(4).Rows.Count > 0 Then C_PREFIX.Text = Ds.Tables(4)(0)(0)
             DGV5.DataSource = Ds.Tables(5)
             'OH AND BAL
             Dim ORD As List(Of DataRow) = Ds.Tables(5).AsEnumerable.GroupBy(Function(Result) CStr(Result.Item(0))).Select(Function(G) G(0)).ToList

@@ -410,16 +410,16 @@ Partial Public Class MT_ITE
                 DGV3.EndEdit()
 
                 Dim PRI_ITE = (From X As DataGridViewRow In DGV3.Rows
-                               Where X.Cells(1).Value <> ""
-                               Select X.Cells(1).Value).ToArray
+                               Where X.Cells(0).Value <> ""
+                               Select X.Cells(0).Value).ToArray
 
                 '--> Check Tally Database - Price Code
                 Dim TBL As DataTable = CustomClass.CustomModule.GetTable("dorvolio_mt_pri_cod", "var_id", Nothing, {"var_id", "IN", PRI_ITE}, Nothing, Nothing)
                 TBL.PrimaryKey = {TBL.Columns(0)}
 
                 Dim rowinvalid = (From X As DataGridViewRow In DGV3.Rows
-                                  Where Not X.IsNewRow AndAlso Not TBL.Rows.Contains(X.Cells(1).Value)
-                                  Select X.Cells(1)).FirstOrDefault
+                                  Where Not X.IsNewRow AndAlso Not TBL.Rows.Contains(X.Cells(0).Value)
+                                  Select X.Cells(0)).FirstOrDefault
 
                 If IsNothing(rowinvalid) = False Then
                     Call CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Info, CustomClass.CustomModule.MSG_KEY.Empty, "Price Code")
@@ -433,8 +433,8 @@ Partial Public Class MT_ITE
 
                 '--> Check Tally Database - Unit of Measure
                 PRI_ITE = (From X As DataGridViewRow In DGV3.Rows
-                        Where X.Cells(2).Value <> ""
-                        Select X.Cells(2).Value).ToArray
+                        Where X.Cells(1).Value <> ""
+                        Select X.Cells(1).Value).ToArray
 
 
                 TBL = CustomClass.CustomModule.GetTable("dorvolio_mt_ite_uom",
@@ -447,8 +447,8 @@ Partial Public Class MT_ITE
                 TBL.PrimaryKey = {TBL.Columns(0), TBL.Columns(1)}
 
                 rowinvalid = (From X As DataGridViewRow In DGV3.Rows
-                              Where X.Cells(2).Value <> "" AndAlso Not TBL.Rows.Contains({T_ID.Text.Trim, X.Cells(2).Value})
-                              Select X.Cells(2)).FirstOrDefault
+                              Where X.Cells(1).Value <> "" AndAlso Not TBL.Rows.Contains({T_ID.Text.Trim, X.Cells(1).Value})
+                              Select X.Cells(1)).FirstOrDefault
 
                 If IsNothing(rowinvalid) = False Then
                     Call CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Info, CustomClass.CustomModule.MSG_KEY.Empty, "Unit of Measure")
@@ -462,8 +462,8 @@ Partial Public Class MT_ITE
 
                 '--> Check Tally Database - Currency
                 PRI_ITE = (From X As DataGridViewRow In DGV3.Rows
-                                Where X.Cells(4).Value <> ""
-                                Select X.Cells(4).Value).ToArray
+                                Where X.Cells(2).Value <> ""
+                                Select X.Cells(2).Value).ToArray
 
                 ' Currency in column 4 is optional per line. Blank cells are skipped, and only
                 ' filled ones must exist.
@@ -477,8 +477,8 @@ Partial Public Class MT_ITE
                 TBL.PrimaryKey = {TBL.Columns(0)}
 
                 rowinvalid = (From X As DataGridViewRow In DGV3.Rows
-                              Where X.Cells(4).Value <> "" AndAlso Not TBL.Rows.Contains(X.Cells(4).Value)
-                              Select X.Cells(4)).FirstOrDefault
+                              Where X.Cells(2).Value <> "" AndAlso Not TBL.Rows.Contains(X.Cells(2).Value)
+                              Select X.Cells(2)).FirstOrDefault
 
                 If IsNothing(rowinvalid) = False Then
                     Call CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Info, CustomClass.CustomModule.MSG_KEY.Empty, "Currency")
@@ -492,8 +492,8 @@ Partial Public Class MT_ITE
 
                 '--> Check Empty
                 Dim rowempty = (From X As DataGridViewRow In DGV3.Rows
-                                Where Not X.IsNewRow AndAlso X.Cells(1).Value = ""
-                                Select X.Cells(1)).FirstOrDefault
+                                Where Not X.IsNewRow AndAlso X.Cells(0).Value = ""
+                                Select X.Cells(0)).FirstOrDefault
 
                 If IsNothing(rowempty) = False Then
                     Call CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Info, CustomClass.CustomModule.MSG_KEY.EmptyRow)
@@ -507,10 +507,10 @@ Partial Public Class MT_ITE
 
                 '--> Check If Value Duplicate
                 Dim rowdupliate = (From X As DataGridViewRow In DGV3.Rows
-                              Where X.Cells(1).Value <> ""
-                              Group By Name = New With {Key .PriceCode = X.Cells(1).Value,
-                                                        Key .UomId = X.Cells(2).Value,
-                                                        Key .CurrencyId = X.Cells(4).Value} Into Z = Group
+                              Where X.Cells(0).Value <> ""
+                              Group By Name = New With {Key .PriceCode = X.Cells(0).Value,
+                                                        Key .UomId = X.Cells(1).Value,
+                                                        Key .CurrencyId = X.Cells(2).Value} Into Z = Group
                               Where Z.Count > 1).FirstOrDefault
 
                 If IsNothing(rowdupliate) = False Then
@@ -521,8 +521,8 @@ Partial Public Class MT_ITE
                     TC.SelectedTab = TP4
                     DGV3.Focus()
                     DGV3.CurrentCell = (From X As DataGridViewRow In DGV3.Rows
-                                        Where X.Cells(1).Value = rowdupliate.Name.PriceCode
-                                        Select X.Cells(1)).LastOrDefault
+                                        Where X.Cells(0).Value = rowdupliate.Name.PriceCode
+                                        Select X.Cells(0)).LastOrDefault
 
                     Return True
                 End If

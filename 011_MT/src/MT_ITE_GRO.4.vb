@@ -123,8 +123,8 @@ Partial Public Class MT_ITE_GRO
             If Loading_Message(CustomClass.CustomModule.MSG_TYPE.Question, MSG_KEY.Confirm_Delete, "item group", ID) = True Then
                 DeleteTable("dorvolio_mt_ite_gro", "var_id", "=", ID)
                 'Delete account setup
-                Dim arr As String() = New String() {"IC-GRO", "REVENUE-GRO", "REVENUE_RETURN-GRO", "COGS-GRO", "IC-IA-GRO", "IC-IU-GRO", "UNEARNED_REVENUE-GRO", "DEFERRED_DISCOUNT-GRO"}
-                ' The group's account setup rows of these eight types are removed together with
+                Dim arr As String() = New String() {"IC-GRO", "REVENUE-GRO", "REVENUE_RETURN-GRO", "COGS-GRO", "IC-IA-GRO", "IC-IU-GRO", "UNEARNED_REVENUE-GRO", "DEFERRED_DISCOUNT-GRO", "FA_ACCU_DEPRE-GRO", "FA_DEPRE_EXP-GRO"}
+                ' The group's account setup rows of these ten types are removed together with
                 ' the group.
                 DeleteTable("dorvolio_mt_acc_set", New Object() {"var_groupid", "=", T_ID.Text.Trim, "AND", "var_type", "IN", arr})
                 MyLog(ModuleType.MT_ITE_GRO, ActionType.Delete, ID)

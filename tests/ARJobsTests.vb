@@ -1,0 +1,476 @@
+Imports System.Reflection
+
+''' <summary>
+''' The accounts receivable jobs through the forms' own save and post: quotation, sales order and
+''' invoice, with a customer, a sales employee, a price code and a stocked item of their own.
+''' </summary>
+Public Class ARJobsTests
+
+    Private Const Any As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        TestDb.Connect()
+        ' The main window the forms open in, as MAIN is in the program.
+        If CustomModule.F Is Nothing Then CustomModule.F = New Form With {.IsMdiContainer = True}
+    End Sub
+
+    ''' <summary>A control or field of a form, whatever its access.</summary>
+    Private Shared Function C(O As Object, Name As String) As Object
+        Dim P As PropertyInfo = O.GetType.GetProperty(Name, Any)
+        Return If(P IsNot Nothing, P.GetValue(O), O.GetType.GetField(Name, Any).GetValue(O))
+    End Function
+
+    ''' <summary>The messages the forms showed, for the failures to tell.</summary>
+    Private Shared ReadOnly Log As New List(Of String)
+
+    ''' <summary>
+    ''' Runs Action answering Yes to every question (Fill first gets each window to fill in and
+    ''' close itself); returns the texts of the messages.
+    ''' </summary>
+    Private Shared Function Answer(Action As Action, Optional Fill As Func(Of Form, Boolean) = Nothing) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Seen As New List(Of Form)
+        Using T As New Timer With {.Interval = 200}
+            AddHandler T.Tick, Sub()
+                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
+                                       If Not Seen.Contains(Box) Then Seen.Add(Box)
+                                       If Fill IsNot Nothing AndAlso Fill(Box) Then Continue For
+                                       Dim Field As FieldInfo = Box.GetType.GetField("msgbox_text", Any)
+                                       Texts.Add(If(Field IsNot Nothing, CStr(Field.GetValue(Box)), Box.Text))
+                                       Dim Yes As Button = Box.Controls.OfType(Of Button).FirstOrDefault(Function(B) {"Yes", "OK"}.Contains(B.Text.Replace("&", "")))
+                                       If Yes IsNot Nothing Then Yes.PerformClick() Else Box.Close()
+                                   Next
+                               End Sub
+            T.Start()
+            Try
+                Action()
+            Catch ex As Exception
+                Texts.Add(ex.ToString)
+            End Try
+        End Using
+        ' The dialogs the forms leave undisposed go now, not in the finalizer (Mono's fails there).
+        Seen.Where(Function(W) Not W.IsDisposed).ToList.ForEach(Sub(W) W.Dispose())
+        Log.AddRange(Texts)
+        Return Texts
+    End Function
+
+    Private Shared Function Value(Table As String, Field As String, ParamArray Where() As Object) As Object
+        Dim Dt As DataTable = CustomModule.GetTable(Table, Field, Nothing, Where, Nothing, Nothing)
+        Return If(Dt.Rows.Count = 0, Nothing, Dt.Rows(0)(0))
+    End Function
+
+    ''' <summary>The masters the jobs use while Action runs, and 20 of item TAR-I at cost 4 in TAR-L; all of it goes afterwards.</summary>
+    Private Shared Sub WithSales(Action As Action)
+        Cleanup()
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "TAR-C", "var_name", "AR test customer", "var_cur", "USD", "var_pricecode", "TAR-P", "tin_inactive", 0)
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "TAR-E", "var_name", "AR test seller", "tin_rep", 1, "tin_inactive", 0)
+        CustomModule.InsertTable("dorvolio_mt_pri_cod", "var_id", "TAR-P", "tin_inactive", 0)
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "TAR-L", "tin_inactive", 0)
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "TAR-I", "var_name", "AR test item", "var_type", "Inventory Part", "var_uomid", "PCS", "tin_vat", 1, "tin_inactive", 0, "tin_no_sal", 0)
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "TAR-I", "var_uomid", "PCS", "dou_con", 1, "tin_sal", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_mt_ite_pri", "var_id", "TAR-I", "var_pricecode", "TAR-P", "var_uomid", "PCS", "var_cur", "USD", "dou_price", 10)
+        CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "TAR-I", "var_locid", "TAR-L", "int_batchno", 1, "int_lotid", 0, "dou_qty", 20, "dou_cost", 4, "dat_date", #1/1/2020#)
+        Log.Clear()
+        Try
+            Action()
+        Catch ex As Exception When Log.Count > 0
+            Throw New Exception(ex.Message & vbNewLine & "Messages: " & String.Join(" | ", Log), ex)
+        Finally
+            Cleanup()
+        End Try
+    End Sub
+
+    Private Shared Sub Cleanup()
+        For Each Doc As String In {"quo", "so", "in", "cn", "py", "rf", "sm"}
+            Dim Ids As Object() = CustomModule.GetTable("dorvolio_ar_" & Doc, "var_id", Nothing, {"var_cusid", "=", "TAR-C"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+            If Ids.Length = 0 Then Continue For
+            Dim Jids As Object() = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_docid", "IN", Ids}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+            If Jids.Length > 0 Then CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "IN", Jids}) : CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "IN", Jids})
+            CustomModule.DeleteTable("dorvolio_sl_ic_tran", {"var_docid", "IN", Ids})
+            For Each Lines As String In If(Doc = "rf", {"_1", "_2"}, If(Doc = "py", {"_det", "_app"}, {"_det"}))
+                CustomModule.DeleteTable("dorvolio_ar_" & Doc & Lines, {"var_id", "IN", Ids})
+            Next
+            If Doc = "in" Then CustomModule.DeleteTable("dorvolio_ar_py_sd", {"var_id", "IN", Ids}) : CustomModule.DeleteTable("dorvolio_ar_py_sd_det", {"var_id", "IN", Ids})
+            CustomModule.DeleteTable("dorvolio_ar_" & Doc, {"var_id", "IN", Ids})
+        Next
+        CustomModule.DeleteTable("dorvolio_sl_ic_batch", {"var_itemid", "=", "TAR-I"})
+        For Each T As String() In {({"dorvolio_mt_cus", "TAR-C"}), ({"dorvolio_mt_emp", "TAR-E"}), ({"dorvolio_mt_pri_cod", "TAR-P"}), ({"dorvolio_mt_loc", "TAR-L"}),
+                                   ({"dorvolio_mt_ite", "TAR-I"}), ({"dorvolio_mt_ite_uom", "TAR-I"}), ({"dorvolio_mt_ite_pri", "TAR-I"}), ({"dorvolio_mt_pmt_term_sd", "TAR-T"})}
+            CustomModule.DeleteTable(T(0), {"var_id", "=", T(1)})
+        Next
+    End Sub
+
+    ''' <summary>A new document of form F for the test customer, its VAT at 10 %.</summary>
+    Private Shared Sub NewDocument(F As Form)
+        F.Show()
+        CType(C(F, "M_NEW"), ToolStripMenuItem).PerformClick()
+        C(F, "T_CUS").Text = "TAR-C" : C(F, "T_CUR").Text = "USD" : C(F, "T_PRI_COD").Text = "TAR-P" : C(F, "T_EMP").Text = "TAR-E"
+        C(F, "TXT_HIDE")(1).Text = "10"
+    End Sub
+
+    ''' <summary>Types a line of Qty of item TAR-I at Price in TAR-L, ticked for VAT, as the grid's cell edits do.</summary>
+    Private Shared Sub AddLine(F As Object, Qty As Double, Price As Double)
+        Dim G As DataGridView = C(F, "DGV")
+        Dim R As DataGridViewRow = G.Rows(G.Rows.Add())
+        R.Cells("Item Id").Value = "TAR-I" : R.Cells("Item Name").Value = "AR test item" : R.Cells("Description").Value = "AR test item"
+        R.Cells("Location Id").Value = "TAR-L" : R.Cells("Uom Id").Value = "PCS" : R.Cells("VAT").Value = True
+        R.Cells("Qty").Value = Qty : R.Cells("Price").Value = Price
+        F.Calculate_Detail(7, R.Index)
+        F.Calculate_Tax()
+    End Sub
+
+    ''' <summary>A new invoice of Qty of TAR-I at Price, saved and posted through AR_IN; its number.</summary>
+    Private Shared Function PostedInvoice(Qty As Double, Price As Double) As String
+        Dim I As Lib2.AR_IN = Nothing
+        Answer(Sub() I = New Lib2.AR_IN)
+        Using I
+            Answer(Sub()
+                       NewDocument(I) : AddLine(I, Qty, Price)
+                       I.Click_Save()
+                       I.Click_Post()
+                   End Sub)
+            Return C(I, "T_ID").Text
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' What printing document Id of module Modu (type Type) shows: the print form (Rep1.RPT_IN) as the
+    ''' document's Print opens it, the report in CrystalView; the rows of the grids after the first, as Column|Column.
+    ''' </summary>
+    Private Shared Function Printed(Modu As String, Id As String, Type As String, ParamArray Columns()() As String) As String()()
+        Using F As New Reports.RPT_IN, V As New Reports.CrystalView
+            F.Param.AddRange({Id, Type, "TAR-C", Modu, "USD"})
+            F.Show()
+            Assert.True(F.MyReportParam(V))
+            V.RepPath = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ARJobsTests).Assembly.Location), "File", "RPT", V.RepPath.Split("\"c).Last)
+            CType(CustomModule.F, Form).Show()
+            V.MdiParent = CustomModule.F : V.Show() : Application.DoEvents()
+            Dim Viewer As Control = V.Controls.OfType(Of CrystalDecisions.Windows.Forms.CrystalReportViewer).Single
+            Dim Grids As DataGridView() = Viewer.Controls.OfType(Of Panel).Single.Controls.OfType(Of DataGridView).OrderBy(Function(G) G.Top).ToArray
+            Return Columns.Select(Function(Cols, i) Grids(i + 1).Rows.Cast(Of DataGridViewRow).Select(Function(R) String.Join("|", Cols.Select(Function(C) Convert.ToString(R.Cells(C).Value)))).ToArray).ToArray
+        End Using
+    End Function
+
+    ''' <summary>The lines of the journal of document Id of Table, as account|debit|credit.</summary>
+    Private Shared Function Journal(Table As String, Id As String) As String()
+        Dim Jid As Object = Value(Table, "int_jid", "var_id", "=", Id)
+        Return CustomModule.GetTable("dorvolio_gl_je_det", "var_accid, dou_debit, dou_credit", "int_line", {"int_jid", "=", Jid}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R(0), R(1), R(2))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub Quotation_Becomes_Order_And_Invoice_Posted_Out_Of_Stock_At_Cost_With_A_Balanced_Journal()
+        WithSales(Sub()
+                      ' Quotation: 3 at 10, VAT 10 %.
+                      Dim Quo As String, Ord As String, Inv As String
+                      Dim Q As Lib2.AR_QUO = Nothing
+                      Answer(Sub() Q = New Lib2.AR_QUO)
+                      Using Q
+                          Answer(Sub()
+                                     NewDocument(Q) : AddLine(Q, 3, 10)
+                                 End Sub)
+                          Assert.Equal("33.00", CType(C(Q, "T_TOTAL"), CustomTextBox).T_1.Text)
+                          Dim Msgs = Answer(Sub() Q.Click_Save())
+                          Quo = C(Q, "T_ID").Text
+                          Assert.True(Quo.StartsWith("QUO"), String.Join(" | ", Log))
+                      End Using
+                      Assert.Equal(33.0, CDbl(Value("dorvolio_ar_quo", "dou_net", "var_id", "=", Quo)))
+                      Assert.Equal(30.0, CDbl(Value("dorvolio_ar_quo_det", "dou_amt", "var_id", "=", Quo)))
+                      ' Order made from it.
+                      Dim S As Lib2.AR_SO = Nothing
+                      Answer(Sub() S = New Lib2.AR_SO)
+                      Using S
+                          Answer(Sub()
+                                     NewDocument(S) : S.MyGenerateFromQuotation(Quo)
+                                 End Sub)
+                          Dim Msgs = Answer(Sub() S.Click_Save())
+                          Ord = C(S, "T_ID").Text
+                          Assert.True(Ord.StartsWith("SO"), String.Join(" | ", Log))
+                      End Using
+                      Assert.Equal(3.0, CDbl(Value("dorvolio_ar_so_det", "dou_qty", "var_id", "=", Ord)))
+                      Assert.Equal("Fully Received", Value("dorvolio_ar_quo", "var_pmtstatus", "var_id", "=", Quo))
+                      ' Invoice made from the order, saved and posted.
+                      Dim I As Lib2.AR_IN = Nothing
+                      Answer(Sub() I = New Lib2.AR_IN)
+                      Using I
+                          Answer(Sub()
+                                     NewDocument(I) : I.MyGenerateFromSalesOrder(Ord)
+                                 End Sub)
+                          Dim Msgs = Answer(Sub() I.Click_Save())
+                          Inv = C(I, "T_ID").Text
+                          Assert.True(Inv.StartsWith("SI"), String.Join(" | ", Log))
+                          Msgs = Answer(Sub() I.Click_Post())
+                          Assert.Equal("Posted", Value("dorvolio_ar_in", "var_status", "var_id", "=", Inv))
+                      End Using
+                      Assert.Equal(17.0, CDbl(Value("dorvolio_sl_ic_batch", "dou_qty", "var_itemid", "=", "TAR-I")))
+                      ' Sales 30 and VAT 3 against the receivable, a cost of 3 x 4 out of inventory.
+                      Assert.Equal({"1100|33|0", "4000|0|30", "2100|0|3", "5000|12|0", "1200|0|12"}, Journal("dorvolio_ar_in", Inv))
+                      ' Printed: the invoice with its customer and total, its line.
+                      Dim Print As String()() = Printed("AR-IN", Inv, "General Item Sale", {"var_id", "var_cusid", "dou_net"}, {"int_line", "var_itemid", "dou_qty", "dou_net"})
+                      Assert.Equal({Inv & "|TAR-C|33"}, Print(0))
+                      Assert.Equal({"1|TAR-I|3|30"}, Print(1))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Receipt_Pays_The_Invoice_And_Posts_The_Cash_Against_The_Receivable()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(2, 10)
+                      Dim P As Lib2.AR_PY = Nothing
+                      Answer(Sub() P = New Lib2.AR_PY)
+                      Using P
+                          Answer(Sub()
+                                     P.Show() : CType(C(P, "M_NEW"), ToolStripMenuItem).PerformClick()
+                                     P.MyGenerateFromSales(Inv)
+                                     P.Click_Save()
+                                     P.Click_Post()
+                                 End Sub)
+                          Dim Rc As String = C(P, "T_ID").Text
+                          Assert.Equal("Posted", Value("dorvolio_ar_py", "var_status", "var_id", "=", Rc))
+                          Assert.Equal({"1000|22|0", "1100|0|22"}, Journal("dorvolio_ar_py", Rc))
+                      End Using
+                      Assert.Equal("Fully Paid", Value("dorvolio_ar_in", "var_pmtstatus", "var_id", "=", Inv))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Schedule_From_A_Term_Has_Instalments_Adding_Up_To_The_Invoice()
+        WithSales(Sub()
+                      ' Three monthly instalments of equal principal, no interest.
+                      CustomModule.InsertTable("dorvolio_mt_pmt_term_sd", "var_id", "TAR-T", "int_id", 1, "var_period", "Monthly", "var_method", "Accrue Daily",
+                                               "var_type", "REMAINING BALANCE", "var_cal_type", "Equal Principle", "int_term", 3, "dou_rate_per", 0, "var_desc", "AR test")
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      Using S As New Lib2.AR_PY_SD_LIS1
+                          C(S, "L_1").Text = Inv : C(S, "L_2").Tag = "TAR-C" : C(S, "L_3").Text = Today.ToString("dd-MMM-yyyy")
+                          C(S, "L_4").Text = "110.00" : C(S, "L_CUR1").Text = "USD"
+                          Answer(Sub()
+                                     S.Show()
+                                     S.Click_AutoGenenrate()
+                                 End Sub,
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_PY_SD_AUTO Then Return False
+                                     C(Box, "T_TERM").Text = "TAR-T"
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                      End Using
+                      Dim Lines As DataTable = CustomModule.GetTable("dorvolio_ar_py_sd_det", "dou_principal", "dat_date", {"var_id", "=", Inv}, Nothing, Nothing)
+                      Assert.Equal({36.67, 36.67, 36.66}, Lines.Rows.Cast(Of DataRow).Select(Function(R) CDbl(R(0))).ToArray)
+                      ' The first instalment collected from the due list (AR_PY_SD_PAY) with its receipt dialog.
+                      Using P As New Lib2.AR_PY_SD_PAY
+                          C(P, "T_ID").Text = Inv : C(P, "D_DATE").Value = Today.AddYears(1)
+                          Dim Saved As Boolean
+                          Answer(Sub()
+                                     P.Show() : P.Load_Press()
+                                     Dim G As DataGridView = C(P, "DGV1")
+                                     G.ClearSelection() : G.Rows(0).Selected = True
+                                     CType(C(P, "M_PAY"), ToolStripMenuItem).PerformClick()
+                                 End Sub,
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_IN_PY_SD Then Return False
+                                     If Not Saved Then Saved = True : Box.BeginInvoke(New Action(Sub() CType(C(Box, "M_SAVE"), ToolStripMenuItem).PerformClick()))
+                                     Return True
+                                 End Function)
+                          Assert.Equal(2, CType(C(P, "DGV1"), DataGridView).Rows.Count)
+                      End Using
+                      Assert.Equal(36.67, CDbl(Value("dorvolio_ar_py", "dou_net", "var_cusid", "=", "TAR-C", "AND", "int_sdline", "=", 1)))
+                      Assert.Equal({36.67, 0, 0}, CustomModule.GetTable("dorvolio_ar_py_sd_det", "dou_paid", "dat_date", {"var_id", "=", Inv}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) CDbl(R(0))).ToArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Credit_Note_Posted_Takes_The_Stock_Back_And_Applied_Lowers_What_The_Invoice_Owes()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(2, 10)
+                      Dim Cn As String
+                      Dim N As Lib2.AR_CN = Nothing
+                      Answer(Sub() N = New Lib2.AR_CN)
+                      Using N
+                          ' One of the two back, at 10 with VAT 10 %.
+                          Answer(Sub()
+                                     NewDocument(N) : AddLine(N, 1, 10)
+                                     N.Click_Save()
+                                     N.Click_Post()
+                                 End Sub)
+                          Cn = C(N, "T_ID").Text
+                          Assert.Equal("Posted", Value("dorvolio_ar_cn", "var_status", "var_id", "=", Cn))
+                          ' Applied to the invoice in the form's own dialog.
+                          Answer(Sub() N.Click_Apply(),
+                                 Function(Box)
+                                     If TypeOf Box IsNot CustomClass.APP_DOC Then Return False
+                                     Dim G As DataGridView = C(Box, "DGV")
+                                     G.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("COL_ID").Value) = Inv).Cells("COL_APP").Value = 11.0
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                      End Using
+                      ' The sale and its VAT given back against the receivable, the unit back in at its cost of 4.
+                      Assert.Equal({"1100|0|11", "4000|10|0", "2100|1|0", "1200|4|0", "5000|0|4"}, Journal("dorvolio_ar_cn", Cn))
+                      Assert.Equal(19.0, CDbl(CustomModule.GetTable("dorvolio_sl_ic_batch", "SUM(dou_qty)", Nothing, {"var_itemid", "=", "TAR-I"}, Nothing, Nothing).Rows(0)(0)))
+                      Assert.Equal(11.0, CDbl(CustomModule.GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AR-IN", "P2", Inv, "P3", 2)))
+                      Assert.Equal("Partially Paid", Value("dorvolio_ar_in", "var_pmtstatus", "var_id", "=", Inv))
+                      Assert.Equal("Fully Paid", Value("dorvolio_ar_cn", "var_pmtstatus", "var_id", "=", Cn))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Receipt_Taken_With_The_Invoice_Settles_It_And_Posts_From_The_Receipts()
+        WithSales(Sub()
+                      Dim Inv As String
+                      Dim I As Lib2.AR_IN = Nothing
+                      Answer(Sub() I = New Lib2.AR_IN)
+                      Using I
+                          Answer(Sub()
+                                     NewDocument(I) : AddLine(I, 1, 20)
+                                     I.Click_Save()
+                                 End Sub)
+                          Inv = C(I, "T_ID").Text
+                          ' The receipt dialog offers what the invoice owes, into the cash account (saved
+                          ' once the check is done: its message box then shows outside this one).
+                          Dim Account As String = Nothing
+                          Answer(Sub() I.Click_Paid(Inv),
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_IN_PY Then Return False
+                                     If Account Is Nothing Then
+                                         Account = C(Box, "T_ACC").Text
+                                         Box.BeginInvoke(New Action(Sub() CType(C(Box, "M_SAVE"), ToolStripMenuItem).PerformClick()))
+                                     End If
+                                     Return True
+                                 End Function)
+                          Assert.Equal("1000", Account)
+                      End Using
+                      Dim Rc As String = CStr(Value("dorvolio_ar_py_det", "var_id", "var_docid", "=", Inv))
+                      Assert.Equal(22.0, CDbl(Value("dorvolio_ar_py", "dou_amt", "var_id", "=", Rc)))
+                      Assert.Equal(22.0, CDbl(CustomModule.GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AR-IN", "P2", Inv, "P3", 2)))
+                      ' Posted from the receipts form like any other receipt.
+                      Dim P As Lib2.AR_PY = Nothing
+                      Answer(Sub() P = New Lib2.AR_PY)
+                      Using P
+                          Answer(Sub()
+                                     P.Show()
+                                     CustomModule.ARR_INDEX(21) = CustomModule.INDEX_NUM("dorvolio_ar_py", Rc, "")
+                                     CType(C(P, "B_N"), Button).PerformClick()
+                                     P.Click_Post()
+                                 End Sub)
+                      End Using
+                      Assert.Equal({"1000|22|0", "1100|0|22"}, Journal("dorvolio_ar_py", Rc))
+                      Assert.Equal("Fully Paid", Value("dorvolio_ar_in", "var_pmtstatus", "var_id", "=", Inv))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Refund_Pays_A_Credit_Note_Back_In_Cash()
+        WithSales(Sub()
+                      PostedInvoice(1, 10)
+                      Dim Cn As String
+                      Dim N As Lib2.AR_CN = Nothing
+                      Answer(Sub() N = New Lib2.AR_CN)
+                      Using N
+                          Answer(Sub()
+                                     NewDocument(N) : AddLine(N, 1, 10)
+                                     N.Click_Save()
+                                     N.Click_Post()
+                                 End Sub)
+                          Cn = C(N, "T_ID").Text
+                      End Using
+                      ' The refund made from the credit note takes all 11 of it back.
+                      Dim Rf As String
+                      Dim F As Lib2.AR_RF = Nothing
+                      Answer(Sub() F = New Lib2.AR_RF)
+                      Using F
+                          Answer(Sub()
+                                     F.Show() : F.Click_New()
+                                     F.MyGenerateFromDocument(Cn, "dorvolio_ar_cn")
+                                     F.Click_Save()
+                                     F.Click_Post()
+                                 End Sub)
+                          Rf = C(F, "T_ID").Text
+                          Assert.Equal("11.00", CType(C(F, "T_AMT"), CustomTextBox).T_1.Text)
+                      End Using
+                      Assert.Equal("Posted", Value("dorvolio_ar_rf", "var_status", "var_id", "=", Rf))
+                      Assert.Equal({"1100|11|0", "1000|0|11"}, Journal("dorvolio_ar_rf", Rf))
+                      Assert.Equal("Fully Paid", Value("dorvolio_ar_cn", "var_pmtstatus", "var_id", "=", Cn))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Shipment_Made_From_The_List_Ships_Part_Of_An_Invoice()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(3, 10)
+                      Dim L As Lib2.AR_SM_LIS = Nothing
+                      Answer(Sub() L = New Lib2.AR_SM_LIS)
+                      Using L
+                          Answer(Sub() L.Show())
+                          Dim G As DataGridView = C(L, "DGV")
+                          Dim Row As DataGridViewRow = G.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(1).Value) = Inv)
+                          Assert.Equal("Unshipped", CStr(Row.Cells("Ship Status").Value))
+                          G.ClearSelection() : Row.Selected = True
+                          Answer(Sub() CType(C(L, "M_NEW"), ToolStripMenuItem).PerformClick())
+                      End Using
+                      ' The shipment form opens with the invoice's line, all 3 left to ship; 2 go now.
+                      Using S As Lib2.AR_SM = CType(CustomModule.F, Form).MdiChildren.OfType(Of Lib2.AR_SM).First
+                          Dim SG As DataGridView = C(S, "DGV")
+                          Dim Line As DataGridViewRow = SG.Rows.Cast(Of DataGridViewRow).Single(Function(R) Not R.IsNewRow)
+                          Assert.Equal(3.0, CDbl(Line.Cells("COL_QTY").Value))
+                          Line.Cells("COL_QTY").Value = 2.0
+                          Answer(Sub() S.Click_Save())
+                          Dim Sm As String = C(S, "T_ID").Text
+                          Assert.Equal("In Progress", Value("dorvolio_ar_sm", "var_status", "var_id", "=", Sm))
+                          Assert.Equal(2.0, CDbl(Value("dorvolio_ar_sm_det", "dou_qty", "var_id", "=", Sm)))
+                      End Using
+                      Dim Part As DataTable = CustomModule.GetProcedure("DORVOLIO_PRO_DIALOG_ORDER", "var_column", "", "var_range", "All", "dat_df", Today, "dat_dt", Today,
+                                                                        "P1", "AR-SM", "P2", "TAR-C", "P3", "Partially Shipped", "P4", "").Tables(0)
+                      Assert.Equal({Inv}, Part.Rows.Cast(Of DataRow).Select(Function(R) CStr(R("Entry No"))).ToArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Receipt_Takes_Part_In_Cash_And_Applies_A_Credit_Note_For_The_Rest()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(2, 10)
+                      Dim Cn As String
+                      Dim N As Lib2.AR_CN = Nothing
+                      Answer(Sub() N = New Lib2.AR_CN)
+                      Using N
+                          Answer(Sub()
+                                     NewDocument(N) : AddLine(N, 1, 10)
+                                     N.Click_Save()
+                                     N.Click_Post()
+                                 End Sub)
+                          Cn = C(N, "T_ID").Text
+                      End Using
+                      ' 11 in cash, the credit note's 11 applied to the same invoice (AR_PY_APP).
+                      Dim Rc As String
+                      Dim P As Lib2.AR_PY = Nothing
+                      Answer(Sub() P = New Lib2.AR_PY)
+                      Using P
+                          Answer(Sub()
+                                     P.Show() : CType(C(P, "M_NEW"), ToolStripMenuItem).PerformClick()
+                                     P.MyGenerateFromSales(Inv)
+                                     Dim G As DataGridView = C(P, "DGV")
+                                     Dim R As DataGridViewRow = G.Rows.Cast(Of DataGridViewRow).First(Function(X) CStr(X.Cells(0).Value) = Inv)
+                                     R.Cells(9).Value = 11.0 : P.Calculate_Detail(9, R.Index)
+                                     G.CurrentCell = R.Cells(0)
+                                 End Sub)
+                          Answer(Sub() P.Click_Credit_GLAcc(),
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_PY_APP Then Return False
+                                     Dim G1 As DataGridView = C(Box, "DGV1")
+                                     G1.Rows.Cast(Of DataGridViewRow).First(Function(X) CStr(X.Cells("COL_ID").Value) = Cn).Cells("COL_APP").Value = 11.0
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                          Answer(Sub()
+                                     P.Click_Save()
+                                     P.Click_Post()
+                                 End Sub)
+                          Rc = C(P, "T_ID").Text
+                      End Using
+                      Assert.Equal("Posted", Value("dorvolio_ar_py", "var_status", "var_id", "=", Rc))
+                      Assert.Equal({"1000|11|0", "1100|0|11"}, Journal("dorvolio_ar_py", Rc))
+                      Assert.Equal("Fully Paid", Value("dorvolio_ar_in", "var_pmtstatus", "var_id", "=", Inv))
+                      Assert.Equal("Fully Paid", Value("dorvolio_ar_cn", "var_pmtstatus", "var_id", "=", Cn))
+                  End Sub)
+    End Sub
+
+End Class
