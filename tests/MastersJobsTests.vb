@@ -76,7 +76,7 @@ Public Class MastersJobsTests
         AddWithShipAddressAndReopen(Of MT.MT_EMP)("MT_EMP", "dorvolio_mt_emp", 0, "T_NAME_EN", {})
     End Sub
 
-    <Fact(Skip:="Stops on the message ""DataGridView has no columns."" after the save: open in issue 11")>
+    <Fact>
     Public Sub MT_ITE_Saves_An_Item_With_Two_UOMs_And_A_Price_And_Reopens_It()
         Dim Id As String = ""
         CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TU1", "var_name", "Unit", "tin_inactive", 0)
