@@ -36,10 +36,6 @@ Public Class APJobsTests
         End Using
     End Sub
 
-    Private Shared Function Scalar(Sql As String) As Object
-        Return CustomModule.GetTable("(" & Sql & ") X", "*", Nothing, Nothing, Nothing, Nothing).Rows(0)(0)
-    End Function
-
     Private Shared Sub Sql(Text As String)
         Using Con As New MySql.Data.MySqlClient.MySqlConnection(CustomModule.CompanyConString()), Cmd As New MySql.Data.MySqlClient.MySqlCommand(Text, Con)
             Con.Open()

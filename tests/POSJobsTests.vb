@@ -42,10 +42,6 @@ Public Class POSJobsTests
         Next
     End Sub
 
-    Private Shared Function Scalar(Sql As String) As Object
-        Return CustomModule.GetTable("(" & Sql & ") Q", "*", Nothing, Nothing, Nothing, Nothing)(0)(0)
-    End Function
-
     ''' <summary>Table T-P1 of group T-PG; of group T-PIG at price code RETAIL, T-PA at 10 (VAT) and T-PB at 5 (no discount).</summary>
     Private Shared Sub Seed()
         TestDb.Connect()

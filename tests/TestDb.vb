@@ -42,4 +42,9 @@ Public Module TestDb
             Next
         End Try
     End Sub
+
+    ''' <summary>The first value of the query Sql on the test company database.</summary>
+    Public Function Scalar(Sql As String) As Object
+        Return CustomModule.GetTable("(" & Sql & ") X", "*", Nothing, Nothing, Nothing, Nothing).Rows(0)(0)
+    End Function
 End Module
