@@ -39,6 +39,13 @@ Public Class CustomModuleTests
     End Sub
 
     <Fact>
+    Public Sub Exist_Says_The_Record_Exists_Only_For_A_Duplicate_Check_That_Names_It()
+        Dim Where As Object() = {"var_id", "=", "USD"}
+        Assert.Equal(0, TestDb.CloseMessages(Sub() Assert.True(CustomModule.Exist("dorvolio_mt_cur", "var_id", Where))))
+        Assert.Equal(1, TestDb.CloseMessages(Sub() Assert.True(CustomModule.Exist("dorvolio_mt_cur", "var_id", Where, {"currency", "USD"}))))
+    End Sub
+
+    <Fact>
     Public Sub GetProcedure_Passes_Parameters_By_Position_And_Returns_Every_Result_Set()
         Try
             CustomModule.InsertTable("dorvolio_sys_per_frm", "var_modid", "T_FORM", "var_name", "Test form")

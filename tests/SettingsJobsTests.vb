@@ -16,11 +16,16 @@ Public Class SettingsJobsTests
         Return Frm.GetType.GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Frm)
     End Function
 
+    ''' <summary>Texts of the messages the last Click closed.</summary>
+    Private Shared ReadOnly Said As New List(Of String)
+
     ''' <summary>Clicks Name of Frm, answering Yes to its questions and closing its other messages.</summary>
     Private Shared Sub Click(Frm As Object, Name As String)
+        Said.Clear()
         Using T As New Timer With {.Interval = 200}
             AddHandler T.Tick, Sub()
                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
+                                       Said.Add(NullOK(Box.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(Box)))
                                        Dim Yes = Box.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = "Yes")
                                        If Yes Is Nothing Then Box.Close() Else Yes.PerformClick()
                                    Next
@@ -169,12 +174,15 @@ Public Class SettingsJobsTests
                 Frm.Show()
                 M(Frm, "T_ID").Text = "TGM" : M(Frm, "T_NAME").Text = "Grid master"
                 Click(Frm, "M_SAVE")
+                Assert.Contains(Said, Function(X) X.EndsWith("TGM has been saved successfully."))
                 Row(Frm, "TGM").Cells(1).Value = "Renamed"
                 Click(Frm, "M_SAVE")
                 Assert.Equal("Renamed", Value(Table, "var_name", "var_id", "=", "TGM"))
+                Assert.Contains(Said, Function(X) X.EndsWith("TGM has been updated successfully."))
                 Row(Frm, "TGM")
                 Click(Frm, "M_DELETE")
                 Assert.Null(Value(Table, "var_name", "var_id", "=", "TGM"))
+                Assert.Contains(Said, Function(X) X.EndsWith("TGM has been deleted successfully."))
             Finally
                 Frm.Dispose()
                 DeleteTable(Table, {"var_id", "=", "TGM"})
@@ -215,6 +223,7 @@ Public Class SettingsJobsTests
                 DeleteTable(G.Table, {"var_id", "=", "TGR"})
                 G.Frm.Show()
                 Click(G.Frm, "M_NEW")
+                If TypeOf G.Frm Is MT.MT_VEN_GRO Then Click(G.Frm, "M_SAVE") : Assert.Contains("vendor group code is required.", Said)
                 M(G.Frm, "T_ID").Text = "TGR" : M(G.Frm, "T_NAME").Text = "Test group"
                 If TypeOf G.Frm Is MT.MT_ITE_GRO Then M(G.Frm, "C_TYPE").SelectedIndex = 0 : M(G.Frm, "P_PIC").ImageLocation = "group.png"
                 Click(G.Frm, "M_SAVE")

@@ -307,10 +307,10 @@ Partial Public Module CustomModule
         UNDO_POST = 8
         Unpost = 8
         _ER0100009 = 9
-        _ER0100017 = 9
-        _IN0100001 = 9
-        _IN0100002 = 9
-        _IN0100003 = 9
+        _ER0100017 = 16
+        _IN0100001 = 1
+        _IN0100002 = 2
+        _IN0100003 = 0
         _TheFirstRecord_ = 9
         Action = 9
         CANNOT_LOAD = 9
@@ -323,7 +323,7 @@ Partial Public Module CustomModule
         Custom_Error = 9
         Custom_Message = 9
         Customize = 9
-        D = 9
+        D = 1
         D0 = 9
         D1 = 9
         D6 = 9
@@ -421,7 +421,7 @@ Partial Public Module CustomModule
         NONE = 9
         NORMAL = 9
         Notice = 9
-        NULL = 9
+        NULL = 16
         OTHER = 9
         Other_Error = 9
         Others = 9
@@ -432,7 +432,7 @@ Partial Public Module CustomModule
         ProLoadCatch = 9
         REPORT = 9
         Retry_Later = 9
-        S = 9
+        S = 0
         SAVE_ERR = 9
         Save_Error = 9
         Saved_Message = 9
@@ -454,7 +454,7 @@ Partial Public Module CustomModule
         Transfer_Data = 9
         TRY_ERR = 9
         TypeNotSupport = 9
-        U = 9
+        U = 2
         Unexpected = 9
         Unexpected_Error_has_occureLSE_Error = 9
         UnknowError = 9
