@@ -11060,3 +11060,87 @@ SELECT M.var_modid, C.table_name, C.column_name
        INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
+
+DELIMITER $$
+
+-- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
+-- and FOC (in base units) at location into a new batch at their net home cost plus the
+-- additional cost AP_IN_COST spread over them (dorvolio_ap_in_ac, int_keyno = line). The
+-- journal debits inventory (item lines with their additional cost), the lines' accounts
+-- (account lines) and VAT input, and credits WHT, the vendor's payables and, for each kind
+-- AC1..AC5 of additional cost, its account (COGS-AC1..5, else COGS). The purchase becomes
+-- Posted with its journal in int_jid.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  DECLARE V_BATCH INT;
+  DECLARE V_JID INT;
+  DECLARE V_VEN VARCHAR(50);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_CLA VARCHAR(50);
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_in WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open purchase can be posted.';
+  END IF;
+  SELECT var_venid, dat_date, var_ref, var_desc, var_claid INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA FROM dorvolio_ap_in WHERE var_id = P1;
+  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
+  -- Stock in.
+  UPDATE dorvolio_ap_in_det SET int_batchno = V_BATCH WHERE var_id = P1 AND var_type = 'Purchase Inventory';
+  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
+  SELECT 'AP-IN', D.var_id, D.int_line, D.var_itemid, D.var_locid, V_BATCH, NULLIF(D.int_lotid, 0), V_DATE,
+         (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1),
+         IF((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) = 0, 0, (D.dou_funnet + COALESCE(A.dou_tac, 0)) / ((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)))
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+    LEFT JOIN (SELECT int_keyno, SUM(dou_tac1 + dou_tac2 + dou_tac3 + dou_tac4 + dou_tac5) AS dou_tac FROM dorvolio_ap_in_ac WHERE var_id = P1 GROUP BY int_keyno) A ON A.int_keyno = D.int_line
+   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '';
+  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+  SELECT var_itemid, var_locid, int_batchno, int_lotid, SUM(dou_qty), IF(SUM(dou_qty) = 0, 0, SUM(dou_qty * dou_cost) / SUM(dou_qty)), V_DATE
+    FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-IN' AND var_docid = P1
+   GROUP BY var_itemid, var_locid, int_batchno, int_lotid;
+  -- Journal.
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  INSERT INTO tmp_ap_je
+  SELECT 1, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
+         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
+         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))),
+         D.dou_funnet + IF(D.var_type = 'Purchase Inventory', COALESCE(A.dou_tac, 0), 0), 0
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+    LEFT JOIN (SELECT int_keyno, SUM(dou_tac1 + dou_tac2 + dou_tac3 + dou_tac4 + dou_tac5) AS dou_tac FROM dorvolio_ap_in_ac WHERE var_id = P1 GROUP BY int_keyno) A ON A.int_keyno = D.int_line
+   WHERE D.var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 5, COALESCE(DORVOLIO_FUN_AP_ACC(CONCAT('COGS-', K.k), '', ''), DORVOLIO_FUN_AP_ACC('COGS', '', '')), V_CLA, CONCAT('additional cost ', K.k), 0,
+         SUM(CASE K.k WHEN 'AC1' THEN A.dou_tac1 WHEN 'AC2' THEN A.dou_tac2 WHEN 'AC3' THEN A.dou_tac3 WHEN 'AC4' THEN A.dou_tac4 ELSE A.dou_tac5 END)
+    FROM dorvolio_ap_in_ac A INNER JOIN dorvolio_ap_in_det D ON D.var_id = A.var_id AND D.int_line = A.int_keyno AND D.var_type = 'Purchase Inventory'
+   CROSS JOIN (SELECT 'AC1' AS k UNION ALL SELECT 'AC2' UNION ALL SELECT 'AC3' UNION ALL SELECT 'AC4' UNION ALL SELECT 'AC5') K
+   WHERE A.var_id = P1 GROUP BY K.k;
+  INSERT INTO tmp_ap_je
+  SELECT 2, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', SUM(dou_funtaxdol), 0 FROM dorvolio_ap_in_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', 0, SUM(dou_funtaxdol1) FROM dorvolio_ap_in_det WHERE var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')), 0,
+         (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
+    FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-IN', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  -- The payment made at the purchase (AP_IN_PY, tin_paid = 1) is posted with it.
+  BEGIN
+    DECLARE V_DONE INT DEFAULT 0;
+    DECLARE V_PY VARCHAR(50);
+    DECLARE C CURSOR FOR SELECT DISTINCT H.var_id FROM dorvolio_ap_py H INNER JOIN dorvolio_ap_py_det D ON D.var_id = H.var_id
+                          WHERE D.var_docid = P1 AND H.tin_paid = 1 AND H.var_status = 'Open';
+    DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_PY;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      CALL DORVOLIO_PRO_POST_AP_PY_1(V_PY, P2, -1, -1);
+    END LOOP;
+    CLOSE C;
+  END;
+END$$
+
+DELIMITER ;

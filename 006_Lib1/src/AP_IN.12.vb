@@ -247,12 +247,12 @@ Partial Public Class AP_IN
         MyAttachFile("AP_IN\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
     End Sub
 
-    ''' <summary>Enables the actions of the invoice's status: Open may be saved and posted, Posted reposted, paid and returned.</summary>
+    ''' <summary>Enables the actions of the invoice's status: Open may be saved, paid and posted, Posted reposted, paid and returned.</summary>
     Public Sub MyStatus()
         EnableCtrl(False, M_SAVE, M_DELETE, M_PAID, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW, M_GEN, M_ADD_COST, M_TST, M_ATTACH)
         Select Case L_STATUS.Text.ToUpper
             Case "OPEN"
-                EnableCtrl(True, M_SAVE, M_DELETE, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_GEN, M_ADD_COST, M_ATTACH)
+                EnableCtrl(True, M_SAVE, M_DELETE, M_PAID, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_GEN, M_ADD_COST, M_ATTACH)
                 M_ACTION_1.Text = "Post" : M_ACTION_1.Tag = "POST"
             Case "POSTED"
                 EnableCtrl(True, M_PAID, M_PRINT, M_COPY, M_COPY_1, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW, M_ADD_COST, M_TST, M_ATTACH)

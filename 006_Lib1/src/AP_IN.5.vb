@@ -96,6 +96,8 @@ Partial Public Class AP_IN
                     UpdateTable("dorvolio_ap_in_det", {"var_id", "=", Num}, _
                                 {"int_batchno", BATCH})
                 End If
+                ' On a posted purchase the payment is posted (again) now; an open one posts it with the purchase.
+                If ACTION = "REPOST" Then ExecuteProcedue("DORVOLIO_PRO_POST_AP_PY_2", {"P1", .T_ID.Text.Trim, "P2", UID, "P3", 1})
 
                 ' Setting the record position and then clicking B_N reloads the invoice, so the
                 ' screen shows the stored values and the refreshed status.

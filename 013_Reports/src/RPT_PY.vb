@@ -154,7 +154,7 @@ Public Class RPT_PY
             Dim frm As New CrystalView
             With frm
                 .Name = Me.Name : If MainTabs.SelectedTab Is StandardTab Then
-                    Select Case C_TYPE.SelectedIndex
+                    Select Case Math.Max(C_TYPE.SelectedIndex, 0)
                         Case 0 '//Payment
                             If LCase(Param.Item(1)) = "apply to purchase invoice" Or LCase(Param.Item(1)) = "apply to sale invoice" Then
                                 .RepPath = Application.StartupPath + "\File\RPT\DORVOLIO_PY_IN.RPT"
