@@ -11060,3 +11060,172 @@ SELECT M.var_modid, C.table_name, C.column_name
        INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
+
+-- AR sales return (AR_RET): grid, lines from the sale, posting (appended by the AR helper).
+INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
+  ('AR-RET', 'General Item Sale', 0, 'Item Id', 'Item Id', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AR-RET', 'General Item Sale', 1, 'Item Name', 'Item Name', 160, 1, 1, 'TEXT', NULL, 0),
+  ('AR-RET', 'General Item Sale', 2, 'Description', 'Description', 160, 1, 0, 'TEXT', NULL, 0),
+  ('AR-RET', 'General Item Sale', 3, 'Location Id', 'Location', 80, 1, 0, 'TEXT', NULL, 1),
+  ('AR-RET', 'General Item Sale', 4, 'Class Id', 'Class', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-RET', 'General Item Sale', 5, 'Uom Id', 'Unit', 60, 1, 1, 'TEXT', NULL, 0),
+  ('AR-RET', 'General Item Sale', 6, 'Qty', 'Qty', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 7, 'Price', 'Unit Price', 80, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 8, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 9, 'Disc %', 'Disc %', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 10, 'Disc', 'Disc', 70, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 11, 'Net', 'Net Amount', 90, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 12, 'FOC', 'FOC', 55, 1, 0, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 13, 'VAT', 'VAT', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AR-RET', 'General Item Sale', 14, 'WHT', 'ST', 40, 1, 0, 'CHECK', NULL, 0),
+  ('AR-RET', 'General Item Sale', 15, 'Lot', 'Lot', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-RET', 'General Item Sale', 16, 'Lot Number', 'Lot Number', 90, 1, 1, 'TEXT', NULL, 0),
+  ('AR-RET', 'General Item Sale', 17, 'Line', 'Line', 40, 0, 1, 'INTEGER', NULL, 0),
+  ('AR-RET', 'General Item Sale', 18, 'Num', 'Invoice', 80, 1, 1, 'TEXT', NULL, 0),
+  ('AR-RET', 'General Item Sale', 19, 'Order Qty', 'Returnable Qty', 70, 1, 1, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 20, 'Order FOC', 'Returnable FOC', 70, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 21, 'NumType', 'Source Type', 60, 0, 1, 'TEXT', NULL, 0),
+  ('AR-RET', 'General Item Sale', 22, 'Cost', 'Unit Cost', 80, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 23, 'Sold Qty', 'Sold Qty', 70, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 24, 'Sold FOC', 'Sold FOC', 70, 0, 1, 'DOUBLE', 'N2', 0),
+  ('AR-RET', 'General Item Sale', 25, 'Job No.', 'Job No.', 70, 1, 0, 'TEXT', NULL, 1),
+  ('AR-RET', 'General Item Sale', 26, 'Job Task No.', 'Job Task No.', 60, 1, 0, 'INTEGER', NULL, 1),
+  ('AR-RET', 'General Item Sale', 27, 'Job Planning Line No.', 'Job Planning Line No.', 60, 1, 0, 'INTEGER', NULL, 1);
+
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AR_RET`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AR_RET`(IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  -- P2 the invoices ('INV1','INV2'), P3 the return: 'SRT00001;' gives the return's own lines, else
+  -- the invoices' lines with what is left to return (other returns not deleted taken off).
+  DECLARE V_LIST TEXT DEFAULT REPLACE(REPLACE(COALESCE(P2, ''), '''', ''), ' ', '');
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  SELECT H.var_id, H.var_cusid, H.dat_date, H.var_cur, H.dou_net FROM dorvolio_ar_in H WHERE FIND_IN_SET(H.var_id, V_LIST) > 0;
+  IF LOCATE(';', COALESCE(P3, '')) > 0 THEN
+    SELECT D.var_itemid AS `Item Id`, COALESCE(I.var_name, '') AS `Item Name`, COALESCE(D.txt_desc, '') AS `Description`,
+           COALESCE(D.var_locid, '') AS `Location Id`, COALESCE(D.var_claid, '') AS `Class Id`, COALESCE(D.var_uomid, '') AS `Uom Id`,
+           D.dou_qty AS `Qty`, D.dou_price AS `Price`, D.dou_amt AS `Amount`, D.dou_disper AS `Disc %`, D.dou_disdol AS `Disc`, D.dou_net AS `Net`,
+           D.dou_foc AS `FOC`, D.tin_vat AS `VAT`, D.tin_wht AS `WHT`, NULLIF(D.int_lotid, 0) AS `Lot`, COALESCE(L.var_name, '') AS `Lot Number`,
+           D.int_poline AS `Line`, COALESCE(D.var_poid, '') AS `Num`, COALESCE(D.dou_orderqty, 0) AS `Order Qty`, 0 AS `Order FOC`, 'AR-IN' AS `NumType`,
+           D.dou_cost AS `Cost`, 0 AS `Sold Qty`, 0 AS `Sold FOC`, COALESCE(D.var_jobid, '') AS `Job No.`, NULLIF(D.int_taskid, 0) AS `Job Task No.`,
+           NULLIF(D.int_planline, 0) AS `Job Planning Line No.`,
+           COALESCE(D.var_poid, '') AS var_id, D.int_poline, D.var_itemid, COALESCE(D.var_locid, '') AS var_locid, COALESCE(D.var_uomid, '') AS var_uomid,
+           COALESCE(D.dou_orderqty, 0) AS dou_orderqty, 0 AS dou_orderfoc
+      FROM dorvolio_ar_ret_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE D.var_id = V_ID ORDER BY D.int_line;
+    SELECT COALESCE(S.var_name, '') FROM dorvolio_ar_ret H
+      INNER JOIN dorvolio_mt_ship_addr S ON S.var_num = H.var_cusid AND S.var_id = H.var_shipid AND S.var_type = 'MT-CUS' WHERE H.var_id = V_ID;
+  ELSE
+    SELECT D.var_itemid AS `Item Id`, COALESCE(I.var_name, '') AS `Item Name`, COALESCE(D.txt_desc, '') AS `Description`,
+           COALESCE(D.var_locid, '') AS `Location Id`, COALESCE(D.var_claid, '') AS `Class Id`, COALESCE(D.var_uomid, '') AS `Uom Id`,
+           Q.dou_left AS `Qty`, D.dou_price AS `Price`, ROUND(Q.dou_left * D.dou_price, 6) AS `Amount`, D.dou_disper AS `Disc %`,
+           ROUND(Q.dou_left * D.dou_price * D.dou_disper / 100, 2) AS `Disc`,
+           ROUND(Q.dou_left * D.dou_price, 6) - ROUND(Q.dou_left * D.dou_price * D.dou_disper / 100, 2) AS `Net`, Q.dou_leftfoc AS `FOC`,
+           D.tin_vat AS `VAT`, D.tin_wht AS `WHT`, NULLIF(D.int_lotid, 0) AS `Lot`, COALESCE(L.var_name, '') AS `Lot Number`,
+           D.int_line AS `Line`, D.var_id AS `Num`, Q.dou_left AS `Order Qty`, Q.dou_leftfoc AS `Order FOC`, 'AR-IN' AS `NumType`,
+           ROUND(COALESCE(D.dou_funcost / NULLIF(D.dou_qty + D.dou_foc, 0), 0), 6) AS `Cost`, D.dou_qty AS `Sold Qty`, D.dou_foc AS `Sold FOC`,
+           COALESCE(D.var_jobid, '') AS `Job No.`, NULLIF(D.int_taskid, 0) AS `Job Task No.`, NULLIF(D.int_planline, 0) AS `Job Planning Line No.`,
+           D.var_id, D.int_line AS int_poline, D.var_itemid, COALESCE(D.var_locid, '') AS var_locid, COALESCE(D.var_uomid, '') AS var_uomid,
+           Q.dou_left AS dou_orderqty, Q.dou_leftfoc AS dou_orderfoc
+      FROM (SELECT D.var_id, D.int_line,
+                   D.dou_qty - COALESCE((SELECT SUM(R.dou_qty) FROM dorvolio_ar_ret_det R INNER JOIN dorvolio_ar_ret H ON H.var_id = R.var_id
+                                          WHERE H.var_status <> 'Deleted' AND H.var_id <> V_ID AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0) AS dou_left,
+                   D.dou_foc - COALESCE((SELECT SUM(R.dou_foc) FROM dorvolio_ar_ret_det R INNER JOIN dorvolio_ar_ret H ON H.var_id = R.var_id
+                                          WHERE H.var_status <> 'Deleted' AND H.var_id <> V_ID AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0) AS dou_leftfoc
+              FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
+             WHERE FIND_IN_SET(D.var_id, V_LIST) > 0 AND H.var_type <> 'Apply to GL Account' AND COALESCE(D.var_itemid, '') <> '') Q
+      INNER JOIN dorvolio_ar_in_det D ON D.var_id = Q.var_id AND D.int_line = Q.int_line
+      LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
+     WHERE Q.dou_left > 0 OR Q.dou_leftfoc > 0
+     ORDER BY D.var_id, D.int_line;
+    SELECT COALESCE(S.var_name, '') FROM dorvolio_ar_in H
+      INNER JOIN dorvolio_mt_ship_addr S ON S.var_num = H.var_cusid AND S.var_id = H.var_shipid AND S.var_type = 'MT-CUS'
+     WHERE FIND_IN_SET(H.var_id, V_LIST) > 0 LIMIT 1;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
+BEGIN
+  IF P1 LIKE 'AR-SM-%' THEN
+    CALL DORVOLIO_PRO_AR_SM_LINES(CONCAT('AR-', SUBSTRING(P1, 7)), P2, P3);
+  ELSEIF P1 = 'AR-RET' THEN
+    CALL DORVOLIO_PRO_LOAD_ORDER_AR_RET(P2, P3, P4);
+  ELSE
+    CALL DORVOLIO_PRO_LOAD_ORDER_AR(P1, P2, P3, P4);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_RET_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_RET_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  -- Reverses the sale: the goods come back in at the cost the sale took them out at (the invoice
+  -- line's cost, else the item's cost), the receivable is credited, the sales return account,
+  -- VAT and ST debited, stock debited and cost of sales credited.
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_CUS, V_CUSGRO VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_LINE, V_LOT, V_JID, V_BATCH INT;
+  DECLARE V_ITEM, V_LOC, V_CLA, V_GRO VARCHAR(50);
+  DECLARE V_QTY, V_UNIT DOUBLE;
+  DECLARE C CURSOR FOR
+    SELECT D.int_line, D.var_itemid, COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1), D.int_lotid, COALESCE(I.var_groupid, ''),
+           (SELECT N.dou_funcost / NULLIF((N.dou_qty + N.dou_foc) * COALESCE(NU.dou_con, 1), 0) FROM dorvolio_ar_in_det N
+              LEFT JOIN dorvolio_mt_ite_uom NU ON NU.var_id = N.var_itemid AND NU.var_uomid = N.var_uomid
+             WHERE N.var_id = D.var_poid AND N.int_line = D.int_poline AND N.var_itemid = D.var_itemid)
+      FROM dorvolio_ar_ret_det D INNER JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+      LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+     WHERE D.var_id = P1 AND D.dou_qty + D.dou_foc <> 0 AND COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part');
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SELECT H.var_cusid, COALESCE(C.var_groupid, ''), H.dat_date INTO V_CUS, V_CUSGRO, V_DATE
+    FROM dorvolio_ar_ret H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_id = P1 AND H.var_status = 'Open';
+  IF V_CUS IS NULL THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open sale return can be posted.';
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
+  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_LINE, V_ITEM, V_LOC, V_CLA, V_QTY, V_LOT, V_GRO, V_UNIT;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    SET V_UNIT = COALESCE(V_UNIT, DORVOLIO_FUN_ITEM_COST(V_ITEM, '', V_LOC, V_DATE));
+    CALL DORVOLIO_PRO_AR_STOCK_IN('AR-RET', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY, V_UNIT, V_DATE, V_BATCH);
+    UPDATE dorvolio_ar_ret_det SET dou_funcost = ROUND(V_QTY * V_UNIT, 6) WHERE var_id = P1 AND int_line = V_LINE;
+    INSERT INTO dorvolio_tmp_ar_je VALUES (4, DORVOLIO_FUN_AR_ACC('IC', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, V_QTY * V_UNIT, 0),
+                                          (5, DORVOLIO_FUN_AR_ACC('COGS', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, 0, V_QTY * V_UNIT);
+  END LOOP;
+  CLOSE C;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 1, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Sale return ', P1), H.var_claid,
+         0, SUM(D.dou_funnet + D.dou_funtaxdol + D.dou_funtaxdol1)
+    FROM dorvolio_ar_ret H INNER JOIN dorvolio_ar_ret_det D ON D.var_id = H.var_id WHERE H.var_id = P1 GROUP BY H.var_claid;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 2, DORVOLIO_FUN_AR_ACC('REVENUE_RETURN', D.var_itemid, I.var_groupid),
+         COALESCE(NULLIF(D.txt_desc, ''), D.var_itemid), D.var_claid, D.dou_funnet, 0
+    FROM dorvolio_ar_ret_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid WHERE D.var_id = P1;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 3, DORVOLIO_FUN_AR_ACC('VAT-AR', '', ''), 'VAT', '', SUM(dou_funtaxdol), 0 FROM dorvolio_ar_ret_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AR_ACC('ST-AR', '', ''), 'Specific tax', '', SUM(dou_funtaxdol1), 0 FROM dorvolio_ar_ret_det WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AR_JOURNAL('AR-RET', P1, V_DATE, CONCAT('Sale return ', P1, ' from ', V_CUS), P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  UPDATE dorvolio_ar_ret SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW(),
+                             var_pmtstatus = COALESCE(var_pmtstatus, 'Unpaid')
+   WHERE var_id = P1;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_RET_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_RET_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  -- Unposts the return (stock and journal out again); P3 = 1 posts it again (repost).
+  CALL DORVOLIO_PRO_AR_UNPOST('AR-RET', P1);
+  UPDATE dorvolio_ar_ret_det SET dou_funcost = 0 WHERE var_id = P1;
+  UPDATE dorvolio_ar_ret SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AR_RET_1(P1, P2, -1, -1, -1, -1, -1);
+  END IF;
+END$$
+DELIMITER ;

@@ -251,29 +251,8 @@ Partial Public Class AR_RET
             ' Rows.Find needs a primary key on the table; without it the lookups below throw.
             TAB_TAX.PrimaryKey = New DataColumn() {TAB_TAX.Columns(0)}
 
-            Dim DAGV = DGV.Rows.Cast(Of DataGridViewRow).Where(AddressOf IncomeValue).ToList
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    DAGV.ForEach(Sub(Row)
-                                     Dim A As String = Row.Cells("Item Id").Value
-                                     If TAB_TAX.Rows.Find(A) Is Nothing Then
-                                         Row.Cells("Disc %").Value = 0
-                                         Row.Cells("Disc").Value = 0
-                                         Row.Cells("Distribution Set - Disc").Value = 0
-                                     End If
-                                 End Sub)
-                Case "Apply to GL Account"
-
-                    DAGV.ForEach(Sub(Row)
-                                     Dim A As String = Row.Cells("Account Id").Value
-                                     If TAB_TAX.Rows.Find(A) Is Nothing Then
-                                         Row.Cells("Disc %").Value = 0
-                                         Row.Cells("Disc").Value = 0
-                                         Row.Cells("Distribution Set - Disc").Value = 0
-                                     End If
-                                 End Sub)
-            End Select
-
+            ' The discount is spread over the amounts of the lines whose item takes a discount.
+            G_TOTAL = ToDouble(DGV.Rows.Cast(Of DataGridViewRow).Where(AddressOf IncomeValue).Where(Function(Row) TAB_TAX.Rows.Find(Row.Cells("Item Id").Value) Is Nothing).Sum(Function(Row) ToDouble(Row.Cells("Amount").Value, P_DEC_AMT_FOR)), P_DEC_AMT_FOR)
 
             Dim SYS_DISC As New CustomClass.SYS_DISC With {.Text = "Enter Total Discount for Detail of Documents."}
 
@@ -291,7 +270,7 @@ Partial Public Class AR_RET
             SYS_DISC.T_DOL.Text = If(DOL = 0, "", DOL)
             If SYS_DISC.ShowDialog = Windows.Forms.DialogResult.OK Then
                 T_DISC.T_1.Text = ToDoubleFormat(SYS_DISC.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                Dim PERCEN = ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / G_TOTAL, P_DEC_PER_SYS)
+                Dim PERCEN = If(G_TOTAL = 0, 0, ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / G_TOTAL, P_DEC_PER_SYS))
 
                 'แก้ปัญหาเรื่องเวลากดยกเลิกแล้ว Field มันขึ้นค่าเท่ากัน
                 If PERCEN = 0 Then
@@ -310,39 +289,9 @@ Partial Public Class AR_RET
 
             End If
         ElseIf sender Is B_VAT Then
-            Dim A_ALL As Double
-            Dim DAGV = DGV.Rows.Cast(Of DataGridViewRow).Where(AddressOf IncomeValue).ToList
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    ' With Tax_Bf_Disc, VAT is taken on the amount before discount; otherwise the
-                    ' line discount times G_TOTAL_RATE is taken off first.
-                    If Tax_Bf_Disc = True Then
-                        DAGV.ForEach(Sub(Row)
-                                         A_ALL += ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Vat %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-                    Else
-
-                        DAGV.ForEach(Sub(Row)
-                                         ' Each line is rounded to P_DEC_AMT_FOR before summing.
-                                         ' Example: Amt 1000, Disc 50, rate 1, VAT 7 gives (1000 -
-                                         ' 50) * 7 / 100 = 66.5.
-                                         A_ALL += ToDouble(ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR) - ToDouble(ToDouble(Row.Cells("Disc").Value, P_DEC_AMT_FOR) * ToDouble(G_TOTAL_RATE, P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Vat %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-                    End If
-
-                Case "Apply to GL Account"
-
-                    If Tax_Bf_Disc = True Then
-                        DAGV.ForEach(Sub(Row)
-                                         A_ALL += ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Vat %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-                    Else
-                        DAGV.ForEach(Sub(Row)
-                                         A_ALL += ToDouble(ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR) - ToDouble(ToDouble(Row.Cells("Disc").Value, P_DEC_AMT_FOR) * ToDouble(G_TOTAL_RATE, P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Vat %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-                    End If
-            End Select
-            A_ALL += ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)
+            ' The VAT base is what the VAT lines are taxed on (their amount with Tax_Bf_Disc, else
+            ' their net) plus the specific tax.
+            Dim A_ALL As Double = ToDouble(TaxBase("VAT") + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
             Dim SYS_DISC As New CustomClass.SYS_DISC With {.Text = "Value Add Tax"}
 
             SYS_DISC.Param.Add(DGV)
@@ -365,7 +314,7 @@ Partial Public Class AR_RET
                 T_VAT.T_1.Text = ToDoubleFormat(SYS_DISC.T_DOL.Text.Trim, P_DEC_AMT_FOR)
                 ' The percent is amount over base. Example: VAT 70 on a base of 1000 gives 70 *
                 ' 100 / 1000 = 7, rounded to P_DEC_PER_SYS.
-                Dim PERCEN = ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / A_ALL, P_DEC_PER_SYS)
+                Dim PERCEN = If(A_ALL = 0, 0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / A_ALL, P_DEC_PER_SYS))
 
                 ' As with the discount, a zero ratio falls back to the percent typed in the
                 ' dialog.
@@ -381,41 +330,8 @@ Partial Public Class AR_RET
 
             End If
         ElseIf sender Is B_WHT Then
-            Dim A_WHT_TOTAL As Double
-            Dim DAGV = DGV.Rows.Cast(Of DataGridViewRow).Where(AddressOf IncomeValue).ToList
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    If Tax_Bf_Disc = True Then
-
-                        DAGV.ForEach(Sub(Row)
-                                         ' Same base rule as VAT, using the Wht % column.
-                                         A_WHT_TOTAL += ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Wht %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-
-                    Else
-
-                        DAGV.ForEach(Sub(Row)
-                                         A_WHT_TOTAL += ToDouble(ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR) - ToDouble(ToDouble(Row.Cells("Disc").Value, P_DEC_AMT_FOR) * ToDouble(G_TOTAL_RATE, P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Wht %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-
-                    End If
-
-                Case "Apply to GL Account"
-                    If Tax_Bf_Disc = True Then
-
-                        DAGV.ForEach(Sub(Row)
-                                         A_WHT_TOTAL += ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Wht %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-
-                    Else
-
-                        DAGV.ForEach(Sub(Row)
-                                         A_WHT_TOTAL += ToDouble(ToDouble(ToDouble(ToDouble(Row.Cells("Amt Before Disc.").Value, P_DEC_AMT_FOR) - ToDouble(ToDouble(Row.Cells("Disc").Value, P_DEC_AMT_FOR) * ToDouble(G_TOTAL_RATE, P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR), P_DEC_AMT_FOR) * ToDouble(Row.Cells("Wht %").Value, P_DEC_PER) / 100, P_DEC_AMT_FOR)
-                                     End Sub)
-
-                    End If
-            End Select
-
+            ' Same base rule as VAT, over the lines ticked ST.
+            Dim A_WHT_TOTAL As Double = TaxBase("WHT")
             Dim SYS_DISC As New CustomClass.SYS_DISC With {.Text = "Specific Tax"}
 
             SYS_DISC.Param.Add(DGV)
@@ -436,7 +352,7 @@ Partial Public Class AR_RET
 
             If SYS_DISC.ShowDialog = Windows.Forms.DialogResult.OK Then
                 T_WHT.T_1.Text = ToDoubleFormat(SYS_DISC.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                Dim PERCEN = ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / A_WHT_TOTAL, P_DEC_PER_SYS)
+                Dim PERCEN = If(A_WHT_TOTAL = 0, 0, ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / A_WHT_TOTAL, P_DEC_PER_SYS))
 
                 If PERCEN = 0 Then
                     PERCEN = ToDouble(SYS_DISC.T_PER.Text.Trim, P_DEC_PER)

@@ -221,11 +221,11 @@ Partial Public Class AR_RET
                 .Text = "Finder - Sale Invoice"
                 .ModuleId = "AR-RET"
 
-                ' The ticked lines are captured before the finder opens. The distinct values in
-                ' their column 28 are preselected there, and these same rows are removed on
+                ' The lines taken from a sale are captured before the finder opens. Their distinct
+                ' invoices (Num) are preselected there, and these same rows are removed on
                 ' return.
-                Dim myDetailO As List(Of DataGridViewRow) = (From b In DGV.Rows.Cast(Of DataGridViewRow)() Where CBool(b.Cells(0).Value) = True).ToList()
-                myDetailO.Select(Function(p) p.Cells(28).Value).Distinct().ToList().ForEach(Sub(x) .SelectDocument(x))
+                Dim myDetailO As List(Of DataGridViewRow) = (From b In DGV.Rows.Cast(Of DataGridViewRow)() Where NullOK(b.Cells("Num").Value) <> "").ToList()
+                myDetailO.Select(Function(p) p.Cells("Num").Value).Distinct().ToList().ForEach(Sub(x) .SelectDocument(x))
 
                 .T_VEN.Text = T_CUS.Text.Trim()
                 .T_VEN_NAME.Text = T_CUS_NAME.Text.Trim()
@@ -247,7 +247,7 @@ Partial Public Class AR_RET
                         MyCurrency(2)
                     End If
 
-                    Dim DGVList As List(Of String) = (From b In .DGV.Rows.Cast(Of DataGridViewRow)() Where CBool(b.Cells(0).Value) = True Select CStr(b.Cells(2).Value)).ToList()
+                    Dim DGVList As List(Of String) = (From b In .DGV.Rows.Cast(Of DataGridViewRow)() Where CBool(b.Cells(0).Value) = True Select CStr(b.Cells("COL_1").Value)).ToList()
                     ' The procedure is called before the count check below, so it runs even when
                     ' no invoice is ticked. Ticked ids A1 and B2 are passed as 'A1','B2'.
                     Dim DTSET As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-RET", "P2", "'" & String.Join("','", DGVList) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim)

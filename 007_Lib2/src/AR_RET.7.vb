@@ -63,16 +63,16 @@ Partial Public Class AR_RET
         Select Case Type
             Case "General Item Sale"
                 Dim Err_Row As DataGridViewCell
-                Dim ArrItem = (From RowList As DataGridViewRow In DGV.Rows Where DirectCast(RowList, DataGridViewRow).Cells(1).Value <> "" Select DirectCast(RowList, DataGridViewRow).Cells(1).Value).ToArray
+                Dim ArrItem = (From RowList As DataGridViewRow In DGV.Rows Where DirectCast(RowList, DataGridViewRow).Cells("Num").Value <> "" Select DirectCast(RowList, DataGridViewRow).Cells("Num").Value).ToArray
                 Dim Dt As DataTable = CustomClass.CustomModule.GetTable("dorvolio_ar_in T1", "T1.var_id, T1.var_cusid",
                                                                                             Nothing, New Object() {"T1.var_id", "IN", ArrItem}, Nothing, Nothing)
                 ' The two-column key lets Rows.Contains test an invoice and customer pair in one
                 ' lookup.
                 Dt.PrimaryKey = New DataColumn() {Dt.Columns(0), Dt.Columns(1)}
 
-                ' A line passes only if its cell 9 invoice is recorded for the customer in T_CUS.
-                ' Lines with an empty cell 9 are not checked.
-                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(9).Value <> "" AndAlso Dt.Rows.Contains(New Object() {DirectCast(Row2, DataGridViewRow).Cells(9).Value, T_CUS.Text.Trim}) = False Select DirectCast(Row2, DataGridViewRow).Cells(9)).FirstOrDefault
+                ' A line passes only if its invoice (Num) is recorded for the customer in T_CUS.
+                ' Lines with no invoice are not checked.
+                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells("Num").Value <> "" AndAlso Dt.Rows.Contains(New Object() {DirectCast(Row2, DataGridViewRow).Cells("Num").Value, T_CUS.Text.Trim}) = False Select DirectCast(Row2, DataGridViewRow).Cells("Num")).FirstOrDefault
                 If Not IsNothing(Err_Row) Then
                     MsgBox("The customer you chosen is not exist invoice: '" & Err_Row.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
                     ' Focus goes to the first cell of the offending row, not to the invoice cell.
@@ -85,7 +85,7 @@ Partial Public Class AR_RET
                 Dt = CustomClass.CustomModule.GetTable("dorvolio_mt_ite", "var_id", Nothing, New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
                 Dt.PrimaryKey = New DataColumn() {Dt.Columns(0)}
 
-                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(1).Value <> "" AndAlso Dt.Rows.Contains(DirectCast(Row2, DataGridViewRow).Cells(1).Value) = False Select DirectCast(Row2, DataGridViewRow).Cells(1)).FirstOrDefault
+                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(0).Value <> "" AndAlso Dt.Rows.Contains(DirectCast(Row2, DataGridViewRow).Cells(0).Value) = False Select DirectCast(Row2, DataGridViewRow).Cells(0)).FirstOrDefault
                 If Not IsNothing(Err_Row) Then
                     CustomClass.CustomModule.Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, New String() {"Item"})
                     DGV.CurrentCell = Err_Row
@@ -95,7 +95,7 @@ Partial Public Class AR_RET
                 Dt = CustomClass.CustomModule.GetTable("dorvolio_mt_loc", "var_id", Nothing, New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
                 Dt.PrimaryKey = New DataColumn() {Dt.Columns(0)}
 
-                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(2).Value <> "" AndAlso Dt.Rows.Contains(DirectCast(Row2, DataGridViewRow).Cells(2).Value) = False Select DirectCast(Row2, DataGridViewRow).Cells(2)).FirstOrDefault
+                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(0).Value <> "" AndAlso Dt.Rows.Contains(NullOK(DirectCast(Row2, DataGridViewRow).Cells(3).Value)) = False Select DirectCast(Row2, DataGridViewRow).Cells(3)).FirstOrDefault
                 If Not IsNothing(Err_Row) Then
                     CustomClass.CustomModule.Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, New String() {"Location"})
                     DGV.CurrentCell = Err_Row
@@ -107,7 +107,7 @@ Partial Public Class AR_RET
 
                 ' Only the first row whose class is not among the active classes is tested. It
                 ' blocks only when SysClass returns True for that value.
-                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(5).Value <> "" AndAlso Dt.Rows.Contains(DirectCast(Row2, DataGridViewRow).Cells(5).Value) = False Select DirectCast(Row2, DataGridViewRow).Cells(5)).FirstOrDefault
+                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(4).Value <> "" AndAlso Dt.Rows.Contains(DirectCast(Row2, DataGridViewRow).Cells(4).Value) = False Select DirectCast(Row2, DataGridViewRow).Cells(4)).FirstOrDefault
                 If Not IsNothing(Err_Row) Then
                     If CustomClass.CustomModule.SysClass(CustomClass.CustomModule.NullOK(Err_Row.Value)) Then
                         CustomClass.CustomModule.Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, New String() {"Class"})
@@ -121,8 +121,8 @@ Partial Public Class AR_RET
                 Dt = CustomClass.CustomModule.GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing, Nothing, Nothing)
                 Dt.PrimaryKey = New DataColumn() {Dt.Columns(0), Dt.Columns(1)}
 
-                ' Rows are checked only when both cell 3 and cell 4 are filled.
-                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(3).Value <> "" AndAlso Row2.Cells(4).Value <> "" AndAlso Dt.Rows.Contains(New Object() {DirectCast(Row2, DataGridViewRow).Cells(1).Value.ToString.Trim, DirectCast(Row2, DataGridViewRow).Cells(3).Value.ToString.Trim}) = False Select DirectCast(Row2, DataGridViewRow).Cells(3)).FirstOrDefault
+                ' Rows are checked only when both the item (cell 0) and the unit (cell 5) are filled.
+                Err_Row = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(0).Value <> "" AndAlso Row2.Cells(5).Value <> "" AndAlso Dt.Rows.Contains(New Object() {DirectCast(Row2, DataGridViewRow).Cells(0).Value.ToString.Trim, DirectCast(Row2, DataGridViewRow).Cells(5).Value.ToString.Trim}) = False Select DirectCast(Row2, DataGridViewRow).Cells(5)).FirstOrDefault
                 If Not IsNothing(Err_Row) Then
                     CustomClass.CustomModule.Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, New String() {"Unit of Measure"})
                     DGV.CurrentCell = Err_Row
@@ -130,16 +130,11 @@ Partial Public Class AR_RET
                 End If
 
                 If Action = "REPOST" Or Action = "DELETEPOST" Then
-                    ' The table is cleared first, so only the current grid lines are written. Each
-                    ' line carries the return id, its line number from cell 0, and 1 in column 7.
+                    ' The table is cleared first, so only the current grid lines are written: line,
+                    ' item, location, unit, quantity with FOC, and lot.
                     Ds.Tables(1).Rows.Clear()
-                    For Each Row In (From RowList As DataGridViewRow In DGV.Rows)
-                        Dim DRow As DataRow = Ds.Tables(1).NewRow
-                        DRow(0) = T_ID.Text.Trim
-                        DRow(1) = DirectCast(Row, DataGridViewRow).Cells(0).Value
-                        DRow(7) = 1
-                        Ds.Tables(1).Rows.Add(DRow)
-                    Next
+                    DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(R) Not R.IsNewRow).ToList.ForEach(
+                        Sub(r) Ds.Tables(1).Rows.Add(r.Index + 1, r.Cells(0).Value, r.Cells(3).Value, r.Cells(5).Value, ToDouble(r.Cells(6).Value, P_DEC_QTY_FUN) + ToDouble(r.Cells(12).Value, P_DEC_QTY_FUN), ToDouble(IIf(NullOK(r.Cells("Lot Number").Value) = "", 0, r.Cells("Lot").Value), 0)))
                     ' The command builder has to exist before Update, because it generates the
                     ' INSERT for the rows added above; without it Update has no command to run.
                     Dim InCMD As MySql.Data.MySqlClient.MySqlCommandBuilder = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(1))
@@ -152,53 +147,44 @@ Partial Public Class AR_RET
                 End If
 
 
-                Dim List As List(Of DataGridViewRow) = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(1).Value <> "").ToList
+                Dim List As List(Of DataGridViewRow) = (From Row2 As DataGridViewRow In DGV.Rows Where Row2.Cells(0).Value <> "").ToList
                 If List.Count > 0 Then
-                    ' P2 is the distinct cell 2 values, quoted and comma-joined, so "L1" and "L2"
-                    ' become 'L1','L2'. Only the second result table is used.
+                    ' P2 is the distinct invoices (Num), quoted and comma-joined, so "I1" and "I2"
+                    ' become 'I1','I2'. Only the second result table, the invoice lines with what is
+                    ' left to return, is used.
                     Dt = CustomClass.CustomModule.GetProcedure("DORVOLIO_PRO_LOAD_ORDER", New Object() {"P1", "AR-RET", "P2",
-                                                                                        "'" & String.Join("','", (From c In List Select c.Cells(2).Value).Distinct.ToList) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim}).Tables(1)
+                                                                                        "'" & String.Join("','", (From c In List Select c.Cells("Num").Value).Distinct.ToList) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim}).Tables(1)
                     ' The key spans five columns, so lookups below must pass values in this order:
-                    ' grid cells 9, 2, 1, 3 and 4.
+                    ' invoice, invoice line, item, location and unit.
                     Dt.PrimaryKey = New DataColumn() {Dt.Columns("var_id"), Dt.Columns("int_poline"),
                                                             Dt.Columns("var_itemid"), Dt.Columns("var_locid"),
                                                             Dt.Columns("var_uomid")}
-                    ' Keeps lines for which NullFalse returns True on cells 2, 3 and 9.
-                    Dim FiltList As List(Of DataGridViewRow) = (From Row2 As DataGridViewRow In List
-                                                                Where CustomClass.CustomModule.NullFalse(Row2.Cells(2).Value) = True _
-                                                              AndAlso CustomClass.CustomModule.NullFalse(Row2.Cells(3).Value) = True AndAlso CustomClass.CustomModule.NullFalse(Row2.Cells(9).Value) = True).ToList
+                    Dim Key = Function(Row2 As DataGridViewRow) New Object() {NullOK(Row2.Cells("Num").Value), CustomClass.CustomModule.ToInt(Row2.Cells("Line").Value),
+                                                                                 NullOK(Row2.Cells(0).Value), NullOK(Row2.Cells(3).Value), NullOK(Row2.Cells(5).Value)}
+                    ' Keeps the lines taken from a sale.
+                    Dim FiltList As List(Of DataGridViewRow) = (From Row2 As DataGridViewRow In List Where NullOK(Row2.Cells("Num").Value) <> "").ToList
 
                     If FiltList.Count > 0 Then
-                        Dim Err_Cell As DataGridViewCell = (From Row2 As DataGridViewRow In List
-                                                       Where CustomClass.CustomModule.NullOK(Row2.Cells(9).Value) <> "" _
-                                                         AndAlso Dt.Rows.Contains(New Object() {Row2.Cells(9).Value.ToString.Trim, CustomClass.CustomModule.NullOK(Row2.Cells(2).Value),
-                                                                                                      CustomClass.CustomModule.NullOK(Row2.Cells(1).Value),
-                                                                                                      CustomClass.CustomModule.NullOK(Row2.Cells(3).Value),
-                                                                                                      CustomClass.CustomModule.NullOK(Row2.Cells(4).Value)}) = True _
-                                                       Select Row2.Cells(9)).FirstOrDefault
+                        Dim Err_Cell As DataGridViewCell = (From Row2 As DataGridViewRow In FiltList
+                                                       Where Dt.Rows.Contains(Key(Row2)) = False
+                                                       Select Row2.Cells(0)).FirstOrDefault
                         If Not IsNothing(Err_Cell) Then
                             MsgBox("The item with record id: '" & Err_Cell.Value & "' is not exist in sales." & vbNewLine & "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
                             DGV.CurrentCell = Err_Cell
                             Return True
                         End If
 
+                        ' A quantity (cell 6) or FOC (cell 12) beyond what is left to return of the
+                        ' invoice line is blocked with no message; only the focus moves to it.
                         Err_Cell = (From Row2 As DataGridViewRow In FiltList
-                                    Where Row2.Cells(10).Value <> "" _
-                                    AndAlso Dt.Rows.Contains(Row2.Cells(9).Value.ToString.Trim) = False Select Row2.Cells(10)).FirstOrDefault
+                                    Where ToDouble(Row2.Cells(6).Value) > ToDouble(Dt.Rows.Find(Key(Row2))("dou_orderqty")) Select Row2.Cells(6)).FirstOrDefault
                         If Not IsNothing(Err_Cell) Then
                             DGV.CurrentCell = Err_Cell
                             Return True
                         End If
 
-                        ' A line is rejected when cell 10 differs from cell 11, cell 3 from cell
-                        ' 14, or cell 5 from cell 15. It is blocked with no message; only the
-                        ' focus moves to cell 10.
                         Err_Cell = (From Row2 As DataGridViewRow In FiltList
-                                    Where Row2.Cells(10).Value <> "" _
-                                    AndAlso Row2.Cells(10).ColumnIndex = 10 _
-                                    AndAlso Not (Row2.Cells(10).Value = Row2.Cells(11).Value _
-                                    AndAlso CustomClass.CustomModule.NullOK(Row2.Cells(3).Value) = CustomClass.CustomModule.NullOK(Row2.Cells(14).Value) _
-                                    AndAlso CustomClass.CustomModule.NullOK(Row2.Cells(5).Value) = CustomClass.CustomModule.NullOK(Row2.Cells(15).Value)) Select Row2.Cells(10)).FirstOrDefault
+                                    Where ToDouble(Row2.Cells(12).Value) > ToDouble(Dt.Rows.Find(Key(Row2))("dou_orderfoc")) Select Row2.Cells(12)).FirstOrDefault
                         If Not IsNothing(Err_Cell) Then
                             DGV.CurrentCell = Err_Cell
                             Return True

@@ -9,54 +9,26 @@ Partial Public Class AR_RET
         ' The table is cleared first so that only the rows built in this call are written back
         ' after the delete below.
         Ds.Tables(0).Rows.Clear()
-        Dim T_GEN_VAT As Double = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)
-        Dim T_GEN_WHT As Double = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
-
-        Dim DG_LAST_ITEM As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.Cells("BTN").Tag IsNot Nothing AndAlso X.Cells("BTN").Tag.ToString.Equals("ITEM")).LastOrDefault
-        Dim DG_LAST_EXP As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.Cells("BTN").Tag IsNot Nothing AndAlso X.Cells("BTN").Tag.ToString.Equals("EXP")).LastOrDefault
-
-        ' A rate of zero or less counts as 1, so header amounts still carry over into home
-        ' currency.
+        ' Each line is written by bx.bz.AddReturnRow in the column order of the detail table; the
+        ' last VAT and ST lines take what is left of the header VAT and ST, and what the rounding
+        ' of the lines leaves of the home discount, VAT and ST goes to the last line.
+        Dim Lines As List(Of DataGridViewRow) = (From X As DataGridViewRow In DGV.Rows Where Not X.IsNewRow AndAlso NullOK(X.Cells("Item Id").Value) <> "").ToList
         Dim T_GEN_RAT As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
-        ' Header amounts are converted to home currency. For example, a discount of 10.00 at rate
-        ' 4100 becomes 41000.
-        Dim T_GEN_DSC As Double = ToDouble((ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT), P_DEC_AMT_FUN)
-        Dim T_GEN_TXT As Double = ToDouble((ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT), P_DEC_AMT_FUN)
-        Dim T_GEN_TXT1 As Double = ToDouble((ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT), P_DEC_AMT_FUN)
-
-        Select Case C_TYPE.Text.Trim
-            Case "General Item Sale"
-                ' Expense lines are saved with numbers that follow the highest NO in the grid.
-                Dim MAX_IN As Integer = DGV.Rows.Cast(Of DataGridViewRow).Max(Function(X) X.Cells("NO").Value)
-                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.Cells("BTN").Tag IsNot Nothing AndAlso X.Cells("BTN").Tag.ToString.Equals("EXP_POST")).ToList.ForEach(Sub(X)
-                                                                                                                                                                          Dim T_ID_EXP As String = SaveDataMasterEXP(Num, "dorvolio_ar_ret_det", X, MAX_IN, P_DEC_QTY_FUN, P_DEC_COST_FOR, P_DEC_AMT_FOR, P_DEC_AMT_FUN, P_DEC_PER, 0, P_DEC_PER, Da)
-                                                                                                                                                                          SaveDataExpDescription(T_ID_EXP, "dorvolio_ar_ret_exp_det", X, Da)
-                                                                                                                                                                      End Sub)
-        End Select
-
-        'ADD DISC EXPENSE
-        If T_GEN_DSC Then
-            ' The whole header discount goes onto the last row that matches. If no row matches,
-            ' the discount is not added to any line.
-            Dim DR As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault(Function(FX) FX.Item("var_polineid") = DG_LAST_EXP Or FX.Item("var_polineid") = DG_LAST_ITEM)
-            If Not IsNothing(DR) Then
-                DR.Item("dou_fundisdol") = ToDouble(DR.Item("dou_fundisdol") + T_GEN_DSC, P_DEC_AMT_FUN)
-                ' Net is worked out again after the discount grows, so that net stays equal to sub
-                ' minus discount.
-                DR.Item("dou_funnet") = ToDouble(DR.Item("dou_funsub") - DR.Item("dou_fundisdol"), P_DEC_AMT_FUN)
-            End If
-        End If
-
-        'ADD VAT EXPENSE
-        If T_GEN_TXT Then
-            Dim DR As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault(Function(FX) FX.Item("var_polineid") = DG_LAST_EXP Or FX.Item("var_polineid") = DG_LAST_ITEM)
-            If Not IsNothing(DR) Then DR.Item("dou_funtaxdol") = ToDouble(DR.Item("dou_funtaxdol") + T_GEN_TXT, P_DEC_AMT_FUN)
-        End If
-
-        'ADD WHT EXPENSE
-        If T_GEN_TXT1 Then
-            Dim DR As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault(Function(FX) FX.Item("var_polineid") = DG_LAST_EXP Or FX.Item("var_polineid") = DG_LAST_ITEM)
-            If Not IsNothing(DR) Then DR.Item("dou_funtaxdol1") = ToDouble(DR.Item("dou_funtaxdol1") + T_GEN_TXT1, P_DEC_AMT_FUN)
+        Dim S As New bx With {.ahc = Me, .agt = Num, .agy = T_GEN_RAT,
+                              .agu = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .agv = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                              .agw = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("VAT").Value)),
+                              .agx = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("WHT").Value)),
+                              .agz = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN),
+                              .aha = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN),
+                              .ahb = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN)}
+        Dim Z As New bx.bz With {.ahe = S, .ahd = CInt(Lines.Select(Function(R) ToDouble(R.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
+        Lines.ForEach(AddressOf Z.AddReturnRow)
+        Dim DR As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
+        If Not IsNothing(DR) Then
+            DR.Item("dou_fundisdol") = ToDouble(DR.Item("dou_fundisdol") + S.agz, P_DEC_AMT_FUN)
+            DR.Item("dou_funtaxdol") = ToDouble(DR.Item("dou_funtaxdol") + S.aha, P_DEC_AMT_FUN)
+            DR.Item("dou_funtaxdol1") = ToDouble(DR.Item("dou_funtaxdol1") + S.ahb, P_DEC_AMT_FUN)
+            DR.Item("dou_funnet") = ToDouble(DR.Item("dou_funsub") - DR.Item("dou_fundisdol"), P_DEC_AMT_FUN)
         End If
 
         ' Old detail rows must be deleted before Update inserts the rebuilt table, or the document
@@ -133,8 +105,8 @@ Partial Public Class AR_RET
     Public Sub Load_Press(ByVal Ls As List(Of String))
         Try
             ' This local Ds hides the form's Ds. The ids are sent as a quoted list joined by
-            ' commas.
-            Dim Ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-RET", "P2", "'" & String.Join("','", Ls) & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim)
+            ' commas; the return id ends in ";" to get the return's own lines.
+            Dim Ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-RET", "P2", "'" & String.Join("','", Ls) & "'", "P3", T_ID.Text.Trim & ";", "P4", T_CUR.Text.Trim)
             ' If the list is empty, the grid keeps its rows and the totals are not worked out
             ' again.
             If Ls.Count > 0 Then
@@ -193,41 +165,13 @@ Partial Public Class AR_RET
     End Sub
 
     ''' <summary>
-    ''' The same header discount is set on every item line. It is not split among them.
+    ''' The header discount DisPer (DisDol in all) spread over the lines by ca.ApplyDiscount, the
+    ''' last line taking what is left; items in DT (no discount) get none.
     ''' </summary>
     Public Sub Calculate_Detail_Again_Disc(ByVal Type As String, ByVal DisPer As Double, ByVal DisDol As Double, ByVal DT As DataTable)
-        Dim DGC As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(DG) DG.Cells("BTN").Tag IsNot Nothing AndAlso (DG.Cells("BTN").Tag.ToString.Equals("ITEM") OrElse DG.Cells("BTN").Tag.ToString.Equals("ITEM_POST"))).ToList
-        DGC.ForEach(Sub(DG As DataGridViewRow)
-                        Dim T_DIS_PER As Double = DisPer
-                        Dim T_DIS_DOL As Double = DisDol
-
-                        Select Case Type
-                            Case "DOL" 'CALCULATE DISC PER
-                                Dim T_RAT As Double = ToDoubleNoRound(DG.Cells("RATE").Value, 6)
-                                ' For "DOL" the percent is taken against the line's RATE cell, not
-                                ' against its price.
-                                T_DIS_PER = ToDouble(T_DIS_DOL * 100 / T_RAT, CustomClass.CustomModule.P_DEC_PER_SYS)
-                            Case "PER"
-                                Dim T_NET As Double = ToDouble(DG.Cells("EXT_PRICE").Value, P_DEC_AMT_FOR)
-                                T_DIS_DOL = ToDouble(T_NET * T_DIS_PER / 100, P_DEC_AMT_FOR)
-                        End Select
-                        Dim T_RAT_1 As Double = ToDoubleNoRound(DG.Cells("RATE").Value, 6)
-                        'SAVE TO DATATABLE
-                        If DT.Columns.Count Then
-                            Dim DR1() As DataRow = DT.Select("COMP_ID='" & DG.Cells("COMP").Tag & "'", "")
-                            If DR1.Length Then
-                                For Each DR11 As DataRow In DR1
-                                    ' The stored discount is in home currency. For example, 5.00
-                                    ' at rate 4100 becomes 20500.
-                                    DR11.Item(D_NUM_DIS) = ToDouble(T_DIS_DOL * T_RAT_1, P_DEC_AMT_FUN)
-                                Next
-                            End If
-                        End If
-                        'SHOW TO GRIDVIEW
-                        DG.Cells("DISCPER").Value = ToDouble(T_DIS_PER, CustomClass.CustomModule.P_DEC_PER_SYS)
-                        DG.Cells("DISC_AMT").Value = ToDouble(T_DIS_DOL, P_DEC_AMT_FOR)
-                        DG.Cells("NET").Value = ToDouble(DG.Cells("EXT_PRICE").Value - CDONULL(DG.Cells("DISC_AMT").Value), P_DEC_AMT_FOR)
-                    End Sub)
+        Dim A As New ca With {.DiscPercent = DisPer, .DiscRemaining = DisDol, .ExcludedItems = DT, .SaleType = Type, .Owner = Me,
+                              .RowList = (From R As DataGridViewRow In DGV.Rows Where Not R.IsNewRow).ToList}
+        A.RowList.ForEach(AddressOf A.ApplyDiscount)
     End Sub
 
     Public Sub Calculate_Master()
@@ -235,12 +179,10 @@ Partial Public Class AR_RET
         Dim TT_SUB As Double
         Select Case C_TYPE.Text.Trim
             Case "General Item Sale"
-                ' Only item lines count toward the subtotal and discount. Expense lines are left
-                ' out.
-                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.Cells("BTN").Tag IsNot Nothing AndAlso (X.Cells("BTN").Tag.ToString.Equals("ITEM") OrElse X.Cells("BTN").Tag.ToString.Equals("ITEM_POST"))).ToList.ForEach(Sub(DG)
-                                                                                                                                                                                                                            TT_SUB += ToDouble(DG.Cells("EXT_PRICE").Value, P_DEC_AMT_FOR)
-                                                                                                                                                                                                                            TT_DISC += ToDouble(DG.Cells("DISC_AMT").Value, P_DEC_AMT_FOR)
-                                                                                                                                                                                                                        End Sub)
+                Dim B As New cb With {.Owner = Me}
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) Not X.IsNewRow).ToList.ForEach(AddressOf B.SumRow)
+                TT_SUB = B.TotalAmount
+                TT_DISC = B.TotalDisc
         End Select
         T_SUB.T_1.Text = ToDoubleFormat(TT_SUB, P_DEC_AMT_FOR)
         T_DISC.T_1.Text = ToDoubleFormat(TT_DISC, P_DEC_AMT_FOR)
@@ -260,31 +202,11 @@ Partial Public Class AR_RET
     End Sub
 
     Public Sub Calculate_Tax()
-        Dim DG As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.Cells("BTN").Tag IsNot Nothing AndAlso (X.Cells("BTN").Tag.ToString.Equals("ITEM") OrElse X.Cells("BTN").Tag.ToString.Equals("ITEM_POST"))).ToList
-        Dim DG1 As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) X.Cells("BTN").Tag IsNot Nothing AndAlso (X.Cells("BTN").Tag.ToString.Equals("EXP") OrElse X.Cells("BTN").Tag.ToString.Equals("EXP_POST"))).ToList
         Dim T_TOTAL_TXT_ALL As Double = 0, T_TOTAL_TXT1_ALL As Double = 0, T_TOTAL_TXT As Double = 0, T_TOTAL_TXT1 As Double = 0
-        If Tax_Bf_Disc Then
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    DG.ForEach(Sub(DG1_1 As DataGridViewRow)
-                                   T_TOTAL_TXT1_ALL += ToDouble(DG1_1.Cells("GEN_WHT").Value, P_DEC_AMT_FOR)
-                               End Sub)
-                    DG1.ForEach(Sub(DG1_1 As DataGridViewRow)
-                                    T_TOTAL_TXT_ALL += ToDouble(DG1_1.Cells("GEN_VAT").Value, P_DEC_AMT_FOR)
-                                End Sub)
-            End Select
-        Else
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    DG.ForEach(Sub(DG1_1 As DataGridViewRow)
-                                   If DG1_1.Cells("GEN_VAT").Value IsNot Nothing Then T_TOTAL_TXT_ALL += ToDouble(DG1_1.Cells("GEN_VAT").Value, P_DEC_AMT_FOR) 'ADD POV VAT
-                                   T_TOTAL_TXT1_ALL += ToDouble(DG1_1.Cells("GEN_WHT").Value, P_DEC_AMT_FOR)
-                               End Sub)
-                    DG1.ForEach(Sub(DG1_1 As DataGridViewRow)
-                                    If DG1_1.Cells("GEN_VAT").Value IsNot Nothing Then T_TOTAL_TXT_ALL += ToDouble(DG1_1.Cells("GEN_VAT").Value, P_DEC_AMT_FOR) 'ADD POV VAT
-                                End Sub)
-            End Select
-        End If
+        ' The VAT base is what the lines ticked VAT are taxed on, the ST base the same for the
+        ' lines ticked ST.
+        T_TOTAL_TXT_ALL = TaxBase("VAT")
+        T_TOTAL_TXT1_ALL = TaxBase("WHT")
 
         ' ST has to be worked out before VAT, because VAT is charged on the VAT base plus ST. For
         ' example, 2% of 100 gives ST 2.00.
