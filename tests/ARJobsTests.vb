@@ -82,7 +82,7 @@ Public Class ARJobsTests
     End Sub
 
     Private Shared Sub Cleanup()
-        For Each Doc As String In {"quo", "so", "in", "cn", "py", "rf", "sm"}
+        For Each Doc As String In {"quo", "so", "in", "cn", "ret", "py", "rf", "sm"}
             Dim Ids As Object() = CustomModule.GetTable("dorvolio_ar_" & Doc, "var_id", Nothing, {"var_cusid", "=", "TAR-C"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
             If Ids.Length = 0 Then Continue For
             Dim Jids As Object() = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_docid", "IN", Ids}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
@@ -355,6 +355,36 @@ Public Class ARJobsTests
                       End Using
                       Assert.Equal({"1000|22|0", "1100|0|22"}, Journal("dorvolio_ar_py", Rc))
                       Assert.Equal("Fully Paid", Value("dorvolio_ar_in", "var_pmtstatus", "var_id", "=", Inv))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Sales_Return_From_The_Invoice_Posted_Takes_The_Stock_Back_At_Its_Cost_And_Unposted_Takes_It_Out()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(2, 10)
+                      Dim R As Lib2.AR_RET = Nothing
+                      Answer(Sub() R = New Lib2.AR_RET)
+                      Using R
+                          ' The invoice's lines come in with the two left to return; one goes back.
+                          Answer(Sub()
+                                     NewDocument(R) : R.MyGenerateFromSales(Inv)
+                                     Dim G As DataGridView = C(R, "DGV")
+                                     Assert.Equal(2.0, CDbl(G.Rows(0).Cells("Order Qty").Value))
+                                     G.Rows(0).Cells("Qty").Value = 1.0
+                                     R.Calculate_Detail(6, 0) : R.Calculate_Tax()
+                                     R.Click_Save()
+                                     R.Click_Post()
+                                 End Sub)
+                          Dim Ret As String = C(R, "T_ID").Text
+                          Assert.Equal("Posted", Value("dorvolio_ar_ret", "var_status", "var_id", "=", Ret))
+                          ' The sale and its VAT reversed against the receivable, the unit back in at the 4 it went out at.
+                          Assert.Equal({"1100|0|11", "4100|10|0", "2100|1|0", "1200|4|0", "5000|0|4"}, Journal("dorvolio_ar_ret", Ret))
+                          Assert.Equal(19.0, CDbl(CustomModule.GetTable("dorvolio_sl_ic_batch", "SUM(dou_qty)", Nothing, {"var_itemid", "=", "TAR-I"}, Nothing, Nothing).Rows(0)(0)))
+                          Answer(Sub() R.Click_Post_Delete())
+                          Assert.Equal("Open", Value("dorvolio_ar_ret", "var_status", "var_id", "=", Ret))
+                          Assert.Null(Value("dorvolio_gl_je", "int_jid", "var_modid", "=", "AR-RET", "AND", "var_docid", "=", Ret))
+                          Assert.Equal(18.0, CDbl(CustomModule.GetTable("dorvolio_sl_ic_batch", "SUM(dou_qty)", Nothing, {"var_itemid", "=", "TAR-I"}, Nothing, Nothing).Rows(0)(0)))
+                      End Using
                   End Sub)
     End Sub
 

@@ -28,20 +28,21 @@ Partial Public Class AR_RET
 
     ''' <summary>
     ''' A line of the invoice returned (DORVOLIO_PRO_LOAD_ORDER "AR-RET") into the grid. The
-    ''' procedure returns the lines in the grid's column order, so the row goes in by position.
+    ''' procedure returns the lines in the grid's column order (its key columns after them), so
+    ''' the row goes in by position.
     ''' </summary>
     Private Sub AddPODetail(ByVal Row As DataRow)
-        DGV.Rows.Add(Row.ItemArray)
+        DGV.Rows.Add(Row.ItemArray.Take(DGV.ColumnCount).ToArray)
     End Sub
 
     ''' <summary>As AddPODetail, for a return made from a sales invoice.</summary>
     Private Sub mr(ByVal Row As DataRow)
-        DGV.Rows.Add(Row.ItemArray)
+        AddPODetail(Row)
     End Sub
 
     ''' <summary>As AddPODetail, for the invoices listed by Load_Press.</summary>
     Private Sub Load_New(ByVal Row As DataRow)
-        DGV.Rows.Add(Row.ItemArray)
+        AddPODetail(Row)
     End Sub
 
     ''' <summary>
