@@ -10,20 +10,20 @@ Partial Public Class AR_IN
         If sender Is B_DISC Then
             Dim P_DISC As SYS_DISC
             Dim M_SUB1, M_DISC, M_SUB2 As Double
-            Dim _Row() As Object = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where (NullOK(r.Cells.Item("Num").Value) <> "" And NullOK(r.Cells("NumType").Value) <> "") Select r.Cells.Item("Num").Value).ToArray
+            Dim _Row() As Object = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where Not r.IsNewRow Select r.Cells(0).Value).ToArray
             Dim T_ITE As DataTable = GetTable("dorvolio_mt_ite", "var_id", Nothing, New Object() {"tin_no_disc", "=", 1, "AND", "var_id", "IN", _Row})
 
             With T_ITE
                 ' A primary key is required so that Rows.Contains can look up item ids below.
                 .PrimaryKey = New DataColumn() {T_ITE.Columns(0)}
-                ' Discount base: only rows with both Num and NumType set, minus rows whose item is
-                ' in T_ITE (items flagged tin_no_disc = 1).
-                Dim _List As List(Of DataGridViewRow) = ((From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where ((NullOK(r.Cells.Item("Num").Value) <> "" And NullOK(r.Cells("NumType").Value) <> "") And (Not .Rows.Contains(NullOK(r.Cells.Item("Num").Value))))).ToList)
+                ' Discount base: the lines, minus rows whose item is in T_ITE (items flagged
+                ' tin_no_disc = 1).
+                Dim _List As List(Of DataGridViewRow) = ((From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where (Not r.IsNewRow And (Not .Rows.Contains(NullOK(r.Cells(0).Value))))).ToList)
                 Select Case C_TYPE.Text.Trim
                     Case Is = "General Item Sale"
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Total").Value, P_DEC_AMT_FOR)))
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR)))
                     Case Is = "Apply to GL Account"
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount Total").Value, P_DEC_AMT_FOR)))
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR)))
                 End Select
             End With
 
@@ -44,12 +44,12 @@ Partial Public Class AR_IN
                     ' The percentage is rebuilt from the amount as amount * 100 / subtotal, e.g.
                     ' 50 on a subtotal of 1000 gives 5. It comes out 0 when the amount is 0, and
                     ' then the percentage typed in the dialog is kept instead.
-                    M_DISC = ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / M_SUB1, P_DEC_PER_SYS)
+                    M_DISC = If(M_SUB1 = 0, 0, ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / M_SUB1, P_DEC_PER_SYS))
                     If M_DISC = 0 Then M_DISC = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     L_DISC.Text = "Disc. (" & ToDouble(M_DISC, P_DEC_PER) & "%)"
                     TXT_HIDE(0).Text = M_DISC
                     ' The discount is spread over the detail rows before Calculate_Tax. When tax
-                    ' is after discount, the tax bases read each row's Discount cell.
+                    ' is after discount, the tax bases read each row's Disc cell.
                     Calculate_Detail_Again_Disc(C_TYPE.Text.Trim, TXT_HIDE(0).Text, T_DISC.T_1.Text.Trim, T_ITE)
                     Calculate_Tax()
                 End If
@@ -58,21 +58,21 @@ Partial Public Class AR_IN
         ElseIf sender Is B_VAT Then
             Dim P_VAT As SYS_DISC
             Dim M_VAT, M_SUB1 As Double
-            Dim _List As List(Of DataGridViewRow) = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where (NullOK(r.Cells.Item("Num").Value) <> "" And NullOK(r.Cells("NumType").Value) <> "")).ToList
+            Dim _List As List(Of DataGridViewRow) = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where Not r.IsNewRow).ToList
             Select Case C_TYPE.Text.Trim
                 Case Is = "General Item Sale"
                     ' Tax_Bf_Disc picks the tax base. When True it is each row's full total;
-                    ' otherwise the row's Discount is subtracted first.
+                    ' otherwise the row's Disc is subtracted first.
                     If Tax_Bf_Disc Then
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Total").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
                     Else
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Total").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Discount").Value, P_DEC_AMT_FOR))) 'Tax After Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Disc").Value, P_DEC_AMT_FOR))) 'Tax After Discount
                     End If
                 Case Is = "Apply to GL Account"
                     If Tax_Bf_Disc Then
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount Total").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
                     Else
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount Total").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Discount").Value, P_DEC_AMT_FOR))) 'Tax After Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Disc").Value, P_DEC_AMT_FOR))) 'Tax After Discount
                     End If
             End Select
 
@@ -96,7 +96,7 @@ Partial Public Class AR_IN
                     T_VAT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
                     ' Same derivation as the discount: amount * 100 / base, falling back to the
                     ' typed percentage when the amount is 0.
-                    M_VAT = ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / M_SUB1, P_DEC_PER_SYS)
+                    M_VAT = If(M_SUB1 = 0, 0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / M_SUB1, P_DEC_PER_SYS))
                     If M_VAT = 0 Then M_VAT = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     L_VAT.Text = "VAT (" & ToDouble(M_VAT, P_DEC_PER) & "%)"
                     TXT_HIDE(1).Text = M_VAT
@@ -107,19 +107,19 @@ Partial Public Class AR_IN
         ElseIf sender Is B_WHT Then
             Dim P_WHT As SYS_DISC
             Dim M_WHT, M_SUB1 As Double
-            Dim _List As List(Of DataGridViewRow) = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where (NullOK(r.Cells.Item("Num").Value) <> "" And NullOK(r.Cells("NumType").Value) <> "")).ToList
+            Dim _List As List(Of DataGridViewRow) = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where Not r.IsNewRow).ToList
             Select Case C_TYPE.Text.Trim
                 Case Is = "General Item Sale"
                     If Tax_Bf_Disc Then
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Total").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
                     Else
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Total").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Discount").Value, P_DEC_AMT_FOR))) 'Tax After Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Disc").Value, P_DEC_AMT_FOR))) 'Tax After Discount
                     End If
                 Case Is = "Apply to GL Account"
                     If Tax_Bf_Disc Then
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount Total").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR))) 'Tax Before Discount
                     Else
-                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount Total").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Discount").Value, P_DEC_AMT_FOR))) 'Tax After Discount
+                        _List.ForEach(Sub(r) M_SUB1 += CDec(ToDoubleFormat(r.Cells.Item("Amount").Value, P_DEC_AMT_FOR) - ToDoubleFormat(r.Cells.Item("Disc").Value, P_DEC_AMT_FOR))) 'Tax After Discount
                     End If
             End Select
             P_WHT = New SYS_DISC
@@ -137,7 +137,7 @@ Partial Public Class AR_IN
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     T_WHT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
                     ' Same derivation as VAT, on a base that excludes VAT.
-                    M_WHT = ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / M_SUB1, P_DEC_PER_SYS)
+                    M_WHT = If(M_SUB1 = 0, 0, ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / M_SUB1, P_DEC_PER_SYS))
                     If M_WHT = 0 Then M_WHT = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     L_WHT.Text = "ST (" & ToDouble(M_WHT, P_DEC_PER) & "%)"
                     TXT_HIDE(2).Text = M_WHT
