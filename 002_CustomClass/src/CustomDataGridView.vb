@@ -333,6 +333,21 @@ Public Class CustomDataGridView
         MyBase.OnSizeChanged(e)
         Show_Button()
     End Sub
+
+    ''' <summary>
+    ''' Mono reads every cell of the new row as empty until the row is committed, so a lookup (the
+    ''' button or F12) on the new row first commits it and stays on it; the forms' lookups then fill
+    ''' a real row. These handlers run before the forms' own.
+    ''' </summary>
+    Private Sub Commit_NewRow() Handles BTN.Click
+        If CurrentCell Is Nothing OrElse Not CurrentCell.OwningRow.IsNewRow Then Exit Sub
+        Dim C As Integer = CurrentCell.ColumnIndex, R As Integer = CurrentCell.RowIndex
+        If IsCurrentCellInEditMode OrElse BeginEdit(False) Then NotifyCurrentCellDirty(True) : EndEdit() : CurrentCell = Rows(R).Cells(C)
+    End Sub
+
+    Private Sub EditBox_KeyDown(sender As Object, e As KeyEventArgs) Handles EditBox.KeyDown
+        If e.KeyCode = Keys.F12 Then Commit_NewRow()
+    End Sub
 #End Region
 
     ''' <summary>
