@@ -11060,3 +11060,21 @@ SELECT M.var_modid, C.table_name, C.column_name
        INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
+
+-- Issue 14 (session 2): usage lines generated from templates are new lines, numbered after the
+-- lines already in the document (int_line 0, which IC_IU.Insert_Detail counts from).
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_GEN_TEM`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_GEN_TEM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 TEXT)
+BEGIN
+  SELECT T.var_itemid, COALESCE(I.var_name, '') AS var_itemname, T.var_desc, 'Apply to GL Account' AS var_type, NULLIF(P3, '') AS var_locid,
+         T.var_uomid, T.dou_qty, NULLIF(P2, '') AS var_claid, DORVOLIO_FUN_IC_ACC('IC-IU', T.var_itemid) AS var_accid,
+         (SELECT A.var_name FROM dorvolio_mt_acc A WHERE A.var_id = DORVOLIO_FUN_IC_ACC('IC-IU', T.var_itemid)) AS var_accname,
+         NULL AS var_app_itemid, NULL AS var_app_itemname, NULL AS var_app_acid, NULL AS var_app_acname, NULL AS var_app_batchno,
+         NULL AS var_app_locid, NULL AS int_lotid, NULL AS var_lotname, NULLIF(P4, '') AS var_jobid, NULLIF(P5, '') AS var_taskid,
+         NULL AS var_planline, NULL AS dou_cost, NULL AS dou_sub, 0 AS int_line
+    FROM dorvolio_ic_iu_form_2 T LEFT JOIN dorvolio_mt_ite I ON I.var_id = T.var_itemid
+   WHERE P1 = 'IC-IU' AND FIND_IN_SET(T.var_id, REPLACE(REPLACE(COALESCE(P6, ''), '''', ''), ' ', '')) > 0
+   ORDER BY T.var_id, T.int_line;
+END$$
+DELIMITER ;
