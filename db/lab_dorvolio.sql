@@ -11060,3 +11060,42 @@ SELECT M.var_modid, C.table_name, C.column_name
        INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
+
+-- ---------------------------------------------------------------------------------------------
+-- Reports (issue 15): the default signature lines of every printed document (int_line 0), which
+-- the print forms list for a new template and print when a template has none of its own.
+INSERT IGNORE INTO dorvolio_sys_sign (var_id, int_line, int_sortor, var_desc1, var_desc2, var_empid, tin_display, tin_per1, tin_per2, tin_per3)
+SELECT M.var_modid, 0, S.n, S.d, '', '', 1, 1, 0, 1
+  FROM dorvolio_sys_pro_pri_mod M
+ CROSS JOIN (SELECT 1 AS n, 'Prepared by' AS d UNION ALL SELECT 2, 'Checked by' UNION ALL SELECT 3, 'Approved by') S;
+
+-- Reports (issue 15): the print forms' templates. ADMIN, whose roles and templates the user list
+-- does not let anyone assign, gets every template of the module and may switch between them.
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20))
+BEGIN
+  IF COALESCE(P4, '') IN ('ADD', 'EDIT', 'COPY') THEN
+    SELECT T.int_line, T.var_name, T.var_desc, 1 AS tin_per1, 1 AS tin_per2, 0 AS tin_focus
+      FROM dorvolio_sys_pro_pri_2 T WHERE T.var_modid = P1 ORDER BY T.int_line;
+  ELSEIF UPPER(COALESCE(P3, '')) = 'ADMIN' THEN
+    SELECT T.int_line, T.var_name, T.var_desc, 1 AS tin_per1, T.tin_per AS tin_per2, COALESCE(MAX(U.tin_default), 0) AS tin_focus
+      FROM dorvolio_sys_pro_pri_2 T
+      LEFT JOIN dorvolio_user_pro_pri U ON U.var_modid = T.var_modid AND U.int_line = T.int_line
+     WHERE T.var_modid = P1
+     GROUP BY T.int_line, T.var_name, T.var_desc, T.tin_per
+     ORDER BY T.int_line;
+  ELSE
+    SELECT T.int_line, T.var_name, T.var_desc, MAX(U.tin_per) AS tin_per1, T.tin_per AS tin_per2, MAX(U.tin_default) AS tin_focus
+      FROM dorvolio_sys_pro_pri_2 T
+     INNER JOIN dorvolio_user_pro_pri U ON U.var_modid = T.var_modid AND U.int_line = T.int_line
+     INNER JOIN dorvolio_user_pro_pri_link L ON L.int_id = U.int_id AND L.var_id = P3
+     INNER JOIN dorvolio_sys_pro_pri G ON G.int_id = U.int_id AND G.tin_inactive = 0
+     WHERE T.var_modid = P1
+     GROUP BY T.int_line, T.var_name, T.var_desc, T.tin_per
+     ORDER BY T.int_line;
+  END IF;
+  SELECT tin_display, var_desc1, var_desc2, var_empid, tin_per1, tin_per2, tin_per3, int_line
+    FROM dorvolio_sys_sign WHERE var_id = P1 ORDER BY int_line, int_sortor;
+END$$
+DELIMITER ;

@@ -37,7 +37,8 @@ Public Class ReportsJobsTests
         CustomModule.DeleteTable("dorvolio_ar_py", {"var_id", "=", "TRP-R1"})
         CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "IN", New String() {"TRP-I1", "TRP-I2"}})
         CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "TRPC"})
-        CustomModule.DeleteTable("dorvolio_sys_sign", {"var_id", "=", "GL-JE", "AND", "var_desc1", "=", "Prepared by"})
+        Dim Lines As Object() = CustomModule.GetTable("dorvolio_sys_pro_pri_2", "int_line", Nothing, {"var_modid", "=", "GL-JE", "AND", "var_name", "=", "TRP template"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+        CustomModule.DeleteTable("dorvolio_sys_sign", {"var_id", "=", "GL-JE", "AND", "int_line", "IN", Lines})
         CustomModule.DeleteTable("dorvolio_sys_pro_pri_2", {"var_modid", "=", "GL-JE", "AND", "var_name", "=", "TRP template"})
     End Sub
 
@@ -111,11 +112,11 @@ Public Class ReportsJobsTests
                 F.Param.AddRange({"", "GL-JE"})
                 F.Show()
                 F.C_PRO_PRINT.Text = "TRP template"
-                F.DGV.Rows.Add(True, "Prepared by", "Accountant", "", False, False, False, 0)
+                F.DGV.Rows.Add(True, "TRP prepared by", "Accountant", "", False, False, False, 0)
                 F.M_SAVE.PerformClick()
             End Using
             Dim T As DataTable = CustomModule.GetTable("dorvolio_sys_pro_pri_2 T INNER JOIN dorvolio_sys_sign S ON S.var_id = T.var_modid AND S.int_line = T.int_line", "T.var_desc, S.var_desc1, S.tin_display", Nothing, {"T.var_modid", "=", "GL-JE", "AND", "T.var_name", "=", "TRP template"}, Nothing, Nothing)
-            Assert.Equal("Prepared by|True", T(0)(1) & "|" & T(0)(2))
+            Assert.Contains("TRP prepared by|True", T.Rows.Cast(Of DataRow).Select(Function(R) R(1) & "|" & R(2)))
             Assert.NotEqual("", CStr(T(0)(0)))
         Finally
             Clean()

@@ -171,6 +171,7 @@ Partial Public Class RPT_CTRL
 
     Public Sub MyPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_PRINT.Click, M_CLOSE.Click, M_CLEAR.Click
         If sender Is M_PRINT Then
+            If T_TREE.SelectedNode Is Nothing OrElse T_TREE.SelectedNode.Level = 0 Then MsgBox("Select a report.", MsgBoxStyle.Exclamation, AppMsg) : Exit Sub
             ' A True result from MyPermission stops the print.
             If CustomModule.MyPermission(FrmRep.RPT_CTRL, Permission.SELECT1, UCase(T_TREE.SelectedNode.Name)) Then Exit Sub
 
@@ -249,7 +250,7 @@ Partial Public Class RPT_CTRL
         End If
 
         If sender Is M_CLEAR Then
-            If T_TREE.SelectedNode.Level > 0 Then
+            If T_TREE.SelectedNode IsNot Nothing AndAlso T_TREE.SelectedNode.Level > 0 Then
                 ControlPanel.Controls.Clear()
                 Dim IntIndex As Integer = MySelectedIndex()
                 ' Empties the stored criteria so MyInitializeCriteria starts from an empty entry.
