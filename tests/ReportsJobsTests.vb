@@ -116,7 +116,7 @@ Public Class ReportsJobsTests
                 F.M_SAVE.PerformClick()
             End Using
             Dim T As DataTable = CustomModule.GetTable("dorvolio_sys_pro_pri_2 T INNER JOIN dorvolio_sys_sign S ON S.var_id = T.var_modid AND S.int_line = T.int_line", "T.var_desc, S.var_desc1, S.tin_display", Nothing, {"T.var_modid", "=", "GL-JE", "AND", "T.var_name", "=", "TRP template"}, Nothing, Nothing)
-            Assert.Contains("TRP prepared by|True", T.Rows.Cast(Of DataRow).Select(Function(R) R(1) & "|" & R(2)))
+            Assert.Contains("TRP prepared by|True", T.Rows.Cast(Of DataRow).Select(Function(R) CStr(R(1)) & "|" & CStr(R(2))))
             Assert.NotEqual("", CStr(T(0)(0)))
         Finally
             Clean()

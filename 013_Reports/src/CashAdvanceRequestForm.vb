@@ -52,7 +52,7 @@ Public Class RPT_CB_CAR
         Try
             ' In "ADD" mode the template list is not bound and only the signature grid is loaded.
             If Me.Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line"
                 C_PRO_PRINT.DisplayMember = "var_name"
                 C_PRO_PRINT.DataSource = DTS.Tables(0)

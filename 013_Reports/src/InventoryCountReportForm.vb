@@ -60,7 +60,7 @@ Public Class RPT_IA_LIS
     Public Sub MyRefreshProfilePrinting(ByVal SelectedValueChanged As Boolean)
         Try
             If Me.Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line"
                 C_PRO_PRINT.DisplayMember = "var_name"
                 C_PRO_PRINT.DataSource = DTS.Tables(0)

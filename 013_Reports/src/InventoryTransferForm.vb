@@ -48,7 +48,7 @@ Public Class RPT_TF
             ' With Tag "ADD" the controls keep their designer defaults, but the signature grid is
             ' still filled below.
             If Me.Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line"
                 C_PRO_PRINT.DisplayMember = "var_name"
                 C_PRO_PRINT.DataSource = DTS.Tables(0)

@@ -66,7 +66,7 @@ Public Class RPT_JE
             ' A new template keeps the controls as they are. Only the signature grid is refilled
             ' below.
             If Me.Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line"
                 C_PRO_PRINT.DisplayMember = "var_name"
                 C_PRO_PRINT.DataSource = DTS.Tables(0)

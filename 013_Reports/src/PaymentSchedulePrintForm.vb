@@ -67,7 +67,7 @@ Public Class RPT_PY_SD
         Try
             ' Saved settings are not loaded when adding a new template.
             If Me.Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line"
                 C_PRO_PRINT.DisplayMember = "var_name"
                 C_PRO_PRINT.DataSource = DTS.Tables(0)

@@ -55,7 +55,7 @@ Public Class RPT_CS
         Try
             ' With Tag "ADD" no template is restored, and only the signature grid is filled.
             If Me.Tag <> "ADD" Then
-                Me.C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then Me.C_PRO_PRINT.Text = ""
                 Me.C_PRO_PRINT.ValueMember = "int_line"
                 Me.C_PRO_PRINT.DisplayMember = "var_name"
                 Me.C_PRO_PRINT.DataSource = DTS.Tables(0)

@@ -37,7 +37,7 @@ Partial Public Class RPT_JC_JOB
     Public Sub MyRefreshProfilePrinting(ByVal SelectedValueChanged As Boolean)
         Try
             If Me.Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line" : C_PRO_PRINT.DisplayMember = "var_name" : C_PRO_PRINT.DataSource = DTS.Tables(0)
                 ' col(i) is applied to Obj(i), so this order must match the field order built in
                 ' MyCondition.

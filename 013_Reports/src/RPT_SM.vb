@@ -56,7 +56,7 @@ Public Class RPT_SM
     Public Sub MyRefreshProfilePrinting(ByVal SelectedValueChanged As Boolean)
         Try
             If Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line"
                 C_PRO_PRINT.DisplayMember = "var_name"
                 C_PRO_PRINT.DataSource = DTS.Tables(0)
