@@ -11060,3 +11060,189 @@ SELECT M.var_modid, C.table_name, C.column_name
        INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
+
+-- ---------------------------------------------------------------------------------------------
+-- Import and export (005_ImportExport), continued: customers, employees, item groups, accounts,
+-- the sales and inventory documents, journals and card types (the modes each importer reads).
+-- ---------------------------------------------------------------------------------------------
+
+DELIMITER $$
+
+-- What an import checks against (P1 = FormName.ToString).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  IF T IS NOT NULL THEN
+    -- T0: the ids there are (the first column of the table).
+    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
+    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
+    -- ('GL_ACCOUNT', P1, account).
+    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
+    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
+    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+  ELSEIF M = 'AP_PO' THEN
+    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
+    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
+    -- the home currency, T9 payment terms.
+    SELECT var_id, var_status FROM dorvolio_ap_po;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Items (SYS_IE_ITE, SHEET1): T0 the items, T1 their base units, T2 the account mappings,
+    -- T3 units, T4 item groups, T5 accounts, T6 vendors, T7 the additional costs (their names
+    -- head the extra COGS columns), T8 the numbering formats of items by format id ('DEFAULT' the
+    -- module's own), T9 price codes, T10 currencies, T11 the default accounts of the groups.
+    SELECT var_id AS `Item ID`, var_itemcode AS `Item Code`, var_barcode AS `Barcode`, var_create, dat_create FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid, tin_pur, tin_sal FROM dorvolio_mt_ite_uom WHERE tin_def = 1;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_uom;
+    SELECT var_id, var_name FROM dorvolio_mt_ite_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_id, var_name FROM dorvolio_sys_add_cost ORDER BY int_line;
+    SELECT IF(var_modid = 'MT-ITE', 'DEFAULT', var_modid) AS `Prefix ID`, var_id, int_length, int_lastid
+      FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE';
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
+  ELSEIF M = 'MT_VEN' THEN
+    -- Vendors: T0 vendors, T1 account mappings, T2 currencies, T3 terms, T4 payment methods,
+    -- T5 vendor groups, T6 accounts, T7 the MT-VEN numbering, T8 the vendors' optional fields
+    -- (id, name), T9 their values (field, vendor).
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
+    SELECT var_id, var_name FROM dorvolio_mt_ven_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
+  ELSEIF M = 'MT_CUS' THEN
+    -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
+    -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
+    -- customers' optional fields (id, name), T10 their values (field, customer).
+    SELECT var_id, var_name FROM dorvolio_mt_cus;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_id, P1 AS var_form FROM dorvolio_mt_cus_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-CUS';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_cus = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_CUS';
+  END IF;
+END$$
+
+-- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
+-- end): one table per sheet, with the columns the same form's import reads.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
+  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
+  IF T IS NOT NULL THEN
+    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                         AND table_name = T AND ordinal_position = 1);
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
+                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_VEN_GRO' THEN
+    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Payable Account`
+      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'MT_CUS_GRO' THEN
+    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Receivable Account`
+      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'AP_PO' THEN
+    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
+           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
+           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
+    -- the additional costs AC1..AC5.
+    SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
+        I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
+        I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
+        I.var_desc_pur AS `Purchase Description`, I.var_desc_sal AS `Sales Description`, I.var_desc AS `Additional Information`,
+        CAST(I.tin_no_disc AS SIGNED) AS `No Sales Discount`, CAST(I.tin_no_sal AS SIGNED) AS `No Sellable`, CAST(I.tin_vat AS SIGNED) AS `VAT`,
+        CAST(I.tin_wht AS SIGNED) AS `WHT`, CAST(I.tin_sct AS SIGNED) AS `SCT`, CAST(I.tin_lot AS SIGNED) AS `Require Lot Number`,
+        CAST(I.tin_inactive AS SIGNED) AS `Inactive`, I.var_venid AS `Preffered Vendor ID`,
+        IF(COALESCE(I.var_prefix, '''') IN ('''', ''MT-ITE''), ''DEFAULT'', I.var_prefix) AS `Prefix ID`, I.var_leasing_1 AS `Project`,
+        I.var_leasing_2 AS `House Type`, I.var_leasing_3 AS `House No`, I.var_leasing_4 AS `Street No`';
+    SET @IMP_EXP_SQL = CONCAT(@IMP_EXP_SQL, (SELECT GROUP_CONCAT(CONCAT(', (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = ', QUOTE(T.t),
+        ' AND var_groupid = I.var_id AND var_subgroupid = ', QUOTE(T.s), ') AS `', REPLACE(T.c, '`', ''), '`') ORDER BY T.o SEPARATOR '')
+      FROM (SELECT 1 AS o, 'IC' AS t, 'NA' AS s, 'Inventory (Asset)' AS c UNION ALL SELECT 2, 'REVENUE', 'NA', 'Sale'
+            UNION ALL SELECT 3, 'REVENUE_RETURN', 'NA', 'Sale Return' UNION ALL SELECT 4, 'COGS', 'NA', 'Cost of Goods Sold (COGS)'
+            UNION ALL SELECT 4 + int_line, 'COGS', var_id, var_name FROM dorvolio_sys_add_cost WHERE var_id IN ('AC1', 'AC2', 'AC3', 'AC4', 'AC5')
+            UNION ALL SELECT 10, 'IC-IU', 'NA', 'Internal Usage Expense' UNION ALL SELECT 11, 'IC-IA', 'NA', 'Inventory Adjustment Expense'
+            UNION ALL SELECT 12, 'UNEARNED_REVENUE', 'NA', 'Unearned Revenue' UNION ALL SELECT 13, 'DEFERRED_DISCOUNT', 'NA', 'Deferred Discount'
+            UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
+      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_ITE_1' THEN
+    -- Inventory Balance: the stock on hand of each item by location, in its base unit.
+    SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`, I.var_uomid AS `UOM Code`, B.var_locid AS `Location ID`,
+           SUM(B.dou_qty) AS `Quantity`, SUM(B.dou_qty * B.dou_cost) AS `Cost`
+      FROM dorvolio_mt_ite I INNER JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id
+     WHERE (F IS NULL OR I.var_id >= F) AND (L IS NULL OR I.var_id <= L)
+     GROUP BY I.var_id, I.var_name, I.var_uomid, B.var_locid HAVING SUM(B.dou_qty) <> 0 ORDER BY I.var_id, B.var_locid;
+  ELSEIF M = 'MT_VEN' THEN
+    -- SHEET1 the vendors (New = 1 asks the import for a new Vendor ID), SHEET2 the values of
+    -- their optional fields, one column per field.
+    SELECT 0 AS `New`, V.var_id AS `Vendor ID`, V.var_name AS `Name`, V.var_name_other AS `Name (Second Language)`,
+           V.var_name_con AS `Contact Person`, V.var_tel1 AS `Phone`, V.var_tel2 AS `Phone 2`, V.var_fax AS `Fax`, V.var_web AS `Website`,
+           V.var_email AS `Email`, V.var_addr AS `Address`, V.var_desc AS `Description`, V.var_groupid AS `Vendor Group Code`,
+           COALESCE(A.var_accid, V.var_accid) AS `Payable Account`, V.var_tax AS `Tax ID`, V.var_term AS `Payment Term Code`,
+           V.var_pmttype AS `Payment Method Code`, V.var_cur AS `Currency Code`, V.dou_limit AS `Credit Limit`, V.tin_inactive AS `Inactive`
+      FROM dorvolio_mt_ven V LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP' AND A.var_groupid = V.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR V.var_id >= F) AND (L IS NULL OR V.var_id <= L) ORDER BY V.var_id;
+    SET @IMP_EXP_SQL = CONCAT('SELECT V.var_id AS `Vendor ID`',
+      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
+        ' AND var_modid = ''MT_VEN'' AND var_num = V.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
+        FROM dorvolio_mt_of WHERE tin_ven = 1), ''),
+      ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_CUS' THEN
+    -- SHEET1 the customers in the columns ImportCustomers reads by position.
+    SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,
+           var_tel1 AS `Phone`, var_fax AS `Fax`, var_cur AS `Currency Code`, var_groupid AS `Customer Group Code`,
+           var_accid AS `Receivable Account`, var_pricecode AS `Price Code`, var_term AS `Payment Term Code`,
+           var_pmttype AS `Payment Method Code`
+      FROM dorvolio_mt_cus WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+  END IF;
+END$$
+
+DELIMITER ;

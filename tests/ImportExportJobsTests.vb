@@ -157,4 +157,34 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Customers (the customer list's Export and Import): the exported sheet goes back in; the
+    ' deleted customer comes back with its group and codes, and the phone changed in the sheet.
+    <Fact>
+    Public Sub Customer_Export_Then_Import_Brings_The_Customer_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cus_gro", "var_id", "IECG", "var_name", "IE Group")
+        CustomModule.InsertTable("dorvolio_mt_pmt_term", "var_id", "IET", "var_name", "IE Term")
+        CustomModule.InsertTable("dorvolio_mt_pmt_meth", "var_id", "IEM", "var_name", "IE Method")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS1", "var_name", "IE CUSTOMER", "var_tel1", "111", "var_cur", "USD", "var_groupid", "IECG",
+                                 "var_accid", "1100", "var_pricecode", "RETAIL", "var_term", "IET", "var_pmttype", "IEM")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.Customer, "customer"), FilePath, "EXP_GENERAL", "IECUS1", "IECUS1")
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS1"})
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Book.Workbook.Worksheets("SHEET1").Cells(2, 6).Value = "222"
+                Book.Save()
+            End Using
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.Customer, "customer"), FilePath, "ImportCustomers")
+            Assert.Equal({"IE CUSTOMER", "222", "IECG", "1100", "RETAIL", "IET", "IEM", False},
+                         CustomModule.GetTable("dorvolio_mt_cus", "var_name, var_tel1, var_groupid, var_accid, var_pricecode, var_term, var_pmttype, tin_inactive", Nothing, {"var_id", "=", "IECUS1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS1"})
+            CustomModule.DeleteTable("dorvolio_mt_pmt_meth", {"var_id", "=", "IEM"})
+            CustomModule.DeleteTable("dorvolio_mt_pmt_term", {"var_id", "=", "IET"})
+            CustomModule.DeleteTable("dorvolio_mt_cus_gro", {"var_id", "=", "IECG"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class

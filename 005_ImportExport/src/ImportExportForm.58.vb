@@ -216,4 +216,20 @@ Partial Public Class SYS_IE
     End Function
 #End Region
 
+#Region "Defaults of added rows"
+    ''' <summary>
+    ''' Gives the columns of Table (filled from the database table of its name) the numeric
+    ''' defaults the database declares, so a row an import adds keeps them (tin_inactive 0, ...)
+    ''' where the sheet has no column for them, instead of NULL.
+    ''' </summary>
+    Friend Shared Sub SetColumnDefaults(ByVal Table As DataTable)
+        For Each R As DataRow In GetTable("information_schema.columns", "column_name, column_default", Nothing, {"table_schema", "=", Custom_Database, "AND", "table_name", "=", Table.TableName}, Nothing, Nothing).Rows
+            Dim Value As Double
+            If Table.Columns.Contains(R(0)) AndAlso Double.TryParse(NullOK(R(1)), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Value) Then
+                Table.Columns(CStr(R(0))).DefaultValue = Convert.ChangeType(Value, Table.Columns(CStr(R(0))).DataType)
+            End If
+        Next
+    End Sub
+#End Region
+
 End Class

@@ -53,6 +53,7 @@ Partial Public Class SYS_IE
 
             '* Init Dataset
             _dataSet.Tables(0).Rows.Clear()
+            SetColumnDefaults(_dataSet.Tables(0))
 
             Dim Dt_H As DataTable = ExcelToDatatable(FilePath, "SHEET1")
             Dim NewRow As DataRow = Nothing
@@ -200,7 +201,7 @@ Partial Public Class SYS_IE
                 '* HEADER ===============================================================================================
 
                 '* NEW HEADER DATA
-                Dim Rct_New() As DataRow = _dataSet.Tables(0).Select("var_itemcode='" + NullOK(Row.Item(0)) + "'")
+                Dim Rct_New() As DataRow = _dataSet.Tables(0).Select("var_id='" + NullOK(Row.Item(0)) + "'")
                 ' The table was cleared at the start, so a match here can only come from an
                 ' earlier sheet row with the same ID. Duplicate IDs collapse into one row, and the
                 ' later sheet row wins.
@@ -210,17 +211,17 @@ Partial Public Class SYS_IE
                 '* ASSIGN HEADER PROPERTIES
                 Dr_New(0) = NullOK(Row.Item(0)).ToUpper                      'Customer Id 
                 Dr_New(1) = NullOK(Row.Item(1)).ToUpper                      'Name 
-                Dr_New(2) = NullOK(Row.Item(2)).ToUpper                      'Address 
-                Dr_New(3) = NullOK(Row.Item(3)).ToUpper                      'City 
-                Dr_New(5) = NullOK(Row.Item(4)).ToUpper                      'Contact Person 
-                Dr_New(7) = NullOK(Row.Item(5)).ToUpper                      'Phone 
-                Dr_New(8) = NullOK(Row.Item(6)).ToUpper                      'Fax
-                Dr_New(11) = NullOK(Row.Item(7)).ToUpper                     'Currency Code
-                Dr_New(12) = NullOK(Row.Item(8)).ToUpper                     'Customer Group Code
-                Dr_New(13) = NullOK(Row.Item(9)).ToUpper                     'Receivable Account 
-                Dr_New(14) = NullOK(Row.Item(10)).ToUpper                     'Price Code 
-                Dr_New(17) = NullOK(Row.Item(11)).ToUpper                     'Payment Term Code 
-                Dr_New(18) = NullOK(Row.Item(12)).ToUpper                     'Payment Method Code
+                Dr_New("var_addr") = NullOK(Row.Item(2)).ToUpper                      'Address 
+                Dr_New("var_addr5") = NullOK(Row.Item(3)).ToUpper                      'City 
+                Dr_New("var_name_con") = NullOK(Row.Item(4)).ToUpper                      'Contact Person 
+                Dr_New("var_tel1") = NullOK(Row.Item(5)).ToUpper                      'Phone 
+                Dr_New("var_fax") = NullOK(Row.Item(6)).ToUpper                      'Fax
+                Dr_New("var_cur") = NullOK(Row.Item(7)).ToUpper                     'Currency Code
+                Dr_New("var_groupid") = NullOK(Row.Item(8)).ToUpper                     'Customer Group Code
+                Dr_New("var_accid") = NullOK(Row.Item(9)).ToUpper                     'Receivable Account 
+                Dr_New("var_pricecode") = NullOK(Row.Item(10)).ToUpper                     'Price Code 
+                Dr_New("var_term") = NullOK(Row.Item(11)).ToUpper                     'Payment Term Code 
+                Dr_New("var_pmttype") = NullOK(Row.Item(12)).ToUpper                     'Payment Method Code
 
                 If Rct_New.Length = 0 Then _dataSet.Tables(0).Rows.Add(Dr_New)
             End Sub)
