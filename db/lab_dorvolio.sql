@@ -11246,3 +11246,122 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Tax lists and returns of the report selector that SYS_IE writes (ImportExportForm.30-36): the
+-- purchase and sale records (M007D001/M007D002) and the VAT return over its template (M007D006),
+-- from the posted purchase and sales invoices of the month P1 (criterion MP_Month).
+-- ---------------------------------------------------------------------------------------------
+
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M007D001', 'Tax', 'Purchase Record', 'Purchase invoices of a month with their VAT', 701, 1, 'M007D001_M1', 'Purchase Record', 'Date'),
+  ('M007D002', 'Tax', 'Sale Record', 'Sales invoices of a month with their VAT', 702, 1, 'M007D002_M1', 'Sale Record', 'Date'),
+  ('M007D006', 'Tax', 'VAT Return', 'Value added tax return of a month', 706, 1, 'M007D006_M1', 'VAT Return', 'Date')
+ON DUPLICATE KEY UPDATE `tin_exc` = VALUES(`tin_exc`), `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES (1, 'M007D001', 1), (1, 'M007D002', 1), (1, 'M007D006', 1);
+
+-- P1 the month; the return's P2 (K_Turnover) is 0 when the month had no turnover to declare.
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M007D001', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D002', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D006', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D006', 1, 'K_Turnover', NULL, 0, 0, 0);
+
+DELIMITER $$
+
+-- The company heading of the tax sheets: 0 id, 1 name, 2 second name, 3-4 address lines, 5-6
+-- phones, 7 fax, 8 phone, 9 email, 10 website, 11 VAT TIN (as "branch-number"), 12 report
+-- header, 13 logo, 14 description, 15 address, 16-22 the return's registration boxes (blank:
+-- the company record does not keep them).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_SYS_HEADER`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_SYS_HEADER`()
+BEGIN
+  SELECT var_id, COALESCE(var_name1, '') AS var_name1, COALESCE(var_name2, '') AS var_name2, COALESCE(var_addr1, '') AS var_addr1,
+         COALESCE(var_addr2, '') AS var_addr2, COALESCE(var_tel1, '') AS var_tel1, COALESCE(var_tel2, '') AS var_tel2,
+         COALESCE(var_fax, '') AS var_fax, COALESCE(var_tel1, '') AS var_phone, COALESCE(var_email, '') AS var_email,
+         COALESCE(var_website, '') AS var_website,
+         IF(LOCATE('-', COALESCE(var_taxid, '')) > 0, var_taxid, CONCAT('-', COALESCE(var_taxid, ''))) AS var_taxid,
+         COALESCE(var_repheader, '') AS var_repheader, COALESCE(var_logo1, '') AS var_logo1, COALESCE(var_desc, '') AS var_desc,
+         TRIM(CONCAT(COALESCE(var_addr1, ''), ' ', COALESCE(var_addr2, ''))) AS var_addr,
+         '' AS var_box1, '' AS var_box2, '' AS var_box3, '' AS var_box4, '' AS var_box5, '' AS var_box6, '' AS var_box7
+    FROM dorvolio_mt_com LIMIT 1;
+END$$
+
+-- The rate of the tax sheets' KHR amounts: the latest rate of the currency KHR (no row: none kept).
+DROP PROCEDURE IF EXISTS `TAX_EXCHANG_RATE`$$
+CREATE PROCEDURE `TAX_EXCHANG_RATE`()
+BEGIN
+  SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1;
+END$$
+
+-- Purchase record: the posted purchase invoices of the month of P1, in home currency. Local
+-- purchases are those of vendors billing in the home currency, imports the others. With P2 (the
+-- VAT return) one row an invoice in the return's columns: F9 taxable value, F10 VAT, F11/F13 the
+-- local VAT and taxable value, F14/F16 those of imports, F17 1 when part is not taxable, F18 that
+-- part.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+  CREATE TEMPORARY TABLE tmp_tax_doc AS
+  SELECT H.dat_date, COALESCE(NULLIF(H.var_ref, ''), H.var_id) AS var_ref, H.var_id, COALESCE(V.var_name, H.var_venid) AS var_party,
+         COALESCE(V.var_tax, '') AS var_tax, COALESCE(H.var_desc, '') AS var_desc,
+         COALESCE(V.var_cur, H.var_cur) = (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1) AS tin_local,
+         (SELECT COALESCE(SUM(D.dou_qty), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id) AS dou_qty,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, 0, D.dou_funnet)), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id) AS dou_free,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, D.dou_funnet, 0)), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id) AS dou_taxable,
+         H.dou_funtaxdol AS dou_vat
+    FROM dorvolio_ap_in H LEFT JOIN dorvolio_mt_ven V ON V.var_id = H.var_venid
+   WHERE H.var_status = 'Posted' AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1);
+  IF P2 IS NULL THEN
+    SELECT DATE_FORMAT(dat_date, '%d-%b-%Y') AS `Date`, var_ref AS `Invoice No`, var_party AS `Supplier`, var_tax AS `VAT No`, var_desc AS `Description`,
+           dou_qty AS `Qty`, dou_free AS `Purchase`, IF(tin_local, dou_taxable, 0) AS `Taxable Value`, IF(tin_local, dou_vat, 0) AS `VAT`,
+           IF(tin_local, 0, dou_taxable) AS `Import Taxable`, IF(tin_local, 0, dou_vat) AS `Import VAT`,
+           dou_free + dou_taxable + dou_vat AS `Total`, var_id AS `PV No`
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  ELSE
+    SELECT dat_date AS F1, var_ref AS F2, var_party AS F3, var_tax AS F4, var_desc AS F5, dou_qty AS F6, dou_free AS F7,
+           dou_free + dou_taxable + dou_vat AS F8, dou_taxable AS F9, dou_vat AS F10, IF(tin_local, dou_vat, 0) AS F11, 0 AS F12,
+           IF(tin_local, dou_taxable, 0) AS F13, IF(tin_local, 0, dou_vat) AS F14, 0 AS F15, IF(tin_local, 0, dou_taxable) AS F16,
+           dou_free <> 0 AS F17, dou_free AS F18
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+END$$
+
+-- Sale record: the posted sales invoices of the month of P1, in home currency: exports (customers
+-- billed in another currency, with their KHR value at the rate of TAX_EXCHANG_RATE), sales to
+-- taxable persons (customers with a VAT number) and to others. With P2 (the VAT return) one row
+-- an invoice: F18 the sales, F19 their VAT, F20 the part not taxable, F21 the taxable part.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+  CREATE TEMPORARY TABLE tmp_tax_doc AS
+  SELECT H.dat_date, H.var_id, COALESCE(C.var_name, H.var_cusid) AS var_party, COALESCE(C.var_tax, '') AS var_tax,
+         COALESCE(H.var_desc, '') AS var_desc,
+         COALESCE(C.var_cur, H.var_cur) = (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1) AS tin_local,
+         (SELECT COALESCE(SUM(D.dou_qty), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_qty,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, 0, D.dou_funnet)), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_free,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, D.dou_funnet, 0)), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_taxable,
+         H.dou_funtaxdol AS dou_vat
+    FROM dorvolio_ar_in H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_status = 'Posted' AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1);
+  IF P2 IS NULL THEN
+    SELECT DATE_FORMAT(dat_date, '%d-%b-%Y') AS `Date`, var_id AS `Invoice No`, var_party AS `Client`, var_tax AS `VAT No`, var_desc AS `Description`,
+           dou_qty AS `Qty`, dou_free AS `Exempt Sales`, IF(tin_local, 0, dou_taxable) AS `Export USD`, IF(tin_local, 0, R) AS `Custom Rate`,
+           IF(tin_local, 0, dou_taxable * R) AS `Export KHR`, IF(tin_local AND var_tax <> '', dou_taxable, 0) AS `Taxable Person Sales`,
+           IF(tin_local AND var_tax <> '', dou_vat, 0) AS `Taxable Person VAT`, IF(tin_local AND var_tax = '', dou_taxable, 0) AS `Other Sales`,
+           IF(tin_local AND var_tax = '', dou_vat, 0) AS `Other VAT`, dou_free + dou_taxable + dou_vat AS `Total`
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  ELSE
+    SELECT dat_date AS F1, var_id AS F2, var_party AS F3, var_tax AS F4, var_desc AS F5, dou_qty AS F6,
+           dou_free + dou_taxable AS F18, dou_vat AS F19, dou_free AS F20, dou_taxable AS F21
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+END$$
+
+DELIMITER ;

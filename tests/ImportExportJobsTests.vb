@@ -187,4 +187,39 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' VAT return (Excel report M007D006 of the report selector, as it runs it): the month's posted
+    ' purchase and sales invoices fill the return's template through the Excel stand-in.
+    <Fact>
+    Public Sub VAT_Return_Fills_The_Template_From_The_Month_Of_Invoices()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim Shipped As String = Path.Combine(Path.GetDirectoryName(GetType(ImportExportJobsTests).Assembly.Location), "File")
+        Dim Beside As String = Path.Combine(Application.StartupPath, "File"), Made As Boolean = Not Directory.Exists(Beside)
+        Directory.CreateDirectory(Path.Combine(Beside, "RPT", "EXCEL_TEMPLATE"))
+        File.Copy(Path.Combine(Shipped, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), Path.Combine(Beside, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), True)
+        CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IETAXP1", "var_venid", "", "var_status", "Posted", "dat_date", New Date(2019, 5, 10), "var_cur", "USD", "dou_funtaxdol", 20)
+        CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IETAXP1", "int_line", 1, "dou_qty", 2, "dou_funnet", 200, "tin_vat", 1)
+        CustomModule.InsertTable("dorvolio_ar_in", "var_id", "IETAXS1", "var_cusid", "", "var_status", "Posted", "dat_date", New Date(2019, 5, 12), "var_cur", "USD", "dou_funtaxdol", 30)
+        CustomModule.InsertTable("dorvolio_ar_in_det", "var_id", "IETAXS1", "int_line", 1, "dou_qty", 3, "dou_funnet", 300, "tin_vat", 1)
+        Try
+            Dim Report As New SYS_IE(SYS_IE.IMP_EXP.Excel_Report, SYS_IE.FORM_NAME.XLS_SHW_REP, "VAT return") With {
+                .RPT_ID = "M007D006", .RPT_NAME = 0, .RPT_TYPE = 0,
+                .RPT_PARAM = {"D1", "ADMIN", "D2", 0, "D3", "USD", "D4", "Date", "D5", "A-Z", "P1", New Date(2019, 5, 1), "P2", "1"}}
+            Run(Report, FilePath, "EXP_RPT_M007D006")
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets("VAT")
+                Assert.Equal(5, CInt(Sheet.Cells("E15").Value))
+                Assert.Equal(200.0, CDbl(Sheet.Cells("X32").Value))
+                Assert.Equal(30, CInt(Sheet.Cells("P40").Value))
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_in_det", {"var_id", "=", "IETAXS1"})
+            CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IETAXS1"})
+            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IETAXP1"})
+            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IETAXP1"})
+            If Made Then Directory.Delete(Beside, True)
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class
