@@ -11361,4 +11361,307 @@ BEGIN
   SELECT tin_display, var_desc1, var_desc2, var_empid, tin_per1, tin_per2, tin_per3, int_line
     FROM dorvolio_sys_sign WHERE var_id = P1 ORDER BY int_line, int_sortor;
 END$$
+-- ---------------------------------------------------------------------------------------------
+-- Import and export (005_ImportExport), continued: customers, employees, item groups, accounts,
+-- the sales and inventory documents, journals and card types (the modes each importer reads).
+-- ---------------------------------------------------------------------------------------------
+
+DELIMITER $$
+
+-- What an import checks against (P1 = FormName.ToString).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  IF T IS NOT NULL THEN
+    -- T0: the ids there are (the first column of the table).
+    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
+    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
+    -- ('GL_ACCOUNT', P1, account).
+    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
+    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
+    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+  ELSEIF M = 'AP_PO' THEN
+    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
+    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
+    -- the home currency, T9 payment terms.
+    SELECT var_id, var_status FROM dorvolio_ap_po;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Items (SYS_IE_ITE, SHEET1): T0 the items, T1 their base units, T2 the account mappings,
+    -- T3 units, T4 item groups, T5 accounts, T6 vendors, T7 the additional costs (their names
+    -- head the extra COGS columns), T8 the numbering formats of items by format id ('DEFAULT' the
+    -- module's own), T9 price codes, T10 currencies, T11 the default accounts of the groups.
+    SELECT var_id AS `Item ID`, var_itemcode AS `Item Code`, var_barcode AS `Barcode`, var_create, dat_create FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid, tin_pur, tin_sal FROM dorvolio_mt_ite_uom WHERE tin_def = 1;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_uom;
+    SELECT var_id, var_name FROM dorvolio_mt_ite_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_id, var_name FROM dorvolio_sys_add_cost ORDER BY int_line;
+    SELECT IF(var_modid = 'MT-ITE', 'DEFAULT', var_modid) AS `Prefix ID`, var_id, int_length, int_lastid
+      FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE';
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
+  ELSEIF M = 'MT_VEN' THEN
+    -- Vendors: T0 vendors, T1 account mappings, T2 currencies, T3 terms, T4 payment methods,
+    -- T5 vendor groups, T6 accounts, T7 the MT-VEN numbering, T8 the vendors' optional fields
+    -- (id, name), T9 their values (field, vendor).
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
+    SELECT var_id, var_name FROM dorvolio_mt_ven_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
+  ELSEIF M = 'MT_CUS' THEN
+    -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
+    -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
+    -- customers' optional fields (id, name), T10 their values (field, customer).
+    SELECT var_id, var_name FROM dorvolio_mt_cus;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_id, P1 AS var_form FROM dorvolio_mt_cus_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-CUS';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_cus = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_CUS';
+  END IF;
+END$$
+
+-- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
+-- end): one table per sheet, with the columns the same form's import reads.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
+  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
+  IF T IS NOT NULL THEN
+    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                         AND table_name = T AND ordinal_position = 1);
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
+                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_VEN_GRO' THEN
+    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Payable Account`
+      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'MT_CUS_GRO' THEN
+    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Receivable Account`
+      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'AP_PO' THEN
+    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
+           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
+           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
+    -- the additional costs AC1..AC5.
+    SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
+        I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
+        I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
+        I.var_desc_pur AS `Purchase Description`, I.var_desc_sal AS `Sales Description`, I.var_desc AS `Additional Information`,
+        CAST(I.tin_no_disc AS SIGNED) AS `No Sales Discount`, CAST(I.tin_no_sal AS SIGNED) AS `No Sellable`, CAST(I.tin_vat AS SIGNED) AS `VAT`,
+        CAST(I.tin_wht AS SIGNED) AS `WHT`, CAST(I.tin_sct AS SIGNED) AS `SCT`, CAST(I.tin_lot AS SIGNED) AS `Require Lot Number`,
+        CAST(I.tin_inactive AS SIGNED) AS `Inactive`, I.var_venid AS `Preffered Vendor ID`,
+        IF(COALESCE(I.var_prefix, '''') IN ('''', ''MT-ITE''), ''DEFAULT'', I.var_prefix) AS `Prefix ID`, I.var_leasing_1 AS `Project`,
+        I.var_leasing_2 AS `House Type`, I.var_leasing_3 AS `House No`, I.var_leasing_4 AS `Street No`';
+    SET @IMP_EXP_SQL = CONCAT(@IMP_EXP_SQL, (SELECT GROUP_CONCAT(CONCAT(', (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = ', QUOTE(T.t),
+        ' AND var_groupid = I.var_id AND var_subgroupid = ', QUOTE(T.s), ') AS `', REPLACE(T.c, '`', ''), '`') ORDER BY T.o SEPARATOR '')
+      FROM (SELECT 1 AS o, 'IC' AS t, 'NA' AS s, 'Inventory (Asset)' AS c UNION ALL SELECT 2, 'REVENUE', 'NA', 'Sale'
+            UNION ALL SELECT 3, 'REVENUE_RETURN', 'NA', 'Sale Return' UNION ALL SELECT 4, 'COGS', 'NA', 'Cost of Goods Sold (COGS)'
+            UNION ALL SELECT 4 + int_line, 'COGS', var_id, var_name FROM dorvolio_sys_add_cost WHERE var_id IN ('AC1', 'AC2', 'AC3', 'AC4', 'AC5')
+            UNION ALL SELECT 10, 'IC-IU', 'NA', 'Internal Usage Expense' UNION ALL SELECT 11, 'IC-IA', 'NA', 'Inventory Adjustment Expense'
+            UNION ALL SELECT 12, 'UNEARNED_REVENUE', 'NA', 'Unearned Revenue' UNION ALL SELECT 13, 'DEFERRED_DISCOUNT', 'NA', 'Deferred Discount'
+            UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
+      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_ITE_1' THEN
+    -- Inventory Balance: the stock on hand of each item by location, in its base unit.
+    SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`, I.var_uomid AS `UOM Code`, B.var_locid AS `Location ID`,
+           SUM(B.dou_qty) AS `Quantity`, SUM(B.dou_qty * B.dou_cost) AS `Cost`
+      FROM dorvolio_mt_ite I INNER JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id
+     WHERE (F IS NULL OR I.var_id >= F) AND (L IS NULL OR I.var_id <= L)
+     GROUP BY I.var_id, I.var_name, I.var_uomid, B.var_locid HAVING SUM(B.dou_qty) <> 0 ORDER BY I.var_id, B.var_locid;
+  ELSEIF M = 'MT_VEN' THEN
+    -- SHEET1 the vendors (New = 1 asks the import for a new Vendor ID), SHEET2 the values of
+    -- their optional fields, one column per field.
+    SELECT 0 AS `New`, V.var_id AS `Vendor ID`, V.var_name AS `Name`, V.var_name_other AS `Name (Second Language)`,
+           V.var_name_con AS `Contact Person`, V.var_tel1 AS `Phone`, V.var_tel2 AS `Phone 2`, V.var_fax AS `Fax`, V.var_web AS `Website`,
+           V.var_email AS `Email`, V.var_addr AS `Address`, V.var_desc AS `Description`, V.var_groupid AS `Vendor Group Code`,
+           COALESCE(A.var_accid, V.var_accid) AS `Payable Account`, V.var_tax AS `Tax ID`, V.var_term AS `Payment Term Code`,
+           V.var_pmttype AS `Payment Method Code`, V.var_cur AS `Currency Code`, V.dou_limit AS `Credit Limit`, V.tin_inactive AS `Inactive`
+      FROM dorvolio_mt_ven V LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP' AND A.var_groupid = V.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR V.var_id >= F) AND (L IS NULL OR V.var_id <= L) ORDER BY V.var_id;
+    SET @IMP_EXP_SQL = CONCAT('SELECT V.var_id AS `Vendor ID`',
+      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
+        ' AND var_modid = ''MT_VEN'' AND var_num = V.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
+        FROM dorvolio_mt_of WHERE tin_ven = 1), ''),
+      ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_CUS' THEN
+    -- SHEET1 the customers in the columns ImportCustomers reads by position.
+    SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,
+           var_tel1 AS `Phone`, var_fax AS `Fax`, var_cur AS `Currency Code`, var_groupid AS `Customer Group Code`,
+           var_accid AS `Receivable Account`, var_pricecode AS `Price Code`, var_term AS `Payment Term Code`,
+           var_pmttype AS `Payment Method Code`
+      FROM dorvolio_mt_cus WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+  END IF;
+END$$
+
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Tax lists and returns of the report selector that SYS_IE writes (ImportExportForm.30-36): the
+-- purchase and sale records (M007D001/M007D002) and the VAT return over its template (M007D006),
+-- from the posted purchase and sales invoices of the month P1 (criterion MP_Month).
+-- ---------------------------------------------------------------------------------------------
+
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M007D001', 'Tax', 'Purchase Record', 'Purchase invoices of a month with their VAT', 701, 1, 'M007D001_M1', 'Purchase Record', 'Date'),
+  ('M007D002', 'Tax', 'Sale Record', 'Sales invoices of a month with their VAT', 702, 1, 'M007D002_M1', 'Sale Record', 'Date'),
+  ('M007D006', 'Tax', 'VAT Return', 'Value added tax return of a month', 706, 1, 'M007D006_M1', 'VAT Return', 'Date')
+ON DUPLICATE KEY UPDATE `tin_exc` = VALUES(`tin_exc`), `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES (1, 'M007D001', 1), (1, 'M007D002', 1), (1, 'M007D006', 1);
+
+-- P1 the month; the return's P2 (K_Turnover) is 0 when the month had no turnover to declare.
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M007D001', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D002', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D006', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D006', 1, 'K_Turnover', NULL, 0, 0, 0);
+
+DELIMITER $$
+
+-- The company heading of the tax sheets: 0 id, 1 name, 2 second name, 3-4 address lines, 5-6
+-- phones, 7 fax, 8 phone, 9 email, 10 website, 11 VAT TIN (as "branch-number"), 12 report
+-- header, 13 logo, 14 description, 15 address, 16-22 the return's registration boxes (blank:
+-- the company record does not keep them).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_SYS_HEADER`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_SYS_HEADER`()
+BEGIN
+  SELECT var_id, COALESCE(var_name1, '') AS var_name1, COALESCE(var_name2, '') AS var_name2, COALESCE(var_addr1, '') AS var_addr1,
+         COALESCE(var_addr2, '') AS var_addr2, COALESCE(var_tel1, '') AS var_tel1, COALESCE(var_tel2, '') AS var_tel2,
+         COALESCE(var_fax, '') AS var_fax, COALESCE(var_tel1, '') AS var_phone, COALESCE(var_email, '') AS var_email,
+         COALESCE(var_website, '') AS var_website,
+         IF(LOCATE('-', COALESCE(var_taxid, '')) > 0, var_taxid, CONCAT('-', COALESCE(var_taxid, ''))) AS var_taxid,
+         COALESCE(var_repheader, '') AS var_repheader, COALESCE(var_logo1, '') AS var_logo1, COALESCE(var_desc, '') AS var_desc,
+         TRIM(CONCAT(COALESCE(var_addr1, ''), ' ', COALESCE(var_addr2, ''))) AS var_addr,
+         '' AS var_box1, '' AS var_box2, '' AS var_box3, '' AS var_box4, '' AS var_box5, '' AS var_box6, '' AS var_box7
+    FROM dorvolio_mt_com LIMIT 1;
+END$$
+
+-- The rate of the tax sheets' KHR amounts: the latest rate of the currency KHR (no row: none kept).
+DROP PROCEDURE IF EXISTS `TAX_EXCHANG_RATE`$$
+CREATE PROCEDURE `TAX_EXCHANG_RATE`()
+BEGIN
+  SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1;
+END$$
+
+-- Purchase record: the posted purchase invoices of the month of P1, in home currency. Local
+-- purchases are those of vendors billing in the home currency, imports the others. With P2 (the
+-- VAT return) one row an invoice in the return's columns: F9 taxable value, F10 VAT, F11/F13 the
+-- local VAT and taxable value, F14/F16 those of imports, F17 1 when part is not taxable, F18 that
+-- part.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+  CREATE TEMPORARY TABLE tmp_tax_doc AS
+  SELECT H.dat_date, COALESCE(NULLIF(H.var_ref, ''), H.var_id) AS var_ref, H.var_id, COALESCE(V.var_name, H.var_venid) AS var_party,
+         COALESCE(V.var_tax, '') AS var_tax, COALESCE(H.var_desc, '') AS var_desc,
+         COALESCE(V.var_cur, H.var_cur) = (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1) AS tin_local,
+         (SELECT COALESCE(SUM(D.dou_qty), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id) AS dou_qty,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, 0, D.dou_funnet)), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id) AS dou_free,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, D.dou_funnet, 0)), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id) AS dou_taxable,
+         H.dou_funtaxdol AS dou_vat
+    FROM dorvolio_ap_in H LEFT JOIN dorvolio_mt_ven V ON V.var_id = H.var_venid
+   WHERE H.var_status = 'Posted' AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1);
+  IF P2 IS NULL THEN
+    SELECT DATE_FORMAT(dat_date, '%d-%b-%Y') AS `Date`, var_ref AS `Invoice No`, var_party AS `Supplier`, var_tax AS `VAT No`, var_desc AS `Description`,
+           dou_qty AS `Qty`, dou_free AS `Purchase`, IF(tin_local, dou_taxable, 0) AS `Taxable Value`, IF(tin_local, dou_vat, 0) AS `VAT`,
+           IF(tin_local, 0, dou_taxable) AS `Import Taxable`, IF(tin_local, 0, dou_vat) AS `Import VAT`,
+           dou_free + dou_taxable + dou_vat AS `Total`, var_id AS `PV No`
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  ELSE
+    SELECT dat_date AS F1, var_ref AS F2, var_party AS F3, var_tax AS F4, var_desc AS F5, dou_qty AS F6, dou_free AS F7,
+           dou_free + dou_taxable + dou_vat AS F8, dou_taxable AS F9, dou_vat AS F10, IF(tin_local, dou_vat, 0) AS F11, 0 AS F12,
+           IF(tin_local, dou_taxable, 0) AS F13, IF(tin_local, 0, dou_vat) AS F14, 0 AS F15, IF(tin_local, 0, dou_taxable) AS F16,
+           dou_free <> 0 AS F17, dou_free AS F18
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+END$$
+
+-- Sale record: the posted sales invoices of the month of P1, in home currency: exports (customers
+-- billed in another currency, with their KHR value at the rate of TAX_EXCHANG_RATE), sales to
+-- taxable persons (customers with a VAT number) and to others. With P2 (the VAT return) one row
+-- an invoice: F18 the sales, F19 their VAT, F20 the part not taxable, F21 the taxable part.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+  CREATE TEMPORARY TABLE tmp_tax_doc AS
+  SELECT H.dat_date, H.var_id, COALESCE(C.var_name, H.var_cusid) AS var_party, COALESCE(C.var_tax, '') AS var_tax,
+         COALESCE(H.var_desc, '') AS var_desc,
+         COALESCE(C.var_cur, H.var_cur) = (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1) AS tin_local,
+         (SELECT COALESCE(SUM(D.dou_qty), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_qty,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, 0, D.dou_funnet)), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_free,
+         (SELECT COALESCE(SUM(IF(D.tin_vat, D.dou_funnet, 0)), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_taxable,
+         H.dou_funtaxdol AS dou_vat
+    FROM dorvolio_ar_in H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_status = 'Posted' AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1);
+  IF P2 IS NULL THEN
+    SELECT DATE_FORMAT(dat_date, '%d-%b-%Y') AS `Date`, var_id AS `Invoice No`, var_party AS `Client`, var_tax AS `VAT No`, var_desc AS `Description`,
+           dou_qty AS `Qty`, dou_free AS `Exempt Sales`, IF(tin_local, 0, dou_taxable) AS `Export USD`, IF(tin_local, 0, R) AS `Custom Rate`,
+           IF(tin_local, 0, dou_taxable * R) AS `Export KHR`, IF(tin_local AND var_tax <> '', dou_taxable, 0) AS `Taxable Person Sales`,
+           IF(tin_local AND var_tax <> '', dou_vat, 0) AS `Taxable Person VAT`, IF(tin_local AND var_tax = '', dou_taxable, 0) AS `Other Sales`,
+           IF(tin_local AND var_tax = '', dou_vat, 0) AS `Other VAT`, dou_free + dou_taxable + dou_vat AS `Total`
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  ELSE
+    SELECT dat_date AS F1, var_id AS F2, var_party AS F3, var_tax AS F4, var_desc AS F5, dou_qty AS F6,
+           dou_free + dou_taxable AS F18, dou_vat AS F19, dou_free AS F20, dou_taxable AS F21
+      FROM tmp_tax_doc ORDER BY dat_date, var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+END$$
+
 DELIMITER ;
