@@ -120,9 +120,18 @@ Namespace DevComponents.DotNetBar.Keyboard
             If Pad.IsDisposed Then NewPad()
             KeyboardControl.Target = control
             Pad.Text = Text
-            Pad.Owner = If(TryCast(control, Form), control.FindForm())
+            Dim owner As Form = If(TryCast(control, Form), control.FindForm())
+            If owner IsNot Nothing AndAlso owner IsNot Pad.Owner Then AddHandler owner.VisibleChanged, AddressOf Owner_VisibleChanged
+            Pad.Owner = owner
             Pad.Bounds = New Rectangle(FloatingLocation, FloatingSize)
-            Pad.Show()
+            ' A window shown before its modal owner's message loop starts (from the owner's Load)
+            ' stays disabled with the others under Mono: it is shown from that loop instead.
+            If owner IsNot Nothing AndAlso owner.Modal AndAlso owner.IsHandleCreated Then owner.BeginInvoke(New MethodInvoker(AddressOf Pad.Show)) Else Pad.Show()
+        End Sub
+
+        ''' <summary>The keypad goes with its owner when the owner is hidden (a dialog that closes).</summary>
+        Private Sub Owner_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If Not DirectCast(sender, Form).Visible AndAlso Not Pad.IsDisposed Then Pad.Hide()
         End Sub
 
         ''' <summary>Closing the keypad hides it for the next ShowKeyboard. When its owner closes, it
