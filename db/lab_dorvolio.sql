@@ -11143,6 +11143,8 @@ BEGIN
   END;
 END$$
 
+DELIMITER ;
+
 -- AR sales return (AR_RET): grid, lines from the sale, posting (appended by the AR helper).
 INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
   ('AR-RET', 'General Item Sale', 0, 'Item Id', 'Item Id', 90, 1, 1, 'TEXT', NULL, 0),
@@ -11309,6 +11311,9 @@ BEGIN
   IF P3 = 1 THEN
     CALL DORVOLIO_PRO_POST_AR_RET_1(P1, P2, -1, -1, -1, -1, -1);
   END IF;
+END$$
+DELIMITER ;
+
 -- Issue 14 (session 2): usage lines generated from templates are new lines, numbered after the
 -- lines already in the document (int_line 0, which IC_IU.Insert_Detail counts from).
 DELIMITER $$
@@ -11324,6 +11329,9 @@ BEGIN
     FROM dorvolio_ic_iu_form_2 T LEFT JOIN dorvolio_mt_ite I ON I.var_id = T.var_itemid
    WHERE P1 = 'IC-IU' AND FIND_IN_SET(T.var_id, REPLACE(REPLACE(COALESCE(P6, ''), '''', ''), ' ', '')) > 0
    ORDER BY T.var_id, T.int_line;
+END$$
+DELIMITER ;
+
 -- ---------------------------------------------------------------------------------------------
 -- Reports (issue 15): the default signature lines of every printed document (int_line 0), which
 -- the print forms list for a new template and print when a template has none of its own.
@@ -11361,6 +11369,8 @@ BEGIN
   SELECT tin_display, var_desc1, var_desc2, var_empid, tin_per1, tin_per2, tin_per3, int_line
     FROM dorvolio_sys_sign WHERE var_id = P1 ORDER BY int_line, int_sortor;
 END$$
+DELIMITER ;
+
 -- ---------------------------------------------------------------------------------------------
 -- Import and export (005_ImportExport), continued: customers, employees, item groups, accounts,
 -- the sales and inventory documents, journals and card types (the modes each importer reads).
