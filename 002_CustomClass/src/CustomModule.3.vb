@@ -408,7 +408,7 @@ Partial Public Module CustomModule
         MSG_ERROR = 9
         MSG_EXCEPTION = 9
         MSG_FAILED = 9
-        MSG_KEY_EXIT = 9
+        MSG_KEY_EXIT = 12
         MSG_MSG_1 = 9
         MSG_MSG_4 = 9
         MSG_MT_ERR = 9
