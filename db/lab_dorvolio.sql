@@ -11060,3 +11060,50 @@ SELECT M.var_modid, C.table_name, C.column_name
        INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
+
+-- Issue 11: change key of a vendor or employee also moves its odd-term and T&C templates (kept in var_cusid with their type).
+DELIMITER $$
+-- Renames code P4 to P3 everywhere in schema P1: the master's var_id and every column named P2.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_KEY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_KEY`(IN P1 VARCHAR(64), IN P2 VARCHAR(64), IN P3 VARCHAR(50), IN P4 VARCHAR(50))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TABLE VARCHAR(64);
+  DECLARE V_COLUMN VARCHAR(64);
+  DECLARE C1 CURSOR FOR
+    SELECT table_name, column_name FROM information_schema.columns
+     WHERE table_schema = P1 AND column_name = P2
+    UNION
+    SELECT M.tbl, 'var_id' FROM (SELECT 'var_cusid' AS col, 'dorvolio_mt_cus' AS tbl UNION ALL SELECT 'var_venid', 'dorvolio_mt_ven'
+           UNION ALL SELECT 'var_empid', 'dorvolio_mt_emp' UNION ALL SELECT 'var_itemid', 'dorvolio_mt_ite') M
+     WHERE M.col = P2;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SET @DORVOLIO_NEW = P3, @DORVOLIO_OLD = P4;
+  OPEN C1;
+  L1: LOOP
+    FETCH C1 INTO V_TABLE, V_COLUMN;
+    IF V_DONE = 1 THEN LEAVE L1; END IF;
+    SET @DORVOLIO_SQL = CONCAT('UPDATE `', P1, '`.`', V_TABLE, '` SET `', V_COLUMN, '` = ? WHERE `', V_COLUMN, '` = ?');
+    PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
+    EXECUTE DORVOLIO_STMT USING @DORVOLIO_NEW, @DORVOLIO_OLD;
+    DEALLOCATE PREPARE DORVOLIO_STMT;
+  END LOOP;
+  CLOSE C1;
+  IF P2 IN ('var_cusid', 'var_venid', 'var_empid') THEN
+    UPDATE dorvolio_mt_ship_addr SET var_num = P3 WHERE var_num = P4
+       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'MT-CUS' WHEN 'var_venid' THEN 'MT-VEN' ELSE 'MT-EMP' END;
+    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
+       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'AR' WHEN 'var_venid' THEN 'AP' ELSE '-' END;
+    UPDATE dorvolio_mt_tem_tc SET var_cusid = P3 WHERE var_cusid = P4 AND P2 <> 'var_cusid' AND var_type = IF(P2 = 'var_venid', 'Vendor', 'Employee');
+    UPDATE dorvolio_mt_tem_odd SET var_cusid = P3 WHERE var_cusid = P4 AND P2 <> 'var_cusid' AND var_type = IF(P2 = 'var_venid', 'Vendor', 'Employee');
+  ELSEIF P2 = 'var_itemid' THEN
+    UPDATE dorvolio_mt_ite_uom SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_pri SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_pri_his SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_ass SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_gro_addon SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
+       AND var_type IN ('IC', 'REVENUE', 'REVENUE_RETURN', 'COGS', 'IC-IA', 'IC-IU', 'UNEARNED_REVENUE', 'DEFERRED_DISCOUNT', 'FA_ACCU_DEPRE', 'FA_DEPRE_EXP');
+  END IF;
+END$$
+DELIMITER ;

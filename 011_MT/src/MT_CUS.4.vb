@@ -219,11 +219,11 @@ Partial Public Class MT_CUS
                 Dim DGV_SUM As New List(Of String) : Dim DGV_SUM_INDEX As New List(Of Integer)
                 DGV.Columns.Cast(Of DataGridViewColumn).ToList.ForEach(Sub(F)
                                                                            If F.ValueType Is GetType(Decimal) OrElse F.ValueType Is GetType(Single) OrElse F.ValueType Is GetType(Long) OrElse F.ValueType Is GetType(Integer) Then
-                                                                               DGV_SUM.Add(F.Name) : DGV_SUM_INDEX.Add(F.Index)
+                                                                               DGV_SUM.Add("N" & P_DEC_AMT) : DGV_SUM_INDEX.Add(F.Index)
                                                                            End If
                                                                        End Sub)
                 ' These are set after DataSource is assigned, because the columns only exist once
-                ' the result is bound. Names and indexes come from the same loop, so they stay in
+                ' the result is bound. Formats and indexes come from the same loop, so they stay in
                 ' step.
                 DGV.IsNumberDoubleIndex = DGV_SUM_INDEX.ToArray
                 DGV.IsNumberDoubleFormatIndex = DGV_SUM.ToArray : DGV.AutoResizeColumns()

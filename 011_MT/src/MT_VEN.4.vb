@@ -243,11 +243,11 @@ Partial Public Class MT_VEN
                     .Columns.Cast(Of DataGridViewColumn).ToList.ForEach(Sub(X)
                                                                             ' Decimal columns get number formatting unless their
                                                                             ' header contains "FCY", checked case-insensitively.
-                                                                            ' The index and header lists are filled together, so
+                                                                            ' The index and format lists are filled together, so
                                                                             ' their positions stay paired.
                                                                             If X.ValueType Is GetType(System.Decimal) And X.HeaderText.ToUpper.Contains("FCY") = False Then
                                                                                 _INDEX_LIST.Add(X.Index)
-                                                                                _FORMAT_LIST.Add(X.HeaderText)
+                                                                                _FORMAT_LIST.Add("N" & P_DEC_AMT)
                                                                             End If
                                                                         End Sub)
 

@@ -379,7 +379,7 @@ Partial Public Class MT_VEN
         ' message is shown.
         Dim WH As Object() = New Object() {"var_id", "=", T_ID.Text.Trim, "AND", "tin_inactive", "=", 0}
         Dim ARG As String() = {"vendor", T_ID.Text.Trim}
-        If Not Exist(TB, F, WH, ARG) Then
+        If Not Exist(TB, F, WH, ARG, False) Then
             Loading_Message(MSG_TYPE.Message, MSG_KEY.Exist_Data, "vendor")
         Else
             Try

@@ -13,6 +13,7 @@ Public Class SYS_HOME
         MyIcon(Me)
         ' The tiles under the headings: the windows the menu does not open (full names in the program).
         AddTiles(0, 1, "MT.MT_EXC_RAT_LIS|Exchange Rates")
+        AddTiles(1, 1, "MT.MT_CUS_ZONE|Customer Zones", "MT.MT_ITE_MAIN|Item Main", "MT.MT_ITE_BAR|Barcode Labels")
         AddTiles(0, 3, "Lib1.AP_PR|Purchase Request", "Lib4.CB_CAR|Cash Advance", "Lib2.AR_PY_SD_PAY|Due Instalments", "POS.POS_SALE_RES|POS Sale")
         IS_LOAD = True
     End Sub
