@@ -77,7 +77,7 @@ Public Class MastersJobsTests
     End Sub
 
     <Fact>
-    Public Sub MT_ITE_Saves_An_Item_With_Two_UOMs_And_A_Price_And_Reopens_It()
+    Public Sub MT_ITE_Saves_An_Item_With_Two_UOMs_And_A_Price_Reopens_It_And_Keeps_Its_Price_History()
         Dim Id As String = ""
         CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TU1", "var_name", "Unit", "tin_inactive", 0)
         CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TU2", "var_name", "Box", "tin_inactive", 0)
@@ -101,12 +101,72 @@ Public Class MastersJobsTests
                         Assert.Equal({"TU2", "10"}, {F.DGV1(0, 0).Value, CDec(F.DGV1(1, 0).Value).ToString("0")})
                         Dim P As DataGridViewRow = CType(C(F, "DGV3"), DataGridView).Rows(0)
                         Assert.Equal({"RETAIL", "TU2", "USD", "45"}, {P.Cells(0).Value, P.Cells(1).Value, P.Cells(2).Value, CDec(P.Cells(3).Value).ToString("0")})
+                        P.Cells(3).Value = 50
+                        TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
                     End Using
+                    Assert.Equal("TU1 1,TU2 10", TestDb.Scalar("SELECT GROUP_CONCAT(var_uomid, ' ', dou_con + 0E0 ORDER BY var_uomid) FROM dorvolio_mt_ite_uom WHERE var_id = '" & Id & "'"))
+                    Assert.Equal("45,50", TestDb.Scalar("SELECT GROUP_CONCAT(dou_price + 0E0 ORDER BY dou_price) FROM dorvolio_mt_ite_pri_his WHERE var_id = '" & Id & "'"))
                 Finally
                     For Each T As String In {"dorvolio_mt_ite", "dorvolio_mt_ite_uom", "dorvolio_mt_ite_pri", "dorvolio_mt_ite_pri_his"}
                         CustomModule.DeleteTable(T, {"var_id", "=", Id})
                     Next
                     CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "LIKE", "TU_"})
+                End Try
+            End Sub)
+    End Sub
+
+    ''' <summary>Runs Action and answers each message box it shows with its Yes (or OK) button.</summary>
+    Private Sub AnswerYes(Action As Action)
+        Using Tm As New Timer With {.Interval = 300}
+            AddHandler Tm.Tick, Sub()
+                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
+                                        Dim Yes As Button = Box.Controls.OfType(Of Button).FirstOrDefault(Function(B) {"Yes", "OK"}.Contains(B.Text.Replace("&", "")))
+                                        If Yes IsNot Nothing Then Yes.PerformClick() Else Box.Close()
+                                    Next
+                                End Sub
+            Tm.Start()
+            Action()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MT_CHA_KEY_Moves_A_Vendor_Code_With_Its_Ship_Address_And_Odd_Term()
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "TK-I11A", "var_name", "Key I11")
+        CustomModule.InsertTable("dorvolio_mt_ship_addr", "var_id", 1, "var_type", "MT-VEN", "var_num", "TK-I11A", "var_name", "Yard")
+        CustomModule.InsertTable("dorvolio_mt_tem_odd", "var_id", "TK-ODD-I11", "var_type", "Vendor", "var_cusid", "TK-I11A")
+        Try
+            Using F As New MT.MT_CHA_KEY
+                F.Param.Add("dorvolio_mt_ven") : F.Param.Add("var_venid")
+                C(F, "T_OLD_ID").Text = "TK-I11A" : C(F, "T_NEW_ID").Text = "TK-I11B"
+                F.Show()
+                TestDb.CloseMessages(Sub() CType(C(F, "B_OK"), Button).PerformClick())
+            End Using
+            Assert.Equal("TK-I11B TK-I11B TK-I11B", TestDb.Scalar("SELECT CONCAT_WS(' ', (SELECT var_id FROM dorvolio_mt_ven WHERE var_name = 'Key I11'), " &
+                "(SELECT var_num FROM dorvolio_mt_ship_addr WHERE var_name = 'Yard'), (SELECT var_cusid FROM dorvolio_mt_tem_odd WHERE var_id = 'TK-ODD-I11'))"))
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_name", "=", "Key I11"})
+            CustomModule.DeleteTable("dorvolio_mt_ship_addr", {"var_name", "=", "Yard"})
+            CustomModule.DeleteTable("dorvolio_mt_tem_odd", {"var_id", "=", "TK-ODD-I11"})
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MT_VEN_Refuses_To_Delete_A_Vendor_Named_On_A_Purchase_Order()
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "TD-I11", "var_name", "Used I11", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_ap_po", "var_id", "TD-PO-I11", "var_venid", "TD-I11")
+        TestDb.WithRights("MT_VEN", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New MT.MT_VEN
+                        F.Show()
+                        CustomModule.ARR_INDEX(1) = CustomModule.INDEX_NUM("dorvolio_mt_ven", "TD-I11", "")
+                        F.B_N.PerformClick()
+                        AnswerYes(Sub() F.M_DELETE.PerformClick())
+                    End Using
+                    Assert.Equal(1, CInt(TestDb.Scalar("SELECT COUNT(*) FROM dorvolio_mt_ven WHERE var_id = 'TD-I11'")))
+                Finally
+                    CustomModule.DeleteTable("dorvolio_ap_po", {"var_id", "=", "TD-PO-I11"})
+                    CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "TD-I11"})
                 End Try
             End Sub)
     End Sub

@@ -197,7 +197,7 @@ Public Class MT_CUS_ZONE
             Dim Found = Ls.Find(Function(r) r.Cells(0).Value = DGV.Item(0, e.RowIndex).Value)
             If IsNothing(Found) = True Then
                 Ls.Add(DGV.Rows(e.RowIndex))
-            Else
+            ElseIf Found IsNot DGV.Rows(e.RowIndex) Then
                 With DGV.Rows(e.RowIndex)
                     Found.Cells(1).Value = .Cells(1).Value
                     Found.Cells(2).Value = .Cells(2).Value

@@ -79,7 +79,8 @@ Public Class MT_IN_HIS
                 .Show()
                 ' Column 0 holds the document key and is looked up before B_N is clicked.
                 ARR_INDEX(FORMID.AP_IN) = INDEX_NUM("dorvolio_ap_in", R.Cells(0).Value, "")
-                .B_N.PerformClick()
+                ' Clicked once this dialog has closed: Mono keeps the other windows disabled while it is up.
+                CType(F, Form).BeginInvoke(New MethodInvoker(AddressOf .B_N.PerformClick))
             End With
             F2 = Nothing
         Else
@@ -93,7 +94,8 @@ Public Class MT_IN_HIS
                 .MdiParent = F
                 .Show()
                 ARR_INDEX(FORMID.AR_IN) = INDEX_NUM("dorvolio_ar_in", R.Cells(0).Value, "")
-                .B_N.PerformClick()
+                ' Clicked once this dialog has closed: Mono keeps the other windows disabled while it is up.
+                CType(F, Form).BeginInvoke(New MethodInvoker(AddressOf .B_N.PerformClick))
             End With
             F2 = Nothing
         End If

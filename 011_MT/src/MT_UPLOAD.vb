@@ -46,7 +46,10 @@ Public Class MT_UPLOAD
                     If .ShowDialog = DialogResult.OK Then AddFiles(.FileNames)
                 End With
             ElseIf sender Is M_OPEN Then
-                If DGV.SelectedRows.Count > 0 Then Process.Start(IO.Path.Combine(Folder, NullOK(DGV.SelectedRows(0).Cells(0).Value)))
+                ' Opened by its program: the shell on Windows, xdg-open under Mono elsewhere.
+                Dim Target As String = IO.Path.Combine(Folder, NullOK(If(DGV.SelectedRows.Count > 0, DGV.SelectedRows(0).Cells(0).Value, "")))
+                If Not IO.File.Exists(Target) Then Exit Sub
+                If IO.Path.DirectorySeparatorChar = "\"c Then Process.Start(Target) Else Process.Start("xdg-open", """" & Target & """")
             ElseIf sender Is M_DELETE Then
                 If DGV.SelectedRows.Count > 0 Then
                     Dim Name As String = NullOK(DGV.SelectedRows(0).Cells(0).Value)
