@@ -64,6 +64,7 @@ Public Class APJobsTests
             "DELETE D FROM dorvolio_ap_ret_det D JOIN dorvolio_ap_ret H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_ret WHERE var_venid = 'APT-V'",
             "DELETE FROM dorvolio_sl_ic_tran WHERE var_itemid = 'APT-I'", "DELETE FROM dorvolio_sl_ic_batch WHERE var_itemid = 'APT-I'",
             "DELETE D FROM dorvolio_ap_py_det D JOIN dorvolio_ap_py H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_py WHERE var_venid = 'APT-V'",
+            "DELETE D FROM dorvolio_ap_in_ac D JOIN dorvolio_ap_in H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_in_det D JOIN dorvolio_ap_in H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_in WHERE var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_po_det D JOIN dorvolio_ap_po H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_po WHERE var_venid = 'APT-V'",
             "DELETE FROM dorvolio_mt_ven WHERE var_id = 'APT-V'", "DELETE FROM dorvolio_mt_ite WHERE var_id = 'APT-I'", "DELETE FROM dorvolio_mt_ite_uom WHERE var_id = 'APT-I'",
@@ -82,7 +83,7 @@ Public Class APJobsTests
     End Sub
 
     ''' <summary>A purchase of Qty pieces at Cost (10% VAT on the line) saved and posted through AP_IN; its number.</summary>
-    Private Shared Function PostedPurchase(Qty As Double, Cost As Double) As String
+    Private Shared Function PostedPurchase(Qty As Double, Cost As Double, Optional BeforePost As Action(Of Lib1.AP_IN) = Nothing) As String
         Using F As New Lib1.AP_IN
             F.Show()
             F.Click_New()
@@ -92,6 +93,7 @@ Public Class APJobsTests
             F.Calculate_Detail(7, 0)
             F.Calculate_Tax()
             Answered(AddressOf F.Click_Save)
+            If BeforePost IsNot Nothing Then BeforePost(F)
             Answered(AddressOf F.Click_Post)
             Return Txt(F, "T_ID")
         End Using
@@ -185,6 +187,50 @@ Public Class APJobsTests
                             Assert.Equal("Posted|22|Fully Paid", Scalar("SELECT var_status FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT dou_amt FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT var_pmtstatus FROM dorvolio_ap_ret WHERE var_id = '" & Ret & "'"))
                             Assert.Equal("22|22", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_rf H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
                         End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_Post_Takes_The_Additional_Cost_Into_The_Stock_Cost()
+        WithMasters(Sub()
+                        Dim Id As String = PostedPurchase(10, 5, Sub(P)
+                                                                     Using C As New Lib1.AP_IN_COST
+                                                                         C.Param.AddRange({Txt(P, "T_ID"), 2, 2, 1.0})
+                                                                         C.Show()
+                                                                         CType(Ctl(C, "T_AC_TYPE"), TextBox).Text = "AC1"
+                                                                         CType(Ctl(C, "C_TYPE"), ComboBox).SelectedItem = "Value"
+                                                                         CType(Ctl(C, "T_AC"), TextBox).Text = "20"
+                                                                         CType(Ctl(C, "B_ADD"), Button).PerformClick()
+                                                                         Answered(AddressOf CType(Ctl(C, "M_SAVE"), ToolStripMenuItem).PerformClick)
+                                                                     End Using
+                                                                 End Sub)
+                        ' 50 bought and 20 of freight make 10 pieces at 7; inventory 70 against payables 55 and additional cost 20.
+                        Assert.Equal(7.0, CDbl(Scalar("SELECT MAX(dou_cost) FROM dorvolio_sl_ic_batch WHERE var_itemid = 'APT-I'")))
+                        Assert.Equal("75|75|4", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_in H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit), COUNT(*)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Payment_At_Entry_Of_A_Posted_Purchase_Settles_It()
+        WithMasters(Sub()
+                        Dim Id As String = PostedPurchase(10, 10)
+                        Dim Pay As Form = Nothing
+                        Using F As New Lib1.AP_IN, T As New Timer With {.Interval = 200}
+                            F.Show()
+                            CustomModule.ARR_INDEX(7) = CustomModule.INDEX_NUM("dorvolio_ap_in", Id, "")
+                            CType(Ctl(F, "B_N"), Button).PerformClick()
+                            AddHandler T.Tick, Sub()
+                                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal AndAlso Not "Paid".Equals(W.Tag)).ToList
+                                                       Box.Tag = "Paid"
+                                                       If TypeOf Box Is Lib1.AP_IN_PY Then Pay = Box : CType(Ctl(Box, "C_PAID"), CheckBox).Checked = True : Box.BeginInvoke(New Action(AddressOf CType(Ctl(Box, "M_SAVE"), ToolStripMenuItem).PerformClick)) Else Box.Controls.OfType(Of Button).FirstOrDefault?.PerformClick()
+                                                   Next
+                                               End Sub
+                            T.Start()
+                            F.Click_Paid(Id)
+                            Pay.Dispose()
+                        End Using
+                        ' The whole 110 is paid in cash from the invoice, and the payment posted with its journal.
+                        Assert.Equal("Fully Paid|Posted|110", Scalar("SELECT CONCAT(I.var_pmtstatus, '|', P.var_status, '|', P.dou_amt + 0) FROM dorvolio_ap_in I JOIN dorvolio_ap_py_det D ON D.var_docid = I.var_id JOIN dorvolio_ap_py P ON P.var_id = D.var_id WHERE I.var_id = '" & Id & "'"))
                     End Sub)
     End Sub
 
