@@ -11078,3 +11078,48 @@ BEGIN
    ORDER BY T.var_id, T.int_line;
 END$$
 DELIMITER ;
+
+-- Issue 14 (session 2): a UOM conversion always keeps its journal (the To item's inventory debited, the
+-- From item's credited, at the cost moved), so View Journal on it opens that journal.
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_JID, V_LINE, V_LOT INT;
+  DECLARE V_ITEM, V_LOC, V_UOM, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_CLA VARCHAR(50);
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_QTY, V_FACTOR, V_TQTY, V_AMT DOUBLE;
+  DECLARE V_DATE DATETIME;
+  DECLARE C CURSOR FOR SELECT int_line, var_itemid, var_locid, var_uomid, dou_qty, var_toitemid, var_tolocid, var_touomid, var_contype,
+                              IF(dou_factor > 0, dou_factor, 1), NULLIF(int_lotid, 0), var_claid
+                         FROM dorvolio_ic_icuom_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_icuom WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
+  IF V_DONE = 0 THEN
+    CALL DORVOLIO_PRO_GL_JE_ADD('IC-ICUOM', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_LOC, V_UOM, V_QTY, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_FACTOR, V_LOT, V_CLA;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      IF V_QTY > 0 THEN
+        CALL DORVOLIO_PRO_IC_OUT('IC-ICUOM', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_DATE, V_AMT);
+        SET V_AMT = ROUND(V_AMT, 6), V_TQTY = IF(V_TYPE = 'Small To Big', V_QTY / V_FACTOR, V_QTY * V_FACTOR);
+        CALL DORVOLIO_PRO_IC_IN('IC-ICUOM', P1, V_LINE, V_TITEM, V_TLOC, NULL, V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM),
+                                V_AMT / (V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM)), V_DATE);
+        UPDATE dorvolio_ic_icuom_det SET dou_toqty = V_TQTY, dou_cost = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_TITEM), CONCAT('Inventory of ', V_TITEM), V_AMT, V_CLA);
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Inventory of ', V_ITEM), -V_AMT, V_CLA);
+      END IF;
+    END LOOP;
+    CLOSE C;
+    UPDATE dorvolio_ic_icuom SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
+           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
+    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
+  END IF;
+  COMMIT;
+END$$
+DELIMITER ;
