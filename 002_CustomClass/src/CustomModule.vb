@@ -243,7 +243,7 @@ Partial Public Module CustomModule
     ''' <summary>True when SELECT FLD FROM TBL WHERE ... finds a row; then, with MSG and ARRAY (what exists), says it exists already.</summary>
     Public Function Exist(TBL As String, FLD As String, WHERE As Object(), Optional ARRAY As Object() = Nothing, Optional MSG As Boolean = True) As Boolean
         Dim Found As Boolean = GetTable(TBL, FLD, Nothing, WHERE, Nothing, Nothing).Rows.Count > 0
-        If Found AndAlso MSG AndAlso ARRAY IsNot Nothing Then Loading_Message(MSG_TYPE.WARN, MSG_KEY.Already_Exist, ARRAY)
+        If Found AndAlso MSG AndAlso ARRAY IsNot Nothing AndAlso ARRAY.Length > 0 Then Loading_Message(MSG_TYPE.WARN, MSG_KEY.Already_Exist, ARRAY)
         Return Found
     End Function
 
