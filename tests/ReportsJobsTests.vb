@@ -35,6 +35,7 @@ Public Class ReportsJobsTests
         CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "TRP-IN"})
         CustomModule.DeleteTable("dorvolio_ar_py_det", {"var_id", "=", "TRP-R1"})
         CustomModule.DeleteTable("dorvolio_ar_py", {"var_id", "=", "TRP-R1"})
+        CustomModule.DeleteTable("dorvolio_ar_rf", {"var_id", "=", "TRP-F1"})
         CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "IN", New String() {"TRP-I1", "TRP-I2"}})
         CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "TRPC"})
         Dim Lines As Object() = CustomModule.GetTable("dorvolio_sys_pro_pri_2", "int_line", Nothing, {"var_modid", "=", "GL-JE", "AND", "var_name", "=", "TRP template"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
@@ -144,6 +145,7 @@ Public Class ReportsJobsTests
         CustomModule.InsertTable("dorvolio_ar_in", "var_id", "TRP-I2", "var_cusid", "TRPC", "dat_date", #3/10/2024#, "dat_due", #4/10/2024#, "dou_net", 40, "var_status", "Posted")
         CustomModule.InsertTable("dorvolio_ar_py", "var_id", "TRP-R1", "var_cusid", "TRPC", "dat_date", #3/20/2024#, "dou_amt", 60, "var_status", "Posted")
         CustomModule.InsertTable("dorvolio_ar_py_det", "var_id", "TRP-R1", "int_line", 1, "var_docid", "TRP-I1", "dou_amt", 60)
+        CustomModule.InsertTable("dorvolio_ar_rf", "var_id", "TRP-F1", "var_cusid", "TRPC", "dat_date", #3/25/2024#, "dou_amt", 10, "var_status", "Posted")
         Try
             Using Main As New MT.MAIN, V As New Reports.CrystalView With {.RepPath = RptDir & "\DORVOLIO_AR_CS.RPT"}
                 CustomModule.F = Main : Main.Show()
@@ -151,7 +153,7 @@ Public Class ReportsJobsTests
                 ' (0: all as of the statement date), range, from, to, opening balance, symbol, template.
                 V.Value.AddRange(New Object() {"TRPC", 0, "", "USD", #4/30/2024#, 0S, "All", #1/1/2024#, #4/30/2024#, 0S, 0S, ""})
                 Dim G As DataGridView() = Show(V)
-                Assert.Equal({"TRP-I1|100", "TRP-I2|140", "TRP-R1|80"}, Rows(G(1), "Document No", "Balance"))
+                Assert.Equal({"TRP-I1|100", "TRP-I2|140", "TRP-R1|80", "TRP-F1|90"}, Rows(G(1), "Document No", "Balance"))
                 Assert.Equal({"TRP-I1|40", "TRP-I2|40"}, Rows(G(2), "Document No", "Balance"))
             End Using
         Finally
