@@ -11288,11 +11288,12 @@ BEGIN
     FROM dorvolio_mt_com LIMIT 1;
 END$$
 
--- The rate of the tax sheets' KHR amounts: the latest rate of the currency KHR (no row: none kept).
+-- The rate of the tax sheets' KHR amounts: riels per unit of home currency, from the latest rate of
+-- the currency KHR (kept as home currency per riel; no row: none kept).
 DROP PROCEDURE IF EXISTS `TAX_EXCHANG_RATE`$$
 CREATE PROCEDURE `TAX_EXCHANG_RATE`()
 BEGIN
-  SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1;
+  SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1;
 END$$
 
 -- Purchase record: the posted purchase invoices of the month of P1, in home currency. Local
@@ -11337,7 +11338,7 @@ END$$
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D002_M1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
 BEGIN
-  DECLARE R DOUBLE DEFAULT COALESCE((SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
   DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
   CREATE TEMPORARY TABLE tmp_tax_doc AS
   SELECT H.dat_date, H.var_id, COALESCE(C.var_name, H.var_cusid) AS var_party, COALESCE(C.var_tax, '') AS var_tax,
@@ -11362,6 +11363,52 @@ BEGIN
       FROM tmp_tax_doc ORDER BY dat_date, var_id;
   END IF;
   DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
+END$$
+
+DELIMITER ;
+
+-- Withholding tax list (M007D003): the tax withheld on the posted purchase invoices of the month
+-- of P1, one row an invoice, M1 the resident vendors (billing in the home currency), M2 the
+-- others; amounts in home currency and in KHR at the rate of TAX_EXCHANG_RATE. The first column is
+-- the line of the return's summary the payment belongs to, by its rate: resident 15% services,
+-- 6% interest on fixed deposits, 4% on savings, 10% rentals, any other rate interest (2);
+-- non-resident 14% management and technical services (3).
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M007D003', 'Tax', 'Withholding Tax', 'Tax withheld on purchase invoices of a month', 703, 1, 'M007D003_M1', 'Withholding Tax', 'Date')
+ON DUPLICATE KEY UPDATE `tin_exc` = VALUES(`tin_exc`), `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES (1, 'M007D003', 1);
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M007D003', 0, 'MP_Month', NULL, 0, 0, 0);
+
+DELIMITER $$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_TAX_WHT`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_TAX_WHT`(IN P1 DATE, IN P_RESIDENT TINYINT)
+BEGIN
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  SELECT CASE WHEN P_RESIDENT = 0 THEN '3' WHEN H.dou_taxper1 = 15 THEN '1' WHEN H.dou_taxper1 = 6 THEN '3' WHEN H.dou_taxper1 = 4 THEN '4'
+              WHEN H.dou_taxper1 = 10 THEN '5' ELSE '2' END AS `Code`,
+         COALESCE(V.var_name, H.var_venid) AS `Name`, COALESCE(H.var_type, '') AS `Type`, COALESCE(H.var_desc, '') AS `Object`,
+         COALESCE(NULLIF(H.var_ref, ''), H.var_id) AS `Invoice`,
+         (SELECT COALESCE(SUM(D.dou_funnet), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id AND D.tin_wht = 1) * 1e0 AS `USD1`,
+         (SELECT COALESCE(SUM(D.dou_funnet), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id AND D.tin_wht = 1) * R AS `KHR1`,
+         H.dou_taxper1 * 1e0 AS `Tax_Rate`, H.dou_funtaxdol1 * 1e0 AS `USD`, H.dou_funtaxdol1 * R AS `KHR`
+    FROM dorvolio_ap_in H LEFT JOIN dorvolio_mt_ven V ON V.var_id = H.var_venid
+   WHERE H.var_status = 'Posted' AND H.dou_funtaxdol1 <> 0 AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1)
+     AND (COALESCE(V.var_cur, H.var_cur) = (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1)) = (P_RESIDENT = 1)
+   ORDER BY H.dat_date, H.var_id;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE)
+BEGIN
+  CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 1);
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M2`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE)
+BEGIN
+  CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 0);
 END$$
 
 DELIMITER ;

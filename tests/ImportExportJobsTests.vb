@@ -194,9 +194,10 @@ Public Class ImportExportJobsTests
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         Dim Shipped As String = Path.Combine(Path.GetDirectoryName(GetType(ImportExportJobsTests).Assembly.Location), "File")
-        Dim Beside As String = Path.Combine(Application.StartupPath, "File"), Made As Boolean = Not Directory.Exists(Beside)
-        Directory.CreateDirectory(Path.Combine(Beside, "RPT", "EXCEL_TEMPLATE"))
-        File.Copy(Path.Combine(Shipped, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), Path.Combine(Beside, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), True)
+        ' The program reads its templates beside itself (here, beside the test runner).
+        Dim Template As String = Path.Combine(Application.StartupPath, "File", "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx")
+        Directory.CreateDirectory(Path.GetDirectoryName(Template))
+        File.Copy(Path.Combine(Shipped, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), Template, True)
         CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IETAXP1", "var_venid", "", "var_status", "Posted", "dat_date", New Date(2019, 5, 10), "var_cur", "USD", "dou_funtaxdol", 20)
         CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IETAXP1", "int_line", 1, "dou_qty", 2, "dou_funnet", 200, "tin_vat", 1)
         CustomModule.InsertTable("dorvolio_ar_in", "var_id", "IETAXS1", "var_cusid", "", "var_status", "Posted", "dat_date", New Date(2019, 5, 12), "var_cur", "USD", "dou_funtaxdol", 30)
@@ -217,7 +218,7 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IETAXS1"})
             CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IETAXP1"})
             CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IETAXP1"})
-            If Made Then Directory.Delete(Beside, True)
+            File.Delete(Template)
             File.Delete(FilePath)
         End Try
     End Sub

@@ -218,11 +218,12 @@ Partial Public Class SYS_IE
                 BeginInvoke(New UiCallback(Sub() WORK_SP(Dataset.Tables(TableIndex).Rows.Count)))
                 For Each Row As DataRow In Dataset.Tables(TableIndex).Rows
                     BeginInvoke(New UiCallback(Sub() NumProgress()))
-                    ' RowIndex advances once per data row even though no cell is written here. The
-                    ' totals and summary positions below depend on it ending at 8 + row count.
+                    ' Each data row takes the next sheet row; the totals and summary positions below
+                    ' depend on RowIndex ending at 8 + row count.
                     RowIndex += 1
                     Dataset.Tables(TableIndex).Columns.Cast(Of DataColumn).ToList.ForEach(Sub(ColCaption)
                                                                                              Select Case ColCaption.ColumnName
+                                                                                                 Case Else : WS.Cells(RowIndex, ColCaption.Ordinal + 1).Value = If(Row.IsNull(ColCaption), "", Row(ColCaption))
                                                                                              End Select
                                                                                          End Sub)
                     ' Adds at least one millisecond per row to the export. For example, 10,000
