@@ -11131,6 +11131,18 @@ BEGIN
     SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
     SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
     SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
+  ELSEIF M = 'AP_DN' THEN
+    -- Debit notes, as the purchase orders (T7 with the rate decimals too).
+    SELECT var_id, var_status FROM dorvolio_ap_dn;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
   ELSEIF M = 'MT_CUS' THEN
     -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
     -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
@@ -11235,6 +11247,19 @@ BEGIN
       ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
     SET @IMP_EXP_F = F, @IMP_EXP_L = L;
     PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'AP_DN' THEN
+    -- SHEET1 the open debit notes, SHEET2 their lines (as the purchase orders, with the PO Number).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           COALESCE(var_po, '') AS `PO Number`, dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_dn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`, D.var_locid AS `Location ID`,
+           COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_cost AS `Cost`,
+           D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`,
+           CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_dn H INNER JOIN dorvolio_ap_dn_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
   ELSEIF M = 'MT_CUS' THEN
     -- SHEET1 the customers in the columns ImportCustomers reads by position.
     SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,

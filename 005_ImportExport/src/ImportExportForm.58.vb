@@ -232,4 +232,17 @@ Partial Public Class SYS_IE
     End Sub
 #End Region
 
+#Region "Column order of the rows an import adds"
+    ''' <summary>
+    ''' Puts the named columns of Table first, in the order given: the document imports add their
+    ''' rows by position (Rows.Add) in the order of the original tables, and the database tables
+    ''' keep their columns in another. The adapter writes by name, so only the order changes.
+    ''' </summary>
+    Friend Shared Sub OrderColumns(ByVal Table As DataTable, ByVal ParamArray Names() As String)
+        For i As Integer = 0 To Names.Length - 1
+            Table.Columns(Names(i)).SetOrdinal(i)
+        Next
+    End Sub
+#End Region
+
 End Class
