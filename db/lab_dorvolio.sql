@@ -11143,6 +11143,15 @@ BEGIN
     SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
     SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
     SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  ELSEIF M = 'IC_TF' THEN
+    -- Transfers: T0 transfers (id, status), T1 classes, T2 locations, T3 items, T4 units of the
+    -- items, T5 the home currency with its quantity decimals.
+    SELECT var_id, var_status FROM dorvolio_ic_tf;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT C.var_id, COALESCE(D.int_qty, 5) AS int_qty FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id WHERE C.tin_default = 1;
   ELSEIF M = 'MT_CUS' THEN
     -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
     -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
@@ -11259,6 +11268,15 @@ BEGIN
            D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`,
            CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
       FROM dorvolio_ap_dn H INNER JOIN dorvolio_ap_dn_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'IC_TF' THEN
+    -- SHEET1 the open transfers, SHEET2 their lines.
+    SELECT var_id AS `Entry No`, var_type AS `Type`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, dat_date AS `Date (dd-MMM-YYYY)`
+      FROM dorvolio_ic_tf WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.var_desc, '') AS `Description`, D.var_fromlocid AS `From Location ID`,
+           D.var_tolocid AS `To Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`
+      FROM dorvolio_ic_tf H INNER JOIN dorvolio_ic_tf_det D ON D.var_id = H.var_id
      WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
   ELSEIF M = 'MT_CUS' THEN
     -- SHEET1 the customers in the columns ImportCustomers reads by position.

@@ -253,4 +253,35 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Inventory transfer: the export's two sheets go back in through the transfer import (its
+    ' stock check staged as the form stages it); the deleted transfer comes back open with its line.
+    <Fact>
+    Public Sub Transfer_Export_Then_Import_Brings_The_Transfer_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL4A", "var_name", "IE From")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL4B", "var_name", "IE To")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI4", "var_name", "IE Item 4", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI4", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "IEI4", "var_locid", "IEL4A", "int_batchno", 99904, "dou_qty", 10, "dou_cost", 2, "dat_date", New Date(2024, 3, 1))
+        CustomModule.InsertTable("dorvolio_ic_tf", "var_id", "IETF1", "var_type", "Inventory Transfer", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_ic_tf_det", "var_id", "IETF1", "int_maxline", 1, "var_itemid", "IEI4", "var_fromlocid", "IEL4A", "var_tolocid", "IEL4B", "var_uomid", "PCS", "dou_qty", 4)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.IC_TF, "inventory transfer"), FilePath, "EXP_GENERAL", "IETF1", "IETF1")
+            CustomModule.DeleteTable("dorvolio_ic_tf_det", {"var_id", "=", "IETF1"})
+            CustomModule.DeleteTable("dorvolio_ic_tf", {"var_id", "=", "IETF1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.IC_TF, "inventory transfer"), FilePath, "ImportTransfers")
+            Assert.Equal({"Inventory Transfer", "Open", New Date(2024, 3, 5)}, CustomModule.GetTable("dorvolio_ic_tf", "var_type, var_status, dat_date", Nothing, {"var_id", "=", "IETF1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI4", "IEL4A", "IEL4B", "PCS", 4.0}, CustomModule.GetTable("dorvolio_ic_tf_det", "var_itemid, var_fromlocid, var_tolocid, var_uomid, dou_qty", Nothing, {"var_id", "=", "IETF1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ic_tf_det", {"var_id", "=", "IETF1"})
+            CustomModule.DeleteTable("dorvolio_ic_tf", {"var_id", "=", "IETF1"})
+            CustomModule.DeleteTable("dorvolio_sl_ic_batch", {"var_itemid", "=", "IEI4"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI4"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI4"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "IN", New String() {"IEL4A", "IEL4B"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class

@@ -23,6 +23,9 @@ Partial Public Class SYS_IE
             ' tables.
             f.OutputTable = _dataSet.Tables(0).Copy
             f.ItemTable = _dataSet.Tables(1).Copy
+            OrderColumns(f.OutputTable, "var_id", "var_type", "var_claid", "var_ref", "var_desc", "var_create", "var_modify", "dat_create", "dat_modify", "dat_date", "var_cur", "var_status")
+            OrderColumns(f.ItemTable, "var_id", "int_maxline", "var_itemid", "var_desc", "var_fromlocid", "var_tolocid", "var_claid", "var_uomid", "dou_qty")
+            OrderColumns(_dataSet.Tables(2), "int_line", "var_itemid", "var_locid", "var_uomid", "dou_qty")
             f.LookupTable = ExcelToDatatable(FilePath, "SHEET1")
             f.SourceTable = ExcelToDatatable(FilePath, "SHEET2")
             f.QuantityPrecision = 5

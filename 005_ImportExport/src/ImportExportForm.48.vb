@@ -243,7 +243,7 @@ Partial Public Class SYS_IE
                 rows.ForEach(AddressOf copier.CopyRow)
                 ' The header is added only after its lines. CDate reads the date text with the
                 ' current culture and throws if it cannot be parsed.
-                OutputTable.Rows.Add(holder.Row("Entry No"), holder.Row("Type"), holder.Row("Class ID"), holder.Row("Reference"), holder.Row("Remark"), UID, UID, Now, Now, CDate(holder.Row("Date (dd-MMM-YYYY)")), BatchNumber, 1)
+                OutputTable.Rows.Add(holder.Row("Entry No"), holder.Row("Type"), holder.Row("Class ID"), holder.Row("Reference"), holder.Row("Remark"), UID, UID, Now, Now, CDate(holder.Row("Date (dd-MMM-YYYY)")), BatchNumber, "Open")
             End If
         End Sub
 

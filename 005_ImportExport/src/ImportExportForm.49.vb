@@ -38,9 +38,9 @@ Partial Public Class SYS_IE
 
                 Public Sub CopyRow(r1 As DataRow)
 
-                    ' LineNumber fills both the second and the last column, so both hold the same
-                    ' sequence.
-                    Owner.ItemTable.Rows.Add(r1.Item("Entry No"), LineNumber, r1.Item("Item ID"), r1.Item("Description"), r1.Item("From Location ID"), r1.Item("To Location ID"), r1.Item("Class ID"), r1.Item("Uom ID"), CustomModule.ToDouble(r1.Item("Quantity"), Owner.QuantityPrecision), LineNumber)
+                    ' LineNumber is the line's number within its entry (the table numbers its rows
+                    ' itself).
+                    Owner.ItemTable.Rows.Add(r1.Item("Entry No"), LineNumber, r1.Item("Item ID"), r1.Item("Description"), r1.Item("From Location ID"), r1.Item("To Location ID"), r1.Item("Class ID"), r1.Item("Uom ID"), CustomModule.ToDouble(r1.Item("Quantity"), Owner.QuantityPrecision))
                     LineNumber += 1
 
                 End Sub
