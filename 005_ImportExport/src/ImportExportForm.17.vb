@@ -33,6 +33,9 @@ Partial Public Class SYS_IE
             ' _dataSet, and the copies are what the adapters save.
             obj.InvoiceTable = _dataSet.Tables(0).Copy()
             obj.FundTable = _dataSet.Tables(1).Copy()
+            OrderColumns(obj.InvoiceTable, "var_id", "var_type", "var_cusid", "var_empid", "var_pricecode", "var_claid", "var_term", "var_ref", "var_desc", "var_po", "var_so", "var_shipid", "var_shipaddr", "var_create", "var_modify", "dat_create", "dat_modify", "dat_date", "dat_due", "dou_sub", "dou_disper", "dou_disdol", "dou_taxper", "dou_taxdol", "dou_taxper1", "dou_taxdol1", "dou_net", "var_cur", "dou_rate", "dou_funsub", "dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1", "dou_funnet")
+            OrderColumns(obj.FundTable, "var_id", "int_line", "var_accid", "var_itemid", "txt_desc", "var_locid", "var_claid", "var_uomid", "dou_qty", "dou_price", "dou_comprice", "dou_amt", "dou_disper", "dou_disdol", "dou_taxper", "dou_taxdol", "dou_taxper1", "dou_taxdol1", "dou_net", "dou_foc", "tin_vat", "tin_wht", "int_lineno", "dou_funprice", "dou_funsub", "dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1", "dou_funnet")
+            obj.InvoiceTable.Columns("var_status").DefaultValue = "Open"
             obj.AuxiliaryTable = ExcelToDatatable(FilePath, "SHEET1")
             obj.LineSourceTable = ExcelToDatatable(FilePath, "SHEET2")
 
