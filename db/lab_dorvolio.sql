@@ -11168,6 +11168,14 @@ BEGIN
     SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
     SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
     SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+  ELSEIF M = 'GL_JE' THEN
+    -- Journals: T0 journals (int_jid, status), T1 classes, T2 accounts with their currency, T3
+    -- currencies (the home one marked), T4 decimals of each currency.
+    SELECT int_jid, var_status FROM dorvolio_gl_je;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_cur FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, tin_default FROM dorvolio_mt_cur;
+    SELECT var_id, int_amt FROM dorvolio_sys_decimal;
   ELSEIF M = 'MT_CUS' THEN
     -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
     -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
@@ -11310,6 +11318,16 @@ BEGIN
            CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
       FROM dorvolio_ar_cn H INNER JOIN dorvolio_ar_cn_det D ON D.var_id = H.var_id
      WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'GL_JE' THEN
+    -- SHEET1 the open general journals (Entry No = int_jid), SHEET2 their lines (Ord Amount the
+    -- debit less the credit).
+    SELECT int_jid AS `Entry No`, var_id AS `Journal No`, 'GL-JE' AS `Source`, var_cur AS `Currency ID`, dat_date AS `Date (dd-MMM-YYYY)`,
+           COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`
+      FROM dorvolio_gl_je WHERE var_modid = 'GL-JE' AND var_status = 'Open' AND (F IS NULL OR int_jid >= F) AND (L IS NULL OR int_jid <= L) ORDER BY int_jid;
+    SELECT D.int_jid AS `Entry No`, D.var_accid AS `Account ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_desc, '') AS `Description`,
+           D.dou_debit AS `Debit`, D.dou_credit AS `Credit`, D.dou_debit - D.dou_credit AS `Ord Amount`, 1 AS `Rate`
+      FROM dorvolio_gl_je H INNER JOIN dorvolio_gl_je_det D ON D.int_jid = H.int_jid
+     WHERE H.var_modid = 'GL-JE' AND H.var_status = 'Open' AND (F IS NULL OR H.int_jid >= F) AND (L IS NULL OR H.int_jid <= L) ORDER BY D.int_jid, D.int_line;
   ELSEIF M = 'MT_CUS' THEN
     -- SHEET1 the customers in the columns ImportCustomers reads by position.
     SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,

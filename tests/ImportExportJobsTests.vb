@@ -318,4 +318,31 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Journal entry: the export's two sheets go back in through the journal import; the deleted
+    ' open journal comes back with its number and both lines.
+    <Fact>
+    Public Sub Journal_Export_Then_Import_Brings_The_Journal_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_gl_je", "int_jid", 99971, "var_id", "IEJV1", "var_modid", "GL-JE", "dat_date", New Date(2024, 3, 7), "var_desc", "IE accrual", "var_cur", "USD", "var_status", "Open")
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99971, "int_line", 1, "var_accid", "1000", "dou_debit", 50, "dou_credit", 0)
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99971, "int_line", 2, "var_accid", "4000", "dou_debit", 0, "dou_credit", 50)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "EXP_GENERAL", "99971", "99971")
+            CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", 99971})
+            CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", 99971})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "ImportGlJournalEntries")
+            Dim Journal As DataRow = CustomModule.GetTable("dorvolio_gl_je", "int_jid, var_modid, var_status, var_desc, dat_date", Nothing, {"var_id", "=", "IEJV1"}, Nothing, Nothing).Rows(0)
+            Assert.Equal({"GL-JE", "Open", "IE accrual", New Date(2024, 3, 7)}, Journal.ItemArray.Skip(1).ToArray)
+            Dim Lines As DataTable = CustomModule.GetTable("dorvolio_gl_je_det", "var_accid, dou_debit, dou_credit", "int_line", {"int_jid", "=", Journal(0)}, Nothing, Nothing)
+            Assert.Equal({"1000", 50.0, 0.0, "4000", 0.0, 50.0}, Lines.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray).ToArray)
+        Finally
+            For Each Jid As Object In CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", "IEJV1", "OR", "int_jid", "=", 99971}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToList
+                CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", Jid})
+                CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", Jid})
+            Next
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class

@@ -167,6 +167,7 @@ Partial Public Class SYS_IE
             ' Mark The Journal Entry Rows To Add Or Update
             '----------------------------------------------------------------------------------------------------------------------
 
+            FillJournals(GlRows, SourceEntries, TransactionLines, ItemLines)
             Dim TotalRecords As Integer = GlRows.Rows.Count
             ' Count starts at 1 and is incremented after each progress call, so the bar moves one
             ' step per row.

@@ -245,4 +245,43 @@ Partial Public Class SYS_IE
     End Sub
 #End Region
 
+#Region "Journal import rows"
+    ''' <summary>
+    ''' The rows of a journal import (GL_JE): one Journals row (dorvolio_gl_je) for each SHEET1
+    ''' entry, an open general journal (GL-JE) numbered by its Journal No (the Entry No when blank),
+    ''' and in Lines (dorvolio_gl_je_det) its SHEET2 lines, numbered in sheet order. The Entry No is
+    ''' the int_jid of the open journal it updates; a new journal gets its int_jid from the database
+    ''' when written, and its lines follow it (the relation cascades the new id to them).
+    ''' </summary>
+    Friend Sub FillJournals(ByVal Journals As DataTable, ByVal Lines As DataTable, ByVal Entries As DataTable, ByVal Sheet2 As DataTable)
+        If Journals.DataSet Is Nothing Then
+            Dim Ds As New DataSet
+            Ds.Tables.Add(Journals) : Ds.Tables.Add(Lines)
+            Ds.Relations.Add("Lines", Journals.Columns("int_jid"), Lines.Columns("int_jid"))
+            AddHandler _dataAdapters(0).RowUpdated, Sub(sender As Object, e As MySql.Data.MySqlClient.MySqlRowUpdatedEventArgs)
+                                                        If e.StatementType = StatementType.Insert AndAlso e.Status = UpdateStatus.Continue Then e.Row("int_jid") = CInt(e.Command.LastInsertedId)
+                                                    End Sub
+        End If
+        For Each E As DataRow In Entries.Rows
+            Dim No As String = NullOK(E("Entry No"))
+            If Journals.Select("int_jid = " & CInt(No)).Length > 0 Then Continue For
+            Dim Number As String = If(Entries.Columns.Contains("Journal No") AndAlso NullOK(E("Journal No")) <> "", NullOK(E("Journal No")), No)
+            Dim J As DataRow = Journals.NewRow
+            J("int_jid") = CInt(No) : J("var_id") = Number : J("var_modid") = "GL-JE" : J("dat_date") = CDate(E("Date (dd-MMM-YYYY)"))
+            J("var_ref") = NullOK(E("Reference")) : J("var_desc") = NullOK(E("Remark")) : J("var_cur") = NullOK(E("Currency ID")).ToUpper
+            J("var_status") = "Open" : J("var_create") = UID : J("dat_create") = Now
+            Journals.Rows.Add(J)
+            Dim Line As Integer = 1
+            For Each L As DataRow In Sheet2.Rows.Cast(Of DataRow).Where(Function(x) NullOK(x("Entry No")) = No)
+                Dim D As DataRow = Lines.NewRow
+                D("int_jid") = CInt(No) : D("int_line") = Line : D("var_accid") = NullOK(L("Account ID")) : D("var_desc") = NullOK(L("Description"))
+                D("dou_debit") = ToDouble(L("Debit"), 6) : D("dou_credit") = ToDouble(L("Credit"), 6)
+                If NullOK(L("Class ID")) <> "" Then D("var_claid") = NullOK(L("Class ID"))
+                Lines.Rows.Add(D)
+                Line += 1
+            Next
+        Next
+    End Sub
+#End Region
+
 End Class
