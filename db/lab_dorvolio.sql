@@ -11152,11 +11152,11 @@ BEGIN
     SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
     SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
     SELECT C.var_id, COALESCE(D.int_qty, 5) AS int_qty FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id WHERE C.tin_default = 1;
-  ELSEIF M = 'AR_CN' THEN
-    -- Credit notes: T0 notes (id, status), T1 customers with their currency, T2 classes, T3
+  ELSEIF M IN ('AR_CN', 'AR_IN') THEN
+    -- Credit notes and sales invoices: T0 the documents (id, status), T1 customers with their currency, T2 classes, T3
     -- accounts, T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8
     -- those of the home currency, T9 payment terms, T10 employees, T11 price codes.
-    SELECT var_id, var_status FROM dorvolio_ar_cn;
+    IF M = 'AR_CN' THEN SELECT var_id, var_status FROM dorvolio_ar_cn; ELSE SELECT var_id, var_status FROM dorvolio_ar_in; END IF;
     SELECT var_id, var_name, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
     SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
     SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
@@ -11328,6 +11328,24 @@ BEGIN
            D.dou_debit AS `Debit`, D.dou_credit AS `Credit`, D.dou_debit - D.dou_credit AS `Ord Amount`, 1 AS `Rate`
       FROM dorvolio_gl_je H INNER JOIN dorvolio_gl_je_det D ON D.int_jid = H.int_jid
      WHERE H.var_modid = 'GL-JE' AND H.var_status = 'Open' AND (F IS NULL OR H.int_jid >= F) AND (L IS NULL OR H.int_jid <= L) ORDER BY D.int_jid, D.int_line;
+  ELSEIF M = 'AR_IN' THEN
+    -- SHEET1 the open sales invoices, SHEET2 their lines (SCT in the second tax; a GL account line
+    -- keeps its account in the item column).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
+           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
+           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
+           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, COALESCE(var_prefix, '') AS `Prefix ID`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
+      FROM dorvolio_ar_in WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, IF(H.var_type = 'Apply to GL Account', COALESCE(D.var_itemid, ''), '') AS `Account ID`,
+           IF(H.var_type = 'Apply to GL Account', '', COALESCE(D.var_itemid, '')) AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
+           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
+           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
+           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
+      FROM dorvolio_ar_in H INNER JOIN dorvolio_ar_in_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
   ELSEIF M = 'MT_CUS' THEN
     -- SHEET1 the customers in the columns ImportCustomers reads by position.
     SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,

@@ -345,4 +345,40 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Sales invoice: the export's two sheets go back in through the invoice import (its stock
+    ' check staged for the entry); the deleted invoice comes back open with its line and totals.
+    <Fact>
+    Public Sub Sales_Invoice_Export_Then_Import_Brings_The_Invoice_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS8", "var_name", "IE Customer 8", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE8", "var_name", "IE Seller 8")
+        CustomModule.InsertTable("dorvolio_mt_pri_cod", "var_id", "IEP8", "var_name", "IE Price 8")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL6", "var_name", "IE Store 6")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI6", "var_name", "IE Item 6", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI6", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "IEI6", "var_locid", "IEL6", "int_batchno", 99906, "dou_qty", 5, "dou_cost", 2, "dat_date", New Date(2024, 3, 1))
+        Try
+            CustomModule.InsertTable("dorvolio_ar_in", "var_id", "IESI1", "var_type", "General Item Sale", "var_cusid", "IECUS8", "var_empid", "IEE8", "var_pricecode", "IEP8", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper", 10)
+            CustomModule.InsertTable("dorvolio_ar_in_det", "var_id", "IESI1", "int_line", 1, "var_itemid", "IEI6", "var_locid", "IEL6", "var_uomid", "PCS", "dou_qty", 2, "dou_price", 30, "dou_amt", 60, "dou_net", 60, "tin_vat", 1)
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AR_IN, "sale invoice"), FilePath, "EXP_GENERAL", "IESI1", "IESI1")
+            CustomModule.DeleteTable("dorvolio_ar_in_det", {"var_id", "=", "IESI1"})
+            CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IESI1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AR_IN, "sale invoice"), FilePath, "ImportArEntries")
+            Assert.Equal({"IECUS8", "Open", 60.0, 6.0, 66.0}, CustomModule.GetTable("dorvolio_ar_in", "var_cusid, var_status, dou_sub, dou_taxdol, dou_net", Nothing, {"var_id", "=", "IESI1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI6", "IEL6", 2.0, 30.0, 6.0}, CustomModule.GetTable("dorvolio_ar_in_det", "var_itemid, var_locid, dou_qty, dou_price, dou_taxdol", Nothing, {"var_id", "=", "IESI1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_in_det", {"var_id", "=", "IESI1"})
+            CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IESI1"})
+            CustomModule.DeleteTable("dorvolio_sl_ic_batch", {"var_itemid", "=", "IEI6"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI6"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI6"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "IEL6"})
+            CustomModule.DeleteTable("dorvolio_mt_pri_cod", {"var_id", "=", "IEP8"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE8"})
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS8"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class

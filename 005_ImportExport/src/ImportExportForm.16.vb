@@ -30,6 +30,9 @@ Partial Public Class SYS_IE
             ' These are copies, so the row-state changes below never touch the rows in _dataSet.
             ThreadFunction.HeaderTable = _dataSet.Tables(0).Copy
             ThreadFunction.AccountsTable = _dataSet.Tables(1).Copy
+            OrderColumns(ThreadFunction.HeaderTable, "var_id", "var_type", "var_cusid", "var_empid", "var_pricecode", "var_claid", "var_term", "var_ref", "var_desc", "var_po", "var_so", "var_shipid", "var_shipaddr", "var_prefix", "var_create", "var_modify", "dat_create", "dat_modify", "dat_date", "dat_due", "dou_sub", "dou_disper", "dou_disdol", "dou_taxper", "dou_taxdol", "dou_taxper1", "dou_taxdol1", "dou_net", "var_cur", "dou_rate", "dou_funsub", "dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1", "dou_funnet")
+            OrderColumns(ThreadFunction.AccountsTable, "var_id", "int_line", "var_itemid", "txt_desc", "var_locid", "var_claid", "var_uomid", "dou_qty", "dou_price", "dou_comprice", "dou_amt", "dou_disper", "dou_disdol", "dou_taxper", "dou_taxdol", "dou_taxper1", "dou_taxdol1", "dou_net", "dou_foc", "tin_vat", "tin_wht", "int_poline", "dou_funprice", "dou_funsub", "dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1", "dou_funnet")
+            ThreadFunction.HeaderTable.Columns("var_status").DefaultValue = "Open"
             ThreadFunction.LineTable = ExcelToDatatable(FilePath, "SHEET1")
             ThreadFunction.EntriesTable = ExcelToDatatable(FilePath, "SHEET2")
             ThreadFunction.CurrentRow = Nothing

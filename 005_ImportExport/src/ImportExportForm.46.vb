@@ -78,8 +78,9 @@ Partial Public Class SYS_IE
                         SctInDollars = ToDouble(SctInDollars - baseSct, Context.RateDecimals)
                     End If
                     ' Values must follow AccountsTable's column order. LineSequence fills two
-                    ' columns, and the last value is base subtotal less base discount.
-                    Context.AccountsTable.Rows.Add(r1("Entry No"), LineSequence, r1("Account ID"), r1("Item ID"), r1("Description"), r1("Location ID"), r1("Class ID"), r1("Uom ID"), ToDouble(r1("Quantity"), Context.ErrorCount), linePrice, ToDouble(r1("Comparative Price"), Context.DefaultPrice), lineSubTotal, lineDiscountPercent, lineDiscountAmount, lineVatPercent, lineVatAmount, lineSctPercent, lineSctAmount, grandTotal, ToDouble(r1("FOC"), Context.ErrorCount), ToBoolean(r1("VAT (0 OR 1)")), ToBoolean(r1("SCT (0 OR 1)")), LineSequence, basePrice, baseSubTotal, baseDiscount, baseVat, baseSct, ToDouble(baseSubTotal - baseDiscount, Context.RateDecimals))
+                    ' columns, the item column holds the account on a GL account line, and the
+                    ' last value is base subtotal less base discount.
+                    Context.AccountsTable.Rows.Add(r1("Entry No"), LineSequence, If(NullOK(r1("Item ID")) = "", r1("Account ID"), r1("Item ID")), r1("Description"), r1("Location ID"), r1("Class ID"), r1("Uom ID"), ToDouble(r1("Quantity"), Context.ErrorCount), linePrice, ToDouble(r1("Comparative Price"), Context.DefaultPrice), lineSubTotal, lineDiscountPercent, lineDiscountAmount, lineVatPercent, lineVatAmount, lineSctPercent, lineSctAmount, grandTotal, ToDouble(r1("FOC"), Context.ErrorCount), ToBoolean(r1("VAT (0 OR 1)")), ToBoolean(r1("SCT (0 OR 1)")), LineSequence, basePrice, baseSubTotal, baseDiscount, baseVat, baseSct, ToDouble(baseSubTotal - baseDiscount, Context.RateDecimals))
                     LineSequence += 1
                 End Sub
 
@@ -100,9 +101,10 @@ Partial Public Class SYS_IE
 
                     Public Sub WriteDetail(r1 As DataRow)
 
-                        ' Quantity and FOC are summed into one quantity. Index advances once per
+                        ' Quantity and FOC are summed into one quantity; the stock check reads the
+                        ' rows of the entry, which the table numbers itself. Index advances once per
                         ' written row.
-                        Owner.Owner._dataSet.Tables(2).Rows.Add(Index, r1("Item ID"), r1("Location ID"), r1("Uom ID"), ToDouble(ToDouble(r1("Quantity"), Owner.ErrorCount) + ToDouble(r1("FOC"), Owner.ErrorCount), Owner.ErrorCount))
+                        Owner.Owner._dataSet.Tables(2).Rows.Add(Nothing, r1("Entry No"), r1("Item ID"), r1("Location ID"), ToDouble(ToDouble(r1("Quantity"), Owner.ErrorCount) + ToDouble(r1("FOC"), Owner.ErrorCount), Owner.ErrorCount))
                         Index += 1
 
                     End Sub
