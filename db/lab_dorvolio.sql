@@ -11176,6 +11176,20 @@ BEGIN
     SELECT var_id, var_cur FROM dorvolio_mt_acc WHERE tin_inactive = 0;
     SELECT var_id, tin_default FROM dorvolio_mt_cur;
     SELECT var_id, int_amt FROM dorvolio_sys_decimal;
+  ELSEIF M = 'POS_CARD_TYPE' THEN
+    -- Membership card types: T0 the types, T1 accounts, T2 items, T3 units of the items, T4
+    -- currencies, T5/T6 the items of their discount and payment lists, T7 their point
+    -- conversions, T8 their item points, T9 the account settings.
+    SELECT var_id FROM pos_card_type;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_dis;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pmt;
+    SELECT var_typeid, var_curid FROM pos_card_point_conv;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pri_point;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
   ELSEIF M = 'MT_CUS' THEN
     -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
     -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
@@ -11346,6 +11360,35 @@ BEGIN
            CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
       FROM dorvolio_ar_in H INNER JOIN dorvolio_ar_in_det D ON D.var_id = H.var_id
      WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'POS_CARD_TYPE' THEN
+    -- SHEET1 the card types (a type with no discount type applies to all items), their four
+    -- accounts and their flags as TRUE/FALSE; SHEET2/SHEET3 the items of the discount and payment
+    -- lists, SHEET4 the point conversions, SHEET5 the item points.
+    SELECT T.var_id AS `Card Type ID`, T.var_name AS `Name`, COALESCE(T.var_desc, '') AS `Description`, T.dou_disper AS `Discount %`,
+           T.dou_amt AS `Amount`, T.dou_point AS `Point`, COALESCE(NULLIF(T.var_dis_type, ''), 'ALL ITEMS') AS `Discount Type`,
+           COALESCE(NULLIF(T.var_pmt_type, ''), 'ALL ITEMS') AS `Payment Type`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-PAY' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Card Payable Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-POINT' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Saving Point Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-DIS' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Discount Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-SVC' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Service Charge Account`,
+           IF(T.tin_refill, 'TRUE', 'FALSE') AS `Refill`, IF(T.tin_refill_point, 'TRUE', 'FALSE') AS `Refill Point`,
+           IF(T.tin_adjust, 'TRUE', 'FALSE') AS `Adjust`, IF(T.tin_adjust_point, 'TRUE', 'FALSE') AS `Adjust Point`,
+           IF(T.tin_transfer, 'TRUE', 'FALSE') AS `Transfer`, IF(T.tin_transfer_point, 'TRUE', 'FALSE') AS `Transfer Point`,
+           IF(T.tin_refund, 'TRUE', 'FALSE') AS `Refund`, IF(T.tin_refund_point, 'TRUE', 'FALSE') AS `Refund Point`,
+           IF(T.tin_amt_neg, 'TRUE', 'FALSE') AS `Negative Amount`, IF(T.tin_point_neg, 'TRUE', 'FALSE') AS `Negative Point`,
+           IF(T.tin_inactive, 'TRUE', 'FALSE') AS `Inactive`
+      FROM pos_card_type T WHERE (F IS NULL OR T.var_id >= F) AND (L IS NULL OR T.var_id <= L) ORDER BY T.var_id;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
+      FROM pos_card_ite_dis D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
+      FROM pos_card_ite_pmt D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
+    SELECT var_typeid AS `Card Type ID`, var_curid AS `Currency ID`, dou_amt AS `Amount`, dou_point AS `Point`
+      FROM pos_card_point_conv WHERE (F IS NULL OR var_typeid >= F) AND (L IS NULL OR var_typeid <= L) ORDER BY var_typeid, var_curid;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`, D.dou_point AS `Point`
+      FROM pos_card_ite_pri_point D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
   ELSEIF M = 'MT_CUS' THEN
     -- SHEET1 the customers in the columns ImportCustomers reads by position.
     SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,

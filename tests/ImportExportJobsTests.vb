@@ -381,4 +381,39 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Membership card types: the export's five sheets go back in through the card type import;
+    ' the deleted type comes back with its flags, payable account, discount item and conversion.
+    <Fact>
+    Public Sub Card_Type_Export_Then_Import_Brings_The_Type_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim Clean As Action = Sub()
+                                  For Each T As String In {"pos_card_ite_dis", "pos_card_point_conv"}
+                                      CustomModule.DeleteTable(T, {"var_typeid", "=", "IECT"})
+                                  Next
+                                  CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", "IECT"})
+                                  CustomModule.DeleteTable("pos_card_type", {"var_id", "=", "IECT"})
+                              End Sub
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI7", "var_name", "IE Item 7", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI7", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("pos_card_type", "var_id", "IECT", "var_name", "IE Gold", "dou_disper", 5, "var_dis_type", "SELECTED ITEMS", "var_pmt_type", "ALL ITEMS", "tin_refill", 1)
+        CustomModule.InsertTable("dorvolio_mt_acc_set", "var_type", "MEM-CARD-PAY", "var_groupid", "IECT", "var_subgroupid", "DEFAULT", "var_accid", "1000")
+        CustomModule.InsertTable("pos_card_ite_dis", "var_typeid", "IECT", "var_itemid", "IEI7", "var_uomid", "PCS")
+        CustomModule.InsertTable("pos_card_point_conv", "var_typeid", "IECT", "var_curid", "USD", "dou_amt", 1, "dou_point", 2)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.POS_CARD_TYPE, "card type"), FilePath, "EXP_GENERAL", "IECT", "IECT")
+            Clean()
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.POS_CARD_TYPE, "card type"), FilePath, "IMP_POS_CARD_TYPE")
+            Assert.Equal({"IE Gold", 5.0, "SELECTED ITEMS", True, False}, CustomModule.GetTable("pos_card_type", "var_name, dou_disper, var_dis_type, tin_refill, tin_inactive", Nothing, {"var_id", "=", "IECT"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal("1000", CustomModule.GetTable("dorvolio_mt_acc_set", "var_accid", Nothing, {"var_type", "=", "MEM-CARD-PAY", "AND", "var_groupid", "=", "IECT"}, Nothing, Nothing).Rows(0)(0))
+            Assert.Equal({"IEI7", "PCS"}, CustomModule.GetTable("pos_card_ite_dis", "var_itemid, var_uomid", Nothing, {"var_typeid", "=", "IECT"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"USD", 1.0, 2.0}, CustomModule.GetTable("pos_card_point_conv", "var_curid, dou_amt, dou_point", Nothing, {"var_typeid", "=", "IECT"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            Clean()
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI7"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI7"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class

@@ -430,19 +430,22 @@ Partial Public Class SYS_IE
     End Sub
 
     ''' <summary>
-    ''' Adds Source to Target by column position, as far as both go. Dates and numbers that do not
-    ''' convert are stored empty and 0, as CopyItemRowToTable does.
+    ''' Adds Source to Target by column position, as far as both go (or, with Columns, target column
+    ''' i from sheet column Columns(i)). Dates and numbers that do not convert are stored empty and
+    ''' 0, as CopyItemRowToTable does.
     ''' </summary>
-    Private Shared Sub AddSheetRow(ByVal Target As DataTable, ByVal Source As DataRow)
+    Private Shared Sub AddSheetRow(ByVal Target As DataTable, ByVal Source As DataRow, Optional ByVal Columns() As Integer = Nothing)
         Dim NewRow As DataRow = Target.NewRow()
-        For i As Integer = 0 To Math.Min(Target.Columns.Count, Source.Table.Columns.Count) - 1
+        For i As Integer = 0 To If(Columns Is Nothing, Math.Min(Target.Columns.Count, Source.Table.Columns.Count), Math.Min(Target.Columns.Count, Columns.Length)) - 1
+            Dim c As Integer = If(Columns Is Nothing, i, Columns(i))
+            If c >= Source.Table.Columns.Count Then Continue For
             Dim ColumnType As Type = Target.Columns(i).DataType
             If ColumnType = GetType(DateTime) OrElse ColumnType = GetType(TimeSpan) Then
-                NewRow(i) = If(IsDate(Source(i)), Source(i), DBNull.Value)
+                NewRow(i) = If(IsDate(Source(c)), Source(c), DBNull.Value)
             ElseIf ColumnType = GetType(Double) OrElse ColumnType = GetType(Decimal) OrElse ColumnType = GetType(Integer) OrElse ColumnType = GetType(SByte) OrElse ColumnType = GetType(Long) Then
-                NewRow(i) = If(IsNumeric(Source(i)), Source(i), 0)
+                NewRow(i) = If(IsNumeric(Source(c)), Source(c), 0)
             Else
-                NewRow(i) = Source(i)
+                NewRow(i) = Source(c)
             End If
         Next
         Target.Rows.Add(NewRow)
@@ -508,7 +511,9 @@ Partial Public Class SYS_IE
     ''' point, discount, service charge in columns 8 to 11, stored as on POS_CARD_TYPE).
     ''' </summary>
     Private Sub SetDefault(ByVal row As DataRow)
-        AddSheetRow(_dataSet.Tables(0), row)
+        ' Columns 0 to 7, then the flags from column 12 on (refill ... refund point, negative
+        ' amount and point, inactive); the accounts go to the account settings.
+        AddSheetRow(_dataSet.Tables(0), row, {0, 1, 2, 3, 4, 5, 6, 7, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21, 22})
         Dim AccountTypes As String() = {"MEM-CARD-PAY", "MEM-CARD-POINT", "MEM-CARD-DIS", "MEM-CARD-SVC"}
         For i As Integer = 0 To 3
             _dataSet.Tables(1).Rows.Add(AccountTypes(i), NullOK(row(0)).Trim, "DEFAULT", NullOK(row(8 + i)).Trim)
@@ -516,11 +521,11 @@ Partial Public Class SYS_IE
     End Sub
 
     Private Sub SetDefault2(ByVal row As DataRow)
-        AddSheetRow(_dataSet.Tables(2), row)
+        AddSheetRow(_dataSet.Tables(2), row, {0, 1, 3})
     End Sub
 
     Private Sub SetDefault3(ByVal row As DataRow)
-        AddSheetRow(_dataSet.Tables(3), row)
+        AddSheetRow(_dataSet.Tables(3), row, {0, 1, 3})
     End Sub
 
     Private Sub SetDefault4(ByVal row As DataRow)
@@ -528,7 +533,7 @@ Partial Public Class SYS_IE
     End Sub
 
     Private Sub SetDefault5(ByVal row As DataRow)
-        AddSheetRow(_dataSet.Tables(5), row)
+        AddSheetRow(_dataSet.Tables(5), row, {0, 1, 3, 4})
     End Sub
 #End Region
 
