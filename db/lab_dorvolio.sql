@@ -11061,6 +11061,53 @@ SELECT M.var_modid, C.table_name, C.column_name
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
 
+-- Issue 11: change key of a vendor or employee also moves its odd-term and T&C templates (kept in var_cusid with their type).
+DELIMITER $$
+-- Renames code P4 to P3 everywhere in schema P1: the master's var_id and every column named P2.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_KEY`$$
+CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_KEY`(IN P1 VARCHAR(64), IN P2 VARCHAR(64), IN P3 VARCHAR(50), IN P4 VARCHAR(50))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_TABLE VARCHAR(64);
+  DECLARE V_COLUMN VARCHAR(64);
+  DECLARE C1 CURSOR FOR
+    SELECT table_name, column_name FROM information_schema.columns
+     WHERE table_schema = P1 AND column_name = P2
+    UNION
+    SELECT M.tbl, 'var_id' FROM (SELECT 'var_cusid' AS col, 'dorvolio_mt_cus' AS tbl UNION ALL SELECT 'var_venid', 'dorvolio_mt_ven'
+           UNION ALL SELECT 'var_empid', 'dorvolio_mt_emp' UNION ALL SELECT 'var_itemid', 'dorvolio_mt_ite') M
+     WHERE M.col = P2;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SET @DORVOLIO_NEW = P3, @DORVOLIO_OLD = P4;
+  OPEN C1;
+  L1: LOOP
+    FETCH C1 INTO V_TABLE, V_COLUMN;
+    IF V_DONE = 1 THEN LEAVE L1; END IF;
+    SET @DORVOLIO_SQL = CONCAT('UPDATE `', P1, '`.`', V_TABLE, '` SET `', V_COLUMN, '` = ? WHERE `', V_COLUMN, '` = ?');
+    PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
+    EXECUTE DORVOLIO_STMT USING @DORVOLIO_NEW, @DORVOLIO_OLD;
+    DEALLOCATE PREPARE DORVOLIO_STMT;
+  END LOOP;
+  CLOSE C1;
+  IF P2 IN ('var_cusid', 'var_venid', 'var_empid') THEN
+    UPDATE dorvolio_mt_ship_addr SET var_num = P3 WHERE var_num = P4
+       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'MT-CUS' WHEN 'var_venid' THEN 'MT-VEN' ELSE 'MT-EMP' END;
+    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
+       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'AR' WHEN 'var_venid' THEN 'AP' ELSE '-' END;
+    UPDATE dorvolio_mt_tem_tc SET var_cusid = P3 WHERE var_cusid = P4 AND P2 <> 'var_cusid' AND var_type = IF(P2 = 'var_venid', 'Vendor', 'Employee');
+    UPDATE dorvolio_mt_tem_odd SET var_cusid = P3 WHERE var_cusid = P4 AND P2 <> 'var_cusid' AND var_type = IF(P2 = 'var_venid', 'Vendor', 'Employee');
+  ELSEIF P2 = 'var_itemid' THEN
+    UPDATE dorvolio_mt_ite_uom SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_pri SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_pri_his SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_ass SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_ite_gro_addon SET var_id = P3 WHERE var_id = P4;
+    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
+       AND var_type IN ('IC', 'REVENUE', 'REVENUE_RETURN', 'COGS', 'IC-IA', 'IC-IU', 'UNEARNED_REVENUE', 'DEFERRED_DISCOUNT', 'FA_ACCU_DEPRE', 'FA_DEPRE_EXP');
+  END IF;
+END$$
+DELIMITER ;
+
 DELIMITER $$
 
 -- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
@@ -11332,6 +11379,51 @@ BEGIN
 END$$
 DELIMITER ;
 
+-- Issue 14 (session 2): a UOM conversion always keeps its journal (the To item's inventory debited, the
+-- From item's credited, at the cost moved), so View Journal on it opens that journal.
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_JID, V_LINE, V_LOT INT;
+  DECLARE V_ITEM, V_LOC, V_UOM, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_CLA VARCHAR(50);
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_QTY, V_FACTOR, V_TQTY, V_AMT DOUBLE;
+  DECLARE V_DATE DATETIME;
+  DECLARE C CURSOR FOR SELECT int_line, var_itemid, var_locid, var_uomid, dou_qty, var_toitemid, var_tolocid, var_touomid, var_contype,
+                              IF(dou_factor > 0, dou_factor, 1), NULLIF(int_lotid, 0), var_claid
+                         FROM dorvolio_ic_icuom_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
+  START TRANSACTION;
+  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_icuom WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
+  IF V_DONE = 0 THEN
+    CALL DORVOLIO_PRO_GL_JE_ADD('IC-ICUOM', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_LINE, V_ITEM, V_LOC, V_UOM, V_QTY, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_FACTOR, V_LOT, V_CLA;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      IF V_QTY > 0 THEN
+        CALL DORVOLIO_PRO_IC_OUT('IC-ICUOM', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_DATE, V_AMT);
+        SET V_AMT = ROUND(V_AMT, 6), V_TQTY = IF(V_TYPE = 'Small To Big', V_QTY / V_FACTOR, V_QTY * V_FACTOR);
+        CALL DORVOLIO_PRO_IC_IN('IC-ICUOM', P1, V_LINE, V_TITEM, V_TLOC, NULL, V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM),
+                                V_AMT / (V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM)), V_DATE);
+        UPDATE dorvolio_ic_icuom_det SET dou_toqty = V_TQTY, dou_cost = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_TITEM), CONCAT('Inventory of ', V_TITEM), V_AMT, V_CLA);
+        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Inventory of ', V_ITEM), -V_AMT, V_CLA);
+      END IF;
+    END LOOP;
+    CLOSE C;
+    UPDATE dorvolio_ic_icuom SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
+           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
+    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
+  END IF;
+  COMMIT;
+END$$
+DELIMITER ;
+
 -- ---------------------------------------------------------------------------------------------
 -- Reports (issue 15): the default signature lines of every printed document (int_line 0), which
 -- the print forms list for a new template and print when a template has none of its own.
@@ -11368,6 +11460,63 @@ BEGIN
   END IF;
   SELECT tin_display, var_desc1, var_desc2, var_empid, tin_per1, tin_per2, tin_per3, int_line
     FROM dorvolio_sys_sign WHERE var_id = P1 ORDER BY int_line, int_sortor;
+END$$
+DELIMITER ;
+
+-- Reports (issue 15): a statement's running balance also counts the refunds (the partner's credit
+-- paid back in cash or applied to an account: amount + applied).
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_CS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_CS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P5 DATETIME, IN P6 VARCHAR(5), IN P8 DATETIME, IN P9 DATETIME, IN P10 VARCHAR(5))
+BEGIN
+  DECLARE V_FROM DATE DEFAULT IF(P6 = '1', DATE(P8), '1000-01-01');
+  DECLARE V_TO DATE DEFAULT IF(P6 = '1', DATE(P9), DATE(P5));
+  DECLARE V_OPEN DOUBLE DEFAULT 0;
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
+  CREATE TEMPORARY TABLE tmp_rep_cs (dat_date DATETIME, var_type VARCHAR(50), var_id VARCHAR(50), var_ref VARCHAR(255), dou_amt DOUBLE);
+  IF P1 = 'AP-VS' THEN
+    SELECT var_id AS `Vendor Id`, var_name AS `Vendor Name`, P5 AS `Statement Date` FROM dorvolio_mt_ven WHERE var_id = P2;
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ap_in WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ap_ret WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Debit Note', var_id, var_ref, -dou_net FROM dorvolio_ap_dn WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Payment', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ap_py WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ap_rf WHERE var_venid = P2 AND var_status <> 'Deleted';
+  ELSE
+    SELECT var_id AS `Customer Id`, var_name AS `Customer Name`, P5 AS `Statement Date` FROM dorvolio_mt_cus WHERE var_id = P2;
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ar_in WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ar_ret WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Credit Note', var_id, var_ref, -dou_net FROM dorvolio_ar_cn WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Receipt', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ar_py WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ar_rf WHERE var_cusid = P2 AND var_status <> 'Deleted';
+  END IF;
+  SELECT COALESCE(SUM(dou_amt), 0) INTO V_OPEN FROM tmp_rep_cs WHERE P6 = '1' AND P10 = '1' AND DATE(dat_date) < V_FROM;
+  SELECT NULL AS `Date`, 'Opening Balance' AS `Type`, NULL AS `Document No`, NULL AS `Reference`, V_OPEN AS `Amount`, V_OPEN AS `Balance`
+    FROM DUAL WHERE P6 = '1' AND P10 = '1'
+  UNION ALL
+  SELECT dat_date, var_type, var_id, var_ref, dou_amt, V_OPEN + SUM(dou_amt) OVER (ORDER BY dat_date, var_id)
+    FROM tmp_rep_cs WHERE DATE(dat_date) BETWEEN V_FROM AND V_TO;
+  IF P1 = 'AP-VS' THEN
+    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
+           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
+      FROM dorvolio_ap_in I
+      LEFT JOIN (dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
+        ON D.var_docid = I.var_id
+     WHERE I.var_venid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
+     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
+    HAVING ROUND(`Balance`, 6) <> 0
+     ORDER BY I.dat_date, I.var_id;
+  ELSE
+    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
+           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
+      FROM dorvolio_ar_in I
+      LEFT JOIN (dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
+        ON D.var_docid = I.var_id
+     WHERE I.var_cusid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
+     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
+    HAVING ROUND(`Balance`, 6) <> 0
+     ORDER BY I.dat_date, I.var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
 END$$
 DELIMITER ;
 
@@ -11441,6 +11590,65 @@ BEGIN
     SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
     SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
     SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
+  ELSEIF M = 'AP_DN' THEN
+    -- Debit notes, as the purchase orders (T7 with the rate decimals too).
+    SELECT var_id, var_status FROM dorvolio_ap_dn;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  ELSEIF M = 'IC_TF' THEN
+    -- Transfers: T0 transfers (id, status), T1 classes, T2 locations, T3 items, T4 units of the
+    -- items, T5 the home currency with its quantity decimals.
+    SELECT var_id, var_status FROM dorvolio_ic_tf;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT C.var_id, COALESCE(D.int_qty, 5) AS int_qty FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id WHERE C.tin_default = 1;
+  ELSEIF M IN ('AR_CN', 'AR_IN') THEN
+    -- Credit notes and sales invoices: T0 the documents (id, status), T1 customers with their currency, T2 classes, T3
+    -- accounts, T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8
+    -- those of the home currency, T9 payment terms, T10 employees, T11 price codes.
+    IF M = 'AR_CN' THEN SELECT var_id, var_status FROM dorvolio_ar_cn; ELSE SELECT var_id, var_status FROM dorvolio_ar_in; END IF;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+  ELSEIF M = 'GL_JE' THEN
+    -- Journals: T0 journals (int_jid, status), T1 classes, T2 accounts with their currency, T3
+    -- currencies (the home one marked), T4 decimals of each currency.
+    SELECT int_jid, var_status FROM dorvolio_gl_je;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_cur FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, tin_default FROM dorvolio_mt_cur;
+    SELECT var_id, int_amt FROM dorvolio_sys_decimal;
+  ELSEIF M = 'POS_CARD_TYPE' THEN
+    -- Membership card types: T0 the types, T1 accounts, T2 items, T3 units of the items, T4
+    -- currencies, T5/T6 the items of their discount and payment lists, T7 their point
+    -- conversions, T8 their item points, T9 the account settings.
+    SELECT var_id FROM pos_card_type;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_dis;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pmt;
+    SELECT var_typeid, var_curid FROM pos_card_point_conv;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pri_point;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
   ELSEIF M = 'MT_CUS' THEN
     -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
     -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
@@ -11545,6 +11753,101 @@ BEGIN
       ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
     SET @IMP_EXP_F = F, @IMP_EXP_L = L;
     PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'AP_DN' THEN
+    -- SHEET1 the open debit notes, SHEET2 their lines (as the purchase orders, with the PO Number).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           COALESCE(var_po, '') AS `PO Number`, dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_dn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`, D.var_locid AS `Location ID`,
+           COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_cost AS `Cost`,
+           D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`,
+           CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_dn H INNER JOIN dorvolio_ap_dn_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'IC_TF' THEN
+    -- SHEET1 the open transfers, SHEET2 their lines.
+    SELECT var_id AS `Entry No`, var_type AS `Type`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, dat_date AS `Date (dd-MMM-YYYY)`
+      FROM dorvolio_ic_tf WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.var_desc, '') AS `Description`, D.var_fromlocid AS `From Location ID`,
+           D.var_tolocid AS `To Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`
+      FROM dorvolio_ic_tf H INNER JOIN dorvolio_ic_tf_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'AR_CN' THEN
+    -- SHEET1 the open credit notes, SHEET2 their lines (SCT in the second tax).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
+           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
+           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
+           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, dou_disper AS `Discount %`,
+           dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
+      FROM dorvolio_ar_cn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, COALESCE(D.var_accid, '') AS `Account ID`, COALESCE(D.var_itemid, '') AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
+           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
+           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
+           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
+      FROM dorvolio_ar_cn H INNER JOIN dorvolio_ar_cn_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'GL_JE' THEN
+    -- SHEET1 the open general journals (Entry No = int_jid), SHEET2 their lines (Ord Amount the
+    -- debit less the credit).
+    SELECT int_jid AS `Entry No`, var_id AS `Journal No`, 'GL-JE' AS `Source`, var_cur AS `Currency ID`, dat_date AS `Date (dd-MMM-YYYY)`,
+           COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`
+      FROM dorvolio_gl_je WHERE var_modid = 'GL-JE' AND var_status = 'Open' AND (F IS NULL OR int_jid >= F) AND (L IS NULL OR int_jid <= L) ORDER BY int_jid;
+    SELECT D.int_jid AS `Entry No`, D.var_accid AS `Account ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_desc, '') AS `Description`,
+           D.dou_debit AS `Debit`, D.dou_credit AS `Credit`, D.dou_debit - D.dou_credit AS `Ord Amount`, 1 AS `Rate`
+      FROM dorvolio_gl_je H INNER JOIN dorvolio_gl_je_det D ON D.int_jid = H.int_jid
+     WHERE H.var_modid = 'GL-JE' AND H.var_status = 'Open' AND (F IS NULL OR H.int_jid >= F) AND (L IS NULL OR H.int_jid <= L) ORDER BY D.int_jid, D.int_line;
+  ELSEIF M = 'AR_IN' THEN
+    -- SHEET1 the open sales invoices, SHEET2 their lines (SCT in the second tax; a GL account line
+    -- keeps its account in the item column).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
+           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
+           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
+           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, COALESCE(var_prefix, '') AS `Prefix ID`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
+      FROM dorvolio_ar_in WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, IF(H.var_type = 'Apply to GL Account', COALESCE(D.var_itemid, ''), '') AS `Account ID`,
+           IF(H.var_type = 'Apply to GL Account', '', COALESCE(D.var_itemid, '')) AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
+           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
+           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
+           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
+      FROM dorvolio_ar_in H INNER JOIN dorvolio_ar_in_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'POS_CARD_TYPE' THEN
+    -- SHEET1 the card types (a type with no discount type applies to all items), their four
+    -- accounts and their flags as TRUE/FALSE; SHEET2/SHEET3 the items of the discount and payment
+    -- lists, SHEET4 the point conversions, SHEET5 the item points.
+    SELECT T.var_id AS `Card Type ID`, T.var_name AS `Name`, COALESCE(T.var_desc, '') AS `Description`, T.dou_disper AS `Discount %`,
+           T.dou_amt AS `Amount`, T.dou_point AS `Point`, COALESCE(NULLIF(T.var_dis_type, ''), 'ALL ITEMS') AS `Discount Type`,
+           COALESCE(NULLIF(T.var_pmt_type, ''), 'ALL ITEMS') AS `Payment Type`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-PAY' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Card Payable Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-POINT' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Saving Point Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-DIS' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Discount Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-SVC' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Service Charge Account`,
+           IF(T.tin_refill, 'TRUE', 'FALSE') AS `Refill`, IF(T.tin_refill_point, 'TRUE', 'FALSE') AS `Refill Point`,
+           IF(T.tin_adjust, 'TRUE', 'FALSE') AS `Adjust`, IF(T.tin_adjust_point, 'TRUE', 'FALSE') AS `Adjust Point`,
+           IF(T.tin_transfer, 'TRUE', 'FALSE') AS `Transfer`, IF(T.tin_transfer_point, 'TRUE', 'FALSE') AS `Transfer Point`,
+           IF(T.tin_refund, 'TRUE', 'FALSE') AS `Refund`, IF(T.tin_refund_point, 'TRUE', 'FALSE') AS `Refund Point`,
+           IF(T.tin_amt_neg, 'TRUE', 'FALSE') AS `Negative Amount`, IF(T.tin_point_neg, 'TRUE', 'FALSE') AS `Negative Point`,
+           IF(T.tin_inactive, 'TRUE', 'FALSE') AS `Inactive`
+      FROM pos_card_type T WHERE (F IS NULL OR T.var_id >= F) AND (L IS NULL OR T.var_id <= L) ORDER BY T.var_id;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
+      FROM pos_card_ite_dis D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
+      FROM pos_card_ite_pmt D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
+    SELECT var_typeid AS `Card Type ID`, var_curid AS `Currency ID`, dou_amt AS `Amount`, dou_point AS `Point`
+      FROM pos_card_point_conv WHERE (F IS NULL OR var_typeid >= F) AND (L IS NULL OR var_typeid <= L) ORDER BY var_typeid, var_curid;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`, D.dou_point AS `Point`
+      FROM pos_card_ite_pri_point D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
   ELSEIF M = 'MT_CUS' THEN
     -- SHEET1 the customers in the columns ImportCustomers reads by position.
     SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,
@@ -11598,11 +11901,12 @@ BEGIN
     FROM dorvolio_mt_com LIMIT 1;
 END$$
 
--- The rate of the tax sheets' KHR amounts: the latest rate of the currency KHR (no row: none kept).
+-- The rate of the tax sheets' KHR amounts: riels per unit of home currency, from the latest rate of
+-- the currency KHR (kept as home currency per riel; no row: none kept).
 DROP PROCEDURE IF EXISTS `TAX_EXCHANG_RATE`$$
 CREATE PROCEDURE `TAX_EXCHANG_RATE`()
 BEGIN
-  SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1;
+  SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1;
 END$$
 
 -- Purchase record: the posted purchase invoices of the month of P1, in home currency. Local
@@ -11647,7 +11951,7 @@ END$$
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D002_M1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
 BEGIN
-  DECLARE R DOUBLE DEFAULT COALESCE((SELECT dou_rate FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
   DROP TEMPORARY TABLE IF EXISTS tmp_tax_doc;
   CREATE TEMPORARY TABLE tmp_tax_doc AS
   SELECT H.dat_date, H.var_id, COALESCE(C.var_name, H.var_cusid) AS var_party, COALESCE(C.var_tax, '') AS var_tax,
@@ -11676,151 +11980,56 @@ END$$
 
 DELIMITER ;
 
--- Issue 11: change key of a vendor or employee also moves its odd-term and T&C templates (kept in var_cusid with their type).
+-- Withholding tax list (M007D003): the tax withheld on the posted purchase invoices of the month
+-- of P1, one row an invoice, M1 the resident vendors (billing in the home currency), M2 the
+-- others; amounts in home currency and in KHR at the rate of TAX_EXCHANG_RATE. The first column is
+-- the line of the return's summary the payment belongs to, by its rate: resident 15% services,
+-- 6% interest on fixed deposits, 4% on savings, 10% rentals, any other rate interest (2);
+-- non-resident 14% management and technical services (3).
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M007D003', 'Tax', 'Withholding Tax', 'Tax withheld on purchase invoices of a month', 703, 1, 'M007D003_M1', 'Withholding Tax', 'Date')
+ON DUPLICATE KEY UPDATE `tin_exc` = VALUES(`tin_exc`), `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES (1, 'M007D003', 1);
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M007D003', 0, 'MP_Month', NULL, 0, 0, 0);
+
 DELIMITER $$
--- Renames code P4 to P3 everywhere in schema P1: the master's var_id and every column named P2.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_KEY`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_KEY`(IN P1 VARCHAR(64), IN P2 VARCHAR(64), IN P3 VARCHAR(50), IN P4 VARCHAR(50))
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_TAX_WHT`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_TAX_WHT`(IN P1 DATE, IN P_RESIDENT TINYINT)
 BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_TABLE VARCHAR(64);
-  DECLARE V_COLUMN VARCHAR(64);
-  DECLARE C1 CURSOR FOR
-    SELECT table_name, column_name FROM information_schema.columns
-     WHERE table_schema = P1 AND column_name = P2
-    UNION
-    SELECT M.tbl, 'var_id' FROM (SELECT 'var_cusid' AS col, 'dorvolio_mt_cus' AS tbl UNION ALL SELECT 'var_venid', 'dorvolio_mt_ven'
-           UNION ALL SELECT 'var_empid', 'dorvolio_mt_emp' UNION ALL SELECT 'var_itemid', 'dorvolio_mt_ite') M
-     WHERE M.col = P2;
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  SET @DORVOLIO_NEW = P3, @DORVOLIO_OLD = P4;
-  OPEN C1;
-  L1: LOOP
-    FETCH C1 INTO V_TABLE, V_COLUMN;
-    IF V_DONE = 1 THEN LEAVE L1; END IF;
-    SET @DORVOLIO_SQL = CONCAT('UPDATE `', P1, '`.`', V_TABLE, '` SET `', V_COLUMN, '` = ? WHERE `', V_COLUMN, '` = ?');
-    PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
-    EXECUTE DORVOLIO_STMT USING @DORVOLIO_NEW, @DORVOLIO_OLD;
-    DEALLOCATE PREPARE DORVOLIO_STMT;
-  END LOOP;
-  CLOSE C1;
-  IF P2 IN ('var_cusid', 'var_venid', 'var_empid') THEN
-    UPDATE dorvolio_mt_ship_addr SET var_num = P3 WHERE var_num = P4
-       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'MT-CUS' WHEN 'var_venid' THEN 'MT-VEN' ELSE 'MT-EMP' END;
-    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
-       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'AR' WHEN 'var_venid' THEN 'AP' ELSE '-' END;
-    UPDATE dorvolio_mt_tem_tc SET var_cusid = P3 WHERE var_cusid = P4 AND P2 <> 'var_cusid' AND var_type = IF(P2 = 'var_venid', 'Vendor', 'Employee');
-    UPDATE dorvolio_mt_tem_odd SET var_cusid = P3 WHERE var_cusid = P4 AND P2 <> 'var_cusid' AND var_type = IF(P2 = 'var_venid', 'Vendor', 'Employee');
-  ELSEIF P2 = 'var_itemid' THEN
-    UPDATE dorvolio_mt_ite_uom SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_pri SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_pri_his SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_ass SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_gro_addon SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
-       AND var_type IN ('IC', 'REVENUE', 'REVENUE_RETURN', 'COGS', 'IC-IA', 'IC-IU', 'UNEARNED_REVENUE', 'DEFERRED_DISCOUNT', 'FA_ACCU_DEPRE', 'FA_DEPRE_EXP');
-  END IF;
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  SELECT CASE WHEN P_RESIDENT = 0 THEN '3' WHEN H.dou_taxper1 = 15 THEN '1' WHEN H.dou_taxper1 = 6 THEN '3' WHEN H.dou_taxper1 = 4 THEN '4'
+              WHEN H.dou_taxper1 = 10 THEN '5' ELSE '2' END AS `Code`,
+         COALESCE(V.var_name, H.var_venid) AS `Name`, COALESCE(H.var_type, '') AS `Type`, COALESCE(H.var_desc, '') AS `Object`,
+         COALESCE(NULLIF(H.var_ref, ''), H.var_id) AS `Invoice`,
+         (SELECT COALESCE(SUM(D.dou_funnet), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id AND D.tin_wht = 1) * 1e0 AS `USD1`,
+         (SELECT COALESCE(SUM(D.dou_funnet), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id AND D.tin_wht = 1) * R AS `KHR1`,
+         H.dou_taxper1 * 1e0 AS `Tax_Rate`, H.dou_funtaxdol1 * 1e0 AS `USD`, H.dou_funtaxdol1 * R AS `KHR`
+    FROM dorvolio_ap_in H LEFT JOIN dorvolio_mt_ven V ON V.var_id = H.var_venid
+   WHERE H.var_status = 'Posted' AND H.dou_funtaxdol1 <> 0 AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1)
+     AND (COALESCE(V.var_cur, H.var_cur) = (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1)) = (P_RESIDENT = 1)
+   ORDER BY H.dat_date, H.var_id;
 END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE)
+BEGIN
+  CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 1);
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M2`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE)
+BEGIN
+  CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 0);
+END$$
+
 DELIMITER ;
 
--- Issue 14 (session 2): a UOM conversion always keeps its journal (the To item's inventory debited, the
--- From item's credited, at the cost moved), so View Journal on it opens that journal.
-DELIMITER $$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_JID, V_LINE, V_LOT INT;
-  DECLARE V_ITEM, V_LOC, V_UOM, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_CLA VARCHAR(50);
-  DECLARE V_REF VARCHAR(255);
-  DECLARE V_DESC VARCHAR(2000);
-  DECLARE V_QTY, V_FACTOR, V_TQTY, V_AMT DOUBLE;
-  DECLARE V_DATE DATETIME;
-  DECLARE C CURSOR FOR SELECT int_line, var_itemid, var_locid, var_uomid, dou_qty, var_toitemid, var_tolocid, var_touomid, var_contype,
-                              IF(dou_factor > 0, dou_factor, 1), NULLIF(int_lotid, 0), var_claid
-                         FROM dorvolio_ic_icuom_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
-  START TRANSACTION;
-  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_icuom WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
-  IF V_DONE = 0 THEN
-    CALL DORVOLIO_PRO_GL_JE_ADD('IC-ICUOM', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
-    OPEN C;
-    L: LOOP
-      FETCH C INTO V_LINE, V_ITEM, V_LOC, V_UOM, V_QTY, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_FACTOR, V_LOT, V_CLA;
-      IF V_DONE = 1 THEN LEAVE L; END IF;
-      IF V_QTY > 0 THEN
-        CALL DORVOLIO_PRO_IC_OUT('IC-ICUOM', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_DATE, V_AMT);
-        SET V_AMT = ROUND(V_AMT, 6), V_TQTY = IF(V_TYPE = 'Small To Big', V_QTY / V_FACTOR, V_QTY * V_FACTOR);
-        CALL DORVOLIO_PRO_IC_IN('IC-ICUOM', P1, V_LINE, V_TITEM, V_TLOC, NULL, V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM),
-                                V_AMT / (V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM)), V_DATE);
-        UPDATE dorvolio_ic_icuom_det SET dou_toqty = V_TQTY, dou_cost = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
-        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_TITEM), CONCAT('Inventory of ', V_TITEM), V_AMT, V_CLA);
-        CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Inventory of ', V_ITEM), -V_AMT, V_CLA);
-      END IF;
-    END LOOP;
-    CLOSE C;
-    UPDATE dorvolio_ic_icuom SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
-           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
-    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
-  END IF;
-  COMMIT;
-END$$
-DELIMITER ;
-
--- Reports (issue 15): a statement's running balance also counts the refunds (the partner's credit
--- paid back in cash or applied to an account: amount + applied).
-DELIMITER $$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_CS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_CS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P5 DATETIME, IN P6 VARCHAR(5), IN P8 DATETIME, IN P9 DATETIME, IN P10 VARCHAR(5))
-BEGIN
-  DECLARE V_FROM DATE DEFAULT IF(P6 = '1', DATE(P8), '1000-01-01');
-  DECLARE V_TO DATE DEFAULT IF(P6 = '1', DATE(P9), DATE(P5));
-  DECLARE V_OPEN DOUBLE DEFAULT 0;
-  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
-  CREATE TEMPORARY TABLE tmp_rep_cs (dat_date DATETIME, var_type VARCHAR(50), var_id VARCHAR(50), var_ref VARCHAR(255), dou_amt DOUBLE);
-  IF P1 = 'AP-VS' THEN
-    SELECT var_id AS `Vendor Id`, var_name AS `Vendor Name`, P5 AS `Statement Date` FROM dorvolio_mt_ven WHERE var_id = P2;
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ap_in WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ap_ret WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Debit Note', var_id, var_ref, -dou_net FROM dorvolio_ap_dn WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Payment', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ap_py WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ap_rf WHERE var_venid = P2 AND var_status <> 'Deleted';
-  ELSE
-    SELECT var_id AS `Customer Id`, var_name AS `Customer Name`, P5 AS `Statement Date` FROM dorvolio_mt_cus WHERE var_id = P2;
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ar_in WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ar_ret WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Credit Note', var_id, var_ref, -dou_net FROM dorvolio_ar_cn WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Receipt', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ar_py WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ar_rf WHERE var_cusid = P2 AND var_status <> 'Deleted';
-  END IF;
-  SELECT COALESCE(SUM(dou_amt), 0) INTO V_OPEN FROM tmp_rep_cs WHERE P6 = '1' AND P10 = '1' AND DATE(dat_date) < V_FROM;
-  SELECT NULL AS `Date`, 'Opening Balance' AS `Type`, NULL AS `Document No`, NULL AS `Reference`, V_OPEN AS `Amount`, V_OPEN AS `Balance`
-    FROM DUAL WHERE P6 = '1' AND P10 = '1'
-  UNION ALL
-  SELECT dat_date, var_type, var_id, var_ref, dou_amt, V_OPEN + SUM(dou_amt) OVER (ORDER BY dat_date, var_id)
-    FROM tmp_rep_cs WHERE DATE(dat_date) BETWEEN V_FROM AND V_TO;
-  IF P1 = 'AP-VS' THEN
-    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
-           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
-      FROM dorvolio_ap_in I
-      LEFT JOIN (dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
-        ON D.var_docid = I.var_id
-     WHERE I.var_venid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
-     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
-    HAVING ROUND(`Balance`, 6) <> 0
-     ORDER BY I.dat_date, I.var_id;
-  ELSE
-    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
-           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
-      FROM dorvolio_ar_in I
-      LEFT JOIN (dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
-        ON D.var_docid = I.var_id
-     WHERE I.var_cusid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
-     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
-    HAVING ROUND(`Balance`, 6) <> 0
-     ORDER BY I.dat_date, I.var_id;
-  END IF;
-  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
-END$$
-DELIMITER ;
+-- POS (issue 17): an open shift of the seeded user ADMIN (the sale screen shows it; no window
+-- opens or closes shifts), and the titles of the bill charge dialog when it edits VAT, specific
+-- tax or service charge (POS_CHANGE_DIS_INV renames itself so; Load_Language reads these rows).
+INSERT IGNORE INTO `pos_shift` (`var_id`, `var_uid_in`, `dat_in`, `var_status`) VALUES ('1', 'ADMIN', NOW(), 'Open');
+INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var_keyword`, `var_text`) VALUES
+  ('EN', 'POS_CHANGE_VAT', 0, 'L_TITLE', 'Change VAT'), ('EN', 'POS_CHANGE_ST', 0, 'L_TITLE', 'Change Specific Tax'),
+  ('EN', 'POS_CHANGE_SVC', 0, 'L_TITLE', 'Change Service Charge');

@@ -194,9 +194,10 @@ Public Class ImportExportJobsTests
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         Dim Shipped As String = Path.Combine(Path.GetDirectoryName(GetType(ImportExportJobsTests).Assembly.Location), "File")
-        Dim Beside As String = Path.Combine(Application.StartupPath, "File"), Made As Boolean = Not Directory.Exists(Beside)
-        Directory.CreateDirectory(Path.Combine(Beside, "RPT", "EXCEL_TEMPLATE"))
-        File.Copy(Path.Combine(Shipped, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), Path.Combine(Beside, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), True)
+        ' The program reads its templates beside itself (here, beside the test runner).
+        Dim Template As String = Path.Combine(Application.StartupPath, "File", "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx")
+        Directory.CreateDirectory(Path.GetDirectoryName(Template))
+        File.Copy(Path.Combine(Shipped, "RPT", "EXCEL_TEMPLATE", "M06 - VAT Return.xltx"), Template, True)
         CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IETAXP1", "var_venid", "", "var_status", "Posted", "dat_date", New Date(2019, 5, 10), "var_cur", "USD", "dou_funtaxdol", 20)
         CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IETAXP1", "int_line", 1, "dou_qty", 2, "dou_funnet", 200, "tin_vat", 1)
         CustomModule.InsertTable("dorvolio_ar_in", "var_id", "IETAXS1", "var_cusid", "", "var_status", "Posted", "dat_date", New Date(2019, 5, 12), "var_cur", "USD", "dou_funtaxdol", 30)
@@ -217,7 +218,200 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IETAXS1"})
             CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IETAXP1"})
             CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IETAXP1"})
-            If Made Then Directory.Delete(Beside, True)
+            File.Delete(Template)
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Debit note: the export's two sheets go back in through the debit note import; the deleted
+    ' note comes back open, with its PO number, line and worked-out totals.
+    <Fact>
+    Public Sub Debit_Note_Export_Then_Import_Brings_The_Note_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV3", "var_name", "IE Vendor 3", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL3", "var_name", "IE Store 3")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI3", "var_name", "IE Item 3", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI3", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_ap_dn", "var_id", "IEDN1", "var_type", "Purchase Inventory", "var_venid", "IEV3", "var_status", "Open", "var_po", "IEPO9", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 4, 4), "var_cur", "USD", "dou_rate", 1, "dou_taxper", 10)
+        CustomModule.InsertTable("dorvolio_ap_dn_det", "var_id", "IEDN1", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI3", "var_locid", "IEL3", "var_uomid", "PCS", "dou_qty", 3, "dou_cost", 5, "dou_amt", 15, "dou_net", 15, "tin_vat", 1)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "EXP_GENERAL", "IEDN1", "IEDN1")
+            CustomModule.DeleteTable("dorvolio_ap_dn_det", {"var_id", "=", "IEDN1"})
+            CustomModule.DeleteTable("dorvolio_ap_dn", {"var_id", "=", "IEDN1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "ImportApDebitNotes")
+            Assert.Equal({"IEV3", "Open", "IEPO9", 15.0, 1.5, 16.5}, CustomModule.GetTable("dorvolio_ap_dn", "var_venid, var_status, var_po, dou_sub, dou_taxdol, dou_net", Nothing, {"var_id", "=", "IEDN1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI3", "IEL3", "PCS", 3.0, 5.0, 1.5}, CustomModule.GetTable("dorvolio_ap_dn_det", "var_itemid, var_locid, var_uomid, dou_qty, dou_cost, dou_taxdol", Nothing, {"var_id", "=", "IEDN1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_dn_det", {"var_id", "=", "IEDN1"})
+            CustomModule.DeleteTable("dorvolio_ap_dn", {"var_id", "=", "IEDN1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI3"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI3"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "IEL3"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV3"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Inventory transfer: the export's two sheets go back in through the transfer import (its
+    ' stock check staged as the form stages it); the deleted transfer comes back open with its line.
+    <Fact>
+    Public Sub Transfer_Export_Then_Import_Brings_The_Transfer_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL4A", "var_name", "IE From")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL4B", "var_name", "IE To")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI4", "var_name", "IE Item 4", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI4", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "IEI4", "var_locid", "IEL4A", "int_batchno", 99904, "dou_qty", 10, "dou_cost", 2, "dat_date", New Date(2024, 3, 1))
+        CustomModule.InsertTable("dorvolio_ic_tf", "var_id", "IETF1", "var_type", "Inventory Transfer", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_ic_tf_det", "var_id", "IETF1", "int_maxline", 1, "var_itemid", "IEI4", "var_fromlocid", "IEL4A", "var_tolocid", "IEL4B", "var_uomid", "PCS", "dou_qty", 4)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.IC_TF, "inventory transfer"), FilePath, "EXP_GENERAL", "IETF1", "IETF1")
+            CustomModule.DeleteTable("dorvolio_ic_tf_det", {"var_id", "=", "IETF1"})
+            CustomModule.DeleteTable("dorvolio_ic_tf", {"var_id", "=", "IETF1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.IC_TF, "inventory transfer"), FilePath, "ImportTransfers")
+            Assert.Equal({"Inventory Transfer", "Open", New Date(2024, 3, 5)}, CustomModule.GetTable("dorvolio_ic_tf", "var_type, var_status, dat_date", Nothing, {"var_id", "=", "IETF1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI4", "IEL4A", "IEL4B", "PCS", 4.0}, CustomModule.GetTable("dorvolio_ic_tf_det", "var_itemid, var_fromlocid, var_tolocid, var_uomid, dou_qty", Nothing, {"var_id", "=", "IETF1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ic_tf_det", {"var_id", "=", "IETF1"})
+            CustomModule.DeleteTable("dorvolio_ic_tf", {"var_id", "=", "IETF1"})
+            CustomModule.DeleteTable("dorvolio_sl_ic_batch", {"var_itemid", "=", "IEI4"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI4"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI4"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "IN", New String() {"IEL4A", "IEL4B"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Credit note: the export's two sheets go back in through the credit note import; the deleted
+    ' note comes back open, with its customer, employee, line and worked-out totals.
+    <Fact>
+    Public Sub Credit_Note_Export_Then_Import_Brings_The_Note_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS9", "var_name", "IE Customer 9", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE9", "var_name", "IE Seller")
+        CustomModule.InsertTable("dorvolio_mt_pri_cod", "var_id", "IEP9", "var_name", "IE Price")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL5", "var_name", "IE Store 5")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI5", "var_name", "IE Item 5", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI5", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Try
+            CustomModule.InsertTable("dorvolio_ar_cn", "var_id", "IECN1", "var_type", "General Item Sale", "var_cusid", "IECUS9", "var_empid", "IEE9", "var_pricecode", "IEP9", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper", 10)
+            CustomModule.InsertTable("dorvolio_ar_cn_det", "var_id", "IECN1", "int_line", 1, "var_itemid", "IEI5", "var_locid", "IEL5", "var_uomid", "PCS", "dou_qty", 2, "dou_price", 10, "dou_amt", 20, "dou_net", 20, "tin_vat", 1)
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AR_CN, "credit note"), FilePath, "EXP_GENERAL", "IECN1", "IECN1")
+            CustomModule.DeleteTable("dorvolio_ar_cn_det", {"var_id", "=", "IECN1"})
+            CustomModule.DeleteTable("dorvolio_ar_cn", {"var_id", "=", "IECN1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AR_CN, "credit note"), FilePath, "ImportArCashEntries")
+            Assert.Equal({"IECUS9", "IEE9", "Open", 20.0, 2.0, 22.0}, CustomModule.GetTable("dorvolio_ar_cn", "var_cusid, var_empid, var_status, dou_sub, dou_taxdol, dou_net", Nothing, {"var_id", "=", "IECN1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI5", "IEL5", 2.0, 10.0, 2.0}, CustomModule.GetTable("dorvolio_ar_cn_det", "var_itemid, var_locid, dou_qty, dou_price, dou_taxdol", Nothing, {"var_id", "=", "IECN1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_cn_det", {"var_id", "=", "IECN1"})
+            CustomModule.DeleteTable("dorvolio_ar_cn", {"var_id", "=", "IECN1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI5"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI5"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "IEL5"})
+            CustomModule.DeleteTable("dorvolio_mt_pri_cod", {"var_id", "=", "IEP9"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE9"})
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS9"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Journal entry: the export's two sheets go back in through the journal import; the deleted
+    ' open journal comes back with its number and both lines.
+    <Fact>
+    Public Sub Journal_Export_Then_Import_Brings_The_Journal_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_gl_je", "int_jid", 99971, "var_id", "IEJV1", "var_modid", "GL-JE", "dat_date", New Date(2024, 3, 7), "var_desc", "IE accrual", "var_cur", "USD", "var_status", "Open")
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99971, "int_line", 1, "var_accid", "1000", "dou_debit", 50, "dou_credit", 0)
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99971, "int_line", 2, "var_accid", "4000", "dou_debit", 0, "dou_credit", 50)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "EXP_GENERAL", "99971", "99971")
+            CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", 99971})
+            CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", 99971})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "ImportGlJournalEntries")
+            Dim Journal As DataRow = CustomModule.GetTable("dorvolio_gl_je", "int_jid, var_modid, var_status, var_desc, dat_date", Nothing, {"var_id", "=", "IEJV1"}, Nothing, Nothing).Rows(0)
+            Assert.Equal({"GL-JE", "Open", "IE accrual", New Date(2024, 3, 7)}, Journal.ItemArray.Skip(1).ToArray)
+            Dim Lines As DataTable = CustomModule.GetTable("dorvolio_gl_je_det", "var_accid, dou_debit, dou_credit", "int_line", {"int_jid", "=", Journal(0)}, Nothing, Nothing)
+            Assert.Equal({"1000", 50.0, 0.0, "4000", 0.0, 50.0}, Lines.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray).ToArray)
+        Finally
+            For Each Jid As Object In CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", "IEJV1", "OR", "int_jid", "=", 99971}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToList
+                CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", Jid})
+                CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", Jid})
+            Next
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Sales invoice: the export's two sheets go back in through the invoice import (its stock
+    ' check staged for the entry); the deleted invoice comes back open with its line and totals.
+    <Fact>
+    Public Sub Sales_Invoice_Export_Then_Import_Brings_The_Invoice_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS8", "var_name", "IE Customer 8", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE8", "var_name", "IE Seller 8")
+        CustomModule.InsertTable("dorvolio_mt_pri_cod", "var_id", "IEP8", "var_name", "IE Price 8")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL6", "var_name", "IE Store 6")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI6", "var_name", "IE Item 6", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI6", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "IEI6", "var_locid", "IEL6", "int_batchno", 99906, "dou_qty", 5, "dou_cost", 2, "dat_date", New Date(2024, 3, 1))
+        Try
+            CustomModule.InsertTable("dorvolio_ar_in", "var_id", "IESI1", "var_type", "General Item Sale", "var_cusid", "IECUS8", "var_empid", "IEE8", "var_pricecode", "IEP8", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper", 10)
+            CustomModule.InsertTable("dorvolio_ar_in_det", "var_id", "IESI1", "int_line", 1, "var_itemid", "IEI6", "var_locid", "IEL6", "var_uomid", "PCS", "dou_qty", 2, "dou_price", 30, "dou_amt", 60, "dou_net", 60, "tin_vat", 1)
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AR_IN, "sale invoice"), FilePath, "EXP_GENERAL", "IESI1", "IESI1")
+            CustomModule.DeleteTable("dorvolio_ar_in_det", {"var_id", "=", "IESI1"})
+            CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IESI1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AR_IN, "sale invoice"), FilePath, "ImportArEntries")
+            Assert.Equal({"IECUS8", "Open", 60.0, 6.0, 66.0}, CustomModule.GetTable("dorvolio_ar_in", "var_cusid, var_status, dou_sub, dou_taxdol, dou_net", Nothing, {"var_id", "=", "IESI1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI6", "IEL6", 2.0, 30.0, 6.0}, CustomModule.GetTable("dorvolio_ar_in_det", "var_itemid, var_locid, dou_qty, dou_price, dou_taxdol", Nothing, {"var_id", "=", "IESI1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_in_det", {"var_id", "=", "IESI1"})
+            CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IESI1"})
+            CustomModule.DeleteTable("dorvolio_sl_ic_batch", {"var_itemid", "=", "IEI6"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI6"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI6"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "IEL6"})
+            CustomModule.DeleteTable("dorvolio_mt_pri_cod", {"var_id", "=", "IEP8"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE8"})
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS8"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Membership card types: the export's five sheets go back in through the card type import;
+    ' the deleted type comes back with its flags, payable account, discount item and conversion.
+    <Fact>
+    Public Sub Card_Type_Export_Then_Import_Brings_The_Type_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim Clean As Action = Sub()
+                                  For Each T As String In {"pos_card_ite_dis", "pos_card_point_conv"}
+                                      CustomModule.DeleteTable(T, {"var_typeid", "=", "IECT"})
+                                  Next
+                                  CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", "IECT"})
+                                  CustomModule.DeleteTable("pos_card_type", {"var_id", "=", "IECT"})
+                              End Sub
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI7", "var_name", "IE Item 7", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI7", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("pos_card_type", "var_id", "IECT", "var_name", "IE Gold", "dou_disper", 5, "var_dis_type", "SELECTED ITEMS", "var_pmt_type", "ALL ITEMS", "tin_refill", 1)
+        CustomModule.InsertTable("dorvolio_mt_acc_set", "var_type", "MEM-CARD-PAY", "var_groupid", "IECT", "var_subgroupid", "DEFAULT", "var_accid", "1000")
+        CustomModule.InsertTable("pos_card_ite_dis", "var_typeid", "IECT", "var_itemid", "IEI7", "var_uomid", "PCS")
+        CustomModule.InsertTable("pos_card_point_conv", "var_typeid", "IECT", "var_curid", "USD", "dou_amt", 1, "dou_point", 2)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.POS_CARD_TYPE, "card type"), FilePath, "EXP_GENERAL", "IECT", "IECT")
+            Clean()
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.POS_CARD_TYPE, "card type"), FilePath, "IMP_POS_CARD_TYPE")
+            Assert.Equal({"IE Gold", 5.0, "SELECTED ITEMS", True, False}, CustomModule.GetTable("pos_card_type", "var_name, dou_disper, var_dis_type, tin_refill, tin_inactive", Nothing, {"var_id", "=", "IECT"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal("1000", CustomModule.GetTable("dorvolio_mt_acc_set", "var_accid", Nothing, {"var_type", "=", "MEM-CARD-PAY", "AND", "var_groupid", "=", "IECT"}, Nothing, Nothing).Rows(0)(0))
+            Assert.Equal({"IEI7", "PCS"}, CustomModule.GetTable("pos_card_ite_dis", "var_itemid, var_uomid", Nothing, {"var_typeid", "=", "IECT"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"USD", 1.0, 2.0}, CustomModule.GetTable("pos_card_point_conv", "var_curid, dou_amt, dou_point", Nothing, {"var_typeid", "=", "IECT"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            Clean()
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI7"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI7"})
             File.Delete(FilePath)
         End Try
     End Sub
