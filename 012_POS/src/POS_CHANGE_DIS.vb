@@ -8,6 +8,7 @@ Public Class POS_CHANGE_DIS
     End Sub
 
     Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CaptionIfBlank(B_OK, "OK") : CaptionIfBlank(B_CANCEL, "Cancel") : CaptionIfBlank(PictureBox1, "X")
         TouchKeyboard1.KeyboardControl.Keyboard = NumberKeyboard()
         TouchKeyboard1.FloatingSize = New Size(300, 300)
 

@@ -12,6 +12,7 @@ Public Class POS_CHANGE_SVC
         Me.Close()
     End Sub
     Private Sub POS_CHANGE_UOM_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        CaptionIfBlank(B_OK, "OK") : CaptionIfBlank(B_CANCEL, "Cancel") : CaptionIfBlank(PictureBox1, "X")
         TouchKeyboard1.KeyboardControl.Keyboard = NumberKeyboard()
         TouchKeyboard1.FloatingSize = New Size(300, 300)
         TouchKeyboard1.FloatingLocation = New Point(Me.Location.X + Me.Width - 5, Me.Location.Y)

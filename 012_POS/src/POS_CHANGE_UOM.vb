@@ -10,6 +10,7 @@ Public Class POS_CHANGE_UOM
     End Sub
 
     Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles Me.Load
+        CaptionIfBlank(PictureBox1, "X")
         ' DT_Price must be set before Load. Five rows give 2 pages; zero rows give 0 pages, which
         ' hides the pager and all four slots.
         MyPage1.PAGE_COUNT = Math.Ceiling(DT_Price.Rows.Count / 4)

@@ -17,6 +17,7 @@ Public Class POS_DIALOG
     End Sub
 
     Private Sub POS_CHANGE_UOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CaptionIfBlank(B_OK, "OK") : CaptionIfBlank(B_CANCEL, "Cancel") : CaptionIfBlank(PictureBox1, "X")
         L_FROM.Visible = BOOL_DATE : D_FROM.Visible = BOOL_DATE
         L_TO.Visible = BOOL_DATE : D_TO.Visible = BOOL_DATE
         Dim ds As DataSet
