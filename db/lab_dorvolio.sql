@@ -11060,3 +11060,11 @@ SELECT M.var_modid, C.table_name, C.column_name
        INNER JOIN information_schema.columns C ON C.table_schema = DATABASE() AND C.column_name = M.col
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
+
+-- POS (issue 17): an open shift of the seeded user ADMIN (the sale screen shows it; no window
+-- opens or closes shifts), and the titles of the bill charge dialog when it edits VAT, specific
+-- tax or service charge (POS_CHANGE_DIS_INV renames itself so; Load_Language reads these rows).
+INSERT IGNORE INTO `pos_shift` (`var_id`, `var_uid_in`, `dat_in`, `var_status`) VALUES ('1', 'ADMIN', NOW(), 'Open');
+INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var_keyword`, `var_text`) VALUES
+  ('EN', 'POS_CHANGE_VAT', 0, 'L_TITLE', 'Change VAT'), ('EN', 'POS_CHANGE_ST', 0, 'L_TITLE', 'Change Specific Tax'),
+  ('EN', 'POS_CHANGE_SVC', 0, 'L_TITLE', 'Change Service Charge');

@@ -96,7 +96,11 @@ Public Class POSJobsTests
                                                                Click(W.Controls.Find("B_OK", True)(0))
                                                            End Sub)
                 Assert.Equal("1.00", CType(Member(P, "T_DIS"), Label).Text)
-                Answering(Sub() Click(Member(P, "B_TENDER")))
+                ' 50 received: the change due is printed on the receipt (the printer stand-in file).
+                Answering(Sub() Click(Member(P, "B_TENDER")), Sub(W)
+                                                                  W.Controls.Find("T_PRICE", True)(0).Text = "50"
+                                                                  Click(W.Controls.Find("B_OK", True)(0))
+                                                              End Sub)
             End Using
             Dim Vat As Double = Math.Round(9 * CDbl(Scalar("SELECT dou_vat FROM pos_tax LIMIT 1")) / 100, 2)
             Dim Inv As DataTable = CustomModule.GetTable("pos_ar_in", "var_id, dou_sub, dou_disdol, dou_taxdol, dou_net", Nothing, {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
@@ -104,6 +108,8 @@ Public Class POSJobsTests
             Assert.Equal({20.0, 1.0, Vat, 19 + Vat}, {Inv(0)(1), Inv(0)(2), Inv(0)(3), Inv(0)(4)}.Select(Function(x) CDbl(x)))
             Assert.Equal({1.0, 2.0}, CustomModule.GetTable("pos_ar_in_det", "dou_qty", "int_line", {"var_id", "=", Inv(0)(0)}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(0))))
             Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM pos_bill WHERE var_otlid = 'T-P1'")))
+            Dim Receipt As String() = IO.File.ReadAllLines(IO.Path.Combine(Application.StartupPath, "Printer", "Receipt.txt"))
+            Assert.Equal("Change Due : " & CustomModule.ToDoubleFormat(50 - (19 + Vat), 2), Receipt(Receipt.Length - 2))
         Finally
             CleanUp()
         End Try

@@ -258,7 +258,14 @@ Partial Public Class POS_SALE_RES
         If Not IsValid_OTL_or_TAKE_AWAY() Then Exit Sub
         Dim HEAD As DataRow = CUR_BILL()
         If IsNothing(HEAD) Then MsgBox("This bill has no item.", vbExclamation, "WARNING") : Exit Sub
-        If MsgBox(L_NET.Text & " : " & POS_CUR_SYM & " " & ToDoubleFormat(HEAD("dou_net"), POS_DEC_AMT) & vbNewLine & "Settle this bill?", vbQuestion + vbYesNo, "TENDER") <> vbYes Then Exit Sub
+        ' The cash received is keyed on the price pad (the grand total to start with).
+        Dim NET As Double = ToDouble(HEAD("dou_net"), POS_DEC_AMT)
+        Dim PAY As New POS_CHANGE_PRICE
+        PAY.Text = "Tender" : PAY.L_TITLE.Text = "Tender" : PAY.L_ID.Text = L_NET.Text : PAY.L_NAME.Text = "Currency" : PAY.L_PRICE.Text = "Received"
+        PAY.T_ID.Text = ToDoubleFormat(NET, POS_DEC_AMT) : PAY.T_NAME.Text = POS_DEF_CUR : PAY.T_PRICE.Text = NET
+        If PAY.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim CHANGE As Double = CHANGE_DUE(NET, ToDouble(PAY.T_PRICE.Text))
+        If CHANGE < 0 Then MsgBox("The amount received is less than the " & L_NET.Text & ".", vbExclamation, "TENDER") : Exit Sub
         Dim RECEIPT As List(Of String) = Nothing
         Try
             Dim LINES As List(Of DataRow) = CUR_LINES()
@@ -273,6 +280,7 @@ Partial Public Class POS_SALE_RES
             DA(1).Update(DS.Tables(1))
             LAST_INVOICE = INV
             RECEIPT = BILL_TEXT(ORDER_TITLE() & "   Invoice " & INV, HEAD, LINES)
+            RECEIPT.AddRange({"Received : " & ToDoubleFormat(ToDouble(PAY.T_PRICE.Text), POS_DEC_AMT), "Change Due : " & ToDoubleFormat(CHANGE, POS_DEC_AMT)})
             CLOSE_BILL()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
@@ -283,7 +291,13 @@ Partial Public Class POS_SALE_RES
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR")
         End Try
+        MsgBox("Invoice " & LAST_INVOICE & vbNewLine & "Change Due : " & POS_CUR_SYM & " " & ToDoubleFormat(CHANGE, POS_DEC_AMT), vbInformation, "TENDER")
     End Sub
+
+    ''' <summary>What the cash received exceeds the grand total by, at the POS amount decimals (below 0: too little).</summary>
+    Public Shared Function CHANGE_DUE(ByVal NET As Double, ByVal RECEIVED As Double) As Double
+        Return ToDouble(ToDouble(RECEIVED, POS_DEC_AMT) - ToDouble(NET, POS_DEC_AMT), POS_DEC_AMT)
+    End Function
 
     ''' <summary>A bill row copied into an invoice table, column by column of the same name.</summary>
     Private Sub COPY_ROW(ByVal R As DataRow, ByVal T As DataTable, ByVal INV As String)
