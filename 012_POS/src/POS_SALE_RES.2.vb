@@ -44,7 +44,7 @@ Partial Public Class POS_SALE_RES
             If NullOK(L.Tag) = "" Then L.Tag = L.Text.Split(":"c)(0).Trim
         Next
         CaptionIfBlank(B_CUS_SEARCH, "Find") : CaptionIfBlank(B_CUS_ADD, "New") : CaptionIfBlank(B_CUS_EDIT, "Edit")
-        CaptionIfBlank(B_CARD_SEARCH, "Find") : CaptionIfBlank(B_CARD_ADD, "New") : CaptionIfBlank(B_CARD_EDIT, "Edit")
+        CaptionIfBlank(B_CARD_SEARCH, "Find")
         Dim dtShift As DataTable = GetTable("pos_shift T1", "var_id", Nothing, {"T1.var_uid_in", "=", UID, "AND", "T1.var_status", "=", "Open"}, Nothing, Nothing)
         ' The shift counts as open when any open pos_shift row exists for this UID.
         If dtShift.Rows.Count > 0 Then

@@ -13,7 +13,8 @@ Public Class SYS_HOME
         MyIcon(Me)
         ' The tiles under the headings: the windows the menu does not open (full names in the program).
         AddTiles(0, 1, "MT.MT_EXC_RAT_LIS|Exchange Rates")
-        AddTiles(0, 3, "Lib1.AP_PR|Purchase Request", "Lib4.CB_CAR|Cash Advance", "Lib2.AR_PY_SD_PAY|Due Instalments", "POS.POS_SALE_RES|POS Sale")
+        AddTiles(1, 1, "POS.POS_CARD_TYPE|Card Types")
+        AddTiles(0, 3, "Lib1.AP_PR|Purchase Request", "Lib4.CB_CAR|Cash Advance", "Lib2.AR_PY_SD_PAY|Due Instalments", "POS.POS_SALE_RES|POS Sale", "POS.POS_CARD_TRAN|Card Transactions")
         IS_LOAD = True
     End Sub
 
