@@ -153,5 +153,9 @@ Partial Public Class POS_CARD_TYPE
     End Sub
     Sub POS_CARD_TYPE_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
+        CaptionIfBlank(B_F, "<<") : CaptionIfBlank(B_P, "<") : CaptionIfBlank(B_N, ">") : CaptionIfBlank(B_L, ">>") : CaptionIfBlank(B_ID, "...")
+        For Each B As Button In {B_ACC_PAY, B_ACC_POINT, B_ACC_DIS, B_ACC_SVC}
+            CaptionIfBlank(B, "...")
+        Next
     End Sub
 End Class
