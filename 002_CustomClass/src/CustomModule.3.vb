@@ -1,7 +1,7 @@
 ''' <summary>The enums of CustomModule. Every spelling the callers use is a member; spellings of one meaning share a value.</summary>
 Partial Public Module CustomModule
 
-    ''' <summary>Kind of message: 0 error, 1 information, 2 question (Yes/No), 3 warning.</summary>
+    ''' <summary>Kind of message: 0 error, 1 information, 2 question (Yes/No), 3 warning; -1 the kind of the key.</summary>
     Public Enum MSG_TYPE
         _ERROR = 0
         _EXCEPTION = 0
@@ -100,7 +100,7 @@ Partial Public Module CustomModule
         DEL = 2
         Delete = 2
         INF_MSG = 2
-        MSG = 2
+        MSG = -1
         MSG_YN = 2
         MsgBoxYesNo_ = 2
         Post = 2
