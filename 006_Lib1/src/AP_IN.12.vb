@@ -427,7 +427,7 @@ Partial Public Class AP_IN
             With New MT.MT_EXC_RAT
                 ' The rate of the invoice date and currency.
                 .D_DATE.Value = D_DATE.Value
-                .C_LIST.SetItemChecked(2, True)
+                .C_LIST.SetItemChecked(1, True)
                 .Param.Add(T_CUR.Text.Trim)
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     MyCurrency(2)

@@ -159,7 +159,7 @@ Partial Public Class AP_PO
             If MyPermission(FrmRep.Other, Permission.Insert, "MT_EXC_RAT") Then Exit Sub
             With New MT.MT_EXC_RAT
                 .D_DATE.Value = D_DATE.Value
-                .C_LIST.SetItemChecked(2, True)
+                .C_LIST.SetItemChecked(1, True)
                 .Param.Add(T_CUR.Text.Trim)
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     MyCurrency(2)
