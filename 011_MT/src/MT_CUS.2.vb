@@ -124,7 +124,7 @@ Partial Public Class MT_CUS
                 EnableCtrl(False, {B_MSG_DEL, B_MSG_EDIT})
             End If
             If T_PIC.Text.Trim = "" Then
-                P_PIC.ImageLocation = Nothing
+                P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing
                 UploadFile = False
             Else
                 ' The image root comes from the IMG_PATH row of dorvolio_sys_config. Customer pictures
@@ -146,7 +146,7 @@ Partial Public Class MT_CUS
                     P_PIC.ImageLocation = Path
                     UploadFile = True
                 Else
-                    P_PIC.ImageLocation = Nothing
+                    P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing
                     UploadFile = False
                 End If
             End If

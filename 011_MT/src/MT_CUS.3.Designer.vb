@@ -483,7 +483,6 @@ Partial Class MT_CUS
         Me.P_PIC.ContextMenuStrip = Me.CTMS
         Me.P_PIC.Location = New System.Drawing.Point(700, 34)
         Me.P_PIC.Name = "P_PIC"
-        Me.P_PIC.WaitOnLoad = True
         Me.P_PIC.Size = New System.Drawing.Size(170, 168)
         Me.P_PIC.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.P_PIC.TabIndex = 26

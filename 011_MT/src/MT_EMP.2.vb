@@ -212,7 +212,7 @@ Partial Public Class MT_EMP
             Dim P As String = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)(0)(0)
 
             If T_PIC1.Text.Trim = "" Then
-                P_PIC1.ImageLocation = Nothing
+                P_PIC1.ImageLocation = Nothing : P_PIC1.Image = Nothing
             Else
                 ' A stored name whose file is missing from the shared image folder shows no photo.
                 If FileExists(P & "\MT_EMP\" & T_PIC1.Text.Trim) Then
@@ -227,11 +227,11 @@ Partial Public Class MT_EMP
                     My.Computer.FileSystem.CopyFile(P & "\MT_EMP\" & T_PIC1.Text.Trim, IPath, True)
                     P_PIC1.ImageLocation = IPath
                 Else
-                    P_PIC1.ImageLocation = Nothing
+                    P_PIC1.ImageLocation = Nothing : P_PIC1.Image = Nothing
                 End If
             End If
             If T_PIC2.Text.Trim = "" Then
-                P_PIC2.ImageLocation = Nothing
+                P_PIC2.ImageLocation = Nothing : P_PIC2.Image = Nothing
             Else
                 If FileExists(P & "\MT_EMP\" & T_PIC2.Text.Trim) Then
                     Dim IPath As String = Application.StartupPath & "\File\IMG\MT_EMP\"
@@ -242,7 +242,7 @@ Partial Public Class MT_EMP
                     My.Computer.FileSystem.CopyFile(P & "\MT_EMP\" & T_PIC2.Text.Trim, IPath, True)
                     P_PIC2.ImageLocation = IPath
                 Else
-                    P_PIC2.ImageLocation = Nothing
+                    P_PIC2.ImageLocation = Nothing : P_PIC2.Image = Nothing
                 End If
             End If
         End If

@@ -1227,7 +1227,6 @@ Partial Class MT_EMP
         Me.P_PIC1.ContextMenuStrip = Me.CTMS
         Me.P_PIC1.Location = New System.Drawing.Point(10, 36)
         Me.P_PIC1.Name = "P_PIC1"
-        Me.P_PIC1.WaitOnLoad = True
         Me.P_PIC1.Size = New System.Drawing.Size(200, 200)
         Me.P_PIC1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.P_PIC1.TabIndex = 1
@@ -1247,7 +1246,6 @@ Partial Class MT_EMP
         Me.P_PIC2.ContextMenuStrip = Me.CTMS
         Me.P_PIC2.Location = New System.Drawing.Point(230, 36)
         Me.P_PIC2.Name = "P_PIC2"
-        Me.P_PIC2.WaitOnLoad = True
         Me.P_PIC2.Size = New System.Drawing.Size(200, 200)
         Me.P_PIC2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.P_PIC2.TabIndex = 3

@@ -108,7 +108,7 @@ Partial Public Class MT_ITE
 
             'IMG
             If T_PIC.Text.Trim = "" Then
-                P_PIC.ImageLocation = Nothing
+                P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing
                 UploadFile = False
             Else
                 ' Indexing (0)(0) throws if the config has no IMG_PATH row. The file is looked for
@@ -129,7 +129,7 @@ Partial Public Class MT_ITE
                     ' UploadFile is true only when a stored picture was found and shown.
                     UploadFile = True
                 Else
-                    P_PIC.ImageLocation = Nothing
+                    P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing
                     UploadFile = False
                 End If
             End If

@@ -1559,7 +1559,6 @@ Partial Class MT_ITE
         Me.P_PIC.ContextMenuStrip = Me.CTMS
         Me.P_PIC.Location = New System.Drawing.Point(10, 10)
         Me.P_PIC.Name = "P_PIC"
-        Me.P_PIC.WaitOnLoad = True
         Me.P_PIC.Size = New System.Drawing.Size(250, 250)
         Me.P_PIC.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.P_PIC.TabIndex = 0

@@ -99,7 +99,7 @@ Partial Public Class MT_VEN
             End If
 
             If T_PIC.Text.Trim = "" Then
-                P_PIC.ImageLocation = Nothing : UploadFile = False
+                P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing : UploadFile = False
             Else
                 Dim Path_Source As String = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)(0)(0)
                 Path_Source &= "\MT_VEN\" & T_PIC.Text.Trim
@@ -113,7 +113,7 @@ Partial Public Class MT_VEN
                     My.Computer.FileSystem.CopyFile(Path_Source, Path_Target, True)
                     P_PIC.ImageLocation = Path_Target : UploadFile = True
                 Else
-                    P_PIC.ImageLocation = Nothing : UploadFile = False
+                    P_PIC.ImageLocation = Nothing : P_PIC.Image = Nothing : UploadFile = False
                 End If
             End If
         End If
