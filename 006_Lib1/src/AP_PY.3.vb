@@ -208,11 +208,11 @@ Partial Public Class AP_PY
         Dim D_App As Double
 
         DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(bkn)
-                                                             ' Column 11 is the bill balance, column 9 the
-                                                             ' discount and column 8 the payment. Their sum is
+                                                             ' Column 6 is the bill balance (remaining), column 9
+                                                             ' the payment and column 8 the discount. Their sum is
                                                              ' the amount open before this payment. Example:
                                                              ' balance 40 + discount 10 + payment 50 = 100.
-                                                             D_Bill_bal += bkn.Cells(11).Value
+                                                             D_Bill_bal += bkn.Cells(6).Value
                                                              D_dis += bkn.Cells(9).Value
                                                              D_pay += bkn.Cells(8).Value
                                                          End Sub)
