@@ -11229,3 +11229,43 @@ BEGIN
   END IF;
 END$$
 DELIMITER ;
+
+-- AR: lines taken from a quotation or order keep their VAT and ST ticks (appended by the AR helper).
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_ORDER_OPEN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_ORDER_OPEN`(IN P_TYPE VARCHAR(10), IN P_IDS TEXT, IN P3 VARCHAR(255))
+BEGIN
+  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_open AS
+    SELECT P_TYPE AS NumType, D.var_id, D.int_line, D.int_poline, D.var_itemid, D.txt_desc, D.var_locid, D.var_claid, D.var_uomid, D.dou_qty,
+           D.dou_price, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_comprice,
+           D.dou_qty AS dou_orderqty, D.dou_foc AS dou_orderfoc
+      FROM dorvolio_ar_quo_det D INNER JOIN dorvolio_ar_quo H ON H.var_id = D.var_id
+     WHERE P_TYPE = 'AR-QUO' AND FIND_IN_SET(D.var_id, P_IDS) > 0 AND H.var_status NOT IN ('Deleted', 'Close - Lost')
+    UNION ALL
+    SELECT P_TYPE, D.var_id, D.int_line, D.int_poline, D.var_itemid, D.txt_desc, D.var_locid, D.var_claid, D.var_uomid, D.dou_qty,
+           D.dou_price, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_comprice, D.dou_qty, D.dou_foc
+      FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
+     WHERE P_TYPE = 'AR-SO' AND FIND_IN_SET(D.var_id, P_IDS) > 0 AND H.var_status NOT IN ('Deleted', 'Cancelled');
+  -- The union widens the flags to TINYINT(4); as TINYINT(1) they read as ticks in the grids.
+  ALTER TABLE dorvolio_tmp_ar_open MODIFY tin_vat TINYINT(1), MODIFY tin_wht TINYINT(1);
+  
+  UPDATE dorvolio_tmp_ar_open O
+     SET O.dou_orderqty = O.dou_orderqty - COALESCE((SELECT SUM(D.dou_qty) FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
+                                                     WHERE D.var_potype = O.NumType AND D.var_poid = O.var_id AND D.int_poline = O.int_poline
+                                                       AND D.var_itemid = O.var_itemid AND H.var_status <> 'Deleted' AND H.var_id <> V_ID), 0),
+         O.dou_orderfoc = O.dou_orderfoc - COALESCE((SELECT SUM(D.dou_foc) FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
+                                                     WHERE D.var_potype = O.NumType AND D.var_poid = O.var_id AND D.int_poline = O.int_poline
+                                                       AND D.var_itemid = O.var_itemid AND H.var_status <> 'Deleted' AND H.var_id <> V_ID), 0);
+  
+  UPDATE dorvolio_tmp_ar_open O
+     SET O.dou_orderqty = O.dou_orderqty - COALESCE((SELECT SUM(D.dou_qty) FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
+                                                     WHERE H.var_so = O.var_id AND D.int_poline = O.int_poline AND D.var_itemid = O.var_itemid
+                                                       AND H.var_status NOT IN ('Deleted', 'Cancelled') AND H.var_id <> V_ID), 0),
+         O.dou_orderfoc = O.dou_orderfoc - COALESCE((SELECT SUM(D.dou_foc) FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
+                                                     WHERE H.var_so = O.var_id AND D.int_poline = O.int_poline AND D.var_itemid = O.var_itemid
+                                                       AND H.var_status NOT IN ('Deleted', 'Cancelled') AND H.var_id <> V_ID), 0)
+   WHERE O.NumType = 'AR-QUO';
+END$$
+DELIMITER ;
