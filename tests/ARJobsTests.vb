@@ -380,6 +380,7 @@ Public Class ARJobsTests
                           ' The sale and its VAT reversed against the receivable, the unit back in at the 4 it went out at.
                           Assert.Equal({"1100|0|11", "4100|10|0", "2100|1|0", "1200|4|0", "5000|0|4"}, Journal("dorvolio_ar_ret", Ret))
                           Assert.Equal(19.0, CDbl(CustomModule.GetTable("dorvolio_sl_ic_batch", "SUM(dou_qty)", Nothing, {"var_itemid", "=", "TAR-I"}, Nothing, Nothing).Rows(0)(0)))
+                          Assert.Equal("Partially Returned", Value("dorvolio_ar_in", "var_retpmtstatus", "var_id", "=", Inv))
                           Answer(Sub() R.Click_Post_Delete())
                           Assert.Equal("Open", Value("dorvolio_ar_ret", "var_status", "var_id", "=", Ret))
                           Assert.Null(Value("dorvolio_gl_je", "int_jid", "var_modid", "=", "AR-RET", "AND", "var_docid", "=", Ret))
@@ -447,6 +448,7 @@ Public Class ARJobsTests
                           Dim Sm As String = C(S, "T_ID").Text
                           Assert.Equal("In Progress", Value("dorvolio_ar_sm", "var_status", "var_id", "=", Sm))
                           Assert.Equal(2.0, CDbl(Value("dorvolio_ar_sm_det", "dou_qty", "var_id", "=", Sm)))
+                          Assert.Equal("Partially Shipped", Value("dorvolio_ar_in", "var_shippmtstatus", "var_id", "=", Inv))
                       End Using
                       Dim Part As DataTable = CustomModule.GetProcedure("DORVOLIO_PRO_DIALOG_ORDER", "var_column", "", "var_range", "All", "dat_df", Today, "dat_dt", Today,
                                                                         "P1", "AR-SM", "P2", "TAR-C", "P3", "Partially Shipped", "P4", "").Tables(0)

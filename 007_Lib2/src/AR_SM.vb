@@ -157,6 +157,8 @@ Public Class AR_SM
                                                    "var_uom", NullOK(R.Cells(COL_UOM.Index).Value), "dou_qtyord", ToDouble(R.Cells(COL_ORD.Index).Value),
                                                    "dou_qtyprev", ToDouble(R.Cells(COL_PREV.Index).Value), "dou_qty", ToDouble(R.Cells(COL_QTY.Index).Value)})
             Next
+            ' The shipped documents show their new shipment status.
+            ExecuteProcedue("DORVOLIO_PRO_AR_SM_STATUS", "P1", Id)
             Loading_Message(1, If(M_SAVE.Tag = "", 0, 2), "Shipment " & Id)
             T_ID.Text = Id : L_STATUS.Text = Status
             ARR_INDEX(20) = INDEX_NUM("dorvolio_ar_sm", Id, "")
@@ -172,6 +174,7 @@ Public Class AR_SM
             If Not Exist("dorvolio_ar_sm", "var_id", {"var_id", "=", T_ID.Text.Trim, "AND", "var_status", "<>", "Deleted"}, Nothing, False) Then Exit Sub
             If Loading_Message(2, 5, "shipment " & T_ID.Text.Trim) Then
                 UpdateTable("dorvolio_ar_sm", {"var_id", "=", T_ID.Text.Trim}, {"var_status", "Deleted", "var_modify", UID, "dat_modify", Now})
+                ExecuteProcedue("DORVOLIO_PRO_AR_SM_STATUS", "P1", T_ID.Text.Trim)
                 ARR_INDEX(20) = INDEX_NUM("dorvolio_ar_sm", T_ID.Text.Trim, "")
                 B_N.PerformClick()
             End If
