@@ -293,9 +293,13 @@ Public Class GL_JE
 
     Private Sub DGV_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellEndEdit
         If DGV.Columns(e.ColumnIndex).Name <> "Account Id" Then Exit Sub
-        Dim R As DataGridViewRow = DGV.Rows(e.RowIndex)
-        Dim DT As DataTable = GetTable("dorvolio_mt_acc", "COALESCE(var_name, '')", Nothing, {"var_id", "=", NullOK(R.Cells("Account Id").Value).Trim}, Nothing, Nothing)
-        R.Cells("Account Name").Value = If(DT.Rows.Count = 0, "", DT.Rows(0)(0))
+        ' Mono reads the cells of a row still being added as empty here, so the name is looked up
+        ' once the edit has ended and the row is in the grid.
+        BeginInvoke(New Action(Sub()
+                                   Dim R As DataGridViewRow = DGV.Rows(e.RowIndex)
+                                   Dim DT As DataTable = GetTable("dorvolio_mt_acc", "COALESCE(var_name, '')", Nothing, {"var_id", "=", NullOK(R.Cells("Account Id").Value).Trim}, Nothing, Nothing)
+                                   R.Cells("Account Name").Value = If(DT.Rows.Count = 0, "", DT.Rows(0)(0))
+                               End Sub))
     End Sub
 
     Private Sub DGV_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged
