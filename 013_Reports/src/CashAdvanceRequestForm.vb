@@ -284,6 +284,7 @@ Public Class RPT_CB_CAR
     ''' 7) and 1-based row position.
     ''' </summary>
     Public Sub DGV_CellValueChanged(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SignatureGrid.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             Dim dgr As DataGridViewRow = SignatureGrid.Rows(e.RowIndex)
             UpdateTable("dorvolio_sys_sign", {"var_id", "=", Param(3), "AND", "int_line", "=", dgr.Cells(7).Value, "AND", "int_sortor", "=", e.RowIndex + 1},

@@ -332,6 +332,7 @@ Public Class RPT_IA_LIS
     End Sub
 
     Public Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If Not e.RowIndex = -1 And Not e.ColumnIndex = -1 Then
             With DGV.Rows(e.RowIndex)
                 ' Each edit is written straight to dorvolio_sys_sign, keyed by the row's line (cell 7)

@@ -323,6 +323,7 @@ Public Class RPT_TF
 
 
     Public Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SignatureGrid.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             Dim Row As DataGridViewRow = SignatureGrid.Rows.Item(e.RowIndex)
             With Row

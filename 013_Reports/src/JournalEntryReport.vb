@@ -305,6 +305,7 @@ Public Class RPT_JE
     End Sub
 
     Sub DGV_CellValueChanged(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         ' Edits go straight to dorvolio_sys_sign so the preview prints them. EditMode marks that the
         ' stored lines must be restored later.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then

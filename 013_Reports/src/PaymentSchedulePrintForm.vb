@@ -334,6 +334,7 @@ ToBoolean(r.Cells(6).Value))
     End Sub
 
     Public Sub DGV_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles SignatureGrid.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             Dim DR As DataGridViewRow = SignatureGrid.Rows(e.RowIndex)
             ' Each edit is written straight to dorvolio_sys_sign, so a preview reads the edited

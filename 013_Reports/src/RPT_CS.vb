@@ -300,6 +300,7 @@ Public Class RPT_CS
         End With
     End Sub
     Sub DGV_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             With DGV.Rows(e.RowIndex)
                 ' Cell 7 holds the row's int_line. Each edit is written at once so the preview

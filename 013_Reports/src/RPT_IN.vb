@@ -277,6 +277,7 @@ Public Class RPT_IN
     ''' position, so the report reads it on preview.
     ''' </summary>
     Public Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex = -1 Or e.ColumnIndex = -1 Then Exit Sub
         With DGV.Rows(e.RowIndex)
             Call UpdateTable("dorvolio_sys_sign", {"var_id", "=", Param(3), "AND", "int_line", "=", .Cells(7).Value, "AND", "int_sortor", "=", e.RowIndex + 1},

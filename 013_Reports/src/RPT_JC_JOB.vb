@@ -258,6 +258,7 @@ Partial Public Class RPT_JC_JOB
     Public Property MAX_LINE As Integer
     Private WithEvents BTN_GRID As Button
     Public Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SignatureGrid.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             Dim DGVRow As DataGridViewRow = SignatureGrid.Rows(e.RowIndex)
             ' Each cell edit is written straight to dorvolio_sys_sign, keyed by the row's template line

@@ -350,6 +350,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
     ''' marks that the stored rows now differ from those loaded at open.
     ''' </summary>
     Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SignatureGrid.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             With SignatureGrid.Rows(e.RowIndex)
                 UpdateTable("dorvolio_sys_sign", _

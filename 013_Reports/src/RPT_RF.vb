@@ -347,6 +347,7 @@ Public Class RPT_RF
     ''' so the report reads it on preview.
     ''' </summary>
     Public Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex = -1 Or e.ColumnIndex = -1 Then Exit Sub
 
         With DGV.Rows(e.RowIndex)

@@ -327,6 +327,7 @@ Public Class RPT_SM
     End Sub
 
     Public Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             Dim row As DataGridViewRow = DGV.Rows(e.RowIndex)
             ' Each cell edit goes straight to dorvolio_sys_sign for the shown template line (column 7)
