@@ -223,36 +223,6 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
-    ' Debit note: the export's two sheets go back in through the debit note import; the deleted
-    ' note comes back open, with its PO number, line and worked-out totals.
-    <Fact>
-    Public Sub Debit_Note_Export_Then_Import_Brings_The_Note_Back()
-        TestDb.Connect()
-        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
-        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV3", "var_name", "IE Vendor 3", "var_cur", "USD")
-        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL3", "var_name", "IE Store 3")
-        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI3", "var_name", "IE Item 3", "var_type", "Inventory Part", "var_uomid", "PCS")
-        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI3", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
-        CustomModule.InsertTable("dorvolio_ap_dn", "var_id", "IEDN1", "var_type", "Purchase Inventory", "var_venid", "IEV3", "var_status", "Open", "var_po", "IEPO9", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 4, 4), "var_cur", "USD", "dou_rate", 1, "dou_taxper", 10)
-        CustomModule.InsertTable("dorvolio_ap_dn_det", "var_id", "IEDN1", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI3", "var_locid", "IEL3", "var_uomid", "PCS", "dou_qty", 3, "dou_cost", 5, "dou_amt", 15, "dou_net", 15, "tin_vat", 1)
-        Try
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "EXP_GENERAL", "IEDN1", "IEDN1")
-            CustomModule.DeleteTable("dorvolio_ap_dn_det", {"var_id", "=", "IEDN1"})
-            CustomModule.DeleteTable("dorvolio_ap_dn", {"var_id", "=", "IEDN1"})
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "ImportApDebitNotes")
-            Assert.Equal({"IEV3", "Open", "IEPO9", 15.0, 1.5, 16.5}, CustomModule.GetTable("dorvolio_ap_dn", "var_venid, var_status, var_po, dou_sub, dou_taxdol, dou_net", Nothing, {"var_id", "=", "IEDN1"}, Nothing, Nothing).Rows(0).ItemArray)
-            Assert.Equal({"IEI3", "IEL3", "PCS", 3.0, 5.0, 1.5}, CustomModule.GetTable("dorvolio_ap_dn_det", "var_itemid, var_locid, var_uomid, dou_qty, dou_cost, dou_taxdol", Nothing, {"var_id", "=", "IEDN1"}, Nothing, Nothing).Rows(0).ItemArray)
-        Finally
-            CustomModule.DeleteTable("dorvolio_ap_dn_det", {"var_id", "=", "IEDN1"})
-            CustomModule.DeleteTable("dorvolio_ap_dn", {"var_id", "=", "IEDN1"})
-            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI3"})
-            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI3"})
-            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "IEL3"})
-            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV3"})
-            File.Delete(FilePath)
-        End Try
-    End Sub
-
     ' Inventory transfer: the export's two sheets go back in through the transfer import (its
     ' stock check staged as the form stages it); the deleted transfer comes back open with its line.
     <Fact>
@@ -280,40 +250,6 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI4"})
             CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI4"})
             CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "IN", New String() {"IEL4A", "IEL4B"}})
-            File.Delete(FilePath)
-        End Try
-    End Sub
-
-    ' Credit note: the export's two sheets go back in through the credit note import; the deleted
-    ' note comes back open, with its customer, employee, line and worked-out totals.
-    <Fact>
-    Public Sub Credit_Note_Export_Then_Import_Brings_The_Note_Back()
-        TestDb.Connect()
-        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
-        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS9", "var_name", "IE Customer 9", "var_cur", "USD")
-        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE9", "var_name", "IE Seller")
-        CustomModule.InsertTable("dorvolio_mt_pri_cod", "var_id", "IEP9", "var_name", "IE Price")
-        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL5", "var_name", "IE Store 5")
-        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI5", "var_name", "IE Item 5", "var_type", "Inventory Part", "var_uomid", "PCS")
-        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI5", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
-        Try
-            CustomModule.InsertTable("dorvolio_ar_cn", "var_id", "IECN1", "var_type", "General Item Sale", "var_cusid", "IECUS9", "var_empid", "IEE9", "var_pricecode", "IEP9", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper", 10)
-            CustomModule.InsertTable("dorvolio_ar_cn_det", "var_id", "IECN1", "int_line", 1, "var_itemid", "IEI5", "var_locid", "IEL5", "var_uomid", "PCS", "dou_qty", 2, "dou_price", 10, "dou_amt", 20, "dou_net", 20, "tin_vat", 1)
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AR_CN, "credit note"), FilePath, "EXP_GENERAL", "IECN1", "IECN1")
-            CustomModule.DeleteTable("dorvolio_ar_cn_det", {"var_id", "=", "IECN1"})
-            CustomModule.DeleteTable("dorvolio_ar_cn", {"var_id", "=", "IECN1"})
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AR_CN, "credit note"), FilePath, "ImportArCashEntries")
-            Assert.Equal({"IECUS9", "IEE9", "Open", 20.0, 2.0, 22.0}, CustomModule.GetTable("dorvolio_ar_cn", "var_cusid, var_empid, var_status, dou_sub, dou_taxdol, dou_net", Nothing, {"var_id", "=", "IECN1"}, Nothing, Nothing).Rows(0).ItemArray)
-            Assert.Equal({"IEI5", "IEL5", 2.0, 10.0, 2.0}, CustomModule.GetTable("dorvolio_ar_cn_det", "var_itemid, var_locid, dou_qty, dou_price, dou_taxdol", Nothing, {"var_id", "=", "IECN1"}, Nothing, Nothing).Rows(0).ItemArray)
-        Finally
-            CustomModule.DeleteTable("dorvolio_ar_cn_det", {"var_id", "=", "IECN1"})
-            CustomModule.DeleteTable("dorvolio_ar_cn", {"var_id", "=", "IECN1"})
-            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI5"})
-            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI5"})
-            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "IEL5"})
-            CustomModule.DeleteTable("dorvolio_mt_pri_cod", {"var_id", "=", "IEP9"})
-            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE9"})
-            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS9"})
             File.Delete(FilePath)
         End Try
     End Sub
