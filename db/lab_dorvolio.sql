@@ -11401,6 +11401,125 @@ BEGIN
 END$$
 DELIMITER ;
 
+-- AR: the return and shipment statuses the sales documents show (appended by the AR helper).
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_RET_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_RET_STATUS`(IN P1 VARCHAR(50))
+BEGIN
+  -- Return status of the invoices return P1 takes lines from: what the posted returns took back
+  -- of what was sold.
+  UPDATE dorvolio_ar_in H
+         INNER JOIN (SELECT D.var_id, SUM(D.dou_qty + D.dou_foc) AS dou_sold,
+                            SUM(COALESCE((SELECT SUM(R.dou_qty + R.dou_foc) FROM dorvolio_ar_ret_det R INNER JOIN dorvolio_ar_ret T ON T.var_id = R.var_id
+                                           WHERE T.var_status = 'Posted' AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0)) AS dou_ret
+                       FROM dorvolio_ar_in_det D
+                      WHERE D.var_id IN (SELECT var_poid FROM dorvolio_ar_ret_det WHERE var_id = P1)
+                      GROUP BY D.var_id) S ON S.var_id = H.var_id
+     SET H.var_retpmtstatus = IF(S.dou_ret <= 0, NULL, IF(S.dou_ret >= S.dou_sold - 0.000001, 'Fully Returned', 'Partially Returned'));
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_SM_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AR_SM_STATUS`(IN P1 VARCHAR(50))
+BEGIN
+  -- Shipment status of the documents shipment P1 takes lines from, as the shipment listing
+  -- (DORVOLIO_PRO_DIALOG_ORDER) tells it.
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_sm;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_sm AS
+  SELECT H.var_type, T.var_poid, SUM(IF(H.var_status <> 'Deleted', T.dou_qty, 0)) AS dou_qty
+    FROM dorvolio_ar_sm_det T INNER JOIN dorvolio_ar_sm H ON H.var_id = T.var_id
+   WHERE (H.var_type, T.var_poid) IN (SELECT H2.var_type, T2.var_poid FROM dorvolio_ar_sm_det T2 INNER JOIN dorvolio_ar_sm H2 ON H2.var_id = T2.var_id WHERE H2.var_id = P1)
+   GROUP BY H.var_type, T.var_poid;
+  UPDATE dorvolio_ar_in D INNER JOIN dorvolio_tmp_ar_sm S ON S.var_type = 'AR-IN' AND S.var_poid = D.var_id
+     SET D.var_shippmtstatus = CASE WHEN S.dou_qty <= 0 THEN 'Unshipped'
+                                    WHEN S.dou_qty >= (SELECT SUM(Q.dou_qty + Q.dou_foc) FROM dorvolio_ar_in_det Q WHERE Q.var_id = D.var_id) - 0.000001 THEN 'Fully Shipped'
+                                    ELSE 'Partially Shipped' END;
+  UPDATE dorvolio_ar_ret D INNER JOIN dorvolio_tmp_ar_sm S ON S.var_type = 'AR-RET' AND S.var_poid = D.var_id
+     SET D.var_shippmtstatus = CASE WHEN S.dou_qty <= 0 THEN 'Unshipped'
+                                    WHEN S.dou_qty >= (SELECT SUM(Q.dou_qty + Q.dou_foc) FROM dorvolio_ar_ret_det Q WHERE Q.var_id = D.var_id) - 0.000001 THEN 'Fully Shipped'
+                                    ELSE 'Partially Shipped' END;
+  UPDATE dorvolio_ar_cn D INNER JOIN dorvolio_tmp_ar_sm S ON S.var_type = 'AR-CN' AND S.var_poid = D.var_id
+     SET D.var_shippmtstatus = CASE WHEN S.dou_qty <= 0 THEN 'Unshipped'
+                                    WHEN S.dou_qty >= (SELECT SUM(Q.dou_qty + Q.dou_foc) FROM dorvolio_ar_cn_det Q WHERE Q.var_id = D.var_id AND COALESCE(Q.var_itemid, '') <> '') - 0.000001 THEN 'Fully Shipped'
+                                    ELSE 'Partially Shipped' END;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_sm;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_RET_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_RET_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  -- Reverses the sale: the goods come back in at the cost the sale took them out at (the invoice
+  -- line's cost, else the item's cost), the receivable is credited, the sales return account,
+  -- VAT and ST debited, stock debited and cost of sales credited.
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_CUS, V_CUSGRO VARCHAR(100);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_LINE, V_LOT, V_JID, V_BATCH INT;
+  DECLARE V_ITEM, V_LOC, V_CLA, V_GRO VARCHAR(50);
+  DECLARE V_QTY, V_UNIT DOUBLE;
+  DECLARE C CURSOR FOR
+    SELECT D.int_line, D.var_itemid, COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
+           (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1), D.int_lotid, COALESCE(I.var_groupid, ''),
+           (SELECT N.dou_funcost / NULLIF((N.dou_qty + N.dou_foc) * COALESCE(NU.dou_con, 1), 0) FROM dorvolio_ar_in_det N
+              LEFT JOIN dorvolio_mt_ite_uom NU ON NU.var_id = N.var_itemid AND NU.var_uomid = N.var_uomid
+             WHERE N.var_id = D.var_poid AND N.int_line = D.int_poline AND N.var_itemid = D.var_itemid)
+      FROM dorvolio_ar_ret_det D INNER JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+      LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+     WHERE D.var_id = P1 AND D.dou_qty + D.dou_foc <> 0 AND COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part');
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  SELECT H.var_cusid, COALESCE(C.var_groupid, ''), H.dat_date INTO V_CUS, V_CUSGRO, V_DATE
+    FROM dorvolio_ar_ret H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
+   WHERE H.var_id = P1 AND H.var_status = 'Open';
+  IF V_CUS IS NULL THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open sale return can be posted.';
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
+  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
+  OPEN C;
+  L: LOOP
+    FETCH C INTO V_LINE, V_ITEM, V_LOC, V_CLA, V_QTY, V_LOT, V_GRO, V_UNIT;
+    IF V_DONE = 1 THEN LEAVE L; END IF;
+    SET V_UNIT = COALESCE(V_UNIT, DORVOLIO_FUN_ITEM_COST(V_ITEM, '', V_LOC, V_DATE));
+    CALL DORVOLIO_PRO_AR_STOCK_IN('AR-RET', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY, V_UNIT, V_DATE, V_BATCH);
+    UPDATE dorvolio_ar_ret_det SET dou_funcost = ROUND(V_QTY * V_UNIT, 6) WHERE var_id = P1 AND int_line = V_LINE;
+    INSERT INTO dorvolio_tmp_ar_je VALUES (4, DORVOLIO_FUN_AR_ACC('IC', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, V_QTY * V_UNIT, 0),
+                                          (5, DORVOLIO_FUN_AR_ACC('COGS', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, 0, V_QTY * V_UNIT);
+  END LOOP;
+  CLOSE C;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 1, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Sale return ', P1), H.var_claid,
+         0, SUM(D.dou_funnet + D.dou_funtaxdol + D.dou_funtaxdol1)
+    FROM dorvolio_ar_ret H INNER JOIN dorvolio_ar_ret_det D ON D.var_id = H.var_id WHERE H.var_id = P1 GROUP BY H.var_claid;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 2, DORVOLIO_FUN_AR_ACC('REVENUE_RETURN', D.var_itemid, I.var_groupid),
+         COALESCE(NULLIF(D.txt_desc, ''), D.var_itemid), D.var_claid, D.dou_funnet, 0
+    FROM dorvolio_ar_ret_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid WHERE D.var_id = P1;
+  INSERT INTO dorvolio_tmp_ar_je
+  SELECT 3, DORVOLIO_FUN_AR_ACC('VAT-AR', '', ''), 'VAT', '', SUM(dou_funtaxdol), 0 FROM dorvolio_ar_ret_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AR_ACC('ST-AR', '', ''), 'Specific tax', '', SUM(dou_funtaxdol1), 0 FROM dorvolio_ar_ret_det WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AR_JOURNAL('AR-RET', P1, V_DATE, CONCAT('Sale return ', P1, ' from ', V_CUS), P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
+  UPDATE dorvolio_ar_ret SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW(),
+                             var_pmtstatus = COALESCE(var_pmtstatus, 'Unpaid')
+   WHERE var_id = P1;
+  CALL DORVOLIO_PRO_AR_RET_STATUS(P1);
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_RET_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_RET_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
+BEGIN
+  -- Unposts the return (stock and journal out again); P3 = 1 posts it again (repost).
+  CALL DORVOLIO_PRO_AR_UNPOST('AR-RET', P1);
+  UPDATE dorvolio_ar_ret_det SET dou_funcost = 0 WHERE var_id = P1;
+  UPDATE dorvolio_ar_ret SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
+  CALL DORVOLIO_PRO_AR_RET_STATUS(P1);
+  IF P3 = 1 THEN
+    CALL DORVOLIO_PRO_POST_AR_RET_1(P1, P2, -1, -1, -1, -1, -1);
+  END IF;
+END$$
+DELIMITER ;
+
 -- Issue 14 (session 2): usage lines generated from templates are new lines, numbered after the
 -- lines already in the document (int_line 0, which IC_IU.Insert_Detail counts from).
 DELIMITER $$
