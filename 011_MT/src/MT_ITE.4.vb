@@ -317,17 +317,17 @@ Partial Public Class MT_ITE
 
                 '--> Check Tally Database - Item UOM
                 ITM_ASSEM = (From X As DataGridViewRow In DGV2.Rows
-                        Where X.Cells(5).Value <> ""
+                        Where X.Cells(3).Value <> ""
                         Select X.Cells(0).Value).ToArray
 
-                ' Column 5 holds a unit of the component item in column 0. Both IN lists come from
+                ' Column 3 holds a unit of the component item in column 0. Both IN lists come from
                 ' the same rows, so the query can also return pairs that no row uses. For
                 ' components A and B with units PCS and BOX, it may return (A, BOX). Each row is
                 ' still matched on its own exact pair, so A with PCS passes only if (A, PCS)
                 ' exists.
                 Dim ITM_ASSEM_UOM = (From X As DataGridViewRow In DGV2.Rows
-                        Where X.Cells(5).Value <> ""
-                        Select X.Cells(5).Value).ToArray
+                        Where X.Cells(3).Value <> ""
+                        Select X.Cells(3).Value).ToArray
 
                 ' The lookup returns every stored item and unit pair that falls inside both lists.
                 TBL = CustomClass.CustomModule.GetTable("dorvolio_mt_ite_uom",
@@ -340,8 +340,8 @@ Partial Public Class MT_ITE
                 TBL.PrimaryKey = {TBL.Columns(0), TBL.Columns(1)}
 
                 rowinvalid = (From X As DataGridViewRow In DGV2.Rows
-                              Where X.Cells(5).Value <> "" AndAlso Not TBL.Rows.Contains({X.Cells(0).Value, X.Cells(5).Value})
-                              Select X.Cells(5)).FirstOrDefault
+                              Where X.Cells(3).Value <> "" AndAlso Not TBL.Rows.Contains({X.Cells(0).Value, X.Cells(3).Value})
+                              Select X.Cells(3)).FirstOrDefault
 
                 If IsNothing(rowinvalid) = False Then
                     Call CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Info, CustomClass.CustomModule.MSG_KEY.Empty, "Unit of Measure")
