@@ -167,6 +167,31 @@ Public Class ICJobsTests
     End Sub
 
     <Fact>
+    Public Sub IC_IU_Dated_In_A_Locked_Period_Is_Not_Posted()
+        Dim Lock As Object() = {"var_modid", "=", "UNDEFINE", "AND", "int_year", "=", 2023, "AND", "int_month", "=", 6}
+        Dim Saved As DataTable = GetTable("dorvolio_sys_lock", "*", Nothing, Lock, Nothing, Nothing)
+        DeleteTable("dorvolio_sys_lock", Lock)
+        InsertTable("dorvolio_sys_lock", "var_modid", "UNDEFINE", "int_year", 2023, "int_month", 6, "dat_start", #6/1/2023#, "dat_end", #6/30/2023#, "tin_lock", 1)
+        Try
+            WithStock(Sub()
+                          Using Frm As New Lib3.IC_IU
+                              NewDocument(Frm, Frm.DGV, {"Item Id", "ICT-1", "Uom Id", "PCS", "Quantity", 4, "Location Id", "ICT-A", "Usage Type", "Apply to GL Account"})
+                              CType(Ctl(Frm, "D_DATE"), DateTimePicker).Value = #6/15/2023#
+                              Click(Frm, "M_SAVE")
+                              Click(Frm, "M_ACTION_1")
+                              Assert.Equal("Open", Ctl(Frm, "L_STATUS").Text)
+                              Assert.Equal(20.0, Qoh("ICT-1", "ICT-A"))
+                          End Using
+                      End Sub)
+        Finally
+            DeleteTable("dorvolio_sys_lock", Lock)
+            For Each R As DataRow In Saved.Rows
+                InsertTable("dorvolio_sys_lock", Saved.Columns.Cast(Of DataColumn).SelectMany(Function(C) {C.ColumnName, R(C)}).ToArray)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub IC_IU_TEM_Keeps_Its_Lines_For_The_Usage_Generated_From_It()
         WithStock(Sub()
                       Using Frm As New Lib3.IC_IU_TEM
