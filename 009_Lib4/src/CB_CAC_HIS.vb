@@ -54,7 +54,7 @@ Public Class CB_CAC_HIS
             .MdiParent = F
             .Show()
             ARR_INDEX(FrmRep.FrmCBCAC) = INDEX_NUM("dorvolio_cb_cac", DGV1.Rows(e.RowIndex).Cells(0).Value, "")
-            ' Called directly: under Mono a form just shown from this dialog takes no click on B_N yet.
+            ' Called directly: while this dialog is modal, Mono disables the main window, so a click on B_N would do nothing.
             .Pagination_Click(.B_N, EventArgs.Empty)
         End With
         DialogResult = Windows.Forms.DialogResult.OK

@@ -194,10 +194,12 @@ namespace Lib5
                                     f.WindowState = FormWindowState.Normal;
                                     // Each document type writes its own ARR_INDEX slot: 7, 8, 9,
                                     // 14, 17, 18 and 24. The slot is filled after the target form
-                                    // is shown and before its B_N button is clicked. That order is
-                                    // kept in every case.
+                                    // is shown and before its B_N handler runs. That order is kept
+                                    // in every case. The handler is called directly: while this
+                                    // dialog is modal, Mono disables the main window, so a click on
+                                    // B_N would do nothing.
                                     CustomClass.CustomModule.ARR_INDEX[7] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ap_in", Conversions.ToString(dr.Cells["Document No"].Value), "");
-                                    f.B_N.PerformClick();
+                                    f.Pagination_Click(f.B_N, EventArgs.Empty);
                                     f = null;
                                     break;
                                 }
@@ -222,7 +224,7 @@ namespace Lib5
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[8] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ap_ret", Conversions.ToString(dr.Cells["Document No"].Value), "");
-                                    f.B_N.PerformClick();
+                                    f.Pagination_Click(f.B_N, EventArgs.Empty);
                                     f = null;
                                     break;
                                 }
@@ -247,7 +249,7 @@ namespace Lib5
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[9] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ap_dn", Conversions.ToString(dr.Cells["Document No"].Value), "");
-                                    f.B_N.PerformClick();
+                                    f.Pagination_Click(f.B_N, EventArgs.Empty);
                                     f = null;
                                     break;
                                 }
@@ -272,7 +274,7 @@ namespace Lib5
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[14] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ar_in", Conversions.ToString(dr.Cells["Document No"].Value), "");
-                                    f.B_N.PerformClick();
+                                    f.Pagination_Click(f.B_N, EventArgs.Empty);
                                     f = null;
                                     break;
                                 }
@@ -297,7 +299,7 @@ namespace Lib5
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[17] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ar_ret", Conversions.ToString(dr.Cells["Document No"].Value), "");
-                                    f.B_N.PerformClick();
+                                    f.Pagination_Click(f.B_N, EventArgs.Empty);
                                     f = null;
                                     break;
                                 }
@@ -322,7 +324,7 @@ namespace Lib5
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[18] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ar_cn", Conversions.ToString(dr.Cells["Document No"].Value), "");
-                                    f.B_N.PerformClick();
+                                    f.Pagination_Click(f.B_N, EventArgs.Empty);
                                     f = null;
                                     break;
                                 }
@@ -347,7 +349,7 @@ namespace Lib5
                                     f.Show();
                                     f.WindowState = FormWindowState.Normal;
                                     CustomClass.CustomModule.ARR_INDEX[24] = CustomClass.CustomModule.INDEX_NUM("dorvolio_ic_iu", Conversions.ToString(dr.Cells["Document No"].Value), "");
-                                    f.B_N.PerformClick();
+                                    f.Pagination_Click(f.B_N, EventArgs.Empty);
                                     f = null;
                                     break;
                                 }
