@@ -230,35 +230,23 @@ Partial Public Class SYS_IE
             ' These are the codes of the account types whose Currency flag is "1".
             Dim AccountCodes As List(Of String) = (From iRow1 In Data2.Tables(1).Rows.Cast(Of DataRow) Where iRow1.Item("Currency").ToString = "1" Select Code = iRow1.Item("code").ToString).ToList
 
-            ' A non-blank Currency passes only if it is one of those codes and the default
-            ' currency is found in table 2.
-            iRow = (From iRow1 In Dt.Rows.Cast(Of DataRow) Where Not String.IsNullOrEmpty(iRow1.Item("Currency")) AndAlso (AccountCodes.Contains(iRow1.Item("Currency").ToString) = False OrElse Data2.Tables(2).Rows.Find(CurrencyCode) Is Nothing) Select iRow1).FirstOrDefault
+            ' A non-blank Currency passes only on an account of one of those types and when it is
+            ' found in table 2.
+            iRow = (From iRow1 In Dt.Rows.Cast(Of DataRow) Where NullOK(iRow1.Item("Currency")) <> "" AndAlso (AccountCodes.Contains(iRow1.Item("Account Type ID").ToString) = False OrElse Data2.Tables(2).Rows.Find(iRow1.Item("Currency").ToString) Is Nothing) Select iRow1).FirstOrDefault
             If IsNothing(iRow) = False Then MsgBox("Invalid Currency: '" & iRow.Item("Currency") & "' in line number: " & (Dt.Rows.IndexOf(iRow) + 2), MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
 
             '----------Insert Data to Detatable----------
             Dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(iRow1)
                                                         Dim sRow As DataRow = _dataSet.Tables(0).NewRow
-                                                        ' The name fills both the key and name columns, so
-                                                        ' update mode matches existing accounts by name.
-                                                        sRow(0) = iRow1.Item("Name").ToString
-                                                        sRow(1) = iRow1.Item("Name").ToString
-                                                        sRow(2) = iRow1.Item("Account Code").ToString
-                                                        sRow(3) = iRow1.Item("Account Type ID").ToString
-                                                        ' Type id, department, project and fixed-asset flag
-                                                        ' come from the account type row, not from the
-                                                        ' sheet.
-                                                        sRow(4) = Data2.Tables(1).Rows.Find(iRow1.Item("Account Type ID").ToString)("var_id")
-                                                        If String.IsNullOrEmpty(iRow1.Item("Currency")) Then sRow(5) = CurrencyCode Else sRow(5) = Data2.Tables(2).Rows.Find(iRow1.Item("Currency").ToString)("var_id")
-                                                        sRow(6) = Data2.Tables(1).Rows.Find(iRow1.Item("Account Type ID").ToString)("department")
-                                                        sRow(7) = Data2.Tables(1).Rows.Find(iRow1.Item("Account Type ID").ToString)("project")
-                                                        sRow(8) = Data2.Tables(1).Rows.Find(iRow1.Item("Account Type ID").ToString)("fixed_asset")
-                                                        sRow(9) = ToStr(iRow1.Item("Fixed Asset Type"))
-                                                        sRow(10) = iRow1.Item("Loan Goods").ToString
-                                                        sRow(11) = iRow1.Item("Loan Services").ToString
-                                                        sRow(12) = iRow1.Item("Payroll Income").ToString
-                                                        sRow(13) = iRow1.Item("Payroll Deduction").ToString
-                                                        sRow(14) = iRow1.Item("Description")
-                                                        sRow(15) = iRow1.Item("Inactive").ToString
+                                                        ' The account code is the key, so update mode
+                                                        ' matches existing accounts by code.
+                                                        sRow("var_id") = iRow1.Item("Account Code").ToString
+                                                        sRow("var_name") = iRow1.Item("Name").ToString
+                                                        ' The type id comes from the account type row.
+                                                        sRow("int_typeid") = Data2.Tables(1).Rows.Find(iRow1.Item("Account Type ID").ToString)("var_id")
+                                                        If NullOK(iRow1.Item("Currency")) = "" Then sRow("var_cur") = CurrencyCode Else sRow("var_cur") = Data2.Tables(2).Rows.Find(iRow1.Item("Currency").ToString)("var_id")
+                                                        sRow("var_desc") = iRow1.Item("Description")
+                                                        sRow("tin_inactive") = iRow1.Item("Inactive").ToString = "1"
                                                         _dataSet.Tables(0).Rows.Add(sRow)
                                                     End Sub)
 
