@@ -11068,3 +11068,8 @@ INSERT IGNORE INTO `pos_shift` (`var_id`, `var_uid_in`, `dat_in`, `var_status`) 
 INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var_keyword`, `var_text`) VALUES
   ('EN', 'POS_CHANGE_VAT', 0, 'L_TITLE', 'Change VAT'), ('EN', 'POS_CHANGE_ST', 0, 'L_TITLE', 'Change Specific Tax'),
   ('EN', 'POS_CHANGE_SVC', 0, 'L_TITLE', 'Change Service Charge');
+-- ... and its two captions there.
+INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var_keyword`, `var_text`) VALUES
+  ('EN', 'POS_CHANGE_VAT', 0, 'L_DISPER', 'VAT Percent'), ('EN', 'POS_CHANGE_VAT', 0, 'L_DISDOL', 'VAT Amount'),
+  ('EN', 'POS_CHANGE_ST', 0, 'L_DISPER', 'Specific Tax Percent'), ('EN', 'POS_CHANGE_ST', 0, 'L_DISDOL', 'Specific Tax Amount'),
+  ('EN', 'POS_CHANGE_SVC', 0, 'L_DISPER', 'Service Charge Percent'), ('EN', 'POS_CHANGE_SVC', 0, 'L_DISDOL', 'Service Charge Amount');
