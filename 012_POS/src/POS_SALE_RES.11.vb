@@ -266,6 +266,8 @@ Partial Public Class POS_SALE_RES
         If PAY.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim CHANGE As Double = CHANGE_DUE(NET, ToDouble(PAY.T_PRICE.Text))
         If CHANGE < 0 Then MsgBox("The amount received is less than the " & L_NET.Text & ".", vbExclamation, "TENDER") : Exit Sub
+        ' A new take-away order takes its queue number before it is settled, as Done gives it.
+        If SALE_STATUS = "Take Away" AndAlso TAKE_AWAY.OTL_SELECTED.Name = "NEW" Then GENERATE_NEW_TAKE_AWAY()
         Dim RECEIPT As List(Of String) = Nothing
         Try
             Dim LINES As List(Of DataRow) = CUR_LINES()
