@@ -11,7 +11,7 @@ Partial Public Class POS_SALE_RES
 
     Private Sub POS_SALE_RES_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The sale screen fills the program window: its layout stretches, its design size may not fit.
-        If IsMdiChild Then AddHandler Shown, Sub() Bounds = New Rectangle(Point.Empty, MdiParent.Controls.OfType(Of MdiClient).First.ClientSize)
+        If IsMdiChild Then AddHandler Shown, Sub() Size = MdiParent.Controls.OfType(Of MdiClient).First.ClientSize - New Size(Left, Top)
         TBL_CUS.Dock = DockStyle.Fill
 
         ' This must run before Initialize_DGV, because the column formats there are built from
