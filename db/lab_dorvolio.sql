@@ -11823,6 +11823,12 @@ BEGIN
     SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-CUS';
     SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_cus = 1;
     SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_CUS';
+  ELSEIF M = 'MT_ACC' THEN
+    -- Accounts: T0 the accounts, T1 the account types (code as text, id, Currency 1 = the type
+    -- keeps a currency), T2 currencies.
+    SELECT var_id FROM dorvolio_mt_acc;
+    SELECT CAST(var_id AS CHAR) AS code, var_id, CAST(tin_currency AS SIGNED) AS Currency FROM dorvolio_mt_acc_type;
+    SELECT var_id FROM dorvolio_mt_cur;
   END IF;
 END$$
 
@@ -12014,6 +12020,13 @@ BEGIN
            var_accid AS `Receivable Account`, var_pricecode AS `Price Code`, var_term AS `Payment Term Code`,
            var_pmttype AS `Payment Method Code`
       FROM dorvolio_mt_cus WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+  ELSEIF M = 'MT_ACC' THEN
+    -- SHEET1 the accounts as ImportAccounts reads them (Currency only on the types that keep one).
+    SELECT A.var_id AS `Account Code`, A.var_name AS `Name`, A.int_typeid AS `Account Type ID`,
+           IF(T.tin_currency = 1, A.var_cur, '') AS `Currency`, COALESCE(A.var_desc, '') AS `Description`,
+           CAST(A.tin_inactive AS SIGNED) AS `Inactive`
+      FROM dorvolio_mt_acc A LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+     WHERE (F IS NULL OR A.var_id >= F) AND (L IS NULL OR A.var_id <= L) ORDER BY A.var_id;
   END IF;
 END$$
 
@@ -12192,3 +12205,8 @@ INSERT IGNORE INTO `pos_shift` (`var_id`, `var_uid_in`, `dat_in`, `var_status`) 
 INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var_keyword`, `var_text`) VALUES
   ('EN', 'POS_CHANGE_VAT', 0, 'L_TITLE', 'Change VAT'), ('EN', 'POS_CHANGE_ST', 0, 'L_TITLE', 'Change Specific Tax'),
   ('EN', 'POS_CHANGE_SVC', 0, 'L_TITLE', 'Change Service Charge');
+-- ... and its two captions there.
+INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var_keyword`, `var_text`) VALUES
+  ('EN', 'POS_CHANGE_VAT', 0, 'L_DISPER', 'VAT Percent'), ('EN', 'POS_CHANGE_VAT', 0, 'L_DISDOL', 'VAT Amount'),
+  ('EN', 'POS_CHANGE_ST', 0, 'L_DISPER', 'Specific Tax Percent'), ('EN', 'POS_CHANGE_ST', 0, 'L_DISDOL', 'Specific Tax Amount'),
+  ('EN', 'POS_CHANGE_SVC', 0, 'L_DISPER', 'Service Charge Percent'), ('EN', 'POS_CHANGE_SVC', 0, 'L_DISDOL', 'Service Charge Amount');
