@@ -451,7 +451,7 @@ Partial Public Module CustomModule
         text23 = 9
         TIME_CONNECT = 9
         tmsg004 = 9
-        Transfer_Data = 9
+        Transfer_Data = 0
         TRY_ERR = 9
         TypeNotSupport = 9
         U = 2
