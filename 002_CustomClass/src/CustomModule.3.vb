@@ -324,7 +324,7 @@ Partial Public Module CustomModule
         Custom_Message = 9
         Customize = 9
         D = 1
-        D0 = 9
+        D0 = 0
         D1 = 9
         D6 = 9
         DATABASE = 9
