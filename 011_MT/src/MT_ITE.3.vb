@@ -201,7 +201,7 @@ Partial Public Class MT_ITE
         '5
         If DGV_ADDON.Rows.Count > 1 Then
             DGV_ADDON.EndEdit()
-            DGV_ADDON.Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells(0).Value) = True).ToList.ForEach(Sub(R) Ds.Tables(5).Rows.Add(Num, R.Cells(1).Value))
+            DGV_ADDON.Rows.Cast(Of DataGridViewRow).Where(Function(r) NullOK(r.Cells(0).Value) <> "").ToList.ForEach(Sub(R) Ds.Tables(5).Rows.Add(Num, R.Cells(0).Value))
         End If
 
         '3
