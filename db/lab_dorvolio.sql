@@ -11211,6 +11211,18 @@ BEGIN
     SELECT var_id FROM dorvolio_mt_acc;
     SELECT CAST(var_id AS CHAR) AS code, var_id, CAST(tin_currency AS SIGNED) AS Currency FROM dorvolio_mt_acc_type;
     SELECT var_id FROM dorvolio_mt_cur;
+  ELSEIF M = 'MT_EMP' THEN
+    -- Employees (ImportEmployees): T0 the employees in the table's columns, the Employee No
+    -- (var_info4) their id where none is kept; T1 employee groups, T2 positions, T3 currencies,
+    -- T4 the MT-EMP numbering.
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(column_name = 'var_info4', 'COALESCE(NULLIF(var_info4, ''''), var_id) AS var_info4',
+                              CONCAT('`', column_name, '`')) ORDER BY ordinal_position) FROM information_schema.columns
+                              WHERE table_schema = DATABASE() AND table_name = 'dorvolio_mt_emp'), ' FROM dorvolio_mt_emp');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+    SELECT var_id FROM dorvolio_mt_emp_gro;
+    SELECT var_id FROM dorvolio_mt_pos;
+    SELECT var_id FROM dorvolio_mt_cur;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-EMP';
   END IF;
 END$$
 
@@ -11409,6 +11421,15 @@ BEGIN
            CAST(A.tin_inactive AS SIGNED) AS `Inactive`
       FROM dorvolio_mt_acc A LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
      WHERE (F IS NULL OR A.var_id >= F) AND (L IS NULL OR A.var_id <= L) ORDER BY A.var_id;
+  ELSEIF M = 'MT_EMP' THEN
+    -- SHEET1 the employees in the columns EmpInfo reads by position (0-12), then their group and
+    -- position, which the import checks.
+    SELECT var_id AS `Employee ID`, COALESCE(NULLIF(var_info1, ''), var_name) AS `Employee Name Eng`,
+           COALESCE(NULLIF(var_info4, ''), var_id) AS `Employee No`, COALESCE(var_desc, '') AS `Gender`, COALESCE(var_info5, '') AS `ID No`,
+           COALESCE(var_ref1, '') AS `Tax ID`, COALESCE(var_ref2, '') AS `Tax Code`, COALESCE(num_info1, 0) AS `Salary`,
+           COALESCE(num_info2, 0) AS `OT Salary`, int_info1 AS `Date of Birth`, int_info2 AS `Start Date`, int_info3 AS `End Date`,
+           int_info4 AS `Hold Date`, COALESCE(var_groupid, '') AS `Employee Group Code`, COALESCE(var_posid, '') AS `Position Code`
+      FROM dorvolio_mt_emp WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
   END IF;
 END$$
 
@@ -11579,3 +11600,11 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Import and export (005_ImportExport): the employee columns ImportEmployees writes (salary and
+-- overtime salary; birth, start, end and hold dates, which it stores as dates).
+-- ---------------------------------------------------------------------------------------------
+ALTER TABLE dorvolio_mt_emp ADD COLUMN IF NOT EXISTS num_info1 DOUBLE NULL, ADD COLUMN IF NOT EXISTS num_info2 DOUBLE NULL,
+  MODIFY COLUMN int_info1 DATETIME NULL, MODIFY COLUMN int_info2 DATETIME NULL, MODIFY COLUMN int_info3 DATETIME NULL,
+  MODIFY COLUMN int_info4 DATETIME NULL;

@@ -24,6 +24,9 @@ Partial Public Class SYS_IE
             _dataSet.Tables(0).Rows.Clear()
 
             Dim DtExcel = ExcelToDatatable(FilePath, "SHEET1")
+            ' The sheet's rows start Unchanged, as a filled table's do, so the rows found below can
+            ' be marked Modified.
+            DtExcel.AcceptChanges()
 
             Dim InvalidRow As DataRow = Nothing
 
@@ -138,6 +141,9 @@ Partial Public Class SYS_IE
 
                 End If
             End Sub)
+
+            ' The employees changed above are the rows written.
+            If dt.Tables(0).GetChanges() IsNot Nothing Then _dataSet.Tables(0).Merge(dt.Tables(0).GetChanges())
 
             RowCount = _dataSet.Tables(0).Rows.Count
             Progress = 1
