@@ -11223,6 +11223,21 @@ BEGIN
     SELECT var_id FROM dorvolio_mt_pos;
     SELECT var_id FROM dorvolio_mt_cur;
     SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-EMP';
+  ELSEIF M = 'MT_ITE_GRO' THEN
+    -- Item groups: T0 the groups, T1 the item types, T2 accounts, T3 the account columns of the
+    -- sheet (column, setting type, subgroup, as the item group form keeps them), T4 the account
+    -- settings.
+    SELECT var_id FROM dorvolio_mt_ite_gro;
+    SELECT var_name FROM dorvolio_sys_type WHERE var_id = 'IC_TYPE';
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT * FROM (SELECT 'Inventory' AS col, 'IC-GRO' AS var_type, 'NA' AS var_subgroupid UNION ALL SELECT 'Sale', 'REVENUE-GRO', 'NA'
+      UNION ALL SELECT 'Sale Return', 'REVENUE_RETURN-GRO', 'NA' UNION ALL SELECT 'COGS', 'COGS-GRO', 'NA' UNION ALL SELECT 'AC1', 'COGS-GRO', 'AC1'
+      UNION ALL SELECT 'AC2', 'COGS-GRO', 'AC2' UNION ALL SELECT 'AC3', 'COGS-GRO', 'AC3' UNION ALL SELECT 'AC4', 'COGS-GRO', 'AC4'
+      UNION ALL SELECT 'AC5', 'COGS-GRO', 'AC5' UNION ALL SELECT 'Inventory Adjustment', 'IC-IA-GRO', 'NA'
+      UNION ALL SELECT 'Internal Usage', 'IC-IU-GRO', 'NA' UNION ALL SELECT 'Unearned Revenue', 'UNEARNED_REVENUE-GRO', 'NA'
+      UNION ALL SELECT 'Deferred Discount', 'DEFERRED_DISCOUNT-GRO', 'NA' UNION ALL SELECT 'Accumulated Depreciation', 'FA_ACCU_DEPRE-GRO', 'NA'
+      UNION ALL SELECT 'Depreciation Expense', 'FA_DEPRE_EXP-GRO', 'NA') C;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
   END IF;
 END$$
 
@@ -11430,6 +11445,27 @@ BEGIN
            COALESCE(num_info2, 0) AS `OT Salary`, int_info1 AS `Date of Birth`, int_info2 AS `Start Date`, int_info3 AS `End Date`,
            int_info4 AS `Hold Date`, COALESCE(var_groupid, '') AS `Employee Group Code`, COALESCE(var_posid, '') AS `Position Code`
       FROM dorvolio_mt_emp WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+  ELSEIF M = 'MT_ITE_GRO' THEN
+    -- SHEET1 the groups as ImportItemGroups reads them, their accounts in the columns of its T3.
+    SELECT G.var_id AS `Item Group Code`, G.var_name AS `Name`, COALESCE(G.var_type, '') AS `Item Group Type`,
+           COALESCE(G.var_desc, '') AS `Description`, COALESCE(G.var_img, '') AS `Img`, CAST(G.tin_pos AS SIGNED) AS `Show on POS`,
+           CAST(G.tin_inactive AS SIGNED) AS `Inactive`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-GRO' AND var_subgroupid = 'NA') AS `Inventory`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE-GRO' AND var_subgroupid = 'NA') AS `Sale`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE_RETURN-GRO' AND var_subgroupid = 'NA') AS `Sale Return`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'NA') AS `COGS`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC1') AS `AC1`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC2') AS `AC2`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC3') AS `AC3`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC4') AS `AC4`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC5') AS `AC5`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IA-GRO' AND var_subgroupid = 'NA') AS `Inventory Adjustment`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IU-GRO' AND var_subgroupid = 'NA') AS `Internal Usage`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'UNEARNED_REVENUE-GRO' AND var_subgroupid = 'NA') AS `Unearned Revenue`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'DEFERRED_DISCOUNT-GRO' AND var_subgroupid = 'NA') AS `Deferred Discount`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
+      FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
   END IF;
 END$$
 

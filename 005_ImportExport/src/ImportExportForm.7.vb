@@ -26,11 +26,12 @@ Partial Public Class SYS_IE
             Data2.Tables(4).PrimaryKey = {Data2.Tables(4).Columns(0), Data2.Tables(4).Columns(1), Data2.Tables(4).Columns(2)}
 
             _dataSet.Tables(0).Rows.Clear()
+            SetColumnDefaults(_dataSet.Tables(0))
             Dt = ExcelToDatatable(FilePath, "SHEET1")
 
             iRow = Nothing
-            ' The type must equal one of these three names exactly. A blank type is rejected.
-            iRow = (From iRow1 In Dt.Rows.Cast(Of DataRow) Where Not (ToStr(iRow1.Item("Item Group Type")) = "TRADE ITEM" OrElse ToStr(iRow1.Item("Item Group Type")) = "NON TRADE ITEM" OrElse ToStr(iRow1.Item("Item Group Type")) = "FIXED ASSET") Select (iRow1)).FirstOrDefault
+            ' The type must be one of the item types (table 1). A blank type is rejected.
+            iRow = (From iRow1 In Dt.Rows.Cast(Of DataRow) Where Data2.Tables(1).Rows.Find(ToStr(iRow1.Item("Item Group Type"))) Is Nothing Select (iRow1)).FirstOrDefault
             If IsNothing(iRow) = False Then MsgBox("Invalid Item Group Type: '" & iRow.Item("Item Group Type") & "' in Line Number: " & (Dt.Rows.IndexOf(iRow) + 2), MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
 
             '----------Check Name----------
@@ -54,86 +55,32 @@ Partial Public Class SYS_IE
             If IsNothing(iRow) = False Then MsgBox("Invalid Inactive: '" & iRow.Item("Inactive") & "' in Line Number: " & (Dt.Rows.IndexOf(iRow) + 2), MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
 
             '----------Check Reference Data----------
-            Dim KeyColumnName As String = ""
-            Dim AccountCode1 As String = "AC1"
-            Dim AccountCode2 As String = "AC2"
-            Dim AccountCode3 As String = "AC3"
-            Dim AccountCode4 As String = "AC4"
-            Dim AccountCode5 As String = "AC5"
-            ' Walks table 2 in row order. Each test uses the code found by the one before, so a
-            ' level links only if its parent row comes earlier. KeyColumnName ends as the deepest
-            ' AC column reached.
-            Data2.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(Sub(iRow1)
-                                                                     If iRow1.Item("var_parent").ToString = "AC1" AndAlso iRow1.Item("var_id") = "CO" Then KeyColumnName = "AC1" : AccountCode1 = ToStr(iRow1.Item("var_id"))
-                                                                     If iRow1.Item("var_parent").ToString = AccountCode1 AndAlso iRow1.Item("var_id") = "IBS" Then KeyColumnName = "AC2" : AccountCode2 = ToStr(iRow1.Item("var_id"))
-                                                                     If iRow1.Item("var_parent").ToString = AccountCode2 AndAlso iRow1.Item("var_id") = "IBS0" Then KeyColumnName = "AC3" : AccountCode3 = ToStr(iRow1.Item("var_id"))
-                                                                     If iRow1.Item("var_parent").ToString = AccountCode3 AndAlso iRow1.Item("var_id") = "FC0" Then KeyColumnName = "AC4" : AccountCode4 = ToStr(iRow1.Item("var_id"))
-                                                                     If iRow1.Item("var_parent").ToString = AccountCode4 AndAlso iRow1.Item("var_id") = "FR0" Then KeyColumnName = "AC5" : AccountCode5 = ToStr(iRow1.Item("var_id"))
-                                                                 End Sub)
-
-            ' Only TRADE ITEM rows carry account links, and only the column chosen above is
-            ' checked against table 2.
-            iRow = (From iRow1 In Dt.Rows.Cast(Of DataRow) Where iRow1.Item("Item Group Type").ToString = "TRADE ITEM" AndAlso Data2.Tables(2).Rows.Find(iRow1.Item(KeyColumnName)) Is Nothing Select iRow1).FirstOrDefault
-            If IsNothing(iRow) = False Then MsgBox("Invalid " & KeyColumnName & ": '" & iRow.Item(KeyColumnName) & "' in Line Number: " & (Dt.Rows.IndexOf(iRow) + 2), MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
+            ' Table 3 names the account columns of the sheet (with the setting type and subgroup
+            ' each one is kept under); a filled one must be an account of table 2.
+            Dim AccountColumns As List(Of DataRow) = Data2.Tables(3).Rows.Cast(Of DataRow).Where(Function(A) Dt.Columns.Contains(A(0))).ToList
+            For Each Acc As DataRow In AccountColumns
+                Dim KeyColumnName As String = Acc(0)
+                iRow = (From iRow1 In Dt.Rows.Cast(Of DataRow) Where ToStr(iRow1.Item(KeyColumnName)) <> "" AndAlso Data2.Tables(2).Rows.Find(ToStr(iRow1.Item(KeyColumnName))) Is Nothing Select iRow1).FirstOrDefault
+                If IsNothing(iRow) = False Then MsgBox("Invalid " & KeyColumnName & ": '" & iRow.Item(KeyColumnName) & "' in Line Number: " & (Dt.Rows.IndexOf(iRow) + 2), MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
+            Next
 
             '----------Insert Data to Detatable----------
             Dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(iRow1)
                                                         Dim sRow As DataRow = _dataSet.Tables(0).NewRow
-                                                        ' The key is Name-Type-1. For example, "Drinks" of
-                                                        ' type "TRADE ITEM" gives "Drinks-TRADE ITEM-1", and
-                                                        ' the same name under another type is a different
-                                                        ' key.
-                                                        sRow(0) = iRow1.Item("Name").ToString + "-" + iRow1.Item("Item Group Type").ToString + "-1"
-                                                        sRow(1) = iRow1.Item("Name").ToString
-                                                        sRow(2) = iRow1.Item("Img").ToString
-                                                        sRow(3) = ToStr(iRow1.Item("Description"))
-                                                        sRow(4) = iRow1.Item("Item Group Type").ToString
-                                                        If iRow1.Item("Item Group Type").ToString <> "FIXED ASSET" Then
-                                                            If iRow1.Item("Parent Name").ToString = "" Then
-                                                                sRow(5) = "0"
-                                                            Else
-                                                                ' The parent key uses this row's own type, so a
-                                                                ' parent is found only among groups of the same
-                                                                ' type. A row with no parent stores "0".
-                                                                sRow(5) = iRow1.Item("Parent Name").ToString + "-" + iRow1.Item("Item Group Type").ToString + "-1"
-                                                            End If
-                                                            If iRow1.Item("Show on POS").ToString = "2" OrElse iRow1.Item("Show on POS").ToString = "0" Then sRow(18) = "0" Else sRow(18) = iRow1.Item("Show on POS")
-                                                        Else
-                                                            ' Fixed assets always get no parent and are never
-                                                            ' shown on POS, whatever the sheet says.
-                                                            sRow(5) = "0"
-                                                            sRow(18) = "0"
-                                                        End If
-                                                        If iRow1.Item("Item Group Type").ToString = "TRADE ITEM" Then
-                                                            ' Each of AC1 to AC5 must name a row in table 2. Its
-                                                            ' code and var_id are stored as a pair in columns 6
-                                                            ' to 15.
-                                                            sRow(6) = Data2.Tables(2).Rows.Find(iRow1.Item("AC1"))("code").ToString
-                                                            sRow(7) = CStr(Data2.Tables(2).Rows.Find(iRow1.Item("AC1")).Item("var_id"))
-                                                            sRow(8) = Data2.Tables(2).Rows.Find(iRow1.Item("AC2"))("code").ToString
-                                                            sRow(9) = CStr(Data2.Tables(2).Rows.Find(iRow1.Item("AC2")).Item("var_id"))
-                                                            sRow(10) = Data2.Tables(2).Rows.Find(iRow1.Item("AC3"))("code").ToString
-                                                            sRow(11) = CStr(Data2.Tables(2).Rows.Find(iRow1.Item("AC3")).Item("var_id"))
-                                                            sRow(12) = Data2.Tables(2).Rows.Find(iRow1.Item("AC4"))("code").ToString
-                                                            sRow(13) = CStr(Data2.Tables(2).Rows.Find(iRow1.Item("AC4")).Item("var_id"))
-                                                            sRow(14) = Data2.Tables(2).Rows.Find(iRow1.Item("AC5"))("code").ToString
-                                                            sRow(15) = CStr(Data2.Tables(2).Rows.Find(iRow1.Item("AC5")).Item("var_id"))
-                                                        Else
-                                                            ' Non-trade groups get empty codes and id 0 in all
-                                                            ' five pairs.
-                                                            sRow(6) = ""
-                                                            sRow(7) = 0
-                                                            sRow(8) = ""
-                                                            sRow(9) = 0
-                                                            sRow(10) = ""
-                                                            sRow(11) = 0
-                                                            sRow(12) = ""
-                                                            sRow(13) = 0
-                                                            sRow(14) = ""
-                                                            sRow(15) = 0
-                                                        End If
-                                                        ' Any value other than "0" is stored as "1".
-                                                        If iRow1.Item("Inactive").ToString = "0" Then sRow(44) = "0" Else sRow(44) = "1"
+                                                        sRow("var_id") = ToStr(iRow1.Item("Item Group Code"))
+                                                        sRow("var_name") = iRow1.Item("Name").ToString
+                                                        sRow("var_img") = ToStr(iRow1.Item("Img"))
+                                                        sRow("var_desc") = ToStr(iRow1.Item("Description"))
+                                                        sRow("var_type") = Data2.Tables(1).Rows.Find(ToStr(iRow1.Item("Item Group Type")))(0)
+                                                        ' Fixed assets are never shown on POS, whatever the
+                                                        ' sheet says.
+                                                        sRow("tin_pos") = sRow("var_type") <> "Fixed Asset" AndAlso iRow1.Item("Show on POS").ToString = "1"
+                                                        sRow("tin_inactive") = iRow1.Item("Inactive").ToString = "1"
+                                                        ' Each filled account column gives the group one
+                                                        ' account setting row, as the item group form saves it.
+                                                        For Each Acc As DataRow In AccountColumns
+                                                            If ToStr(iRow1.Item(Acc(0))) <> "" Then _dataSet.Tables(1).Rows.Add(Acc(1), sRow("var_id"), Acc(2), ToStr(iRow1.Item(Acc(0))))
+                                                        Next
                                                         _dataSet.Tables(0).Rows.Add(sRow)
                                                     End Sub)
 
@@ -165,11 +112,13 @@ Partial Public Class SYS_IE
                 End If
                 Thread.Sleep(1)
             Next
-            ' Every row of table 1 is marked Added, so all of them are inserted whatever the mode.
+            ' The rows of table 1 of the groups written are marked Added; those groups' settings
+            ' of these types are deleted first (below), as the item group form does on a save.
             ' AcceptChanges comes first because SetAdded needs Unchanged rows.
+            Dim Written As List(Of String) = _dataSet.Tables(0).Rows.Cast(Of DataRow).Where(Function(r) r.RowState <> DataRowState.Unchanged).Select(Function(r) CStr(r(0))).ToList
             _dataSet.Tables(1).AcceptChanges()
             _dataSet.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(iRow1)
-                                                                        iRow1.SetAdded()
+                                                                        If Written.Contains(iRow1(1)) Then iRow1.SetAdded()
                                                                     End Sub)
 
             '----------Update Data from Dataset to Database---------
@@ -179,6 +128,7 @@ Partial Public Class SYS_IE
             Dim ImportCmd As New MySqlCommandBuilder(_dataAdapters(0))
             ' Table 0 is written before table 1.
             _dataAdapters(0).Update(_dataSet.Tables(0))
+            Written.ForEach(Sub(G) DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", G, "AND", "var_type", "IN", Data2.Tables(3).Rows.Cast(Of DataRow).Select(Function(A) CStr(A(1))).Distinct.ToArray}))
             ImportCmd = New MySqlCommandBuilder(_dataAdapters(1))
             _dataAdapters(1).Update(_dataSet.Tables(1))
 
