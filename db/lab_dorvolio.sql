@@ -11829,6 +11829,33 @@ BEGIN
     SELECT var_id FROM dorvolio_mt_acc;
     SELECT CAST(var_id AS CHAR) AS code, var_id, CAST(tin_currency AS SIGNED) AS Currency FROM dorvolio_mt_acc_type;
     SELECT var_id FROM dorvolio_mt_cur;
+  ELSEIF M = 'MT_EMP' THEN
+    -- Employees (ImportEmployees): T0 the employees in the table's columns, the Employee No
+    -- (var_info4) their id where none is kept; T1 employee groups, T2 positions, T3 currencies,
+    -- T4 the MT-EMP numbering.
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(column_name = 'var_info4', 'COALESCE(NULLIF(var_info4, ''''), var_id) AS var_info4',
+                              CONCAT('`', column_name, '`')) ORDER BY ordinal_position) FROM information_schema.columns
+                              WHERE table_schema = DATABASE() AND table_name = 'dorvolio_mt_emp'), ' FROM dorvolio_mt_emp');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+    SELECT var_id FROM dorvolio_mt_emp_gro;
+    SELECT var_id FROM dorvolio_mt_pos;
+    SELECT var_id FROM dorvolio_mt_cur;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-EMP';
+  ELSEIF M = 'MT_ITE_GRO' THEN
+    -- Item groups: T0 the groups, T1 the item types, T2 accounts, T3 the account columns of the
+    -- sheet (column, setting type, subgroup, as the item group form keeps them), T4 the account
+    -- settings.
+    SELECT var_id FROM dorvolio_mt_ite_gro;
+    SELECT var_name FROM dorvolio_sys_type WHERE var_id = 'IC_TYPE';
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT * FROM (SELECT 'Inventory' AS col, 'IC-GRO' AS var_type, 'NA' AS var_subgroupid UNION ALL SELECT 'Sale', 'REVENUE-GRO', 'NA'
+      UNION ALL SELECT 'Sale Return', 'REVENUE_RETURN-GRO', 'NA' UNION ALL SELECT 'COGS', 'COGS-GRO', 'NA' UNION ALL SELECT 'AC1', 'COGS-GRO', 'AC1'
+      UNION ALL SELECT 'AC2', 'COGS-GRO', 'AC2' UNION ALL SELECT 'AC3', 'COGS-GRO', 'AC3' UNION ALL SELECT 'AC4', 'COGS-GRO', 'AC4'
+      UNION ALL SELECT 'AC5', 'COGS-GRO', 'AC5' UNION ALL SELECT 'Inventory Adjustment', 'IC-IA-GRO', 'NA'
+      UNION ALL SELECT 'Internal Usage', 'IC-IU-GRO', 'NA' UNION ALL SELECT 'Unearned Revenue', 'UNEARNED_REVENUE-GRO', 'NA'
+      UNION ALL SELECT 'Deferred Discount', 'DEFERRED_DISCOUNT-GRO', 'NA' UNION ALL SELECT 'Accumulated Depreciation', 'FA_ACCU_DEPRE-GRO', 'NA'
+      UNION ALL SELECT 'Depreciation Expense', 'FA_DEPRE_EXP-GRO', 'NA') C;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
   END IF;
 END$$
 
@@ -12027,6 +12054,36 @@ BEGIN
            CAST(A.tin_inactive AS SIGNED) AS `Inactive`
       FROM dorvolio_mt_acc A LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
      WHERE (F IS NULL OR A.var_id >= F) AND (L IS NULL OR A.var_id <= L) ORDER BY A.var_id;
+  ELSEIF M = 'MT_EMP' THEN
+    -- SHEET1 the employees in the columns EmpInfo reads by position (0-12), then their group and
+    -- position, which the import checks.
+    SELECT var_id AS `Employee ID`, COALESCE(NULLIF(var_info1, ''), var_name) AS `Employee Name Eng`,
+           COALESCE(NULLIF(var_info4, ''), var_id) AS `Employee No`, COALESCE(var_desc, '') AS `Gender`, COALESCE(var_info5, '') AS `ID No`,
+           COALESCE(var_ref1, '') AS `Tax ID`, COALESCE(var_ref2, '') AS `Tax Code`, COALESCE(num_info1, 0) AS `Salary`,
+           COALESCE(num_info2, 0) AS `OT Salary`, int_info1 AS `Date of Birth`, int_info2 AS `Start Date`, int_info3 AS `End Date`,
+           int_info4 AS `Hold Date`, COALESCE(var_groupid, '') AS `Employee Group Code`, COALESCE(var_posid, '') AS `Position Code`
+      FROM dorvolio_mt_emp WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+  ELSEIF M = 'MT_ITE_GRO' THEN
+    -- SHEET1 the groups as ImportItemGroups reads them, their accounts in the columns of its T3.
+    SELECT G.var_id AS `Item Group Code`, G.var_name AS `Name`, COALESCE(G.var_type, '') AS `Item Group Type`,
+           COALESCE(G.var_desc, '') AS `Description`, COALESCE(G.var_img, '') AS `Img`, CAST(G.tin_pos AS SIGNED) AS `Show on POS`,
+           CAST(G.tin_inactive AS SIGNED) AS `Inactive`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-GRO' AND var_subgroupid = 'NA') AS `Inventory`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE-GRO' AND var_subgroupid = 'NA') AS `Sale`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE_RETURN-GRO' AND var_subgroupid = 'NA') AS `Sale Return`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'NA') AS `COGS`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC1') AS `AC1`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC2') AS `AC2`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC3') AS `AC3`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC4') AS `AC4`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC5') AS `AC5`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IA-GRO' AND var_subgroupid = 'NA') AS `Inventory Adjustment`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IU-GRO' AND var_subgroupid = 'NA') AS `Internal Usage`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'UNEARNED_REVENUE-GRO' AND var_subgroupid = 'NA') AS `Unearned Revenue`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'DEFERRED_DISCOUNT-GRO' AND var_subgroupid = 'NA') AS `Deferred Discount`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
+      FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
   END IF;
 END$$
 
@@ -12197,6 +12254,14 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Import and export (005_ImportExport): the employee columns ImportEmployees writes (salary and
+-- overtime salary; birth, start, end and hold dates, which it stores as dates).
+-- ---------------------------------------------------------------------------------------------
+ALTER TABLE dorvolio_mt_emp ADD COLUMN IF NOT EXISTS num_info1 DOUBLE NULL, ADD COLUMN IF NOT EXISTS num_info2 DOUBLE NULL,
+  MODIFY COLUMN int_info1 DATETIME NULL, MODIFY COLUMN int_info2 DATETIME NULL, MODIFY COLUMN int_info3 DATETIME NULL,
+  MODIFY COLUMN int_info4 DATETIME NULL;
 
 -- POS (issue 17): an open shift of the seeded user ADMIN (the sale screen shows it; no window
 -- opens or closes shifts), and the titles of the bill charge dialog when it edits VAT, specific
