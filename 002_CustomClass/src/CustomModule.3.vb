@@ -312,7 +312,7 @@ Partial Public Module CustomModule
         _IN0100002 = 2
         _IN0100003 = 0
         _TheFirstRecord_ = 9
-        Action = 9
+        Action = 3
         CANNOT_LOAD = 9
         CANNOT_SAVE = 9
         Closed_Status = 9
@@ -377,9 +377,9 @@ Partial Public Module CustomModule
         Is_Error = 9
         ITM_CANNOTMODIFY = 9
         JS_ERR = 9
-        K000 = 9
-        K001 = 9
-        K002 = 9
+        K000 = 0
+        K001 = 1
+        K002 = 2
         K009 = 9
         K011 = 9
         Light_st08 = 9
