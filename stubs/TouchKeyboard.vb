@@ -125,8 +125,14 @@ Namespace DevComponents.DotNetBar.Keyboard
             Pad.Owner = owner
             Pad.Bounds = New Rectangle(FloatingLocation, FloatingSize)
             ' A window shown before its modal owner's message loop starts (from the owner's Load)
-            ' stays disabled with the others under Mono: it is shown from that loop instead.
-            If owner IsNot Nothing AndAlso owner.Modal AndAlso owner.IsHandleCreated Then owner.BeginInvoke(New MethodInvoker(AddressOf Pad.Show)) Else Pad.Show()
+            ' stays disabled with the others under Mono: it is shown from that loop instead. The
+            ' box keeps the focus, so typed keys still reach it.
+            Dim ShowPad As MethodInvoker = Sub()
+                                               Pad.Show()
+                                               Dim box As Control = If(TryCast(control, ContainerControl)?.ActiveControl, control)
+                                               box.Focus()
+                                           End Sub
+            If owner IsNot Nothing AndAlso owner.Modal AndAlso owner.IsHandleCreated Then owner.BeginInvoke(ShowPad) Else ShowPad()
         End Sub
 
         ''' <summary>The keypad goes with its owner when the owner is hidden (a dialog that closes).</summary>
