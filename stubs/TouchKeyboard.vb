@@ -1,8 +1,9 @@
 ' Stand-in for DevComponents DotNetBar's touch keyboard (DevComponents.DotNetBar.Keyboard:
 ' TouchKeyboard, VirtualKeyboard, Keyboard, TouchKeyboardStyle), used by 012_POS's dialogs.
 ' No registry serves it. ShowKeyboard opens a small floating keypad window over the caller's
-' form; its keys edit the target TextBox directly (no SendKeys): a key types its caption at the
-' caret, Back deletes before the caret, Space types a space, Enter moves to the next control.
+' form; its keys edit the target TextBox directly (no SendKeys), raising the box's KeyPress and
+' KeyUp as typed keys do: a key types its caption at the caret, Back deletes before the caret,
+' Space types a space, Enter moves to the next control.
 
 Namespace DevComponents.DotNetBar.Keyboard
 
@@ -78,16 +79,42 @@ Namespace DevComponents.DotNetBar.Keyboard
             If box Is Nothing OrElse box.ReadOnly OrElse Not box.Enabled Then Return
             Select Case caption
                 Case Keyboard.BackKey
-                    If box.SelectionLength = 0 AndAlso box.SelectionStart > 0 Then box.Select(box.SelectionStart - 1, 1)
-                    box.SelectedText = ""
+                    KeyIn(box, ChrW(8), Sub()
+                                            If box.SelectionLength = 0 AndAlso box.SelectionStart > 0 Then box.Select(box.SelectionStart - 1, 1)
+                                            box.SelectedText = ""
+                                        End Sub)
                 Case Keyboard.EnterKey
                     Dim form As Form = box.FindForm()
                     If form IsNot Nothing Then form.SelectNextControl(box, True, True, True, True)
-                Case Keyboard.SpaceKey
-                    box.SelectedText = " "
                 Case Else
-                    box.SelectedText = caption
+                    For Each ch As Char In If(caption = Keyboard.SpaceKey, " ", caption)
+                        KeyIn(box, ch, Sub() box.SelectedText = ch)
+                    Next
             End Select
+        End Sub
+
+        ''' <summary>
+        ''' A key as the box gets it from a keyboard: its KeyPress handlers see it first (and may
+        ''' refuse it), then the edit, then its KeyUp handlers (which work out what follows from it).
+        ''' </summary>
+        Private Shared Sub KeyIn(ByVal box As TextBoxBase, ByVal ch As Char, ByVal edit As Action)
+            Dim press As New KeyPressEventArgs(ch)
+            Raise(box, "OnKeyPress", press)
+            If press.Handled Then Return
+            edit()
+            Dim code As Keys
+            Select Case ch
+                Case ChrW(8) : code = Keys.Back
+                Case "."c : code = Keys.OemPeriod
+                Case "-"c : code = Keys.OemMinus
+                Case ","c : code = Keys.Oemcomma
+                Case Else : code = CType(AscW(Char.ToUpper(ch)), Keys)
+            End Select
+            Raise(box, "OnKeyUp", New KeyEventArgs(code))
+        End Sub
+
+        Private Shared Sub Raise(ByVal box As Control, ByVal name As String, ByVal e As EventArgs)
+            GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {e})
         End Sub
     End Class
 
