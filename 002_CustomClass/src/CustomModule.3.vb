@@ -325,7 +325,7 @@ Partial Public Module CustomModule
         Customize = 9
         D = 1
         D0 = 0
-        D1 = 9
+        D1 = 2
         D6 = 9
         DATABASE = 9
         DATABASE_MESSAGE = 9
@@ -367,7 +367,7 @@ Partial Public Module CustomModule
         ExcPro = 9
         Export_Failed = 9
         Export_failure = 9
-        F1 = 9
+        F1 = 1
         Fail = 9
         Fail_Exception = 9
         Failure = 9
@@ -403,7 +403,7 @@ Partial Public Module CustomModule
         M_PRO_ERR = 9
         Message = 9
         MSG = 9
-        MSG03 = 9
+        MSG03 = 3
         msg12 = 12
         MSG_ERROR = 9
         MSG_EXCEPTION = 9
@@ -435,7 +435,7 @@ Partial Public Module CustomModule
         S = 0
         SAVE_ERR = 9
         Save_Error = 9
-        Saved_Message = 9
+        Saved_Message = 1
         Search = 12
         Show = 9
         SPECIAL_MESSAGE = 9
