@@ -315,7 +315,7 @@ Partial Public Module CustomModule
         Action = 3
         CANNOT_LOAD = 9
         CANNOT_SAVE = 9
-        Closed_Status = 9
+        Closed_Status = 10
         COMMIT = 9
         Common_File_Msg = 9
         connect_2 = 9
@@ -326,7 +326,7 @@ Partial Public Module CustomModule
         D = 1
         D0 = 0
         D1 = 2
-        D6 = 9
+        D6 = 10
         DATABASE = 9
         DATABASE_MESSAGE = 9
         DB_LOAD = 9
@@ -334,7 +334,7 @@ Partial Public Module CustomModule
         DIALOG_ERROR = 9
         E_M = 9
         EclUnPOST = 9
-        EDIT_ERR = 9
+        EDIT_ERR = 10
         ERR = 9
         ERR_12 = 9
         ERR_CrystalView = 9
@@ -381,7 +381,7 @@ Partial Public Module CustomModule
         K001 = 1
         K002 = 2
         K009 = 9
-        K011 = 9
+        K011 = 10
         Light_st08 = 9
         Light_st25 = 12
         Load = 9
@@ -396,7 +396,7 @@ Partial Public Module CustomModule
         Loading_Error = 9
         LOADING_FAILURE = 9
         LoadingMSG = 9
-        LockCancel_2 = 9
+        LockCancel_2 = 10
         M006 = 9
         M_Err_03 = 12
         M_Err_09 = 9
