@@ -220,7 +220,7 @@ Partial Public Module CustomModule
         Edited = 2
         EditSuccess = 2
         IS_UPDATED = 2
-        LockModify_2 = 2
+        LockModify_2 = 10
         ModifySuccess = 2
         MS_EDIT = 2
         NOT_EDITABLE = 2
