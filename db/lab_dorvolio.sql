@@ -11238,6 +11238,25 @@ BEGIN
       UNION ALL SELECT 'Deferred Discount', 'DEFERRED_DISCOUNT-GRO', 'NA' UNION ALL SELECT 'Accumulated Depreciation', 'FA_ACCU_DEPRE-GRO', 'NA'
       UNION ALL SELECT 'Depreciation Expense', 'FA_DEPRE_EXP-GRO', 'NA') C;
     SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+  ELSEIF M = 'AR_SO' THEN
+    -- Sales orders: T0 the orders (id, status, then the whole row), T1 customers with their
+    -- currency, T2 classes, T3 accounts, T4 locations, T5 items, T6 units of the items, T7 decimals
+    -- of each currency, T8 those of the home currency, T9 payment terms, T10 employees, T11 price
+    -- codes, T12 the sheets' columns (sheet, column, field), T13 the order lines.
+    SELECT S.var_id, S.var_status, S.* FROM dorvolio_ar_so S;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
+    SELECT * FROM dorvolio_ar_so_det;
   END IF;
 END$$
 
@@ -11466,6 +11485,18 @@ BEGIN
            (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
            (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
       FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'AR_SO' THEN
+    -- SHEET1 the open orders, SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(CONCAT('H.`', var_field, '` AS `', var_col, '`') ORDER BY int_line)
+      FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET1'), ' FROM dorvolio_ar_so H WHERE H.var_status = ''Open''
+      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY H.var_id');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('D.`', var_field, '` AS `', var_col, '`'))
+      ORDER BY int_line) FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET2'),
+      ' FROM dorvolio_ar_so H INNER JOIN dorvolio_ar_so_det D ON D.var_id = H.var_id WHERE H.var_status = ''Open''
+      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY D.var_id, D.int_line');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
   END IF;
 END$$
 
@@ -11644,3 +11675,36 @@ DELIMITER ;
 ALTER TABLE dorvolio_mt_emp ADD COLUMN IF NOT EXISTS num_info1 DOUBLE NULL, ADD COLUMN IF NOT EXISTS num_info2 DOUBLE NULL,
   MODIFY COLUMN int_info1 DATETIME NULL, MODIFY COLUMN int_info2 DATETIME NULL, MODIFY COLUMN int_info3 DATETIME NULL,
   MODIFY COLUMN int_info4 DATETIME NULL;
+
+-- ---------------------------------------------------------------------------------------------
+-- Import and export (005_ImportExport): sales orders. The columns of the sheets and the fields
+-- they stand for (the export writes them, ImportArSalesOrders reads them back); the lookups its
+-- checks name (business partners, employees, price codes, locations, chart, items) as views of
+-- the masters.
+-- ---------------------------------------------------------------------------------------------
+CREATE TABLE IF NOT EXISTS dorvolio_sys_imp_exp_col (
+  var_modid VARCHAR(50) NOT NULL, var_sheet VARCHAR(20) NOT NULL, int_line INT NOT NULL, var_col VARCHAR(100) NOT NULL,
+  var_field VARCHAR(64) NOT NULL, PRIMARY KEY (var_modid, var_sheet, int_line));
+INSERT IGNORE INTO dorvolio_sys_imp_exp_col VALUES
+  ('AR_SO', 'SHEET1', 1, 'Entry No', 'var_id'), ('AR_SO', 'SHEET1', 2, 'Type', 'var_type'), ('AR_SO', 'SHEET1', 3, 'Customer ID', 'var_cusid'),
+  ('AR_SO', 'SHEET1', 4, 'Employee ID', 'var_empid'), ('AR_SO', 'SHEET1', 5, 'Price Code', 'var_pricecode'), ('AR_SO', 'SHEET1', 6, 'Class ID', 'var_claid'),
+  ('AR_SO', 'SHEET1', 7, 'Term', 'var_term'), ('AR_SO', 'SHEET1', 8, 'Date (dd-MMM-YYYY)', 'dat_date'), ('AR_SO', 'SHEET1', 9, 'Due Date (dd-MMM-YYYY)', 'dat_due'),
+  ('AR_SO', 'SHEET1', 10, 'Reference', 'var_ref'), ('AR_SO', 'SHEET1', 11, 'Remark', 'var_desc'), ('AR_SO', 'SHEET1', 12, 'PO Number', 'var_po'),
+  ('AR_SO', 'SHEET1', 13, 'Ship To Address ID', 'var_shipid'), ('AR_SO', 'SHEET1', 14, 'Ship To Address', 'var_shipaddr'), ('AR_SO', 'SHEET1', 15, 'Currency', 'var_cur'),
+  ('AR_SO', 'SHEET1', 16, 'Exchange Rate', 'dou_rate'), ('AR_SO', 'SHEET1', 17, 'Sub Total', 'dou_sub'), ('AR_SO', 'SHEET1', 18, 'Discount %', 'dou_disper'),
+  ('AR_SO', 'SHEET1', 19, 'Discount $', 'dou_disdol'), ('AR_SO', 'SHEET1', 20, 'VAT %', 'dou_taxper'), ('AR_SO', 'SHEET1', 21, 'VAT $', 'dou_taxdol'),
+  ('AR_SO', 'SHEET1', 22, 'SCT %', 'dou_taxper1'), ('AR_SO', 'SHEET1', 23, 'SCT $', 'dou_taxdol1'), ('AR_SO', 'SHEET1', 24, 'Grand Total', 'dou_net'),
+  ('AR_SO', 'SHEET2', 1, 'Entry No', 'var_id'), ('AR_SO', 'SHEET2', 2, 'Line', 'int_line'), ('AR_SO', 'SHEET2', 3, 'Account ID', ''),
+  ('AR_SO', 'SHEET2', 4, 'Item ID', 'var_itemid'), ('AR_SO', 'SHEET2', 5, 'Description', 'txt_desc'), ('AR_SO', 'SHEET2', 6, 'Location ID', 'var_locid'),
+  ('AR_SO', 'SHEET2', 7, 'Class ID', 'var_claid'), ('AR_SO', 'SHEET2', 8, 'Uom ID', 'var_uomid'), ('AR_SO', 'SHEET2', 9, 'Quantity', 'dou_qty'),
+  ('AR_SO', 'SHEET2', 10, 'FOC', 'dou_foc'), ('AR_SO', 'SHEET2', 11, 'Price', 'dou_price'), ('AR_SO', 'SHEET2', 12, 'Sub Total', 'dou_amt'),
+  ('AR_SO', 'SHEET2', 13, 'Discount %', 'dou_disper'), ('AR_SO', 'SHEET2', 14, 'Discount $', 'dou_disdol'), ('AR_SO', 'SHEET2', 15, 'VAT $', 'dou_taxdol'),
+  ('AR_SO', 'SHEET2', 16, 'SCT $', 'dou_taxdol1'), ('AR_SO', 'SHEET2', 17, 'Grand Total', 'dou_net'), ('AR_SO', 'SHEET2', 18, 'VAT', 'tin_vat'),
+  ('AR_SO', 'SHEET2', 19, 'WHT', 'tin_wht');
+CREATE OR REPLACE VIEW dorvolio_bp AS SELECT var_id, 1 AS int_type_id FROM dorvolio_mt_cus WHERE tin_inactive = 0
+  UNION ALL SELECT var_id, 2 FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+CREATE OR REPLACE VIEW dorvolio_employee AS SELECT var_id FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+CREATE OR REPLACE VIEW dorvolio_price AS SELECT var_id FROM dorvolio_mt_pri_cod;
+CREATE OR REPLACE VIEW dorvolio_loc AS SELECT var_id, IF(tin_inactive = 0, 1, 0) AS int_status FROM dorvolio_mt_loc;
+CREATE OR REPLACE VIEW dorvolio_chart AS SELECT var_id, IF(tin_inactive = 0, 1, 0) AS int_status, 1 AS ysnPosting FROM dorvolio_mt_acc;
+CREATE OR REPLACE VIEW dorvolio_item AS SELECT var_id FROM dorvolio_mt_ite WHERE tin_inactive = 0;

@@ -19,6 +19,7 @@ Partial Public Class SYS_IE
             DsDB.Tables(9).PrimaryKey = {DsDB.Tables(9).Columns(0)}
             DsDB.Tables(10).PrimaryKey = {DsDB.Tables(10).Columns(0)}
             DsDB.Tables(11).PrimaryKey = {DsDB.Tables(11).Columns(0)}
+            DsDB.Tables(13).PrimaryKey = {DsDB.Tables(13).Columns(0), DsDB.Tables(13).Columns(1)}
 
             ' These are copies, so changing row states and removing rows here leaves the tables in
             ' _dataSet untouched.
@@ -47,8 +48,30 @@ Partial Public Class SYS_IE
             ' Each check below stops at the first failing row, so only one error is reported per
             ' run. The order of the checks decides which message the user sees.
             Dim _Entry As DataRow
+            ' Each order of SHEET1 and its lines of SHEET2 become rows of DtSO and DtSOD: an order
+            ' or line already kept starts from its stored values, then takes the sheets' columns
+            ' (table 12: sheet, column, field; a blank cell leaves the field empty).
+            Dim Fill As Action(Of DataRow, DataRow, String) = Sub(Target, Source, Sheet)
+                                                                  For Each M As DataRow In DsDB.Tables(12).Select("var_sheet = '" & Sheet & "' AND var_field <> ''")
+                                                                      If Not Source.Table.Columns.Contains(M("var_col")) Then Continue For
+                                                                      Dim Value As String = NullOK(Source(M("var_col")))
+                                                                      ' A tick (VAT, WHT) is 1 or 0 in the sheet.
+                                                                      Target(M("var_field")) = If(Value = "", DBNull.Value, If(Target.Table.Columns(M("var_field")).DataType Is GetType(Boolean), CObj(Value = "1" OrElse Value.ToLower = "true"), Value))
+                                                                  Next
+                                                              End Sub
             DtSheet1.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R)
-
+                                                              Dim Old As DataRow = DsDB.Tables(0).Rows.Find({NullOK(R("Entry No")), "Open"})
+                                                              Dim H As DataRow = DtSO.NewRow
+                                                              If Old IsNot Nothing Then H.ItemArray = DtSO.Columns.Cast(Of DataColumn).Select(Function(C) Old(C.ColumnName)).ToArray
+                                                              Fill(H, R, "SHEET1")
+                                                              DtSO.Rows.Add(H)
+                                                              For Each L As DataRow In DtSheet2.Rows.Cast(Of DataRow).Where(Function(X) NullOK(X("Entry No")) = NullOK(R("Entry No")))
+                                                                  Dim OldLine As DataRow = DsDB.Tables(13).Rows.Find({NullOK(L("Entry No")), ToDouble(L("Line"), 0)})
+                                                                  Dim D As DataRow = DtSOD.NewRow
+                                                                  If OldLine IsNot Nothing Then D.ItemArray = OldLine.ItemArray
+                                                                  Fill(D, L, "SHEET2")
+                                                                  DtSOD.Rows.Add(D)
+                                                              Next
                                                           End Sub)
 
             If IsUserCancel Then
@@ -57,7 +80,7 @@ Partial Public Class SYS_IE
             End If
             ' A row fails if Entry No is empty or if DORVOLIO_AR_SO has no row with that id whose
             ' status is Open.
-            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Entry No") Is DBNull.Value OrElse c("Entry No") Is Nothing OrElse c("Entry No").ToString = "" OrElse Not ExistRecord("DORVOLIO_AR_SO", {"var_id", "Open"}, {c("Entry No"), "Open"})).Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Entry No") Is DBNull.Value OrElse c("Entry No") Is Nothing OrElse c("Entry No").ToString = "" OrElse Not ExistRecord("DORVOLIO_AR_SO", {"var_id", "var_status"}, {c("Entry No"), "Open"})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 ' Column is IndexOf + 1 because the index starts at 0. Record is IndexOf + 2: one
                 ' for the zero-based index and one for the header row. The first data row (index
@@ -99,7 +122,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "").Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 If SysClass(NullOK(_Entry("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet1." & vbNewLine & "- Column Number: " & DtSheet1.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet1.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
@@ -108,7 +131,7 @@ Partial Public Class SYS_IE
                 End If
             End If
             'Term
-            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Term") IsNot DBNull.Value AndAlso c("Term").ToString IsNot Nothing AndAlso Not c("Term").ToString = "").Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Term") IsNot DBNull.Value AndAlso c("Term").ToString IsNot Nothing AndAlso Not c("Term").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_pmt_term", {"var_id"}, {c("Term")})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 MsgBox("The term: '" & NullOK(_Entry("Term")) & "' is not found in Sheet1." & vbNewLine & "- Column Number: " & DtSheet1.Columns.IndexOf("Term") + 1 & vbNewLine & "- Record Number: " & DtSheet1.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
@@ -123,7 +146,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "").Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 If SysClass(NullOK(_Entry("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet2." & vbNewLine & "- Column Number: " & DtSheet2.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet2.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
@@ -148,7 +171,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Uom ID") IsNot DBNull.Value AndAlso c("Uom ID").ToString IsNot Nothing AndAlso Not c("Uom ID").ToString = "").Select(Function(c) c).Distinct.FirstOrDefault
+            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Uom ID") IsNot DBNull.Value AndAlso c("Uom ID").ToString IsNot Nothing AndAlso Not c("Uom ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_ite_uom", {"var_id", "var_uomid"}, {c("Item ID"), c("Uom ID")})).Select(Function(c) c).Distinct.FirstOrDefault
             If Not IsNothing(_Entry) Then
                 MsgBox("The uom id: '" & NullOK(_Entry("Uom ID")) & "' is not found in Sheet2." & vbNewLine & "- Column Number : " & DtSheet2.Columns.IndexOf("Uom ID") + 1 & vbNewLine & "- Record Number : " & DtSheet2.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
@@ -189,7 +212,7 @@ Partial Public Class SYS_IE
                     Else
                         ' ToList takes a snapshot first, so removing rows does not change the
                         ' collection being looped over.
-                        DtSOD.Rows.Cast(Of DataRow).Where(Function(R) R("var_parent") = RowSo("var_id")).ToList.ForEach(Sub(R)
+                        DtSOD.Rows.Cast(Of DataRow).Where(Function(R) R("var_id") = RowSo("var_id")).ToList.ForEach(Sub(R)
                                                                                                                               DtSOD.Rows.Remove(R)
                                                                                                                           End Sub)
                     End If
@@ -205,7 +228,7 @@ Partial Public Class SYS_IE
             ' for them.
             DtSOD.AcceptChanges()
             DtSOD.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R)
-
+                                                           R.SetAdded()
                                                        End Sub)
 
             IsUpdateDatabase = True
