@@ -11257,6 +11257,27 @@ BEGIN
     SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
     SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
     SELECT * FROM dorvolio_ar_so_det;
+  ELSEIF M = 'AR_QUO' THEN
+    -- Quotations (ImportArQuote, whose checks compare the sheet's values trimmed and padded:
+    -- price codes and classes to 6 characters, a blank class as 000000; idno the value looked up):
+    -- T0 the quotations (id, status, then the whole row), T1 units, T2 customers, T3 employees,
+    -- T4 price codes, T5 classes, T6 payment terms (with a blank one), T7 items, T8 decimals of
+    -- the home currency, T9 locations, T10 classes, T11 accounts (with a blank one), T12 the
+    -- sheets' columns (sheet, column, field), T13 the quotation lines.
+    SELECT Q.var_id, Q.var_status, Q.* FROM dorvolio_ar_quo Q;
+    SELECT var_id AS idno FROM dorvolio_mt_uom;
+    SELECT var_id AS idno, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
+    SELECT var_id AS idno FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT IF(CHAR_LENGTH(var_id) >= 6, var_id, LPAD(var_id, 6, '0')) AS idno FROM dorvolio_mt_pri_cod;
+    SELECT IF(CHAR_LENGTH(var_id) >= 6, var_id, LPAD(var_id, 6, '0')) AS idno FROM dorvolio_mt_cla WHERE tin_inactive = 0 UNION SELECT '000000';
+    SELECT var_id AS idno, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0 UNION SELECT '', '';
+    SELECT var_id AS idno FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id AS idno FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id AS idno FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id AS idno FROM dorvolio_mt_acc WHERE tin_inactive = 0 UNION SELECT '';
+    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
+    SELECT * FROM dorvolio_ar_quo_det;
   END IF;
 END$$
 
@@ -11485,16 +11506,16 @@ BEGIN
            (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
            (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
       FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'AR_SO' THEN
-    -- SHEET1 the open orders, SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
+  ELSEIF M IN ('AR_SO', 'AR_QUO') THEN
+    -- SHEET1 the open orders (quotations), SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
     SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(CONCAT('H.`', var_field, '` AS `', var_col, '`') ORDER BY int_line)
-      FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET1'), ' FROM dorvolio_ar_so H WHERE H.var_status = ''Open''
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('H.`', var_field, '` AS `', var_col, '`')) ORDER BY int_line)
+      FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET1'), ' FROM dorvolio_', LOWER(M), ' H WHERE H.var_status = ''Open''
       AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY H.var_id');
     PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
     SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('D.`', var_field, '` AS `', var_col, '`'))
       ORDER BY int_line) FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET2'),
-      ' FROM dorvolio_ar_so H INNER JOIN dorvolio_ar_so_det D ON D.var_id = H.var_id WHERE H.var_status = ''Open''
+      ' FROM dorvolio_', LOWER(M), ' H INNER JOIN dorvolio_', LOWER(M), '_det D ON D.var_id = H.var_id WHERE H.var_status = ''Open''
       AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY D.var_id, D.int_line');
     PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
   END IF;
@@ -11708,3 +11729,8 @@ CREATE OR REPLACE VIEW dorvolio_price AS SELECT var_id FROM dorvolio_mt_pri_cod;
 CREATE OR REPLACE VIEW dorvolio_loc AS SELECT var_id, IF(tin_inactive = 0, 1, 0) AS int_status FROM dorvolio_mt_loc;
 CREATE OR REPLACE VIEW dorvolio_chart AS SELECT var_id, IF(tin_inactive = 0, 1, 0) AS int_status, 1 AS ysnPosting FROM dorvolio_mt_acc;
 CREATE OR REPLACE VIEW dorvolio_item AS SELECT var_id FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+
+-- Import and export (005_ImportExport): quotations, in the sales orders' columns; their SHEET1
+-- also has the Location ID ImportArQuote reads (no field of the quotation).
+INSERT IGNORE INTO dorvolio_sys_imp_exp_col SELECT 'AR_QUO', var_sheet, int_line, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = 'AR_SO';
+INSERT IGNORE INTO dorvolio_sys_imp_exp_col VALUES ('AR_QUO', 'SHEET1', 25, 'Location ID', '');

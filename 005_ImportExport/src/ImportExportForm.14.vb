@@ -25,6 +25,7 @@ Partial Public Class SYS_IE
             ReferenceData.Tables(9).PrimaryKey = {ReferenceData.Tables(9).Columns(0)}
             ReferenceData.Tables(10).PrimaryKey = {ReferenceData.Tables(10).Columns(0)}
             ReferenceData.Tables(11).PrimaryKey = {ReferenceData.Tables(11).Columns(0)}
+            ReferenceData.Tables(13).PrimaryKey = {ReferenceData.Tables(13).Columns(0), ReferenceData.Tables(13).Columns(1)}
             Dim ImportTable As DataTable = _dataSet.Tables(0).Copy
             Dim FundsTable As DataTable = _dataSet.Tables(1).Copy
             ' These precision defaults stay in force when table 8 has no rows.
@@ -34,6 +35,9 @@ Partial Public Class SYS_IE
                 intprice = ReferenceData.Tables(8)(0).Item("int_price")
                 CurrencyPrecision = ReferenceData.Tables(8)(0).Item("int_amt")
             End If
+            ' Each quotation of SHEET1 and its lines of SHEET2 become rows of ImportTable and
+            ' FundsTable, from the sheets' values as they were typed.
+            ReferenceRows.Rows.Cast(Of DataRow).ToList.ForEach(Sub(y) AddSheetDocument(ReferenceData.Tables(12), y, SourceRows, ImportTable, FundsTable, ReferenceData.Tables(0), ReferenceData.Tables(13)))
             ' Sheet1 values are trimmed, padded and lowercased before any lookup below, so the
             ' checks compare the same form the reference data holds. PadLeft never shortens a
             ' value. For example, an entry number of "42" with UnitPrecision 5 becomes "00042",
@@ -50,8 +54,8 @@ Partial Public Class SYS_IE
                                                                End Sub)
             If IsCancel = True Then EndProcess() : Exit Sub
             ' The first Sheet1 row whose entry number already appears in the first reference
-            ' table, under any status, stops the whole import before anything is written.
-            Dim dr_bk As DataRow = (From y As DataRow In ReferenceRows.Rows Where ReferenceData.Tables(0).Select("var_id = '" & NullOK(y.Item("Entry No")).Trim & "'").Length > 0 Select y).FirstOrDefault
+            ' table, posted or deleted (not Open), stops the whole import before anything is written.
+            Dim dr_bk As DataRow = (From y As DataRow In ReferenceRows.Rows Where ReferenceData.Tables(0).Select("var_id = '" & NullOK(y.Item("Entry No")).Trim & "' AND var_status <> 'Open'").Length > 0 Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then
                 ' The record number adds 2 because row indexes start at 0 and sheet row 1 holds
                 ' the headers. For example, index 0 is reported as record 2.
@@ -130,7 +134,7 @@ Partial Public Class SYS_IE
                        "- Column Number : " & SourceRows.Columns.IndexOf("Item ID") + 1 & vbNewLine & _
                        "- Record Number : " & SourceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
-            dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(9).Select("idno = '" & NullOK(y.Item("Uom ID")).Trim & "'").Length = 0 Select y).Distinct.FirstOrDefault
+            dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(1).Select("idno = '" & NullOK(y.Item("Uom ID")).Trim & "'").Length = 0 Select y).Distinct.FirstOrDefault
             If Not IsNothing(dr_bk) Then
                 MsgBox("The uom id: '" & NullOK(dr_bk.Item("Uom ID")) & "' is not found in Sheet2." & vbNewLine & _
                        "- Column Number : " & SourceRows.Columns.IndexOf("Uom ID") + 1 & vbNewLine & _
@@ -165,7 +169,7 @@ Partial Public Class SYS_IE
                     Else
                         ' These deletions are pending until the AcceptChanges below, which removes
                         ' the deleted rows from the table.
-                        FundsTable.Rows.Cast(Of DataRow).Where(Function(f) f.Item("mas_id") = dr_0.Item("var_id")).ToList.ForEach(Sub(y)
+                        FundsTable.Rows.Cast(Of DataRow).Where(Function(f) f.Item("var_id") = dr_0.Item("var_id")).ToList.ForEach(Sub(y)
                                                                                                                                      y.Delete()
                                                                                                                                  End Sub)
                     End If
@@ -175,12 +179,9 @@ Partial Public Class SYS_IE
             RecordCount = FundsTable.Rows.Count : ProcessedCount = 1 : Me.BeginInvoke(CType(Sub() System_Change(RecordCount, ProcessedCount, FormName), UiCallback))
             FundsTable.AcceptChanges()
             FundsTable.Rows.Cast(Of DataRow).ToList.ForEach(Sub(y)
-                                                                ' int_p5 takes the Account ID of the first Sheet2
-                                                                ' row with the same Item ID. A line with no matching
-                                                                ' Sheet2 row keeps its current value.
-                                                                If SourceRows.Select("[Item ID] = '" & NullVAL(y.Item("item_id")) & "'").Length > 0 Then
-                                                                    y.Item("int_p5") = SourceRows.Select("[Item ID] = '" & NullVAL(y.Item("item_id")) & "'")(0).Item("Account ID")
-                                                                End If
+                                                                ' Every line left is written (its old lines were
+                                                                ' deleted first, below).
+                                                                y.SetAdded()
                                                             End Sub)
             IsUpdateDatabase = True
             Dim chkd As MySqlCommandBuilder = Nothing

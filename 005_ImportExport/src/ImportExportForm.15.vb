@@ -48,30 +48,9 @@ Partial Public Class SYS_IE
             ' Each check below stops at the first failing row, so only one error is reported per
             ' run. The order of the checks decides which message the user sees.
             Dim _Entry As DataRow
-            ' Each order of SHEET1 and its lines of SHEET2 become rows of DtSO and DtSOD: an order
-            ' or line already kept starts from its stored values, then takes the sheets' columns
-            ' (table 12: sheet, column, field; a blank cell leaves the field empty).
-            Dim Fill As Action(Of DataRow, DataRow, String) = Sub(Target, Source, Sheet)
-                                                                  For Each M As DataRow In DsDB.Tables(12).Select("var_sheet = '" & Sheet & "' AND var_field <> ''")
-                                                                      If Not Source.Table.Columns.Contains(M("var_col")) Then Continue For
-                                                                      Dim Value As String = NullOK(Source(M("var_col")))
-                                                                      ' A tick (VAT, WHT) is 1 or 0 in the sheet.
-                                                                      Target(M("var_field")) = If(Value = "", DBNull.Value, If(Target.Table.Columns(M("var_field")).DataType Is GetType(Boolean), CObj(Value = "1" OrElse Value.ToLower = "true"), Value))
-                                                                  Next
-                                                              End Sub
+            ' Each order of SHEET1 and its lines of SHEET2 become rows of DtSO and DtSOD.
             DtSheet1.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R)
-                                                              Dim Old As DataRow = DsDB.Tables(0).Rows.Find({NullOK(R("Entry No")), "Open"})
-                                                              Dim H As DataRow = DtSO.NewRow
-                                                              If Old IsNot Nothing Then H.ItemArray = DtSO.Columns.Cast(Of DataColumn).Select(Function(C) Old(C.ColumnName)).ToArray
-                                                              Fill(H, R, "SHEET1")
-                                                              DtSO.Rows.Add(H)
-                                                              For Each L As DataRow In DtSheet2.Rows.Cast(Of DataRow).Where(Function(X) NullOK(X("Entry No")) = NullOK(R("Entry No")))
-                                                                  Dim OldLine As DataRow = DsDB.Tables(13).Rows.Find({NullOK(L("Entry No")), ToDouble(L("Line"), 0)})
-                                                                  Dim D As DataRow = DtSOD.NewRow
-                                                                  If OldLine IsNot Nothing Then D.ItemArray = OldLine.ItemArray
-                                                                  Fill(D, L, "SHEET2")
-                                                                  DtSOD.Rows.Add(D)
-                                                              Next
+                                                              AddSheetDocument(DsDB.Tables(12), R, DtSheet2, DtSO, DtSOD, DsDB.Tables(0), DsDB.Tables(13))
                                                           End Sub)
 
             If IsUserCancel Then

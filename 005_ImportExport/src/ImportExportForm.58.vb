@@ -284,4 +284,35 @@ Partial Public Class SYS_IE
     End Sub
 #End Region
 
+#Region "Documents from the sheets"
+    ''' <summary>
+    ''' The document of Header (a row of SHEET1) and its lines of Sheet2 (same Entry No) as rows of
+    ''' Headers and Lines. A document or line kept already (OldHeaders found by {Entry No, "Open"},
+    ''' OldLines by {Entry No, Line}) starts from its stored values; then it takes the sheets'
+    ''' columns (Columns: var_sheet, var_col, var_field of dorvolio_sys_imp_exp_col). A blank cell
+    ''' leaves the field empty; a tick (VAT, WHT) is 1 or 0 in the sheet.
+    ''' </summary>
+    Friend Shared Sub AddSheetDocument(ByVal Columns As DataTable, ByVal Header As DataRow, ByVal Sheet2 As DataTable, ByVal Headers As DataTable, ByVal Lines As DataTable, ByVal OldHeaders As DataTable, ByVal OldLines As DataTable)
+        Dim Fill As Action(Of DataRow, DataRow, String) = Sub(Target, Source, Sheet)
+                                                              For Each M As DataRow In Columns.Select("var_sheet = '" & Sheet & "' AND var_field <> ''")
+                                                                  If Not Source.Table.Columns.Contains(M("var_col")) Then Continue For
+                                                                  Dim Value As String = NullOK(Source(M("var_col")))
+                                                                  Target(M("var_field")) = If(Value = "", DBNull.Value, If(Target.Table.Columns(M("var_field")).DataType Is GetType(Boolean), CObj(Value = "1" OrElse Value.ToLower = "true"), Value))
+                                                              Next
+                                                          End Sub
+        Dim Old As DataRow = OldHeaders.Rows.Find({NullOK(Header("Entry No")), "Open"})
+        Dim H As DataRow = Headers.NewRow
+        If Old IsNot Nothing Then H.ItemArray = Headers.Columns.Cast(Of DataColumn).Select(Function(C) Old(C.ColumnName)).ToArray
+        Fill(H, Header, "SHEET1")
+        Headers.Rows.Add(H)
+        For Each L As DataRow In Sheet2.Rows.Cast(Of DataRow).Where(Function(X) NullOK(X("Entry No")) = NullOK(Header("Entry No")))
+            Dim OldLine As DataRow = OldLines.Rows.Find({NullOK(L("Entry No")), ToDouble(L("Line"), 0)})
+            Dim D As DataRow = Lines.NewRow
+            If OldLine IsNot Nothing Then D.ItemArray = OldLine.ItemArray
+            Fill(D, L, "SHEET2")
+            Lines.Rows.Add(D)
+        Next
+    End Sub
+#End Region
+
 End Class
