@@ -352,4 +352,100 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    Private Shared Sub SetCells(FilePath As String, Sheet As String, ParamArray RowColValue() As Object)
+        Using Book As New ExcelPackage(New FileInfo(FilePath))
+            For i As Integer = 0 To RowColValue.Length - 1 Step 3
+                Book.Workbook.Worksheets(Sheet).Cells(RowColValue(i), RowColValue(i + 1)).Value = RowColValue(i + 2)
+            Next
+            Book.Save()
+        End Using
+    End Sub
+
+    ' Accounts (the chart of accounts' Export and Import): a name changed in the sheet replaces the
+    ' stored one, the account code staying the key.
+    <Fact>
+    Public Sub Account_Export_Then_Import_Renames_The_Account()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "IE9001", "var_name", "IE Cash", "int_typeid", 1, "var_cur", "KHR")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.MT_ACC, "account"), FilePath, "EXP_GENERAL", "IE9001", "IE9001")
+            SetCells(FilePath, "SHEET1", 2, 2, "IE Petty Cash")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.MT_ACC, "account"), FilePath, "ImportAccounts")
+            Assert.Equal({"IE Petty Cash", 1, "KHR"}, CustomModule.GetTable("dorvolio_mt_acc", "var_name, int_typeid, var_cur", Nothing, {"var_id", "=", "IE9001"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "=", "IE9001"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Employees (the employee form's Export and Import): the salary and tax id typed in the sheet
+    ' are kept on the employee.
+    <Fact>
+    Public Sub Employee_Export_Then_Import_Keeps_Salary_And_Tax_Id()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEEMP1", "var_name", "IE Sokha")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "EXP_GENERAL", "IEEMP1", "IEEMP1")
+            SetCells(FilePath, "SHEET1", 2, 6, "TIN-1", 2, 8, "900")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "ImportEmployees")
+            Assert.Equal({"IE Sokha", "TIN-1", 900.0}, CustomModule.GetTable("dorvolio_mt_emp", "var_name, var_ref1, num_info1", Nothing, {"var_id", "=", "IEEMP1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEEMP1"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Item groups (the item group form's Export and Import): a remark and a sale account typed in
+    ' the sheet are kept, the inventory account stays.
+    <Fact>
+    Public Sub Item_Group_Export_Then_Import_Keeps_Its_Accounts()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ite_gro", "var_id", "IEGRO", "var_type", "Inventory Part", "var_name", "IE Snacks")
+        CustomModule.InsertTable("dorvolio_mt_acc_set", "var_type", "IC-GRO", "var_groupid", "IEGRO", "var_subgroupid", "NA", "var_accid", "1200")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.MT_ITE_GRO, "item group"), FilePath, "EXP_GENERAL", "IEGRO", "IEGRO")
+            SetCells(FilePath, "SHEET1", 2, 4, "Chips", 2, 9, "4000")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.MT_ITE_GRO, "item group"), FilePath, "ImportItemGroups")
+            Assert.Equal("Chips", CustomModule.GetTable("dorvolio_mt_ite_gro", "var_desc", Nothing, {"var_id", "=", "IEGRO"}, Nothing, Nothing).Rows(0)(0))
+            Assert.Equal({"1200", "4000"}, CustomModule.GetTable("dorvolio_mt_acc_set", "var_accid", "var_type", {"var_groupid", "=", "IEGRO"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", "IEGRO"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_gro", {"var_id", "=", "IEGRO"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Sales orders (the sales order's Export and Import): the reference and the line's quantity
+    ' typed in the sheet replace the order's, its other fields kept.
+    <Fact>
+    Public Sub Sales_Order_Export_Then_Import_Updates_The_Order()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS9", "var_name", "IE Customer 9", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE9", "var_name", "IE Seller 9")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI9", "var_name", "IE Item 9", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI9", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Try
+            CustomModule.InsertTable("dorvolio_ar_so", "var_id", "IESO1", "var_type", "General Item Sale", "var_cusid", "IECUS9", "var_empid", "IEE9", "var_pricecode", "RETAIL", "var_status", "Open", "var_prefix", "SO", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_net", 60)
+            CustomModule.InsertTable("dorvolio_ar_so_det", "var_id", "IESO1", "int_line", 1, "var_itemid", "IEI9", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_price", 30, "dou_amt", 60, "dou_net", 60, "tin_vat", 1)
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AR_SO, "sale order"), FilePath, "EXP_GENERAL", "IESO1", "IESO1")
+            SetCells(FilePath, "SHEET1", 2, 10, "IE-REF")
+            SetCells(FilePath, "SHEET2", 2, 9, "3")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AR_SO, "sale order"), FilePath, "ImportArSalesOrders")
+            Assert.Equal({"IE-REF", "Open", "SO", 60.0}, CustomModule.GetTable("dorvolio_ar_so", "var_ref, var_status, var_prefix, dou_net", Nothing, {"var_id", "=", "IESO1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI9", 3.0, True}, CustomModule.GetTable("dorvolio_ar_so_det", "var_itemid, dou_qty, tin_vat", Nothing, {"var_id", "=", "IESO1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_so_det", {"var_id", "=", "IESO1"})
+            CustomModule.DeleteTable("dorvolio_ar_so", {"var_id", "=", "IESO1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI9"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI9"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE9"})
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS9"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class
