@@ -11278,6 +11278,25 @@ BEGIN
     SELECT var_id AS idno FROM dorvolio_mt_acc WHERE tin_inactive = 0 UNION SELECT '';
     SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
     SELECT * FROM dorvolio_ar_quo_det;
+  ELSEIF M = 'AP_IN' THEN
+    -- Purchase invoices (ImportApInventory): T0 the invoices (id, status, then the whole row), T1
+    -- vendors with their currency, T2 classes, T3 accounts, T4 locations, T5 items, T6 units of
+    -- the items, T7 decimals of each currency, T8 those of the home currency, T9 payment terms,
+    -- T10 lots (name, id), T11 the sheets' columns (sheet, column, field), T12 the invoice lines
+    -- (id, line, then the whole row).
+    SELECT I.var_id, I.var_status, I.* FROM dorvolio_ap_in I;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+    SELECT var_name, int_lotid FROM dorvolio_sys_lot;
+    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
+    SELECT D.var_id, D.int_line, D.* FROM dorvolio_ap_in_det D;
   END IF;
 END$$
 
@@ -11506,8 +11525,8 @@ BEGIN
            (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
            (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
       FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M IN ('AR_SO', 'AR_QUO') THEN
-    -- SHEET1 the open orders (quotations), SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
+  ELSEIF M IN ('AR_SO', 'AR_QUO', 'AP_IN') THEN
+    -- SHEET1 the open orders (quotations, purchase invoices), SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
     SET @IMP_EXP_F = F, @IMP_EXP_L = L;
     SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('H.`', var_field, '` AS `', var_col, '`')) ORDER BY int_line)
       FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET1'), ' FROM dorvolio_', LOWER(M), ' H WHERE H.var_status = ''Open''
@@ -11734,3 +11753,22 @@ CREATE OR REPLACE VIEW dorvolio_item AS SELECT var_id FROM dorvolio_mt_ite WHERE
 -- also has the Location ID ImportArQuote reads (no field of the quotation).
 INSERT IGNORE INTO dorvolio_sys_imp_exp_col SELECT 'AR_QUO', var_sheet, int_line, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = 'AR_SO';
 INSERT IGNORE INTO dorvolio_sys_imp_exp_col VALUES ('AR_QUO', 'SHEET1', 25, 'Location ID', '');
+
+-- Import and export (005_ImportExport): purchase invoices, the columns ImportApInventory checks
+-- and the fields they stand for.
+INSERT IGNORE INTO dorvolio_sys_imp_exp_col VALUES
+  ('AP_IN', 'SHEET1', 1, 'Entry No', 'var_id'), ('AP_IN', 'SHEET1', 2, 'Type', 'var_type'), ('AP_IN', 'SHEET1', 3, 'Vendor ID', 'var_venid'),
+  ('AP_IN', 'SHEET1', 4, 'Class ID', 'var_claid'), ('AP_IN', 'SHEET1', 5, 'Term', 'var_term'), ('AP_IN', 'SHEET1', 6, 'Date (dd-MMM-YYYY)', 'dat_date'),
+  ('AP_IN', 'SHEET1', 7, 'Due Date (dd-MMM-YYYY)', 'dat_due'), ('AP_IN', 'SHEET1', 8, 'Reference', 'var_ref'), ('AP_IN', 'SHEET1', 9, 'Remark', 'var_desc'),
+  ('AP_IN', 'SHEET1', 10, 'PO Number', 'var_po'), ('AP_IN', 'SHEET1', 11, 'Currency', 'var_cur'), ('AP_IN', 'SHEET1', 12, 'Exchange Rate', 'dou_rate'),
+  ('AP_IN', 'SHEET1', 13, 'Sub Total', 'dou_sub'), ('AP_IN', 'SHEET1', 14, 'Discount %', 'dou_disper'), ('AP_IN', 'SHEET1', 15, 'Discount $', 'dou_disdol'),
+  ('AP_IN', 'SHEET1', 16, 'VAT %', 'dou_taxper'), ('AP_IN', 'SHEET1', 17, 'VAT $', 'dou_taxdol'), ('AP_IN', 'SHEET1', 18, 'WHT %', 'dou_taxper1'),
+  ('AP_IN', 'SHEET1', 19, 'WHT $', 'dou_taxdol1'), ('AP_IN', 'SHEET1', 20, 'Grand Total', 'dou_net'),
+  ('AP_IN', 'SHEET2', 1, 'Entry No', 'var_id'), ('AP_IN', 'SHEET2', 2, 'Line', 'int_line'), ('AP_IN', 'SHEET2', 3, 'Account ID', ''),
+  ('AP_IN', 'SHEET2', 4, 'Item ID', 'var_itemid'), ('AP_IN', 'SHEET2', 5, 'Description', 'txt_desc'), ('AP_IN', 'SHEET2', 6, 'Location ID', 'var_locid'),
+  ('AP_IN', 'SHEET2', 7, 'Class ID', 'var_claid'), ('AP_IN', 'SHEET2', 8, 'Uom ID', 'var_uomid'), ('AP_IN', 'SHEET2', 9, 'Quantity', 'dou_qty'),
+  ('AP_IN', 'SHEET2', 10, 'FOC', 'dou_foc'), ('AP_IN', 'SHEET2', 11, 'Cost', 'dou_cost'), ('AP_IN', 'SHEET2', 12, 'Sub Total', 'dou_amt'),
+  ('AP_IN', 'SHEET2', 13, 'Discount %', 'dou_disper'), ('AP_IN', 'SHEET2', 14, 'Discount $', 'dou_disdol'), ('AP_IN', 'SHEET2', 15, 'VAT $', 'dou_taxdol'),
+  ('AP_IN', 'SHEET2', 16, 'WHT $', 'dou_taxdol1'), ('AP_IN', 'SHEET2', 17, 'Grand Total', 'dou_net'), ('AP_IN', 'SHEET2', 18, 'VAT', 'tin_vat'),
+  ('AP_IN', 'SHEET2', 19, 'WHT', 'tin_wht'), ('AP_IN', 'SHEET2', 20, 'PO Number', 'var_poid'), ('AP_IN', 'SHEET2', 21, 'PO Line No', 'int_poline'),
+  ('AP_IN', 'SHEET2', 22, 'Received', '');

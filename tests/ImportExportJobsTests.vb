@@ -448,4 +448,32 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Purchase invoices (the purchase invoice's Export and Import): the remark and the line's cost
+    ' typed in the sheet replace the open invoice's, its vendor and status kept.
+    <Fact>
+    Public Sub Purchase_Invoice_Export_Then_Import_Updates_The_Invoice()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV9", "var_name", "IE Vendor 9", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI10", "var_name", "IE Item 10", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI10", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Try
+            CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IEPI1", "var_type", "Purchase Inventory", "var_venid", "IEV9", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_net", 20)
+            CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IEPI1", "int_line", 1, "var_itemid", "IEI10", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 10, "dou_amt", 20, "dou_net", 20)
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "EXP_GENERAL", "IEPI1", "IEPI1")
+            SetCells(FilePath, "SHEET1", 2, 9, "IE remark")
+            SetCells(FilePath, "SHEET2", 2, 11, "12")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
+            Assert.Equal({"IEV9", "IE remark", "Open"}, CustomModule.GetTable("dorvolio_ap_in", "var_venid, var_desc, var_status", Nothing, {"var_id", "=", "IEPI1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI10", 2.0, 12.0}, CustomModule.GetTable("dorvolio_ap_in_det", "var_itemid, dou_qty, dou_cost", Nothing, {"var_id", "=", "IEPI1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI1"})
+            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IEPI1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI10"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI10"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV9"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
 End Class

@@ -33,6 +33,7 @@ Partial Public Class SYS_IE
                 .ImportDataSet.Tables(9).PrimaryKey = New DataColumn() {.ImportDataSet.Tables(9).Columns(0)}
                 ' This table is keyed on its second column, not its first.
                 .ImportDataSet.Tables(10).PrimaryKey = New DataColumn() {.ImportDataSet.Tables(10).Columns(1)}
+                .ImportDataSet.Tables(12).PrimaryKey = New DataColumn() {.ImportDataSet.Tables(12).Columns(0), .ImportDataSet.Tables(12).Columns(1)}
 
                 .ImportedRecords = _dataSet.Tables(0).Copy
                 .FundingRows = _dataSet.Tables(1).Copy
@@ -76,7 +77,9 @@ Partial Public Class SYS_IE
 
                 End If
 
-                .ReceiptRows.Rows.Cast(Of DataRow).ToList().ForEach(AddressOf .ImportEntry)
+                ' Each entry of SHEET1 and its lines of SHEET2 become rows of ImportedRecords and
+                ' FundingRows, in the columns table 11 lists.
+                .ReceiptRows.Rows.Cast(Of DataRow).ToList().ForEach(Sub(r) AddSheetDocument(IMP.ImportDataSet.Tables(11), r, IMP.LocationTable, IMP.ImportedRecords, IMP.FundingRows, IMP.ImportDataSet.Tables(0), IMP.ImportDataSet.Tables(12)))
 
                 Dim DR As DataRow = .ReceiptRows.Rows.Cast(Of DataRow).Where(AddressOf .IsNewEntry).Select(AddressOf SelectPostedEntryRow).FirstOrDefault
 

@@ -125,10 +125,9 @@ Partial Public Class SYS_IE
         End Function
         Public Function IsUnknownLocation(r As DataRow) As Boolean
             Dim c_r As DataRow = ReceiptRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r1)
-                                                                                      Return r1!var_id_tab2 = r("PO Number")
+                                                                                      Return NullOK(r1("Entry No")) = NullOK(r("Entry No"))
                                                                                   End Function)
-            ' The location is checked only when some receipt row uses this PO number. Otherwise
-            ' the result is False.
+            ' The location is checked on every line of an entry of the sheet.
             Return Not IsNothing(c_r) And IsNothing(ImportDataSet.Tables(4).Rows.Find(r("Location ID")))
         End Function
         Public Function IsClassMissing(r As DataRow) As Boolean
@@ -136,20 +135,20 @@ Partial Public Class SYS_IE
         End Function
         Public Function IsUnknownAccount(r As DataRow) As Boolean
             Dim c_r As DataRow = ReceiptRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r1)
-                                                                                      Return r1!var_id_tab3 = r("Account ID")
+                                                                                      Return NullOK(r("Account ID")) <> ""
                                                                                   End Function)
-            ' The account is checked only when a receipt row references it.
+            ' The account is checked only when the line names one.
             Return Not IsNothing(c_r) And IsNothing(ImportDataSet.Tables(3).Rows.Find(r("Account ID")))
         End Function
         Public Function IsUnknownItem(r As DataRow) As Boolean
             Dim c_r As DataRow = ReceiptRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r1)
-                                                                                      Return r1!var_id_tab4 = r("Item ID")
+                                                                                      Return NullOK(r("Item ID")) <> ""
                                                                                   End Function)
             Return Not IsNothing(c_r) And IsNothing(ImportDataSet.Tables(5).Rows.Find(r("Item ID")))
         End Function
         Public Function IsNewItemUom(r As DataRow) As Boolean
             Dim c_r As DataRow = ReceiptRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r1)
-                                                                                      Return r1!var_id_tab4 = r("Item ID")
+                                                                                      Return NullOK(r("Item ID")) <> ""
                                                                                   End Function)
             ' The unit is looked up as an (item, unit) pair, so the same unit can be valid for one
             ' item and not another.

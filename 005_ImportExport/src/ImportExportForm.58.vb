@@ -308,7 +308,7 @@ Partial Public Class SYS_IE
         For Each L As DataRow In Sheet2.Rows.Cast(Of DataRow).Where(Function(X) NullOK(X("Entry No")) = NullOK(Header("Entry No")))
             Dim OldLine As DataRow = OldLines.Rows.Find({NullOK(L("Entry No")), ToDouble(L("Line"), 0)})
             Dim D As DataRow = Lines.NewRow
-            If OldLine IsNot Nothing Then D.ItemArray = OldLine.ItemArray
+            If OldLine IsNot Nothing Then D.ItemArray = Lines.Columns.Cast(Of DataColumn).Select(Function(C) OldLine(C.ColumnName)).ToArray
             Fill(D, L, "SHEET2")
             Lines.Rows.Add(D)
         Next
