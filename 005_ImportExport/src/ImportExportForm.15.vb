@@ -19,6 +19,7 @@ Partial Public Class SYS_IE
             DsDB.Tables(9).PrimaryKey = {DsDB.Tables(9).Columns(0)}
             DsDB.Tables(10).PrimaryKey = {DsDB.Tables(10).Columns(0)}
             DsDB.Tables(11).PrimaryKey = {DsDB.Tables(11).Columns(0)}
+            DsDB.Tables(13).PrimaryKey = {DsDB.Tables(13).Columns(0), DsDB.Tables(13).Columns(1)}
 
             ' These are copies, so changing row states and removing rows here leaves the tables in
             ' _dataSet untouched.
@@ -47,8 +48,9 @@ Partial Public Class SYS_IE
             ' Each check below stops at the first failing row, so only one error is reported per
             ' run. The order of the checks decides which message the user sees.
             Dim _Entry As DataRow
+            ' Each order of SHEET1 and its lines of SHEET2 become rows of DtSO and DtSOD.
             DtSheet1.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R)
-
+                                                              AddSheetDocument(DsDB.Tables(12), R, DtSheet2, DtSO, DtSOD, DsDB.Tables(0), DsDB.Tables(13))
                                                           End Sub)
 
             If IsUserCancel Then
@@ -57,7 +59,7 @@ Partial Public Class SYS_IE
             End If
             ' A row fails if Entry No is empty or if DORVOLIO_AR_SO has no row with that id whose
             ' status is Open.
-            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Entry No") Is DBNull.Value OrElse c("Entry No") Is Nothing OrElse c("Entry No").ToString = "" OrElse Not ExistRecord("DORVOLIO_AR_SO", {"var_id", "Open"}, {c("Entry No"), "Open"})).Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Entry No") Is DBNull.Value OrElse c("Entry No") Is Nothing OrElse c("Entry No").ToString = "" OrElse Not ExistRecord("DORVOLIO_AR_SO", {"var_id", "var_status"}, {c("Entry No"), "Open"})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 ' Column is IndexOf + 1 because the index starts at 0. Record is IndexOf + 2: one
                 ' for the zero-based index and one for the header row. The first data row (index
@@ -99,7 +101,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "").Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 If SysClass(NullOK(_Entry("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet1." & vbNewLine & "- Column Number: " & DtSheet1.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet1.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
@@ -108,7 +110,7 @@ Partial Public Class SYS_IE
                 End If
             End If
             'Term
-            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Term") IsNot DBNull.Value AndAlso c("Term").ToString IsNot Nothing AndAlso Not c("Term").ToString = "").Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Term") IsNot DBNull.Value AndAlso c("Term").ToString IsNot Nothing AndAlso Not c("Term").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_pmt_term", {"var_id"}, {c("Term")})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 MsgBox("The term: '" & NullOK(_Entry("Term")) & "' is not found in Sheet1." & vbNewLine & "- Column Number: " & DtSheet1.Columns.IndexOf("Term") + 1 & vbNewLine & "- Record Number: " & DtSheet1.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
@@ -123,7 +125,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "").Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")})).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 If SysClass(NullOK(_Entry("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet2." & vbNewLine & "- Column Number: " & DtSheet2.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet2.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
@@ -148,7 +150,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Uom ID") IsNot DBNull.Value AndAlso c("Uom ID").ToString IsNot Nothing AndAlso Not c("Uom ID").ToString = "").Select(Function(c) c).Distinct.FirstOrDefault
+            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Uom ID") IsNot DBNull.Value AndAlso c("Uom ID").ToString IsNot Nothing AndAlso Not c("Uom ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_ite_uom", {"var_id", "var_uomid"}, {c("Item ID"), c("Uom ID")})).Select(Function(c) c).Distinct.FirstOrDefault
             If Not IsNothing(_Entry) Then
                 MsgBox("The uom id: '" & NullOK(_Entry("Uom ID")) & "' is not found in Sheet2." & vbNewLine & "- Column Number : " & DtSheet2.Columns.IndexOf("Uom ID") + 1 & vbNewLine & "- Record Number : " & DtSheet2.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
@@ -189,7 +191,7 @@ Partial Public Class SYS_IE
                     Else
                         ' ToList takes a snapshot first, so removing rows does not change the
                         ' collection being looped over.
-                        DtSOD.Rows.Cast(Of DataRow).Where(Function(R) R("var_parent") = RowSo("var_id")).ToList.ForEach(Sub(R)
+                        DtSOD.Rows.Cast(Of DataRow).Where(Function(R) R("var_id") = RowSo("var_id")).ToList.ForEach(Sub(R)
                                                                                                                               DtSOD.Rows.Remove(R)
                                                                                                                           End Sub)
                     End If
@@ -205,7 +207,7 @@ Partial Public Class SYS_IE
             ' for them.
             DtSOD.AcceptChanges()
             DtSOD.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R)
-
+                                                           R.SetAdded()
                                                        End Sub)
 
             IsUpdateDatabase = True
