@@ -110,9 +110,9 @@ Partial Public Class MT_ITE_MAIN
         If e.RowIndex = -1 AndAlso e.ColumnIndex = DGV1.ColumnCount - 1 Then
             ' Everything except the text is painted, so the image replaces the header caption.
             e.Paint(e.CellBounds, DataGridViewPaintParts.All And Not DataGridViewPaintParts.ContentForeground)
-            ' The header icon is drawn 24x24 around the cell centre. A 60-wide cell puts it at X +
+            ' The header icon (when the program folder has it) is drawn 24x24 around the cell centre. A 60-wide cell puts it at X +
             ' 17.
-            e.Graphics.DrawImage(Image.FromFile(Application.StartupPath & "\FILE\IMG\ImageHeader.png"), e.CellBounds.X + CSng(e.CellBounds.Width / 2) - 13, e.CellBounds.Y, 24, 24)
+            If FileExists(Application.StartupPath & "\FILE\IMG\ImageHeader.png") Then e.Graphics.DrawImage(Image.FromFile(Application.StartupPath & "\FILE\IMG\ImageHeader.png"), e.CellBounds.X + CSng(e.CellBounds.Width / 2) - 13, e.CellBounds.Y, 24, 24)
             e.Handled = True
         End If
     End Sub
