@@ -138,9 +138,7 @@ Partial Public Class MT_ITE
             DGV_ADDON.Rows.Clear()
             Ds.Tables(6).Rows.Cast(Of DataRow).ToList.ForEach(
                 Sub(N)
-                    DGV_ADDON.Rows.Add()
-                    Dim I As Integer = DGV_ADDON.Rows.Count - 1
-                    DGV_ADDON.Item(0, I).Value = N(0)
+                    DGV_ADDON.Rows.Add(N(0), N(1))
                 End Sub)
         End If
 
