@@ -140,6 +140,8 @@ Partial Public Class MT_ITE
                 Sub(N)
                     DGV_ADDON.Rows.Add(N(0), N(1))
                 End Sub)
+            ' The item's own accounts (the save writes them back from these boxes).
+            GetTable("dorvolio_mt_acc_set S LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_accid", "IF(S.var_subgroupid = 'NA', S.var_type, CONCAT(S.var_type, '-', S.var_subgroupid)) AS Type, S.var_accid, COALESCE(A.var_name, '')", Nothing, {"S.var_groupid", "=", T_ID.Text.Trim}, Nothing, Nothing).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ShowAccountRow)
         End If
 
         'ATTACH
