@@ -138,10 +138,10 @@ Partial Public Class MT_ITE
             DGV_ADDON.Rows.Clear()
             Ds.Tables(6).Rows.Cast(Of DataRow).ToList.ForEach(
                 Sub(N)
-                    DGV_ADDON.Rows.Add()
-                    Dim I As Integer = DGV_ADDON.Rows.Count - 1
-                    DGV_ADDON.Item(0, I).Value = N(0)
+                    DGV_ADDON.Rows.Add(N(0), N(1))
                 End Sub)
+            ' The item's own accounts (the save writes them back from these boxes).
+            GetTable("dorvolio_mt_acc_set S LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_accid", "IF(S.var_subgroupid = 'NA', S.var_type, CONCAT(S.var_type, '-', S.var_subgroupid)) AS Type, S.var_accid, COALESCE(A.var_name, '')", Nothing, {"S.var_groupid", "=", T_ID.Text.Trim}, Nothing, Nothing).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ShowAccountRow)
         End If
 
         'ATTACH
