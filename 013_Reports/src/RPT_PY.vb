@@ -37,7 +37,7 @@ Public Class RPT_PY
     Sub MyRefreshProfilePrinting(ByVal SelectedValueChanged As Boolean)
         Try
             If Tag <> "ADD" Then
-                C_PRO_PRINT.Text = ""
+                If Not SelectedValueChanged Then C_PRO_PRINT.Text = ""
                 C_PRO_PRINT.ValueMember = "int_line"
                 C_PRO_PRINT.DisplayMember = "var_name"
                 C_PRO_PRINT.DataSource = DTS.Tables(0)
@@ -326,6 +326,7 @@ Public Class RPT_PY
     Dim EditMode, PrintMode As Boolean
 
     Sub DGV_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SignatureGrid.CellValueChanged
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub ' A template being edited keeps its signature lines until Save.
         If e.RowIndex <> -1 And e.ColumnIndex <> -1 Then
             Dim R1 As DataGridViewRow = SignatureGrid.Rows(e.RowIndex)
             ' Every cell edit is written to dorvolio_sys_sign straight away, so the report sees the
