@@ -12339,3 +12339,173 @@ INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var
   ('EN', 'POS_CHANGE_VAT', 0, 'L_DISPER', 'VAT Percent'), ('EN', 'POS_CHANGE_VAT', 0, 'L_DISDOL', 'VAT Amount'),
   ('EN', 'POS_CHANGE_ST', 0, 'L_DISPER', 'Specific Tax Percent'), ('EN', 'POS_CHANGE_ST', 0, 'L_DISDOL', 'Specific Tax Amount'),
   ('EN', 'POS_CHANGE_SVC', 0, 'L_DISPER', 'Service Charge Percent'), ('EN', 'POS_CHANGE_SVC', 0, 'L_DISDOL', 'Service Charge Amount');
+
+-- Purchases paid from a cash advance (AP_IN "Cash Advance No.", dorvolio_ap_in.var_carid; the
+-- request's DORVOLIO_FUN_CB_CAR_SPENT counts them as spent): the posting settles the payables
+-- against the request's advance account (var_preaccid) instead of leaving them owed, the purchase
+-- counts as paid by the advance (payment status, Paid on AP_IN, open purchases of AP_PY), and a
+-- purchase's status refresh refreshes the request's too. Replaces POST_AP_IN_1, FUN_AP_PY_PAID_AP,
+-- AP_PMT_STATUS and LOAD_PY_PRESS_AP, the rest of each kept.
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
+BEGIN
+  DECLARE V_BATCH INT;
+  DECLARE V_JID INT;
+  DECLARE V_VEN VARCHAR(50);
+  DECLARE V_DATE DATETIME;
+  DECLARE V_REF VARCHAR(255);
+  DECLARE V_DESC VARCHAR(2000);
+  DECLARE V_CLA VARCHAR(50);
+  DECLARE V_CAR VARCHAR(50);
+  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_in WHERE var_id = P1 AND var_status = 'Open') THEN
+    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open purchase can be posted.';
+  END IF;
+  SELECT var_venid, dat_date, var_ref, var_desc, var_claid, NULLIF(var_carid, '') INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA, V_CAR FROM dorvolio_ap_in WHERE var_id = P1;
+  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
+  -- Stock in.
+  UPDATE dorvolio_ap_in_det SET int_batchno = V_BATCH WHERE var_id = P1 AND var_type = 'Purchase Inventory';
+  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
+  SELECT 'AP-IN', D.var_id, D.int_line, D.var_itemid, D.var_locid, V_BATCH, NULLIF(D.int_lotid, 0), V_DATE,
+         (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1),
+         IF((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) = 0, 0, (D.dou_funnet + COALESCE(A.dou_tac, 0)) / ((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)))
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
+    LEFT JOIN (SELECT int_keyno, SUM(dou_tac1 + dou_tac2 + dou_tac3 + dou_tac4 + dou_tac5) AS dou_tac FROM dorvolio_ap_in_ac WHERE var_id = P1 GROUP BY int_keyno) A ON A.int_keyno = D.int_line
+   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '';
+  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
+  SELECT var_itemid, var_locid, int_batchno, int_lotid, SUM(dou_qty), IF(SUM(dou_qty) = 0, 0, SUM(dou_qty * dou_cost) / SUM(dou_qty)), V_DATE
+    FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-IN' AND var_docid = P1
+   GROUP BY var_itemid, var_locid, int_batchno, int_lotid;
+  -- Journal.
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
+  INSERT INTO tmp_ap_je
+  SELECT 1, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
+         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
+         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))),
+         D.dou_funnet + IF(D.var_type = 'Purchase Inventory', COALESCE(A.dou_tac, 0), 0), 0
+    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+    LEFT JOIN (SELECT int_keyno, SUM(dou_tac1 + dou_tac2 + dou_tac3 + dou_tac4 + dou_tac5) AS dou_tac FROM dorvolio_ap_in_ac WHERE var_id = P1 GROUP BY int_keyno) A ON A.int_keyno = D.int_line
+   WHERE D.var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 5, COALESCE(DORVOLIO_FUN_AP_ACC(CONCAT('COGS-', K.k), '', ''), DORVOLIO_FUN_AP_ACC('COGS', '', '')), V_CLA, CONCAT('additional cost ', K.k), 0,
+         SUM(CASE K.k WHEN 'AC1' THEN A.dou_tac1 WHEN 'AC2' THEN A.dou_tac2 WHEN 'AC3' THEN A.dou_tac3 WHEN 'AC4' THEN A.dou_tac4 ELSE A.dou_tac5 END)
+    FROM dorvolio_ap_in_ac A INNER JOIN dorvolio_ap_in_det D ON D.var_id = A.var_id AND D.int_line = A.int_keyno AND D.var_type = 'Purchase Inventory'
+   CROSS JOIN (SELECT 'AC1' AS k UNION ALL SELECT 'AC2' UNION ALL SELECT 'AC3' UNION ALL SELECT 'AC4' UNION ALL SELECT 'AC5') K
+   WHERE A.var_id = P1 GROUP BY K.k;
+  INSERT INTO tmp_ap_je
+  SELECT 2, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', SUM(dou_funtaxdol), 0 FROM dorvolio_ap_in_det WHERE var_id = P1
+  UNION ALL
+  SELECT 3, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', 0, SUM(dou_funtaxdol1) FROM dorvolio_ap_in_det WHERE var_id = P1;
+  INSERT INTO tmp_ap_je
+  SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')), 0,
+         (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
+    FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN;
+  -- Paid from a cash advance (var_carid, which the advance counts as spent): the payables are
+  -- settled against the advance account of the request (var_preaccid, debited when it was paid out).
+  IF V_CAR IS NOT NULL THEN
+    INSERT INTO tmp_ap_je
+    SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')),
+           (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1), 0
+      FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN
+    UNION ALL
+    SELECT 6, R.var_preaccid, V_CLA, CONCAT('paid from cash advance ', V_CAR), 0,
+           (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
+      FROM dorvolio_cb_car R WHERE R.var_id = V_CAR;
+  END IF;
+  CALL DORVOLIO_PRO_AP_JOURNAL('AP-IN', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
+  UPDATE dorvolio_ap_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
+  -- The payment made at the purchase (AP_IN_PY, tin_paid = 1) is posted with it.
+  BEGIN
+    DECLARE V_DONE INT DEFAULT 0;
+    DECLARE V_PY VARCHAR(50);
+    DECLARE C CURSOR FOR SELECT DISTINCT H.var_id FROM dorvolio_ap_py H INNER JOIN dorvolio_ap_py_det D ON D.var_id = H.var_id
+                          WHERE D.var_docid = P1 AND H.tin_paid = 1 AND H.var_status = 'Open';
+    DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+    OPEN C;
+    L: LOOP
+      FETCH C INTO V_PY;
+      IF V_DONE = 1 THEN LEAVE L; END IF;
+      CALL DORVOLIO_PRO_POST_AP_PY_1(V_PY, P2, -1, -1);
+    END LOOP;
+    CLOSE C;
+  END;
+END$$
+
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID_AP`$$
+CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
+BEGIN
+  DECLARE V DOUBLE DEFAULT 0;
+  IF P1 = 'AP-IN' THEN
+    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
+      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
+    -- A purchase paid from a cash advance (var_carid) is paid by it in full.
+    SET V = V + COALESCE((SELECT dou_net FROM dorvolio_ap_in WHERE var_id = P2 AND COALESCE(var_carid, '') <> '' AND var_status <> 'Deleted'), 0);
+  ELSE
+    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
+      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
+     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
+       AND H.var_status <> 'Deleted';
+    SET V = V + COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
+                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
+  END IF;
+  RETURN ROUND(V, COALESCE(P3, 2));
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_PMT_STATUS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_AP_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
+BEGIN
+  DECLARE V_NET DOUBLE;
+  DECLARE V_PAID DOUBLE;
+  DECLARE V_STATUS VARCHAR(30);
+  DECLARE V_DEC INT;
+  SET V_NET = CASE P1 WHEN 'AP-IN' THEN (SELECT dou_net FROM dorvolio_ap_in WHERE var_id = P2)
+                      WHEN 'AP-RET' THEN (SELECT dou_net FROM dorvolio_ap_ret WHERE var_id = P2)
+                      WHEN 'AP-DN' THEN (SELECT dou_net FROM dorvolio_ap_dn WHERE var_id = P2)
+                      ELSE (SELECT dou_net FROM dorvolio_ap_py WHERE var_id = P2) END;
+  SET V_DEC = COALESCE((SELECT D.int_amt FROM dorvolio_sys_decimal D WHERE D.var_id =
+                         CASE P1 WHEN 'AP-IN' THEN (SELECT var_cur FROM dorvolio_ap_in WHERE var_id = P2)
+                                 WHEN 'AP-RET' THEN (SELECT var_cur FROM dorvolio_ap_ret WHERE var_id = P2)
+                                 WHEN 'AP-DN' THEN (SELECT var_cur FROM dorvolio_ap_dn WHERE var_id = P2)
+                                 ELSE (SELECT var_cur FROM dorvolio_ap_py WHERE var_id = P2) END), 2);
+  SET V_PAID = DORVOLIO_FUN_AP_PY_PAID_AP(P1, P2, V_DEC);
+  SET V_STATUS = IF(V_PAID <= 0, 'Unpaid', IF(V_PAID >= ROUND(COALESCE(V_NET, 0), V_DEC), 'Fully Paid', 'Partially Paid'));
+  CASE P1
+    WHEN 'AP-IN' THEN UPDATE dorvolio_ap_in SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    WHEN 'AP-RET' THEN UPDATE dorvolio_ap_ret SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    WHEN 'AP-DN' THEN UPDATE dorvolio_ap_dn SET var_pmtstatus = V_STATUS WHERE var_id = P2;
+    ELSE UPDATE dorvolio_ap_py SET var_pmtstatus = V_STATUS WHERE var_id = P2 AND var_type = 'Prepayment';
+  END CASE;
+  -- The cash advance a purchase was paid from counts it as spent.
+  IF P1 = 'AP-IN' THEN
+    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_CB('CB-CAR', (SELECT var_carid FROM dorvolio_ap_in WHERE var_id = P2));
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS_AP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P4 INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
+    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
+  INSERT INTO tmp_ap_press
+  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
+         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
+                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
+                - IF(COALESCE(I.var_carid, '') <> '', I.dou_net, 0), COALESCE(P4, 2)),
+         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
+    FROM dorvolio_ap_in I
+    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
+                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
+   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
+  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
+  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
+  SET @AP_LINE = 0;
+  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
+  SELECT * FROM tmp_ap_press ORDER BY `Line`;
+  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
+  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
+END$$
+DELIMITER ;

@@ -7,10 +7,20 @@ Public Class CB_CAC_HIS
 
     ''' <summary>Params(0) is the request id, Params(1) the decimals of its currency.</summary>
     Public Property Params As New List(Of Object)
+    ''' <summary>The purchases paid from the advance (AP_IN "Cash Advance No."), listed with the clearances.</summary>
+    Dim Purchases As New List(Of String)
 
     Sub Load_Press()
         Try
-            DGV1.DataSource = GetProcedure("DORVOLIO_PRO_LOAD_PY_HIS", "P1", "CB-CAR", "P2", Params(0)).Tables(0)
+            Dim DT As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_PY_HIS", "P1", "CB-CAR", "P2", Params(0)).Tables(0)
+            ' A purchase paid from the advance spends it as a clearance does.
+            Purchases.Clear()
+            For Each R As DataRow In GetProcedure("DORVOLIO_PRO_DIALOG_AP_IN_CB_CAC", "P1", "", "P2", Params(0)).Tables(0).Rows
+                DT.Rows.Add(R("Entry No"), R("Date"), R("Reference"), "Purchase", R("Status"), R("Amount"))
+                Purchases.Add(NullOK(R("Entry No")))
+            Next
+            DT.DefaultView.Sort = "Date"
+            DGV1.DataSource = DT
             Dim lst As New List(Of Integer), lstFormat As New List(Of String)
             DGV1.Columns.Cast(Of DataGridViewColumn)().ToList().ForEach(Sub(c)
                                                                             If c.ValueType Is GetType(Date) Then
@@ -43,9 +53,17 @@ Public Class CB_CAC_HIS
         Load_Press()
     End Sub
 
-    ''' <summary>A double-click opens the clearance of the row (its entry no is the first column).</summary>
+    ''' <summary>A double-click opens the clearance or purchase of the row (its entry no is the first column).</summary>
     Sub CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV1.CellDoubleClick
         If e.RowIndex = -1 Then Exit Sub
+        If Purchases.Contains(NullOK(DGV1.Rows(e.RowIndex).Cells(0).Value)) Then
+            If MyPermission(FrmRep.FrmPayment, Permission.List_View, "AP_IN") Then Exit Sub
+            Dim Purchase As Lib1.AP_IN = If(CType(GetChild("AP_IN", "AP_IN"), Lib1.AP_IN), New Lib1.AP_IN)
+            Purchase.MdiParent = F : Purchase.Show() : Purchase.BringToFront()
+            ARR_INDEX(FrmRep.FrmAPIN) = INDEX_NUM("dorvolio_ap_in", DGV1.Rows(e.RowIndex).Cells(0).Value, "")
+            Purchase.Pagination_Click(Purchase.B_N, EventArgs.Empty)
+            DialogResult = Windows.Forms.DialogResult.OK : Exit Sub
+        End If
         If MyPermission(FrmRep.FrmCBCAC, Permission.View, "CB_CAC") Then Exit Sub
         Dim Child As Form = GetChild("CB_CAC", "CB_CAC")
         Dim frm As CB_CAC = If(IsNothing(Child), New CB_CAC, CType(Child, CB_CAC))
