@@ -234,4 +234,22 @@ Public Class APJobsTests
                     End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Purchase_Paid_From_A_Cash_Advance_Is_Settled_Against_The_Advance()
+        WithMasters(Sub()
+                        Sql("DELETE FROM dorvolio_cb_car WHERE var_id = 'APT-CAR'")
+                        Try
+                            CustomModule.InsertTable("dorvolio_cb_car", "var_id", "APT-CAR", "var_status", "Posted", "dou_amt", 55, "var_accid", "1000", "var_preaccid", "APT-ADV", "var_cur", "USD", "dat_date", Now)
+                            Dim Id As String = PostedPurchase(10, 5, Sub(F)
+                                                                         CType(Ctl(F, "T_CAR"), TextBox).Text = "APT-CAR"
+                                                                         Answered(AddressOf F.Click_Save)
+                                                                     End Sub)
+                            ' Inventory 50 and VAT 5 against the advance account, nothing left owed: the purchase and the advance are paid.
+                            Assert.Equal("0|55|Fully Paid|Fully Paid", Scalar("SELECT CONCAT(SUM(D.var_accid = '2000'), '|', SUM(IF(D.var_accid = 'APT-ADV', D.dou_credit, 0)), '|', H.var_pmtstatus, '|', (SELECT var_pmtstatus FROM dorvolio_cb_car WHERE var_id = 'APT-CAR')) FROM dorvolio_gl_je_det D JOIN dorvolio_ap_in H ON H.int_jid = D.int_jid WHERE H.var_id = '" & Id & "'"))
+                        Finally
+                            Sql("DELETE FROM dorvolio_cb_car WHERE var_id = 'APT-CAR'")
+                        End Try
+                    End Sub)
+    End Sub
+
 End Class
