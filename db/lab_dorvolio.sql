@@ -12776,3 +12776,83 @@ BEGIN
   SELECT var_key AS `Key`, COALESCE(var_value, '') AS `Value` FROM sm_ite_spec WHERE var_id = P1 AND var_type = 'Package';
 END$$
 DELIMITER ;
+
+-- Reminders: a document is settled when its payment status is Fully Paid (the status the payments write).
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REMINDER`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REMINDER`(IN P1 VARCHAR(50), IN P2 INT, IN P3 VARCHAR(20))
+BEGIN
+  DECLARE V_DONE INT DEFAULT 0;
+  DECLARE V_KEY VARCHAR(20);
+  DECLARE V_DAY INT;
+  DECLARE C1 CURSOR FOR
+    SELECT R.var_id, COALESCE(U.int_day, R.int_day, 0)
+      FROM dorvolio_sys_reminder R LEFT JOIN dorvolio_user_pro_rem U ON U.var_remid = R.var_id AND U.var_id = P1
+     WHERE COALESCE(U.tin_active, R.tin_active, 0) = 1 AND (P2 = 1 OR R.var_id = P3);
+  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_rem;
+  CREATE TEMPORARY TABLE dorvolio_tmp_rem (
+    var_key varchar(20), var_modid varchar(20), var_id varchar(50), dat_date datetime, dat_due datetime,
+    var_party varchar(50), var_name varchar(255), dou_amt decimal(20, 6));
+  OPEN C1;
+  L1: LOOP
+    FETCH C1 INTO V_KEY, V_DAY;
+    IF V_DONE = 1 THEN LEAVE L1; END IF;
+    SET @DORVOLIO_KEY = V_KEY, @DORVOLIO_DAY = V_DAY;
+    SET @DORVOLIO_SQL = (SELECT CONCAT('INSERT INTO dorvolio_tmp_rem SELECT @DORVOLIO_KEY, ''', M.modid, ''', T.var_id, T.dat_date, ', IF(M.due, 'T.dat_due', 'NULL'),
+                  ', T.', M.col, ', P.var_name, T.dou_net FROM ', M.tbl, ' T LEFT JOIN ', M.party, ' P ON P.var_id = T.', M.col, ' WHERE ', M.cond)
+      FROM (SELECT 'SYS1' AS k, 'AP-IN' AS modid, 'dorvolio_ap_in' AS tbl, 'var_venid' AS col, 'dorvolio_mt_ven' AS party, 1 AS due,
+                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Fully Paid'' AND DATE(T.dat_due) BETWEEN CURDATE() AND CURDATE() + INTERVAL @DORVOLIO_DAY DAY' AS cond
+            UNION ALL SELECT 'SYS2', 'AR-IN', 'dorvolio_ar_in', 'var_cusid', 'dorvolio_mt_cus', 1,
+                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Fully Paid'' AND DATE(T.dat_due) BETWEEN CURDATE() AND CURDATE() + INTERVAL @DORVOLIO_DAY DAY'
+            UNION ALL SELECT 'SYS3', 'AP-IN', 'dorvolio_ap_in', 'var_venid', 'dorvolio_mt_ven', 1,
+                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Fully Paid'' AND DATE(T.dat_due) <= CURDATE() - INTERVAL @DORVOLIO_DAY DAY'
+            UNION ALL SELECT 'SYS4', 'AR-IN', 'dorvolio_ar_in', 'var_cusid', 'dorvolio_mt_cus', 1,
+                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Fully Paid'' AND DATE(T.dat_due) <= CURDATE() - INTERVAL @DORVOLIO_DAY DAY'
+            UNION ALL SELECT 'SYS5', 'AP-PO', 'dorvolio_ap_po', 'var_venid', 'dorvolio_mt_ven', 0, 'T.var_status = ''Open'''
+            UNION ALL SELECT 'SYS6', 'AR-QUO', 'dorvolio_ar_quo', 'var_cusid', 'dorvolio_mt_cus', 0, 'T.var_status = ''Open'''
+            UNION ALL SELECT 'SYS7', 'AR-SO', 'dorvolio_ar_so', 'var_cusid', 'dorvolio_mt_cus', 0, 'T.var_status = ''Open'''
+            UNION ALL SELECT 'SYS8', 'AR-IN', 'dorvolio_ar_in', 'var_cusid', 'dorvolio_mt_cus', 0,
+                   'T.var_status = ''Posted'' AND NOT EXISTS (SELECT 1 FROM dorvolio_ar_sm_det SD INNER JOIN dorvolio_ar_sm SH ON SH.var_id = SD.var_id WHERE SD.var_poid = T.var_id AND SH.var_status <> ''Deleted'')') M
+     WHERE M.k = V_KEY
+       AND (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = M.tbl
+             AND C.column_name IN ('var_id', 'dat_date', 'dat_due', 'var_status', 'var_pmtstatus', 'dou_net', M.col)) = 7);
+    IF @DORVOLIO_SQL IS NOT NULL THEN
+      PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
+      EXECUTE DORVOLIO_STMT;
+      DEALLOCATE PREPARE DORVOLIO_STMT;
+    END IF;
+    IF V_KEY = 'SYS9' THEN
+      INSERT INTO dorvolio_tmp_rem
+      SELECT V_KEY, 'MT-ITE', I.var_id, NULL, NULL, COALESCE(I.var_uomid, ''), I.var_name, COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = I.var_id), 0)
+        FROM dorvolio_mt_ite I
+       WHERE COALESCE(I.tin_inactive, 0) = 0 AND COALESCE(I.dou_order_pt, 0) > 0
+         AND COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = I.var_id), 0) < I.dou_order_pt;
+    END IF;
+    IF V_KEY = 'SYS10' AND (SELECT COUNT(*) FROM information_schema.tables T WHERE T.table_schema = DATABASE() AND T.table_name IN ('dorvolio_ar_in', 'dorvolio_ar_py_sd_det')) = 2 THEN
+      SET @DORVOLIO_SQL = 'INSERT INTO dorvolio_tmp_rem SELECT @DORVOLIO_KEY, ''AR-IN'', T.var_id, T.dat_date, D.dat_date, T.var_cusid, P.var_name, D.dou_total FROM dorvolio_ar_py_sd_det D INNER JOIN dorvolio_ar_in T ON T.var_id = D.var_id LEFT JOIN dorvolio_mt_cus P ON P.var_id = T.var_cusid WHERE T.var_status = ''Posted'' AND COALESCE(D.dou_paid, 0) < COALESCE(D.dou_total, 0) AND DATE(D.dat_date) BETWEEN CURDATE() AND CURDATE() + INTERVAL @DORVOLIO_DAY DAY';
+      IF (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = 'dorvolio_ar_py_sd_det'
+            AND C.column_name IN ('var_id', 'dat_date', 'dou_total', 'dou_paid')) = 4 THEN
+        PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
+        EXECUTE DORVOLIO_STMT;
+        DEALLOCATE PREPARE DORVOLIO_STMT;
+      END IF;
+    END IF;
+  END LOOP;
+  CLOSE C1;
+  IF P2 = 1 THEN
+    SELECT R.var_id AS `Key`, CONCAT(R.var_name, ' (', (SELECT COUNT(*) FROM dorvolio_tmp_rem T WHERE T.var_key = R.var_id), ')') AS `Reminder`
+      FROM dorvolio_sys_reminder R LEFT JOIN dorvolio_user_pro_rem U ON U.var_remid = R.var_id AND U.var_id = P1
+     WHERE COALESCE(U.tin_active, R.tin_active, 0) = 1
+     ORDER BY R.int_sortor;
+  ELSEIF P3 = 'SYS9' THEN
+    SELECT var_key AS `Key`, var_modid AS `Module ID`, var_id AS `Item ID`, var_name AS `Item Name`, var_party AS `UOM Code`, dou_amt AS `Qty on Hand`
+      FROM dorvolio_tmp_rem ORDER BY var_id;
+  ELSE
+    SELECT var_key AS `Key`, var_modid AS `Module ID`, var_id AS `Entry No`, dat_date AS `Date`, dat_due AS `Due Date`,
+           var_party AS `ID`, var_name AS `Name`, dou_amt AS `Amount`
+      FROM dorvolio_tmp_rem ORDER BY dat_due, dat_date, var_id;
+  END IF;
+  DROP TEMPORARY TABLE dorvolio_tmp_rem;
+END$$
+DELIMITER ;
