@@ -367,12 +367,12 @@ Public Class ImportExportJobsTests
     Public Sub Account_Export_Then_Import_Renames_The_Account()
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
-        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "IE9001", "var_name", "IE Cash", "int_typeid", 1, "var_cur", "KHR")
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "IE9001", "var_name", "IE Cash", "int_typeid", 1, "var_cur", "USD")
         Try
             Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.MT_ACC, "account"), FilePath, "EXP_GENERAL", "IE9001", "IE9001")
             SetCells(FilePath, "SHEET1", 2, 2, "IE Petty Cash")
             Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.MT_ACC, "account"), FilePath, "ImportAccounts")
-            Assert.Equal({"IE Petty Cash", 1, "KHR"}, CustomModule.GetTable("dorvolio_mt_acc", "var_name, int_typeid, var_cur", Nothing, {"var_id", "=", "IE9001"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IE Petty Cash", 1, "USD"}, CustomModule.GetTable("dorvolio_mt_acc", "var_name, int_typeid, var_cur", Nothing, {"var_id", "=", "IE9001"}, Nothing, Nothing).Rows(0).ItemArray)
         Finally
             CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "=", "IE9001"})
             File.Delete(FilePath)
