@@ -12573,3 +12573,172 @@ BEGIN
   DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
 END$$
 DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------
+-- Tax lists and returns of the report selector that SYS_IE writes (ImportExportForm.30-36), the
+-- rest: the tax on salary list (M007D004) and return (M007D008), the prepayment on profit return
+-- (M007D005) and the withholding tax return (M007D007). Criteria: P1 the month (MP_Month); the
+-- returns' P2 (a check box, "0" or "1") asks the procedures for the return's F-columns, where the
+-- lists (P2 not given) get their titled columns.
+-- ---------------------------------------------------------------------------------------------
+
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M007D004', 'Tax', 'Tax on Salary', 'Tax on the salaries of a month', 704, 1, 'M007D004_M1', 'Tax on Salary', 'Date'),
+  ('M007D005', 'Tax', 'Prepayment on Profit Return', 'Prepayment of profit tax on the turnover of a month', 705, 1, 'M007D005_M1', 'Prepayment on Profit Return', 'Date'),
+  ('M007D007', 'Tax', 'Withholding Tax Return', 'Withholding tax return of a month', 707, 1, 'M007D007_M1', 'Withholding Tax Return', 'Date'),
+  ('M007D008', 'Tax', 'Tax on Salary Return', 'Tax on salary return of a month', 708, 1, 'M007D008_M1', 'Tax on Salary Return', 'Date')
+ON DUPLICATE KEY UPDATE `tin_exc` = VALUES(`tin_exc`), `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES (1, 'M007D004', 1), (1, 'M007D005', 1), (1, 'M007D007', 1), (1, 'M007D008', 1);
+
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M007D004', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D005', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D005', 1, 'K_Turnover', NULL, 0, 0, 0),
+  ('M007D007', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D007', 1, 'K_Withholding', NULL, 0, 0, 0),
+  ('M007D008', 0, 'MP_Month', NULL, 0, 0, 0),
+  ('M007D008', 1, 'K_Salary', NULL, 0, 0, 0);
+
+DELIMITER $$
+
+-- Tax on salary of the month of P1, one row an employee: the active employees with a salary
+-- (num_info1 salary, num_info2 overtime salary, in home currency) employed in the month (start
+-- date int_info2, end date int_info3). The employee record keeps no residency, spouse or children:
+-- every employee counts as resident, with no dependants' allowance. The tax is worked out on the
+-- month's salary in KHR (rate of TAX_EXCHANG_RATE) by the monthly brackets: up to 1,500,000 0%,
+-- to 2,000,000 5%, to 8,500,000 10%, to 12,500,000 15%, above 20%. `Function` is the bracket
+-- (1 for 0% ... 5 for 20%), the line of the list's summary the employee is counted in.
+-- With P2 (the return) the return's columns: F04/F10/F11/F25 the tax, F09/F13 the salary, F16/F20
+-- the dependants, F17/F21 their allowance, F18/F24 the tax base.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D004_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D004_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_sal;
+  CREATE TEMPORARY TABLE tmp_tax_sal AS
+  SELECT var_id, COALESCE(var_name, var_id) AS var_name, (COALESCE(num_info1, 0) + COALESCE(num_info2, 0)) * 1e0 AS dou_usd,
+         (COALESCE(num_info1, 0) + COALESCE(num_info2, 0)) * R AS dou_khr, 0 AS int_spouse, 0 AS int_children, 0e0 AS dou_allow,
+         0e0 AS dou_base, 0 AS int_rate, 0e0 AS dou_tax
+    FROM dorvolio_mt_emp
+   WHERE COALESCE(tin_inactive, 0) = 0 AND COALESCE(num_info1, 0) + COALESCE(num_info2, 0) > 0
+     AND (int_info2 IS NULL OR int_info2 <= LAST_DAY(P1)) AND (int_info3 IS NULL OR int_info3 >= DATE_FORMAT(P1, '%Y-%m-01'));
+  UPDATE tmp_tax_sal SET dou_allow = (int_spouse + int_children) * 150000;
+  UPDATE tmp_tax_sal SET dou_base = GREATEST(dou_khr - dou_allow, 0);
+  UPDATE tmp_tax_sal SET int_rate = CASE WHEN dou_base <= 1500000 THEN 0 WHEN dou_base <= 2000000 THEN 5 WHEN dou_base <= 8500000 THEN 10
+                                         WHEN dou_base <= 12500000 THEN 15 ELSE 20 END;
+  UPDATE tmp_tax_sal SET dou_tax = ROUND(dou_base * int_rate / 100 - CASE int_rate WHEN 5 THEN 75000 WHEN 10 THEN 175000 WHEN 15 THEN 600000
+                                                                                      WHEN 20 THEN 1225000 ELSE 0 END);
+  IF P2 IS NULL THEN
+    SELECT ROW_NUMBER() OVER (ORDER BY var_id) AS `No`, var_name AS `Name_Of_Employee`, '' AS `Nationality`, int_rate DIV 5 + 1 AS `Function`,
+           dou_usd AS `USD`, dou_khr AS `KHR`, int_spouse AS `Spouse`, int_children AS `Children`, dou_allow AS `Allowance`,
+           dou_base AS `Salary_Tax_Calculation_Base`, int_rate AS `Tax_Rate`, dou_tax AS `Tax_On_Salary`
+      FROM tmp_tax_sal ORDER BY var_id;
+  ELSE
+    SELECT var_id AS F01, var_name AS F02, int_rate AS F03, dou_tax AS F04, dou_khr AS F09, dou_tax AS F10, dou_tax AS F11,
+           dou_khr AS F13, int_spouse + int_children AS F16, dou_allow AS F17, dou_base AS F18, int_spouse + int_children AS F20,
+           dou_allow AS F21, dou_base AS F24, dou_tax AS F25
+      FROM tmp_tax_sal ORDER BY var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_sal;
+END$$
+
+-- Tax on salary of non-resident employees and on fringe benefits: the employee record keeps
+-- neither residency nor fringe benefits, so no rows; the columns of the list (P2 not given) and of
+-- the return.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D004_M2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D004_M2`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  IF P2 IS NULL THEN
+    SELECT 0 AS `No`, '' AS `Name_Of_Employee`, '' AS `Nationality`, 0 AS `Function`, 0e0 AS `USD`, 0e0 AS `KHR`, 0 AS `Tax_Rate`,
+           0e0 AS `Tax_On_Salary`, '' AS `S_Or_F`, '' AS `PV_No`, '' AS `Remarks`
+      FROM dorvolio_mt_emp WHERE FALSE;
+  ELSE
+    SELECT 0e0 AS F04, 0e0 AS F05, 0e0 AS F06, 0e0 AS F16, 0e0 AS F17, 0e0 AS F18, 0e0 AS F21, 0e0 AS F22 FROM dorvolio_mt_emp WHERE FALSE;
+  END IF;
+END$$
+
+-- Prepayment on profit of the month of P1: 1% of the turnover (net of VAT) of the posted sales
+-- invoices of the month, one row an invoice, in KHR at the rate of TAX_EXCHANG_RATE, in the
+-- return's columns: F09/F13 the turnover, F16/F20 its part not taxable, F17/F21 its taxable part,
+-- F18/F24 the base of the prepayment, F04/F10/F11/F25 the prepayment.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D005_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D005_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  DECLARE R DOUBLE DEFAULT COALESCE((SELECT 1 / NULLIF(dou_rate, 0) FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR' ORDER BY dat_date DESC, var_modid = 'GL' DESC LIMIT 1), 1);
+  SELECT T.var_id AS F01, T.dat_date AS F02, 1 AS F03, ROUND(T.dou_turn * R / 100) AS F04, T.dou_turn * R AS F09,
+         ROUND(T.dou_turn * R / 100) AS F10, ROUND(T.dou_turn * R / 100) AS F11, T.dou_turn * R AS F13, T.dou_free * R AS F16,
+         (T.dou_turn - T.dou_free) * R AS F17, T.dou_turn * R AS F18, T.dou_free * R AS F20, (T.dou_turn - T.dou_free) * R AS F21,
+         T.dou_turn * R AS F24, ROUND(T.dou_turn * R / 100) AS F25
+    FROM (SELECT H.var_id, H.dat_date,
+                 (SELECT COALESCE(SUM(D.dou_funnet), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_turn,
+                 (SELECT COALESCE(SUM(IF(D.tin_vat, 0, D.dou_funnet)), 0) FROM dorvolio_ar_in_det D WHERE D.var_id = H.var_id) AS dou_free
+            FROM dorvolio_ar_in H
+           WHERE H.var_status = 'Posted' AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1)) T
+   ORDER BY T.dat_date, T.var_id;
+END$$
+
+-- Withholding tax return of the month of P1 (resident vendors for M1, the others for M2), two rows
+-- an invoice: vatact '' the payment, vatact 'DEP' the tax withheld on it, each in the column of
+-- its line of the return (the `Code` of the withholding tax list): resident F01-F05 lines 1-5,
+-- the tax also in F02/F05/F08/F11/F14, F06/F17 the whole tax, F07 the whole payment; non-resident
+-- F02-F05 lines 1-4, the tax also in F09/F12/F15/F18.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_TAX_WHT_RETURN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_TAX_WHT_RETURN`(IN P1 DATE, IN P_RESIDENT TINYINT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_wht;
+  CREATE TEMPORARY TABLE tmp_tax_wht AS
+  SELECT H.var_id, H.dat_date, CASE WHEN P_RESIDENT = 0 THEN 3 WHEN H.dou_taxper1 = 15 THEN 1 WHEN H.dou_taxper1 = 6 THEN 3
+                                    WHEN H.dou_taxper1 = 4 THEN 4 WHEN H.dou_taxper1 = 10 THEN 5 ELSE 2 END AS int_line,
+         (SELECT COALESCE(SUM(D.dou_funnet), 0) FROM dorvolio_ap_in_det D WHERE D.var_id = H.var_id AND D.tin_wht = 1) * 1e0 AS dou_paid,
+         H.dou_funtaxdol1 * 1e0 AS dou_tax
+    FROM dorvolio_ap_in H LEFT JOIN dorvolio_mt_ven V ON V.var_id = H.var_venid
+   WHERE H.var_status = 'Posted' AND H.dou_funtaxdol1 <> 0 AND H.dat_date BETWEEN DATE_FORMAT(P1, '%Y-%m-01') AND LAST_DAY(P1)
+     AND (COALESCE(V.var_cur, H.var_cur) = (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1)) = (P_RESIDENT = 1);
+  IF P_RESIDENT = 1 THEN
+    SELECT * FROM (
+      SELECT var_id, dat_date, '' AS vatact, IF(int_line = 1, dou_paid, 0) AS F01, IF(int_line = 2, dou_paid, 0) AS F02,
+             IF(int_line = 3, dou_paid, 0) AS F03, IF(int_line = 4, dou_paid, 0) AS F04, IF(int_line = 5, dou_paid, 0) AS F05, 0e0 AS F06,
+             dou_paid AS F07, 0e0 AS F08, 0e0 AS F11, 0e0 AS F14, 0e0 AS F15, 0e0 AS F17
+        FROM tmp_tax_wht
+      UNION ALL
+      SELECT var_id, dat_date, 'DEP', IF(int_line = 1, dou_tax, 0), IF(int_line = 1, dou_tax, 0), IF(int_line = 3, dou_tax, 0),
+             IF(int_line = 4, dou_tax, 0), IF(int_line = 2, dou_tax, 0), dou_tax, 0e0, IF(int_line = 3, dou_tax, 0),
+             IF(int_line = 4, dou_tax, 0), IF(int_line = 5, dou_tax, 0), 0e0, dou_tax
+        FROM tmp_tax_wht) W ORDER BY dat_date, var_id, vatact;
+  ELSE
+    SELECT * FROM (
+      SELECT var_id, dat_date, '' AS vatact, IF(int_line = 1, dou_paid, 0) AS F02, IF(int_line = 2, dou_paid, 0) AS F03,
+             IF(int_line = 3, dou_paid, 0) AS F04, IF(int_line = 4, dou_paid, 0) AS F05, 0e0 AS F06, 0e0 AS F09, 0e0 AS F12, 0e0 AS F15, 0e0 AS F18
+        FROM tmp_tax_wht
+      UNION ALL
+      SELECT var_id, dat_date, 'DEP', IF(int_line = 1, dou_tax, 0), IF(int_line = 2, dou_tax, 0), IF(int_line = 3, dou_tax, 0),
+             IF(int_line = 4, dou_tax, 0), 0e0, IF(int_line = 1, dou_tax, 0), IF(int_line = 2, dou_tax, 0), IF(int_line = 3, dou_tax, 0),
+             IF(int_line = 4, dou_tax, 0)
+        FROM tmp_tax_wht) W ORDER BY dat_date, var_id, vatact;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_tax_wht;
+END$$
+
+-- The withholding tax list (M007D003, P2 not given) and, with P2, the return's columns (M007D007).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  IF P2 IS NULL THEN
+    CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 1);
+  ELSE
+    CALL DORVOLIO_PRO_REP_TAX_WHT_RETURN(P1, 1);
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M2`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE, IN P2 VARCHAR(5))
+BEGIN
+  IF P2 IS NULL THEN
+    CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 0);
+  ELSE
+    CALL DORVOLIO_PRO_REP_TAX_WHT_RETURN(P1, 0);
+  END IF;
+END$$
+
+DELIMITER ;
