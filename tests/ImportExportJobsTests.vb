@@ -223,6 +223,31 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Tax on salary (Excel report M007D004 of the report selector, as it runs it): an employee's
+    ' salary of the month is listed in riels with the tax of its bracket (10% less 175,000 riels).
+    <Fact>
+    Public Sub Tax_On_Salary_Sheet_Lists_The_Employee_With_The_Tax_Of_His_Bracket()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IETOS1", "var_name", "IE Tos", "num_info1", 1000)
+        Try
+            Dim Report As New SYS_IE(SYS_IE.IMP_EXP.Excel_Report, SYS_IE.FORM_NAME.XLS_SHW_REP, "Tax on salary") With {
+                .RPT_ID = "M007D004", .RPT_NAME = 0, .RPT_TYPE = 0,
+                .RPT_PARAM = {"D1", "ADMIN", "D2", 0, "D3", "USD", "D4", "Date", "D5", "A-Z", "P1", New Date(2019, 5, 1)}}
+            Run(Report, FilePath, "EXP_RPT_M007D004")
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets("Salary Resident")
+                Dim Row As Integer = Enumerable.Range(10, 200).First(Function(R) CStr(Sheet.Cells(R, 2).Value) = "IE Tos")
+                Assert.Equal(1000.0, CDbl(Sheet.Cells(Row, 5).Value))
+                Assert.Equal(10.0, CDbl(Sheet.Cells(Row, 11).Value))
+                Assert.Equal(Math.Round(CDbl(Sheet.Cells(Row, 6).Value) * 0.1 - 175000), CDbl(Sheet.Cells(Row, 12).Value))
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IETOS1"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Inventory transfer: the export's two sheets go back in through the transfer import (its
     ' stock check staged as the form stages it); the deleted transfer comes back open with its line.
     <Fact>

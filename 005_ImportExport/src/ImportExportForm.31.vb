@@ -327,10 +327,9 @@ Partial Public Class SYS_IE
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Nationality")
                                         .Cells(CurrentRecord + 4, intCol + 1).Value = "No. of Staff"
                                         If TaxRateCode = 6 Then ''Colum total no if staff
-                                            ' The total counts rows whose Nationality is 0 to 5.
-                                            ' This is a different test from the bracket counts, so
-                                            ' the total need not equal their sum.
-                                            .Cells(CurrentRecord + 5 + TaxRateCode, intCol + 1).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Count(Function(F) CInt(F("Nationality")) = CInt(0) Or F("Nationality") = 1 Or F("Nationality") = 2 Or F("Nationality") = 3 Or F("Nationality") = 4 Or F("Nationality") = 5)
+                                            ' The total counts rows whose bracket (Function) is 0
+                                            ' to 5, every employee of the sheet.
+                                            .Cells(CurrentRecord + 5 + TaxRateCode, intCol + 1).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Count(Function(F) CInt(F("Function")) = CInt(0) Or F("Function") = 1 Or F("Function") = 2 Or F("Function") = 3 Or F("Function") = 4 Or F("Function") = 5)
                                         Else
                                             ' Counts only rows whose KHR, rounded to 2 decimals,
                                             ' is above 1.9. A row with KHR 0 or 1.9 is not
