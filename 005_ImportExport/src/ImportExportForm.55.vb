@@ -96,7 +96,7 @@ Partial Public Class SYS_IE
     MT_CUS_ZONE_IMP = MT_CUS_ZONE
     MT_CUS_IMP = Customer
     MT_ITE = ItemImport
-    MT_ITE_MAIN = ItemImport
+    MT_ITE_MAIN = MT_ITE_MAIN_IMP
     MT_HOL_IMP = Holiday
     FL_USER_LOG = MT_USER_LOG
     AP_PR = ApPurchaseRequest

@@ -179,8 +179,8 @@ Partial Public Class SYS_IE
                         ' several lines.
                         _dataAdapters = MySqlDataAdapter(New String() {"dorvolio_mt_of", "dorvolio_mt_of_list"}, "MT_OPT", New String() {"int_id = @int_id", "int_id = @int_id AND int_line = @int_line"}, _dataSet)
                         'Web
-                    Case FORM_NAME.ItemImport
-                        ' The web item import spans eight tables. Detail and attribute rows match
+                    Case FORM_NAME.MT_ITE_MAIN
+                        ' The main item import spans eight tables. Detail and attribute rows match
                         ' on the web id together with var_dorvolio_id. Price rows need item, price
                         ' code, unit and currency together.
                         _dataAdapters = MySqlDataAdapter(New String() {"sm_ite", "sm_ite_det", "sm_ite_attr", "sm_ite_spec", "sm_ite_thumb", "dorvolio_mt_ite", "dorvolio_mt_ite_uom", "dorvolio_mt_ite_pri"}, Me.FormName.ToString, New String() {"var_id = @var_id", "var_web_id = @var_web_id AND var_dorvolio_id = @var_dorvolio_id", "var_web_id = @var_web_id AND var_dorvolio_id = @var_dorvolio_id", "var_id = @var_id", "var_web_id = @var_web_id", "var_id = @var_id", "var_id = @var_id AND var_uomid = @var_uomid", "var_id = @var_id AND var_pricecode = @var_pricecode AND var_uomid = @var_uomid AND var_cur = @var_cur"}, _dataSet)
