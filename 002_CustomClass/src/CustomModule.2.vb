@@ -179,7 +179,7 @@ Partial Public Module CustomModule
             Case 12 : Return If(A = "", "No data found.", "No " & A & " found.")
             Case 16 : Return If(A = "", "Please fill in the required fields.", A & " is required.")
             Case 22 : Return A & " not found."
-            Case Else : Return A
+            Case Else : Return If(A = "", "The operation could not be completed.", A)
         End Select
     End Function
 #End Region
