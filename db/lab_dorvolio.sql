@@ -13170,3 +13170,64 @@ BEGIN
   DROP TEMPORARY TABLE dorvolio_tmp_rem;
 END$$
 DELIMITER ;
+
+-- Reports (issue 15): in a vendor statement a posted purchase paid from a cash advance (var_carid,
+-- settled against the advance when posted) is followed by a 'Cash Advance' line that settles it
+-- (reference: the advance), and leaves nothing outstanding; on a date and document the purchase
+-- comes before its settling line.
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_CS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_CS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P5 DATETIME, IN P6 VARCHAR(5), IN P8 DATETIME, IN P9 DATETIME, IN P10 VARCHAR(5))
+BEGIN
+  DECLARE V_FROM DATE DEFAULT IF(P6 = '1', DATE(P8), '1000-01-01');
+  DECLARE V_TO DATE DEFAULT IF(P6 = '1', DATE(P9), DATE(P5));
+  DECLARE V_OPEN DOUBLE DEFAULT 0;
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
+  CREATE TEMPORARY TABLE tmp_rep_cs (dat_date DATETIME, var_type VARCHAR(50), var_id VARCHAR(50), var_ref VARCHAR(255), dou_amt DOUBLE);
+  IF P1 = 'AP-VS' THEN
+    SELECT var_id AS `Vendor Id`, var_name AS `Vendor Name`, P5 AS `Statement Date` FROM dorvolio_mt_ven WHERE var_id = P2;
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ap_in WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ap_ret WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Debit Note', var_id, var_ref, -dou_net FROM dorvolio_ap_dn WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Payment', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ap_py WHERE var_venid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Cash Advance', var_id, var_carid, -dou_net FROM dorvolio_ap_in WHERE var_venid = P2 AND var_status = 'Posted' AND COALESCE(var_carid, '') <> '';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ap_rf WHERE var_venid = P2 AND var_status <> 'Deleted';
+  ELSE
+    SELECT var_id AS `Customer Id`, var_name AS `Customer Name`, P5 AS `Statement Date` FROM dorvolio_mt_cus WHERE var_id = P2;
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ar_in WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ar_ret WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Credit Note', var_id, var_ref, -dou_net FROM dorvolio_ar_cn WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Receipt', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ar_py WHERE var_cusid = P2 AND var_status <> 'Deleted';
+    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ar_rf WHERE var_cusid = P2 AND var_status <> 'Deleted';
+  END IF;
+  SELECT COALESCE(SUM(dou_amt), 0) INTO V_OPEN FROM tmp_rep_cs WHERE P6 = '1' AND P10 = '1' AND DATE(dat_date) < V_FROM;
+  SELECT NULL AS `Date`, 'Opening Balance' AS `Type`, NULL AS `Document No`, NULL AS `Reference`, V_OPEN AS `Amount`, V_OPEN AS `Balance`
+    FROM DUAL WHERE P6 = '1' AND P10 = '1'
+  UNION ALL
+  SELECT dat_date, var_type, var_id, var_ref, dou_amt, V_OPEN + SUM(dou_amt) OVER (ORDER BY dat_date, var_id, dou_amt DESC)
+    FROM tmp_rep_cs WHERE DATE(dat_date) BETWEEN V_FROM AND V_TO;
+  IF P1 = 'AP-VS' THEN
+    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
+           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) - IF(I.var_status = 'Posted' AND COALESCE(I.var_carid, '') <> '', I.dou_net, 0) AS `Balance`,
+           GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
+      FROM dorvolio_ap_in I
+      LEFT JOIN (dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
+        ON D.var_docid = I.var_id
+     WHERE I.var_venid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
+     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net, I.var_status, I.var_carid
+    HAVING ROUND(`Balance`, 6) <> 0
+     ORDER BY I.dat_date, I.var_id;
+  ELSE
+    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
+           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
+      FROM dorvolio_ar_in I
+      LEFT JOIN (dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
+        ON D.var_docid = I.var_id
+     WHERE I.var_cusid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
+     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
+    HAVING ROUND(`Balance`, 6) <> 0
+     ORDER BY I.dat_date, I.var_id;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
+END$$
+DELIMITER ;
