@@ -39,6 +39,14 @@ Partial Public Class SYS_IE
             _dataSet.Tables(5).Rows.Clear()
             _dataSet.Tables(6).Rows.Clear()
             _dataSet.Tables(7).Rows.Clear()
+            ' The rows below are added by position in the order of the original tables: main items
+            ' (sm_ite), attributes (value before name) and items (dorvolio_mt_ite) keep theirs in
+            ' another; check boxes take the sheet's 0 and 1.
+            OrderColumns(_dataSet.Tables(0), "var_id", "var_name", "var_uomid", "var_groupid", "int_category", "tin_inactive", "var_prefix", "var_create", "var_modify", "dat_create", "dat_modify")
+            OrderColumns(_dataSet.Tables(2), "var_web_id", "var_dorvolio_id", "var_value", "var_name")
+            OrderColumns(_dataSet.Tables(5), "var_id", "var_name", "var_type", "var_groupid", "var_uomid", "var_barcode", "var_itemcode", "var_mainid", "var_prefix", "var_img", "var_create", "var_modify", "dat_create", "dat_modify")
+            _dataSet.Tables.Cast(Of DataTable).SelectMany(Function(t) t.Columns.Cast(Of DataColumn)).Where(Function(c) c.DataType Is GetType(Boolean)).ToList.ForEach(Sub(c) c.DataType = GetType(SByte))
+            SetColumnDefaults(_dataSet.Tables(5))
 
             H.ItemTable = ExcelToDatatable(FilePath, "SHEET1")
             H.CategoryTable = ExcelToDatatable(FilePath, "SHEET2")
@@ -48,7 +56,7 @@ Partial Public Class SYS_IE
             H.ItemTable.PrimaryKey = {H.ItemTable.Columns(0)}
             'Check Duplicate Items
             'Import Master Item First
-            R_MAINs = (From A As DataRow In H.ItemTable.Rows Where A.Item("Master Item ID") IsNot "").ToList
+            R_MAINs = (From A As DataRow In H.ItemTable.Rows Where A.Item("Master Item ID") = "").ToList
             R_MAINs.ForEach(Sub(R) H.AssignNextMasterItemId(R))
 
             H.CurrentRow = (From A As DataRow In R_MAINs Where H.ExistsInMasterTable(A)).FirstOrDefault
@@ -199,7 +207,7 @@ Partial Public Class SYS_IE
             Call (From A As DataRow In _dataSet.Tables(0).Rows).ToList.ForEach(Sub(R) H.ProcessRow(R))
             IsUpdateDatabase = True
 
-            ExecuteProcedue("DORVOLIO_PRO_EXE_MT_ITE_MAIN_DEL_IMP", "P1", "'" & String.Join("','", (From B As DataRow In (H.ItemTable.Rows) Select NullOK(B.Item("Master Item Name")).Replace("\", "\\").Replace("'", "''")).ToArray) & "'", "P2", UID)
+            ExecuteProcedue("DORVOLIO_PRO_EXE_MT_ITE_MAIN_DEL_IMP", "P1", "'" & String.Join("','", (From B As DataRow In (H.ItemTable.Rows) Select NullOK(B.Item("Master Item ID")).Replace("\", "\\").Replace("'", "''")).ToArray) & "'", "P2", UID)
 
             Dim DbCommBd As MySqlCommandBuilder
             DbCommBd = New MySqlCommandBuilder(_dataAdapters(0))

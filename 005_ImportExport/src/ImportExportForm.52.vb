@@ -337,10 +337,9 @@ Partial Public Class SYS_IE
         ''' </summary>
         Public Sub AssignNextMasterItemId(row As DataRow)
             Dim idRow As DataRow = Data.Tables(8).Rows(0)
-            ' The prefix comes from idRow, while int_lastid and int_length are read from the
-            ' passed row. For example, var_id "MI" with int_lastid 42 and int_length 5 gives
-            ' "MI00042".
-            row("Master Item ID") = idRow("var_id") & Format(row("int_lastid"), "D" & row("int_length"))
+            ' The prefix, int_lastid and int_length all come from idRow. For example, var_id "MI"
+            ' with int_lastid 42 and int_length 5 gives "MI00042".
+            row("Master Item ID") = idRow("var_id") & Format(idRow("int_lastid"), "D" & idRow("int_length"))
             ' The counter in Tables(8) row 0 is advanced after the ID is built.
             idRow("int_lastid") += 1
         End Sub
