@@ -163,12 +163,13 @@ Partial Public Class SYS_IE
                 mDtr = Data.Tables(5).Rows.Find(importer.SourceRow("Item ID"))
                 ' New rows record the creator and creation time. Existing rows keep the first
                 ' creator and date and record UID and now as the last change.
+                ' The item is named as MT_ITE_MAIN names it: the main item's name, a space, its own.
                 If IsNothing(mDtr) Then
-                    Owner._dataSet.Tables(5).Rows.Add(importer.SourceRow("Item ID"), importer.SourceRow("Item Name"), "Inventory Part", MasterDr("Group ID"), MasterDr("Uom ID"),
+                    Owner._dataSet.Tables(5).Rows.Add(importer.SourceRow("Item ID"), MasterDr("Master Item Name") & " " & NullOK(importer.SourceRow("Item Name")), "Inventory Part", MasterDr("Group ID"), MasterDr("Uom ID"),
                                          importer.SourceRow("Barcode"), importer.SourceRow("Item Code"), importer.SourceRow("Master Item ID"), MasterDr("Prefix Item Detail"),
                                           importer.SourceRow("Image Name"), UID, Nothing, Now, Nothing)
                 Else
-                    Owner._dataSet.Tables(5).Rows.Add(importer.SourceRow("Item ID"), importer.SourceRow("Item Name"), "Inventory Part", MasterDr("Group ID"), MasterDr("Uom ID"),
+                    Owner._dataSet.Tables(5).Rows.Add(importer.SourceRow("Item ID"), MasterDr("Master Item Name") & " " & NullOK(importer.SourceRow("Item Name")), "Inventory Part", MasterDr("Group ID"), MasterDr("Uom ID"),
                                          importer.SourceRow("Barcode"), importer.SourceRow("Item Code"), importer.SourceRow("Master Item ID"), MasterDr("Prefix Item Detail"),
                                           importer.SourceRow("Image Name"), mDtr("var_create"), UID, mDtr("dat_create"), Now)
                 End If
