@@ -13057,6 +13057,554 @@ END$$
 
 DELIMITER ;
 
+-- s3-ie2: main-item import (IMP_MT_ITE_MAIN). DORVOLIO_PRO_IMP_EXP_1 again, every branch kept, with
+-- the MT_ITE_MAIN mode's lookup tables; DORVOLIO_PRO_IMP_EXP_2 again, every branch kept, its
+-- MT_ITE_MAIN SHEET1 naming the category from sm_typ (the type MT_ITE_MAIN stores in int_category);
+-- DORVOLIO_PRO_EXE_MT_ITE_MAIN_DEL_IMP.
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  IF T IS NOT NULL THEN
+    -- T0: the ids there are (the first column of the table).
+    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
+    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
+    -- ('GL_ACCOUNT', P1, account).
+    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
+    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
+    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+  ELSEIF M = 'AP_PO' THEN
+    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
+    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
+    -- the home currency, T9 payment terms.
+    SELECT var_id, var_status FROM dorvolio_ap_po;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Items (SYS_IE_ITE, SHEET1): T0 the items, T1 their base units, T2 the account mappings,
+    -- T3 units, T4 item groups, T5 accounts, T6 vendors, T7 the additional costs (their names
+    -- head the extra COGS columns), T8 the numbering formats of items by format id ('DEFAULT' the
+    -- module's own), T9 price codes, T10 currencies, T11 the default accounts of the groups.
+    SELECT var_id AS `Item ID`, var_itemcode AS `Item Code`, var_barcode AS `Barcode`, var_create, dat_create FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid, tin_pur, tin_sal FROM dorvolio_mt_ite_uom WHERE tin_def = 1;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_uom;
+    SELECT var_id, var_name FROM dorvolio_mt_ite_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_id, var_name FROM dorvolio_sys_add_cost ORDER BY int_line;
+    SELECT IF(var_modid = 'MT-ITE', 'DEFAULT', var_modid) AS `Prefix ID`, var_id, int_length, int_lastid
+      FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE';
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
+  ELSEIF M = 'MT_VEN' THEN
+    -- Vendors: T0 vendors, T1 account mappings, T2 currencies, T3 terms, T4 payment methods,
+    -- T5 vendor groups, T6 accounts, T7 the MT-VEN numbering, T8 the vendors' optional fields
+    -- (id, name), T9 their values (field, vendor).
+    SELECT var_id, var_name FROM dorvolio_mt_ven;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
+    SELECT var_id, var_name FROM dorvolio_mt_ven_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
+  ELSEIF M = 'AP_DN' THEN
+    -- Debit notes, as the purchase orders (T7 with the rate decimals too).
+    SELECT var_id, var_status FROM dorvolio_ap_dn;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+  ELSEIF M = 'IC_TF' THEN
+    -- Transfers: T0 transfers (id, status), T1 classes, T2 locations, T3 items, T4 units of the
+    -- items, T5 the home currency with its quantity decimals.
+    SELECT var_id, var_status FROM dorvolio_ic_tf;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT C.var_id, COALESCE(D.int_qty, 5) AS int_qty FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id WHERE C.tin_default = 1;
+  ELSEIF M IN ('AR_CN', 'AR_IN') THEN
+    -- Credit notes and sales invoices: T0 the documents (id, status), T1 customers with their currency, T2 classes, T3
+    -- accounts, T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8
+    -- those of the home currency, T9 payment terms, T10 employees, T11 price codes.
+    IF M = 'AR_CN' THEN SELECT var_id, var_status FROM dorvolio_ar_cn; ELSE SELECT var_id, var_status FROM dorvolio_ar_in; END IF;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+  ELSEIF M = 'GL_JE' THEN
+    -- Journals: T0 journals (int_jid, status), T1 classes, T2 accounts with their currency, T3
+    -- currencies (the home one marked), T4 decimals of each currency.
+    SELECT int_jid, var_status FROM dorvolio_gl_je;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_cur FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, tin_default FROM dorvolio_mt_cur;
+    SELECT var_id, int_amt FROM dorvolio_sys_decimal;
+  ELSEIF M = 'POS_CARD_TYPE' THEN
+    -- Membership card types: T0 the types, T1 accounts, T2 items, T3 units of the items, T4
+    -- currencies, T5/T6 the items of their discount and payment lists, T7 their point
+    -- conversions, T8 their item points, T9 the account settings.
+    SELECT var_id FROM pos_card_type;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_dis;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pmt;
+    SELECT var_typeid, var_curid FROM pos_card_point_conv;
+    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pri_point;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+  ELSEIF M = 'MT_CUS' THEN
+    -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
+    -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
+    -- customers' optional fields (id, name), T10 their values (field, customer).
+    SELECT var_id, var_name FROM dorvolio_mt_cus;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+    SELECT var_id, var_name FROM dorvolio_mt_cur;
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_id, P1 AS var_form FROM dorvolio_mt_cus_gro;
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-CUS';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_cus = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_CUS';
+  ELSEIF M = 'MT_ACC' THEN
+    -- Accounts: T0 the accounts, T1 the account types (code as text, id, Currency 1 = the type
+    -- keeps a currency), T2 currencies.
+    SELECT var_id FROM dorvolio_mt_acc;
+    SELECT CAST(var_id AS CHAR) AS code, var_id, CAST(tin_currency AS SIGNED) AS Currency FROM dorvolio_mt_acc_type;
+    SELECT var_id FROM dorvolio_mt_cur;
+  ELSEIF M = 'MT_EMP' THEN
+    -- Employees (ImportEmployees): T0 the employees in the table's columns, the Employee No
+    -- (var_info4) their id where none is kept; T1 employee groups, T2 positions, T3 currencies,
+    -- T4 the MT-EMP numbering.
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(column_name = 'var_info4', 'COALESCE(NULLIF(var_info4, ''''), var_id) AS var_info4',
+                              CONCAT('`', column_name, '`')) ORDER BY ordinal_position) FROM information_schema.columns
+                              WHERE table_schema = DATABASE() AND table_name = 'dorvolio_mt_emp'), ' FROM dorvolio_mt_emp');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
+    SELECT var_id FROM dorvolio_mt_emp_gro;
+    SELECT var_id FROM dorvolio_mt_pos;
+    SELECT var_id FROM dorvolio_mt_cur;
+    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-EMP';
+  ELSEIF M = 'MT_ITE_GRO' THEN
+    -- Item groups: T0 the groups, T1 the item types, T2 accounts, T3 the account columns of the
+    -- sheet (column, setting type, subgroup, as the item group form keeps them), T4 the account
+    -- settings.
+    SELECT var_id FROM dorvolio_mt_ite_gro;
+    SELECT var_name FROM dorvolio_sys_type WHERE var_id = 'IC_TYPE';
+    SELECT var_id, var_name FROM dorvolio_mt_acc;
+    SELECT * FROM (SELECT 'Inventory' AS col, 'IC-GRO' AS var_type, 'NA' AS var_subgroupid UNION ALL SELECT 'Sale', 'REVENUE-GRO', 'NA'
+      UNION ALL SELECT 'Sale Return', 'REVENUE_RETURN-GRO', 'NA' UNION ALL SELECT 'COGS', 'COGS-GRO', 'NA' UNION ALL SELECT 'AC1', 'COGS-GRO', 'AC1'
+      UNION ALL SELECT 'AC2', 'COGS-GRO', 'AC2' UNION ALL SELECT 'AC3', 'COGS-GRO', 'AC3' UNION ALL SELECT 'AC4', 'COGS-GRO', 'AC4'
+      UNION ALL SELECT 'AC5', 'COGS-GRO', 'AC5' UNION ALL SELECT 'Inventory Adjustment', 'IC-IA-GRO', 'NA'
+      UNION ALL SELECT 'Internal Usage', 'IC-IU-GRO', 'NA' UNION ALL SELECT 'Unearned Revenue', 'UNEARNED_REVENUE-GRO', 'NA'
+      UNION ALL SELECT 'Deferred Discount', 'DEFERRED_DISCOUNT-GRO', 'NA' UNION ALL SELECT 'Accumulated Depreciation', 'FA_ACCU_DEPRE-GRO', 'NA'
+      UNION ALL SELECT 'Depreciation Expense', 'FA_DEPRE_EXP-GRO', 'NA') C;
+    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
+  ELSEIF M = 'AR_SO' THEN
+    -- Sales orders: T0 the orders (id, status, then the whole row), T1 customers with their
+    -- currency, T2 classes, T3 accounts, T4 locations, T5 items, T6 units of the items, T7 decimals
+    -- of each currency, T8 those of the home currency, T9 payment terms, T10 employees, T11 price
+    -- codes, T12 the sheets' columns (sheet, column, field), T13 the order lines.
+    SELECT S.var_id, S.var_status, S.* FROM dorvolio_ar_so S;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
+    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
+    SELECT * FROM dorvolio_ar_so_det;
+  ELSEIF M = 'AR_QUO' THEN
+    -- Quotations (ImportArQuote, whose checks compare the sheet's values trimmed and padded:
+    -- price codes and classes to 6 characters, a blank class as 000000; idno the value looked up):
+    -- T0 the quotations (id, status, then the whole row), T1 units, T2 customers, T3 employees,
+    -- T4 price codes, T5 classes, T6 payment terms (with a blank one), T7 items, T8 decimals of
+    -- the home currency, T9 locations, T10 classes, T11 accounts (with a blank one), T12 the
+    -- sheets' columns (sheet, column, field), T13 the quotation lines.
+    SELECT Q.var_id, Q.var_status, Q.* FROM dorvolio_ar_quo Q;
+    SELECT var_id AS idno FROM dorvolio_mt_uom;
+    SELECT var_id AS idno, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
+    SELECT var_id AS idno FROM dorvolio_mt_emp WHERE tin_inactive = 0;
+    SELECT IF(CHAR_LENGTH(var_id) >= 6, var_id, LPAD(var_id, 6, '0')) AS idno FROM dorvolio_mt_pri_cod;
+    SELECT IF(CHAR_LENGTH(var_id) >= 6, var_id, LPAD(var_id, 6, '0')) AS idno FROM dorvolio_mt_cla WHERE tin_inactive = 0 UNION SELECT '000000';
+    SELECT var_id AS idno, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0 UNION SELECT '', '';
+    SELECT var_id AS idno FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id AS idno FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id AS idno FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id AS idno FROM dorvolio_mt_acc WHERE tin_inactive = 0 UNION SELECT '';
+    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
+    SELECT * FROM dorvolio_ar_quo_det;
+  ELSEIF M = 'AP_IN' THEN
+    -- Purchase invoices (ImportApInventory): T0 the invoices (id, status, then the whole row), T1
+    -- vendors with their currency, T2 classes, T3 accounts, T4 locations, T5 items, T6 units of
+    -- the items, T7 decimals of each currency, T8 those of the home currency, T9 payment terms,
+    -- T10 lots (name, id), T11 the sheets' columns (sheet, column, field), T12 the invoice lines
+    -- (id, line, then the whole row).
+    SELECT I.var_id, I.var_status, I.* FROM dorvolio_ap_in I;
+    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
+    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
+    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
+    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
+    SELECT var_name, int_lotid FROM dorvolio_sys_lot;
+    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
+    SELECT D.var_id, D.int_line, D.* FROM dorvolio_ap_in_det D;
+  ELSEIF M = 'MT_ITE_MAIN' THEN
+    -- Main items (IMP_MT_ITE_MAIN): T0 the main items (id, creator, date created), then the items
+    -- (whose codes and barcodes may stay their own), T1 the categories (the types of sm_typ,
+    -- MT_ITE_MAIN's Category box: id, name), T2 units, T3 item groups, T4 the item number
+    -- prefixes by their key (var_modid, 'DEFAULT' the item prefix MT-ITE): key, prefix, digits,
+    -- next number, T5 the items (id, code, barcode, creator, date created), T6 the attribute
+    -- names (the name stored, the name of the sheet's column), T7 the items of each main item,
+    -- T8 the main items' numbering (no prefix, the number after the highest, as MT_ITE_MAIN
+    -- numbers a new one), T9 the settings (DEFAULTCURRENCY, DEFAULTPRICECODE).
+    SELECT var_id, var_create, dat_create AS dat_created FROM sm_ite
+    UNION ALL SELECT var_id, var_create, dat_create FROM dorvolio_mt_ite WHERE var_id NOT IN (SELECT var_id FROM sm_ite);
+    SELECT MIN(tin_id) AS int_id, var_name FROM sm_typ WHERE COALESCE(var_name, '') <> '' GROUP BY var_name;
+    SELECT var_id FROM dorvolio_mt_uom WHERE COALESCE(tin_inactive, 0) = 0;
+    SELECT var_id FROM dorvolio_mt_ite_gro WHERE COALESCE(tin_inactive, 0) = 0;
+    SELECT var_modid, var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE'
+    UNION ALL SELECT 'DEFAULT', var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE';
+    SELECT var_id, COALESCE(var_itemcode, '') AS var_itemcode, COALESCE(var_barcode, '') AS var_barcode, var_create, dat_create FROM dorvolio_mt_ite;
+    SELECT var_name AS var_attr, var_name FROM (SELECT var_name FROM sm_ite_attr UNION SELECT var_name FROM sm_opt_det UNION SELECT var_name FROM sm_typ) N
+     WHERE COALESCE(var_name, '') <> '';
+    SELECT var_web_id, var_dorvolio_id FROM sm_ite_det;
+    SELECT '' AS var_id, CAST(COALESCE(MAX(CAST(var_id AS UNSIGNED)), 0) + 1 AS SIGNED) AS int_lastid, 1 AS int_length FROM sm_ite;
+    SELECT var_id, var_name FROM dorvolio_sys_config;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
+CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
+BEGIN
+  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
+  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
+  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
+  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
+  IF T IS NOT NULL THEN
+    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
+                         AND table_name = T AND ordinal_position = 1);
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
+                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_VEN_GRO' THEN
+    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Payable Account`
+      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'MT_CUS_GRO' THEN
+    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
+           COALESCE(A.var_accid, '') AS `Receivable Account`
+      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M = 'AP_PO' THEN
+    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
+           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
+           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'MT_ITE' THEN
+    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
+    -- the additional costs AC1..AC5.
+    SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
+        I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
+        I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
+        I.var_desc_pur AS `Purchase Description`, I.var_desc_sal AS `Sales Description`, I.var_desc AS `Additional Information`,
+        CAST(I.tin_no_disc AS SIGNED) AS `No Sales Discount`, CAST(I.tin_no_sal AS SIGNED) AS `No Sellable`, CAST(I.tin_vat AS SIGNED) AS `VAT`,
+        CAST(I.tin_wht AS SIGNED) AS `WHT`, CAST(I.tin_sct AS SIGNED) AS `SCT`, CAST(I.tin_lot AS SIGNED) AS `Require Lot Number`,
+        CAST(I.tin_inactive AS SIGNED) AS `Inactive`, I.var_venid AS `Preffered Vendor ID`,
+        IF(COALESCE(I.var_prefix, '''') IN ('''', ''MT-ITE''), ''DEFAULT'', I.var_prefix) AS `Prefix ID`, I.var_leasing_1 AS `Project`,
+        I.var_leasing_2 AS `House Type`, I.var_leasing_3 AS `House No`, I.var_leasing_4 AS `Street No`';
+    SET @IMP_EXP_SQL = CONCAT(@IMP_EXP_SQL, (SELECT GROUP_CONCAT(CONCAT(', (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = ', QUOTE(T.t),
+        ' AND var_groupid = I.var_id AND var_subgroupid = ', QUOTE(T.s), ') AS `', REPLACE(T.c, '`', ''), '`') ORDER BY T.o SEPARATOR '')
+      FROM (SELECT 1 AS o, 'IC' AS t, 'NA' AS s, 'Inventory (Asset)' AS c UNION ALL SELECT 2, 'REVENUE', 'NA', 'Sale'
+            UNION ALL SELECT 3, 'REVENUE_RETURN', 'NA', 'Sale Return' UNION ALL SELECT 4, 'COGS', 'NA', 'Cost of Goods Sold (COGS)'
+            UNION ALL SELECT 4 + int_line, 'COGS', var_id, var_name FROM dorvolio_sys_add_cost WHERE var_id IN ('AC1', 'AC2', 'AC3', 'AC4', 'AC5')
+            UNION ALL SELECT 10, 'IC-IU', 'NA', 'Internal Usage Expense' UNION ALL SELECT 11, 'IC-IA', 'NA', 'Inventory Adjustment Expense'
+            UNION ALL SELECT 12, 'UNEARNED_REVENUE', 'NA', 'Unearned Revenue' UNION ALL SELECT 13, 'DEFERRED_DISCOUNT', 'NA', 'Deferred Discount'
+            UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
+      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_ITE_1' THEN
+    -- Inventory Balance: the stock on hand of each item by location, in its base unit.
+    SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`, I.var_uomid AS `UOM Code`, B.var_locid AS `Location ID`,
+           SUM(B.dou_qty) AS `Quantity`, SUM(B.dou_qty * B.dou_cost) AS `Cost`
+      FROM dorvolio_mt_ite I INNER JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id
+     WHERE (F IS NULL OR I.var_id >= F) AND (L IS NULL OR I.var_id <= L)
+     GROUP BY I.var_id, I.var_name, I.var_uomid, B.var_locid HAVING SUM(B.dou_qty) <> 0 ORDER BY I.var_id, B.var_locid;
+  ELSEIF M = 'MT_VEN' THEN
+    -- SHEET1 the vendors (New = 1 asks the import for a new Vendor ID), SHEET2 the values of
+    -- their optional fields, one column per field.
+    SELECT 0 AS `New`, V.var_id AS `Vendor ID`, V.var_name AS `Name`, V.var_name_other AS `Name (Second Language)`,
+           V.var_name_con AS `Contact Person`, V.var_tel1 AS `Phone`, V.var_tel2 AS `Phone 2`, V.var_fax AS `Fax`, V.var_web AS `Website`,
+           V.var_email AS `Email`, V.var_addr AS `Address`, V.var_desc AS `Description`, V.var_groupid AS `Vendor Group Code`,
+           COALESCE(A.var_accid, V.var_accid) AS `Payable Account`, V.var_tax AS `Tax ID`, V.var_term AS `Payment Term Code`,
+           V.var_pmttype AS `Payment Method Code`, V.var_cur AS `Currency Code`, V.dou_limit AS `Credit Limit`, V.tin_inactive AS `Inactive`
+      FROM dorvolio_mt_ven V LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP' AND A.var_groupid = V.var_id AND A.var_subgroupid = 'NA'
+     WHERE (F IS NULL OR V.var_id >= F) AND (L IS NULL OR V.var_id <= L) ORDER BY V.var_id;
+    SET @IMP_EXP_SQL = CONCAT('SELECT V.var_id AS `Vendor ID`',
+      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
+        ' AND var_modid = ''MT_VEN'' AND var_num = V.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
+        FROM dorvolio_mt_of WHERE tin_ven = 1), ''),
+      ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'AP_DN' THEN
+    -- SHEET1 the open debit notes, SHEET2 their lines (as the purchase orders, with the PO Number).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
+           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
+           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
+           COALESCE(var_po, '') AS `PO Number`, dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_dn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`, D.var_locid AS `Location ID`,
+           COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_cost AS `Cost`,
+           D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`,
+           CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
+      FROM dorvolio_ap_dn H INNER JOIN dorvolio_ap_dn_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'IC_TF' THEN
+    -- SHEET1 the open transfers, SHEET2 their lines.
+    SELECT var_id AS `Entry No`, var_type AS `Type`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, dat_date AS `Date (dd-MMM-YYYY)`
+      FROM dorvolio_ic_tf WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.var_desc, '') AS `Description`, D.var_fromlocid AS `From Location ID`,
+           D.var_tolocid AS `To Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`
+      FROM dorvolio_ic_tf H INNER JOIN dorvolio_ic_tf_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'AR_CN' THEN
+    -- SHEET1 the open credit notes, SHEET2 their lines (SCT in the second tax).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
+           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
+           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
+           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, dou_disper AS `Discount %`,
+           dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
+      FROM dorvolio_ar_cn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, COALESCE(D.var_accid, '') AS `Account ID`, COALESCE(D.var_itemid, '') AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
+           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
+           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
+           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
+      FROM dorvolio_ar_cn H INNER JOIN dorvolio_ar_cn_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'GL_JE' THEN
+    -- SHEET1 the open general journals (Entry No = int_jid), SHEET2 their lines (Ord Amount the
+    -- debit less the credit).
+    SELECT int_jid AS `Entry No`, var_id AS `Journal No`, 'GL-JE' AS `Source`, var_cur AS `Currency ID`, dat_date AS `Date (dd-MMM-YYYY)`,
+           COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`
+      FROM dorvolio_gl_je WHERE var_modid = 'GL-JE' AND var_status = 'Open' AND (F IS NULL OR int_jid >= F) AND (L IS NULL OR int_jid <= L) ORDER BY int_jid;
+    SELECT D.int_jid AS `Entry No`, D.var_accid AS `Account ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_desc, '') AS `Description`,
+           D.dou_debit AS `Debit`, D.dou_credit AS `Credit`, D.dou_debit - D.dou_credit AS `Ord Amount`, 1 AS `Rate`
+      FROM dorvolio_gl_je H INNER JOIN dorvolio_gl_je_det D ON D.int_jid = H.int_jid
+     WHERE H.var_modid = 'GL-JE' AND H.var_status = 'Open' AND (F IS NULL OR H.int_jid >= F) AND (L IS NULL OR H.int_jid <= L) ORDER BY D.int_jid, D.int_line;
+  ELSEIF M = 'AR_IN' THEN
+    -- SHEET1 the open sales invoices, SHEET2 their lines (SCT in the second tax; a GL account line
+    -- keeps its account in the item column).
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
+           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
+           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
+           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, COALESCE(var_prefix, '') AS `Prefix ID`,
+           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
+      FROM dorvolio_ar_in WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, IF(H.var_type = 'Apply to GL Account', COALESCE(D.var_itemid, ''), '') AS `Account ID`,
+           IF(H.var_type = 'Apply to GL Account', '', COALESCE(D.var_itemid, '')) AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
+           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
+           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
+           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
+      FROM dorvolio_ar_in H INNER JOIN dorvolio_ar_in_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'POS_CARD_TYPE' THEN
+    -- SHEET1 the card types (a type with no discount type applies to all items), their four
+    -- accounts and their flags as TRUE/FALSE; SHEET2/SHEET3 the items of the discount and payment
+    -- lists, SHEET4 the point conversions, SHEET5 the item points.
+    SELECT T.var_id AS `Card Type ID`, T.var_name AS `Name`, COALESCE(T.var_desc, '') AS `Description`, T.dou_disper AS `Discount %`,
+           T.dou_amt AS `Amount`, T.dou_point AS `Point`, COALESCE(NULLIF(T.var_dis_type, ''), 'ALL ITEMS') AS `Discount Type`,
+           COALESCE(NULLIF(T.var_pmt_type, ''), 'ALL ITEMS') AS `Payment Type`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-PAY' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Card Payable Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-POINT' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Saving Point Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-DIS' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Discount Account`,
+           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-SVC' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Service Charge Account`,
+           IF(T.tin_refill, 'TRUE', 'FALSE') AS `Refill`, IF(T.tin_refill_point, 'TRUE', 'FALSE') AS `Refill Point`,
+           IF(T.tin_adjust, 'TRUE', 'FALSE') AS `Adjust`, IF(T.tin_adjust_point, 'TRUE', 'FALSE') AS `Adjust Point`,
+           IF(T.tin_transfer, 'TRUE', 'FALSE') AS `Transfer`, IF(T.tin_transfer_point, 'TRUE', 'FALSE') AS `Transfer Point`,
+           IF(T.tin_refund, 'TRUE', 'FALSE') AS `Refund`, IF(T.tin_refund_point, 'TRUE', 'FALSE') AS `Refund Point`,
+           IF(T.tin_amt_neg, 'TRUE', 'FALSE') AS `Negative Amount`, IF(T.tin_point_neg, 'TRUE', 'FALSE') AS `Negative Point`,
+           IF(T.tin_inactive, 'TRUE', 'FALSE') AS `Inactive`
+      FROM pos_card_type T WHERE (F IS NULL OR T.var_id >= F) AND (L IS NULL OR T.var_id <= L) ORDER BY T.var_id;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
+      FROM pos_card_ite_dis D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
+      FROM pos_card_ite_pmt D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
+    SELECT var_typeid AS `Card Type ID`, var_curid AS `Currency ID`, dou_amt AS `Amount`, dou_point AS `Point`
+      FROM pos_card_point_conv WHERE (F IS NULL OR var_typeid >= F) AND (L IS NULL OR var_typeid <= L) ORDER BY var_typeid, var_curid;
+    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`, D.dou_point AS `Point`
+      FROM pos_card_ite_pri_point D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
+     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
+  ELSEIF M = 'MT_CUS' THEN
+    -- SHEET1 the customers in the columns ImportCustomers reads by position.
+    SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,
+           var_tel1 AS `Phone`, var_fax AS `Fax`, var_cur AS `Currency Code`, var_groupid AS `Customer Group Code`,
+           var_accid AS `Receivable Account`, var_pricecode AS `Price Code`, var_term AS `Payment Term Code`,
+           var_pmttype AS `Payment Method Code`
+      FROM dorvolio_mt_cus WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+  ELSEIF M = 'MT_ACC' THEN
+    -- SHEET1 the accounts as ImportAccounts reads them (Currency only on the types that keep one).
+    SELECT A.var_id AS `Account Code`, A.var_name AS `Name`, A.int_typeid AS `Account Type ID`,
+           IF(T.tin_currency = 1, A.var_cur, '') AS `Currency`, COALESCE(A.var_desc, '') AS `Description`,
+           CAST(A.tin_inactive AS SIGNED) AS `Inactive`
+      FROM dorvolio_mt_acc A LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+     WHERE (F IS NULL OR A.var_id >= F) AND (L IS NULL OR A.var_id <= L) ORDER BY A.var_id;
+  ELSEIF M = 'MT_EMP' THEN
+    -- SHEET1 the employees in the columns EmpInfo reads by position (0-12), then their group and
+    -- position, which the import checks.
+    SELECT var_id AS `Employee ID`, COALESCE(NULLIF(var_info1, ''), var_name) AS `Employee Name Eng`,
+           COALESCE(NULLIF(var_info4, ''), var_id) AS `Employee No`, COALESCE(var_desc, '') AS `Gender`, COALESCE(var_info5, '') AS `ID No`,
+           COALESCE(var_ref1, '') AS `Tax ID`, COALESCE(var_ref2, '') AS `Tax Code`, COALESCE(num_info1, 0) AS `Salary`,
+           COALESCE(num_info2, 0) AS `OT Salary`, int_info1 AS `Date of Birth`, int_info2 AS `Start Date`, int_info3 AS `End Date`,
+           int_info4 AS `Hold Date`, COALESCE(var_groupid, '') AS `Employee Group Code`, COALESCE(var_posid, '') AS `Position Code`
+      FROM dorvolio_mt_emp WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+  ELSEIF M = 'MT_ITE_GRO' THEN
+    -- SHEET1 the groups as ImportItemGroups reads them, their accounts in the columns of its T3.
+    SELECT G.var_id AS `Item Group Code`, G.var_name AS `Name`, COALESCE(G.var_type, '') AS `Item Group Type`,
+           COALESCE(G.var_desc, '') AS `Description`, COALESCE(G.var_img, '') AS `Img`, CAST(G.tin_pos AS SIGNED) AS `Show on POS`,
+           CAST(G.tin_inactive AS SIGNED) AS `Inactive`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-GRO' AND var_subgroupid = 'NA') AS `Inventory`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE-GRO' AND var_subgroupid = 'NA') AS `Sale`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE_RETURN-GRO' AND var_subgroupid = 'NA') AS `Sale Return`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'NA') AS `COGS`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC1') AS `AC1`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC2') AS `AC2`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC3') AS `AC3`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC4') AS `AC4`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC5') AS `AC5`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IA-GRO' AND var_subgroupid = 'NA') AS `Inventory Adjustment`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IU-GRO' AND var_subgroupid = 'NA') AS `Internal Usage`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'UNEARNED_REVENUE-GRO' AND var_subgroupid = 'NA') AS `Unearned Revenue`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'DEFERRED_DISCOUNT-GRO' AND var_subgroupid = 'NA') AS `Deferred Discount`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
+           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
+      FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
+  ELSEIF M IN ('AR_SO', 'AR_QUO', 'AP_IN') THEN
+    -- SHEET1 the open orders (quotations, purchase invoices), SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('H.`', var_field, '` AS `', var_col, '`')) ORDER BY int_line)
+      FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET1'), ' FROM dorvolio_', LOWER(M), ' H WHERE H.var_status = ''Open''
+      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY H.var_id');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('D.`', var_field, '` AS `', var_col, '`'))
+      ORDER BY int_line) FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET2'),
+      ' FROM dorvolio_', LOWER(M), ' H INNER JOIN dorvolio_', LOWER(M), '_det D ON D.var_id = H.var_id WHERE H.var_status = ''Open''
+      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY D.var_id, D.int_line');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+  ELSEIF M = 'MT_ITE_MAIN' THEN
+    -- Main items (MT_ITE_MAIN's Export), the sheets IMP_MT_ITE_MAIN reads: SHEET1 the main items,
+    -- SHEET2 their items (the fixed columns, then one column an attribute), SHEET3 their
+    -- specifications and packages, SHEET4 their pictures.
+    SELECT S.var_id AS `Master Item ID`, S.var_name AS `Master Item Name`, S.var_uomid AS `Uom ID`, COALESCE(S.var_groupid, '') AS `Group ID`,
+           COALESCE((SELECT C.var_name FROM sm_typ C WHERE C.tin_id = S.int_category), '') AS `Last Category Name`,
+           CAST(COALESCE(S.tin_inactive, 0) AS SIGNED) AS `Inactive`, COALESCE(S.var_prefix, '') AS `Prefix Item Detail`
+      FROM sm_ite S WHERE (F IS NULL OR S.var_id >= F) AND (L IS NULL OR S.var_id <= L) ORDER BY S.var_id;
+    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    SET @IMP_EXP_SQL = CONCAT('SELECT D.var_web_id AS `Master Item ID`, D.var_dorvolio_id AS `Item ID`, D.var_name AS `Item Name`,
+        COALESCE(I.var_itemcode, '''') AS `Item Code`, COALESCE(I.var_barcode, '''') AS `Barcode`, CAST(COALESCE(D.tin_inventory, 0) AS SIGNED) AS `Inventory`,
+        CAST(COALESCE(D.tin_delivery, 0) AS SIGNED) AS `Delivery`, COALESCE(D.dou_min_delivery, 0) AS `Min Delivery`, COALESCE(D.dou_max_delivery, 0) AS `Max Delivery`,
+        COALESCE((SELECT P.dou_price FROM dorvolio_mt_ite_pri P WHERE P.var_id = D.var_dorvolio_id ORDER BY P.int_line LIMIT 1), 0) AS `Price`,
+        COALESCE(I.var_img, '''') AS `Image Name`',
+      COALESCE((SELECT GROUP_CONCAT(CONCAT(', COALESCE((SELECT A.var_value FROM sm_ite_attr A WHERE A.var_web_id = D.var_web_id AND A.var_dorvolio_id = D.var_dorvolio_id AND A.var_name = ',
+        QUOTE(N.var_name), ' LIMIT 1), '''') AS `', REPLACE(N.var_name, '`', ''), '`') ORDER BY N.var_name SEPARATOR '')
+        FROM (SELECT DISTINCT var_name FROM sm_ite_attr WHERE COALESCE(var_name, '') <> '') N), ''),
+      ' FROM sm_ite_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_dorvolio_id WHERE (? IS NULL OR D.var_web_id >= ?) AND (? IS NULL OR D.var_web_id <= ?)
+        ORDER BY D.var_web_id, D.var_dorvolio_id');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+    SELECT var_id AS `Master Item ID`, var_key AS `Name`, var_value AS `Value`, var_type AS `Type`
+      FROM sm_ite_spec WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id, var_type, var_key;
+    SELECT var_web_id AS `Master Item ID`, var_name AS `Picture`, CAST(COALESCE(tin_isthumb, 0) AS SIGNED) AS `Thumbnail`
+      FROM sm_ite_thumb WHERE (F IS NULL OR var_web_id >= F) AND (L IS NULL OR var_web_id <= L) ORDER BY var_web_id, var_name;
+  END IF;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_EXE_MT_ITE_MAIN_DEL_IMP`$$
+CREATE PROCEDURE `DORVOLIO_PRO_EXE_MT_ITE_MAIN_DEL_IMP`(IN P1 LONGTEXT, IN P2 VARCHAR(50))
+BEGIN
+  -- Before IMP_MT_ITE_MAIN writes the main items of its sheet again (P1 their ids, each quoted
+  -- and escaped as in SQL: '1','2'; P2 the user), the rows it adds anew go, as MT_ITE_MAIN's save
+  -- takes them away: their items, attributes, specifications and pictures, the items (with the
+  -- base unit and default price rows the import writes); the main items record who replaced them.
+  DECLARE PC VARCHAR(50) DEFAULT COALESCE((SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'DEFAULTPRICECODE'), '');
+  DECLARE CU VARCHAR(50) DEFAULT COALESCE((SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'DEFAULTCURRENCY'), 'USD');
+  DROP TEMPORARY TABLE IF EXISTS TMP_MT_ITE_MAIN_DEL;
+  CREATE TEMPORARY TABLE TMP_MT_ITE_MAIN_DEL (var_id VARCHAR(50) PRIMARY KEY, var_uomid VARCHAR(50));
+  INSERT INTO TMP_MT_ITE_MAIN_DEL SELECT var_id, var_uomid FROM sm_ite
+   WHERE LOCATE(CONCAT(',''', REPLACE(REPLACE(var_id, '\\', '\\\\'), '''', ''''''), ''','), CONCAT(',', P1, ',')) > 0;
+  DELETE U FROM dorvolio_mt_ite_uom U INNER JOIN dorvolio_mt_ite I ON I.var_id = U.var_id INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = I.var_mainid
+   WHERE U.var_uomid = T.var_uomid;
+  DELETE P FROM dorvolio_mt_ite_pri P INNER JOIN dorvolio_mt_ite I ON I.var_id = P.var_id INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = I.var_mainid
+   WHERE P.var_uomid = T.var_uomid AND P.var_pricecode = PC AND P.var_cur = CU;
+  DELETE I FROM dorvolio_mt_ite I INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = I.var_mainid;
+  DELETE D FROM sm_ite_det D INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = D.var_web_id;
+  DELETE A FROM sm_ite_attr A INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = A.var_web_id;
+  DELETE S FROM sm_ite_spec S INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = S.var_id;
+  DELETE H FROM sm_ite_thumb H INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = H.var_web_id;
+  UPDATE sm_ite S INNER JOIN TMP_MT_ITE_MAIN_DEL T ON T.var_id = S.var_id SET S.var_modify = P2, S.dat_modify = NOW();
+  DROP TEMPORARY TABLE TMP_MT_ITE_MAIN_DEL;
+END$$
+
+DELIMITER ;
+
 -- s3-itemain: MT_ITE_MAIN's types (sm_typ): the category radio buttons of its Category box, and
 -- the first type's values (the rows whose tin_level is that type's tin_id), the tree whose ticked
 -- nodes make the main item's products. The main item's header (T0 of DORVOLIO_PRO_LOAD_MT_ITE_MAIN)
