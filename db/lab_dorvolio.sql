@@ -12573,3 +12573,37 @@ BEGIN
   DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
 END$$
 DELIMITER ;
+
+-- s3-itemain: MT_ITE_MAIN's types (sm_typ): the category radio buttons of its Category box, and
+-- the first type's values (the rows whose tin_level is that type's tin_id), the tree whose ticked
+-- nodes make the main item's products. The main item's header (T0 of DORVOLIO_PRO_LOAD_MT_ITE_MAIN)
+-- now also ticks its category radio button (R_ + sm_ite.int_category) when it is reopened.
+INSERT IGNORE INTO `sm_typ` (`tin_id`, `var_name`, `tin_level`, `var_value`, `var_relation_id`) VALUES
+  (1, 'T-Shirt', 0, 'T-Shirt', 0),
+  (2, 'Small', 1, 'Small', 1),
+  (3, 'Large', 1, 'Large', 1);
+
+DELIMITER $$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_MT_ITE_MAIN`$$
+CREATE PROCEDURE `DORVOLIO_PRO_LOAD_MT_ITE_MAIN`(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
+BEGIN
+  SELECT S.var_id, CONCAT('K_', O.tin_id) AS var_control, '1' AS var_value
+    FROM sm_ite S INNER JOIN sm_opt O
+   WHERE S.var_id = P1
+     AND EXISTS (SELECT 1 FROM sm_ite_attr A INNER JOIN sm_opt_det D ON D.var_name = A.var_name AND D.tin_opt_id = O.tin_id WHERE A.var_web_id = S.var_id)
+  UNION ALL
+  SELECT var_id, CONCAT('R_', int_category), '1' FROM sm_ite WHERE var_id = P1 AND COALESCE(int_category, 0) <> 0
+  UNION ALL
+  SELECT var_id, 'T_ID', var_id FROM sm_ite WHERE var_id = P1;
+  SELECT * FROM sm_ite WHERE var_id = P1;
+  SELECT var_key AS `Key`, COALESCE(var_value, '') AS `Value` FROM sm_ite_spec WHERE var_id = P1 AND var_type = 'Specific';
+  SELECT 0 AS `Select`,
+         (SELECT GROUP_CONCAT(A.var_value ORDER BY A.var_name SEPARATOR ',') FROM sm_ite_attr A WHERE A.var_web_id = D.var_web_id AND A.var_dorvolio_id = D.var_dorvolio_id) AS `Option Code`,
+         D.var_name AS `Option`, D.tin_inventory AS `Inventory`, COALESCE(I.var_barcode, '') AS `Barcode`, COALESCE(I.var_itemcode, '') AS `Item Code`,
+         COALESCE((SELECT P.dou_price FROM dorvolio_mt_ite_pri P WHERE P.var_id = D.var_dorvolio_id AND P.var_uomid = I.var_uomid ORDER BY P.int_line LIMIT 1), 0) AS `Price`,
+         D.tin_delivery AS `Delivery`, D.dou_min_delivery AS `Min Delivery`, D.dou_max_delivery AS `Max Delivery`, D.var_dorvolio_id AS `Item ID`
+    FROM sm_ite_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_dorvolio_id
+   WHERE D.var_web_id = P1 ORDER BY D.var_dorvolio_id;
+  SELECT var_key AS `Key`, COALESCE(var_value, '') AS `Value` FROM sm_ite_spec WHERE var_id = P1 AND var_type = 'Package';
+END$$
+DELIMITER ;

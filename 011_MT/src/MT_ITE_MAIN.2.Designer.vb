@@ -487,6 +487,7 @@ Partial Class MT_ITE_MAIN
         '
         'DGV1
         '
+        Me.DGV1.ContextMenuStrip = Me.CTMS
         Me.DGV1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DGV1.Location = New System.Drawing.Point(0, 0)
         Me.DGV1.Name = "DGV1"

@@ -163,9 +163,9 @@ Partial Public Class MT_ITE_MAIN
         If CustomModule.InvalidComboBox(C_PREFIX, {"Number Prefix"}) Then Return True
         If CustomModule.InvalidTextBoxDatabase(T_UOM, {"Unit of Measure"}, "dorvolio_mt_uom", "var_id", {"var_id", "=", T_UOM.Text.Trim, "AND", "COALESCE(tin_inactive, 0)", "=", 0}) Then Return True
 
-        ' The category is the text after the last colon in the Tag of the last tagged control in
-        ' GB1. No tagged control means no category.
-        Dim LCtrlValue = (From DescCtrl As Control In GB1.Controls Where DescCtrl.Tag IsNot Nothing).Select(Function(sel) sel.Tag.Split(":").LastOrDefault).LastOrDefault
+        ' The category is the text after the last colon in the Tag of the checked type radio
+        ' button in GB1. None checked means no category.
+        Dim LCtrlValue = (From DescCtrl As Control In GB1.Controls Where DescCtrl.Tag IsNot Nothing AndAlso CType(DescCtrl, RadioButton).Checked).Select(Function(sel) CStr(sel.Tag).Split(":"c).LastOrDefault).LastOrDefault
         If IsNothing(LCtrlValue) Then
             CustomModule.Loading_Message(3, CustomModule.MSG_KEY._Invalid, {"Category"})
             Return True
@@ -205,9 +205,9 @@ Partial Public Class MT_ITE_MAIN
         T_ID.Text = "****NEW***"
         M_SAVE.Tag = Nothing
 
-        ' Only the nodes are cleared. The tree controls themselves stay in the panel.
+        ' Only the nodes' ticks are cleared. The tree controls and their nodes stay in the panel.
         SC1.Panel1.Controls.Cast(Of Control).ToList.ForEach(Sub(sel)
-                                                                If TypeOf sel Is TreeView Then CType(sel, TreeView).Nodes.Clear()
+                                                                If TypeOf sel Is TreeView Then CType(sel, TreeView).Nodes.Cast(Of TreeNode).ToList.ForEach(Sub(n) n.Checked = False)
                                                             End Sub)
         GB1.Controls.Cast(Of Control).Where(Function(C) C.Tag IsNot Nothing).ToList.ForEach(Sub(sel)
                                                                                                 ' Every tagged control in GB1 is cast to
@@ -236,6 +236,9 @@ Partial Public Class MT_ITE_MAIN
                                                                           TagLevel += 1
                                                                       End If
                                                                   End Sub)
+                        ' Ticking a node makes the products again.
+                        SC1.Panel1.Controls.Add(LoadTree)
+                        AddHandler LoadTree.AfterCheck, Sub() Sub_GenerateProducts()
                     End Sub
         Dim DT_Options As System.Data.DataTable = CustomModule.GetTable("sm_opt T1", "T1.tin_id, T1.var_name", "T1.tin_id")
         DT_Options.Rows.Cast(Of DataRow).ToList.ForEach(Sub(cr)
@@ -243,13 +246,13 @@ Partial Public Class MT_ITE_MAIN
                                                         End Sub)
 
         Dim DT_Types As System.Data.DataTable = CustomModule.GetTable("sm_typ T1", "tin_id, var_name", "T1.tin_level")
-        ' Radio buttons stack 30 pixels apart from a top of 10, and Flag limits the tree view to
-        ' the first type.
+        ' The type radio buttons (the category, tagged with their id) stack in GB1 30 pixels apart
+        ' from a top of 10, and Flag limits the tree view to the first type.
         Dim Setting = New With {.LastTop = 10,
                                 .TopSpace = 30,
                                 .Flag = False}
         DT_Types.Rows.Cast(Of DataRow).ToList.ForEach(Sub(cr)
-                                                          SC1.Panel1.Controls.Add(CustomModule.LoadRadioboxs(cr.Item("tin_id"), cr.Item("var_name"), Setting.LastTop))
+                                                          GB1.Controls.Add(CustomModule.LoadRadioboxs(CStr(cr.Item("tin_id")), cr.Item("var_name"), Setting.LastTop))
                                                           Setting.LastTop += Setting.TopSpace
                                                           If Setting.Flag = False Then
                                                               LTree(CustomModule.LoadTreeView(cr.Item("tin_id"), cr.Item("var_name") & " Tree View"),
@@ -258,8 +261,6 @@ Partial Public Class MT_ITE_MAIN
                                                               Setting.Flag = True
                                                           End If
                                                       End Sub)
-        ' With three types, LastTop ends at 100, giving a splitter distance of 100 * 30 = 3000.
-        SC1.SplitterDistance = Setting.LastTop * Setting.TopSpace
     End Sub
     Sub Sub_GenerateProducts()
         Dim L_loops As New List(Of List(Of Control))

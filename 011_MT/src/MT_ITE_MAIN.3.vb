@@ -25,8 +25,8 @@ Partial Public Class MT_ITE_MAIN
 
             '--Table(0) Load header
             DS.Tables(0).PrimaryKey = New DataColumn() {DS.Tables(0).Columns(1)}
-            ' Only combo boxes and check boxes in GB1 are filled from the header table.
-            GB1.Controls.Cast(Of Control).Where(Function(x As Control) TypeOf x Is ComboBox OrElse TypeOf x Is CheckBox).ToList.ForEach(Sub(x As Control) Sub_LoadHeader(DS, x))
+            ' Only combo boxes, check boxes and the category radio buttons in GB1 are filled from the header table.
+            GB1.Controls.Cast(Of Control).Where(Function(x As Control) TypeOf x Is ComboBox OrElse TypeOf x Is CheckBox OrElse TypeOf x Is RadioButton).ToList.ForEach(Sub(x As Control) Sub_LoadHeader(DS, x))
 
             '---------------LOAD TRANSACTION------------------
             '--TABLE(2) Selected Properties

@@ -498,12 +498,12 @@ Partial Public Class MT_ITE_MAIN
     End Sub
 
     ''' <summary>
-    ''' Shows in a combo box or check box of GB1 the value the header table keeps for it (key in
+    ''' Shows in a combo box, check box or radio button of GB1 the value the header table keeps for it (key in
     ''' column 1, the control's name; value in column 2). A control without a row keeps its value.
     ''' </summary>
     Private Sub Sub_LoadHeader(ByVal DS As DataSet, ByVal x As Control)
         Dim R As DataRow = DS.Tables(0).Rows.Find(x.Name)
         If IsNothing(R) Then Exit Sub
-        If TypeOf x Is CheckBox Then CType(x, CheckBox).Checked = ToBoolean(R(2)) Else x.Text = NullOK(R(2))
+        If TypeOf x Is CheckBox Then CType(x, CheckBox).Checked = ToBoolean(R(2)) Else If TypeOf x Is RadioButton Then CType(x, RadioButton).Checked = ToBoolean(R(2)) Else x.Text = NullOK(R(2))
     End Sub
 End Class
