@@ -173,9 +173,9 @@ Partial Public Class MT_ITE_MAIN
             Var_Category = LCtrlValue
         End If
 
-        ' The first specification row with an empty key blocks the save, and the grid is brought
-        ' into view at that cell.
-        Dim DGV2Result = (From row As DataGridViewRow In DGV2.Rows Where row.Cells(0).Value Is Nothing).Select(Function(sel) sel.Cells(0)).FirstOrDefault
+        ' The first specification row with an empty key blocks the save (the grid's empty new-entry
+        ' row is none), and the grid is brought into view at that cell.
+        Dim DGV2Result = (From row As DataGridViewRow In DGV2.Rows Where Not row.IsNewRow AndAlso row.Cells(0).Value Is Nothing).Select(Function(sel) sel.Cells(0)).FirstOrDefault
         If IsNothing(DGV2Result) = False Then
             CustomModule.Loading_Message(3, CustomModule.MSG_KEY._Required, {"Specific"})
             TC.SelectedTab = TP3
@@ -184,7 +184,7 @@ Partial Public Class MT_ITE_MAIN
             Return True
         End If
 
-        Dim DGV3Result = (From row As DataGridViewRow In DGV3.Rows Where row.Cells(0).Value Is Nothing).Select(Function(sel) sel.Cells(0)).FirstOrDefault
+        Dim DGV3Result = (From row As DataGridViewRow In DGV3.Rows Where Not row.IsNewRow AndAlso row.Cells(0).Value Is Nothing).Select(Function(sel) sel.Cells(0)).FirstOrDefault
         If IsNothing(DGV3Result) = False Then
             CustomModule.Loading_Message(3, CustomModule.MSG_KEY._Required, {"Package"})
             TC.SelectedTab = TP4
