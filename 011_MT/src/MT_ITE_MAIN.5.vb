@@ -158,7 +158,12 @@ Partial Public Class MT_ITE_MAIN
             End Try
             ' The item name is the English name, a space, then the row's combination names as
             ' shown in cell 2.
-            MainForm.Var_DataSet.Tables(4).Rows.Add(ItemID, MainForm.T_NAME_EN.Text.Trim & " " & NullOK(r.Cells(2).Value), "Inventory Part", MainForm.T_GRO.Text.Trim, MainForm.T_UOM.Text.Trim, NullOK(r.Cells(4).Value), NullOK(r.Cells(5).Value), MainItemID, MainForm.C_PREFIX.SelectedValue, FileName)
+            ' Written by column name: the item table's columns are in another order.
+            Dim Item As DataRow = MainForm.Var_DataSet.Tables(4).NewRow
+            Item("var_id") = ItemID : Item("var_name") = MainForm.T_NAME_EN.Text.Trim & " " & NullOK(r.Cells(2).Value) : Item("var_type") = "Inventory Part"
+            Item("var_groupid") = MainForm.T_GRO.Text.Trim : Item("var_uomid") = MainForm.T_UOM.Text.Trim : Item("var_barcode") = NullOK(r.Cells(4).Value)
+            Item("var_itemcode") = NullOK(r.Cells(5).Value) : Item("var_mainid") = MainItemID : Item("var_prefix") = MainForm.C_PREFIX.SelectedValue : Item("var_img") = FileName
+            MainForm.Var_DataSet.Tables(4).Rows.Add(Item)
             ' The base unit row uses 1 for every factor.
             MainForm.Var_DataSet.Tables(5).Rows.Add(ItemID, MainForm.T_UOM.Text.Trim, 1, 1, 1, 1, 1)
             Dim pr As Double = ToDouble(r.Cells(6).Value, MainForm.Var_Decimal_Price)
@@ -368,6 +373,8 @@ Partial Public Class MT_ITE_MAIN
             Dim IsNew As Boolean = NullOK(M_SAVE.Tag) = ""
             If MyPermission(FrmRep.MT_ITE, If(IsNew, Permission.ADD, Permission.EDIT), UCase(Me.Name)) Then Exit Sub
             If Function_AllowSave() Then Exit Sub
+            ' A number prefix typed rather than picked is the list item it names.
+            C_PREFIX.SelectedIndex = C_PREFIX.FindStringExact(C_PREFIX.Text)
             Dim Saver As New MainItemSaver With {.MainForm = Me, .MainItemID = T_ID.Text.Trim, .DefaultPriceCode = "", .DefaultCurrency = "USD",
                                                  .ImagePath = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)(0)(0)}
             GetTable("dorvolio_sys_config", "var_id, var_name").Rows.Cast(Of DataRow).ToList.ForEach(AddressOf Saver.ReadDefault)
@@ -418,7 +425,7 @@ Partial Public Class MT_ITE_MAIN
             Sub_ControlEnable(True)
             Loading_Message(MSG_TYPE.OK, If(IsNew, MSG_KEY.SaveSuccess, MSG_KEY.EditSuccess), "main item", Saver.MainItemID)
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.ERR, MSG_KEY.Err, ex.Message)
+            Console.Error.WriteLine("S3IM " & ex.ToString) : Loading_Message(MSG_TYPE.ERR, MSG_KEY.Err, ex.Message)
         End Try
     End Sub
 
