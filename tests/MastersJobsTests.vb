@@ -115,6 +115,42 @@ Public Class MastersJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub MT_ITE_MAIN_Saves_A_Main_Item_With_Category_Products_Price_And_Range_And_Reopens_It()
+        Dim Id As String = "", LastId As Object = TestDb.Scalar("SELECT int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE'")
+        TestDb.WithRights("MT_ITE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New MT.MT_ITE_MAIN
+                        F.Show()
+                        F.M_NEW.PerformClick()
+                        F.T_NAME_EN.Text = "Test Main I11" : F.T_UOM.Text = "PCS" : CType(C(F, "C_PREFIX"), ComboBox).SelectedValue = "MT-ITE"
+                        CType(C(F, "R_1"), RadioButton).Checked = True
+                        CType(C(F, "TV_1"), TreeView).Nodes.Cast(Of TreeNode).ToList.ForEach(Sub(N) N.Checked = True)
+                        F.DGV1("Price", 1).Value = 12.5 : F.DGV1("Min Delivery", 1).Value = 2 : F.DGV1("Max Delivery", 1).Value = 8
+                        TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                        Id = F.T_ID.Text
+                    End Using
+                    Using F As New MT.MT_ITE_MAIN
+                        F.Show()
+                        CustomModule.ARR_INDEX(41) = CustomModule.INDEX_NUM("sm_ite", Id, "")
+                        F.B_N.PerformClick()
+                        Assert.True(CType(C(F, "R_1"), RadioButton).Checked)
+                        Assert.Equal("Large 12.5 2 8", String.Join(" ", {"Option", "Price", "Min Delivery", "Max Delivery"}.Select(Function(K) CStr(F.DGV1(K, 1).Value))))
+                    End Using
+                Finally
+                    Dim Items As Object() = CustomModule.GetTable("sm_ite_det", "var_dorvolio_id", Nothing, {"var_web_id", "=", Id}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+                    For Each T As String In {"dorvolio_mt_ite", "dorvolio_mt_ite_uom", "dorvolio_mt_ite_pri"}
+                        If Items.Length > 0 Then CustomModule.DeleteTable(T, {"var_id", "IN", Items})
+                    Next
+                    CustomModule.DeleteTable("sm_ite", {"var_id", "=", Id})
+                    CustomModule.DeleteTable("sm_ite_det", {"var_web_id", "=", Id})
+                    CustomModule.DeleteTable("sm_ite_attr", {"var_web_id", "=", Id})
+                    CustomModule.UpdateTable("dorvolio_sys_prefix", {"var_modid", "=", "MT-ITE"}, "int_lastid", LastId)
+                End Try
+            End Sub)
+    End Sub
+
     ''' <summary>Runs Action and answers each message box it shows with its Yes (or OK) button.</summary>
     Private Sub AnswerYes(Action As Action)
         Using Tm As New Timer With {.Interval = 300}

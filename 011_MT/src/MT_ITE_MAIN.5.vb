@@ -425,7 +425,7 @@ Partial Public Class MT_ITE_MAIN
             Sub_ControlEnable(True)
             Loading_Message(MSG_TYPE.OK, If(IsNew, MSG_KEY.SaveSuccess, MSG_KEY.EditSuccess), "main item", Saver.MainItemID)
         Catch ex As Exception
-            Console.Error.WriteLine("S3IM " & ex.ToString) : Loading_Message(MSG_TYPE.ERR, MSG_KEY.Err, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.Err, ex.Message)
         End Try
     End Sub
 
