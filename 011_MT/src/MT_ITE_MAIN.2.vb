@@ -74,10 +74,11 @@ Partial Public Class MT_ITE_MAIN
 
     Private WithEvents T_PIC As New TextBox
     ''' <summary>
-    ''' Rebinds on each open so prefixes added elsewhere appear without reopening the form.
+    ''' Rebinds on each open so prefixes added elsewhere appear without reopening the form (not
+    ''' while the list is open, where the click picks an item).
     ''' </summary>
     Sub Prefix_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles C_PREFIX.MouseDown
-        Call Prefix_Refresh(TryCast(sender, ComboBox))
+        If Not TryCast(sender, ComboBox).DroppedDown Then Call Prefix_Refresh(TryCast(sender, ComboBox))
     End Sub
     Sub Prefix()
         With C_PREFIX
