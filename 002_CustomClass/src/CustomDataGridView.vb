@@ -364,6 +364,22 @@ Public Class CustomDataGridView
         Next
     End Sub
 
+    ''' <summary>
+    ''' Mono gives the keyboard to a control it selects only while the form still holds the focus.
+    ''' Once Escape has hidden the editing box, or a lookup dialog has closed, nothing holds it, so
+    ''' a click on the grid (or a form's DGV.Select()) left keystrokes going nowhere and typing
+    ''' started no edit. The grid then takes the focus itself.
+    ''' </summary>
+    Protected Overrides Sub [Select](directed As Boolean, forward As Boolean)
+        MyBase.Select(directed, forward)
+        If Not ContainsFocus Then Focus()
+    End Sub
+
+    Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+        ProcessDataGridViewKey = MyBase.ProcessDataGridViewKey(e)
+        If e.KeyCode = Keys.Escape AndAlso Not ContainsFocus Then Focus()
+    End Function
+
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
         If e.KeyCode = Keys.Delete AndAlso _IsAllowUserToDeleteCells AndAlso Not [ReadOnly] AndAlso Not IsCurrentCellInEditMode Then
             Dim Lines As List(Of DataGridViewRow) = SelectedRows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
