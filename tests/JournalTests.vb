@@ -42,6 +42,8 @@ Public Class JournalTests
                              Assert.Equal("Open", F.L_STATUS.Text)
                              Dim Dt As DataTable = CustomModule.GetTable("dorvolio_gl_je T1 INNER JOIN dorvolio_gl_je_det T2 ON T1.int_jid = T2.int_jid", "T2.var_accid, T2.dou_debit, T2.dou_credit", "T2.int_line", {"T1.var_id", "=", F.T_ID.Text}, Nothing, Nothing)
                              Assert.Equal({"TJE1|100|0", "TJE2|0|100"}, Dt.Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
+                             CustomModule.ARR_INDEX(31) = CustomModule.INDEX_NUM("dorvolio_gl_je", 0, "") : F.B_N.PerformClick()
+                             Assert.Equal("", F.T_ID.Text)
                          End Using
                      End Sub)
     End Sub

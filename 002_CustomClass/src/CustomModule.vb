@@ -401,9 +401,11 @@ Partial Public Module CustomModule
     ''' <summary>
     ''' Position of record var_id = ID in TBL ordered by var_id, minus one: the value MOVE_N needs
     ''' in ARR_INDEX to show that record next. Extra, when given, is the int_type of tables that keep
-    ''' two kinds of document (dorvolio_refund: 0 AP, 1 AR).
+    ''' two kinds of document (dorvolio_refund: 0 AP, 1 AR). An ID not in TBL has no position: -2,
+    ''' which MOVE_N and MOVE_P still take to the first record.
     ''' </summary>
     Public Function INDEX_NUM(TBL As String, ID As Object, Optional Extra As Object = "") As Integer
+        If GetTable(TBL, "1", Nothing, {"var_id", "=", NullOK(ID)}, Nothing, Nothing).Rows.Count = 0 Then Return -2
         Dim W As New List(Of Object) From {"var_id", "<", NullOK(ID)}
         If NullOK(Extra) <> "" AndAlso GetTable("information_schema.columns", "1", Nothing, {"table_schema", "=", Builder(CompanyConString).Database, "AND", "table_name", "=", TBL, "AND", "column_name", "=", "int_type"}, Nothing, Nothing).Rows.Count > 0 Then
             W.AddRange({"AND", "int_type", "=", Extra})
