@@ -102,7 +102,7 @@ Public Class GL_JE
                 MOVE_P(TableName, Field, OrderBy, 31, Ctr, Nothing, 0)
             ElseIf sender Is B_N AndAlso ARR_INDEX(31) < -1 Then
                 ' INDEX_NUM of a journal that is not there (a document without one passes 0): none is shown.
-                ARR_INDEX(31) = -1 : Clear() : T_ID.Text = "" : Enable(False)
+                ARR_INDEX(31) = -1 : Clear() : T_ID.Text = "" : L_CUR.Text = "" : Enable(False)
             ElseIf sender Is B_N Then
                 MOVE_N(TableName, Field, OrderBy, 31, Ctr, Nothing, 0)
             Else
