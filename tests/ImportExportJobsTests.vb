@@ -230,6 +230,7 @@ Public Class ImportExportJobsTests
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IETOS1", "var_name", "IE Tos", "num_info1", 1000)
+        CustomModule.InsertTable("dorvolio_mt_cur_rate", "var_id", "KHR", "var_modid", "GL", "dat_date", New Date(2099, 1, 1), "dou_rate", 0.00025, "dou_rate1", 4000)
         Try
             Dim Report As New SYS_IE(SYS_IE.IMP_EXP.Excel_Report, SYS_IE.FORM_NAME.XLS_SHW_REP, "Tax on salary") With {
                 .RPT_ID = "M007D004", .RPT_NAME = 0, .RPT_TYPE = 0,
@@ -244,6 +245,7 @@ Public Class ImportExportJobsTests
             End Using
         Finally
             CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IETOS1"})
+            CustomModule.DeleteTable("dorvolio_mt_cur_rate", {"var_id", "=", "KHR", "AND", "dat_date", "=", New Date(2099, 1, 1)})
             File.Delete(FilePath)
         End Try
     End Sub
