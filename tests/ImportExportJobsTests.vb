@@ -509,10 +509,11 @@ Public Class ImportExportJobsTests
     Public Sub Main_Item_Export_Then_Import_Renames_The_Main_Item()
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
-        CustomModule.InsertTable("sm_ite", "var_id", "IEM1", "var_name", "IE Shirt", "var_uomid", "PCS", "int_category", 1, "tin_inactive", 0, "var_prefix", "MT-ITE")
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "IEMU", "var_name", "IE Main Unit")
+        CustomModule.InsertTable("sm_ite", "var_id", "IEM1", "var_name", "IE Shirt", "var_uomid", "IEMU", "int_category", 1, "tin_inactive", 0, "var_prefix", "MT-ITE")
         CustomModule.InsertTable("sm_ite_det", "var_web_id", "IEM1", "var_dorvolio_id", "IEM1-S", "var_name", "Small")
         CustomModule.InsertTable("sm_ite_attr", "var_web_id", "IEM1", "var_dorvolio_id", "IEM1-S", "var_name", "IE Size S", "var_value", "S")
-        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEM1-S", "var_name", "IE Shirt Small", "var_uomid", "PCS", "var_mainid", "IEM1")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEM1-S", "var_name", "IE Shirt Small", "var_uomid", "IEMU", "var_mainid", "IEM1")
         Try
             Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.MT_ITE_MAIN, "main item"), FilePath, "EXP_GENERAL", "IEM1", "IEM1")
             SetCells(FilePath, "SHEET1", 2, 2, "IE Tee")
@@ -520,6 +521,7 @@ Public Class ImportExportJobsTests
             Assert.Equal({"IE Tee", "IE Tee Small"}, {Name("sm_ite", "IEM1"), Name("dorvolio_mt_ite", "IEM1-S")})
             Assert.Equal({"IE Size S", "S"}, CustomModule.GetTable("sm_ite_attr", "var_name, var_value", Nothing, {"var_web_id", "=", "IEM1"}, Nothing, Nothing).Rows(0).ItemArray)
         Finally
+            CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "=", "IEMU"})
             CustomModule.DeleteTable("sm_ite", {"var_id", "=", "IEM1"})
             CustomModule.DeleteTable("sm_ite_det", {"var_web_id", "=", "IEM1"})
             CustomModule.DeleteTable("sm_ite_attr", {"var_web_id", "=", "IEM1"})

@@ -118,13 +118,14 @@ Public Class MastersJobsTests
     <Fact>
     Public Sub MT_ITE_MAIN_Saves_A_Main_Item_With_Category_Products_Price_And_Range_And_Reopens_It()
         Dim Id As String = "", LastId As Object = TestDb.Scalar("SELECT int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE'")
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TMU", "var_name", "Main unit", "tin_inactive", 0)
         TestDb.WithRights("MT_ITE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
             Sub()
                 Try
                     Using F As New MT.MT_ITE_MAIN
                         F.Show()
                         F.M_NEW.PerformClick()
-                        F.T_NAME_EN.Text = "Test Main I11" : F.T_UOM.Text = "PCS" : CType(C(F, "C_PREFIX"), ComboBox).SelectedValue = "MT-ITE"
+                        F.T_NAME_EN.Text = "Test Main I11" : F.T_UOM.Text = "TMU" : CType(C(F, "C_PREFIX"), ComboBox).SelectedValue = "MT-ITE"
                         CType(C(F, "R_1"), RadioButton).Checked = True
                         CType(C(F, "TV_1"), TreeView).Nodes.Cast(Of TreeNode).ToList.ForEach(Sub(N) N.Checked = True)
                         F.DGV1("Price", 1).Value = 12.5 : F.DGV1("Min Delivery", 1).Value = 2 : F.DGV1("Max Delivery", 1).Value = 8
@@ -147,6 +148,7 @@ Public Class MastersJobsTests
                     CustomModule.DeleteTable("sm_ite_det", {"var_web_id", "=", Id})
                     CustomModule.DeleteTable("sm_ite_attr", {"var_web_id", "=", Id})
                     CustomModule.UpdateTable("dorvolio_sys_prefix", {"var_modid", "=", "MT-ITE"}, "int_lastid", LastId)
+                    CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "=", "TMU"})
                 End Try
             End Sub)
     End Sub
