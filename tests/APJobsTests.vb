@@ -22,20 +22,6 @@ Public Class APJobsTests
         Return If(TypeOf C Is CustomClass.CustomTextBox, CType(C, CustomClass.CustomTextBox).T_1.Text, CType(C, Control).Text)
     End Function
 
-    ''' <summary>Runs Action answering Yes (or OK) to each message box it shows.</summary>
-    Private Shared Sub Answered(Action As Action)
-        Using T As New Timer With {.Interval = 200}
-            AddHandler T.Tick, Sub()
-                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
-                                       Dim B = Box.Controls.OfType(Of Button).FirstOrDefault(Function(X) {"Yes", "OK"}.Contains(X.Text.Replace("&", "")))
-                                       If B IsNot Nothing Then B.PerformClick() Else Box.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            Action()
-        End Using
-    End Sub
-
     Private Shared Sub Sql(Text As String)
         Using Con As New MySql.Data.MySqlClient.MySqlConnection(CustomModule.CompanyConString()), Cmd As New MySql.Data.MySqlClient.MySqlCommand(Text, Con)
             Con.Open()
@@ -92,9 +78,9 @@ Public Class APJobsTests
             Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Qty", Qty, "Unit Cost", Cost, "VAT", True)
             F.Calculate_Detail(7, 0)
             F.Calculate_Tax()
-            Answered(AddressOf F.Click_Save)
+            Answer(AddressOf F.Click_Save)
             If BeforePost IsNot Nothing Then BeforePost(F)
-            Answered(AddressOf F.Click_Post)
+            Answer(AddressOf F.Click_Post)
             Return Txt(F, "T_ID")
         End Using
     End Function
@@ -111,7 +97,7 @@ Public Class APJobsTests
                             Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "BOX", "Qty", 2, "Unit Cost", 50, "Disc %", 10, "VAT", True)
                             F.Calculate_Detail(9, 0)
                             F.Calculate_Tax()
-                            Answered(AddressOf F.Click_Save)
+                            Answer(AddressOf F.Click_Save)
                             Assert.Equal(Id, Txt(F, "T_ID"))
                             Assert.NotEqual(Id, CustomModule.GetFunction("DORVOLIO_FUN_PREFIX", "P1", "AP-PO", "P2", 0))
                             ' 2 boxes at 50 less 10% is 90; VAT 10% on 90 is 9.
@@ -146,12 +132,12 @@ Public Class APJobsTests
                             CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
                             F.Load_Press("APT-V", "***NEW***")
                             F.Calculate_AutoPay({150.0})
-                            Answered(AddressOf F.Click_Save)
+                            Answer(AddressOf F.Click_Save)
                             Dim Id As String = Txt(F, "T_ID")
                             ' Each purchase is 110 (100 and VAT 10): the first is paid in full, the second 40.
                             Assert.Equal({First & "|110", Second & "|40"}, CustomModule.GetTable("dorvolio_ap_py_det", "var_docid, dou_amt", "int_line", {"var_id", "=", Id}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
                             F.Pagination(Id, "Apply to Purchase Invoice")
-                            Answered(AddressOf F.Click_Post)
+                            Answer(AddressOf F.Click_Post)
                             Assert.Equal("Fully Paid|Partially Paid", String.Join("|", CustomModule.GetTable("dorvolio_ap_in", "var_pmtstatus", "var_id", {"var_id", "IN", New String() {First, Second}}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0))))
                             Assert.Equal("150|150", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_py H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
                         End Using
@@ -169,8 +155,8 @@ Public Class APJobsTests
                             CType(Ctl(R, "DGV"), DataGridView).Rows(0).Cells("Qty").Value = 4
                             R.Calculate_Detail(6, 0)
                             R.Calculate_Tax()
-                            Answered(AddressOf R.Click_Save)
-                            Answered(AddressOf R.Click_Post)
+                            Answer(AddressOf R.Click_Save)
+                            Answer(AddressOf R.Click_Post)
                             Ret = Txt(R, "T_ID")
                         End Using
                         ' 4 of the 10 pieces go back: payables 22 against inventory 20 and VAT 2.
@@ -180,9 +166,9 @@ Public Class APJobsTests
                             F.Show()
                             F.Click_New()
                             F.MyGenerateFromDocument(Ret, "dorvolio_ap_ret")
-                            Answered(AddressOf F.Click_Save)
+                            Answer(AddressOf F.Click_Save)
                             Dim Id As String = Txt(F, "T_ID")
-                            Answered(AddressOf F.Click_Post)
+                            Answer(AddressOf F.Click_Post)
                             ' The whole 22 comes back in cash, and the return is settled.
                             Assert.Equal("Posted|22|Fully Paid", Scalar("SELECT var_status FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT dou_amt FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT var_pmtstatus FROM dorvolio_ap_ret WHERE var_id = '" & Ret & "'"))
                             Assert.Equal("22|22", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_rf H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
@@ -201,7 +187,7 @@ Public Class APJobsTests
                                                                          CType(Ctl(C, "C_TYPE"), ComboBox).SelectedItem = "Value"
                                                                          CType(Ctl(C, "T_AC"), TextBox).Text = "20"
                                                                          CType(Ctl(C, "B_ADD"), Button).PerformClick()
-                                                                         Answered(AddressOf CType(Ctl(C, "M_SAVE"), ToolStripMenuItem).PerformClick)
+                                                                         Answer(AddressOf CType(Ctl(C, "M_SAVE"), ToolStripMenuItem).PerformClick)
                                                                      End Using
                                                                  End Sub)
                         ' 50 bought and 20 of freight make 10 pieces at 7; inventory 70 against payables 55 and additional cost 20.
@@ -242,7 +228,7 @@ Public Class APJobsTests
                             CustomModule.InsertTable("dorvolio_cb_car", "var_id", "APT-CAR", "var_status", "Posted", "dou_amt", 55, "var_accid", "1000", "var_preaccid", "APT-ADV", "var_cur", "USD", "dat_date", Now)
                             Dim Id As String = PostedPurchase(10, 5, Sub(F)
                                                                          CType(Ctl(F, "T_CAR"), TextBox).Text = "APT-CAR"
-                                                                         Answered(AddressOf F.Click_Save)
+                                                                         Answer(AddressOf F.Click_Save)
                                                                      End Sub)
                             ' Inventory 50 and VAT 5 against the advance account, nothing left owed: the purchase and the advance are paid.
                             Assert.Equal("0|55|Fully Paid|Fully Paid", Scalar("SELECT CONCAT(SUM(D.var_accid = '2000'), '|', SUM(IF(D.var_accid = 'APT-ADV', D.dou_credit, 0)), '|', H.var_pmtstatus, '|', (SELECT var_pmtstatus FROM dorvolio_cb_car WHERE var_id = 'APT-CAR')) FROM dorvolio_gl_je_det D JOIN dorvolio_ap_in H ON H.int_jid = D.int_jid WHERE H.var_id = '" & Id & "'"))

@@ -21,40 +21,6 @@ Public Class ARJobsTests
         Return If(P IsNot Nothing, P.GetValue(O), O.GetType.GetField(Name, Any).GetValue(O))
     End Function
 
-    ''' <summary>The messages the forms showed, for the failures to tell.</summary>
-    Private Shared ReadOnly Log As New List(Of String)
-
-    ''' <summary>
-    ''' Runs Action answering Yes to every question (Fill first gets each window to fill in and
-    ''' close itself); returns the texts of the messages.
-    ''' </summary>
-    Private Shared Function Answer(Action As Action, Optional Fill As Func(Of Form, Boolean) = Nothing) As List(Of String)
-        Dim Texts As New List(Of String)
-        Dim Seen As New List(Of Form)
-        Using T As New Timer With {.Interval = 200}
-            AddHandler T.Tick, Sub()
-                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
-                                       If Not Seen.Contains(Box) Then Seen.Add(Box)
-                                       If Fill IsNot Nothing AndAlso Fill(Box) Then Continue For
-                                       Dim Field As FieldInfo = Box.GetType.GetField("msgbox_text", Any)
-                                       Texts.Add(If(Field IsNot Nothing, CStr(Field.GetValue(Box)), Box.Text))
-                                       Dim Yes As Button = Box.Controls.OfType(Of Button).FirstOrDefault(Function(B) {"Yes", "OK"}.Contains(B.Text.Replace("&", "")))
-                                       If Yes IsNot Nothing Then Yes.PerformClick() Else Box.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            Try
-                Action()
-            Catch ex As Exception
-                Texts.Add(ex.ToString)
-            End Try
-        End Using
-        ' The dialogs the forms leave undisposed go now, not in the finalizer (Mono's fails there).
-        Seen.Where(Function(W) Not W.IsDisposed).ToList.ForEach(Sub(W) W.Dispose())
-        Log.AddRange(Texts)
-        Return Texts
-    End Function
-
     Private Shared Function Value(Table As String, Field As String, ParamArray Where() As Object) As Object
         Dim Dt As DataTable = CustomModule.GetTable(Table, Field, Nothing, Where, Nothing, Nothing)
         Return If(Dt.Rows.Count = 0, Nothing, Dt.Rows(0)(0))
@@ -71,11 +37,11 @@ Public Class ARJobsTests
         CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "TAR-I", "var_uomid", "PCS", "dou_con", 1, "tin_sal", 1, "tin_def", 1)
         CustomModule.InsertTable("dorvolio_mt_ite_pri", "var_id", "TAR-I", "var_pricecode", "TAR-P", "var_uomid", "PCS", "var_cur", "USD", "dou_price", 10)
         CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "TAR-I", "var_locid", "TAR-L", "int_batchno", 1, "int_lotid", 0, "dou_qty", 20, "dou_cost", 4, "dat_date", #1/1/2020#)
-        Log.Clear()
+        Messages.Clear()
         Try
             Action()
-        Catch ex As Exception When Log.Count > 0
-            Throw New Exception(ex.Message & vbNewLine & "Messages: " & String.Join(" | ", Log), ex)
+        Catch ex As Exception When Messages.Count > 0
+            Throw New Exception(ex.Message & vbNewLine & "Messages: " & String.Join(" | ", Messages), ex)
         Finally
             Cleanup()
         End Try
@@ -172,7 +138,7 @@ Public Class ARJobsTests
                           Assert.Equal("33.00", CType(C(Q, "T_TOTAL"), CustomTextBox).T_1.Text)
                           Dim Msgs = Answer(Sub() Q.Click_Save())
                           Quo = C(Q, "T_ID").Text
-                          Assert.True(Quo.StartsWith("QUO"), String.Join(" | ", Log))
+                          Assert.True(Quo.StartsWith("QUO"), String.Join(" | ", Messages))
                       End Using
                       Assert.Equal(33.0, CDbl(Value("dorvolio_ar_quo", "dou_net", "var_id", "=", Quo)))
                       Assert.Equal(30.0, CDbl(Value("dorvolio_ar_quo_det", "dou_amt", "var_id", "=", Quo)))
@@ -185,7 +151,7 @@ Public Class ARJobsTests
                                  End Sub)
                           Dim Msgs = Answer(Sub() S.Click_Save())
                           Ord = C(S, "T_ID").Text
-                          Assert.True(Ord.StartsWith("SO"), String.Join(" | ", Log))
+                          Assert.True(Ord.StartsWith("SO"), String.Join(" | ", Messages))
                       End Using
                       Assert.Equal(3.0, CDbl(Value("dorvolio_ar_so_det", "dou_qty", "var_id", "=", Ord)))
                       Assert.Equal("Fully Received", Value("dorvolio_ar_quo", "var_pmtstatus", "var_id", "=", Quo))
@@ -198,7 +164,7 @@ Public Class ARJobsTests
                                  End Sub)
                           Dim Msgs = Answer(Sub() I.Click_Save())
                           Inv = C(I, "T_ID").Text
-                          Assert.True(Inv.StartsWith("SI"), String.Join(" | ", Log))
+                          Assert.True(Inv.StartsWith("SI"), String.Join(" | ", Messages))
                           Msgs = Answer(Sub() I.Click_Post())
                           Assert.Equal("Posted", Value("dorvolio_ar_in", "var_status", "var_id", "=", Inv))
                       End Using

@@ -12,20 +12,6 @@ Public Class ICJobsTests
         CType(F, Form).Show()
     End Sub
 
-    ''' <summary>Runs Action, answering Yes to its questions and closing its other messages.</summary>
-    Private Shared Sub Answer(Action As Action)
-        Using T As New Timer With {.Interval = 200}
-            AddHandler T.Tick, Sub()
-                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
-                                       Dim Yes = Box.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = "Yes")
-                                       If Yes Is Nothing Then Box.Close() Else Yes.PerformClick()
-                                   Next
-                               End Sub
-            T.Start()
-            Action()
-        End Using
-    End Sub
-
     Private Shared Function Ctl(Frm As Control, Name As String) As Control
         Return Frm.Controls.Find(Name, True)(0)
     End Function

@@ -22,26 +22,6 @@ Public Class POSJobsTests
         Return CType(Member(Panel, "TBL"), Control).Controls(Name)
     End Function
 
-    ''' <summary>Runs Act; each modal window it opens is handed once to Answer (a message box: Yes), then disposed.</summary>
-    Private Shared Sub Answering(Act As Action, Optional Answer As Action(Of Form) = Nothing)
-        Dim Seen As New HashSet(Of Form)
-        Using T As New Timer With {.Interval = 300}
-            AddHandler T.Tick, Sub()
-                                   For Each W As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not Seen.Contains(x)).ToList
-                                       Seen.Add(W)
-                                       Dim Yes As Button = W.Controls.OfType(Of Button).FirstOrDefault(Function(b) {"Yes", "OK"}.Contains(b.Text.Replace("&", "")))
-                                       If Yes IsNot Nothing Then Yes.PerformClick() Else If Answer IsNot Nothing Then Answer(W) Else W.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            Act()
-        End Using
-        ' The code leaves its dialogs undisposed; disposed here, not by the finalizer at unload.
-        For Each W As Form In Seen
-            W.Dispose()
-        Next
-    End Sub
-
     ''' <summary>Table T-P1 of group T-PG; of group T-PIG at price code RETAIL, T-PA at 10 (VAT) and T-PB at 5 (no discount).</summary>
     Private Shared Sub Seed()
         TestDb.Connect()
@@ -91,16 +71,20 @@ Public Class POSJobsTests
         Try
             Using P As POS.POS_SALE_RES = Order()
                 ' 10% off the bill: only T-PA takes it (1), and VAT follows on its 9; T-PB's 10 stays in the totals.
-                Answering(Sub() Click(Member(P, "B_DIS")), Sub(W)
-                                                               Click(W.Controls.Find("L_10", True)(0))
-                                                               Click(W.Controls.Find("B_OK", True)(0))
-                                                           End Sub)
+                Answer(Sub() Click(Member(P, "B_DIS")), Function(W)
+                                                            If TypeOf W IsNot POS.POS_CHANGE_DIS_INV Then Return False
+                                                            Click(W.Controls.Find("L_10", True)(0))
+                                                            Click(W.Controls.Find("B_OK", True)(0))
+                                                            Return True
+                                                        End Function)
                 Assert.Equal("1.00", CType(Member(P, "T_DIS"), Label).Text)
                 ' 50 received: the change due is printed on the receipt (the printer stand-in file).
-                Answering(Sub() Click(Member(P, "B_TENDER")), Sub(W)
-                                                                  W.Controls.Find("T_PRICE", True)(0).Text = "50"
-                                                                  Click(W.Controls.Find("B_OK", True)(0))
-                                                              End Sub)
+                Answer(Sub() Click(Member(P, "B_TENDER")), Function(W)
+                                                               If TypeOf W IsNot POS.POS_CHANGE_PRICE Then Return False
+                                                               W.Controls.Find("T_PRICE", True)(0).Text = "50"
+                                                               Click(W.Controls.Find("B_OK", True)(0))
+                                                               Return True
+                                                           End Function)
             End Using
             Dim Vat As Double = Math.Round(9 * CDbl(Scalar("SELECT dou_vat FROM pos_tax LIMIT 1")) / 100, 2)
             Dim Inv As DataTable = CustomModule.GetTable("pos_ar_in", "var_id, dou_sub, dou_disdol, dou_taxdol, dou_net", Nothing, {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
@@ -120,11 +104,13 @@ Public Class POSJobsTests
         Seed()
         Try
             Using P As POS.POS_SALE_RES = Order()
-                Answering(Sub() Click(Member(P, "B_SPL_BILL")), Sub(W)
-                                                                    Dim G As DataGridView = Member(W, "DGV")
-                                                                    G.Rows(0).Cells("K").Value = True
-                                                                    Click(Member(W, "B_OK"))
-                                                                End Sub)
+                Answer(Sub() Click(Member(P, "B_SPL_BILL")), Function(W)
+                                                                 If TypeOf W IsNot POS.POS_SPL_BILL Then Return False
+                                                                 Dim G As DataGridView = Member(W, "DGV")
+                                                                 G.Rows(0).Cells("K").Value = True
+                                                                 Click(Member(W, "B_OK"))
+                                                                 Return True
+                                                             End Function)
             End Using
             Dim Lines As DataTable = CustomModule.GetTable("pos_bill_det", "int_billid, var_itemid", "int_billid", {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
             Assert.Equal({"1 T-PB", "2 T-PA"}, Lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)))

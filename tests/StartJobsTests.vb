@@ -16,13 +16,13 @@ Public Class StartJobsTests
                 Find(P, "T_NAME").Tag = 0 : Find(P, "T_NAME").Text = "T_ROLE"
                 P.Show()
                 CType(Find(P, "DGV1"), DataGridView).Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("var_modid").Value = "FL_USER_LIST").Cells(4).Value = True
-                Modal(Sub() Menu(P, "M_SAVE"))
+                Answer(Sub() Menu(P, "M_SAVE"))
                 Role = Find(P, "T_NAME").Tag
             End Using
             InsertTable("dorvolio_user_role", "var_id", "T_CLERK", "int_id", Role)
             CustomModule.UID = "T_CLERK"
             Assert.False(MyPermission(FrmRep.Frm, Permission.Display, "FL_USER_LIST"))
-            Modal(Sub() Assert.True(MyPermission(FrmRep.Frm, Permission.Add, "FL_USER_LIST")))
+            Answer(Sub() Assert.True(MyPermission(FrmRep.Frm, Permission.Add, "FL_USER_LIST")))
         Finally
             TestDb.Connect()
             ExecuteProcedue("DORVOLIO_PRO_EXC_FL_USER_DEL", "P1", "USER", "P2", "T_CLERK")
@@ -39,18 +39,22 @@ Public Class StartJobsTests
                 Dim Grid As DataGridView = Find(L, "DGV1")
                 Dim Pick = Sub(ID As String) Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = ID).Cells(1)
                 Pick("ADMIN")
-                Modal(Sub() Menu(L, "M_DELETE"))
+                Answer(Sub() Menu(L, "M_DELETE"))
                 Pick("T_SRC")
-                Modal(Sub() Menu(L, "M_DUP"), Sub(U As MT.FL_USER)
-                                                  U.T_ID.Text = "T_COPY"
-                                                  U.M_SAVE.PerformClick()
-                                              End Sub)
+                Answer(Sub() Menu(L, "M_DUP"), Function(W)
+                                                   Dim U As MT.FL_USER = TryCast(W, MT.FL_USER)
+                                                   If U IsNot Nothing Then U.BeginInvoke(Sub()
+                                                                                            U.T_ID.Text = "T_COPY"
+                                                                                            U.M_SAVE.PerformClick()
+                                                                                        End Sub)
+                                                   Return U IsNot Nothing
+                                               End Function)
                 Using Login As New DORVOLIO.LOGIN
-                    Modal(Sub() Assert.True(Login.CheckUser("T_COPY", "pw1")))
+                    Answer(Sub() Assert.True(Login.CheckUser("T_COPY", "pw1")))
                 End Using
                 TestDb.Connect()
                 Pick("T_COPY")
-                Modal(Sub() Menu(L, "M_DELETE"))
+                Answer(Sub() Menu(L, "M_DELETE"))
             End Using
             Assert.True(Exist("dorvolio_user", "var_id", {"var_id", "=", "ADMIN"}, Nothing, False))
             Assert.False(Exist("dorvolio_user", "var_id", {"var_id", "=", "T_COPY"}, Nothing, False))
@@ -67,22 +71,5 @@ Public Class StartJobsTests
 
     Private Sub Menu(Frm As Form, Item As String)
         CType(Find(Frm, "MAIN"), MenuStrip).Items(Item).PerformClick()
-    End Sub
-
-    ''' <summary>
-    ''' Runs Action; a user dialog it opens is handed to OnUser once, every other modal window
-    ''' (message boxes) is answered Yes.
-    ''' </summary>
-    Private Sub Modal(Action As Action, Optional OnUser As Action(Of MT.FL_USER) = Nothing)
-        Dim Done As New List(Of Form)
-        Using T As New Timer With {.Interval = 300}
-            AddHandler T.Tick, Sub()
-                                   For Each W As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal AndAlso Not Done.Contains(X)).ToList
-                                       If TypeOf W Is MT.FL_USER Then Done.Add(W) : W.BeginInvoke(Sub() OnUser(W)) Else W.DialogResult = DialogResult.Yes
-                                   Next
-                               End Sub
-            T.Start()
-            Action()
-        End Using
     End Sub
 End Class

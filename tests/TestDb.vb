@@ -13,18 +13,38 @@ Public Module TestDb
 
     ''' <summary>Runs Action and closes the message boxes it shows; returns how many it closed.</summary>
     Public Function CloseMessages(Action As Action) As Integer
-        Dim Closed As Integer = 0
+        Return Answer(Action, CloseAll:=True).Count
+    End Function
+
+    ''' <summary>The texts of the windows Answer met, for a failure to tell (whoever reads them clears them).</summary>
+    Public ReadOnly Messages As New List(Of String)
+
+    ''' <summary>
+    ''' Runs Action while a timer answers the modal windows it shows: OnForm first gets each new one
+    ''' and keeps those it returns True for; the others are answered Yes (or OK), else (or CloseAll)
+    ''' closed. The windows are disposed afterwards (Mono's finalizer fails on them); returns their texts.
+    ''' </summary>
+    Public Function Answer(Action As Action, Optional OnForm As Func(Of Form, Boolean) = Nothing, Optional CloseAll As Boolean = False) As List(Of String)
+        Dim Texts As New List(Of String), Seen As New List(Of Form), Kept As New List(Of Form)
         Using T As New Timer With {.Interval = 300}
             AddHandler T.Tick, Sub()
-                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal).ToList
-                                       Box.Close()
-                                       Closed += 1
+                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal AndAlso Not Kept.Contains(W)).ToList
+                                       If Not Seen.Contains(Box) Then
+                                           Seen.Add(Box)
+                                           Dim Field = Box.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+                                           Texts.Add(If(Field IsNot Nothing, CStr(Field.GetValue(Box)), Box.Text))
+                                           If OnForm IsNot Nothing AndAlso OnForm(Box) Then Kept.Add(Box) : Continue For
+                                       End If
+                                       Dim Yes As Button = Box.Controls.OfType(Of Button).FirstOrDefault(Function(B) Not CloseAll AndAlso {"Yes", "OK"}.Contains(B.Text.Replace("&", "")))
+                                       If Yes IsNot Nothing Then Yes.PerformClick() Else Box.Close()
                                    Next
                                End Sub
             T.Start()
             Action()
         End Using
-        Return Closed
+        Seen.Where(Function(W) Not W.IsDisposed).ToList.ForEach(Sub(W) W.Dispose())
+        Messages.AddRange(Texts)
+        Return Texts
     End Function
 
     ''' <summary>Gives role 1 the rights Values on FormID while Action runs, then puts its seeded row back.</summary>
