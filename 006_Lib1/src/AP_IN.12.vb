@@ -62,33 +62,7 @@ Partial Public Class AP_IN
     Public Sub Calculate_Detail(ByVal ColInd As Integer, ByVal RowInd As Integer)
         Dim R As DataGridViewRow = DGV.Rows(RowInd)
         If R.IsNewRow Then Exit Sub
-        ' Inventory and costing lines keep gross, discount % and amount and net in 8 to 11, GL
-        ' lines in 4 to 7.
-        Dim G As Integer = If(C_TYPE.Text.Trim = "Apply to GL Account", 4, 8)
-        If C_TYPE.Text.Trim = "Purchase Inventory" Then
-            Dim Qty As Double = ToDouble(R.Cells(6).Value, P_DEC_QTY_FUN)
-            ' An edited amount gives the unit cost (amount / qty), anything else the amount (qty x cost).
-            If ColInd = 8 Then
-                If Qty <> 0 Then R.Cells(7).Value = ToDouble(ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
-            Else
-                R.Cells(8).Value = ToDouble(Qty * ToDouble(R.Cells(7).Value, P_DEC_COST_FOR), P_DEC_AMT_FOR)
-            End If
-        End If
-        Dim Gross As Double = ToDouble(R.Cells(G).Value, P_DEC_AMT_FOR)
-        Dim Disc As Double = 0
-        If Gross <> 0 Then
-            ' An edited discount amount gives the percent, otherwise the percent gives the amount.
-            If ColInd = G + 2 Then
-                Disc = ToDouble(R.Cells(G + 2).Value, P_DEC_AMT_FOR)
-                R.Cells(G + 1).Value = ToDouble(Disc * 100 / Gross, P_DEC_PER_SYS)
-            Else
-                Disc = ToDouble(ToDouble(R.Cells(G + 1).Value, P_DEC_PER_SYS) / 100 * Gross, P_DEC_AMT_FOR)
-                R.Cells(G + 2).Value = Disc
-            End If
-        Else
-            R.Cells(G + 2).Value = 0.0
-        End If
-        R.Cells(G + 3).Value = ToDouble(Gross - Disc, P_DEC_AMT_FOR)
+        AP_PR.Calculate_Line(R, ColInd, C_TYPE.Text.Trim, P_DEC_QTY_FUN, P_DEC_COST_FOR, P_DEC_AMT_FOR)
         Calculate_Master()
     End Sub
 

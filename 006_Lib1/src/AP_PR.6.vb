@@ -97,33 +97,38 @@ Partial Public Class AP_PR
     Public Sub Calculate_Detail(ByVal ColInd As Integer, ByVal RowInd As Integer)
         Dim R As DataGridViewRow = DGV.Rows(RowInd)
         If R.IsNewRow Then Exit Sub
-        ' Inventory lines keep gross, discount % and amount and net in 8 to 11, GL lines in 4 to 7.
-        Dim G As Integer = If(C_TYPE.Text.Trim = "Apply to GL Account", 4, 8)
-        If C_TYPE.Text.Trim = "Purchase Inventory" Then
-            Dim Qty As Double = ToDouble(R.Cells(6).Value, P_DEC_QTY_FUN)
+        Calculate_Line(R, ColInd, C_TYPE.Text.Trim, P_DEC_QTY_FUN, P_DEC_COST_FOR, P_DEC_AMT_FOR)
+        Calculate_Master()
+    End Sub
+
+    ''' <summary>Amount, discount and net of one purchase line of document type Type (the request's and the purchase's lines alike).</summary>
+    Friend Shared Sub Calculate_Line(ByVal R As DataGridViewRow, ByVal ColInd As Integer, ByVal Type As String, ByVal DecQty As Integer, ByVal DecCost As Integer, ByVal DecAmt As Double)
+        ' Inventory and costing lines keep gross, discount % and amount and net in 8 to 11, GL lines in 4 to 7.
+        Dim G As Integer = If(Type = "Apply to GL Account", 4, 8)
+        If Type = "Purchase Inventory" Then
+            Dim Qty As Double = ToDouble(R.Cells(6).Value, DecQty)
             ' An edited amount gives the unit cost (amount / qty), anything else the amount (qty x cost).
             If ColInd = 8 Then
-                If Qty <> 0 Then R.Cells(7).Value = ToDouble(ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
+                If Qty <> 0 Then R.Cells(7).Value = ToDouble(ToDouble(R.Cells(8).Value, DecAmt) / Qty, DecCost)
             Else
-                R.Cells(8).Value = ToDouble(Qty * ToDouble(R.Cells(7).Value, P_DEC_COST_FOR), P_DEC_AMT_FOR)
+                R.Cells(8).Value = ToDouble(Qty * ToDouble(R.Cells(7).Value, DecCost), DecAmt)
             End If
         End If
-        Dim Gross As Double = ToDouble(R.Cells(G).Value, P_DEC_AMT_FOR)
+        Dim Gross As Double = ToDouble(R.Cells(G).Value, DecAmt)
         Dim Disc As Double = 0
         If Gross <> 0 Then
             ' An edited discount amount gives the percent, otherwise the percent gives the amount.
             If ColInd = G + 2 Then
-                Disc = ToDouble(R.Cells(G + 2).Value, P_DEC_AMT_FOR)
+                Disc = ToDouble(R.Cells(G + 2).Value, DecAmt)
                 R.Cells(G + 1).Value = ToDouble(Disc * 100 / Gross, P_DEC_PER_SYS)
             Else
-                Disc = ToDouble(ToDouble(R.Cells(G + 1).Value, P_DEC_PER_SYS) / 100 * Gross, P_DEC_AMT_FOR)
+                Disc = ToDouble(ToDouble(R.Cells(G + 1).Value, P_DEC_PER_SYS) / 100 * Gross, DecAmt)
                 R.Cells(G + 2).Value = Disc
             End If
         Else
             R.Cells(G + 2).Value = 0.0
         End If
-        R.Cells(G + 3).Value = ToDouble(Gross - Disc, P_DEC_AMT_FOR)
-        Calculate_Master()
+        R.Cells(G + 3).Value = ToDouble(Gross - Disc, DecAmt)
     End Sub
 
     ''' <summary>Spreads the header discount (DisDol, DisPer percent) over the lines, the last line taking what is left.</summary>
