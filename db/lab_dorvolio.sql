@@ -483,32 +483,6 @@ CREATE TABLE IF NOT EXISTS `dorvolio_jc_job` (
   PRIMARY KEY (`var_id`)
 );
 
-DELIMITER $$
-
--- Payments (or clearances) made on document P2 of module P1, one row each, the amount last
--- (AP_PY_HIS_1/2, CB_CAC_HIS). CB-CAR: the clearances of a cash advance request.
-CREATE PROCEDURE IF NOT EXISTS `DORVOLIO_PRO_LOAD_PY_HIS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '') AS `Reference`,
-         COALESCE(T1.var_desc, '') AS `Description`, T1.var_status AS `Status`, SUM(T2.dou_amount) AS `Amount`
-    FROM dorvolio_cb_cac T1 INNER JOIN dorvolio_cb_cac_det T2 ON T2.var_id = T1.var_id
-   WHERE P1 = 'CB-CAR' AND T2.var_doc = P2
-   GROUP BY T1.var_id, T1.dat_date, T1.var_ref, T1.var_desc, T1.var_status
-   ORDER BY T1.dat_date, T1.var_id;
-END$$
-
--- P1 'DEC_FUN': the decimals of the home currency (T0) and the home currency (T1); otherwise the
--- decimals of currency P2.
-CREATE PROCEDURE IF NOT EXISTS `DORVOLIO_PRO_LOAD_CUR_RATE_DEC`(IN P1 VARCHAR(20), IN P2 VARCHAR(10))
-BEGIN
-  SELECT D.int_qty, D.int_cost, D.int_price, D.int_amt, D.int_rate, D.int_per
-    FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id
-   WHERE IF(P1 = 'DEC_FUN', C.tin_default = 1, C.var_id = P2)
-   LIMIT 1;
-  SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1;
-END$$
-
-DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
 -- Read by CustomModule (002_CustomClass/src/CustomModule.5.vb): option fields of the masters,
@@ -701,35 +675,6 @@ CREATE TABLE IF NOT EXISTS `dorvolio_ar_sm_det` (
 
 INSERT IGNORE INTO `dorvolio_sys_prefix` (`var_modid`, `var_id`, `int_length`, `int_lastid`) VALUES ('AR-PY', 'RC', 5, 1), ('AR-SM', 'SM', 5, 1);
 
-DELIMITER $$
-
--- The numbering formats the forms list (C_PREFIX): the next number of each module.
-CREATE PROCEDURE IF NOT EXISTS `DORVOLIO_PRO_SYS_PREFIX_CUSTOM`()
-BEGIN
-  SELECT var_modid AS `Module Id`, var_modid AS `Type`,
-         CONCAT(var_id, LPAD(int_lastid, int_length, '0')) AS `Format`
-    FROM dorvolio_sys_prefix
-   ORDER BY var_modid;
-END$$
-
--- The format user P1 starts with for module P2: the module's own.
-CREATE FUNCTION IF NOT EXISTS `DORVOLIO_FUN_PREFIX_CUSTOM_DEF`(P1 VARCHAR(50), P2 VARCHAR(50)) RETURNS VARCHAR(50)
-BEGIN
-  RETURN (SELECT var_modid FROM dorvolio_sys_prefix WHERE var_modid = P2);
-END$$
-
--- The next number of format P1 (module P2); P3 = 1 takes it, so the following call gives the next.
-CREATE FUNCTION IF NOT EXISTS `DORVOLIO_FUN_PREFIX_CUSTOM`(P1 VARCHAR(50), P2 VARCHAR(50), P3 INT) RETURNS VARCHAR(100)
-BEGIN
-  DECLARE N VARCHAR(100);
-  SELECT CONCAT(var_id, LPAD(int_lastid, int_length, '0')) INTO N FROM dorvolio_sys_prefix WHERE var_modid = P1;
-  IF P3 = 1 THEN
-    UPDATE dorvolio_sys_prefix SET int_lastid = int_lastid + 1 WHERE var_modid = P1;
-  END IF;
-  RETURN N;
-END$$
-
-DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
 -- General ledger journals (002_CustomClass: the journal entry window GL_JE, the Post Transaction
@@ -797,16 +742,6 @@ BEGIN
   RETURN CONCAT(V_PRE, LPAD(V_LAST, V_LEN, '0'));
 END$$
 
--- Account lookup: P1 code or name part ('' = all), P2 'TRUE' = active ones only.
-CREATE PROCEDURE IF NOT EXISTS `DORVOLIO_PRO_DIALOG_MT_ACC`(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
-BEGIN
-  SELECT var_id AS `Account Id`, COALESCE(var_name, '') AS `Account Name`, COALESCE(var_cur, '') AS `Currency`,
-         COALESCE(var_desc, '') AS `Description`
-    FROM dorvolio_mt_acc
-   WHERE (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
-     AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0)
-   ORDER BY var_id;
-END$$
 
 -- Journal lookup of GL_JE: P1 entry no, reference or memo part ('' = all).
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_GL_JE`$$
@@ -1941,26 +1876,6 @@ BEGIN
   ON DUPLICATE KEY UPDATE var_name = VALUES(var_name);
 END$$
 
--- General settings: T0 default accounts (caption, account, name, mapping type, module, group,
--- group line, required), T1 additional COGS types, T2 settings, T3 hierarchy levels, T4 the
--- account groups.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_MT_GEN_SET`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_MT_GEN_SET`()
-BEGIN
-  SELECT COALESCE(D.var_name, D.var_id) AS `Account Setting`, COALESCE(S.var_accid, '') AS `Account Code`,
-         COALESCE(A.var_name, '') AS `Account Name`, D.var_id AS `Type`, COALESCE(D.var_sys_module, '') AS var_sys_module,
-         COALESCE(D.var_group, '') AS var_group, D.int_group_line, D.tin_req
-    FROM dorvolio_sys_def_acc D
-         LEFT JOIN dorvolio_mt_acc_set S ON S.var_type = D.var_id AND S.var_groupid = 'DEFAULT' AND S.var_subgroupid = 'DEFAULT'
-         LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_accid
-   ORDER BY D.int_sortor, D.var_id;
-  SELECT var_id AS `ID`, COALESCE(var_name, '') AS `Type of Additional COGS`, COALESCE(var_desc, '') AS `Description`, tin_inactive AS `Inactive`
-    FROM dorvolio_sys_add_cost ORDER BY int_line, var_id;
-  SELECT var_id, COALESCE(var_name, '') AS var_name FROM dorvolio_sys_config ORDER BY var_id;
-  SELECT int_id, COALESCE(var_name, '') AS var_name, (COALESCE(tin_inactive, 1) = 1) AS tin_inactive, int_line
-    FROM dorvolio_sys_pro_hie ORDER BY int_line;
-  SELECT var_group FROM dorvolio_sys_def_acc GROUP BY var_group ORDER BY MIN(int_sortor);
-END$$
 
 -- Removes the default account mappings before the general settings write them again.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_MT_GEN_SET_DEL`$$
@@ -2145,47 +2060,6 @@ BEGIN
    WHERE L.var_id = P1;
 END$$
 
--- Renames code P4 to P3 everywhere in schema P1: the master's var_id and every column named P2.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_KEY`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_KEY`(IN P1 VARCHAR(64), IN P2 VARCHAR(64), IN P3 VARCHAR(50), IN P4 VARCHAR(50))
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_TABLE VARCHAR(64);
-  DECLARE V_COLUMN VARCHAR(64);
-  DECLARE C1 CURSOR FOR
-    SELECT table_name, column_name FROM information_schema.columns
-     WHERE table_schema = P1 AND column_name = P2
-    UNION
-    SELECT M.tbl, 'var_id' FROM (SELECT 'var_cusid' AS col, 'dorvolio_mt_cus' AS tbl UNION ALL SELECT 'var_venid', 'dorvolio_mt_ven'
-           UNION ALL SELECT 'var_empid', 'dorvolio_mt_emp' UNION ALL SELECT 'var_itemid', 'dorvolio_mt_ite') M
-     WHERE M.col = P2;
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  SET @DORVOLIO_NEW = P3, @DORVOLIO_OLD = P4;
-  OPEN C1;
-  L1: LOOP
-    FETCH C1 INTO V_TABLE, V_COLUMN;
-    IF V_DONE = 1 THEN LEAVE L1; END IF;
-    SET @DORVOLIO_SQL = CONCAT('UPDATE `', P1, '`.`', V_TABLE, '` SET `', V_COLUMN, '` = ? WHERE `', V_COLUMN, '` = ?');
-    PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
-    EXECUTE DORVOLIO_STMT USING @DORVOLIO_NEW, @DORVOLIO_OLD;
-    DEALLOCATE PREPARE DORVOLIO_STMT;
-  END LOOP;
-  CLOSE C1;
-  IF P2 IN ('var_cusid', 'var_venid', 'var_empid') THEN
-    UPDATE dorvolio_mt_ship_addr SET var_num = P3 WHERE var_num = P4
-       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'MT-CUS' WHEN 'var_venid' THEN 'MT-VEN' ELSE 'MT-EMP' END;
-    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
-       AND var_type = CASE P2 WHEN 'var_cusid' THEN 'AR' WHEN 'var_venid' THEN 'AP' ELSE '-' END;
-  ELSEIF P2 = 'var_itemid' THEN
-    UPDATE dorvolio_mt_ite_uom SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_pri SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_pri_his SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_ass SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_ite_gro_addon SET var_id = P3 WHERE var_id = P4;
-    UPDATE dorvolio_mt_acc_set SET var_groupid = P3 WHERE var_groupid = P4
-       AND var_type IN ('IC', 'REVENUE', 'REVENUE_RETURN', 'COGS', 'IC-IA', 'IC-IU', 'UNEARNED_REVENUE', 'DEFERRED_DISCOUNT', 'FA_ACCU_DEPRE', 'FA_DEPRE_EXP');
-  END IF;
-END$$
 
 DELIMITER ;
 
@@ -2376,29 +2250,6 @@ BEGIN
     FROM dorvolio_mt_ite I WHERE I.var_id = P1;
 END$$
 
--- The web main item P1 (MT_ITE_MAIN; P2 the user): T0 the value kept for each control of its
--- header (column 1 the control, column 2 the value), T1 the main item, T2 its specifications,
--- T3 its option items in the grid's column order, T4 its package lines.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_MT_ITE_MAIN`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_MT_ITE_MAIN`(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
-BEGIN
-  SELECT S.var_id, CONCAT('K_', O.tin_id) AS var_control, '1' AS var_value
-    FROM sm_ite S INNER JOIN sm_opt O
-   WHERE S.var_id = P1
-     AND EXISTS (SELECT 1 FROM sm_ite_attr A INNER JOIN sm_opt_det D ON D.var_name = A.var_name AND D.tin_opt_id = O.tin_id WHERE A.var_web_id = S.var_id)
-  UNION ALL
-  SELECT var_id, 'T_ID', var_id FROM sm_ite WHERE var_id = P1;
-  SELECT * FROM sm_ite WHERE var_id = P1;
-  SELECT var_key AS `Key`, COALESCE(var_value, '') AS `Value` FROM sm_ite_spec WHERE var_id = P1 AND var_type = 'Specific';
-  SELECT 0 AS `Select`,
-         (SELECT GROUP_CONCAT(A.var_value ORDER BY A.var_name SEPARATOR ',') FROM sm_ite_attr A WHERE A.var_web_id = D.var_web_id AND A.var_dorvolio_id = D.var_dorvolio_id) AS `Option Code`,
-         D.var_name AS `Option`, D.tin_inventory AS `Inventory`, COALESCE(I.var_barcode, '') AS `Barcode`, COALESCE(I.var_itemcode, '') AS `Item Code`,
-         COALESCE((SELECT P.dou_price FROM dorvolio_mt_ite_pri P WHERE P.var_id = D.var_dorvolio_id AND P.var_uomid = I.var_uomid ORDER BY P.int_line LIMIT 1), 0) AS `Price`,
-         D.tin_delivery AS `Delivery`, D.dou_min_delivery AS `Min Delivery`, D.dou_max_delivery AS `Max Delivery`, D.var_dorvolio_id AS `Item ID`
-    FROM sm_ite_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_dorvolio_id
-   WHERE D.var_web_id = P1 ORDER BY D.var_dorvolio_id;
-  SELECT var_key AS `Key`, COALESCE(var_value, '') AS `Value` FROM sm_ite_spec WHERE var_id = P1 AND var_type = 'Package';
-END$$
 
 -- Customer zones of employee P1 (MT_EMP_ZONE): T0 those not assigned, T1 those assigned; the
 -- first column (SELECT) becomes the grid's check box.
@@ -2492,121 +2343,7 @@ BEGIN
    ORDER BY E.var_cus_zone;
 END$$
 
--- Payments made on document P2 of module P1, one row each, the amount last (AP_PY_HIS_1/2,
--- CB_CAC_HIS; CB-CAR: the clearances of a cash advance request). For MT-CUS, MT-EMP (the
--- invoices of a customer or sales representative) and MT-VEN (of a vendor), P2 is the party
--- (MT_IN_HIS): one row per posted invoice with its original amount and the payments to date.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  DECLARE V_INV VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_in', 'dorvolio_ar_in');
-  DECLARE V_PY VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_py', 'dorvolio_ar_py');
-  DECLARE V_COL VARCHAR(20) DEFAULT CASE P1 WHEN 'MT-VEN' THEN 'var_venid' WHEN 'MT-EMP' THEN 'var_empid' ELSE 'var_cusid' END;
-  IF P1 IN ('MT-CUS', 'MT-EMP', 'MT-VEN') THEN
-    SET @DORVOLIO_P2 = P2;
-    IF (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = V_INV
-          AND C.column_name IN ('var_id', 'dat_date', 'dat_due', 'var_ref', 'var_status', 'dou_net', V_COL)) = 7 THEN
-      SET @DORVOLIO_SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, T1.dat_due AS `Due Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
-        'CAST(COALESCE(T1.dou_net, 0) AS DECIMAL(20, 6)) AS `Original Amount`, CAST(', 
-        IF((SELECT COUNT(*) FROM information_schema.tables T WHERE T.table_schema = DATABASE() AND T.table_name IN (V_PY, CONCAT(V_PY, '_det'))) = 2,
-           CONCAT('COALESCE((SELECT SUM(COALESCE(D.dou_amt, 0) + COALESCE(D.dou_app, 0) + COALESCE(D.dou_disc, 0)) FROM ', V_PY, '_det D INNER JOIN ', V_PY,
-                  ' P ON P.var_id = D.var_id WHERE D.var_docid = T1.var_id AND P.var_status <> ''Deleted''), 0)'), '0'),
-        ' AS DECIMAL(20, 6)) AS `Payment to Date` FROM ', V_INV, ' T1 WHERE T1.', V_COL, ' = @DORVOLIO_P2 AND T1.var_status = ''Posted'' ORDER BY T1.dat_date, T1.var_id');
-    ELSE
-      SET @DORVOLIO_SQL = 'SELECT NULL AS `Entry No`, NULL AS `Date`, NULL AS `Due Date`, NULL AS `Reference`, CAST(0 AS DECIMAL(20, 6)) AS `Original Amount`, CAST(0 AS DECIMAL(20, 6)) AS `Payment to Date` FROM DUAL WHERE 1 = 0';
-    END IF;
-    PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
-    EXECUTE DORVOLIO_STMT;
-    DEALLOCATE PREPARE DORVOLIO_STMT;
-  ELSE
-    SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '') AS `Reference`,
-           COALESCE(T1.var_desc, '') AS `Description`, T1.var_status AS `Status`, SUM(T2.dou_amount) AS `Amount`
-      FROM dorvolio_cb_cac T1 INNER JOIN dorvolio_cb_cac_det T2 ON T2.var_id = T1.var_id
-     WHERE P1 = 'CB-CAR' AND T2.var_doc = P2
-     GROUP BY T1.var_id, T1.dat_date, T1.var_ref, T1.var_desc, T1.var_status
-     ORDER BY T1.dat_date, T1.var_id;
-  END IF;
-END$$
 
--- The reminders of user P1 (MYREMINDER). P2 = 1: T0 one row per reminder the user has on (key,
--- caption with the count); P2 = 3: T0 the rows of reminder P3 (key, Module ID, Entry No or
--- Item ID, dates, party, amount). Documents whose table is not in this database yet count none.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REMINDER`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REMINDER`(IN P1 VARCHAR(50), IN P2 INT, IN P3 VARCHAR(20))
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_KEY VARCHAR(20);
-  DECLARE V_DAY INT;
-  DECLARE C1 CURSOR FOR
-    SELECT R.var_id, COALESCE(U.int_day, R.int_day, 0)
-      FROM dorvolio_sys_reminder R LEFT JOIN dorvolio_user_pro_rem U ON U.var_remid = R.var_id AND U.var_id = P1
-     WHERE COALESCE(U.tin_active, R.tin_active, 0) = 1 AND (P2 = 1 OR R.var_id = P3);
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_rem;
-  CREATE TEMPORARY TABLE dorvolio_tmp_rem (
-    var_key varchar(20), var_modid varchar(20), var_id varchar(50), dat_date datetime, dat_due datetime,
-    var_party varchar(50), var_name varchar(255), dou_amt decimal(20, 6));
-  OPEN C1;
-  L1: LOOP
-    FETCH C1 INTO V_KEY, V_DAY;
-    IF V_DONE = 1 THEN LEAVE L1; END IF;
-    SET @DORVOLIO_KEY = V_KEY, @DORVOLIO_DAY = V_DAY;
-    SET @DORVOLIO_SQL = (SELECT CONCAT('INSERT INTO dorvolio_tmp_rem SELECT @DORVOLIO_KEY, ''', M.modid, ''', T.var_id, T.dat_date, ', IF(M.due, 'T.dat_due', 'NULL'),
-                  ', T.', M.col, ', P.var_name, T.dou_net FROM ', M.tbl, ' T LEFT JOIN ', M.party, ' P ON P.var_id = T.', M.col, ' WHERE ', M.cond)
-      FROM (SELECT 'SYS1' AS k, 'AP-IN' AS modid, 'dorvolio_ap_in' AS tbl, 'var_venid' AS col, 'dorvolio_mt_ven' AS party, 1 AS due,
-                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Paid'' AND DATE(T.dat_due) BETWEEN CURDATE() AND CURDATE() + INTERVAL @DORVOLIO_DAY DAY' AS cond
-            UNION ALL SELECT 'SYS2', 'AR-IN', 'dorvolio_ar_in', 'var_cusid', 'dorvolio_mt_cus', 1,
-                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Paid'' AND DATE(T.dat_due) BETWEEN CURDATE() AND CURDATE() + INTERVAL @DORVOLIO_DAY DAY'
-            UNION ALL SELECT 'SYS3', 'AP-IN', 'dorvolio_ap_in', 'var_venid', 'dorvolio_mt_ven', 1,
-                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Paid'' AND DATE(T.dat_due) <= CURDATE() - INTERVAL @DORVOLIO_DAY DAY'
-            UNION ALL SELECT 'SYS4', 'AR-IN', 'dorvolio_ar_in', 'var_cusid', 'dorvolio_mt_cus', 1,
-                   'T.var_status = ''Posted'' AND COALESCE(T.var_pmtstatus, '''') <> ''Paid'' AND DATE(T.dat_due) <= CURDATE() - INTERVAL @DORVOLIO_DAY DAY'
-            UNION ALL SELECT 'SYS5', 'AP-PO', 'dorvolio_ap_po', 'var_venid', 'dorvolio_mt_ven', 0, 'T.var_status = ''Open'''
-            UNION ALL SELECT 'SYS6', 'AR-QUO', 'dorvolio_ar_quo', 'var_cusid', 'dorvolio_mt_cus', 0, 'T.var_status = ''Open'''
-            UNION ALL SELECT 'SYS7', 'AR-SO', 'dorvolio_ar_so', 'var_cusid', 'dorvolio_mt_cus', 0, 'T.var_status = ''Open'''
-            UNION ALL SELECT 'SYS8', 'AR-IN', 'dorvolio_ar_in', 'var_cusid', 'dorvolio_mt_cus', 0,
-                   'T.var_status = ''Posted'' AND NOT EXISTS (SELECT 1 FROM dorvolio_ar_sm_det SD INNER JOIN dorvolio_ar_sm SH ON SH.var_id = SD.var_id WHERE SD.var_poid = T.var_id AND SH.var_status <> ''Deleted'')') M
-     WHERE M.k = V_KEY
-       AND (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = M.tbl
-             AND C.column_name IN ('var_id', 'dat_date', 'dat_due', 'var_status', 'var_pmtstatus', 'dou_net', M.col)) = 7);
-    IF @DORVOLIO_SQL IS NOT NULL THEN
-      PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
-      EXECUTE DORVOLIO_STMT;
-      DEALLOCATE PREPARE DORVOLIO_STMT;
-    END IF;
-    IF V_KEY = 'SYS9' THEN
-      INSERT INTO dorvolio_tmp_rem
-      SELECT V_KEY, 'MT-ITE', I.var_id, NULL, NULL, COALESCE(I.var_uomid, ''), I.var_name, COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = I.var_id), 0)
-        FROM dorvolio_mt_ite I
-       WHERE COALESCE(I.tin_inactive, 0) = 0 AND COALESCE(I.dou_order_pt, 0) > 0
-         AND COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = I.var_id), 0) < I.dou_order_pt;
-    END IF;
-    IF V_KEY = 'SYS10' AND (SELECT COUNT(*) FROM information_schema.tables T WHERE T.table_schema = DATABASE() AND T.table_name IN ('dorvolio_ar_in', 'dorvolio_ar_py_sd_det')) = 2 THEN
-      SET @DORVOLIO_SQL = 'INSERT INTO dorvolio_tmp_rem SELECT @DORVOLIO_KEY, ''AR-IN'', T.var_id, T.dat_date, D.dat_date, T.var_cusid, P.var_name, D.dou_total FROM dorvolio_ar_py_sd_det D INNER JOIN dorvolio_ar_in T ON T.var_id = D.var_id LEFT JOIN dorvolio_mt_cus P ON P.var_id = T.var_cusid WHERE T.var_status = ''Posted'' AND COALESCE(D.dou_paid, 0) < COALESCE(D.dou_total, 0) AND DATE(D.dat_date) BETWEEN CURDATE() AND CURDATE() + INTERVAL @DORVOLIO_DAY DAY';
-      IF (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = 'dorvolio_ar_py_sd_det'
-            AND C.column_name IN ('var_id', 'dat_date', 'dou_total', 'dou_paid')) = 4 THEN
-        PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
-        EXECUTE DORVOLIO_STMT;
-        DEALLOCATE PREPARE DORVOLIO_STMT;
-      END IF;
-    END IF;
-  END LOOP;
-  CLOSE C1;
-  IF P2 = 1 THEN
-    SELECT R.var_id AS `Key`, CONCAT(R.var_name, ' (', (SELECT COUNT(*) FROM dorvolio_tmp_rem T WHERE T.var_key = R.var_id), ')') AS `Reminder`
-      FROM dorvolio_sys_reminder R LEFT JOIN dorvolio_user_pro_rem U ON U.var_remid = R.var_id AND U.var_id = P1
-     WHERE COALESCE(U.tin_active, R.tin_active, 0) = 1
-     ORDER BY R.int_sortor;
-  ELSEIF P3 = 'SYS9' THEN
-    SELECT var_key AS `Key`, var_modid AS `Module ID`, var_id AS `Item ID`, var_name AS `Item Name`, var_party AS `UOM Code`, dou_amt AS `Qty on Hand`
-      FROM dorvolio_tmp_rem ORDER BY var_id;
-  ELSE
-    SELECT var_key AS `Key`, var_modid AS `Module ID`, var_id AS `Entry No`, dat_date AS `Date`, dat_due AS `Due Date`,
-           var_party AS `ID`, var_name AS `Name`, dou_amt AS `Amount`
-      FROM dorvolio_tmp_rem ORDER BY dat_due, dat_date, var_id;
-  END IF;
-  DROP TEMPORARY TABLE dorvolio_tmp_rem;
-END$$
 
 DELIMITER ;
 
@@ -2982,30 +2719,6 @@ INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, 
 
 DELIMITER $$
 
--- The templates of module P1 a print form offers user P3 (T0: int_line, var_name, var_desc, tin_per1
--- = may choose another, tin_per2 = may change the options, tin_focus = the one to start with) and
--- the signature rows of the module's templates (T1, in the grid's column order; int_line 0 = the
--- rows of no template). P4, the form's Tag, is set while a template is edited (ADD, EDIT, COPY):
--- then every template of the module is offered. P2 (role) is not needed.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20))
-BEGIN
-  IF COALESCE(P4, '') IN ('ADD', 'EDIT', 'COPY') THEN
-    SELECT T.int_line, T.var_name, T.var_desc, 1 AS tin_per1, 1 AS tin_per2, 0 AS tin_focus
-      FROM dorvolio_sys_pro_pri_2 T WHERE T.var_modid = P1 ORDER BY T.int_line;
-  ELSE
-    SELECT T.int_line, T.var_name, T.var_desc, MAX(U.tin_per) AS tin_per1, T.tin_per AS tin_per2, MAX(U.tin_default) AS tin_focus
-      FROM dorvolio_sys_pro_pri_2 T
-     INNER JOIN dorvolio_user_pro_pri U ON U.var_modid = T.var_modid AND U.int_line = T.int_line
-     INNER JOIN dorvolio_user_pro_pri_link L ON L.int_id = U.int_id AND L.var_id = P3
-     INNER JOIN dorvolio_sys_pro_pri G ON G.int_id = U.int_id AND G.tin_inactive = 0
-     WHERE T.var_modid = P1
-     GROUP BY T.int_line, T.var_name, T.var_desc, T.tin_per
-     ORDER BY T.int_line;
-  END IF;
-  SELECT tin_display, var_desc1, var_desc2, var_empid, tin_per1, tin_per2, tin_per3, int_line
-    FROM dorvolio_sys_sign WHERE var_id = P1 ORDER BY int_line, int_sortor;
-END$$
 
 -- A printed document: the company (T0), the statements of layout P1 (dorvolio_sys_rep_doc) for
 -- document P2, and the signature rows shown of module P3's template P4 (of no template, 0, when
@@ -3053,60 +2766,6 @@ DROP FUNCTION IF EXISTS `DORVOLIO_FUN_REP_RANGE`$$
 CREATE FUNCTION `DORVOLIO_FUN_REP_RANGE`(V VARCHAR(255), P1 VARCHAR(255), P2 VARCHAR(255)) RETURNS TINYINT DETERMINISTIC
 RETURN (COALESCE(P1, '') IN ('', 'All') OR V >= P1) AND (COALESCE(P2, '') IN ('', 'All') OR V <= P2)$$
 
--- Customer (AR-CS) or vendor (AP-VS) statement of partner P2 (the print form's P1, P4..P10):
--- T0 the partner, T1 its transactions with the running balance (P5 statement date; P6 = 1: the
--- period P8..P9 only, with the balance before it first when P10 = 1), T2 its open invoices as of
--- the statement date with what is left to pay and the days past due.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_CS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_CS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P5 DATETIME, IN P6 VARCHAR(5), IN P8 DATETIME, IN P9 DATETIME, IN P10 VARCHAR(5))
-BEGIN
-  DECLARE V_FROM DATE DEFAULT IF(P6 = '1', DATE(P8), '1000-01-01');
-  DECLARE V_TO DATE DEFAULT IF(P6 = '1', DATE(P9), DATE(P5));
-  DECLARE V_OPEN DOUBLE DEFAULT 0;
-  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
-  CREATE TEMPORARY TABLE tmp_rep_cs (dat_date DATETIME, var_type VARCHAR(50), var_id VARCHAR(50), var_ref VARCHAR(255), dou_amt DOUBLE);
-  IF P1 = 'AP-VS' THEN
-    SELECT var_id AS `Vendor Id`, var_name AS `Vendor Name`, P5 AS `Statement Date` FROM dorvolio_mt_ven WHERE var_id = P2;
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ap_in WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ap_ret WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Debit Note', var_id, var_ref, -dou_net FROM dorvolio_ap_dn WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Payment', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ap_py WHERE var_venid = P2 AND var_status <> 'Deleted';
-  ELSE
-    SELECT var_id AS `Customer Id`, var_name AS `Customer Name`, P5 AS `Statement Date` FROM dorvolio_mt_cus WHERE var_id = P2;
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ar_in WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ar_ret WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Credit Note', var_id, var_ref, -dou_net FROM dorvolio_ar_cn WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Receipt', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ar_py WHERE var_cusid = P2 AND var_status <> 'Deleted';
-  END IF;
-  SELECT COALESCE(SUM(dou_amt), 0) INTO V_OPEN FROM tmp_rep_cs WHERE P6 = '1' AND P10 = '1' AND DATE(dat_date) < V_FROM;
-  SELECT NULL AS `Date`, 'Opening Balance' AS `Type`, NULL AS `Document No`, NULL AS `Reference`, V_OPEN AS `Amount`, V_OPEN AS `Balance`
-    FROM DUAL WHERE P6 = '1' AND P10 = '1'
-  UNION ALL
-  SELECT dat_date, var_type, var_id, var_ref, dou_amt, V_OPEN + SUM(dou_amt) OVER (ORDER BY dat_date, var_id)
-    FROM tmp_rep_cs WHERE DATE(dat_date) BETWEEN V_FROM AND V_TO;
-  IF P1 = 'AP-VS' THEN
-    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
-           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
-      FROM dorvolio_ap_in I
-      LEFT JOIN (dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
-        ON D.var_docid = I.var_id
-     WHERE I.var_venid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
-     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
-    HAVING ROUND(`Balance`, 6) <> 0
-     ORDER BY I.dat_date, I.var_id;
-  ELSE
-    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
-           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
-      FROM dorvolio_ar_in I
-      LEFT JOIN (dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
-        ON D.var_docid = I.var_id
-     WHERE I.var_cusid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
-     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
-    HAVING ROUND(`Balance`, 6) <> 0
-     ORDER BY I.dat_date, I.var_id;
-  END IF;
-  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
-END$$
 
 -- Count sheet (RPT_IA_LIS): the stock on hand by location P1 (blank or "All": every location),
 -- with a column to write the count in; P2 = 1 leaves out what is not in stock.
@@ -3677,96 +3336,7 @@ BEGIN
    ORDER BY COALESCE(P.var_prog_type, '') = V_PROG DESC LIMIT 1;
 END$$
 
--- The lines of sales document P3 ('id' or 'id;user') of module P1 (AR-QUO, AR-SO, AR-IN) and type
--- P2 in the columns of its grid (dorvolio_sys_grid), then its ship-to address name.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
-BEGIN
-  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
-  CREATE TEMPORARY TABLE dorvolio_tmp_ar_det AS
-    SELECT var_id, int_line, var_itemid, txt_desc, var_locid, var_claid, var_uomid, dou_qty, dou_price, dou_amt, dou_disper, dou_disdol,
-           dou_net, dou_foc, tin_vat, tin_wht, dou_orderqty, dou_orderfoc, int_poline, dou_comprice, NULL AS var_poid, NULL AS var_potype,
-           0 AS int_lotid, NULL AS var_jobid, 0 AS int_taskid, 0 AS int_planline, NULL AS var_progtype, NULL AS var_grade,
-           NULL AS var_session, 0 AS int_sequence, NULL AS var_termstart, NULL AS dat_start, NULL AS dat_accstart,
-           NULL AS var_termend, NULL AS dat_end, NULL AS dat_accend, 0 AS int_numterm
-      FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
-    UNION ALL
-    SELECT var_id, int_line, var_itemid, txt_desc, var_locid, var_claid, var_uomid, dou_qty, dou_price, dou_amt, dou_disper, dou_disdol,
-           dou_net, dou_foc, tin_vat, tin_wht, dou_orderqty, dou_orderfoc, int_poline, dou_comprice, NULL, NULL, 0, NULL, 0, 0,
-           NULL, NULL, NULL, 0, NULL, NULL, NULL, NULL, NULL, NULL, 0
-      FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID
-    UNION ALL
-    SELECT var_id, int_line, var_itemid, txt_desc, var_locid, var_claid, var_uomid, dou_qty, dou_price, dou_amt, dou_disper, dou_disdol,
-           dou_net, dou_foc, tin_vat, tin_wht, dou_orderqty, dou_orderfoc, int_poline, dou_comprice, var_poid, var_potype, int_lotid,
-           var_jobid, int_taskid, int_planline, var_progtype, var_grade, var_session, int_sequence, var_termstart, dat_start,
-           dat_accstart, var_termend, dat_end, dat_accend, int_numterm
-      FROM dorvolio_ar_in_det WHERE P1 = 'AR-IN' AND var_id = V_ID;
-  IF P2 = 'Apply to GL Account' THEN
-    SELECT D.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_claid, '') AS var_claid,
-           D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline
-           , COALESCE(D.var_poid, '') AS var_poid, COALESCE(D.var_potype, '') AS var_potype, COALESCE(D.var_jobid, '') AS var_jobid,
-           NULLIF(D.int_taskid, 0) AS int_taskid, NULLIF(D.int_planline, 0) AS int_planline
-      FROM dorvolio_tmp_ar_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
-     ORDER BY D.int_line;
-  ELSE
-    SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
-           COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty, D.dou_price, D.dou_amt, D.dou_disper,
-           D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, D.dou_comprice,
-           COALESCE(D.var_poid, '') AS var_poid, COALESCE(D.var_potype, '') AS var_potype, NULLIF(D.int_lotid, 0) AS int_lotid,
-           COALESCE(L.var_name, '') AS var_lot, COALESCE(D.var_jobid, '') AS var_jobid, NULLIF(D.int_taskid, 0) AS int_taskid,
-           NULLIF(D.int_planline, 0) AS int_planline, COALESCE(D.var_progtype, '') AS var_progtype, COALESCE(D.var_grade, '') AS var_grade,
-           COALESCE(D.var_session, '') AS var_session, NULLIF(D.int_sequence, 0) AS int_sequence, COALESCE(D.var_termstart, '') AS var_termstart,
-           DATE_FORMAT(D.dat_start, '%Y-%m-%d') AS dat_start, DATE_FORMAT(D.dat_accstart, '%Y-%m-%d') AS dat_accstart,
-           COALESCE(D.var_termend, '') AS var_termend, DATE_FORMAT(D.dat_end, '%Y-%m-%d') AS dat_end,
-           DATE_FORMAT(D.dat_accend, '%Y-%m-%d') AS dat_accend, NULLIF(D.int_numterm, 0) AS int_numterm
-      FROM dorvolio_tmp_ar_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
-     ORDER BY D.int_line;
-  END IF;
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
-  SELECT COALESCE(S.var_name, '')
-    FROM (SELECT var_cusid, var_shipid FROM dorvolio_ar_quo WHERE P1 = 'AR-QUO' AND var_id = V_ID
-          UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_so WHERE P1 = 'AR-SO' AND var_id = V_ID
-          UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_in WHERE P1 = 'AR-IN' AND var_id = V_ID) H
-         INNER JOIN dorvolio_mt_ship_addr S ON S.var_type = 'MT-CUS' AND S.var_num = H.var_cusid AND S.var_id = H.var_shipid;
-END$$
 
--- What is still open on quotation or order lines, that is their quantity less what the invoices
--- (or the orders made from a quotation) took of them, other than document P3.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_ORDER_OPEN`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AR_ORDER_OPEN`(IN P_TYPE VARCHAR(10), IN P_IDS TEXT, IN P3 VARCHAR(255))
-BEGIN
-  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
-  CREATE TEMPORARY TABLE dorvolio_tmp_ar_open AS
-    SELECT P_TYPE AS NumType, D.var_id, D.int_line, D.int_poline, D.var_itemid, D.txt_desc, D.var_locid, D.var_claid, D.var_uomid, D.dou_qty,
-           D.dou_price, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_comprice,
-           D.dou_qty AS dou_orderqty, D.dou_foc AS dou_orderfoc
-      FROM dorvolio_ar_quo_det D INNER JOIN dorvolio_ar_quo H ON H.var_id = D.var_id
-     WHERE P_TYPE = 'AR-QUO' AND FIND_IN_SET(D.var_id, P_IDS) > 0 AND H.var_status NOT IN ('Deleted', 'Close - Lost')
-    UNION ALL
-    SELECT P_TYPE, D.var_id, D.int_line, D.int_poline, D.var_itemid, D.txt_desc, D.var_locid, D.var_claid, D.var_uomid, D.dou_qty,
-           D.dou_price, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_comprice, D.dou_qty, D.dou_foc
-      FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
-     WHERE P_TYPE = 'AR-SO' AND FIND_IN_SET(D.var_id, P_IDS) > 0 AND H.var_status NOT IN ('Deleted', 'Cancelled');
-  -- Invoices made from these lines.
-  UPDATE dorvolio_tmp_ar_open O
-     SET O.dou_orderqty = O.dou_orderqty - COALESCE((SELECT SUM(D.dou_qty) FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
-                                                     WHERE D.var_potype = O.NumType AND D.var_poid = O.var_id AND D.int_poline = O.int_poline
-                                                       AND D.var_itemid = O.var_itemid AND H.var_status <> 'Deleted' AND H.var_id <> V_ID), 0),
-         O.dou_orderfoc = O.dou_orderfoc - COALESCE((SELECT SUM(D.dou_foc) FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
-                                                     WHERE D.var_potype = O.NumType AND D.var_poid = O.var_id AND D.int_poline = O.int_poline
-                                                       AND D.var_itemid = O.var_itemid AND H.var_status <> 'Deleted' AND H.var_id <> V_ID), 0);
-  -- Orders made from a quotation.
-  UPDATE dorvolio_tmp_ar_open O
-     SET O.dou_orderqty = O.dou_orderqty - COALESCE((SELECT SUM(D.dou_qty) FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
-                                                     WHERE H.var_so = O.var_id AND D.int_poline = O.int_poline AND D.var_itemid = O.var_itemid
-                                                       AND H.var_status NOT IN ('Deleted', 'Cancelled') AND H.var_id <> V_ID), 0),
-         O.dou_orderfoc = O.dou_orderfoc - COALESCE((SELECT SUM(D.dou_foc) FROM dorvolio_ar_so_det D INNER JOIN dorvolio_ar_so H ON H.var_id = D.var_id
-                                                     WHERE H.var_so = O.var_id AND D.int_poline = O.int_poline AND D.var_itemid = O.var_itemid
-                                                       AND H.var_status NOT IN ('Deleted', 'Cancelled') AND H.var_id <> V_ID), 0)
-   WHERE O.NumType = 'AR-QUO';
-END$$
 
 -- Lines of the quotations or orders P2 (a quoted list 'A','B') still to invoice (P1 AR-IN-QUO,
 -- AR-IN-SO; AR-SO: the quotations an order is made from), other than document P3, in currency P4.
@@ -3801,121 +3371,9 @@ BEGIN
   DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
 END$$
 
--- Invoiced status of quotation or order P2 (P1 AR-QUO, AR-SO): Fully Received when nothing is
--- left to invoice, Partially Received when some is.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  DECLARE V_LEFT, V_ALL DOUBLE;
-  CALL DORVOLIO_PRO_AR_ORDER_OPEN(P1, P2, '');
-  SELECT COALESCE(SUM(GREATEST(dou_orderqty, 0) + GREATEST(dou_orderfoc, 0)), 0), COALESCE(SUM(dou_qty + dou_foc), 0)
-    INTO V_LEFT, V_ALL FROM dorvolio_tmp_ar_open;
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
-  SET @S = IF(V_ALL = 0 OR V_LEFT >= V_ALL, NULL, IF(V_LEFT <= 0, 'Fully Received', 'Partially Received'));
-  IF P1 = 'AR-QUO' THEN
-    UPDATE dorvolio_ar_quo SET var_pmtstatus = @S, var_status = IF(@S = 'Fully Received' AND var_status = 'Open', 'Close - Won', var_status)
-     WHERE var_id = P2;
-  ELSE
-    UPDATE dorvolio_ar_so SET var_pmtstatus = @S WHERE var_id = P2;
-  END IF;
-END$$
 
--- What has been received on sales document P2 of type P1 (AR-IN, AR-RET, AR-CN: by receipts,
--- applied credits and discounts of receipts that are not deleted; AR-PY: the receipt's own
--- applications; AR-PY-SD1: what was paid on the invoice's schedule), in P3 decimals.
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AR_PY_PAID`$$
-CREATE FUNCTION `DORVOLIO_FUN_AR_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
-BEGIN
-  DECLARE V DOUBLE DEFAULT 0;
-  IF P1 = 'AR-IN' THEN
-    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
-      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
-  ELSEIF P1 IN ('AR-RET', 'AR-CN') THEN
-    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
-      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype IN ('Sales Return', 'Credit Note') AND H.var_status <> 'Deleted';
-    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
-                           WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'), 0);
-  ELSEIF P1 = 'AR-PY' THEN
-    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
-      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype = 'Prepayment' AND H.var_status <> 'Deleted';
-    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
-                           WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'), 0);
-  ELSEIF P1 = 'AR-PY-SD1' THEN
-    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
-      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid_sd = 1;
-  END IF;
-  RETURN ROUND(V, COALESCE(P3, 2));
-END$$
 
--- Payment status of sales document P2 of type P1 (AR-IN, AR-RET, AR-CN; AR-PY: the invoices and
--- credits receipt P2 touches): Unpaid, Partially Paid or Fully Paid against its total.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_TYPE VARCHAR(20);
-  DECLARE V_DOC VARCHAR(50);
-  DECLARE C CURSOR FOR
-    SELECT 'AR-IN', var_docid FROM dorvolio_ar_py_det WHERE var_id = P2 AND COALESCE(var_docid, '') <> ''
-    UNION SELECT IF(var_doctype = 'Sales Return', 'AR-RET', 'AR-CN'), var_docid FROM dorvolio_ar_py_app
-     WHERE var_id = P2 AND var_doctype IN ('Sales Return', 'Credit Note')
-    UNION SELECT 'AR-IN', var_num FROM dorvolio_ar_py_app WHERE var_id = P2 AND COALESCE(var_num, '') <> '';
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  IF P1 = 'AR-PY' THEN
-    OPEN C;
-    L: LOOP
-      FETCH C INTO V_TYPE, V_DOC;
-      IF V_DONE = 1 THEN LEAVE L; END IF;
-      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(V_TYPE, V_DOC);
-    END LOOP;
-    CLOSE C;
-  ELSE
-    SET @PAID = DORVOLIO_FUN_AR_PY_PAID(P1, P2, 6);
-    SET @S = NULL;
-    SET @SQL = CONCAT('SELECT IF(? <= 0, ''Unpaid'', IF(? >= ROUND(dou_net, 6) - 0.000001, ''Fully Paid'', ''Partially Paid'')) INTO @S FROM ',
-                      IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')), ' WHERE var_id = ?');
-    SET @ID = P2;
-    PREPARE S FROM @SQL;
-    EXECUTE S USING @PAID, @PAID, @ID;
-    DEALLOCATE PREPARE S;
-    SET @SQL = CONCAT('UPDATE ', IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')),
-                      ' SET var_pmtstatus = @S WHERE var_id = ?');
-    PREPARE S FROM @SQL;
-    EXECUTE S USING @ID;
-    DEALLOCATE PREPARE S;
-  END IF;
-END$$
 
--- The documents that use sales document P2 of type P1 (customer P3), one a line: a change of
--- customer (P4 = 0) or the delete of its posting (P4 = 1) is refused while there is one.
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_CUS`$$
-CREATE FUNCTION `DORVOLIO_FUN_EDIT_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
-BEGIN
-  DECLARE V TEXT DEFAULT '';
-  DECLARE V_CUS VARCHAR(50);
-  IF P1 = 'AR-IN' THEN
-    SELECT var_cusid INTO V_CUS FROM dorvolio_ar_in WHERE var_id = P2;
-    IF P4 = 1 OR COALESCE(V_CUS, '') <> COALESCE(P3, '') THEN
-      SELECT COALESCE(GROUP_CONCAT(DISTINCT CONCAT('- Receive Payment: ', H.var_id) SEPARATOR '\n'), '') INTO V
-        FROM dorvolio_ar_py H INNER JOIN dorvolio_ar_py_det D ON D.var_id = H.var_id
-       WHERE D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid <> 1;
-      SET V = CONCAT(V, COALESCE((SELECT GROUP_CONCAT(DISTINCT CONCAT('\n- Sales Return: ', H.var_id) SEPARATOR '')
-                                    FROM dorvolio_ar_ret H WHERE H.var_po = P2 AND H.var_status <> 'Deleted'), ''));
-    END IF;
-  ELSEIF P1 IN ('AR-RET', 'AR-CN') AND P4 = 1 THEN
-    SELECT COALESCE(GROUP_CONCAT(DISTINCT CONCAT('- Receive Payment: ', H.var_id) SEPARATOR '\n'), '') INTO V
-      FROM dorvolio_ar_py H INNER JOIN dorvolio_ar_py_app A ON A.var_id = H.var_id
-     WHERE A.var_docid = P2 AND H.var_status <> 'Deleted' AND H.tin_paid NOT IN (2, 3);
-    SET V = CONCAT(V, COALESCE((SELECT GROUP_CONCAT(DISTINCT CONCAT('\n- Refund: ', H.var_id) SEPARATOR '')
-                                  FROM dorvolio_ar_rf H INNER JOIN dorvolio_ar_rf_1 R ON R.var_id = H.var_id
-                                 WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'), ''));
-  END IF;
-  RETURN TRIM(LEADING '\n' FROM V);
-END$$
 
 -- Non-zero when line P3 (item P4, location P5, unit P6) of invoice P2 is used further on (a
 -- return made from it), so it can no longer be edited.
@@ -4136,109 +3594,11 @@ BEGIN
   END IF;
 END$$
 
--- Items the posting (P3 POST, REPOST, SAVE) of sales document P2 of module P1 would take below
--- zero: item, location and the quantity missing (base unit). SAVE and REPOST read the lines the
--- form has just written to dorvolio_sys_tem_ar_in and empty them.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE_AR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
-BEGIN
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_need;
-  CREATE TEMPORARY TABLE dorvolio_tmp_ar_need AS
-    SELECT D.var_itemid, D.var_locid, (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) AS dou_qty
-      FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
-     WHERE P1 = 'AR-IN' AND P3 = 'POST' AND D.var_id = P2
-    UNION ALL
-    SELECT T.var_itemid, T.var_locid, T.dou_qty + T.dou_foc
-      FROM dorvolio_sys_tem_ar_in T WHERE P1 = 'AR-IN' AND P3 <> 'POST' AND T.var_id = P2;
-  IF P1 = 'AR-IN' AND P3 <> 'POST' THEN
-    DELETE FROM dorvolio_sys_tem_ar_in WHERE var_id = P2;
-  END IF;
-  SELECT N.var_itemid AS `Item`, N.var_locid AS `Location`,
-         ROUND(SUM(N.dou_qty) - COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = N.var_itemid AND B.var_locid = N.var_locid), 0)
-               + COALESCE((SELECT SUM(T.dou_qty) FROM dorvolio_sl_ic_tran T WHERE T.var_modid = P1 AND T.var_docid = P2 AND T.var_itemid = N.var_itemid
-                            AND T.var_locid = N.var_locid), 0), 6) AS `Short`
-    FROM dorvolio_tmp_ar_need N INNER JOIN dorvolio_mt_ite I ON I.var_id = N.var_itemid
-   WHERE COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part')
-   GROUP BY N.var_itemid, N.var_locid
-  HAVING `Short` > 0;
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_need;
-END$$
 
 DELIMITER ;
 
 -- Procedures both the sales and the purchase side call: each sends the sales modules (AR-...) to
 -- its _AR procedure above; the purchase branches go in the same procedure.
-DELIMITER $$
-
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
-BEGIN
-  IF P1 IN ('AR-QUO', 'AR-SO', 'AR-IN') THEN
-    CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
-  END IF;
-END$$
-
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(255))
-BEGIN
-  IF P1 LIKE 'AR-%' THEN
-    CALL DORVOLIO_PRO_LOAD_DEF_UOM_AR(P2, P3, P4, P5, P6);
-  END IF;
-END$$
-
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
-BEGIN
-  IF P1 IN ('AR-IN-QUO', 'AR-IN-SO', 'AR-SO') THEN
-    CALL DORVOLIO_PRO_LOAD_ORDER_AR(P1, P2, P3, P4);
-  END IF;
-END$$
-
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
-BEGIN
-  IF P1 LIKE 'AR-%' THEN
-    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(P1, P2);
-  END IF;
-END$$
-
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
-BEGIN
-  IF P1 IN ('AR-QUO', 'AR-SO') THEN
-    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR(P1, P2);
-  END IF;
-END$$
-
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID`$$
-CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
-BEGIN
-  IF P1 LIKE 'AR-%' THEN
-    RETURN DORVOLIO_FUN_AR_PY_PAID(P1, P2, P3);
-  END IF;
-  RETURN 0;
-END$$
-
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS`$$
-CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
-BEGIN
-  IF P1 LIKE 'AR-%' THEN
-    RETURN DORVOLIO_FUN_EDIT_CUS(P1, P2, P3, P4);
-  END IF;
-  RETURN '';
-END$$
-
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE`$$
-CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
-BEGIN
-  IF P1 LIKE 'AR-%' THEN
-    CALL DORVOLIO_PRO_SYS_NEGATIVE_AR(P1, P2, P3);
-  ELSE
-    SELECT NULL AS `Item`, NULL AS `Location`, NULL AS `Short` FROM DUAL WHERE FALSE;
-  END IF;
-END$$
-
-DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
 -- Point of sale of 012_POS: the restaurant sale window POS_SALE_RES (table groups and tables, open
@@ -5175,666 +4535,12 @@ INSERT IGNORE INTO `dorvolio_mt_acc_set` (`var_type`, `var_groupid`, `var_subgro
   ('VAT-AP', 'DEFAULT', 'DEFAULT', '1300'), ('WHT-AP', 'DEFAULT', 'DEFAULT', '2120'), ('DISC-AP', 'DEFAULT', 'DEFAULT', '4300'),
   ('CASH-PMT', 'DEFAULT', 'DEFAULT', '1000');
 
-DELIMITER $$
 
--- The account of kind P1 (AP, IC, VAT-AP, WHT-AP, DISC-AP, CASH-PMT ...) for record P2 (vendor,
--- item) of group P3: the record's own (P2, 'NA'), else its group's (P1-GRO, P3), else the
--- default (DEFAULT, DEFAULT) of dorvolio_mt_acc_set. NULL when none is set.
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_ACC`$$
-CREATE FUNCTION `DORVOLIO_FUN_AP_ACC`(P1 VARCHAR(50), P2 VARCHAR(50), P3 VARCHAR(50)) RETURNS VARCHAR(50)
-BEGIN
-  RETURN COALESCE(
-    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = COALESCE(P2, '') AND var_subgroupid = 'NA' LIMIT 1),
-    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = CONCAT(P1, '-GRO') AND var_groupid = COALESCE(P3, '') AND var_subgroupid = 'NA' LIMIT 1),
-    (SELECT NULLIF(var_accid, '') FROM dorvolio_mt_acc_set WHERE var_type = P1 AND var_groupid = 'DEFAULT' AND var_subgroupid = 'DEFAULT' LIMIT 1));
-END$$
 
--- Currency P1 ('' = the home currency) of area P2 (AP, AR, GL) on date P3: the rate in force
--- (C_RATE multiplies document amounts into home amounts, C_VALUE is the rate as typed), its
--- direction (C_TYPE), whether it is the home currency (C_DEF) and its decimals.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`(IN P1 VARCHAR(10), IN P2 VARCHAR(10), IN P3 VARCHAR(20))
-BEGIN
-  DECLARE V_CUR VARCHAR(10);
-  DECLARE V_HOME VARCHAR(10);
-  DECLARE V_DEF TINYINT(1);
-  SELECT var_id INTO V_HOME FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1;
-  SET V_CUR = IF(COALESCE(P1, '') = '', V_HOME, P1);
-  SET V_DEF = (V_CUR = V_HOME);
-  SELECT C.var_id AS C_CUR,
-         IF(C.var_id = V_HOME, 1, COALESCE((SELECT R.dou_rate FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_RATE,
-         IF(C.var_id = V_HOME, 1, COALESCE((SELECT R.dou_rate1 FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_VALUE,
-         COALESCE(C.var_type, '') AS C_TYPE, V_DEF AS C_DEF,
-         COALESCE(H.int_qty, 2) AS C_DEC_QTY, COALESCE(D.int_cost, 2) AS C_DEC_UC, COALESCE(D.int_price, 2) AS C_DEC_UP,
-         COALESCE(D.int_amt, 2) AS C_DEC_AMT, COALESCE(D.int_per, 2) AS C_DEC_PER, COALESCE(D.int_rate, 4) AS C_DEC_RATE
-    FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id LEFT JOIN dorvolio_sys_decimal H ON H.var_id = V_HOME
-   WHERE C.var_id = V_CUR;
-END$$
 
--- Lookups of the purchase documents: P1 part of the number, reference or vendor ('' = all).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_DOC_LIST`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AP_DOC_LIST`(IN P_TABLE VARCHAR(30), IN P_WHO VARCHAR(20), IN P1 VARCHAR(255))
-BEGIN
-  SET @SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
-    IF(P_WHO = 'var_empid', 'COALESCE(T1.var_empid, '''') AS `Employee Id`, COALESCE(T2.var_name, '''') AS `Employee Name`, ',
-                            'COALESCE(T1.var_venid, '''') AS `Vendor Id`, COALESCE(T2.var_name, '''') AS `Vendor Name`, '),
-    'COALESCE(T1.var_type, '''') AS `Type`, T1.var_status AS `Status`, COALESCE(T1.var_cur, '''') AS `Currency`, ',
-    'T1.dou_net AS `Amount` ',
-    'FROM ', P_TABLE, ' T1 LEFT JOIN ', IF(P_WHO = 'var_empid', 'dorvolio_mt_emp', 'dorvolio_mt_ven'), ' T2 ON T2.var_id = T1.', P_WHO,
-    ' WHERE (? = '''' OR T1.var_id LIKE ? OR T1.var_ref LIKE ? OR T1.', P_WHO, ' LIKE ? OR T2.var_name LIKE ?) ORDER BY T1.var_id');
-  SET @P = COALESCE(P1, ''), @L = CONCAT('%', COALESCE(P1, ''), '%');
-  PREPARE S FROM @SQL;
-  EXECUTE S USING @P, @L, @L, @L, @L;
-  DEALLOCATE PREPARE S;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PR`(IN P1 VARCHAR(255))
-BEGIN
-  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_pr', 'var_empid', P1);
-END$$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PO`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PO`(IN P1 VARCHAR(255))
-BEGIN
-  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_po', 'var_venid', P1);
-END$$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_IN`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_IN`(IN P1 VARCHAR(255))
-BEGIN
-  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_in', 'var_venid', P1);
-END$$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_RET`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_RET`(IN P1 VARCHAR(255))
-BEGIN
-  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_ret', 'var_venid', P1);
-END$$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_DN`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_DN`(IN P1 VARCHAR(255))
-BEGIN
-  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_dn', 'var_venid', P1);
-END$$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_PY`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_PY`(IN P1 VARCHAR(255))
-BEGIN
-  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_py', 'var_venid', P1);
-END$$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_AP_RF`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_AP_RF`(IN P1 VARCHAR(255))
-BEGIN
-  CALL DORVOLIO_PRO_AP_DOC_LIST('dorvolio_ap_rf', 'var_venid', P1);
-END$$
 
--- Shipping addresses of P3, a vendor (P2 'MT-VEN') or customer (P2 'MT-CUS').
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR`(IN P1 VARCHAR(255), IN P2 VARCHAR(20), IN P3 VARCHAR(50))
-BEGIN
-  SELECT var_id AS `Address Id`, COALESCE(var_name, '') AS `Name`, COALESCE(var_addr, '') AS `Address`, tin_default AS `Default`
-    FROM dorvolio_mt_ship_addr
-   WHERE var_type = P2 AND var_num = P3
-     AND (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
-   ORDER BY var_id;
-END$$
 
--- Kinds of additional cost.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SYS_ADD_COST`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SYS_ADD_COST`(IN P1 VARCHAR(255), IN P2 VARCHAR(10))
-BEGIN
-  SELECT var_id AS `AC Id`, COALESCE(var_name, '') AS `AC Name`
-    FROM dorvolio_sys_add_cost
-   WHERE (COALESCE(P1, '') = '' OR var_id LIKE CONCAT('%', P1, '%') OR var_name LIKE CONCAT('%', P1, '%'))
-     AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0)
-   ORDER BY int_line, var_id;
-END$$
-
--- Batches of item P2 on hand (P1 part of the batch number).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SL_IC_BATCH`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SL_IC_BATCH`(IN P1 VARCHAR(255), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
-BEGIN
-  SELECT int_batchno AS `Batch No`, var_locid AS `Location Id`, SUM(dou_qty) AS `Quantity`, MAX(dou_cost) AS `Unit Cost`
-    FROM dorvolio_sl_ic_batch
-   WHERE var_itemid = P2 AND dou_qty > 0 AND (COALESCE(P1, '') = '' OR int_batchno LIKE CONCAT('%', P1, '%'))
-   GROUP BY int_batchno, var_locid
-   ORDER BY int_batchno;
-END$$
-
--- Lots of item P3 on hand at location P2.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_DIALOG_SL_IC_LOT`$$
-CREATE PROCEDURE `DORVOLIO_PRO_DIALOG_SL_IC_LOT`(IN P1 VARCHAR(255), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
-BEGIN
-  SELECT L.int_lotid AS `Lot`, L.var_name AS `Lot Number`, SUM(B.dou_qty) AS `Quantity`
-    FROM dorvolio_sl_ic_batch B INNER JOIN dorvolio_sys_lot L ON L.int_lotid = B.int_lotid
-   WHERE B.var_locid = P2 AND B.var_itemid = P3 AND B.dou_qty > 0
-     AND (COALESCE(P1, '') = '' OR L.var_name LIKE CONCAT('%', P1, '%'))
-   GROUP BY L.int_lotid, L.var_name
-   ORDER BY L.var_name;
-END$$
-
--- The last batch of item P1 and its location (additional costs are added to it).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_BATCH`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_BATCH`(IN P1 VARCHAR(50))
-BEGIN
-  SELECT COALESCE(MAX(B.int_batchno), 0) AS `Batch No`,
-         COALESCE((SELECT B2.var_locid FROM dorvolio_sl_ic_batch B2 WHERE B2.var_itemid = P1 ORDER BY B2.int_batchno DESC LIMIT 1), '') AS `Location Id`
-    FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = P1;
-END$$
-
--- Defaults of item P3 on a purchase line of vendor P2 in currency P6: T0 the unit (P4, or the
--- item's purchase unit), description and VAT/WHT ticks; T1 the unit cost, the last one paid for
--- the item in that unit and currency (that vendor's first).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM_AP`(IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P6 VARCHAR(50))
-BEGIN
-  DECLARE V_UOM VARCHAR(50);
-  SET V_UOM = COALESCE(NULLIF(P4, ''),
-                       (SELECT var_uomid FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_pur = 1 ORDER BY tin_def DESC, int_line LIMIT 1),
-                       (SELECT var_uomid FROM dorvolio_mt_ite WHERE var_id = P3), '');
-  SELECT V_UOM AS DEF_UOM, COALESCE(NULLIF(I.var_desc_pur, ''), I.var_name, '') AS DEF_DESC,
-         I.tin_vat AS DEF_VAT, I.tin_wht AS DEF_WHT
-    FROM dorvolio_mt_ite I WHERE I.var_id = P3;
-  SELECT D.dou_cost AS DEF_COST
-    FROM dorvolio_ap_in_det D INNER JOIN dorvolio_ap_in H ON H.var_id = D.var_id
-   WHERE D.var_itemid = P3 AND D.var_uomid = V_UOM AND H.var_cur = P6 AND H.var_status <> 'Deleted'
-     AND D.var_type = 'Purchase Inventory'
-   ORDER BY H.var_venid = P2 DESC, H.dat_date DESC, D.int_line DESC LIMIT 1;
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- The lines of purchase document P3 ('id' or 'id;user') of module P1 (AP-PR, AP-PO, AP-IN, AP-RET)
--- and type P2, in the columns of its grid (dorvolio_sys_grid).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
-BEGIN
-  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
-  IF P1 IN ('AP-PO', 'AP-PR') AND P2 = 'Apply to GL Account' THEN
-    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
-           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline,
-           IF(P1 = 'AP-PO', COALESCE(D.var_poid, ''), COALESCE(D.var_venid, ''))
-      FROM (SELECT T.*, NULL AS var_venid FROM dorvolio_ap_po_det T WHERE P1 = 'AP-PO' AND T.var_id = V_ID
-            UNION ALL SELECT T.var_id, T.var_type, T.int_line, T.var_itemid, T.txt_desc, T.var_locid, T.var_claid, T.var_uomid, T.dou_qty, T.dou_cost,
-                   T.dou_amt, T.dou_disper, T.dou_disdol, T.dou_taxper, T.dou_taxdol, T.dou_taxper1, T.dou_taxdol1, T.dou_net, T.dou_foc, T.tin_vat,
-                   T.tin_wht, T.dou_orderqty, T.dou_orderfoc, T.int_poline, T.dou_funcost, T.dou_funsub, T.dou_fundisdol, T.dou_funtaxdol,
-                   T.dou_funtaxdol1, T.dou_funnet, NULL, T.var_venid
-              FROM dorvolio_ap_pr_det T WHERE P1 = 'AP-PR' AND T.var_id = V_ID) D
-      LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
-     ORDER BY D.int_line;
-  ELSEIF P1 = 'AP-PO' THEN
-    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
-           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
-           D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, COALESCE(D.var_poid, '')
-      FROM dorvolio_ap_po_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-     WHERE D.var_id = V_ID ORDER BY D.int_line;
-  ELSEIF P1 = 'AP-PR' THEN
-    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
-           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
-           D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, COALESCE(D.var_venid, ''), COALESCE(V.var_name, '')
-      FROM dorvolio_ap_pr_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_mt_ven V ON V.var_id = D.var_venid
-     WHERE D.var_id = V_ID ORDER BY D.int_line;
-  ELSEIF P1 IN ('AP-IN', 'AP-RET') AND P2 = 'Apply to GL Account' THEN
-    SELECT D.var_itemid, COALESCE(A.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_claid, ''), D.dou_amt, D.dou_disper,
-           D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline, COALESCE(D.var_poid, ''), COALESCE(D.var_potype, ''),
-           COALESCE(D.var_jobid, ''), D.int_taskid, D.int_planline
-      FROM (SELECT * FROM dorvolio_ap_in_det WHERE P1 = 'AP-IN' AND var_id = V_ID
-            UNION ALL SELECT * FROM dorvolio_ap_ret_det WHERE P1 = 'AP-RET' AND var_id = V_ID) D
-      LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
-     ORDER BY D.int_line;
-  ELSEIF P1 IN ('AP-IN', 'AP-RET') THEN
-    SELECT D.var_itemid, COALESCE(I.var_name, ''), COALESCE(D.txt_desc, ''), COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
-           COALESCE(D.var_uomid, ''), D.dou_qty, D.dou_cost, D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.dou_foc,
-           D.tin_vat, D.tin_wht, NULLIF(D.int_lotid, 0), COALESCE(L.var_name, ''), D.dou_orderqty, D.dou_orderfoc,
-           D.int_poline, COALESCE(D.var_poid, ''), COALESCE(D.var_potype, ''), COALESCE(D.var_jobid, ''), NULLIF(D.int_taskid, 0),
-           NULLIF(D.int_planline, 0)
-      FROM (SELECT * FROM dorvolio_ap_in_det WHERE P1 = 'AP-IN' AND var_id = V_ID
-            UNION ALL SELECT * FROM dorvolio_ap_ret_det WHERE P1 = 'AP-RET' AND var_id = V_ID) D
-      LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
-     ORDER BY D.int_line;
-  END IF;
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- What has been paid or applied so far on document P2 of type P1, in its own currency rounded
--- to P3 decimals: on a purchase the cash, discount and credits of the payments that are not
--- deleted; on a return, debit note or prepayment what payments applied of it and what
--- refunds took back.
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID_AP`$$
-CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
-BEGIN
-  DECLARE V DOUBLE DEFAULT 0;
-  IF P1 = 'AP-IN' THEN
-    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
-      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
-  ELSE
-    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
-      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
-       AND H.var_status <> 'Deleted';
-    SET V = V + COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
-  END IF;
-  RETURN ROUND(V, COALESCE(P3, 2));
-END$$
-
--- Payment status of one document from what is paid on it.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_PMT_STATUS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AP_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  DECLARE V_NET DOUBLE;
-  DECLARE V_PAID DOUBLE;
-  DECLARE V_STATUS VARCHAR(30);
-  DECLARE V_DEC INT;
-  SET V_NET = CASE P1 WHEN 'AP-IN' THEN (SELECT dou_net FROM dorvolio_ap_in WHERE var_id = P2)
-                      WHEN 'AP-RET' THEN (SELECT dou_net FROM dorvolio_ap_ret WHERE var_id = P2)
-                      WHEN 'AP-DN' THEN (SELECT dou_net FROM dorvolio_ap_dn WHERE var_id = P2)
-                      ELSE (SELECT dou_net FROM dorvolio_ap_py WHERE var_id = P2) END;
-  SET V_DEC = COALESCE((SELECT D.int_amt FROM dorvolio_sys_decimal D WHERE D.var_id =
-                         CASE P1 WHEN 'AP-IN' THEN (SELECT var_cur FROM dorvolio_ap_in WHERE var_id = P2)
-                                 WHEN 'AP-RET' THEN (SELECT var_cur FROM dorvolio_ap_ret WHERE var_id = P2)
-                                 WHEN 'AP-DN' THEN (SELECT var_cur FROM dorvolio_ap_dn WHERE var_id = P2)
-                                 ELSE (SELECT var_cur FROM dorvolio_ap_py WHERE var_id = P2) END), 2);
-  SET V_PAID = DORVOLIO_FUN_AP_PY_PAID_AP(P1, P2, V_DEC);
-  SET V_STATUS = IF(V_PAID <= 0, 'Unpaid', IF(V_PAID >= ROUND(COALESCE(V_NET, 0), V_DEC), 'Fully Paid', 'Partially Paid'));
-  CASE P1
-    WHEN 'AP-IN' THEN UPDATE dorvolio_ap_in SET var_pmtstatus = V_STATUS WHERE var_id = P2;
-    WHEN 'AP-RET' THEN UPDATE dorvolio_ap_ret SET var_pmtstatus = V_STATUS WHERE var_id = P2;
-    WHEN 'AP-DN' THEN UPDATE dorvolio_ap_dn SET var_pmtstatus = V_STATUS WHERE var_id = P2;
-    ELSE UPDATE dorvolio_ap_py SET var_pmtstatus = V_STATUS WHERE var_id = P2 AND var_type = 'Prepayment';
-  END CASE;
-END$$
-
--- Recomputes var_pmtstatus (Unpaid, Partially Paid, Fully Paid) of document P2 of type P1 and
--- of the documents it pays or credits, and for a purchase or return the fulfilment of its
--- sources (DORVOLIO_PRO_UPDATE_PMT_STATUS_1). P3 (currency) is not needed.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_TYPE VARCHAR(20);
-  DECLARE V_ID VARCHAR(50);
-  DECLARE C CURSOR FOR
-    SELECT 'AP-IN', D.var_docid FROM dorvolio_ap_py_det D WHERE D.var_id = P2 AND P1 IN ('AP-PY', 'AP-RF')
-    UNION SELECT CASE A.var_doctype WHEN 'Purchase Return' THEN 'AP-RET' WHEN 'Debit Note' THEN 'AP-DN' ELSE 'AP-PY' END, A.var_docid
-            FROM dorvolio_ap_py_app A WHERE A.var_id = P2 AND P1 = 'AP-PY' AND A.var_doctype <> 'Apply to GL Account'
-    UNION SELECT CASE H.var_type WHEN 'Purchase Return' THEN 'AP-RET' WHEN 'Debit Note' THEN 'AP-DN' ELSE 'AP-PY' END, R.var_refid
-            FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id WHERE R.var_id = P2 AND P1 = 'AP-RF'
-    UNION SELECT 'AP-IN', var_po FROM dorvolio_ap_ret WHERE var_id = P2 AND P1 = 'AP-RET' AND COALESCE(var_po, '') <> ''
-    UNION SELECT 'AP-IN', var_po FROM dorvolio_ap_dn WHERE var_id = P2 AND P1 = 'AP-DN' AND COALESCE(var_po, '') <> ''
-    UNION SELECT 'AP-IN', var_id FROM dorvolio_ap_in WHERE var_po = P2 AND P1 = 'AP-PO';
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  IF P1 IN ('AP-IN', 'AP-RET', 'AP-DN', 'AP-PY') THEN
-    CALL DORVOLIO_PRO_AP_PMT_STATUS(P1, P2);
-  END IF;
-  OPEN C;
-  L: LOOP
-    FETCH C INTO V_TYPE, V_ID;
-    IF V_DONE = 1 THEN LEAVE L; END IF;
-    CALL DORVOLIO_PRO_AP_PMT_STATUS(V_TYPE, V_ID);
-  END LOOP;
-  CLOSE C;
-  IF P1 IN ('AP-IN', 'AP-RET') THEN
-    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP(P1, P2, P3);
-  END IF;
-  IF P1 = 'AP-PO' THEN
-    UPDATE dorvolio_ap_po H SET H.var_pmtstatus =
-      (SELECT IF(COUNT(*) = 0 OR SUM(I.var_pmtstatus = 'Unpaid') = COUNT(*), 'Unpaid', IF(SUM(I.var_pmtstatus = 'Fully Paid') = COUNT(*), 'Fully Paid', 'Partially Paid'))
-         FROM dorvolio_ap_in I WHERE I.var_po = H.var_id AND I.var_status <> 'Deleted')
-     WHERE H.var_id = P2;
-  END IF;
-END$$
-
--- Received quantities of the lines of order or request P2 (P1 'AP-PO' or 'AP-PR') into their
--- dou_orderqty/dou_orderfoc, and its status Open, Partially Received or Fully Received (a
--- cancelled or deleted one keeps its status).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_ORDER_STATUS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AP_ORDER_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  IF P1 = 'AP-PO' THEN
-    UPDATE dorvolio_ap_po_det D SET
-      D.dou_orderqty = COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, I.dou_qty)) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
-                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PO' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0),
-      D.dou_orderfoc = COALESCE((SELECT SUM(I.dou_foc) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
-                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PO' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0)
-     WHERE D.var_id = P2;
-    UPDATE dorvolio_ap_po H SET H.var_status =
-      (SELECT IF(SUM(D.dou_orderqty + D.dou_orderfoc) <= 0, 'Open', IF(SUM(D.dou_orderqty < D.dou_qty OR D.dou_orderfoc < D.dou_foc) = 0, 'Fully Received', 'Partially Received'))
-         FROM dorvolio_ap_po_det D WHERE D.var_id = H.var_id)
-     WHERE H.var_id = P2 AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
-       AND EXISTS (SELECT 1 FROM dorvolio_ap_po_det D WHERE D.var_id = H.var_id);
-  ELSEIF P1 = 'AP-PR' THEN
-    UPDATE dorvolio_ap_pr_det D SET
-      D.dou_orderqty = COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, O.dou_qty)) FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
-                                  WHERE H.var_status <> 'Deleted' AND O.var_poid = D.var_id AND O.int_poline = D.int_poline), 0)
-                     + COALESCE((SELECT SUM(IF(D.var_type = 'Apply to GL Account', 1, I.dou_qty)) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
-                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PR' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0),
-      D.dou_orderfoc = COALESCE((SELECT SUM(O.dou_foc) FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
-                                  WHERE H.var_status <> 'Deleted' AND O.var_poid = D.var_id AND O.int_poline = D.int_poline), 0)
-                     + COALESCE((SELECT SUM(I.dou_foc) FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
-                                  WHERE H.var_status <> 'Deleted' AND I.var_potype = 'AP-PR' AND I.var_poid = D.var_id AND I.int_poline = D.int_poline), 0)
-     WHERE D.var_id = P2;
-    UPDATE dorvolio_ap_pr H SET H.var_status =
-      (SELECT IF(SUM(D.dou_orderqty + D.dou_orderfoc) <= 0, 'Open', IF(SUM(D.dou_orderqty < D.dou_qty OR D.dou_orderfoc < D.dou_foc) = 0, 'Fully Received', 'Partially Received'))
-         FROM dorvolio_ap_pr_det D WHERE D.var_id = H.var_id)
-     WHERE H.var_id = P2 AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
-       AND EXISTS (SELECT 1 FROM dorvolio_ap_pr_det D WHERE D.var_id = H.var_id);
-  END IF;
-END$$
-
--- Order fulfilment after document P2 of type P1 is saved, deleted, posted or unposted: an order
--- or request itself and the requests its lines come from; a purchase (or 'AP-RET' with a
--- purchase id) the orders and requests of its lines and the quantities returned of its lines
--- (dou_orderqty/dou_orderfoc of the purchase lines).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_TYPE VARCHAR(20);
-  DECLARE V_ID VARCHAR(50);
-  DECLARE C CURSOR FOR
-    SELECT P1, P2 FROM DUAL WHERE P1 IN ('AP-PO', 'AP-PR')
-    UNION SELECT 'AP-PR', D.var_poid FROM dorvolio_ap_po_det D INNER JOIN dorvolio_ap_pr R ON R.var_id = D.var_poid WHERE D.var_id = P2 AND P1 = 'AP-PO'
-    UNION SELECT DISTINCT D.var_potype, D.var_poid FROM dorvolio_ap_in_det D WHERE D.var_id = P2 AND P1 IN ('AP-IN', 'AP-RET') AND D.var_potype IN ('AP-PO', 'AP-PR');
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  OPEN C;
-  L: LOOP
-    FETCH C INTO V_TYPE, V_ID;
-    IF V_DONE = 1 THEN LEAVE L; END IF;
-    CALL DORVOLIO_PRO_AP_ORDER_STATUS(V_TYPE, V_ID);
-  END LOOP;
-  CLOSE C;
-  IF P1 IN ('AP-IN', 'AP-RET') THEN
-    UPDATE dorvolio_ap_in_det D SET
-      D.dou_orderqty = COALESCE((SELECT SUM(R.dou_qty) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
-                                  WHERE H.var_status <> 'Deleted' AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0),
-      D.dou_orderfoc = COALESCE((SELECT SUM(R.dou_foc) FROM dorvolio_ap_ret_det R INNER JOIN dorvolio_ap_ret H ON H.var_id = R.var_id
-                                  WHERE H.var_status <> 'Deleted' AND R.var_poid = D.var_id AND R.int_poline = D.int_line), 0)
-     WHERE D.var_id IN (SELECT P2 FROM DUAL WHERE P1 = 'AP-IN' UNION SELECT var_po FROM dorvolio_ap_ret WHERE var_id = P2 AND P1 = 'AP-RET');
-  END IF;
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- The documents that use purchase document P2 of type P1, one a line ('' when none): with
--- P4 = 0 only when its vendor would change from the stored one to P3 (a change is then
--- refused), with P4 = 1 in any case (its posting can then not be deleted).
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS_AP`$$
-CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
-BEGIN
-  DECLARE V_VEN VARCHAR(50);
-  DECLARE V TEXT;
-  SET V_VEN = CASE P1 WHEN 'AP-IN' THEN (SELECT var_venid FROM dorvolio_ap_in WHERE var_id = P2)
-                      WHEN 'AP-RET' THEN (SELECT var_venid FROM dorvolio_ap_ret WHERE var_id = P2)
-                      WHEN 'AP-DN' THEN (SELECT var_venid FROM dorvolio_ap_dn WHERE var_id = P2)
-                      ELSE (SELECT var_venid FROM dorvolio_ap_py WHERE var_id = P2) END;
-  IF V_VEN IS NULL OR (P4 = 0 AND V_VEN = COALESCE(P3, '')) THEN
-    RETURN '';
-  END IF;
-  SELECT GROUP_CONCAT(X.var_doc ORDER BY X.var_doc SEPARATOR '\n') INTO V
-    FROM (SELECT CONCAT('Purchase Return ', var_id) AS var_doc FROM dorvolio_ap_ret WHERE P1 = 'AP-IN' AND var_po = P2 AND var_status <> 'Deleted'
-          UNION SELECT CONCAT('Debit Note ', var_id) FROM dorvolio_ap_dn WHERE P1 = 'AP-IN' AND var_po = P2 AND var_status <> 'Deleted'
-          UNION SELECT CONCAT('Payment ', H.var_id) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-                 WHERE P1 = 'AP-IN' AND D.var_docid = P2 AND H.var_status <> 'Deleted' AND H.var_id <> P2
-          UNION SELECT CONCAT('Payment ', H.var_id) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-                 WHERE P1 IN ('AP-RET', 'AP-DN', 'AP-PY') AND A.var_docid = P2 AND A.var_doctype <> 'Apply to GL Account' AND H.var_status <> 'Deleted' AND H.var_id <> P2
-          UNION SELECT CONCAT('Refund ', H.var_id) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-                 WHERE P1 IN ('AP-RET', 'AP-DN', 'AP-PY') AND R.var_refid = P2 AND H.var_status <> 'Deleted') X;
-  RETURN COALESCE(V, '');
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- The lines of the source documents P2 (a quoted list such as 'PO00001','PO00002') still open
--- for document P3 ('id', 'id;user' or 'id;vendor'; its own lines do not count as taken), in
--- currency P4. Modes P1:
---  AP-IN-PO-PI, AP-IN-PR-PI  order or request lines to receive, in the purchase grid's columns;
---                            the open quantity and FOC are dou_orderqty and dou_orderfoc, the
---                            source NumType, var_id and int_poline (the save checks read these)
---  AP-IN-PO-GL, AP-IN-PR-GL  account lines not yet on a purchase, in the account grid's columns
---  AP-PR-PI, AP-PR-GL        request lines not yet ordered for an order of vendor P3 (second part)
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AP`(IN P1 VARCHAR(30), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
-BEGIN
-  DECLARE V_LIST TEXT DEFAULT REPLACE(COALESCE(P2, ''), '''', '');
-  DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
-  DECLARE V_VEN VARCHAR(50) DEFAULT IF(LOCATE(';', COALESCE(P3, '')) > 0, SUBSTRING_INDEX(P3, ';', -1), '');
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_src;
-  CREATE TEMPORARY TABLE tmp_ap_src LIKE dorvolio_ap_po_det;
-  ALTER TABLE tmp_ap_src ADD COLUMN NumType VARCHAR(10) NOT NULL DEFAULT 'AP-PO' FIRST, DROP PRIMARY KEY;
-  INSERT INTO tmp_ap_src
-  SELECT 'AP-PO', D.* FROM dorvolio_ap_po_det D INNER JOIN dorvolio_ap_po H ON H.var_id = D.var_id
-   WHERE P1 LIKE 'AP-IN-PO-%' AND FIND_IN_SET(D.var_id, V_LIST) AND H.var_status IN ('Open', 'Partially Received', 'Fully Received');
-  INSERT INTO tmp_ap_src
-  SELECT 'AP-PR', D.* FROM dorvolio_ap_pr_det D INNER JOIN dorvolio_ap_pr H ON H.var_id = D.var_id
-   WHERE (P1 LIKE 'AP-IN-PR-%' OR P1 LIKE 'AP-PR-%') AND FIND_IN_SET(D.var_id, V_LIST) AND H.var_status IN ('Open', 'Partially Received', 'Fully Received')
-     AND (V_VEN = '' OR P1 LIKE 'AP-IN-%' OR COALESCE(D.var_venid, '') = V_VEN);
-  -- What other documents took of each line: purchases (and, for requests, orders).
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_taken;
-  CREATE TEMPORARY TABLE tmp_ap_taken AS
-    SELECT I.var_potype AS NumType, I.var_poid, I.int_poline, SUM(I.dou_qty) AS dou_qty, SUM(I.dou_foc) AS dou_foc, COUNT(*) AS int_count
-      FROM dorvolio_ap_in_det I INNER JOIN dorvolio_ap_in H ON H.var_id = I.var_id
-     WHERE H.var_status <> 'Deleted' AND I.var_id <> V_ID AND FIND_IN_SET(I.var_poid, V_LIST)
-     GROUP BY I.var_potype, I.var_poid, I.int_poline
-    UNION ALL
-    SELECT 'AP-PR', O.var_poid, O.int_poline, SUM(O.dou_qty), SUM(O.dou_foc), COUNT(*)
-      FROM dorvolio_ap_po_det O INNER JOIN dorvolio_ap_po H ON H.var_id = O.var_id
-     WHERE H.var_status <> 'Deleted' AND O.var_id <> V_ID AND FIND_IN_SET(O.var_poid, V_LIST)
-     GROUP BY O.var_poid, O.int_poline;
-  -- The open quantity and FOC of each source line, and how many lines took of it.
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_open;
-  CREATE TEMPORARY TABLE tmp_ap_open AS
-    SELECT S.NumType, S.var_id, S.int_line, GREATEST(S.dou_qty - COALESCE(SUM(T.dou_qty), 0), 0) AS dou_orderqty,
-           GREATEST(S.dou_foc - COALESCE(SUM(T.dou_foc), 0), 0) AS dou_orderfoc, COUNT(T.int_count) AS int_taken
-      FROM tmp_ap_src S LEFT JOIN tmp_ap_taken T ON T.NumType = S.NumType AND T.var_poid = S.var_id AND T.int_poline = S.int_poline
-     GROUP BY S.NumType, S.var_id, S.int_line;
-  IF P1 IN ('AP-IN-PO-PI', 'AP-IN-PR-PI') THEN
-    SELECT S.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(S.txt_desc, '') AS txt_desc, COALESCE(S.var_locid, '') AS var_locid,
-           COALESCE(S.var_claid, '') AS var_claid, COALESCE(S.var_uomid, '') AS var_uomid, Q.dou_orderqty, S.dou_cost,
-           ROUND(Q.dou_orderqty * S.dou_cost, 6) AS dou_amt, S.dou_disper, ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2) AS dou_disdol,
-           ROUND(Q.dou_orderqty * S.dou_cost, 6) - ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2) AS dou_net, Q.dou_orderfoc,
-           S.tin_vat, S.tin_wht, NULL AS int_lotid, '' AS var_lotname, 0 AS dou_retqty, 0 AS dou_retfoc, S.int_poline, S.var_id, S.NumType,
-           '' AS var_jobid, NULL AS int_taskid, NULL AS int_planline
-      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
-      LEFT JOIN dorvolio_mt_ite I ON I.var_id = S.var_itemid
-     WHERE S.var_type = 'Purchase Inventory' AND (Q.dou_orderqty > 0 OR Q.dou_orderfoc > 0 OR V_ID IN (SELECT var_id FROM dorvolio_ap_in))
-     ORDER BY S.var_id, S.int_line;
-  ELSEIF P1 IN ('AP-IN-PO-GL', 'AP-IN-PR-GL') THEN
-    SELECT S.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(S.txt_desc, '') AS txt_desc, COALESCE(S.var_claid, '') AS var_claid,
-           S.dou_amt, S.dou_disper, S.dou_disdol, S.dou_net, S.tin_vat, S.tin_wht, S.int_poline, S.var_id, S.NumType,
-           '' AS var_jobid, NULL AS int_taskid, NULL AS int_planline
-      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
-      LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_itemid
-     WHERE S.var_type = 'Apply to GL Account' AND Q.int_taken = 0
-     ORDER BY S.var_id, S.int_line;
-  ELSEIF P1 IN ('AP-PR-PI', 'AP-PR-GL') THEN
-    SELECT S.var_itemid AS P_INVENTID, COALESCE(I.var_name, A.var_name, '') AS P_INVENTNAME, COALESCE(S.txt_desc, '') AS P_INVENTDESC,
-           IF(S.var_type = 'Apply to GL Account', S.dou_amt, ROUND(Q.dou_orderqty * S.dou_cost, 6)) AS P_AMOUNT, S.dou_disper AS P_DIS_PER,
-           Q.dou_orderqty AS P_QTY, S.dou_cost AS P_COST,
-           IF(S.var_type = 'Apply to GL Account', S.dou_disdol, ROUND(Q.dou_orderqty * S.dou_cost * S.dou_disper / 100, 2)) AS P_DIS_DOL,
-           COALESCE(S.var_locid, '') AS P_LOC, COALESCE(S.var_claid, '') AS P_CLA, COALESCE(S.var_uomid, '') AS P_UOM, Q.dou_orderfoc AS P_FOC,
-           S.tin_vat AS P_VAT, S.tin_wht AS P_WHT,
-           S.var_id, S.int_poline, S.var_itemid, COALESCE(S.var_locid, '') AS var_locid, COALESCE(S.var_uomid, '') AS var_uomid
-      FROM tmp_ap_open Q INNER JOIN tmp_ap_src S ON S.NumType = Q.NumType AND S.var_id = Q.var_id AND S.int_line = Q.int_line
-      LEFT JOIN dorvolio_mt_ite I ON I.var_id = S.var_itemid AND S.var_type <> 'Apply to GL Account'
-      LEFT JOIN dorvolio_mt_acc A ON A.var_id = S.var_itemid AND S.var_type = 'Apply to GL Account'
-     WHERE S.var_type = IF(P1 = 'AP-PR-GL', 'Apply to GL Account', 'Purchase Inventory')
-       AND IF(S.var_type = 'Apply to GL Account', Q.int_taken = 0, Q.dou_orderqty > 0 OR Q.dou_orderfoc > 0)
-     ORDER BY S.var_id, S.int_line;
-  END IF;
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_src;
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_taken;
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_open;
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- Writes the journal of document P2 of module P1 from the lines the posting put in the
--- temporary table tmp_ap_je (account, class, description, debit, credit; home currency), one
--- line per account and class, as dorvolio_gl_je shows a posted document's journal (var_id =
--- int_jid, status Posted), and gives its int_jid in P_JID. A line without an account, or
--- debits that differ from credits, refuse the posting.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_JOURNAL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AP_JOURNAL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P_DATE DATETIME, IN P_REF VARCHAR(255),
-                                          IN P_DESC VARCHAR(2000), IN P_UID VARCHAR(50), OUT P_JID INT)
-BEGIN
-  DECLARE V_MISSING VARCHAR(100);
-  DECLARE V_MSG VARCHAR(255);
-  SELECT var_desc INTO V_MISSING FROM tmp_ap_je WHERE COALESCE(var_accid, '') = '' AND ROUND(dou_debit - dou_credit, 6) <> 0 LIMIT 1;
-  IF V_MISSING IS NOT NULL THEN
-    SET V_MSG = CONCAT('No account is set for ', V_MISSING, '.');
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = V_MSG;
-  END IF;
-  IF (SELECT ROUND(COALESCE(SUM(dou_debit) - SUM(dou_credit), 0), 4) FROM tmp_ap_je) <> 0 THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'The journal of the posting is not in balance.';
-  END IF;
-  INSERT INTO dorvolio_gl_je (var_id, var_modid, var_docid, dat_date, var_ref, var_desc, var_cur, var_status, var_create, dat_create, var_post, dat_post)
-  VALUES (CONCAT('#', UUID_SHORT()), P1, P2, P_DATE, P_REF, P_DESC, (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1),
-          'Posted', P_UID, NOW(), P_UID, NOW());
-  SET P_JID = LAST_INSERT_ID();
-  UPDATE dorvolio_gl_je SET var_id = CAST(P_JID AS CHAR) WHERE int_jid = P_JID;
-  SET @AP_LINE = 0;
-  INSERT INTO dorvolio_gl_je_det (int_jid, int_line, var_accid, var_desc, dou_debit, dou_credit, var_claid)
-  SELECT P_JID, (@AP_LINE := @AP_LINE + 1), var_accid, var_desc, IF(dou_net > 0, dou_net, 0), IF(dou_net < 0, -dou_net, 0), var_claid
-    FROM (SELECT var_accid, COALESCE(var_claid, '') AS var_claid, MIN(var_desc) AS var_desc, ROUND(SUM(dou_debit) - SUM(dou_credit), 6) AS dou_net, MIN(int_sort) AS int_sort
-            FROM tmp_ap_je GROUP BY var_accid, COALESCE(var_claid, '')) J
-   WHERE dou_net <> 0
-   ORDER BY int_sort, dou_net DESC;
-END$$
-
--- Takes journal P1 of a posting away.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_JOURNAL_DEL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AP_JOURNAL_DEL`(IN P1 INT)
-BEGIN
-  DELETE FROM dorvolio_gl_je_det WHERE int_jid = P1;
-  DELETE FROM dorvolio_gl_je WHERE int_jid = P1;
-END$$
-
--- Undoes the stock movements of document P2 of module P1 (sl_ic_tran) on the batches.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_STOCK_DEL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AP_STOCK_DEL`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  UPDATE dorvolio_sl_ic_batch B INNER JOIN
-         (SELECT var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0) AS int_lotid, SUM(dou_qty) AS dou_qty
-            FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 GROUP BY var_itemid, var_locid, int_batchno, COALESCE(int_lotid, 0)) T
-      ON T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno AND T.int_lotid = COALESCE(B.int_lotid, 0)
-     SET B.dou_qty = B.dou_qty - T.dou_qty;
-  DELETE B FROM dorvolio_sl_ic_batch B
-   WHERE ROUND(B.dou_qty, 6) = 0 AND EXISTS (SELECT 1 FROM dorvolio_sl_ic_tran T WHERE T.var_modid = P1 AND T.var_docid = P2
-                                                AND T.var_itemid = B.var_itemid AND T.var_locid = B.var_locid AND T.int_batchno = B.int_batchno);
-  DELETE FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2;
-END$$
-
--- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
--- and FOC (in base units) at location into a new batch at their net home cost. The journal
--- debits inventory (item lines), the lines' accounts (account lines) and VAT input, and credits
--- WHT and the vendor's payables. The purchase becomes Posted with its journal in int_jid.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
-BEGIN
-  DECLARE V_BATCH INT;
-  DECLARE V_JID INT;
-  DECLARE V_VEN VARCHAR(50);
-  DECLARE V_DATE DATETIME;
-  DECLARE V_REF VARCHAR(255);
-  DECLARE V_DESC VARCHAR(2000);
-  DECLARE V_CLA VARCHAR(50);
-  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_in WHERE var_id = P1 AND var_status = 'Open') THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open purchase can be posted.';
-  END IF;
-  SELECT var_venid, dat_date, var_ref, var_desc, var_claid INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA FROM dorvolio_ap_in WHERE var_id = P1;
-  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
-  -- Stock in.
-  UPDATE dorvolio_ap_in_det SET int_batchno = V_BATCH WHERE var_id = P1 AND var_type = 'Purchase Inventory';
-  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
-  SELECT 'AP-IN', D.var_id, D.int_line, D.var_itemid, D.var_locid, V_BATCH, NULLIF(D.int_lotid, 0), V_DATE,
-         (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1),
-         IF((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) = 0, 0, D.dou_funnet / ((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)))
-    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
-   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '';
-  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
-  SELECT var_itemid, var_locid, int_batchno, int_lotid, SUM(dou_qty), IF(SUM(dou_qty) = 0, 0, SUM(dou_qty * dou_cost) / SUM(dou_qty)), V_DATE
-    FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-IN' AND var_docid = P1
-   GROUP BY var_itemid, var_locid, int_batchno, int_lotid;
-  -- Journal.
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
-  INSERT INTO tmp_ap_je
-  SELECT 1, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
-         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
-         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))), D.dou_funnet, 0
-    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-   WHERE D.var_id = P1;
-  INSERT INTO tmp_ap_je
-  SELECT 2, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', SUM(dou_funtaxdol), 0 FROM dorvolio_ap_in_det WHERE var_id = P1
-  UNION ALL
-  SELECT 3, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', 0, SUM(dou_funtaxdol1) FROM dorvolio_ap_in_det WHERE var_id = P1;
-  INSERT INTO tmp_ap_je
-  SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')), 0,
-         (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
-    FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN;
-  CALL DORVOLIO_PRO_AP_JOURNAL('AP-IN', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  UPDATE dorvolio_ap_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
-END$$
-
--- Takes the posting of purchase P1 away (user P2): its journal and its stock; P3 = 1 posts it
--- again (the caller has saved it back as Open), P3 = 0 leaves it Open.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
-BEGIN
-  DECLARE V_JID INT;
-  SELECT int_jid INTO V_JID FROM dorvolio_ap_in WHERE var_id = P1;
-  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
-  CALL DORVOLIO_PRO_AP_STOCK_DEL('AP-IN', P1);
-  UPDATE dorvolio_ap_in SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
-  IF P3 = 1 THEN
-    CALL DORVOLIO_PRO_POST_AP_IN_1(P1, P2, -1, -1, -1, -1, -1);
-  END IF;
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- Stock that action P3 (SAVE, POST, REPOST, DELETEPOST) on purchase document P2 of module P1
--- (AP-IN, AP-RET, AP-DN) would take below zero, as item, location and the quantity after (base
--- unit). A purchase's repost counts the lines the form staged in dorvolio_sys_tem_ap_in (and
--- empties it), a return or debit note its stored lines going out; REPOST and DELETEPOST first
--- give back what the document's posting moved. Nothing when the setting STOCK_NEGATIVE allows it.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
-BEGIN
-  SELECT M.var_itemid AS `Item Id`, M.var_locid AS `Location Id`,
-         ROUND(COALESCE((SELECT SUM(B.dou_qty) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = M.var_itemid AND B.var_locid = M.var_locid), 0) + SUM(M.dou_qty), 6) AS `Quantity After`
-    FROM (SELECT T.var_itemid, T.var_locid, T.dou_qty * COALESCE(U.dou_con, 1) AS dou_qty
-            FROM dorvolio_sys_tem_ap_in T LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = T.var_itemid AND U.var_uomid = T.var_uomid
-           WHERE P1 = 'AP-IN' AND P3 = 'REPOST' AND T.var_id = P2
-          UNION ALL
-          SELECT D.var_itemid, D.var_locid, -(D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
-            FROM dorvolio_ap_ret_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
-           WHERE P1 = 'AP-RET' AND P3 <> 'DELETEPOST' AND D.var_id = P2 AND D.var_type = 'Purchase Inventory'
-          UNION ALL
-          SELECT D.var_itemid, D.var_locid, -(D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
-            FROM dorvolio_ap_dn_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
-           WHERE P1 = 'AP-DN' AND P3 <> 'DELETEPOST' AND D.var_id = P2 AND D.var_type = 'Purchase Inventory'
-          UNION ALL
-          SELECT var_itemid, var_locid, -dou_qty FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2 AND P3 IN ('REPOST', 'DELETEPOST')) M
-   WHERE COALESCE(M.var_itemid, '') <> '' AND COALESCE((SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'STOCK_NEGATIVE'), 'FALSE') <> 'TRUE'
-   GROUP BY M.var_itemid, M.var_locid
-  HAVING SUM(M.dou_qty) < 0 AND `Quantity After` < -0.0000001;
-  DELETE FROM dorvolio_sys_tem_ap_in WHERE var_id = P2;
-END$$
-
-DELIMITER ;
 
 -- Payment grids: the purchases open for payment (amount due is what other payments left,
 -- remaining what this one leaves), and the accounts of a prepayment.
@@ -5857,258 +4563,15 @@ INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `v
   ('AP-PY', 'Prepayment', 3, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
   ('AP-PY', 'Prepayment', 4, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0);
 
-DELIMITER $$
 
--- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
--- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
--- AP_PY). P3 'AP-PY'; P4 amount decimals.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
-BEGIN
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-  INSERT INTO tmp_ap_press
-  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
-         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
-         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
-    FROM dorvolio_ap_in I
-    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
-                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
-   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
-  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
-  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
-  SET @AP_LINE = 0;
-  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
-  SELECT * FROM tmp_ap_press ORDER BY `Line`;
-  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-END$$
-
--- Payment P1 of type P2 (P3 'AP-PY'): T0 the header, T1 its lines in the grid's columns (the
--- purchases paid, or the accounts of a prepayment), T2 how it was made (tin_paid).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
-BEGIN
-  DECLARE V_VEN VARCHAR(50);
-  SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
-  SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
-  IF P2 = 'Apply to Purchase Invoice' THEN
-    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-    CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-      `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-    INSERT INTO tmp_ap_press
-    SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
-           I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
-                                  WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
-           0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
-      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
-     WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
-    UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
-    SELECT * FROM tmp_ap_press ORDER BY `Line`;
-    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-  ELSE
-    SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
-           COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
-      FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
-     WHERE D.var_id = P1 ORDER BY D.int_line;
-  END IF;
-  SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
-END$$
-
--- Credits of vendor P1 that payment P2 can apply to purchase P3 (P4 'AP-PY'; P5 decimals):
--- posted returns, debit notes and prepayments with what other payments and refunds left of them.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
-BEGIN
-  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
-         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
-                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-                                      WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
-    FROM (SELECT 'Purchase Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ap_ret WHERE var_venid = P1 AND var_status = 'Posted'
-          UNION ALL SELECT 'Debit Note', var_id, dou_net, dat_date FROM dorvolio_ap_dn WHERE var_venid = P1 AND var_status = 'Posted'
-          UNION ALL SELECT 'Prepayment', var_id, dou_net, dat_date FROM dorvolio_ap_py WHERE var_venid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
-   HAVING `Balance` > 0
-   ORDER BY C.dat_date, C.var_id;
-END$$
-
--- Payments and refunds made on purchase document P2 of type P1: for a purchase (AP-IN) each
--- payment with the credits it applied, the discount and the cash; for a return, debit note or
--- prepayment (AP-RET, AP-DN, AP-PY) the payments that applied it and the refunds of it.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  IF P1 = 'AP-IN' THEN
-    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
-           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
-      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2
-     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status
-     ORDER BY H.dat_date, H.var_id;
-  ELSE
-    SELECT 'AP-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, H.var_status AS `Status`,
-           SUM(A.dou_app) AS `Amount`
-      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
-     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
-    UNION ALL
-    SELECT 'AP-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, SUM(R.dou_amt + R.dou_app)
-      FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-     WHERE R.var_refid = P2
-     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
-     ORDER BY 3, 2;
-  END IF;
-END$$
-
--- Posts the Open payment P1 for user P2 (P3, P4 -1). Paying purchases: debit the vendor's
--- payables with what the lines clear, credit the cash account with the cash, the discount
--- received (DISC-AP) with the discount, and for the credits applied the account of each: a GL
--- account itself, the account a prepayment was paid to, the payables for a return or debit
--- note. A prepayment: debit its accounts, credit the cash account. The payment becomes Posted.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
-BEGIN
-  DECLARE V_JID INT;
-  DECLARE V_VEN, V_ACC, V_CLA, V_TYPE, V_AP VARCHAR(50);
-  DECLARE V_DATE DATETIME;
-  DECLARE V_REF VARCHAR(255);
-  DECLARE V_DESC VARCHAR(2000);
-  DECLARE V_RATE DOUBLE;
-  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_py WHERE var_id = P1 AND var_status = 'Open') THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open payment can be posted.';
-  END IF;
-  SELECT H.var_venid, H.var_accid, H.var_claid, H.var_type, H.dat_date, H.var_ref, H.var_desc, IF(H.dou_rate > 0, H.dou_rate, 1)
-    INTO V_VEN, V_ACC, V_CLA, V_TYPE, V_DATE, V_REF, V_DESC, V_RATE FROM dorvolio_ap_py H WHERE H.var_id = P1;
-  SET V_AP = DORVOLIO_FUN_AP_ACC('AP', V_VEN, (SELECT var_groupid FROM dorvolio_mt_ven WHERE var_id = V_VEN));
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
-  IF V_TYPE = 'Apply to Purchase Invoice' THEN
-    INSERT INTO tmp_ap_je
-    SELECT 1, V_AP, COALESCE(NULLIF(D.var_claid, ''), V_CLA), CONCAT('payables of vendor ', V_VEN), D.dou_funamt + D.dou_fundisc + D.dou_funapp, 0
-      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 3, DORVOLIO_FUN_AP_ACC('DISC-AP', '', ''), V_CLA, 'discount received (DISC-AP)', 0, SUM(D.dou_fundisc) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 4, CASE A.var_doctype WHEN 'Apply to GL Account' THEN A.var_docid
-                                 WHEN 'Prepayment' THEN (SELECT X.var_docid FROM dorvolio_ap_py_det X WHERE X.var_id = A.var_docid ORDER BY X.int_line LIMIT 1)
-                                 ELSE V_AP END,
-           COALESCE(NULLIF(A.var_claid, ''), V_CLA), CONCAT(A.var_doctype, ' ', COALESCE(A.var_docid, '')), 0, A.dou_funapp
-      FROM dorvolio_ap_py_app A WHERE A.var_id = P1;
-  ELSE
-    INSERT INTO tmp_ap_je
-    SELECT 1, D.var_docid, COALESCE(NULLIF(D.var_claid, ''), V_CLA), COALESCE(NULLIF(D.var_desc, ''), 'prepayment'), D.dou_funamt, 0
-      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1;
-  END IF;
-  CALL DORVOLIO_PRO_AP_JOURNAL('AP-PY', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  UPDATE dorvolio_ap_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
-  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
-END$$
-
--- Takes the posting of payment P1 away (user P2); P3 = 1 posts it again.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
-BEGIN
-  DECLARE V_JID INT;
-  SELECT int_jid INTO V_JID FROM dorvolio_ap_py WHERE var_id = P1;
-  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
-  UPDATE dorvolio_ap_py SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
-  IF P3 = 1 THEN
-    CALL DORVOLIO_PRO_POST_AP_PY_1(P1, P2, -1, -1);
-  ELSE
-    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
-  END IF;
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- Defaults of a refund or a payment made from document P3 of type P1 (AP-IN, AP-RET, AP-DN,
--- AP-PY) of vendor P2: T0 the vendor's payment method, T1 the cash account (CASH-PMT to pay a
--- purchase, CASH-RCP to receive a refund), T2 what is still to pay on a purchase, T3 what is
--- still to refund of a credit.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
-BEGIN
-  DECLARE V_TYPE VARCHAR(20) DEFAULT IF(P1 = 'AP-IN', 'CASH-PMT', 'CASH-RCP');
-  SELECT COALESCE(var_pmttype, '') FROM dorvolio_mt_ven WHERE var_id = P2;
-  SELECT A.var_id, COALESCE(A.var_name, '') FROM dorvolio_mt_acc A
-   WHERE A.var_id = DORVOLIO_FUN_AP_ACC(V_TYPE, '', '');
-  SELECT ROUND(I.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP('AP-IN', I.var_id, 6), 6) FROM dorvolio_ap_in I WHERE I.var_id = P3 AND P1 = 'AP-IN';
-  SELECT ROUND(C.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP(P1, C.var_id, 6), 6)
-    FROM (SELECT var_id, dou_net FROM dorvolio_ap_ret WHERE var_id = P3 AND P1 = 'AP-RET'
-          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_dn WHERE var_id = P3 AND P1 = 'AP-DN'
-          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_py WHERE var_id = P3 AND P1 = 'AP-PY') C;
-END$$
-
-DELIMITER ;
 
 -- Routines the purchase, sales and inventory sides share: the purchase modules (AP-...) go to
 -- their _AP routine, the others as before.
 DELIMITER $$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_LOAD_DETAIL_AP(P1, P2, P3);
-  ELSE
-    BEGIN
-      IF P1 IN ('AR-QUO', 'AR-SO', 'AR-IN') THEN
-        CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
-      END IF;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_LOAD_ORDER_AP(P1, P2, P3, P4);
-  ELSE
-    BEGIN
-      IF P1 IN ('AR-IN-QUO', 'AR-IN-SO', 'AR-SO') THEN
-        CALL DORVOLIO_PRO_LOAD_ORDER_AR(P1, P2, P3, P4);
-      END IF;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(255))
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_LOAD_DEF_UOM_AP(P2, P3, P4, SUBSTRING_INDEX(COALESCE(P6, ''), ';', 1));
-  ELSE
-    BEGIN
-      IF P1 LIKE 'AR-%' THEN
-        CALL DORVOLIO_PRO_LOAD_DEF_UOM_AR(P2, P3, P4, P5, P6);
-      END IF;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP(P1, P2, P3);
-  ELSE
-    BEGIN
-      IF P1 LIKE 'AR-%' THEN
-        CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(P1, P2);
-      END IF;
-    END;
-  END IF;
-END$$
 
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(10))
@@ -6124,71 +4587,8 @@ BEGIN
   END IF;
 END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_SYS_NEGATIVE`$$
-CREATE PROCEDURE `DORVOLIO_PRO_SYS_NEGATIVE`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(20))
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_SYS_NEGATIVE_AP(P1, P2, P3);
-  ELSE
-    BEGIN
-      IF P1 LIKE 'AR-%' THEN
-        CALL DORVOLIO_PRO_SYS_NEGATIVE_AR(P1, P2, P3);
-      ELSE
-        SELECT NULL AS `Item`, NULL AS `Location`, NULL AS `Short` FROM DUAL WHERE FALSE;
-      END IF;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_LOAD_PY_HIS_AP(P1, P2);
-  ELSE
-    BEGIN
-      DECLARE V_INV VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_in', 'dorvolio_ar_in');
-      DECLARE V_PY VARCHAR(64) DEFAULT IF(P1 = 'MT-VEN', 'dorvolio_ap_py', 'dorvolio_ar_py');
-      DECLARE V_COL VARCHAR(20) DEFAULT CASE P1 WHEN 'MT-VEN' THEN 'var_venid' WHEN 'MT-EMP' THEN 'var_empid' ELSE 'var_cusid' END;
-      IF P1 IN ('MT-CUS', 'MT-EMP', 'MT-VEN') THEN
-        SET @DORVOLIO_P2 = P2;
-        IF (SELECT COUNT(*) FROM information_schema.columns C WHERE C.table_schema = DATABASE() AND C.table_name = V_INV
-              AND C.column_name IN ('var_id', 'dat_date', 'dat_due', 'var_ref', 'var_status', 'dou_net', V_COL)) = 7 THEN
-          SET @DORVOLIO_SQL = CONCAT('SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, T1.dat_due AS `Due Date`, COALESCE(T1.var_ref, '''') AS `Reference`, ',
-            'CAST(COALESCE(T1.dou_net, 0) AS DECIMAL(20, 6)) AS `Original Amount`, CAST(', 
-            IF((SELECT COUNT(*) FROM information_schema.tables T WHERE T.table_schema = DATABASE() AND T.table_name IN (V_PY, CONCAT(V_PY, '_det'))) = 2,
-               CONCAT('COALESCE((SELECT SUM(COALESCE(D.dou_amt, 0) + COALESCE(D.dou_app, 0) + COALESCE(D.dou_disc, 0)) FROM ', V_PY, '_det D INNER JOIN ', V_PY,
-                      ' P ON P.var_id = D.var_id WHERE D.var_docid = T1.var_id AND P.var_status <> ''Deleted''), 0)'), '0'),
-            ' AS DECIMAL(20, 6)) AS `Payment to Date` FROM ', V_INV, ' T1 WHERE T1.', V_COL, ' = @DORVOLIO_P2 AND T1.var_status = ''Posted'' ORDER BY T1.dat_date, T1.var_id');
-        ELSE
-          SET @DORVOLIO_SQL = 'SELECT NULL AS `Entry No`, NULL AS `Date`, NULL AS `Due Date`, NULL AS `Reference`, CAST(0 AS DECIMAL(20, 6)) AS `Original Amount`, CAST(0 AS DECIMAL(20, 6)) AS `Payment to Date` FROM DUAL WHERE 1 = 0';
-        END IF;
-        PREPARE DORVOLIO_STMT FROM @DORVOLIO_SQL;
-        EXECUTE DORVOLIO_STMT;
-        DEALLOCATE PREPARE DORVOLIO_STMT;
-      ELSE
-        SELECT T1.var_id AS `Entry No`, T1.dat_date AS `Date`, COALESCE(T1.var_ref, '') AS `Reference`,
-               COALESCE(T1.var_desc, '') AS `Description`, T1.var_status AS `Status`, SUM(T2.dou_amount) AS `Amount`
-          FROM dorvolio_cb_cac T1 INNER JOIN dorvolio_cb_cac_det T2 ON T2.var_id = T1.var_id
-         WHERE P1 = 'CB-CAR' AND T2.var_doc = P2
-         GROUP BY T1.var_id, T1.dat_date, T1.var_ref, T1.var_desc, T1.var_status
-         ORDER BY T1.dat_date, T1.var_id;
-      END IF;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_LOAD_REFUND_DEF_AP(P1, P2, P3);
-  ELSE
-    BEGIN
-
-    END;
-  END IF;
-END$$
 
 DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID`$$
 CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
@@ -6204,19 +4604,6 @@ BEGIN
   END;
 END$$
 
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_VEN_CUS`$$
-CREATE FUNCTION `DORVOLIO_FUN_EDIT_VEN_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
-BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    RETURN DORVOLIO_FUN_EDIT_VEN_CUS_AP(P1, P2, P3, P4);
-  END IF;
-  BEGIN
-    IF P1 LIKE 'AR-%' THEN
-      RETURN DORVOLIO_FUN_EDIT_CUS(P1, P2, P3, P4);
-    END IF;
-    RETURN '';
-  END;
-END$$
 
 DELIMITER ;
 
@@ -6228,45 +4615,6 @@ DELIMITER ;
 
 DELIMITER $$
 
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_IMP_EXP_MODE`$$
-CREATE FUNCTION `DORVOLIO_FUN_IMP_EXP_MODE`(P1 VARCHAR(100)) RETURNS VARCHAR(50) DETERMINISTIC
-RETURN CASE
-  WHEN P1 IN ('MT_PMT_TERM', 'Payment_Term', 'SYS_PMT_TERM_IMP') THEN 'MT_PMT_TERM'
-  WHEN P1 IN ('MT_PMT_METH', 'Master', 'SYS_PMT_METH_IMP') THEN 'MT_PMT_METH'
-  WHEN P1 IN ('Account', 'MT_ACC', 'GL_ACC_IMP') THEN 'MT_ACC'
-  WHEN P1 IN ('UnitOfMeasure', 'UM', 'MT_UOM_IMP') THEN 'MT_UOM'
-  WHEN P1 IN ('Location', 'MT_LOC_IMP') THEN 'MT_LOC'
-  WHEN P1 IN ('Class', 'MT_CLA_IMP') THEN 'MT_CLA'
-  WHEN P1 IN ('MT_CUR', 'MT_CUR_IMP') THEN 'MT_CUR'
-  WHEN P1 IN ('MT_POS', 'MT_POS_IMP') THEN 'MT_POS'
-  WHEN P1 IN ('PriceCode', 'MT_PRI_COD_IMP') THEN 'MT_PRI_COD'
-  WHEN P1 IN ('EmployeeGroup', 'MT_EMP_GRO', 'MT_EMP_GRO_IMP') THEN 'MT_EMP_GRO'
-  WHEN P1 IN ('Employee', 'MT_EMP', 'MT_EMP_IMP') THEN 'MT_EMP'
-  WHEN P1 IN ('VendorGroup', 'VEN_GRO', 'MT_VEN_GRO', 'MT_VEN_GRO_IMP') THEN 'MT_VEN_GRO'
-  WHEN P1 IN ('Vendor', 'M_VEN', 'MT_VEN', 'MT_VEN_IMP') THEN 'MT_VEN'
-  WHEN P1 IN ('CustomerGroup', 'MT_CUS_GRO', 'MT_CUS_GRO_IMP') THEN 'MT_CUS_GRO'
-  WHEN P1 IN ('MT_CUS_ZONE', 'CT_CUS_ZONE', 'MT_CUS_ZONE_IMP') THEN 'MT_CUS_ZONE'
-  WHEN P1 IN ('Customer', 'MT_CUS_IMP') THEN 'MT_CUS'
-  WHEN P1 IN ('ItemImport', 'MT_ITE', 'MT_ITE_MAIN') THEN 'MT_ITE'
-  WHEN P1 IN ('ItemImport_1', 'MT_ITE_1', 'MT_ITE_MAIN_1') THEN 'MT_ITE_1'
-  WHEN P1 IN ('Holiday', 'MT_HOL_IMP') THEN 'MT_HOL'
-  WHEN P1 IN ('MT_USER_LOG', 'FL_USER_LOG') THEN 'FL_USER_LOG'
-  WHEN P1 IN ('ApPurchaseRequest', 'AP_PR', 'AP_PR_IMP') THEN 'AP_PR'
-  WHEN P1 IN ('ApPurchaseOrder', 'AP_PO', 'AP_PO_IMP') THEN 'AP_PO'
-  WHEN P1 IN ('ApInvoice', 'AP_IN', 'AP_IN_IMP') THEN 'AP_IN'
-  WHEN P1 IN ('ApDebitNote', '_AP_DN', 'AP_DN', 'AP_DN_IMP') THEN 'AP_DN'
-  WHEN P1 IN ('ArQuotation', 'QUO', 'AR_QUO', 'AR_QUO_IMP') THEN 'AR_QUO'
-  WHEN P1 IN ('ArSalesOrder', 'AR_SO', 'AR_SO_IMP') THEN 'AR_SO'
-  WHEN P1 IN ('ArInvoice', 'AR_AR_IN', 'AR_IN', 'AR_IN_IMP') THEN 'AR_IN'
-  WHEN P1 IN ('ArCreditNote', 'AR_CN', 'AR_CN_IMP') THEN 'AR_CN'
-  WHEN P1 IN ('InventoryTransfer', 'IC_TF', 'IC_TF_IMP') THEN 'IC_TF'
-  WHEN P1 IN ('JournalEntryImport', 'GL_JE', 'GL_JE_IMP') THEN 'GL_JE'
-  WHEN P1 IN ('ItemGroup', 'MT_ITE_GRO', 'MT_ITE_GRO_IMP') THEN 'MT_ITE_GRO'
-  WHEN P1 IN ('AR_IN_POS', 'POS_ARIN_IMP') THEN 'AR_IN_POS'
-  WHEN P1 IN ('FixedAssetItem', 'FA_ITE', 'MT_LOC_ITE_IMP') THEN 'FA_ITE'
-  WHEN P1 LIKE '%\_IMP' THEN LEFT(P1, CHAR_LENGTH(P1) - 4)
-  ELSE P1
-END$$
 
 -- The masters whose import copies the sheet into the table as it is (SYS_IE.IMP_GENERAL): the
 -- table of mode P1, or NULL.
@@ -6275,81 +4623,7 @@ CREATE FUNCTION `DORVOLIO_FUN_IMP_EXP_TABLE`(P1 VARCHAR(50)) RETURNS VARCHAR(64)
 RETURN IF(P1 IN ('MT_CUR', 'MT_CLA', 'MT_LOC', 'MT_PRI_COD', 'MT_UOM', 'MT_CUS_ZONE', 'MT_POS', 'MT_EMP_GRO',
                  'MT_PMT_TERM', 'MT_PMT_METH', 'MT_HOL'), CONCAT('dorvolio_', LOWER(P1)), NULL)$$
 
--- What an import checks against (P1 = FormName.ToString).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
-BEGIN
-  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
-  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
-  IF T IS NOT NULL THEN
-    -- T0: the ids there are (the first column of the table).
-    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
-                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
-  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
-    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
-    -- ('GL_ACCOUNT', P1, account).
-    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
-    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
-    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-  ELSEIF M = 'AP_PO' THEN
-    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
-    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
-    -- the home currency, T9 payment terms.
-    SELECT var_id, var_status FROM dorvolio_ap_po;
-    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
-    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
-  END IF;
-END$$
 
--- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
--- end): one table per sheet, with the columns the same form's import reads.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
-BEGIN
-  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
-  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
-  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
-  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
-  IF T IS NOT NULL THEN
-    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
-                         AND table_name = T AND ordinal_position = 1);
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
-                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_VEN_GRO' THEN
-    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Payable Account`
-      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'MT_CUS_GRO' THEN
-    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Receivable Account`
-      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'AP_PO' THEN
-    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
-           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
-           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
-           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
-      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
-           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
-           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
-      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  END IF;
-END$$
 
 DELIMITER ;
 
@@ -6732,21 +5006,6 @@ INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `v
 
 DELIMITER $$
 
--- Rate and decimals of currency P1 ('' = the home currency) for buying (P2 'AP') or selling
--- ('AR') on date P3: C_RATE turns its amounts into home amounts, C_VALUE is the rate as
--- entered, C_TYPE the way it reads, C_DEF whether it is the home currency.
-CREATE PROCEDURE IF NOT EXISTS `DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW`(IN P1 VARCHAR(10), IN P2 VARCHAR(10), IN P3 VARCHAR(20))
-BEGIN
-  DECLARE V_CUR VARCHAR(10) DEFAULT COALESCE(NULLIF(P1, ''), (SELECT var_id FROM dorvolio_mt_cur WHERE tin_default = 1 LIMIT 1));
-  SELECT C.var_id AS C_CUR,
-         IF(C.tin_default = 1, 1, COALESCE((SELECT R.dou_rate FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_RATE,
-         IF(C.tin_default = 1, 1, COALESCE((SELECT R.dou_rate1 FROM dorvolio_mt_cur_rate R WHERE R.var_id = C.var_id AND R.var_modid = P2 AND R.dat_date <= DATE(P3) ORDER BY R.dat_date DESC LIMIT 1), 1)) AS C_VALUE,
-         COALESCE(C.var_type, 'Home To Foreign') AS C_TYPE, (C.tin_default = 1) AS C_DEF,
-         COALESCE(D.int_qty, 2) AS C_DEC_QTY, COALESCE(D.int_cost, 2) AS C_DEC_UC, COALESCE(D.int_price, 2) AS C_DEC_UP,
-         COALESCE(D.int_amt, 2) AS C_DEC_AMT, COALESCE(D.int_per, 2) AS C_DEC_PER, COALESCE(D.int_rate, 4) AS C_DEC_RATE
-    FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id
-   WHERE C.var_id = V_CUR;
-END$$
 
 -- What cash advance request P1 has been spent on: the purchase invoices paid from it
 -- (dorvolio_ap_in.var_carid), in its currency.
@@ -7328,21 +5587,6 @@ BEGIN
   SELECT ROUND(DORVOLIO_FUN_IC_COST(P3, '') * DORVOLIO_FUN_IC_CON(P3, V_UOM), 6) AS DEF_COST;
 END$$
 
--- Usage lines generated from templates P6 (a quoted list 'T1','T2') with class P2, location P3,
--- job P4 and task P5, in the order of the internal usage grid.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_GEN_TEM`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_GEN_TEM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 TEXT)
-BEGIN
-  SELECT T.var_itemid, COALESCE(I.var_name, '') AS var_itemname, T.var_desc, 'Apply to GL Account' AS var_type, NULLIF(P3, '') AS var_locid,
-         T.var_uomid, T.dou_qty, NULLIF(P2, '') AS var_claid, DORVOLIO_FUN_IC_ACC('IC-IU', T.var_itemid) AS var_accid,
-         (SELECT A.var_name FROM dorvolio_mt_acc A WHERE A.var_id = DORVOLIO_FUN_IC_ACC('IC-IU', T.var_itemid)) AS var_accname,
-         NULL AS var_app_itemid, NULL AS var_app_itemname, NULL AS var_app_acid, NULL AS var_app_acname, NULL AS var_app_batchno,
-         NULL AS var_app_locid, NULL AS int_lotid, NULL AS var_lotname, NULLIF(P4, '') AS var_jobid, NULLIF(P5, '') AS var_taskid,
-         NULL AS var_planline, NULL AS dou_cost, NULL AS dou_sub, NULL AS int_line
-    FROM dorvolio_ic_iu_form_2 T LEFT JOIN dorvolio_mt_ite I ON I.var_id = T.var_itemid
-   WHERE P1 = 'IC-IU' AND FIND_IN_SET(T.var_id, REPLACE(REPLACE(COALESCE(P6, ''), '''', ''), ' ', '')) > 0
-   ORDER BY T.var_id, T.int_line;
-END$$
 
 -- Lines of the inventory documents (P1 IC-...) and of job P3 (P1 JC-JOB: every line charged to
 -- it), in the order of their grids.
@@ -7476,51 +5720,6 @@ BEGIN
   IF P3 = 1 THEN CALL DORVOLIO_PRO_POST_IC_IU_1(P1, P2, -1, -1, -1); END IF;
 END$$
 
--- Posts the Open UOM conversion P1: each line takes its quantity of the From item out of the From
--- location at cost and puts the converted quantity (Big To Small: times the factor; Small To
--- Big: divided by it) of the To item into the To location at the same cost.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_JID, V_LINE, V_LOT INT;
-  DECLARE V_ITEM, V_LOC, V_UOM, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_CLA VARCHAR(50);
-  DECLARE V_REF VARCHAR(255);
-  DECLARE V_DESC VARCHAR(2000);
-  DECLARE V_QTY, V_FACTOR, V_TQTY, V_AMT DOUBLE;
-  DECLARE V_DATE DATETIME;
-  DECLARE C CURSOR FOR SELECT int_line, var_itemid, var_locid, var_uomid, dou_qty, var_toitemid, var_tolocid, var_touomid, var_contype,
-                              IF(dou_factor > 0, dou_factor, 1), NULLIF(int_lotid, 0), var_claid
-                         FROM dorvolio_ic_icuom_det WHERE var_id = P1 AND COALESCE(var_itemid, '') <> '' ORDER BY int_line;
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  DECLARE EXIT HANDLER FOR SQLEXCEPTION BEGIN ROLLBACK; RESIGNAL; END;
-  START TRANSACTION;
-  SELECT dat_date, var_ref, var_desc INTO V_DATE, V_REF, V_DESC FROM dorvolio_ic_icuom WHERE var_id = P1 AND var_status = 'Open' FOR UPDATE;
-  IF V_DONE = 0 THEN
-    CALL DORVOLIO_PRO_GL_JE_ADD('IC-ICUOM', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
-    OPEN C;
-    L: LOOP
-      FETCH C INTO V_LINE, V_ITEM, V_LOC, V_UOM, V_QTY, V_TITEM, V_TLOC, V_TUOM, V_TYPE, V_FACTOR, V_LOT, V_CLA;
-      IF V_DONE = 1 THEN LEAVE L; END IF;
-      IF V_QTY > 0 THEN
-        CALL DORVOLIO_PRO_IC_OUT('IC-ICUOM', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY * DORVOLIO_FUN_IC_CON(V_ITEM, V_UOM), V_DATE, V_AMT);
-        SET V_AMT = ROUND(V_AMT, 6), V_TQTY = IF(V_TYPE = 'Small To Big', V_QTY / V_FACTOR, V_QTY * V_FACTOR);
-        CALL DORVOLIO_PRO_IC_IN('IC-ICUOM', P1, V_LINE, V_TITEM, V_TLOC, NULL, V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM),
-                                V_AMT / (V_TQTY * DORVOLIO_FUN_IC_CON(V_TITEM, V_TUOM)), V_DATE);
-        UPDATE dorvolio_ic_icuom_det SET dou_toqty = V_TQTY, dou_cost = V_AMT WHERE var_id = P1 AND int_line = V_LINE;
-        IF COALESCE(DORVOLIO_FUN_IC_ACC('IC', V_TITEM), '') <> COALESCE(DORVOLIO_FUN_IC_ACC('IC', V_ITEM), '') THEN
-          CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_TITEM), CONCAT('Inventory of ', V_TITEM), V_AMT, V_CLA);
-          CALL DORVOLIO_PRO_GL_JE_LINE(V_JID, DORVOLIO_FUN_IC_ACC('IC', V_ITEM), CONCAT('Inventory of ', V_ITEM), -V_AMT, V_CLA);
-        END IF;
-      END IF;
-    END LOOP;
-    CLOSE C;
-    UPDATE dorvolio_ic_icuom SET var_status = 'Posted', var_post = P2, dat_post = NOW(),
-           int_jid = IF(EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID), V_JID, NULL) WHERE var_id = P1;
-    IF NOT EXISTS (SELECT 1 FROM dorvolio_gl_je_det WHERE int_jid = V_JID) THEN DELETE FROM dorvolio_gl_je WHERE int_jid = V_JID; END IF;
-  END IF;
-  COMMIT;
-END$$
 
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_2`$$
 CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
@@ -7696,25 +5895,6 @@ DELIMITER ;
 -- front of the branches they had.
 DELIMITER $$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
-BEGIN
-  IF P1 LIKE 'IC-%' OR P1 = 'JC-JOB' THEN
-    CALL DORVOLIO_PRO_LOAD_DETAIL_IC(P1, P2, P3);
-  ELSE
-    BEGIN
-  IF P1 LIKE 'AP-%' THEN
-    CALL DORVOLIO_PRO_LOAD_DETAIL_AP(P1, P2, P3);
-  ELSE
-    BEGIN
-      IF P1 IN ('AR-QUO', 'AR-SO', 'AR-IN') THEN
-        CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
-      END IF;
-    END;
-  END IF;
-    END;
-  END IF;
-END$$
 
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DEF_UOM`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DEF_UOM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(255))
@@ -7797,70 +5977,7 @@ BEGIN
   END;
 END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
-BEGIN
-  IF P3 = 'CB-CAC' THEN
-    CALL DORVOLIO_PRO_LOAD_PY_CB(P1);
-  ELSE
-    BEGIN
-  DECLARE V_VEN VARCHAR(50);
-  SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
-  SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
-  IF P2 = 'Apply to Purchase Invoice' THEN
-    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-    CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-      `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-    INSERT INTO tmp_ap_press
-    SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
-           I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
-                                  WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
-           0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
-      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
-     WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
-    UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
-    SELECT * FROM tmp_ap_press ORDER BY `Line`;
-    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-  ELSE
-    SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
-           COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
-      FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
-     WHERE D.var_id = P1 ORDER BY D.int_line;
-  END IF;
-  SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
-BEGIN
-  IF P3 = 'CB-CAC' THEN
-    CALL DORVOLIO_PRO_LOAD_PY_PRESS_CB(P1, P2, P4);
-  ELSE
-    BEGIN
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-  INSERT INTO tmp_ap_press
-  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
-         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
-         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
-    FROM dorvolio_ap_in I
-    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
-                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
-   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
-  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
-  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
-  SET @AP_LINE = 0;
-  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
-  SELECT * FROM tmp_ap_press ORDER BY `Line`;
-  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-    END;
-  END IF;
-END$$
 
 DELIMITER ;
 
@@ -7961,51 +6078,6 @@ BEGIN
   END IF;
 END$$
 
--- Payment status of sales document P2 of type P1 (AR-IN, AR-RET, AR-CN; AR-PY: the invoices and
--- credits receipt P2 touches): Unpaid, Partially Paid or Fully Paid against its total. An invoice
--- also updates the invoiced status of the quotations and orders its lines come from.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_TYPE VARCHAR(20);
-  DECLARE V_DOC VARCHAR(50);
-  DECLARE C CURSOR FOR
-    SELECT 'AR-IN', var_docid FROM dorvolio_ar_py_det WHERE P1 = 'AR-PY' AND var_id = P2 AND COALESCE(var_docid, '') <> ''
-    UNION SELECT IF(var_doctype = 'Sales Return', 'AR-RET', 'AR-CN'), var_docid FROM dorvolio_ar_py_app
-     WHERE P1 = 'AR-PY' AND var_id = P2 AND var_doctype IN ('Sales Return', 'Credit Note')
-    UNION SELECT 'AR-IN', var_num FROM dorvolio_ar_py_app WHERE P1 = 'AR-PY' AND var_id = P2 AND COALESCE(var_num, '') <> ''
-    UNION SELECT CONCAT('#', var_potype), var_poid FROM dorvolio_ar_in_det
-     WHERE P1 = 'AR-IN' AND var_id = P2 AND var_potype IN ('AR-QUO', 'AR-SO') AND COALESCE(var_poid, '') <> '';
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  SET @@SESSION.max_sp_recursion_depth = 4;
-  IF P1 <> 'AR-PY' THEN
-    SET @PAID = DORVOLIO_FUN_AR_PY_PAID(P1, P2, 6);
-    SET @S = NULL;
-    SET @SQL = CONCAT('SELECT IF(? <= 0, ''Unpaid'', IF(? >= ROUND(dou_net, 6) - 0.000001, ''Fully Paid'', ''Partially Paid'')) INTO @S FROM ',
-                      IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')), ' WHERE var_id = ?');
-    SET @ID = P2;
-    PREPARE S FROM @SQL;
-    EXECUTE S USING @PAID, @PAID, @ID;
-    DEALLOCATE PREPARE S;
-    SET @SQL = CONCAT('UPDATE ', IF(P1 = 'AR-RET', 'dorvolio_ar_ret', IF(P1 = 'AR-CN', 'dorvolio_ar_cn', 'dorvolio_ar_in')),
-                      ' SET var_pmtstatus = @S WHERE var_id = ?');
-    PREPARE S FROM @SQL;
-    EXECUTE S USING @ID;
-    DEALLOCATE PREPARE S;
-  END IF;
-  OPEN C;
-  L: LOOP
-    FETCH C INTO V_TYPE, V_DOC;
-    IF V_DONE = 1 THEN LEAVE L; END IF;
-    IF V_TYPE LIKE '#%' THEN
-      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR(SUBSTRING(V_TYPE, 2), V_DOC);
-    ELSE
-      CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR(V_TYPE, V_DOC);
-    END IF;
-  END LOOP;
-  CLOSE C;
-END$$
 
 DELIMITER ;
 
@@ -8092,86 +6164,8 @@ BEGIN
   SELECT tin_paid FROM dorvolio_ar_py WHERE var_id = P1 AND tin_paid <> 0;
 END$$
 
--- Credits of customer P1 that receipt P2 can apply to invoice P3 (P5 decimals): posted returns,
--- credit notes and prepayments with what other receipts and refunds left of them.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P5 INT)
-BEGIN
-  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
-         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
-                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
-                         - COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
-                                      WHERE R.var_docid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
-    FROM (SELECT 'Sales Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ar_ret WHERE var_cusid = P1 AND var_status = 'Posted'
-          UNION ALL SELECT 'Credit Note', var_id, dou_net, dat_date FROM dorvolio_ar_cn WHERE var_cusid = P1 AND var_status = 'Posted'
-          UNION ALL SELECT 'Prepayment', var_id, dou_amt, dat_date FROM dorvolio_ar_py WHERE var_cusid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
-   HAVING `Balance` > 0
-   ORDER BY C.dat_date, C.var_id;
-END$$
 
--- Receipts and refunds made on sales document P2 of type P1: for an invoice (AR-IN) each receipt
--- with the credits it applied, the discount and the cash; for a return, credit note or
--- prepayment (AR-RET, AR-CN, AR-PY) the receipts that applied it and the refunds of it.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AR`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  IF P1 = 'AR-IN' THEN
-    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
-           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
-      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted'
-     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status ORDER BY H.dat_date, H.var_id;
-  ELSE
-    SELECT 'AR-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`,
-           H.var_status AS `Status`, A.dou_app AS `Amount`
-      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype <> 'Apply to GL Account' AND H.var_status <> 'Deleted'
-    UNION ALL
-    SELECT 'AR-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, R.dou_amt
-      FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
-     WHERE R.var_docid = P2 AND H.var_status <> 'Deleted'
-     ORDER BY 3, 2;
-  END IF;
-END$$
 
--- Posts the Open receipt P1 for user P2: the cash account (and the discount allowed, and the
--- account of each GL application) against the customer's receivable; a prepayment puts its cash
--- lines against its prepayment account. Applying a credit note or return moves receivable to
--- receivable; a prepayment applied comes off its prepayment account.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_PY_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
-BEGIN
-  DECLARE V_TYPE, V_CUS, V_CUSGRO, V_ACC, V_CLA VARCHAR(100);
-  DECLARE V_DATE DATETIME;
-  DECLARE V_JID INT;
-  SELECT H.var_type, H.var_cusid, COALESCE(C.var_groupid, ''), H.var_accid, COALESCE(H.var_claid, ''), H.dat_date
-    INTO V_TYPE, V_CUS, V_CUSGRO, V_ACC, V_CLA, V_DATE
-    FROM dorvolio_ar_py H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
-   WHERE H.var_id = P1 AND H.var_status = 'Open';
-  IF V_CUS IS NULL THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open receipt can be posted.';
-  END IF;
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
-  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
-  IF V_TYPE = 'Apply to Sale Invoice' THEN
-    INSERT INTO dorvolio_tmp_ar_je
-    SELECT 1, V_ACC, CONCAT('Receipt ', P1), V_CLA, SUM(dou_funamt), 0 FROM dorvolio_ar_py_det WHERE var_id = P1
-    UNION ALL SELECT 2, DORVOLIO_FUN_AR_ACC('DISC-AR', '', ''), 'Discount allowed', V_CLA, SUM(dou_fundisc), 0 FROM dorvolio_ar_py_det WHERE var_id = P1
-    UNION ALL SELECT 3, IF(A.var_doctype = 'Apply to GL Account', A.var_docid,
-                           IF(A.var_doctype = 'Prepayment', (SELECT var_accid FROM dorvolio_ar_py WHERE var_id = A.var_docid), DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO))),
-                     CONCAT(A.var_doctype, ' ', A.var_docid), COALESCE(A.var_claid, V_CLA), A.dou_funapp, 0
-                FROM dorvolio_ar_py_app A WHERE A.var_id = P1
-    UNION ALL SELECT 4, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Receipt ', P1), V_CLA, 0, SUM(dou_funnet) FROM dorvolio_ar_py_det WHERE var_id = P1;
-  ELSE
-    INSERT INTO dorvolio_tmp_ar_je
-    SELECT 1, var_accid, COALESCE(NULLIF(var_desc, ''), CONCAT('Receipt ', P1)), var_claid, dou_funamt, 0 FROM dorvolio_ar_py_det WHERE var_id = P1
-    UNION ALL SELECT 2, V_ACC, CONCAT('Prepayment ', P1), V_CLA, 0, SUM(dou_funamt) FROM dorvolio_ar_py_det WHERE var_id = P1;
-  END IF;
-  CALL DORVOLIO_PRO_AR_JOURNAL('AR-PY', P1, V_DATE, CONCAT('Receipt ', P1, ' from ', V_CUS), P2, V_JID);
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
-  UPDATE dorvolio_ar_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
-  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AR('AR-PY', P1);
-END$$
 
 -- Posted receipt P1: P3 = 1 posts it again as it now stands, P3 = 0 deletes the posting.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_PY_2`$$
@@ -8190,104 +6184,13 @@ DELIMITER ;
 
 DELIMITER $$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
-BEGIN
-  IF P3 = 'AR-PY' THEN
-    CALL DORVOLIO_PRO_LOAD_PY_AR(P1, P2);
-  ELSE
-    BEGIN
-      IF P3 = 'CB-CAC' THEN
-        CALL DORVOLIO_PRO_LOAD_PY_CB(P1);
-      ELSE
-        BEGIN
-      DECLARE V_VEN VARCHAR(50);
-      SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
-      SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
-      IF P2 = 'Apply to Purchase Invoice' THEN
-        DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-        CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-          `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-        INSERT INTO tmp_ap_press
-        SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
-               I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
-                                      WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
-               0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
-          FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
-         WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
-        UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
-        SELECT * FROM tmp_ap_press ORDER BY `Line`;
-        DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-      ELSE
-        SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
-               COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
-          FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
-         WHERE D.var_id = P1 ORDER BY D.int_line;
-      END IF;
-      SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
-        END;
-      END IF;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
-BEGIN
-  IF P3 = 'AR-PY' THEN
-    CALL DORVOLIO_PRO_LOAD_PY_PRESS_AR(P1, P2, P4);
-  ELSE
-    BEGIN
-      IF P3 = 'CB-CAC' THEN
-        CALL DORVOLIO_PRO_LOAD_PY_PRESS_CB(P1, P2, P4);
-      ELSE
-        BEGIN
-      DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-      CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-        `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-      INSERT INTO tmp_ap_press
-      SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
-             ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-                                          WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
-             0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
-        FROM dorvolio_ap_in I
-        LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
-                     FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
-       WHERE I.var_venid = P1 AND I.var_status = 'Posted';
-      UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
-      DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
-      SET @AP_LINE = 0;
-      UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
-      SELECT * FROM tmp_ap_press ORDER BY `Line`;
-      SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
-      DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-        END;
-      END IF;
-    END;
-  END IF;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
-BEGIN
-  IF P4 = 'AR-PY' THEN
-    CALL DORVOLIO_PRO_LOAD_PY_APP_PRESS_AR(P1, P2, P3, P5);
-  ELSE
-    BEGIN
-      SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
-             ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-                                          WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
-                             - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-                                          WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
-        FROM (SELECT 'Purchase Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ap_ret WHERE var_venid = P1 AND var_status = 'Posted'
-              UNION ALL SELECT 'Debit Note', var_id, dou_net, dat_date FROM dorvolio_ap_dn WHERE var_venid = P1 AND var_status = 'Posted'
-              UNION ALL SELECT 'Prepayment', var_id, dou_net, dat_date FROM dorvolio_ap_py WHERE var_venid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
-       HAVING `Balance` > 0
-       ORDER BY C.dat_date, C.var_id;
-    END;
-  END IF;
-END$$
 
+-- Payments made on document P2 of module P1, one row each, the amount last (AP_PY_HIS_1/2,
+-- CB_CAC_HIS; CB-CAR: the clearances of a cash advance request). For MT-CUS, MT-EMP (the
+-- invoices of a customer or sales representative) and MT-VEN (of a vendor), P2 is the party
+-- (MT_IN_HIS): one row per posted invoice with its original amount and the payments to date.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
 BEGIN
@@ -8339,164 +6242,6 @@ DELIMITER ;
 -- (SYS_IE_ITE sheet 1, Item List and Inventory Balance), the vendors and the purchase orders.
 -- ---------------------------------------------------------------------------------------------
 
-DELIMITER $$
-
--- What an import checks against (P1 = FormName.ToString).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
-BEGIN
-  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
-  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
-  IF T IS NOT NULL THEN
-    -- T0: the ids there are (the first column of the table).
-    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
-                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
-  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
-    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
-    -- ('GL_ACCOUNT', P1, account).
-    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
-    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
-    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-  ELSEIF M = 'AP_PO' THEN
-    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
-    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
-    -- the home currency, T9 payment terms.
-    SELECT var_id, var_status FROM dorvolio_ap_po;
-    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
-    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
-  ELSEIF M = 'MT_ITE' THEN
-    -- Items (SYS_IE_ITE, SHEET1): T0 the items, T1 their base units, T2 the account mappings,
-    -- T3 units, T4 item groups, T5 accounts, T6 vendors, T7 the additional costs (their names
-    -- head the extra COGS columns), T8 the numbering formats of items by format id ('DEFAULT' the
-    -- module's own), T9 price codes, T10 currencies, T11 the default accounts of the groups.
-    SELECT var_id AS `Item ID`, var_itemcode AS `Item Code`, var_barcode AS `Barcode`, var_create, dat_create FROM dorvolio_mt_ite;
-    SELECT var_id, var_uomid, tin_pur, tin_sal FROM dorvolio_mt_ite_uom WHERE tin_def = 1;
-    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
-    SELECT var_id, var_name FROM dorvolio_mt_uom;
-    SELECT var_id, var_name FROM dorvolio_mt_ite_gro;
-    SELECT var_id, var_name FROM dorvolio_mt_acc;
-    SELECT var_id, var_name FROM dorvolio_mt_ven;
-    SELECT var_id, var_name FROM dorvolio_sys_add_cost ORDER BY int_line;
-    SELECT IF(var_modid = 'MT-ITE', 'DEFAULT', var_modid) AS `Prefix ID`, var_id, int_length, int_lastid
-      FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE';
-    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
-    SELECT var_id, var_name FROM dorvolio_mt_cur;
-    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
-  ELSEIF M = 'MT_VEN' THEN
-    -- Vendors: T0 vendors, T1 account mappings, T2 currencies, T3 terms, T4 payment methods,
-    -- T5 vendor groups, T6 accounts, T7 the MT-VEN numbering, T8 the vendors' optional fields
-    -- (id, name), T9 their values (field, vendor).
-    SELECT var_id, var_name FROM dorvolio_mt_ven;
-    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
-    SELECT var_id, var_name FROM dorvolio_mt_cur;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
-    SELECT var_id, var_name FROM dorvolio_mt_ven_gro;
-    SELECT var_id, var_name FROM dorvolio_mt_acc;
-    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
-    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
-    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
-  END IF;
-END$$
-
--- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
--- end): one table per sheet, with the columns the same form's import reads.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
-BEGIN
-  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
-  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
-  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
-  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
-  IF T IS NOT NULL THEN
-    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
-                         AND table_name = T AND ordinal_position = 1);
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
-                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_VEN_GRO' THEN
-    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Payable Account`
-      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'MT_CUS_GRO' THEN
-    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Receivable Account`
-      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'AP_PO' THEN
-    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
-           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
-           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
-           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
-      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
-           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
-           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
-      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'MT_ITE' THEN
-    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
-    -- the additional costs AC1..AC5.
-    SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
-        I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
-        I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
-        I.var_desc_pur AS `Purchase Description`, I.var_desc_sal AS `Sales Description`, I.var_desc AS `Additional Information`,
-        CAST(I.tin_no_disc AS SIGNED) AS `No Sales Discount`, CAST(I.tin_no_sal AS SIGNED) AS `No Sellable`, CAST(I.tin_vat AS SIGNED) AS `VAT`,
-        CAST(I.tin_wht AS SIGNED) AS `WHT`, CAST(I.tin_sct AS SIGNED) AS `SCT`, CAST(I.tin_lot AS SIGNED) AS `Require Lot Number`,
-        CAST(I.tin_inactive AS SIGNED) AS `Inactive`, I.var_venid AS `Preffered Vendor ID`,
-        IF(COALESCE(I.var_prefix, '''') IN ('''', ''MT-ITE''), ''DEFAULT'', I.var_prefix) AS `Prefix ID`, I.var_leasing_1 AS `Project`,
-        I.var_leasing_2 AS `House Type`, I.var_leasing_3 AS `House No`, I.var_leasing_4 AS `Street No`';
-    SET @IMP_EXP_SQL = CONCAT(@IMP_EXP_SQL, (SELECT GROUP_CONCAT(CONCAT(', (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = ', QUOTE(T.t),
-        ' AND var_groupid = I.var_id AND var_subgroupid = ', QUOTE(T.s), ') AS `', REPLACE(T.c, '`', ''), '`') ORDER BY T.o SEPARATOR '')
-      FROM (SELECT 1 AS o, 'IC' AS t, 'NA' AS s, 'Inventory (Asset)' AS c UNION ALL SELECT 2, 'REVENUE', 'NA', 'Sale'
-            UNION ALL SELECT 3, 'REVENUE_RETURN', 'NA', 'Sale Return' UNION ALL SELECT 4, 'COGS', 'NA', 'Cost of Goods Sold (COGS)'
-            UNION ALL SELECT 4 + int_line, 'COGS', var_id, var_name FROM dorvolio_sys_add_cost WHERE var_id IN ('AC1', 'AC2', 'AC3', 'AC4', 'AC5')
-            UNION ALL SELECT 10, 'IC-IU', 'NA', 'Internal Usage Expense' UNION ALL SELECT 11, 'IC-IA', 'NA', 'Inventory Adjustment Expense'
-            UNION ALL SELECT 12, 'UNEARNED_REVENUE', 'NA', 'Unearned Revenue' UNION ALL SELECT 13, 'DEFERRED_DISCOUNT', 'NA', 'Deferred Discount'
-            UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
-      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_ITE_1' THEN
-    -- Inventory Balance: the stock on hand of each item by location, in its base unit.
-    SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`, I.var_uomid AS `UOM Code`, B.var_locid AS `Location ID`,
-           SUM(B.dou_qty) AS `Quantity`, SUM(B.dou_qty * B.dou_cost) AS `Cost`
-      FROM dorvolio_mt_ite I INNER JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id
-     WHERE (F IS NULL OR I.var_id >= F) AND (L IS NULL OR I.var_id <= L)
-     GROUP BY I.var_id, I.var_name, I.var_uomid, B.var_locid HAVING SUM(B.dou_qty) <> 0 ORDER BY I.var_id, B.var_locid;
-  ELSEIF M = 'MT_VEN' THEN
-    -- SHEET1 the vendors (New = 1 asks the import for a new Vendor ID), SHEET2 the values of
-    -- their optional fields, one column per field.
-    SELECT 0 AS `New`, V.var_id AS `Vendor ID`, V.var_name AS `Name`, V.var_name_other AS `Name (Second Language)`,
-           V.var_name_con AS `Contact Person`, V.var_tel1 AS `Phone`, V.var_tel2 AS `Phone 2`, V.var_fax AS `Fax`, V.var_web AS `Website`,
-           V.var_email AS `Email`, V.var_addr AS `Address`, V.var_desc AS `Description`, V.var_groupid AS `Vendor Group Code`,
-           COALESCE(A.var_accid, V.var_accid) AS `Payable Account`, V.var_tax AS `Tax ID`, V.var_term AS `Payment Term Code`,
-           V.var_pmttype AS `Payment Method Code`, V.var_cur AS `Currency Code`, V.dou_limit AS `Credit Limit`, V.tin_inactive AS `Inactive`
-      FROM dorvolio_mt_ven V LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP' AND A.var_groupid = V.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR V.var_id >= F) AND (L IS NULL OR V.var_id <= L) ORDER BY V.var_id;
-    SET @IMP_EXP_SQL = CONCAT('SELECT V.var_id AS `Vendor ID`',
-      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
-        ' AND var_modid = ''MT_VEN'' AND var_num = V.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
-        FROM dorvolio_mt_of WHERE tin_ven = 1), ''),
-      ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  END IF;
-END$$
-
-DELIMITER ;
 
 -- ===== AR jobs helper (issue 13), block 4: sales return lines, refunds, instalment schedules, shared dispatchers =====
 
@@ -8584,17 +6329,6 @@ BEGIN
   SELECT dat_date, COALESCE(var_name, '') AS var_name FROM dorvolio_mt_hol ORDER BY dat_date;
 END$$
 
--- The lines of sales document P3 of module P1 and type P2 (see DORVOLIO_PRO_LOAD_DETAIL_AR_DOC);
--- the schedules of an invoice (AR-PY-SD, AR-PY-SD1) from DORVOLIO_PRO_LOAD_DETAIL_AR_SD.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
-BEGIN
-  IF P1 IN ('AR-PY-SD', 'AR-PY-SD1') THEN
-    CALL DORVOLIO_PRO_LOAD_DETAIL_AR_SD(P1, P3);
-  ELSE
-    CALL DORVOLIO_PRO_LOAD_DETAIL_AR(P1, P2, P3);
-  END IF;
-END$$
 
 -- Invoice P1's instalments again: the unpaid ones of each schedule are worked out anew from what
 -- is still owed (P2 decimals), equal principal over the same number of instalments.
@@ -8661,38 +6395,6 @@ BEGIN
    WHERE var_id = P1 ORDER BY dat_date, int_line;
 END$$
 
--- What has been received on sales document P2 of type P1 (AR-IN, AR-RET, AR-CN: by receipts,
--- applied credits and discounts of receipts that are not deleted; AR-PY: the receipt's own
--- applications and refunds), in P3 decimals. AR-PY-SD1: what an instalment schedule of invoice P2
--- is to collect, its total less what receipts outside the schedule paid.
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AR_PY_PAID`$$
-CREATE FUNCTION `DORVOLIO_FUN_AR_PY_PAID`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
-BEGIN
-  DECLARE V DOUBLE DEFAULT 0;
-  IF P1 = 'AR-IN' THEN
-    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
-      FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
-  ELSEIF P1 IN ('AR-RET', 'AR-CN') THEN
-    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
-      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype IN ('Sale Return', 'Sales Return', 'Credit Note') AND H.var_status <> 'Deleted';
-    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
-                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
-  ELSEIF P1 = 'AR-PY' THEN
-    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
-      FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype = 'Prepayment' AND H.var_status <> 'Deleted';
-    SET V = V + COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
-                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
-  ELSEIF P1 = 'AR-PY-SD1' THEN
-    SELECT COALESCE(MAX(I.dou_net), 0) - COALESCE(SUM(IF(H.tin_paid_sd = 1, 0, D.dou_amt + D.dou_app + D.dou_disc)), 0) INTO V
-      FROM dorvolio_ar_in I LEFT JOIN dorvolio_ar_py_det D ON D.var_docid = I.var_id
-      LEFT JOIN dorvolio_ar_py H ON H.var_id = D.var_id AND H.var_status <> 'Deleted'
-     WHERE I.var_id = P2 AND (D.var_id IS NULL OR H.var_id IS NOT NULL);
-  END IF;
-  RETURN ROUND(V, COALESCE(P3, 2));
-END$$
 
 -- Defaults of a receipt or refund of module P1 for customer P2 and document P3: T0 the customer's
 -- payment method, T1 the cash account (id, name), T2 what is still open on invoice P3 (AR-IN, for
@@ -8748,6 +6450,9 @@ BEGIN
    ORDER BY C.dat_date, C.var_id;
 END$$
 
+-- Receipts and refunds made on sales document P2 of type P1: for an invoice (AR-IN) each receipt
+-- with the credits it applied, the discount and the cash; for a return, credit note or
+-- prepayment (AR-RET, AR-CN, AR-PY) the receipts that applied it and the refunds of it.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AR`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
 BEGIN
@@ -8770,6 +6475,8 @@ BEGIN
   END IF;
 END$$
 
+-- The documents that use sales document P2 of type P1 (customer P3), one a line: a change of
+-- customer (P4 = 0) or the delete of its posting (P4 = 1) is refused while there is one.
 DROP FUNCTION IF EXISTS `DORVOLIO_FUN_EDIT_CUS`$$
 CREATE FUNCTION `DORVOLIO_FUN_EDIT_CUS`(P1 VARCHAR(20), P2 VARCHAR(50), P3 VARCHAR(50), P4 INT) RETURNS TEXT
 BEGIN
@@ -8945,6 +6652,8 @@ BEGIN
    WHERE H.var_id = V_ID;
 END$$
 
+-- The lines of sales document P3 of module P1 and type P2 (see DORVOLIO_PRO_LOAD_DETAIL_AR_DOC);
+-- the schedules of an invoice (AR-PY-SD, AR-PY-SD1) from DORVOLIO_PRO_LOAD_DETAIL_AR_SD.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR_ALL`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
 BEGIN
@@ -9328,55 +7037,7 @@ DELIMITER ;
 
 DELIMITER $$
 
--- What has been paid or applied so far on document P2 of type P1, in its own currency rounded
--- to P3 decimals: on a purchase the cash, discount and credits of the payments that are not
--- deleted; on a return, debit note or prepayment what payments applied of it and what
--- refunds took back.
-DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID_AP`$$
-CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
-BEGIN
-  DECLARE V DOUBLE DEFAULT 0;
-  IF P1 = 'AP-IN' THEN
-    SELECT COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) INTO V
-      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2 AND H.var_status <> 'Deleted';
-  ELSE
-    SELECT COALESCE(SUM(A.dou_app), 0) INTO V
-      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
-       AND H.var_status <> 'Deleted';
-    SET V = V + COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-                           WHERE R.var_refid = P2 AND H.var_status <> 'Deleted'), 0);
-  END IF;
-  RETURN ROUND(V, COALESCE(P3, 2));
-END$$
 
--- Payment status of one document from what is paid on it.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_PMT_STATUS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_AP_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  DECLARE V_NET DOUBLE;
-  DECLARE V_PAID DOUBLE;
-  DECLARE V_STATUS VARCHAR(30);
-  DECLARE V_DEC INT;
-  SET V_NET = CASE P1 WHEN 'AP-IN' THEN (SELECT dou_net FROM dorvolio_ap_in WHERE var_id = P2)
-                      WHEN 'AP-RET' THEN (SELECT dou_net FROM dorvolio_ap_ret WHERE var_id = P2)
-                      WHEN 'AP-DN' THEN (SELECT dou_net FROM dorvolio_ap_dn WHERE var_id = P2)
-                      ELSE (SELECT dou_net FROM dorvolio_ap_py WHERE var_id = P2) END;
-  SET V_DEC = COALESCE((SELECT D.int_amt FROM dorvolio_sys_decimal D WHERE D.var_id =
-                         CASE P1 WHEN 'AP-IN' THEN (SELECT var_cur FROM dorvolio_ap_in WHERE var_id = P2)
-                                 WHEN 'AP-RET' THEN (SELECT var_cur FROM dorvolio_ap_ret WHERE var_id = P2)
-                                 WHEN 'AP-DN' THEN (SELECT var_cur FROM dorvolio_ap_dn WHERE var_id = P2)
-                                 ELSE (SELECT var_cur FROM dorvolio_ap_py WHERE var_id = P2) END), 2);
-  SET V_PAID = DORVOLIO_FUN_AP_PY_PAID_AP(P1, P2, V_DEC);
-  SET V_STATUS = IF(V_PAID <= 0, 'Unpaid', IF(V_PAID >= ROUND(COALESCE(V_NET, 0), V_DEC), 'Fully Paid', 'Partially Paid'));
-  CASE P1
-    WHEN 'AP-IN' THEN UPDATE dorvolio_ap_in SET var_pmtstatus = V_STATUS WHERE var_id = P2;
-    WHEN 'AP-RET' THEN UPDATE dorvolio_ap_ret SET var_pmtstatus = V_STATUS WHERE var_id = P2;
-    WHEN 'AP-DN' THEN UPDATE dorvolio_ap_dn SET var_pmtstatus = V_STATUS WHERE var_id = P2;
-    ELSE UPDATE dorvolio_ap_py SET var_pmtstatus = V_STATUS WHERE var_id = P2 AND var_type = 'Prepayment';
-  END CASE;
-END$$
 
 -- Recomputes var_pmtstatus (Unpaid, Partially Paid, Fully Paid) of document P2 of type P1 and
 -- of the documents it pays or credits, and for a purchase or return the fulfilment of its
@@ -9724,73 +7385,6 @@ BEGIN
   DELETE FROM dorvolio_sl_ic_tran WHERE var_modid = P1 AND var_docid = P2;
 END$$
 
--- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
--- and FOC (in base units) at location into a new batch at their net home cost. The journal
--- debits inventory (item lines), the lines' accounts (account lines) and VAT input, and credits
--- WHT and the vendor's payables. The purchase becomes Posted with its journal in int_jid.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
-BEGIN
-  DECLARE V_BATCH INT;
-  DECLARE V_JID INT;
-  DECLARE V_VEN VARCHAR(50);
-  DECLARE V_DATE DATETIME;
-  DECLARE V_REF VARCHAR(255);
-  DECLARE V_DESC VARCHAR(2000);
-  DECLARE V_CLA VARCHAR(50);
-  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_in WHERE var_id = P1 AND var_status = 'Open') THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open purchase can be posted.';
-  END IF;
-  SELECT var_venid, dat_date, var_ref, var_desc, var_claid INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA FROM dorvolio_ap_in WHERE var_id = P1;
-  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
-  -- Stock in.
-  UPDATE dorvolio_ap_in_det SET int_batchno = V_BATCH WHERE var_id = P1 AND var_type = 'Purchase Inventory';
-  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
-  SELECT 'AP-IN', D.var_id, D.int_line, D.var_itemid, D.var_locid, V_BATCH, NULLIF(D.int_lotid, 0), V_DATE,
-         (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1),
-         IF((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) = 0, 0, D.dou_funnet / ((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)))
-    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
-   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '';
-  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
-  SELECT var_itemid, var_locid, int_batchno, int_lotid, SUM(dou_qty), IF(SUM(dou_qty) = 0, 0, SUM(dou_qty * dou_cost) / SUM(dou_qty)), V_DATE
-    FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-IN' AND var_docid = P1
-   GROUP BY var_itemid, var_locid, int_batchno, int_lotid;
-  -- Journal.
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
-  INSERT INTO tmp_ap_je
-  SELECT 1, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
-         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
-         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))), D.dou_funnet, 0
-    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-   WHERE D.var_id = P1;
-  INSERT INTO tmp_ap_je
-  SELECT 2, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', SUM(dou_funtaxdol), 0 FROM dorvolio_ap_in_det WHERE var_id = P1
-  UNION ALL
-  SELECT 3, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', 0, SUM(dou_funtaxdol1) FROM dorvolio_ap_in_det WHERE var_id = P1;
-  INSERT INTO tmp_ap_je
-  SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')), 0,
-         (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
-    FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN;
-  CALL DORVOLIO_PRO_AP_JOURNAL('AP-IN', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  UPDATE dorvolio_ap_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
-  -- The payment made at the purchase (AP_IN_PY, tin_paid = 1) is posted with it.
-  BEGIN
-    DECLARE V_DONE INT DEFAULT 0;
-    DECLARE V_PY VARCHAR(50);
-    DECLARE C CURSOR FOR SELECT DISTINCT H.var_id FROM dorvolio_ap_py H INNER JOIN dorvolio_ap_py_det D ON D.var_id = H.var_id
-                          WHERE D.var_docid = P1 AND H.tin_paid = 1 AND H.var_status = 'Open';
-    DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-    OPEN C;
-    L: LOOP
-      FETCH C INTO V_PY;
-      IF V_DONE = 1 THEN LEAVE L; END IF;
-      CALL DORVOLIO_PRO_POST_AP_PY_1(V_PY, P2, -1, -1);
-    END LOOP;
-    CLOSE C;
-  END;
-END$$
 
 -- Takes the posting of purchase P1 away (user P2): its journal, its stock and the posting of the
 -- payment made at the purchase; P3 = 1 posts it again (the caller has saved it back as Open),
@@ -9880,198 +7474,7 @@ INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `v
   ('AP-PY', 'Prepayment', 3, 'Description', 'Description', 200, 1, 0, 'TEXT', NULL, 1),
   ('AP-PY', 'Prepayment', 4, 'Amount', 'Amount', 90, 1, 0, 'DOUBLE', 'N2', 0);
 
-DELIMITER $$
 
--- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
--- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
--- AP_PY). P3 'AP-PY'; P4 amount decimals.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
-BEGIN
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-  INSERT INTO tmp_ap_press
-  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
-         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
-         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
-    FROM dorvolio_ap_in I
-    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
-                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
-   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
-  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
-  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
-  SET @AP_LINE = 0;
-  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
-  SELECT * FROM tmp_ap_press ORDER BY `Line`;
-  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-END$$
-
--- Payment P1 of type P2 (P3 'AP-PY'): T0 the header, T1 its lines in the grid's columns (the
--- purchases paid, or the accounts of a prepayment), T2 how it was made (tin_paid).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
-BEGIN
-  DECLARE V_VEN VARCHAR(50);
-  SELECT var_venid INTO V_VEN FROM dorvolio_ap_py WHERE var_id = P1;
-  SELECT * FROM dorvolio_ap_py WHERE var_id = P1;
-  IF P2 = 'Apply to Purchase Invoice' THEN
-    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-    CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-      `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-    INSERT INTO tmp_ap_press
-    SELECT D.var_docid, MIN(D.int_line), I.dat_date, I.dou_net, I.dat_due,
-           I.dou_net - COALESCE((SELECT SUM(X.dou_amt + X.dou_app + X.dou_disc) FROM dorvolio_ap_py_det X INNER JOIN dorvolio_ap_py H ON H.var_id = X.var_id
-                                  WHERE X.var_docid = D.var_docid AND H.var_status <> 'Deleted' AND H.var_id <> P1), 0),
-           0, MIN(D.var_desc), SUM(D.dou_disc), SUM(D.dou_amt), SUM(D.dou_amt) > 0, SUM(D.dou_app)
-      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_in I ON I.var_id = D.var_docid
-     WHERE D.var_id = P1 GROUP BY D.var_docid, I.dat_date, I.dou_net, I.dat_due;
-    UPDATE tmp_ap_press SET `Remaining` = `Amount Due` - `Discount` - `Payment` - `Credit Applied`;
-    SELECT * FROM tmp_ap_press ORDER BY `Line`;
-    DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-  ELSE
-    SELECT D.var_docid AS `Account Id`, COALESCE(A.var_name, '') AS `Account Name`, COALESCE(D.var_claid, '') AS `Class Id`,
-           COALESCE(D.var_desc, '') AS `Description`, D.dou_amt AS `Amount`
-      FROM dorvolio_ap_py_det D LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_docid
-     WHERE D.var_id = P1 ORDER BY D.int_line;
-  END IF;
-  SELECT tin_paid FROM dorvolio_ap_py WHERE var_id = P1 AND tin_paid <> 0;
-END$$
-
--- Credits of vendor P1 that payment P2 can apply to purchase P3 (P4 'AP-PY'; P5 decimals):
--- posted returns, debit notes and prepayments with what other payments and refunds left of them.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
-BEGIN
-  SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
-         ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-                                      WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
-                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-                                      WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
-    FROM (SELECT 'Purchase Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ap_ret WHERE var_venid = P1 AND var_status = 'Posted'
-          UNION ALL SELECT 'Debit Note', var_id, dou_net, dat_date FROM dorvolio_ap_dn WHERE var_venid = P1 AND var_status = 'Posted'
-          UNION ALL SELECT 'Prepayment', var_id, dou_net, dat_date FROM dorvolio_ap_py WHERE var_venid = P1 AND var_status = 'Posted' AND var_type = 'Prepayment') C
-   HAVING `Balance` > 0
-   ORDER BY C.dat_date, C.var_id;
-END$$
-
--- Payments and refunds made on purchase document P2 of type P1: for a purchase (AP-IN) each
--- payment with the credits it applied, the discount and the cash; for a return, debit note or
--- prepayment (AP-RET, AP-DN, AP-PY) the payments that applied it and the refunds of it.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_HIS_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_HIS_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
-BEGIN
-  IF P1 = 'AP-IN' THEN
-    SELECT H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, COALESCE(H.var_type, '') AS `Type`,
-           H.var_status AS `Status`, SUM(D.dou_app) AS `Applied`, SUM(D.dou_disc) AS `Discount`, SUM(D.dou_amt) AS `Cash`
-      FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-     WHERE D.var_docid = P2
-     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_type, H.var_status
-     ORDER BY H.dat_date, H.var_id;
-  ELSE
-    SELECT 'AP-PY' AS `Module`, H.var_id AS `Entry No`, H.dat_date AS `Date`, COALESCE(H.var_ref, '') AS `Reference`, H.var_status AS `Status`,
-           SUM(A.dou_app) AS `Amount`
-      FROM dorvolio_ap_py_app A INNER JOIN dorvolio_ap_py H ON H.var_id = A.var_id
-     WHERE A.var_docid = P2 AND A.var_doctype = CASE P1 WHEN 'AP-RET' THEN 'Purchase Return' WHEN 'AP-DN' THEN 'Debit Note' ELSE 'Prepayment' END
-     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
-    UNION ALL
-    SELECT 'AP-RF', H.var_id, H.dat_date, COALESCE(H.var_ref, ''), H.var_status, SUM(R.dou_amt + R.dou_app)
-      FROM dorvolio_ap_rf_1 R INNER JOIN dorvolio_ap_rf H ON H.var_id = R.var_id
-     WHERE R.var_refid = P2
-     GROUP BY H.var_id, H.dat_date, H.var_ref, H.var_status
-     ORDER BY 3, 2;
-  END IF;
-END$$
-
--- Posts the Open payment P1 for user P2 (P3, P4 -1). Paying purchases: debit the vendor's
--- payables with what the lines clear, credit the cash account with the cash, the discount
--- received (DISC-AP) with the discount, and for the credits applied the account of each: a GL
--- account itself, the account a prepayment was paid to, the payables for a return or debit
--- note. A prepayment: debit its accounts, credit the cash account. The payment becomes Posted.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT)
-BEGIN
-  DECLARE V_JID INT;
-  DECLARE V_VEN, V_ACC, V_CLA, V_TYPE, V_AP VARCHAR(50);
-  DECLARE V_DATE DATETIME;
-  DECLARE V_REF VARCHAR(255);
-  DECLARE V_DESC VARCHAR(2000);
-  DECLARE V_RATE DOUBLE;
-  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_py WHERE var_id = P1 AND var_status = 'Open') THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open payment can be posted.';
-  END IF;
-  SELECT H.var_venid, H.var_accid, H.var_claid, H.var_type, H.dat_date, H.var_ref, H.var_desc, IF(H.dou_rate > 0, H.dou_rate, 1)
-    INTO V_VEN, V_ACC, V_CLA, V_TYPE, V_DATE, V_REF, V_DESC, V_RATE FROM dorvolio_ap_py H WHERE H.var_id = P1;
-  SET V_AP = DORVOLIO_FUN_AP_ACC('AP', V_VEN, (SELECT var_groupid FROM dorvolio_mt_ven WHERE var_id = V_VEN));
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
-  IF V_TYPE = 'Apply to Purchase Invoice' THEN
-    INSERT INTO tmp_ap_je
-    SELECT 1, V_AP, COALESCE(NULLIF(D.var_claid, ''), V_CLA), CONCAT('payables of vendor ', V_VEN), D.dou_funamt + D.dou_fundisc + D.dou_funapp, 0
-      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 3, DORVOLIO_FUN_AP_ACC('DISC-AP', '', ''), V_CLA, 'discount received (DISC-AP)', 0, SUM(D.dou_fundisc) FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 4, CASE A.var_doctype WHEN 'Apply to GL Account' THEN A.var_docid
-                                 WHEN 'Prepayment' THEN (SELECT X.var_docid FROM dorvolio_ap_py_det X WHERE X.var_id = A.var_docid ORDER BY X.int_line LIMIT 1)
-                                 ELSE V_AP END,
-           COALESCE(NULLIF(A.var_claid, ''), V_CLA), CONCAT(A.var_doctype, ' ', COALESCE(A.var_docid, '')), 0, A.dou_funapp
-      FROM dorvolio_ap_py_app A WHERE A.var_id = P1;
-  ELSE
-    INSERT INTO tmp_ap_je
-    SELECT 1, D.var_docid, COALESCE(NULLIF(D.var_claid, ''), V_CLA), COALESCE(NULLIF(D.var_desc, ''), 'prepayment'), D.dou_funamt, 0
-      FROM dorvolio_ap_py_det D WHERE D.var_id = P1
-    UNION ALL
-    SELECT 2, V_ACC, V_CLA, 'cash paid', 0, SUM(D.dou_funamt) FROM dorvolio_ap_py_det D WHERE D.var_id = P1;
-  END IF;
-  CALL DORVOLIO_PRO_AP_JOURNAL('AP-PY', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  UPDATE dorvolio_ap_py SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
-  CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
-END$$
-
--- Takes the posting of payment P1 away (user P2); P3 = 1 posts it again.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_PY_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_PY_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
-BEGIN
-  DECLARE V_JID INT;
-  SELECT int_jid INTO V_JID FROM dorvolio_ap_py WHERE var_id = P1;
-  CALL DORVOLIO_PRO_AP_JOURNAL_DEL(V_JID);
-  UPDATE dorvolio_ap_py SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
-  IF P3 = 1 THEN
-    CALL DORVOLIO_PRO_POST_AP_PY_1(P1, P2, -1, -1);
-  ELSE
-    CALL DORVOLIO_PRO_UPDATE_PMT_STATUS_AP('AP-PY', P1, '');
-  END IF;
-END$$
-
-DELIMITER ;
-
-DELIMITER $$
-
--- Defaults of a refund or a payment made from document P3 of type P1 (AP-IN, AP-RET, AP-DN,
--- AP-PY) of vendor P2: T0 the vendor's payment method, T1 the cash account (CASH-PMT to pay a
--- purchase, CASH-RCP to receive a refund), T2 what is still to pay on a purchase, T3 what is
--- still to refund of a credit.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REFUND_DEF_AP`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
-BEGIN
-  DECLARE V_TYPE VARCHAR(20) DEFAULT IF(P1 = 'AP-IN', 'CASH-PMT', 'CASH-RCP');
-  SELECT COALESCE(var_pmttype, '') FROM dorvolio_mt_ven WHERE var_id = P2;
-  SELECT A.var_id, COALESCE(A.var_name, '') FROM dorvolio_mt_acc A
-   WHERE A.var_id = DORVOLIO_FUN_AP_ACC(V_TYPE, '', '');
-  SELECT ROUND(I.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP('AP-IN', I.var_id, 6), 6) FROM dorvolio_ap_in I WHERE I.var_id = P3 AND P1 = 'AP-IN';
-  SELECT ROUND(C.dou_net - DORVOLIO_FUN_AP_PY_PAID_AP(P1, C.var_id, 6), 6)
-    FROM (SELECT var_id, dou_net FROM dorvolio_ap_ret WHERE var_id = P3 AND P1 = 'AP-RET'
-          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_dn WHERE var_id = P3 AND P1 = 'AP-DN'
-          UNION ALL SELECT var_id, dou_net FROM dorvolio_ap_py WHERE var_id = P3 AND P1 = 'AP-PY') C;
-END$$
-
-DELIMITER ;
 
 -- Lines a return would take out, staged by AP_RET while checking (its purchase line and source).
 CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ap_ret` (
@@ -10246,9 +7649,6 @@ DELIMITER ;
 
 -- Routines the purchase, sales and inventory sides share: the purchase modules (AP-...) go to
 -- their _AP routine, the others as before.
-DELIMITER $$
-
-DELIMITER ;
 
 -- Payment grids: the purchases open for payment (amount due is what other payments left,
 -- remaining what this one leaves), and the accounts of a prepayment.
@@ -10273,32 +7673,6 @@ INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `v
 
 DELIMITER $$
 
--- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
--- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
--- AP_PY). P4 amount decimals.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS_AP`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P4 INT)
-BEGIN
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-  CREATE TEMPORARY TABLE tmp_ap_press (`Entry No` VARCHAR(50) PRIMARY KEY, `Line` INT, `Date` DATETIME, `Amount` DOUBLE, `Due Date` DATETIME,
-    `Amount Due` DOUBLE, `Remaining` DOUBLE, `Description` VARCHAR(2000), `Discount` DOUBLE, `Payment` DOUBLE, `Pay` TINYINT(1), `Credit Applied` DOUBLE);
-  INSERT INTO tmp_ap_press
-  SELECT I.var_id, 0, I.dat_date, I.dou_net, I.dat_due,
-         ROUND(I.dou_net - COALESCE((SELECT SUM(D.dou_amt + D.dou_app + D.dou_disc) FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py H ON H.var_id = D.var_id
-                                      WHERE D.var_docid = I.var_id AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0), COALESCE(P4, 2)),
-         0, COALESCE(M.var_desc, I.var_ref, ''), COALESCE(M.dou_disc, 0), COALESCE(M.dou_amt, 0), COALESCE(M.dou_amt, 0) > 0, COALESCE(M.dou_app, 0)
-    FROM dorvolio_ap_in I
-    LEFT JOIN (SELECT var_docid, MIN(var_desc) AS var_desc, SUM(dou_disc) AS dou_disc, SUM(dou_amt) AS dou_amt, SUM(dou_app) AS dou_app
-                 FROM dorvolio_ap_py_det WHERE var_id = P2 GROUP BY var_docid) M ON M.var_docid = I.var_id
-   WHERE I.var_venid = P1 AND I.var_status = 'Posted';
-  UPDATE tmp_ap_press SET `Remaining` = ROUND(`Amount Due` - `Discount` - `Payment` - `Credit Applied`, COALESCE(P4, 2));
-  DELETE FROM tmp_ap_press WHERE `Amount Due` <= 0 AND `Discount` + `Payment` + `Credit Applied` = 0;
-  SET @AP_LINE = 0;
-  UPDATE tmp_ap_press SET `Line` = (@AP_LINE := @AP_LINE + 1) ORDER BY `Date`, `Entry No`;
-  SELECT * FROM tmp_ap_press ORDER BY `Line`;
-  SELECT * FROM dorvolio_ap_py_app WHERE var_id = P2 ORDER BY int_line;
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_press;
-END$$
 
 -- Payment P1 of type P2: T0 the header, T1 its lines in the grid's columns (the
 -- purchases paid, or the accounts of a prepayment), T2 how it was made (tin_paid).
@@ -10468,6 +7842,8 @@ DELIMITER ;
 -- each side's rows come from its own procedure, chosen by the parameter naming the side.
 DELIMITER $$
 
+-- Payment P1 of type P2 (P3 'AP-PY'): T0 the header, T1 its lines in the grid's columns (the
+-- purchases paid, or the accounts of a prepayment), T2 how it was made (tin_paid).
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY`(IN P1 VARCHAR(50), IN P2 VARCHAR(100), IN P3 VARCHAR(20))
 BEGIN
@@ -10480,6 +7856,9 @@ BEGIN
   END IF;
 END$$
 
+-- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
+-- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
+-- AP_PY). P3 'AP-PY'; P4 amount decimals.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(20), IN P4 INT)
 BEGIN
@@ -10492,6 +7871,8 @@ BEGIN
   END IF;
 END$$
 
+-- Credits of vendor P1 that payment P2 can apply to purchase P3 (P4 'AP-PY'; P5 decimals):
+-- posted returns, debit notes and prepayments with what other payments and refunds left of them.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_APP_PRESS`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_APP_PRESS`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 INT)
 BEGIN
@@ -10961,17 +8342,6 @@ BEGIN
    ORDER BY L.var_id, L.int_line;
 END$$
 
--- The sales lines a form loads from other documents: shipments (P1 AR-SM-IN, AR-SM-RET,
--- AR-SM-CN: the lines of documents P2 for shipment P3) here, the rest in _LOAD_ORDER_AR.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`$$
-CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
-BEGIN
-  IF P1 LIKE 'AR-SM-%' THEN
-    CALL DORVOLIO_PRO_AR_SM_LINES(CONCAT('AR-', SUBSTRING(P1, 7)), P2, P3);
-  ELSE
-    CALL DORVOLIO_PRO_LOAD_ORDER_AR(P1, P2, P3, P4);
-  END IF;
-END$$
 
 -- Documents to ship (AR_SM_LIS; P1 'AR-SM'): the posted sales invoices, returns and credit notes
 -- with item lines, of customer P2 (all when blank), dated between dat_df and dat_dt unless the
@@ -11026,6 +8396,9 @@ DELIMITER ;
 -- Settings jobs (issue 10). General Setting's default-account grid: the account column is named
 -- `Account Id`, the name its lookup button and F12 list answer to (MT_GEN_SET, FL_ACC_SET_DEF).
 DELIMITER $$
+-- General settings: T0 default accounts (caption, account, name, mapping type, module, group,
+-- group line, required), T1 additional COGS types, T2 settings, T3 hierarchy levels, T4 the
+-- account groups.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_MT_GEN_SET`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_MT_GEN_SET`()
 BEGIN
@@ -11108,89 +8481,6 @@ BEGIN
 END$$
 DELIMITER ;
 
-DELIMITER $$
-
--- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
--- and FOC (in base units) at location into a new batch at their net home cost plus the
--- additional cost AP_IN_COST spread over them (dorvolio_ap_in_ac, int_keyno = line). The
--- journal debits inventory (item lines with their additional cost), the lines' accounts
--- (account lines) and VAT input, and credits WHT, the vendor's payables and, for each kind
--- AC1..AC5 of additional cost, its account (COGS-AC1..5, else COGS). The purchase becomes
--- Posted with its journal in int_jid.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
-BEGIN
-  DECLARE V_BATCH INT;
-  DECLARE V_JID INT;
-  DECLARE V_VEN VARCHAR(50);
-  DECLARE V_DATE DATETIME;
-  DECLARE V_REF VARCHAR(255);
-  DECLARE V_DESC VARCHAR(2000);
-  DECLARE V_CLA VARCHAR(50);
-  IF NOT EXISTS (SELECT 1 FROM dorvolio_ap_in WHERE var_id = P1 AND var_status = 'Open') THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an open purchase can be posted.';
-  END IF;
-  SELECT var_venid, dat_date, var_ref, var_desc, var_claid INTO V_VEN, V_DATE, V_REF, V_DESC, V_CLA FROM dorvolio_ap_in WHERE var_id = P1;
-  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
-  -- Stock in.
-  UPDATE dorvolio_ap_in_det SET int_batchno = V_BATCH WHERE var_id = P1 AND var_type = 'Purchase Inventory';
-  INSERT INTO dorvolio_sl_ic_tran (var_modid, var_docid, int_line, var_itemid, var_locid, int_batchno, int_lotid, dat_date, dou_qty, dou_cost)
-  SELECT 'AP-IN', D.var_id, D.int_line, D.var_itemid, D.var_locid, V_BATCH, NULLIF(D.int_lotid, 0), V_DATE,
-         (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1),
-         IF((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1) = 0, 0, (D.dou_funnet + COALESCE(A.dou_tac, 0)) / ((D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)))
-    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
-    LEFT JOIN (SELECT int_keyno, SUM(dou_tac1 + dou_tac2 + dou_tac3 + dou_tac4 + dou_tac5) AS dou_tac FROM dorvolio_ap_in_ac WHERE var_id = P1 GROUP BY int_keyno) A ON A.int_keyno = D.int_line
-   WHERE D.var_id = P1 AND D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '';
-  INSERT INTO dorvolio_sl_ic_batch (var_itemid, var_locid, int_batchno, int_lotid, dou_qty, dou_cost, dat_date)
-  SELECT var_itemid, var_locid, int_batchno, int_lotid, SUM(dou_qty), IF(SUM(dou_qty) = 0, 0, SUM(dou_qty * dou_cost) / SUM(dou_qty)), V_DATE
-    FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-IN' AND var_docid = P1
-   GROUP BY var_itemid, var_locid, int_batchno, int_lotid;
-  -- Journal.
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  CREATE TEMPORARY TABLE tmp_ap_je (int_sort INT, var_accid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_debit DOUBLE, dou_credit DOUBLE);
-  INSERT INTO tmp_ap_je
-  SELECT 1, IF(D.var_type = 'Apply to GL Account', D.var_itemid, DORVOLIO_FUN_AP_ACC('IC', D.var_itemid, I.var_groupid)),
-         COALESCE(NULLIF(D.var_claid, ''), V_CLA),
-         IF(D.var_type = 'Apply to GL Account', COALESCE(D.txt_desc, ''), CONCAT('inventory of item ', COALESCE(D.var_itemid, ''))),
-         D.dou_funnet + IF(D.var_type = 'Purchase Inventory', COALESCE(A.dou_tac, 0), 0), 0
-    FROM dorvolio_ap_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-    LEFT JOIN (SELECT int_keyno, SUM(dou_tac1 + dou_tac2 + dou_tac3 + dou_tac4 + dou_tac5) AS dou_tac FROM dorvolio_ap_in_ac WHERE var_id = P1 GROUP BY int_keyno) A ON A.int_keyno = D.int_line
-   WHERE D.var_id = P1;
-  INSERT INTO tmp_ap_je
-  SELECT 5, COALESCE(DORVOLIO_FUN_AP_ACC(CONCAT('COGS-', K.k), '', ''), DORVOLIO_FUN_AP_ACC('COGS', '', '')), V_CLA, CONCAT('additional cost ', K.k), 0,
-         SUM(CASE K.k WHEN 'AC1' THEN A.dou_tac1 WHEN 'AC2' THEN A.dou_tac2 WHEN 'AC3' THEN A.dou_tac3 WHEN 'AC4' THEN A.dou_tac4 ELSE A.dou_tac5 END)
-    FROM dorvolio_ap_in_ac A INNER JOIN dorvolio_ap_in_det D ON D.var_id = A.var_id AND D.int_line = A.int_keyno AND D.var_type = 'Purchase Inventory'
-   CROSS JOIN (SELECT 'AC1' AS k UNION ALL SELECT 'AC2' UNION ALL SELECT 'AC3' UNION ALL SELECT 'AC4' UNION ALL SELECT 'AC5') K
-   WHERE A.var_id = P1 GROUP BY K.k;
-  INSERT INTO tmp_ap_je
-  SELECT 2, DORVOLIO_FUN_AP_ACC('VAT-AP', '', ''), V_CLA, 'VAT input (VAT-AP)', SUM(dou_funtaxdol), 0 FROM dorvolio_ap_in_det WHERE var_id = P1
-  UNION ALL
-  SELECT 3, DORVOLIO_FUN_AP_ACC('WHT-AP', '', ''), V_CLA, 'withholding tax (WHT-AP)', 0, SUM(dou_funtaxdol1) FROM dorvolio_ap_in_det WHERE var_id = P1;
-  INSERT INTO tmp_ap_je
-  SELECT 4, DORVOLIO_FUN_AP_ACC('AP', V_VEN, V.var_groupid), V_CLA, CONCAT('payables of vendor ', COALESCE(V_VEN, '')), 0,
-         (SELECT SUM(D.dou_funnet + D.dou_funtaxdol - D.dou_funtaxdol1) FROM dorvolio_ap_in_det D WHERE D.var_id = P1)
-    FROM (SELECT 1) X LEFT JOIN dorvolio_mt_ven V ON V.var_id = V_VEN;
-  CALL DORVOLIO_PRO_AP_JOURNAL('AP-IN', P1, V_DATE, V_REF, V_DESC, P2, V_JID);
-  DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
-  UPDATE dorvolio_ap_in SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW() WHERE var_id = P1;
-  -- The payment made at the purchase (AP_IN_PY, tin_paid = 1) is posted with it.
-  BEGIN
-    DECLARE V_DONE INT DEFAULT 0;
-    DECLARE V_PY VARCHAR(50);
-    DECLARE C CURSOR FOR SELECT DISTINCT H.var_id FROM dorvolio_ap_py H INNER JOIN dorvolio_ap_py_det D ON D.var_id = H.var_id
-                          WHERE D.var_docid = P1 AND H.tin_paid = 1 AND H.var_status = 'Open';
-    DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-    OPEN C;
-    L: LOOP
-      FETCH C INTO V_PY;
-      IF V_DONE = 1 THEN LEAVE L; END IF;
-      CALL DORVOLIO_PRO_POST_AP_PY_1(V_PY, P2, -1, -1);
-    END LOOP;
-    CLOSE C;
-  END;
-END$$
-
-DELIMITER ;
 
 -- AR sales return (AR_RET): grid, lines from the sale, posting (appended by the AR helper).
 INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
@@ -11275,6 +8565,8 @@ BEGIN
   END IF;
 END$$
 
+-- The sales lines a form loads from other documents: shipments (P1 AR-SM-IN, AR-SM-RET,
+-- AR-SM-CN: the lines of documents P2 for shipment P3) here, the rest in _LOAD_ORDER_AR.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_ORDER_AR_ALL`(IN P1 VARCHAR(20), IN P2 TEXT, IN P3 VARCHAR(255), IN P4 VARCHAR(10))
 BEGIN
@@ -11287,82 +8579,13 @@ BEGIN
   END IF;
 END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_RET_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_RET_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
-BEGIN
-  -- Reverses the sale: the goods come back in at the cost the sale took them out at (the invoice
-  -- line's cost, else the item's cost), the receivable is credited, the sales return account,
-  -- VAT and ST debited, stock debited and cost of sales credited.
-  DECLARE V_DONE INT DEFAULT 0;
-  DECLARE V_CUS, V_CUSGRO VARCHAR(100);
-  DECLARE V_DATE DATETIME;
-  DECLARE V_LINE, V_LOT, V_JID, V_BATCH INT;
-  DECLARE V_ITEM, V_LOC, V_CLA, V_GRO VARCHAR(50);
-  DECLARE V_QTY, V_UNIT DOUBLE;
-  DECLARE C CURSOR FOR
-    SELECT D.int_line, D.var_itemid, COALESCE(D.var_locid, ''), COALESCE(D.var_claid, ''),
-           (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1), D.int_lotid, COALESCE(I.var_groupid, ''),
-           (SELECT N.dou_funcost / NULLIF((N.dou_qty + N.dou_foc) * COALESCE(NU.dou_con, 1), 0) FROM dorvolio_ar_in_det N
-              LEFT JOIN dorvolio_mt_ite_uom NU ON NU.var_id = N.var_itemid AND NU.var_uomid = N.var_uomid
-             WHERE N.var_id = D.var_poid AND N.int_line = D.int_poline AND N.var_itemid = D.var_itemid)
-      FROM dorvolio_ar_ret_det D INNER JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-      LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
-     WHERE D.var_id = P1 AND D.dou_qty + D.dou_foc <> 0 AND COALESCE(I.var_type, '') NOT IN ('Service', 'Non-Inventory Part');
-  DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
-  SELECT H.var_cusid, COALESCE(C.var_groupid, ''), H.dat_date INTO V_CUS, V_CUSGRO, V_DATE
-    FROM dorvolio_ar_ret H LEFT JOIN dorvolio_mt_cus C ON C.var_id = H.var_cusid
-   WHERE H.var_id = P1 AND H.var_status = 'Open';
-  IF V_CUS IS NULL THEN
-    SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Only an Open sale return can be posted.';
-  END IF;
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
-  CREATE TEMPORARY TABLE dorvolio_tmp_ar_je (int_sort INT, var_accid VARCHAR(50), var_desc VARCHAR(2000), var_claid VARCHAR(50), dou_debit DOUBLE, dou_credit DOUBLE);
-  SELECT GREATEST(COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_batch), 0), COALESCE((SELECT MAX(int_batchno) FROM dorvolio_sl_ic_tran), 0)) + 1 INTO V_BATCH;
-  OPEN C;
-  L: LOOP
-    FETCH C INTO V_LINE, V_ITEM, V_LOC, V_CLA, V_QTY, V_LOT, V_GRO, V_UNIT;
-    IF V_DONE = 1 THEN LEAVE L; END IF;
-    SET V_UNIT = COALESCE(V_UNIT, DORVOLIO_FUN_ITEM_COST(V_ITEM, '', V_LOC, V_DATE));
-    CALL DORVOLIO_PRO_AR_STOCK_IN('AR-RET', P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY, V_UNIT, V_DATE, V_BATCH);
-    UPDATE dorvolio_ar_ret_det SET dou_funcost = ROUND(V_QTY * V_UNIT, 6) WHERE var_id = P1 AND int_line = V_LINE;
-    INSERT INTO dorvolio_tmp_ar_je VALUES (4, DORVOLIO_FUN_AR_ACC('IC', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, V_QTY * V_UNIT, 0),
-                                          (5, DORVOLIO_FUN_AR_ACC('COGS', V_ITEM, V_GRO), CONCAT('Cost of ', V_ITEM), V_CLA, 0, V_QTY * V_UNIT);
-  END LOOP;
-  CLOSE C;
-  INSERT INTO dorvolio_tmp_ar_je
-  SELECT 1, DORVOLIO_FUN_AR_ACC('AR', V_CUS, V_CUSGRO), CONCAT('Sale return ', P1), H.var_claid,
-         0, SUM(D.dou_funnet + D.dou_funtaxdol + D.dou_funtaxdol1)
-    FROM dorvolio_ar_ret H INNER JOIN dorvolio_ar_ret_det D ON D.var_id = H.var_id WHERE H.var_id = P1 GROUP BY H.var_claid;
-  INSERT INTO dorvolio_tmp_ar_je
-  SELECT 2, DORVOLIO_FUN_AR_ACC('REVENUE_RETURN', D.var_itemid, I.var_groupid),
-         COALESCE(NULLIF(D.txt_desc, ''), D.var_itemid), D.var_claid, D.dou_funnet, 0
-    FROM dorvolio_ar_ret_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid WHERE D.var_id = P1;
-  INSERT INTO dorvolio_tmp_ar_je
-  SELECT 3, DORVOLIO_FUN_AR_ACC('VAT-AR', '', ''), 'VAT', '', SUM(dou_funtaxdol), 0 FROM dorvolio_ar_ret_det WHERE var_id = P1
-  UNION ALL
-  SELECT 3, DORVOLIO_FUN_AR_ACC('ST-AR', '', ''), 'Specific tax', '', SUM(dou_funtaxdol1), 0 FROM dorvolio_ar_ret_det WHERE var_id = P1;
-  CALL DORVOLIO_PRO_AR_JOURNAL('AR-RET', P1, V_DATE, CONCAT('Sale return ', P1, ' from ', V_CUS), P2, V_JID);
-  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_je;
-  UPDATE dorvolio_ar_ret SET var_status = 'Posted', int_jid = V_JID, var_post = P2, dat_post = NOW(),
-                             var_pmtstatus = COALESCE(var_pmtstatus, 'Unpaid')
-   WHERE var_id = P1;
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AR_RET_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_POST_AR_RET_2`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT)
-BEGIN
-  -- Unposts the return (stock and journal out again); P3 = 1 posts it again (repost).
-  CALL DORVOLIO_PRO_AR_UNPOST('AR-RET', P1);
-  UPDATE dorvolio_ar_ret_det SET dou_funcost = 0 WHERE var_id = P1;
-  UPDATE dorvolio_ar_ret SET var_status = 'Open', int_jid = NULL, var_post = NULL, dat_post = NULL WHERE var_id = P1 AND var_status <> 'Deleted';
-  IF P3 = 1 THEN
-    CALL DORVOLIO_PRO_POST_AR_RET_1(P1, P2, -1, -1, -1, -1, -1);
-  END IF;
-END$$
 DELIMITER ;
 
 -- AR: lines taken from a quotation or order keep their VAT and ST ticks (appended by the AR helper).
 DELIMITER $$
+-- What is still open on quotation or order lines, that is their quantity less what the invoices
+-- (or the orders made from a quotation) took of them, other than document P3.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_ORDER_OPEN`$$
 CREATE PROCEDURE `DORVOLIO_PRO_AR_ORDER_OPEN`(IN P_TYPE VARCHAR(10), IN P_IDS TEXT, IN P3 VARCHAR(255))
 BEGIN
@@ -11523,6 +8746,8 @@ DELIMITER ;
 -- Issue 14 (session 2): usage lines generated from templates are new lines, numbered after the
 -- lines already in the document (int_line 0, which IC_IU.Insert_Detail counts from).
 DELIMITER $$
+-- Usage lines generated from templates P6 (a quoted list 'T1','T2') with class P2, location P3,
+-- job P4 and task P5, in the order of the internal usage grid.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_GEN_TEM`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_GEN_TEM`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 TEXT)
 BEGIN
@@ -11541,6 +8766,9 @@ DELIMITER ;
 -- Issue 14 (session 2): a UOM conversion always keeps its journal (the To item's inventory debited, the
 -- From item's credited, at the cost moved), so View Journal on it opens that journal.
 DELIMITER $$
+-- Posts the Open UOM conversion P1: each line takes its quantity of the From item out of the From
+-- location at cost and puts the converted quantity (Big To Small: times the factor; Small To
+-- Big: divided by it) of the To item into the To location at the same cost.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_IC_ICUOM_1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_POST_IC_ICUOM_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT)
 BEGIN
@@ -11594,6 +8822,11 @@ SELECT M.var_modid, 0, S.n, S.d, '', '', 1, 1, 0, 1
 -- Reports (issue 15): the print forms' templates. ADMIN, whose roles and templates the user list
 -- does not let anyone assign, gets every template of the module and may switch between them.
 DELIMITER $$
+-- The templates of module P1 a print form offers user P3 (T0: int_line, var_name, var_desc, tin_per1
+-- = may choose another, tin_per2 = may change the options, tin_focus = the one to start with) and
+-- the signature rows of the module's templates (T1, in the grid's column order; int_line 0 = the
+-- rows of no template). P4, the form's Tag, is set while a template is edited (ADD, EDIT, COPY):
+-- then every template of the module is offered. P2 (role) is not needed.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20))
 BEGIN
@@ -11624,541 +8857,12 @@ DELIMITER ;
 
 -- Reports (issue 15): a statement's running balance also counts the refunds (the partner's credit
 -- paid back in cash or applied to an account: amount + applied).
-DELIMITER $$
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_CS`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_CS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P5 DATETIME, IN P6 VARCHAR(5), IN P8 DATETIME, IN P9 DATETIME, IN P10 VARCHAR(5))
-BEGIN
-  DECLARE V_FROM DATE DEFAULT IF(P6 = '1', DATE(P8), '1000-01-01');
-  DECLARE V_TO DATE DEFAULT IF(P6 = '1', DATE(P9), DATE(P5));
-  DECLARE V_OPEN DOUBLE DEFAULT 0;
-  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
-  CREATE TEMPORARY TABLE tmp_rep_cs (dat_date DATETIME, var_type VARCHAR(50), var_id VARCHAR(50), var_ref VARCHAR(255), dou_amt DOUBLE);
-  IF P1 = 'AP-VS' THEN
-    SELECT var_id AS `Vendor Id`, var_name AS `Vendor Name`, P5 AS `Statement Date` FROM dorvolio_mt_ven WHERE var_id = P2;
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ap_in WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ap_ret WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Debit Note', var_id, var_ref, -dou_net FROM dorvolio_ap_dn WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Payment', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ap_py WHERE var_venid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ap_rf WHERE var_venid = P2 AND var_status <> 'Deleted';
-  ELSE
-    SELECT var_id AS `Customer Id`, var_name AS `Customer Name`, P5 AS `Statement Date` FROM dorvolio_mt_cus WHERE var_id = P2;
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Invoice', var_id, var_ref, dou_net FROM dorvolio_ar_in WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Return', var_id, var_ref, -dou_net FROM dorvolio_ar_ret WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Credit Note', var_id, var_ref, -dou_net FROM dorvolio_ar_cn WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Receipt', var_id, var_ref, -(dou_amt + dou_disc) FROM dorvolio_ar_py WHERE var_cusid = P2 AND var_status <> 'Deleted';
-    INSERT INTO tmp_rep_cs SELECT dat_date, 'Refund', var_id, var_ref, dou_amt + dou_app FROM dorvolio_ar_rf WHERE var_cusid = P2 AND var_status <> 'Deleted';
-  END IF;
-  SELECT COALESCE(SUM(dou_amt), 0) INTO V_OPEN FROM tmp_rep_cs WHERE P6 = '1' AND P10 = '1' AND DATE(dat_date) < V_FROM;
-  SELECT NULL AS `Date`, 'Opening Balance' AS `Type`, NULL AS `Document No`, NULL AS `Reference`, V_OPEN AS `Amount`, V_OPEN AS `Balance`
-    FROM DUAL WHERE P6 = '1' AND P10 = '1'
-  UNION ALL
-  SELECT dat_date, var_type, var_id, var_ref, dou_amt, V_OPEN + SUM(dou_amt) OVER (ORDER BY dat_date, var_id)
-    FROM tmp_rep_cs WHERE DATE(dat_date) BETWEEN V_FROM AND V_TO;
-  IF P1 = 'AP-VS' THEN
-    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
-           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
-      FROM dorvolio_ap_in I
-      LEFT JOIN (dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
-        ON D.var_docid = I.var_id
-     WHERE I.var_venid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
-     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
-    HAVING ROUND(`Balance`, 6) <> 0
-     ORDER BY I.dat_date, I.var_id;
-  ELSE
-    SELECT I.var_id AS `Document No`, I.dat_date AS `Date`, I.dat_due AS `Due Date`, I.var_cur AS `Currency`, I.dou_net AS `Amount`,
-           I.dou_net - COALESCE(SUM(D.dou_amt + D.dou_app + D.dou_disc), 0) AS `Balance`, GREATEST(DATEDIFF(P5, I.dat_due), 0) AS `Days Past Due`
-      FROM dorvolio_ar_in I
-      LEFT JOIN (dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id AND Y.var_status <> 'Deleted' AND DATE(Y.dat_date) <= DATE(P5))
-        ON D.var_docid = I.var_id
-     WHERE I.var_cusid = P2 AND I.var_status <> 'Deleted' AND DATE(I.dat_date) <= DATE(P5)
-     GROUP BY I.var_id, I.dat_date, I.dat_due, I.var_cur, I.dou_net
-    HAVING ROUND(`Balance`, 6) <> 0
-     ORDER BY I.dat_date, I.var_id;
-  END IF;
-  DROP TEMPORARY TABLE IF EXISTS tmp_rep_cs;
-END$$
-DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
 -- Import and export (005_ImportExport), continued: customers, employees, item groups, accounts,
 -- the sales and inventory documents, journals and card types (the modes each importer reads).
 -- ---------------------------------------------------------------------------------------------
 
-DELIMITER $$
-
--- What an import checks against (P1 = FormName.ToString).
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
-BEGIN
-  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
-  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
-  IF T IS NOT NULL THEN
-    -- T0: the ids there are (the first column of the table).
-    SET @IMP_EXP_SQL = CONCAT('SELECT `', (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
-                              AND table_name = T AND ordinal_position = 1), '` FROM `', T, '`');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
-  ELSEIF M IN ('MT_VEN_GRO', 'MT_CUS_GRO') THEN
-    -- T0 the groups, T1 those with an account (AP-GRO / AR-GRO), T2 the accounts as
-    -- ('GL_ACCOUNT', P1, account).
-    IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
-    SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
-    SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-  ELSEIF M = 'AP_PO' THEN
-    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
-    -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
-    -- the home currency, T9 payment terms.
-    SELECT var_id, var_status FROM dorvolio_ap_po;
-    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, int_amt, int_qty, int_cost, int_price FROM dorvolio_sys_decimal;
-    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
-  ELSEIF M = 'MT_ITE' THEN
-    -- Items (SYS_IE_ITE, SHEET1): T0 the items, T1 their base units, T2 the account mappings,
-    -- T3 units, T4 item groups, T5 accounts, T6 vendors, T7 the additional costs (their names
-    -- head the extra COGS columns), T8 the numbering formats of items by format id ('DEFAULT' the
-    -- module's own), T9 price codes, T10 currencies, T11 the default accounts of the groups.
-    SELECT var_id AS `Item ID`, var_itemcode AS `Item Code`, var_barcode AS `Barcode`, var_create, dat_create FROM dorvolio_mt_ite;
-    SELECT var_id, var_uomid, tin_pur, tin_sal FROM dorvolio_mt_ite_uom WHERE tin_def = 1;
-    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
-    SELECT var_id, var_name FROM dorvolio_mt_uom;
-    SELECT var_id, var_name FROM dorvolio_mt_ite_gro;
-    SELECT var_id, var_name FROM dorvolio_mt_acc;
-    SELECT var_id, var_name FROM dorvolio_mt_ven;
-    SELECT var_id, var_name FROM dorvolio_sys_add_cost ORDER BY int_line;
-    SELECT IF(var_modid = 'MT-ITE', 'DEFAULT', var_modid) AS `Prefix ID`, var_id, int_length, int_lastid
-      FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE';
-    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
-    SELECT var_id, var_name FROM dorvolio_mt_cur;
-    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
-  ELSEIF M = 'MT_VEN' THEN
-    -- Vendors: T0 vendors, T1 account mappings, T2 currencies, T3 terms, T4 payment methods,
-    -- T5 vendor groups, T6 accounts, T7 the MT-VEN numbering, T8 the vendors' optional fields
-    -- (id, name), T9 their values (field, vendor).
-    SELECT var_id, var_name FROM dorvolio_mt_ven;
-    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
-    SELECT var_id, var_name FROM dorvolio_mt_cur;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
-    SELECT var_id, var_name FROM dorvolio_mt_ven_gro;
-    SELECT var_id, var_name FROM dorvolio_mt_acc;
-    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-VEN';
-    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ven = 1;
-    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_VEN';
-  ELSEIF M = 'AP_DN' THEN
-    -- Debit notes, as the purchase orders (T7 with the rate decimals too).
-    SELECT var_id, var_status FROM dorvolio_ap_dn;
-    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
-    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
-  ELSEIF M = 'IC_TF' THEN
-    -- Transfers: T0 transfers (id, status), T1 classes, T2 locations, T3 items, T4 units of the
-    -- items, T5 the home currency with its quantity decimals.
-    SELECT var_id, var_status FROM dorvolio_ic_tf;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT C.var_id, COALESCE(D.int_qty, 5) AS int_qty FROM dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id WHERE C.tin_default = 1;
-  ELSEIF M IN ('AR_CN', 'AR_IN') THEN
-    -- Credit notes and sales invoices: T0 the documents (id, status), T1 customers with their currency, T2 classes, T3
-    -- accounts, T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8
-    -- those of the home currency, T9 payment terms, T10 employees, T11 price codes.
-    IF M = 'AR_CN' THEN SELECT var_id, var_status FROM dorvolio_ar_cn; ELSE SELECT var_id, var_status FROM dorvolio_ar_in; END IF;
-    SELECT var_id, var_name, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
-    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
-  ELSEIF M = 'GL_JE' THEN
-    -- Journals: T0 journals (int_jid, status), T1 classes, T2 accounts with their currency, T3
-    -- currencies (the home one marked), T4 decimals of each currency.
-    SELECT int_jid, var_status FROM dorvolio_gl_je;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_cur FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-    SELECT var_id, tin_default FROM dorvolio_mt_cur;
-    SELECT var_id, int_amt FROM dorvolio_sys_decimal;
-  ELSEIF M = 'POS_CARD_TYPE' THEN
-    -- Membership card types: T0 the types, T1 accounts, T2 items, T3 units of the items, T4
-    -- currencies, T5/T6 the items of their discount and payment lists, T7 their point
-    -- conversions, T8 their item points, T9 the account settings.
-    SELECT var_id FROM pos_card_type;
-    SELECT var_id, var_name FROM dorvolio_mt_acc;
-    SELECT var_id, var_name FROM dorvolio_mt_ite;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, var_name FROM dorvolio_mt_cur;
-    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_dis;
-    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pmt;
-    SELECT var_typeid, var_curid FROM pos_card_point_conv;
-    SELECT var_typeid, var_itemid, var_uomid FROM pos_card_ite_pri_point;
-    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
-  ELSEIF M = 'MT_CUS' THEN
-    -- Customers: T0 customers, T1 account mappings, T2 currencies, T3 price codes, T4 customer
-    -- groups (id, P1), T5 accounts, T6 terms, T7 payment methods, T8 the MT-CUS numbering, T9 the
-    -- customers' optional fields (id, name), T10 their values (field, customer).
-    SELECT var_id, var_name FROM dorvolio_mt_cus;
-    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
-    SELECT var_id, var_name FROM dorvolio_mt_cur;
-    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
-    SELECT var_id, P1 AS var_form FROM dorvolio_mt_cus_gro;
-    SELECT var_id, var_name FROM dorvolio_mt_acc;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_meth;
-    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-CUS';
-    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_cus = 1;
-    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_CUS';
-  ELSEIF M = 'MT_ACC' THEN
-    -- Accounts: T0 the accounts, T1 the account types (code as text, id, Currency 1 = the type
-    -- keeps a currency), T2 currencies.
-    SELECT var_id FROM dorvolio_mt_acc;
-    SELECT CAST(var_id AS CHAR) AS code, var_id, CAST(tin_currency AS SIGNED) AS Currency FROM dorvolio_mt_acc_type;
-    SELECT var_id FROM dorvolio_mt_cur;
-  ELSEIF M = 'MT_EMP' THEN
-    -- Employees (ImportEmployees): T0 the employees in the table's columns, the Employee No
-    -- (var_info4) their id where none is kept; T1 employee groups, T2 positions, T3 currencies,
-    -- T4 the MT-EMP numbering.
-    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(column_name = 'var_info4', 'COALESCE(NULLIF(var_info4, ''''), var_id) AS var_info4',
-                              CONCAT('`', column_name, '`')) ORDER BY ordinal_position) FROM information_schema.columns
-                              WHERE table_schema = DATABASE() AND table_name = 'dorvolio_mt_emp'), ' FROM dorvolio_mt_emp');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S; DEALLOCATE PREPARE S;
-    SELECT var_id FROM dorvolio_mt_emp_gro;
-    SELECT var_id FROM dorvolio_mt_pos;
-    SELECT var_id FROM dorvolio_mt_cur;
-    SELECT var_id, int_length, int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-EMP';
-  ELSEIF M = 'MT_ITE_GRO' THEN
-    -- Item groups: T0 the groups, T1 the item types, T2 accounts, T3 the account columns of the
-    -- sheet (column, setting type, subgroup, as the item group form keeps them), T4 the account
-    -- settings.
-    SELECT var_id FROM dorvolio_mt_ite_gro;
-    SELECT var_name FROM dorvolio_sys_type WHERE var_id = 'IC_TYPE';
-    SELECT var_id, var_name FROM dorvolio_mt_acc;
-    SELECT * FROM (SELECT 'Inventory' AS col, 'IC-GRO' AS var_type, 'NA' AS var_subgroupid UNION ALL SELECT 'Sale', 'REVENUE-GRO', 'NA'
-      UNION ALL SELECT 'Sale Return', 'REVENUE_RETURN-GRO', 'NA' UNION ALL SELECT 'COGS', 'COGS-GRO', 'NA' UNION ALL SELECT 'AC1', 'COGS-GRO', 'AC1'
-      UNION ALL SELECT 'AC2', 'COGS-GRO', 'AC2' UNION ALL SELECT 'AC3', 'COGS-GRO', 'AC3' UNION ALL SELECT 'AC4', 'COGS-GRO', 'AC4'
-      UNION ALL SELECT 'AC5', 'COGS-GRO', 'AC5' UNION ALL SELECT 'Inventory Adjustment', 'IC-IA-GRO', 'NA'
-      UNION ALL SELECT 'Internal Usage', 'IC-IU-GRO', 'NA' UNION ALL SELECT 'Unearned Revenue', 'UNEARNED_REVENUE-GRO', 'NA'
-      UNION ALL SELECT 'Deferred Discount', 'DEFERRED_DISCOUNT-GRO', 'NA' UNION ALL SELECT 'Accumulated Depreciation', 'FA_ACCU_DEPRE-GRO', 'NA'
-      UNION ALL SELECT 'Depreciation Expense', 'FA_DEPRE_EXP-GRO', 'NA') C;
-    SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
-  ELSEIF M = 'AR_SO' THEN
-    -- Sales orders: T0 the orders (id, status, then the whole row), T1 customers with their
-    -- currency, T2 classes, T3 accounts, T4 locations, T5 items, T6 units of the items, T7 decimals
-    -- of each currency, T8 those of the home currency, T9 payment terms, T10 employees, T11 price
-    -- codes, T12 the sheets' columns (sheet, column, field), T13 the order lines.
-    SELECT S.var_id, S.var_status, S.* FROM dorvolio_ar_so S;
-    SELECT var_id, var_name, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
-    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
-    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
-    SELECT * FROM dorvolio_ar_so_det;
-  ELSEIF M = 'AR_QUO' THEN
-    -- Quotations (ImportArQuote, whose checks compare the sheet's values trimmed and padded:
-    -- price codes and classes to 6 characters, a blank class as 000000; idno the value looked up):
-    -- T0 the quotations (id, status, then the whole row), T1 units, T2 customers, T3 employees,
-    -- T4 price codes, T5 classes, T6 payment terms (with a blank one), T7 items, T8 decimals of
-    -- the home currency, T9 locations, T10 classes, T11 accounts (with a blank one), T12 the
-    -- sheets' columns (sheet, column, field), T13 the quotation lines.
-    SELECT Q.var_id, Q.var_status, Q.* FROM dorvolio_ar_quo Q;
-    SELECT var_id AS idno FROM dorvolio_mt_uom;
-    SELECT var_id AS idno, var_cur FROM dorvolio_mt_cus WHERE tin_inactive = 0;
-    SELECT var_id AS idno FROM dorvolio_mt_emp WHERE tin_inactive = 0;
-    SELECT IF(CHAR_LENGTH(var_id) >= 6, var_id, LPAD(var_id, 6, '0')) AS idno FROM dorvolio_mt_pri_cod;
-    SELECT IF(CHAR_LENGTH(var_id) >= 6, var_id, LPAD(var_id, 6, '0')) AS idno FROM dorvolio_mt_cla WHERE tin_inactive = 0 UNION SELECT '000000';
-    SELECT var_id AS idno, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0 UNION SELECT '', '';
-    SELECT var_id AS idno FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT D.int_qty, D.int_price, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id AS idno FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id AS idno FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id AS idno FROM dorvolio_mt_acc WHERE tin_inactive = 0 UNION SELECT '';
-    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
-    SELECT * FROM dorvolio_ar_quo_det;
-  ELSEIF M = 'AP_IN' THEN
-    -- Purchase invoices (ImportApInventory): T0 the invoices (id, status, then the whole row), T1
-    -- vendors with their currency, T2 classes, T3 accounts, T4 locations, T5 items, T6 units of
-    -- the items, T7 decimals of each currency, T8 those of the home currency, T9 payment terms,
-    -- T10 lots (name, id), T11 the sheets' columns (sheet, column, field), T12 the invoice lines
-    -- (id, line, then the whole row).
-    SELECT I.var_id, I.var_status, I.* FROM dorvolio_ap_in I;
-    SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_loc WHERE tin_inactive = 0;
-    SELECT var_id, var_name FROM dorvolio_mt_ite WHERE tin_inactive = 0;
-    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
-    SELECT var_id, int_amt, int_qty, int_cost, int_price, int_rate FROM dorvolio_sys_decimal;
-    SELECT D.int_qty, D.int_cost, D.int_amt FROM dorvolio_sys_decimal D INNER JOIN dorvolio_mt_cur C ON C.var_id = D.var_id AND C.tin_default = 1;
-    SELECT var_id, var_name FROM dorvolio_mt_pmt_term WHERE tin_inactive = 0;
-    SELECT var_name, int_lotid FROM dorvolio_sys_lot;
-    SELECT var_sheet, var_col, var_field FROM dorvolio_sys_imp_exp_col WHERE var_modid = M ORDER BY var_sheet, int_line;
-    SELECT D.var_id, D.int_line, D.* FROM dorvolio_ap_in_det D;
-  END IF;
-END$$
-
--- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
--- end): one table per sheet, with the columns the same form's import reads.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
-BEGIN
-  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
-  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
-  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
-  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
-  IF T IS NOT NULL THEN
-    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
-                         AND table_name = T AND ordinal_position = 1);
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
-                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_VEN_GRO' THEN
-    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Payable Account`
-      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'MT_CUS_GRO' THEN
-    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Receivable Account`
-      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'AP_PO' THEN
-    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
-           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
-           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
-           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
-      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
-           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
-           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
-      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'MT_ITE' THEN
-    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
-    -- the additional costs AC1..AC5.
-    SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
-        I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
-        I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
-        I.var_desc_pur AS `Purchase Description`, I.var_desc_sal AS `Sales Description`, I.var_desc AS `Additional Information`,
-        CAST(I.tin_no_disc AS SIGNED) AS `No Sales Discount`, CAST(I.tin_no_sal AS SIGNED) AS `No Sellable`, CAST(I.tin_vat AS SIGNED) AS `VAT`,
-        CAST(I.tin_wht AS SIGNED) AS `WHT`, CAST(I.tin_sct AS SIGNED) AS `SCT`, CAST(I.tin_lot AS SIGNED) AS `Require Lot Number`,
-        CAST(I.tin_inactive AS SIGNED) AS `Inactive`, I.var_venid AS `Preffered Vendor ID`,
-        IF(COALESCE(I.var_prefix, '''') IN ('''', ''MT-ITE''), ''DEFAULT'', I.var_prefix) AS `Prefix ID`, I.var_leasing_1 AS `Project`,
-        I.var_leasing_2 AS `House Type`, I.var_leasing_3 AS `House No`, I.var_leasing_4 AS `Street No`';
-    SET @IMP_EXP_SQL = CONCAT(@IMP_EXP_SQL, (SELECT GROUP_CONCAT(CONCAT(', (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = ', QUOTE(T.t),
-        ' AND var_groupid = I.var_id AND var_subgroupid = ', QUOTE(T.s), ') AS `', REPLACE(T.c, '`', ''), '`') ORDER BY T.o SEPARATOR '')
-      FROM (SELECT 1 AS o, 'IC' AS t, 'NA' AS s, 'Inventory (Asset)' AS c UNION ALL SELECT 2, 'REVENUE', 'NA', 'Sale'
-            UNION ALL SELECT 3, 'REVENUE_RETURN', 'NA', 'Sale Return' UNION ALL SELECT 4, 'COGS', 'NA', 'Cost of Goods Sold (COGS)'
-            UNION ALL SELECT 4 + int_line, 'COGS', var_id, var_name FROM dorvolio_sys_add_cost WHERE var_id IN ('AC1', 'AC2', 'AC3', 'AC4', 'AC5')
-            UNION ALL SELECT 10, 'IC-IU', 'NA', 'Internal Usage Expense' UNION ALL SELECT 11, 'IC-IA', 'NA', 'Inventory Adjustment Expense'
-            UNION ALL SELECT 12, 'UNEARNED_REVENUE', 'NA', 'Unearned Revenue' UNION ALL SELECT 13, 'DEFERRED_DISCOUNT', 'NA', 'Deferred Discount'
-            UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
-      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_ITE_1' THEN
-    -- Inventory Balance: the stock on hand of each item by location, in its base unit.
-    SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`, I.var_uomid AS `UOM Code`, B.var_locid AS `Location ID`,
-           SUM(B.dou_qty) AS `Quantity`, SUM(B.dou_qty * B.dou_cost) AS `Cost`
-      FROM dorvolio_mt_ite I INNER JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id
-     WHERE (F IS NULL OR I.var_id >= F) AND (L IS NULL OR I.var_id <= L)
-     GROUP BY I.var_id, I.var_name, I.var_uomid, B.var_locid HAVING SUM(B.dou_qty) <> 0 ORDER BY I.var_id, B.var_locid;
-  ELSEIF M = 'MT_VEN' THEN
-    -- SHEET1 the vendors (New = 1 asks the import for a new Vendor ID), SHEET2 the values of
-    -- their optional fields, one column per field.
-    SELECT 0 AS `New`, V.var_id AS `Vendor ID`, V.var_name AS `Name`, V.var_name_other AS `Name (Second Language)`,
-           V.var_name_con AS `Contact Person`, V.var_tel1 AS `Phone`, V.var_tel2 AS `Phone 2`, V.var_fax AS `Fax`, V.var_web AS `Website`,
-           V.var_email AS `Email`, V.var_addr AS `Address`, V.var_desc AS `Description`, V.var_groupid AS `Vendor Group Code`,
-           COALESCE(A.var_accid, V.var_accid) AS `Payable Account`, V.var_tax AS `Tax ID`, V.var_term AS `Payment Term Code`,
-           V.var_pmttype AS `Payment Method Code`, V.var_cur AS `Currency Code`, V.dou_limit AS `Credit Limit`, V.tin_inactive AS `Inactive`
-      FROM dorvolio_mt_ven V LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP' AND A.var_groupid = V.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR V.var_id >= F) AND (L IS NULL OR V.var_id <= L) ORDER BY V.var_id;
-    SET @IMP_EXP_SQL = CONCAT('SELECT V.var_id AS `Vendor ID`',
-      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
-        ' AND var_modid = ''MT_VEN'' AND var_num = V.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
-        FROM dorvolio_mt_of WHERE tin_ven = 1), ''),
-      ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'AP_DN' THEN
-    -- SHEET1 the open debit notes, SHEET2 their lines (as the purchase orders, with the PO Number).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
-           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
-           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
-           COALESCE(var_po, '') AS `PO Number`, dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
-      FROM dorvolio_ap_dn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`, D.var_locid AS `Location ID`,
-           COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_cost AS `Cost`,
-           D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`,
-           CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
-      FROM dorvolio_ap_dn H INNER JOIN dorvolio_ap_dn_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'IC_TF' THEN
-    -- SHEET1 the open transfers, SHEET2 their lines.
-    SELECT var_id AS `Entry No`, var_type AS `Type`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_ref, '') AS `Reference`,
-           COALESCE(var_desc, '') AS `Remark`, dat_date AS `Date (dd-MMM-YYYY)`
-      FROM dorvolio_ic_tf WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.var_desc, '') AS `Description`, D.var_fromlocid AS `From Location ID`,
-           D.var_tolocid AS `To Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`
-      FROM dorvolio_ic_tf H INNER JOIN dorvolio_ic_tf_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'AR_CN' THEN
-    -- SHEET1 the open credit notes, SHEET2 their lines (SCT in the second tax).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
-           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
-           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
-           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
-           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, dou_disper AS `Discount %`,
-           dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
-      FROM dorvolio_ar_cn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, COALESCE(D.var_accid, '') AS `Account ID`, COALESCE(D.var_itemid, '') AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
-           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
-           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
-           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
-      FROM dorvolio_ar_cn H INNER JOIN dorvolio_ar_cn_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'GL_JE' THEN
-    -- SHEET1 the open general journals (Entry No = int_jid), SHEET2 their lines (Ord Amount the
-    -- debit less the credit).
-    SELECT int_jid AS `Entry No`, var_id AS `Journal No`, 'GL-JE' AS `Source`, var_cur AS `Currency ID`, dat_date AS `Date (dd-MMM-YYYY)`,
-           COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`
-      FROM dorvolio_gl_je WHERE var_modid = 'GL-JE' AND var_status = 'Open' AND (F IS NULL OR int_jid >= F) AND (L IS NULL OR int_jid <= L) ORDER BY int_jid;
-    SELECT D.int_jid AS `Entry No`, D.var_accid AS `Account ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_desc, '') AS `Description`,
-           D.dou_debit AS `Debit`, D.dou_credit AS `Credit`, D.dou_debit - D.dou_credit AS `Ord Amount`, 1 AS `Rate`
-      FROM dorvolio_gl_je H INNER JOIN dorvolio_gl_je_det D ON D.int_jid = H.int_jid
-     WHERE H.var_modid = 'GL-JE' AND H.var_status = 'Open' AND (F IS NULL OR H.int_jid >= F) AND (L IS NULL OR H.int_jid <= L) ORDER BY D.int_jid, D.int_line;
-  ELSEIF M = 'AR_IN' THEN
-    -- SHEET1 the open sales invoices, SHEET2 their lines (SCT in the second tax; a GL account line
-    -- keeps its account in the item column).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
-           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
-           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
-           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
-           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, COALESCE(var_prefix, '') AS `Prefix ID`,
-           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
-      FROM dorvolio_ar_in WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, IF(H.var_type = 'Apply to GL Account', COALESCE(D.var_itemid, ''), '') AS `Account ID`,
-           IF(H.var_type = 'Apply to GL Account', '', COALESCE(D.var_itemid, '')) AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
-           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
-           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
-           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
-      FROM dorvolio_ar_in H INNER JOIN dorvolio_ar_in_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'POS_CARD_TYPE' THEN
-    -- SHEET1 the card types (a type with no discount type applies to all items), their four
-    -- accounts and their flags as TRUE/FALSE; SHEET2/SHEET3 the items of the discount and payment
-    -- lists, SHEET4 the point conversions, SHEET5 the item points.
-    SELECT T.var_id AS `Card Type ID`, T.var_name AS `Name`, COALESCE(T.var_desc, '') AS `Description`, T.dou_disper AS `Discount %`,
-           T.dou_amt AS `Amount`, T.dou_point AS `Point`, COALESCE(NULLIF(T.var_dis_type, ''), 'ALL ITEMS') AS `Discount Type`,
-           COALESCE(NULLIF(T.var_pmt_type, ''), 'ALL ITEMS') AS `Payment Type`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-PAY' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Card Payable Account`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-POINT' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Saving Point Account`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-DIS' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Discount Account`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-SVC' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Service Charge Account`,
-           IF(T.tin_refill, 'TRUE', 'FALSE') AS `Refill`, IF(T.tin_refill_point, 'TRUE', 'FALSE') AS `Refill Point`,
-           IF(T.tin_adjust, 'TRUE', 'FALSE') AS `Adjust`, IF(T.tin_adjust_point, 'TRUE', 'FALSE') AS `Adjust Point`,
-           IF(T.tin_transfer, 'TRUE', 'FALSE') AS `Transfer`, IF(T.tin_transfer_point, 'TRUE', 'FALSE') AS `Transfer Point`,
-           IF(T.tin_refund, 'TRUE', 'FALSE') AS `Refund`, IF(T.tin_refund_point, 'TRUE', 'FALSE') AS `Refund Point`,
-           IF(T.tin_amt_neg, 'TRUE', 'FALSE') AS `Negative Amount`, IF(T.tin_point_neg, 'TRUE', 'FALSE') AS `Negative Point`,
-           IF(T.tin_inactive, 'TRUE', 'FALSE') AS `Inactive`
-      FROM pos_card_type T WHERE (F IS NULL OR T.var_id >= F) AND (L IS NULL OR T.var_id <= L) ORDER BY T.var_id;
-    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
-      FROM pos_card_ite_dis D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
-    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
-      FROM pos_card_ite_pmt D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
-    SELECT var_typeid AS `Card Type ID`, var_curid AS `Currency ID`, dou_amt AS `Amount`, dou_point AS `Point`
-      FROM pos_card_point_conv WHERE (F IS NULL OR var_typeid >= F) AND (L IS NULL OR var_typeid <= L) ORDER BY var_typeid, var_curid;
-    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`, D.dou_point AS `Point`
-      FROM pos_card_ite_pri_point D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
-  ELSEIF M = 'MT_CUS' THEN
-    -- SHEET1 the customers in the columns ImportCustomers reads by position.
-    SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,
-           var_tel1 AS `Phone`, var_fax AS `Fax`, var_cur AS `Currency Code`, var_groupid AS `Customer Group Code`,
-           var_accid AS `Receivable Account`, var_pricecode AS `Price Code`, var_term AS `Payment Term Code`,
-           var_pmttype AS `Payment Method Code`
-      FROM dorvolio_mt_cus WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-  ELSEIF M = 'MT_ACC' THEN
-    -- SHEET1 the accounts as ImportAccounts reads them (Currency only on the types that keep one).
-    SELECT A.var_id AS `Account Code`, A.var_name AS `Name`, A.int_typeid AS `Account Type ID`,
-           IF(T.tin_currency = 1, A.var_cur, '') AS `Currency`, COALESCE(A.var_desc, '') AS `Description`,
-           CAST(A.tin_inactive AS SIGNED) AS `Inactive`
-      FROM dorvolio_mt_acc A LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
-     WHERE (F IS NULL OR A.var_id >= F) AND (L IS NULL OR A.var_id <= L) ORDER BY A.var_id;
-  ELSEIF M = 'MT_EMP' THEN
-    -- SHEET1 the employees in the columns EmpInfo reads by position (0-12), then their group and
-    -- position, which the import checks.
-    SELECT var_id AS `Employee ID`, COALESCE(NULLIF(var_info1, ''), var_name) AS `Employee Name Eng`,
-           COALESCE(NULLIF(var_info4, ''), var_id) AS `Employee No`, COALESCE(var_desc, '') AS `Gender`, COALESCE(var_info5, '') AS `ID No`,
-           COALESCE(var_ref1, '') AS `Tax ID`, COALESCE(var_ref2, '') AS `Tax Code`, COALESCE(num_info1, 0) AS `Salary`,
-           COALESCE(num_info2, 0) AS `OT Salary`, int_info1 AS `Date of Birth`, int_info2 AS `Start Date`, int_info3 AS `End Date`,
-           int_info4 AS `Hold Date`, COALESCE(var_groupid, '') AS `Employee Group Code`, COALESCE(var_posid, '') AS `Position Code`
-      FROM dorvolio_mt_emp WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-  ELSEIF M = 'MT_ITE_GRO' THEN
-    -- SHEET1 the groups as ImportItemGroups reads them, their accounts in the columns of its T3.
-    SELECT G.var_id AS `Item Group Code`, G.var_name AS `Name`, COALESCE(G.var_type, '') AS `Item Group Type`,
-           COALESCE(G.var_desc, '') AS `Description`, COALESCE(G.var_img, '') AS `Img`, CAST(G.tin_pos AS SIGNED) AS `Show on POS`,
-           CAST(G.tin_inactive AS SIGNED) AS `Inactive`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-GRO' AND var_subgroupid = 'NA') AS `Inventory`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE-GRO' AND var_subgroupid = 'NA') AS `Sale`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE_RETURN-GRO' AND var_subgroupid = 'NA') AS `Sale Return`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'NA') AS `COGS`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC1') AS `AC1`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC2') AS `AC2`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC3') AS `AC3`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC4') AS `AC4`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC5') AS `AC5`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IA-GRO' AND var_subgroupid = 'NA') AS `Inventory Adjustment`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IU-GRO' AND var_subgroupid = 'NA') AS `Internal Usage`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'UNEARNED_REVENUE-GRO' AND var_subgroupid = 'NA') AS `Unearned Revenue`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'DEFERRED_DISCOUNT-GRO' AND var_subgroupid = 'NA') AS `Deferred Discount`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
-      FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M IN ('AR_SO', 'AR_QUO', 'AP_IN') THEN
-    -- SHEET1 the open orders (quotations, purchase invoices), SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('H.`', var_field, '` AS `', var_col, '`')) ORDER BY int_line)
-      FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET1'), ' FROM dorvolio_', LOWER(M), ' H WHERE H.var_status = ''Open''
-      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY H.var_id');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('D.`', var_field, '` AS `', var_col, '`'))
-      ORDER BY int_line) FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET2'),
-      ' FROM dorvolio_', LOWER(M), ' H INNER JOIN dorvolio_', LOWER(M), '_det D ON D.var_id = H.var_id WHERE H.var_status = ''Open''
-      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY D.var_id, D.int_line');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  END IF;
-END$$
-
-DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
 -- Tax lists and returns of the report selector that SYS_IE writes (ImportExportForm.30-36): the
@@ -12312,17 +9016,7 @@ BEGIN
    ORDER BY H.dat_date, H.var_id;
 END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE)
-BEGIN
-  CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 1);
-END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M007D003_M2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M007D003_M2`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5), IN P1 DATE)
-BEGIN
-  CALL DORVOLIO_PRO_REP_TAX_WHT(P1, 0);
-END$$
 
 DELIMITER ;
 
@@ -12411,6 +9105,13 @@ INSERT IGNORE INTO `dorvolio_sys_lang` (`var_lang`, `var_form`, `int_type`, `var
 -- purchase's status refresh refreshes the request's too. Replaces POST_AP_IN_1, FUN_AP_PY_PAID_AP,
 -- AP_PMT_STATUS and LOAD_PY_PRESS_AP, the rest of each kept.
 DELIMITER $$
+-- Posts the Open purchase P1 for user P2 (P3..P7 are -1). Item lines receive their quantity
+-- and FOC (in base units) at location into a new batch at their net home cost plus the
+-- additional cost AP_IN_COST spread over them (dorvolio_ap_in_ac, int_keyno = line). The
+-- journal debits inventory (item lines with their additional cost), the lines' accounts
+-- (account lines) and VAT input, and credits WHT, the vendor's payables and, for each kind
+-- AC1..AC5 of additional cost, its account (COGS-AC1..5, else COGS). The purchase becomes
+-- Posted with its journal in int_jid.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_POST_AP_IN_1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_POST_AP_IN_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 INT, IN P4 INT, IN P5 INT, IN P6 INT, IN P7 INT)
 BEGIN
@@ -12497,6 +9198,10 @@ BEGIN
   END;
 END$$
 
+-- What has been paid or applied so far on document P2 of type P1, in its own currency rounded
+-- to P3 decimals: on a purchase the cash, discount and credits of the payments that are not
+-- deleted; on a return, debit note or prepayment what payments applied of it and what
+-- refunds took back.
 DROP FUNCTION IF EXISTS `DORVOLIO_FUN_AP_PY_PAID_AP`$$
 CREATE FUNCTION `DORVOLIO_FUN_AP_PY_PAID_AP`(P1 VARCHAR(20), P2 VARCHAR(50), P3 INT) RETURNS DOUBLE
 BEGIN
@@ -12518,6 +9223,7 @@ BEGIN
   RETURN ROUND(V, COALESCE(P3, 2));
 END$$
 
+-- Payment status of one document from what is paid on it.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AP_PMT_STATUS`$$
 CREATE PROCEDURE `DORVOLIO_PRO_AP_PMT_STATUS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
 BEGIN
@@ -12548,6 +9254,9 @@ BEGIN
   END IF;
 END$$
 
+-- The posted purchases of vendor P1 that payment P2 (or ***NEW***) may pay, oldest first, in the
+-- payment grid's columns (T0), and the credits and accounts P2 applies to them (T1, DT_TEMP of
+-- AP_PY). P4 amount decimals.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_PY_PRESS_AP`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_PY_PRESS_AP`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P4 INT)
 BEGIN
@@ -12793,267 +9502,6 @@ RETURN CASE
   ELSE P1
 END$$
 
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
-CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
-BEGIN
-  DECLARE M VARCHAR(50) DEFAULT DORVOLIO_FUN_IMP_EXP_MODE(P1);
-  DECLARE T VARCHAR(64) DEFAULT DORVOLIO_FUN_IMP_EXP_TABLE(M);
-  DECLARE F VARCHAR(255) DEFAULT IF(COALESCE(P2, 'All') IN ('All', ''), NULL, P2);
-  DECLARE L VARCHAR(255) DEFAULT IF(COALESCE(P3, 'All') IN ('All', ''), NULL, P3);
-  IF T IS NOT NULL THEN
-    SET @IMP_EXP_KEY = (SELECT column_name FROM information_schema.columns WHERE table_schema = DATABASE()
-                         AND table_name = T AND ordinal_position = 1);
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT * FROM `', T, '` WHERE (? IS NULL OR `', @IMP_EXP_KEY, '` >= ?) AND (? IS NULL OR `',
-                              @IMP_EXP_KEY, '` <= ?) ORDER BY `', @IMP_EXP_KEY, '`');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_VEN_GRO' THEN
-    SELECT G.var_id AS `Vendor Group Code`, G.var_name AS `Vendor Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Payable Account`
-      FROM dorvolio_mt_ven_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'MT_CUS_GRO' THEN
-    SELECT G.var_id AS `Customer Group Code`, G.var_name AS `Customer Group Name`, G.var_desc AS `Remark`, G.tin_inactive AS `Inactive`,
-           COALESCE(A.var_accid, '') AS `Receivable Account`
-      FROM dorvolio_mt_cus_gro G LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AR-GRO' AND A.var_groupid = G.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M = 'AP_PO' THEN
-    -- SHEET1 the orders, SHEET2 their lines (Grand Total = the line after its discount).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
-           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
-           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
-           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
-      FROM dorvolio_ap_po WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
-           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
-           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
-      FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'MT_ITE' THEN
-    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
-    -- the additional costs AC1..AC5.
-    SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
-        I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
-        I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
-        I.var_desc_pur AS `Purchase Description`, I.var_desc_sal AS `Sales Description`, I.var_desc AS `Additional Information`,
-        CAST(I.tin_no_disc AS SIGNED) AS `No Sales Discount`, CAST(I.tin_no_sal AS SIGNED) AS `No Sellable`, CAST(I.tin_vat AS SIGNED) AS `VAT`,
-        CAST(I.tin_wht AS SIGNED) AS `WHT`, CAST(I.tin_sct AS SIGNED) AS `SCT`, CAST(I.tin_lot AS SIGNED) AS `Require Lot Number`,
-        CAST(I.tin_inactive AS SIGNED) AS `Inactive`, I.var_venid AS `Preffered Vendor ID`,
-        IF(COALESCE(I.var_prefix, '''') IN ('''', ''MT-ITE''), ''DEFAULT'', I.var_prefix) AS `Prefix ID`, I.var_leasing_1 AS `Project`,
-        I.var_leasing_2 AS `House Type`, I.var_leasing_3 AS `House No`, I.var_leasing_4 AS `Street No`';
-    SET @IMP_EXP_SQL = CONCAT(@IMP_EXP_SQL, (SELECT GROUP_CONCAT(CONCAT(', (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = ', QUOTE(T.t),
-        ' AND var_groupid = I.var_id AND var_subgroupid = ', QUOTE(T.s), ') AS `', REPLACE(T.c, '`', ''), '`') ORDER BY T.o SEPARATOR '')
-      FROM (SELECT 1 AS o, 'IC' AS t, 'NA' AS s, 'Inventory (Asset)' AS c UNION ALL SELECT 2, 'REVENUE', 'NA', 'Sale'
-            UNION ALL SELECT 3, 'REVENUE_RETURN', 'NA', 'Sale Return' UNION ALL SELECT 4, 'COGS', 'NA', 'Cost of Goods Sold (COGS)'
-            UNION ALL SELECT 4 + int_line, 'COGS', var_id, var_name FROM dorvolio_sys_add_cost WHERE var_id IN ('AC1', 'AC2', 'AC3', 'AC4', 'AC5')
-            UNION ALL SELECT 10, 'IC-IU', 'NA', 'Internal Usage Expense' UNION ALL SELECT 11, 'IC-IA', 'NA', 'Inventory Adjustment Expense'
-            UNION ALL SELECT 12, 'UNEARNED_REVENUE', 'NA', 'Unearned Revenue' UNION ALL SELECT 13, 'DEFERRED_DISCOUNT', 'NA', 'Deferred Discount'
-            UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
-      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_ITE_1' THEN
-    -- Inventory Balance: the stock on hand of each item by location, in its base unit.
-    SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`, I.var_uomid AS `UOM Code`, B.var_locid AS `Location ID`,
-           SUM(B.dou_qty) AS `Quantity`, SUM(B.dou_qty * B.dou_cost) AS `Cost`
-      FROM dorvolio_mt_ite I INNER JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id
-     WHERE (F IS NULL OR I.var_id >= F) AND (L IS NULL OR I.var_id <= L)
-     GROUP BY I.var_id, I.var_name, I.var_uomid, B.var_locid HAVING SUM(B.dou_qty) <> 0 ORDER BY I.var_id, B.var_locid;
-  ELSEIF M = 'MT_VEN' THEN
-    -- SHEET1 the vendors (New = 1 asks the import for a new Vendor ID), SHEET2 the values of
-    -- their optional fields, one column per field.
-    SELECT 0 AS `New`, V.var_id AS `Vendor ID`, V.var_name AS `Name`, V.var_name_other AS `Name (Second Language)`,
-           V.var_name_con AS `Contact Person`, V.var_tel1 AS `Phone`, V.var_tel2 AS `Phone 2`, V.var_fax AS `Fax`, V.var_web AS `Website`,
-           V.var_email AS `Email`, V.var_addr AS `Address`, V.var_desc AS `Description`, V.var_groupid AS `Vendor Group Code`,
-           COALESCE(A.var_accid, V.var_accid) AS `Payable Account`, V.var_tax AS `Tax ID`, V.var_term AS `Payment Term Code`,
-           V.var_pmttype AS `Payment Method Code`, V.var_cur AS `Currency Code`, V.dou_limit AS `Credit Limit`, V.tin_inactive AS `Inactive`
-      FROM dorvolio_mt_ven V LEFT JOIN dorvolio_mt_acc_set A ON A.var_type = 'AP' AND A.var_groupid = V.var_id AND A.var_subgroupid = 'NA'
-     WHERE (F IS NULL OR V.var_id >= F) AND (L IS NULL OR V.var_id <= L) ORDER BY V.var_id;
-    SET @IMP_EXP_SQL = CONCAT('SELECT V.var_id AS `Vendor ID`',
-      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
-        ' AND var_modid = ''MT_VEN'' AND var_num = V.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
-        FROM dorvolio_mt_of WHERE tin_ven = 1), ''),
-      ' FROM dorvolio_mt_ven V WHERE (? IS NULL OR V.var_id >= ?) AND (? IS NULL OR V.var_id <= ?) ORDER BY V.var_id');
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'AP_DN' THEN
-    -- SHEET1 the open debit notes, SHEET2 their lines (as the purchase orders, with the PO Number).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_venid AS `Vendor ID`, COALESCE(var_claid, '') AS `Class ID`,
-           COALESCE(var_term, '') AS `Term`, dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`,
-           dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`,
-           COALESCE(var_po, '') AS `PO Number`, dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
-      FROM dorvolio_ap_dn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`, D.var_locid AS `Location ID`,
-           COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_cost AS `Cost`,
-           D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`,
-           CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
-      FROM dorvolio_ap_dn H INNER JOIN dorvolio_ap_dn_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'IC_TF' THEN
-    -- SHEET1 the open transfers, SHEET2 their lines.
-    SELECT var_id AS `Entry No`, var_type AS `Type`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_ref, '') AS `Reference`,
-           COALESCE(var_desc, '') AS `Remark`, dat_date AS `Date (dd-MMM-YYYY)`
-      FROM dorvolio_ic_tf WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, D.var_itemid AS `Item ID`, COALESCE(D.var_desc, '') AS `Description`, D.var_fromlocid AS `From Location ID`,
-           D.var_tolocid AS `To Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`
-      FROM dorvolio_ic_tf H INNER JOIN dorvolio_ic_tf_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'AR_CN' THEN
-    -- SHEET1 the open credit notes, SHEET2 their lines (SCT in the second tax).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
-           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
-           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
-           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
-           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, dou_disper AS `Discount %`,
-           dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
-      FROM dorvolio_ar_cn WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, COALESCE(D.var_accid, '') AS `Account ID`, COALESCE(D.var_itemid, '') AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
-           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
-           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
-           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
-      FROM dorvolio_ar_cn H INNER JOIN dorvolio_ar_cn_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'GL_JE' THEN
-    -- SHEET1 the open general journals (Entry No = int_jid), SHEET2 their lines (Ord Amount the
-    -- debit less the credit).
-    SELECT int_jid AS `Entry No`, var_id AS `Journal No`, 'GL-JE' AS `Source`, var_cur AS `Currency ID`, dat_date AS `Date (dd-MMM-YYYY)`,
-           COALESCE(var_ref, '') AS `Reference`, COALESCE(var_desc, '') AS `Remark`
-      FROM dorvolio_gl_je WHERE var_modid = 'GL-JE' AND var_status = 'Open' AND (F IS NULL OR int_jid >= F) AND (L IS NULL OR int_jid <= L) ORDER BY int_jid;
-    SELECT D.int_jid AS `Entry No`, D.var_accid AS `Account ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_desc, '') AS `Description`,
-           D.dou_debit AS `Debit`, D.dou_credit AS `Credit`, D.dou_debit - D.dou_credit AS `Ord Amount`, 1 AS `Rate`
-      FROM dorvolio_gl_je H INNER JOIN dorvolio_gl_je_det D ON D.int_jid = H.int_jid
-     WHERE H.var_modid = 'GL-JE' AND H.var_status = 'Open' AND (F IS NULL OR H.int_jid >= F) AND (L IS NULL OR H.int_jid <= L) ORDER BY D.int_jid, D.int_line;
-  ELSEIF M = 'AR_IN' THEN
-    -- SHEET1 the open sales invoices, SHEET2 their lines (SCT in the second tax; a GL account line
-    -- keeps its account in the item column).
-    SELECT var_id AS `Entry No`, var_type AS `Type`, var_cusid AS `Customer ID`, COALESCE(var_empid, '') AS `Employee ID`,
-           COALESCE(var_pricecode, '') AS `Price Code`, COALESCE(var_claid, '') AS `Class ID`, COALESCE(var_term, '') AS `Term`,
-           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
-           COALESCE(var_desc, '') AS `Remark`, COALESCE(var_po, '') AS `PO Number`, COALESCE(var_so, '') AS `Quotation / SO Number`,
-           COALESCE(var_shipid, '') AS `Ship To Address ID`, COALESCE(var_shipaddr, '') AS `Ship To Address`, COALESCE(var_prefix, '') AS `Prefix ID`,
-           dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `SCT %`
-      FROM dorvolio_ar_in WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-    SELECT D.var_id AS `Entry No`, IF(H.var_type = 'Apply to GL Account', COALESCE(D.var_itemid, ''), '') AS `Account ID`,
-           IF(H.var_type = 'Apply to GL Account', '', COALESCE(D.var_itemid, '')) AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
-           COALESCE(D.var_locid, '') AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, COALESCE(D.var_uomid, '') AS `Uom ID`,
-           D.dou_qty AS `Quantity`, D.dou_foc AS `FOC`, D.dou_price AS `Price`, D.dou_comprice AS `Comparative Price`, D.dou_amt AS `Sub Total`,
-           D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`, D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`,
-           CAST(D.tin_wht AS SIGNED) AS `SCT (0 OR 1)`
-      FROM dorvolio_ar_in H INNER JOIN dorvolio_ar_in_det D ON D.var_id = H.var_id
-     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
-  ELSEIF M = 'POS_CARD_TYPE' THEN
-    -- SHEET1 the card types (a type with no discount type applies to all items), their four
-    -- accounts and their flags as TRUE/FALSE; SHEET2/SHEET3 the items of the discount and payment
-    -- lists, SHEET4 the point conversions, SHEET5 the item points.
-    SELECT T.var_id AS `Card Type ID`, T.var_name AS `Name`, COALESCE(T.var_desc, '') AS `Description`, T.dou_disper AS `Discount %`,
-           T.dou_amt AS `Amount`, T.dou_point AS `Point`, COALESCE(NULLIF(T.var_dis_type, ''), 'ALL ITEMS') AS `Discount Type`,
-           COALESCE(NULLIF(T.var_pmt_type, ''), 'ALL ITEMS') AS `Payment Type`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-PAY' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Card Payable Account`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-POINT' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Saving Point Account`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-DIS' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Discount Account`,
-           COALESCE((SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_type = 'MEM-CARD-SVC' AND var_groupid = T.var_id AND var_subgroupid = 'DEFAULT'), '') AS `Service Charge Account`,
-           IF(T.tin_refill, 'TRUE', 'FALSE') AS `Refill`, IF(T.tin_refill_point, 'TRUE', 'FALSE') AS `Refill Point`,
-           IF(T.tin_adjust, 'TRUE', 'FALSE') AS `Adjust`, IF(T.tin_adjust_point, 'TRUE', 'FALSE') AS `Adjust Point`,
-           IF(T.tin_transfer, 'TRUE', 'FALSE') AS `Transfer`, IF(T.tin_transfer_point, 'TRUE', 'FALSE') AS `Transfer Point`,
-           IF(T.tin_refund, 'TRUE', 'FALSE') AS `Refund`, IF(T.tin_refund_point, 'TRUE', 'FALSE') AS `Refund Point`,
-           IF(T.tin_amt_neg, 'TRUE', 'FALSE') AS `Negative Amount`, IF(T.tin_point_neg, 'TRUE', 'FALSE') AS `Negative Point`,
-           IF(T.tin_inactive, 'TRUE', 'FALSE') AS `Inactive`
-      FROM pos_card_type T WHERE (F IS NULL OR T.var_id >= F) AND (L IS NULL OR T.var_id <= L) ORDER BY T.var_id;
-    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
-      FROM pos_card_ite_dis D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
-    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`
-      FROM pos_card_ite_pmt D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
-    SELECT var_typeid AS `Card Type ID`, var_curid AS `Currency ID`, dou_amt AS `Amount`, dou_point AS `Point`
-      FROM pos_card_point_conv WHERE (F IS NULL OR var_typeid >= F) AND (L IS NULL OR var_typeid <= L) ORDER BY var_typeid, var_curid;
-    SELECT D.var_typeid AS `Card Type ID`, D.var_itemid AS `Item ID`, COALESCE(I.var_name, '') AS `Item Name`, D.var_uomid AS `UOM ID`, D.dou_point AS `Point`
-      FROM pos_card_ite_pri_point D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
-     WHERE (F IS NULL OR D.var_typeid >= F) AND (L IS NULL OR D.var_typeid <= L) ORDER BY D.var_typeid, D.var_itemid;
-  ELSEIF M = 'MT_CUS' THEN
-    -- SHEET1 the customers in the columns ImportCustomers reads by position.
-    SELECT var_id AS `Customer ID`, var_name AS `Name`, var_addr AS `Address`, var_addr5 AS `City`, var_name_con AS `Contact Person`,
-           var_tel1 AS `Phone`, var_fax AS `Fax`, var_cur AS `Currency Code`, var_groupid AS `Customer Group Code`,
-           var_accid AS `Receivable Account`, var_pricecode AS `Price Code`, var_term AS `Payment Term Code`,
-           var_pmttype AS `Payment Method Code`
-      FROM dorvolio_mt_cus WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-  ELSEIF M = 'MT_ACC' THEN
-    -- SHEET1 the accounts as ImportAccounts reads them (Currency only on the types that keep one).
-    SELECT A.var_id AS `Account Code`, A.var_name AS `Name`, A.int_typeid AS `Account Type ID`,
-           IF(T.tin_currency = 1, A.var_cur, '') AS `Currency`, COALESCE(A.var_desc, '') AS `Description`,
-           CAST(A.tin_inactive AS SIGNED) AS `Inactive`
-      FROM dorvolio_mt_acc A LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
-     WHERE (F IS NULL OR A.var_id >= F) AND (L IS NULL OR A.var_id <= L) ORDER BY A.var_id;
-  ELSEIF M = 'MT_EMP' THEN
-    -- SHEET1 the employees in the columns EmpInfo reads by position (0-12), then their group and
-    -- position, which the import checks.
-    SELECT var_id AS `Employee ID`, COALESCE(NULLIF(var_info1, ''), var_name) AS `Employee Name Eng`,
-           COALESCE(NULLIF(var_info4, ''), var_id) AS `Employee No`, COALESCE(var_desc, '') AS `Gender`, COALESCE(var_info5, '') AS `ID No`,
-           COALESCE(var_ref1, '') AS `Tax ID`, COALESCE(var_ref2, '') AS `Tax Code`, COALESCE(num_info1, 0) AS `Salary`,
-           COALESCE(num_info2, 0) AS `OT Salary`, int_info1 AS `Date of Birth`, int_info2 AS `Start Date`, int_info3 AS `End Date`,
-           int_info4 AS `Hold Date`, COALESCE(var_groupid, '') AS `Employee Group Code`, COALESCE(var_posid, '') AS `Position Code`
-      FROM dorvolio_mt_emp WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
-  ELSEIF M = 'MT_ITE_GRO' THEN
-    -- SHEET1 the groups as ImportItemGroups reads them, their accounts in the columns of its T3.
-    SELECT G.var_id AS `Item Group Code`, G.var_name AS `Name`, COALESCE(G.var_type, '') AS `Item Group Type`,
-           COALESCE(G.var_desc, '') AS `Description`, COALESCE(G.var_img, '') AS `Img`, CAST(G.tin_pos AS SIGNED) AS `Show on POS`,
-           CAST(G.tin_inactive AS SIGNED) AS `Inactive`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-GRO' AND var_subgroupid = 'NA') AS `Inventory`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE-GRO' AND var_subgroupid = 'NA') AS `Sale`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'REVENUE_RETURN-GRO' AND var_subgroupid = 'NA') AS `Sale Return`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'NA') AS `COGS`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC1') AS `AC1`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC2') AS `AC2`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC3') AS `AC3`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC4') AS `AC4`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'COGS-GRO' AND var_subgroupid = 'AC5') AS `AC5`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IA-GRO' AND var_subgroupid = 'NA') AS `Inventory Adjustment`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'IC-IU-GRO' AND var_subgroupid = 'NA') AS `Internal Usage`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'UNEARNED_REVENUE-GRO' AND var_subgroupid = 'NA') AS `Unearned Revenue`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'DEFERRED_DISCOUNT-GRO' AND var_subgroupid = 'NA') AS `Deferred Discount`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_ACCU_DEPRE-GRO' AND var_subgroupid = 'NA') AS `Accumulated Depreciation`,
-           (SELECT var_accid FROM dorvolio_mt_acc_set WHERE var_groupid = G.var_id AND var_type = 'FA_DEPRE_EXP-GRO' AND var_subgroupid = 'NA') AS `Depreciation Expense`
-      FROM dorvolio_mt_ite_gro G WHERE (F IS NULL OR G.var_id >= F) AND (L IS NULL OR G.var_id <= L) ORDER BY G.var_id;
-  ELSEIF M IN ('AR_SO', 'AR_QUO', 'AP_IN') THEN
-    -- SHEET1 the open orders (quotations, purchase invoices), SHEET2 their lines, in the columns of dorvolio_sys_imp_exp_col.
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('H.`', var_field, '` AS `', var_col, '`')) ORDER BY int_line)
-      FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET1'), ' FROM dorvolio_', LOWER(M), ' H WHERE H.var_status = ''Open''
-      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY H.var_id');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-    SET @IMP_EXP_SQL = CONCAT('SELECT ', (SELECT GROUP_CONCAT(IF(var_field = '', CONCAT('NULL AS `', var_col, '`'), CONCAT('D.`', var_field, '` AS `', var_col, '`'))
-      ORDER BY int_line) FROM dorvolio_sys_imp_exp_col WHERE var_modid = M AND var_sheet = 'SHEET2'),
-      ' FROM dorvolio_', LOWER(M), ' H INNER JOIN dorvolio_', LOWER(M), '_det D ON D.var_id = H.var_id WHERE H.var_status = ''Open''
-      AND (? IS NULL OR H.var_id >= ?) AND (? IS NULL OR H.var_id <= ?) ORDER BY D.var_id, D.int_line');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-  ELSEIF M = 'MT_ITE_MAIN' THEN
-    -- Main items (MT_ITE_MAIN's Export), the sheets IMP_MT_ITE_MAIN reads: SHEET1 the main items,
-    -- SHEET2 their items (the fixed columns, then one column an attribute), SHEET3 their
-    -- specifications and packages, SHEET4 their pictures.
-    SELECT S.var_id AS `Master Item ID`, S.var_name AS `Master Item Name`, S.var_uomid AS `Uom ID`, COALESCE(S.var_groupid, '') AS `Group ID`,
-           COALESCE((SELECT C.var_name FROM sm_typ_det C WHERE C.int_id = S.int_category), '') AS `Last Category Name`,
-           CAST(COALESCE(S.tin_inactive, 0) AS SIGNED) AS `Inactive`, COALESCE(S.var_prefix, '') AS `Prefix Item Detail`
-      FROM sm_ite S WHERE (F IS NULL OR S.var_id >= F) AND (L IS NULL OR S.var_id <= L) ORDER BY S.var_id;
-    SET @IMP_EXP_F = F, @IMP_EXP_L = L;
-    SET @IMP_EXP_SQL = CONCAT('SELECT D.var_web_id AS `Master Item ID`, D.var_dorvolio_id AS `Item ID`, D.var_name AS `Item Name`,
-        COALESCE(I.var_itemcode, '''') AS `Item Code`, COALESCE(I.var_barcode, '''') AS `Barcode`, CAST(COALESCE(D.tin_inventory, 0) AS SIGNED) AS `Inventory`,
-        CAST(COALESCE(D.tin_delivery, 0) AS SIGNED) AS `Delivery`, COALESCE(D.dou_min_delivery, 0) AS `Min Delivery`, COALESCE(D.dou_max_delivery, 0) AS `Max Delivery`,
-        COALESCE((SELECT P.dou_price FROM dorvolio_mt_ite_pri P WHERE P.var_id = D.var_dorvolio_id ORDER BY P.int_line LIMIT 1), 0) AS `Price`,
-        COALESCE(I.var_img, '''') AS `Image Name`',
-      COALESCE((SELECT GROUP_CONCAT(CONCAT(', COALESCE((SELECT A.var_value FROM sm_ite_attr A WHERE A.var_web_id = D.var_web_id AND A.var_dorvolio_id = D.var_dorvolio_id AND A.var_name = ',
-        QUOTE(N.var_name), ' LIMIT 1), '''') AS `', REPLACE(N.var_name, '`', ''), '`') ORDER BY N.var_name SEPARATOR '')
-        FROM (SELECT DISTINCT var_name FROM sm_ite_attr WHERE COALESCE(var_name, '') <> '') N), ''),
-      ' FROM sm_ite_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_dorvolio_id WHERE (? IS NULL OR D.var_web_id >= ?) AND (? IS NULL OR D.var_web_id <= ?)
-        ORDER BY D.var_web_id, D.var_dorvolio_id');
-    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
-    SELECT var_id AS `Master Item ID`, var_key AS `Name`, var_value AS `Value`, var_type AS `Type`
-      FROM sm_ite_spec WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id, var_type, var_key;
-    SELECT var_web_id AS `Master Item ID`, var_name AS `Picture`, CAST(COALESCE(tin_isthumb, 0) AS SIGNED) AS `Thumbnail`
-      FROM sm_ite_thumb WHERE (F IS NULL OR var_web_id >= F) AND (L IS NULL OR var_web_id <= L) ORDER BY var_web_id, var_name;
-  END IF;
-END$$
 
 DELIMITER ;
 
@@ -13062,6 +9510,7 @@ DELIMITER ;
 -- MT_ITE_MAIN SHEET1 naming the category from sm_typ (the type MT_ITE_MAIN stores in int_category);
 -- DORVOLIO_PRO_EXE_MT_ITE_MAIN_DEL_IMP.
 DELIMITER $$
+-- What an import checks against (P1 = FormName.ToString).
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_1`(IN P1 VARCHAR(100))
 BEGIN
@@ -13315,6 +9764,8 @@ BEGIN
   END IF;
 END$$
 
+-- An export (P1 = FormName.ToString plus the list chosen, P2..P3 the range of ids, 'All' = no
+-- end): one table per sheet, with the columns the same form's import reads.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_IMP_EXP_2`$$
 CREATE PROCEDURE `DORVOLIO_PRO_IMP_EXP_2`(IN P1 VARCHAR(100), IN P2 VARCHAR(255), IN P3 VARCHAR(255))
 BEGIN
@@ -13615,6 +10066,9 @@ INSERT IGNORE INTO `sm_typ` (`tin_id`, `var_name`, `tin_level`, `var_value`, `va
   (3, 'Large', 1, 'Large', 1);
 
 DELIMITER $$
+-- The web main item P1 (MT_ITE_MAIN; P2 the user): T0 the value kept for each control of its
+-- header (column 1 the control, column 2 the value), T1 the main item, T2 its specifications,
+-- T3 its option items in the grid's column order, T4 its package lines.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_MT_ITE_MAIN`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_MT_ITE_MAIN`(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
 BEGIN
@@ -13641,6 +10095,9 @@ DELIMITER ;
 
 -- Reminders: a document is settled when its payment status is Fully Paid (the status the payments write).
 DELIMITER $$
+-- The reminders of user P1 (MYREMINDER). P2 = 1: T0 one row per reminder the user has on (key,
+-- caption with the count); P2 = 3: T0 the rows of reminder P3 (key, Module ID, Entry No or
+-- Item ID, dates, party, amount). Documents whose table is not in this database yet count none.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_REMINDER`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_REMINDER`(IN P1 VARCHAR(50), IN P2 INT, IN P3 VARCHAR(20))
 BEGIN
@@ -13724,6 +10181,10 @@ DELIMITER ;
 -- (reference: the advance), and leaves nothing outstanding; on a date and document the purchase
 -- comes before its settling line.
 DELIMITER $$
+-- Customer (AR-CS) or vendor (AP-VS) statement of partner P2 (the print form's P1, P4..P10):
+-- T0 the partner, T1 its transactions with the running balance (P5 statement date; P6 = 1: the
+-- period P8..P9 only, with the balance before it first when P10 = 1), T2 its open invoices as of
+-- the statement date with what is left to pay and the days past due.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_CS`$$
 CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_CS`(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P5 DATETIME, IN P6 VARCHAR(5), IN P8 DATETIME, IN P9 DATETIME, IN P10 VARCHAR(5))
 BEGIN
