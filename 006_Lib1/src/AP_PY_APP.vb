@@ -13,6 +13,8 @@ Public Class AP_PY_APP
 
     Public Property Params As New List(Of Object)
     Public Property DT_TEMP As DataTable
+    ''' <summary>The module whose open credits T_1 lists (AR_PY_APP sets AR-PY).</summary>
+    Protected ModuleCode As String = "AP-PY"
 
     Const GL_ACCOUNT As String = "Apply to GL Account"
 
@@ -48,7 +50,7 @@ Public Class AP_PY_APP
     Sub Load_Lines()
         Dim Mine As List(Of DataRow) = DT_TEMP.Rows.Cast(Of DataRow).Where(Function(R) R.RowState <> DataRowState.Deleted AndAlso NullOK(R("var_num")) = NullOK(Params(2))).ToList
         If T.TabPages.Contains(T_1) Then
-            Dim DT As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_PY_APP_PRESS", "P1", Params(0), "P2", Params(1), "P3", Params(2), "P4", "AP-PY", "P5", DecAmt).Tables(0)
+            Dim DT As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_PY_APP_PRESS", "P1", Params(0), "P2", Params(1), "P3", Params(2), "P4", ModuleCode, "P5", DecAmt).Tables(0)
             For Each R As DataRow In DT.Rows
                 Dim Same As Func(Of DataRow, Boolean) = Function(X) NullOK(X("var_doctype")) = NullOK(R("Type")) AndAlso NullOK(X("var_docid")) = NullOK(R("Entry No"))
                 Dim Other As Double = OtherRows.Where(Same).Sum(Function(X) ToDouble(X("dou_app"), DecAmt))
