@@ -78,10 +78,13 @@ Public Class POSJobsTests
                                                             Return True
                                                         End Function)
                 Assert.Equal("1.00", CType(Member(P, "T_DIS"), Label).Text)
-                ' 50 received: the change due is printed on the receipt (the printer stand-in file).
+                ' 50 received, keyed on the dialog's keypad: the change due is printed on the receipt (the printer stand-in file).
                 Answer(Sub() Click(Member(P, "B_TENDER")), Function(W)
                                                                If TypeOf W IsNot POS.POS_CHANGE_PRICE Then Return False
-                                                               W.Controls.Find("T_PRICE", True)(0).Text = "50"
+                                                               Dim Pad As Control = Member(W, "TouchKeyboard1").KeyboardControl
+                                                               For Each K As String In {"5", "0"}
+                                                                   Click(Pad.Controls.Cast(Of Control).First(Function(B) B.Text = K))
+                                                               Next
                                                                Click(W.Controls.Find("B_OK", True)(0))
                                                                Return True
                                                            End Function)

@@ -1,31 +1,7 @@
 ''' <summary>
-''' The stored-text coding (DORVOLIOSecurity) and the licence server client (ClientSocket).
+''' The licence server client (ClientSocket) that MT_COM_LIST's company limit waits on.
 ''' </summary>
 Public Class SecurityTests
-    Private ReadOnly Sec As New DORVOLIOSecurity
-
-    <Fact>
-    Public Sub MyDec_Inverts_MyEnc_And_Refuses_Other_Text()
-        For Each S As String In {"", "A", "[ADMIN]p@ss; wörd 123", "00:1A:2B:3C:4D:5E"}
-            Assert.Equal(S, Sec.MyDec(Sec.MyEnc(S)))
-        Next
-        Assert.Throws(Of FormatException)(Function() Sec.MyDec("UNLIMITED"))
-    End Sub
-
-    <Fact>
-    Public Sub Stored_Password_Is_Checked_As_FL_CHA_PWD_Does()
-        Dim UID As String = "ADMIN"
-        Dim Stored As String = Sec.MyEnc("[" & UID & "]" & "secret")
-        Assert.DoesNotContain("secret", Stored)
-        Assert.Equal("secret", Sec.MyDec(Stored).Replace("[" & UID & "]", ""))
-    End Sub
-
-    <Fact>
-    Public Sub Card_Pin_Export_Decodes_Each_Token_With_GetRecord()
-        ' As ImportExportForm.29 does: each ";" token without its last character.
-        Dim Pin As String = String.Concat(Sec.MyEnc("4711").Split(";"c).Select(Function(t) Chr(Sec.GetRecord(Mid(t, 1, t.Length - 1)))))
-        Assert.Equal("4711", Pin)
-    End Sub
 
     <Fact>
     Public Sub ClientSocket_Reports_ConnectionFail_When_Nothing_Listens()

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The File menu jobs behind the start (issue 9), through their forms: the rights a role is given
-''' in FL_USER_PER, then enforced; the user list's copy, delete and protected Administrator.
+''' in FL_USER_PER, then enforced; the user list's copy, delete and protected Administrator; a new company (LOGIN's List).
 ''' </summary>
 Public Class StartJobsTests
     Public Sub New()
@@ -62,6 +62,44 @@ Public Class StartJobsTests
             TestDb.Connect()
             ExecuteProcedue("DORVOLIO_PRO_EXC_FL_USER_DEL", "P1", "USER", "P2", "T_SRC")
             ExecuteProcedue("DORVOLIO_PRO_EXC_FL_USER_DEL", "P1", "USER", "P2", "T_COPY")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub New_Company_Imports_The_Company_Template_Into_Its_Own_Database()
+        ' MT_COM_ADD as MT_COM_LIST's New opens it once the licence check lets it, at LOGIN (main database).
+        CustomModule.Custom_Database = ""
+        Dim Db As String = Nothing
+        ' The template the build puts beside the program, where MT_COM_ADD reads it.
+        Dim Template As String = IO.Path.Combine(Application.StartupPath, "lab_dorvolio.sql")
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(StartJobsTests).Assembly.Location), "lab_dorvolio.sql"), Template, True)
+        Try
+            Using F As New Backup.MT_COM_ADD With {.Action = Backup.MT_COM_ADD.Mode.ADD}
+                Dim Result As DialogResult
+                Dim Texts As List(Of String) = Answer(Sub() Result = F.ShowDialog(),
+                                                      Function(W)
+                                                          If W IsNot F Then Return False
+                                                          Find(F, "T_NAME").Text = "T_COMPANY"
+                                                          CType(Find(F, "B_OK"), Button).PerformClick()
+                                                          Return True
+                                                      End Function)
+                Db = F.NewDatabase
+                Assert.Equal(DialogResult.OK, Result)
+                Assert.Contains("The new company was successfully created.", Texts)
+            End Using
+            Assert.True(Exist("dorvolio_sys_com", "var_id", {"var_id", "=", Db, "AND", "var_name", "=", "T_COMPANY"}, Nothing, False))
+            CustomModule.Custom_Database = Db
+            Assert.Equal("Discount Allowed", GetProcedure("DORVOLIO_PRO_DIALOG_MT_ACC", "P1", "4200", "P2", "TRUE").Tables(0)(0)(1))
+        Finally
+            CustomModule.Custom_Database = ""
+            If Db IsNot Nothing Then
+                DeleteTable("dorvolio_sys_com", {"var_id", "=", Db})
+                Using Con As New MySql.Data.MySqlClient.MySqlConnection(CompanyConString()), Cmd As New MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS `" & Db & "`", Con)
+                    Con.Open() : Cmd.ExecuteNonQuery()
+                End Using
+            End If
+            IO.File.Delete(Template)
+            TestDb.Connect()
         End Try
     End Sub
 
