@@ -308,16 +308,16 @@ Partial Public Class AP_RET
         Dim Qry_Total_Vat, Qry_Total_Whh As List(Of DataGridViewRow)
         Dim Total_Vat, Total_Whh As Double
         Dim Total_Vat_Item, Total_Whh_Item As Double
-        ' VAT rows are picked by column 8 and WHT rows by column 10, whatever the document type.
+        ' VAT rows are the lines ticked VAT, WHT rows the lines ticked WHT.
         Qry_Total_Vat = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(n)
-                                                                    Return CustomClass.CustomModule.ToDouble(n.Cells(8).Value) > 0
+                                                                    Return CustomClass.CustomModule.ToBoolean(n.Cells("VAT").Value)
                                                                 End Function).ToList
 
         Qry_Total_Whh = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(n)
-                                                                    Return CustomClass.CustomModule.ToDouble(n.Cells(10).Value) > 0
+                                                                    Return CustomClass.CustomModule.ToBoolean(n.Cells("WHT").Value)
                                                                 End Function).ToList
-        ' In both branches the tax base is the gross column (8, or 4 for GL lines), so line
-        ' discounts never reduce it.
+        ' The tax base is the gross column (8, or 4 for GL lines) when tax comes before discount,
+        ' else the gross less the line discount (10, or 6 for GL lines).
         If Tax_Bf_Disc = True Then
 
             Select Case C_TYPE.Text.Trim
@@ -352,27 +352,27 @@ Partial Public Class AP_RET
             Select Case C_TYPE.Text.Trim
                 Case "Purchase Inventory", "Additional Costing"
                     Qry_Total_Vat.ForEach(Sub(r)
-                                              Total_Vat_Item += CustomClass.CustomModule.ToDouble(r.Cells(8).Value, P_DEC_AMT_FOR)
+                                              Total_Vat_Item += CustomClass.CustomModule.ToDouble(r.Cells(8).Value, P_DEC_AMT_FOR) - CustomClass.CustomModule.ToDouble(r.Cells(10).Value, P_DEC_AMT_FOR)
 
                                           End Sub)
 
 
                     Qry_Total_Whh.ForEach(Sub(r)
-                                              Total_Whh_Item += CustomClass.CustomModule.ToDouble(r.Cells(8).Value, P_DEC_AMT_FOR)
+                                              Total_Whh_Item += CustomClass.CustomModule.ToDouble(r.Cells(8).Value, P_DEC_AMT_FOR) - CustomClass.CustomModule.ToDouble(r.Cells(10).Value, P_DEC_AMT_FOR)
 
                                           End Sub)
 
 
                 Case "Apply to GL Account"
                     Qry_Total_Vat.ForEach(Sub(r)
-                                              Total_Vat_Item += CustomClass.CustomModule.ToDouble(r.Cells(4).Value, P_DEC_AMT_FOR)
+                                              Total_Vat_Item += CustomClass.CustomModule.ToDouble(r.Cells(4).Value, P_DEC_AMT_FOR) - CustomClass.CustomModule.ToDouble(r.Cells(6).Value, P_DEC_AMT_FOR)
 
 
                                           End Sub)
 
 
                     Qry_Total_Whh.ForEach(Sub(r)
-                                              Total_Whh_Item += CustomClass.CustomModule.ToDouble(r.Cells(4).Value, P_DEC_AMT_FOR)
+                                              Total_Whh_Item += CustomClass.CustomModule.ToDouble(r.Cells(4).Value, P_DEC_AMT_FOR) - CustomClass.CustomModule.ToDouble(r.Cells(6).Value, P_DEC_AMT_FOR)
 
                                           End Sub)
 
