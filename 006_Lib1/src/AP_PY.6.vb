@@ -58,7 +58,11 @@ Partial Public Class AP_PY
             ' invoice lines, GL lines or nothing.
             Select Case C_TYPE.Text.Trim
                 Case "Apply to Purchase Invoice"
+                    ' The saved lines are shown as stored: adding them must not run Calculate_Detail,
+                    ' which would set the payment of a line ticked Pay to all it owes.
+                    RemoveHandler DGV.CellValueChanged, AddressOf DGV_Changed
                     ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf Load_Detail)
+                    AddHandler DGV.CellValueChanged, AddressOf DGV_Changed
                     If ds.Tables(2).Rows.Count > 0 Then
                         ' The code in the first cell maps to an origin label. Any other code
                         ' leaves L_PMT unchanged.
