@@ -7527,12 +7527,12 @@ BEGIN
   DECLARE V_DONE INT DEFAULT 0;
   DECLARE V_LINE, V_LOT, V_JID INT;
   DECLARE V_ITEM, V_LOC, V_VEN, V_CLA VARCHAR(50);
-  DECLARE V_QTY, V_COST DOUBLE;
+  DECLARE V_QTY, V_COST, V_NET DOUBLE;
   DECLARE V_DATE DATETIME;
   DECLARE V_REF VARCHAR(255);
   DECLARE V_DESC VARCHAR(2000);
   DECLARE C CURSOR FOR
-    SELECT D.int_line, D.var_itemid, D.var_locid, D.int_lotid, (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1)
+    SELECT D.int_line, D.var_itemid, D.var_locid, D.int_lotid, (D.dou_qty + D.dou_foc) * COALESCE(U.dou_con, 1), D.dou_funnet
       FROM tmp_ap_lines D LEFT JOIN dorvolio_mt_ite_uom U ON U.var_id = D.var_itemid AND U.var_uomid = D.var_uomid
      WHERE D.var_type = 'Purchase Inventory' AND COALESCE(D.var_itemid, '') <> '' AND D.dou_qty + D.dou_foc <> 0;
   DECLARE CONTINUE HANDLER FOR NOT FOUND SET V_DONE = 1;
@@ -7553,9 +7553,12 @@ BEGIN
       FROM dorvolio_ap_dn_det WHERE P_MOD = 'AP-DN' AND var_id = P1;
   OPEN C;
   L: LOOP
-    FETCH C INTO V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY;
+    FETCH C INTO V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY, V_NET;
     IF V_DONE = 1 THEN LEAVE L; END IF;
     CALL DORVOLIO_PRO_AR_STOCK_OUT(P_MOD, P1, V_LINE, V_ITEM, V_LOC, V_LOT, V_QTY, V_DATE, V_COST);
+    -- No account takes a purchase return's price difference (dorvolio_mt_acc_set names none), so
+    -- the stock leaves at the line's net, the value the journal credits to inventory.
+    UPDATE dorvolio_sl_ic_tran SET dou_cost = V_NET / V_QTY WHERE var_modid = P_MOD AND var_docid = P1 AND int_line = V_LINE;
   END LOOP;
   CLOSE C;
   DROP TEMPORARY TABLE IF EXISTS tmp_ap_je;
