@@ -44,8 +44,9 @@ Public Class APJobsTests
         Dim Cleanup As String() = {
             "DELETE D FROM dorvolio_gl_je_det D JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid JOIN (SELECT var_id FROM dorvolio_ap_in WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_py WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
             "DELETE H FROM dorvolio_gl_je H JOIN (SELECT var_id FROM dorvolio_ap_in WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_py WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
-            "DELETE D FROM dorvolio_gl_je_det D JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid JOIN (SELECT var_id FROM dorvolio_ap_ret WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_rf WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
-            "DELETE H FROM dorvolio_gl_je H JOIN (SELECT var_id FROM dorvolio_ap_ret WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_rf WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
+            "DELETE D FROM dorvolio_gl_je_det D JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid JOIN (SELECT var_id FROM dorvolio_ap_ret WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_rf WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_dn WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
+            "DELETE H FROM dorvolio_gl_je H JOIN (SELECT var_id FROM dorvolio_ap_ret WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_rf WHERE var_venid = 'APT-V' UNION SELECT var_id FROM dorvolio_ap_dn WHERE var_venid = 'APT-V') X ON X.var_id = H.var_docid",
+            "DELETE D FROM dorvolio_ap_dn_det D JOIN dorvolio_ap_dn H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_dn WHERE var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_rf_1 D JOIN dorvolio_ap_rf H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_rf WHERE var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_ret_det D JOIN dorvolio_ap_ret H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_ret WHERE var_venid = 'APT-V'",
             "DELETE FROM dorvolio_sl_ic_tran WHERE var_itemid = 'APT-I'", "DELETE FROM dorvolio_sl_ic_batch WHERE var_itemid = 'APT-I'",
@@ -137,6 +138,8 @@ Public Class APJobsTests
                             ' Each purchase is 110 (100 and VAT 10): the first is paid in full, the second 40.
                             Assert.Equal({First & "|110", Second & "|40"}, CustomModule.GetTable("dorvolio_ap_py_det", "var_docid, dou_amt", "int_line", {"var_id", "=", Id}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
                             F.Pagination(Id, "Apply to Purchase Invoice")
+                            ' Reopened, the partly paid second purchase shows the 40 saved, not all it owes.
+                            Assert.Equal("40.00|150.00", CType(Ctl(F, "DGV"), DataGridView).Rows(1).Cells("Payment").FormattedValue & "|" & Txt(F, "T_TOTAL_FUN"))
                             Answer(AddressOf F.Click_Post)
                             Assert.Equal("Fully Paid|Partially Paid", String.Join("|", CustomModule.GetTable("dorvolio_ap_in", "var_pmtstatus", "var_id", {"var_id", "IN", New String() {First, Second}}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0))))
                             Assert.Equal("150|150", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_py H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
@@ -173,6 +176,47 @@ Public Class APJobsTests
                             Assert.Equal("Posted|22|Fully Paid", Scalar("SELECT var_status FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT dou_amt FROM dorvolio_ap_rf WHERE var_id = '" & Id & "'") & "|" & Scalar("SELECT var_pmtstatus FROM dorvolio_ap_ret WHERE var_id = '" & Ret & "'"))
                             Assert.Equal("22|22", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_rf H ON H.int_jid = D.int_jid", "SUM(D.dou_debit), SUM(D.dou_credit)", Nothing, {"H.var_id", "=", Id}, Nothing, Nothing).Rows(0).ItemArray))
                         End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Return_Taxes_Each_Ticked_Line_On_Its_Net_As_Its_Lines_Do()
+        WithMasters(Sub()
+                        Dim Inv As String = PostedPurchase(1, 50), Ret As String
+                        Using R As New Lib1.AP_RET
+                            R.Show()
+                            CType(Ctl(R, "M_NEW"), ToolStripMenuItem).PerformClick()
+                            R.MyGenerateFromSales(Inv)
+                            CType(Ctl(R, "DGV"), DataGridView).Rows(0).Cells("Disc %").Value = 10
+                            R.Calculate_Detail(9, 0)
+                            CType(Ctl(R, "TXT_HIDE"), TextBox())(1).Text = "10"
+                            R.Calculate_Tax()
+                            Answer(AddressOf R.Click_Save)
+                            Ret = Txt(R, "T_ID")
+                        End Using
+                        ' 50 less 10% is 45: VAT 4.50 on the header as on the line, total 49.50.
+                        Assert.Equal("4.5|49.5|4.5", Scalar("SELECT CONCAT(H.dou_taxdol, '|', H.dou_net, '|', SUM(D.dou_taxdol)) FROM dorvolio_ap_ret H JOIN dorvolio_ap_ret_det D ON D.var_id = H.var_id WHERE H.var_id = '" & Ret & "'"))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Debit_Note_Post_Takes_Stock_Out_At_The_Value_It_Credits_To_Inventory()
+        WithMasters(Sub()
+                        PostedPurchase(10, 5)
+                        Dim Id As String
+                        Using F As New Lib1.AP_DN
+                            F.Show()
+                            F.Click_New()
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Qty", 2, "Unit Cost", 3)
+                            F.Calculate_Detail(7, 0)
+                            F.Calculate_Tax()
+                            Answer(AddressOf F.Click_Save)
+                            Answer(AddressOf F.Click_Post)
+                            Id = Txt(F, "T_ID")
+                        End Using
+                        ' 2 pieces bought at 5 go back at 3: the stock and inventory (1200) both lose 6.
+                        Assert.Equal("-6|6", Scalar("SELECT CONCAT(SUM(dou_qty * dou_cost), '|', (SELECT SUM(D.dou_credit - D.dou_debit) FROM dorvolio_gl_je_det D JOIN dorvolio_ap_dn H ON H.int_jid = D.int_jid WHERE H.var_id = '" & Id & "' AND D.var_accid = '1200')) FROM dorvolio_sl_ic_tran WHERE var_modid = 'AP-DN' AND var_docid = '" & Id & "'"))
                     End Sub)
     End Sub
 
