@@ -174,26 +174,27 @@ Partial Public Class AP_RET
         Dim TGH = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN)
         Select Case C_TYPE.Text.Trim
             Case ("Purchase Inventory")
-                ' Each line in the column order of the purchase lines, VAT and WHT at the header
-                ' rates; the header discount, VAT and WHT in home currency go to the last line below.
+                ' Each line in the column order of the purchase lines with its own discount in home
+                ' currency, VAT and WHT at the header rates; what the rounding of the lines leaves of
+                ' the header discount, and the header VAT and WHT in home currency go to the last line below.
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(F2) Not F2.IsNewRow AndAlso NullOK(F2.Cells(0).Value) <> "").ToList.ForEach(Sub(F)
                                                                                                                              Dim Base As Double = ToDouble(F.Cells(8).Value, P_DEC_AMT_FOR) - If(Tax_Bf_Disc, 0, ToDouble(F.Cells(10).Value, P_DEC_AMT_FOR))
                                                                                                                              Dim Vat As Double = If(ToBoolean(F.Cells(13).Value), ToDouble(Base * ToDouble(TXT_HIDE(1).Text, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), 0)
                                                                                                                              Dim Wht As Double = If(ToBoolean(F.Cells(14).Value), ToDouble(Base * ToDouble(TXT_HIDE(2).Text, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), 0)
                                                                                                                              Dim AmtFun As Double = ToDouble(ToDouble(F.Cells(8).Value, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN)
+                                                                                                                             Dim DisFun As Double = ToDouble(ToDouble(F.Cells(10).Value, P_DEC_AMT_FOR) * R1, P_DEC_AMT_FUN) : TGD = ToDouble(TGD - DisFun, P_DEC_AMT_FUN)
                                                                                                                              Ds.Tables(0).Rows.Add(Num, "Purchase Inventory", F.Index + 1, F.Cells(0).Value, F.Cells(2).Value, F.Cells(3).Value, F.Cells(4).Value, F.Cells(5).Value,
                                                                                                                                  ToDouble(F.Cells(6).Value, P_DEC_QTY_FUN), ToDouble(F.Cells(7).Value, P_DEC_COST_FOR), ToDouble(F.Cells(8).Value, P_DEC_AMT_FOR), ToDouble(F.Cells(9).Value, P_DEC_PER_SYS), ToDouble(F.Cells(10).Value, P_DEC_AMT_FOR),
                                                                                                                                  If(Vat = 0, 0, ToDouble(TXT_HIDE(1).Text, P_DEC_PER_SYS)), Vat, If(Wht = 0, 0, ToDouble(TXT_HIDE(2).Text, P_DEC_PER_SYS)), Wht, ToDouble(F.Cells(11).Value, P_DEC_AMT_FOR),
                                                                                                                                  ToDouble(F.Cells(12).Value, P_DEC_QTY_FUN), ToBoolean(F.Cells(13).Value), ToBoolean(F.Cells(14).Value), ToInt(F.Cells("Line").Value), NullOK(F.Cells("Num").Value),
-                                                                                                                                 ToDouble(F.Cells(17).Value, P_DEC_QTY_FUN), ToDouble(F.Cells(18).Value, P_DEC_QTY_FUN), ToDouble(ToDouble(F.Cells(7).Value, P_DEC_COST_FOR) * R1, P_DEC_COST_FUN), AmtFun, 0, 0, 0, AmtFun,
+                                                                                                                                 ToDouble(F.Cells(17).Value, P_DEC_QTY_FUN), ToDouble(F.Cells(18).Value, P_DEC_QTY_FUN), ToDouble(ToDouble(F.Cells(7).Value, P_DEC_COST_FOR) * R1, P_DEC_COST_FUN), AmtFun, DisFun, 0, 0, AmtFun - DisFun,
                                                                                                                                  ToDouble(F.Cells("Lot").Value, 0), "AP-IN", NullOK(F.Cells(22).Value), ToDouble(F.Cells(23).Value, 0), ToDouble(F.Cells(24).Value, 0), 0)
                                                                                                                          End Sub)
         End Select
         '-(ITEM AMOUNT)______________________________________________________________________
         If TGD <> 0 Then 'Add Discount to last row
-            ' The whole header discount goes to the last row, and that row's net is recalculated.
-            ' For example, sub 500 with discount 20 plus 10
-            ' gives discount 30 and net 470. If no row matches, the discount is not applied.
+            ' What the lines' rounding leaves of the header discount goes to the last row, and that
+            ' row's net is recalculated. If no row matches, it is not applied.
             Dim Drow = DirectCast(Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault, DataRow)
             If Not IsNothing(Drow) Then
                 Drow.Item("dou_fundisdol") = ToDouble(Drow.Item("dou_fundisdol") + TGD, P_DEC_AMT_FUN)
