@@ -104,13 +104,13 @@ Public Class FL_USER_PRO_PRI_2
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
                             ' The selected template's line goes to the editor through
-                            ' C_PRO_PRINT.Tag. A blank Line cell becomes 0.
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            ' C_PRO_PRINT.Tag, as the integer the editor's list holds.
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -151,12 +151,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -185,12 +185,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -218,12 +218,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -252,12 +252,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -285,12 +285,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -318,12 +318,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -350,12 +350,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -385,12 +385,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -416,12 +416,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -448,12 +448,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
@@ -480,12 +480,12 @@ Public Class FL_USER_PRO_PRI_2
                     ElseIf sender Is M_EDIT Then
                         .Tag = "EDIT" : .Text = "Edit " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     ElseIf sender Is M_DUP Then
                         .Tag = "COPY" : .Text = "Copy " & ModuleName
                         With DGV1.SelectedRows(0)
-                            f.C_PRO_PRINT.Tag = ToDouble(.Cells(4).Value, 0)
+                            f.C_PRO_PRINT.Tag = .Cells(4).Value
                         End With
                     End If
 
