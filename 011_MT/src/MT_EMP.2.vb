@@ -262,6 +262,7 @@ Partial Public Class MT_EMP
                                                          R("var_id") = DtRow("var_id")
                                                          R("var_name") = DtRow("var_name")
                                                          R("var_addr") = DtRow("var_addr")
+                                                         For I As Integer = 1 To 7 : R("var_addr" & I) = DtRow("var_addr" & I) : Next
                                                          Ds.Tables(0).Rows.Add(R)
                                                      End Sub)
         Ds.Tables(0).AcceptChanges()

@@ -133,6 +133,7 @@ Partial Public Class MT_VEN
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_id") = X.Item("var_id")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_name") = X.Item("var_name")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_addr") = X.Item("var_addr")
+                                                         For I As Integer = 1 To 7 : Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_addr" & I) = X.Item("var_addr" & I) : Next
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_tel1") = X.Item("var_tel1")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_tel2") = X.Item("var_tel2")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("var_person") = X.Item("var_person")
