@@ -3,8 +3,8 @@ Imports CustomClass
 Public Class MT_CONFIG
 
     ''' <summary>
-    ''' Serves both buttons. B_OK's designer DialogResult closes the dialog after this runs, so each
-    ''' rejection resets DialogResult to None.
+    ''' Serves both buttons. B_OK closes the dialog with OK only when the connection and the name
+    ''' pass; a rejection leaves DialogResult None and the dialog open.
     ''' </summary>
     Public Sub OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click, B_TEST.Click
         ' cek connection
@@ -18,6 +18,8 @@ Public Class MT_CONFIG
                     T_PRO_NAME.Focus()
                     ' Keeps the dialog open until a name is given.
                     Me.DialogResult = Windows.Forms.DialogResult.None
+                Else
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
                 End If
             End If
         Else

@@ -1,8 +1,8 @@
 Imports CustomClass.CustomModule
 Public Class MT_CONFIG_CLOUD
     ''' <summary>
-    ''' Handles both OK and Test. B_OK closes the dialog with OK unless a failure path below resets
-    ''' DialogResult.
+    ''' Handles both OK and Test. B_OK closes the dialog with OK unless a failure path below keeps
+    ''' DialogResult None.
     ''' </summary>
     Public Sub OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click, B_TEST.Click
         Dim Server As XElement = XElement.Load(IO.Path.Combine(Application.StartupPath, "DORVOLIO.xml")).<Cloud>(0)
@@ -19,6 +19,8 @@ Public Class MT_CONFIG_CLOUD
                     ' None keeps the dialog open so a name can be entered; this check is reached
                     ' only after the connection succeeds.
                     Me.DialogResult = Windows.Forms.DialogResult.None
+                Else
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
                 End If
             End If
         Else

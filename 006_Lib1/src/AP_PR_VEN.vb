@@ -102,8 +102,8 @@ Public Class AP_PR_VEN
                                       End Sub)
 
                     VendorNumber = NullOK(SelectedRow.Cells("Vendor ID").Value)
-                    ' B_OK has DialogResult OK from the designer, so setting None on the failure
-                    ' paths keeps the dialog open.
+                    ' Only this path closes with OK; the failure paths keep DialogResult None and
+                    ' the dialog open.
                     DialogResult = Windows.Forms.DialogResult.OK
 
                 Else

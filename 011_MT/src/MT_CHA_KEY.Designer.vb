@@ -45,7 +45,6 @@ Partial Class MT_CHA_KEY
         'B_OK
         '
         Me.B_OK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.B_OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.B_OK.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.B_OK.Location = New System.Drawing.Point(316, 84)
         Me.B_OK.Name = "B_OK"

@@ -29,8 +29,8 @@ Public Class MT_CHA_KEY
     Public Sub OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
 
         If MyPermission(FrmRep.All, Permission.A, "MT_ITE") = True Then
-            ' B_OK carries DialogResult OK, so the form would close on every click; resetting to
-            ' None keeps the dialog open after a failed check.
+            ' Only the end of this handler sets DialogResult OK; None keeps the dialog open after a
+            ' failed check.
             DialogResult = Windows.Forms.DialogResult.None
             Exit Sub
         End If

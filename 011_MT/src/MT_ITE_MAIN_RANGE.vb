@@ -21,8 +21,7 @@ Public Class MT_ITE_MAIN_RANGE
         ' Param needs at least one entry before OK is clicked, or indexing it throws.
         If ToDouble(T_MIN.Text.Trim, _Param(0)) > ToDouble(T_MAX.Text.Trim, _Param(0)) Then
             MsgBox("Minimum Delivery must be equal to or smaller than Maximum Delivery.", MsgBoxStyle.Exclamation, AppMsg)
-            ' Clicking OK already set DialogResult to OK; None here keeps the dialog open for
-            ' correction.
+            ' None keeps the dialog open for correction.
             Me.DialogResult = Windows.Forms.DialogResult.None
         Else
             Me.DialogResult = Windows.Forms.DialogResult.OK

@@ -28,6 +28,7 @@ Public Class FL_CHA_PWD
                     UpdateTable("dorvolio_user", {"var_id", "=", UID}, {"var_pwd", MyEnc.MyEnc("[" & UID & "]" & T_PWD_NEW.Text.Trim)})
                     MyLog(ModuleType.CHANGE_PWD, ActionType.EDIT, UID)
                     MsgBox("Your password was successfully changed.", MsgBoxStyle.Information, AppMsg)
+                    DialogResult = Windows.Forms.DialogResult.OK
                 End If
             Else
                 T_PWD_OLD.Focus()
