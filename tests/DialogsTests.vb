@@ -56,4 +56,53 @@ Public Class DialogsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Shows Dlg modally as its caller does; once it is up, Refused is typed and B_OK pressed (its
+    ''' message answered), then on the dialog's next turn Passed is typed and B_OK pressed. Gives
+    ''' whether the dialog was still up for the second press and what ShowDialog returned.
+    ''' </summary>
+    Private Function PressOKTwice(Dlg As Form, Refused As Action(Of Func(Of String, Control)), Passed As Action(Of Func(Of String, Control))) As Tuple(Of Boolean, DialogResult)
+        Dim C As Func(Of String, Control) = Function(N) Dlg.Controls.Find(N, True)(0)
+        Dim Up As Boolean, Result As DialogResult
+        TestDb.Answer(Sub() Result = Dlg.ShowDialog(), Function(W)
+                                                          If W IsNot Dlg Then Return False
+                                                          Dlg.BeginInvoke(Sub()
+                                                                              Refused(C) : CType(C("B_OK"), Button).PerformClick()
+                                                                              Dlg.BeginInvoke(Sub()
+                                                                                                  Up = Dlg.Visible
+                                                                                                  Passed(C) : CType(C("B_OK"), Button).PerformClick()
+                                                                                              End Sub)
+                                                                          End Sub)
+                                                          Return True
+                                                      End Function)
+        Return Tuple.Create(Up, Result)
+    End Function
+
+    <Fact>
+    Public Sub A_Refused_OK_Keeps_Its_Dialog_Open_And_A_Passed_One_Closes_It()
+        TestDb.Connect()
+        Dim Port As String = If(Environment.GetEnvironmentVariable("DORVOLIO_DB_PORT"), "3307")
+        ' LOGIN > New: a blank profile name is refused, a name closes the dialog with OK.
+        Using Cfg As New Backup.MT_CONFIG
+            Assert.Equal(Tuple.Create(True, DialogResult.OK), PressOKTwice(Cfg, Sub(C)
+                                                                                     C("T_IP").Text = "127.0.0.1" : C("T_PORT").Text = Port
+                                                                                     C("T_USER").Text = "dorvolio" : C("T_PWD").Text = "dorvolio"
+                                                                                 End Sub, Sub(C) C("T_PRO_NAME").Text = "T24"))
+        End Using
+        ' File > Change Your Password: a wrong old password is refused, the right one changes it.
+        Dim Pwd As Object = TestDb.Scalar("SELECT var_pwd FROM dorvolio_user WHERE var_id = 'ADMIN'")
+        Try
+            Using Chg As New PRIRONOR.FL_CHA_PWD
+                Assert.Equal(Tuple.Create(True, DialogResult.OK), PressOKTwice(Chg, Sub(C) C("T_PWD_OLD").Text = "wrong",
+                                                                               Sub(C)
+                                                                                   C("T_PWD_OLD").Text = "admin"
+                                                                                   C("T_PWD_NEW").Text = "T24" : C("T_PWD_CON").Text = "T24"
+                                                                               End Sub))
+            End Using
+            Assert.NotEqual(Pwd, TestDb.Scalar("SELECT var_pwd FROM dorvolio_user WHERE var_id = 'ADMIN'"))
+        Finally
+            CustomModule.UpdateTable("dorvolio_user", {"var_id", "=", "ADMIN"}, {"var_pwd", Pwd})
+        End Try
+    End Sub
+
 End Class

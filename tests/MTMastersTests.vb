@@ -52,4 +52,100 @@ Public Class MTMastersTests
             Assert.Equal("Red", Tree.Nodes("2").Tag)
         End Using
     End Sub
+
+    ''' <summary>The control Name of form F (the designers declare them Friend) and an item of its menu.</summary>
+    Private Function C(F As Form, Name As String) As Control
+        Return F.Controls.Find(Name, True)(0)
+    End Function
+
+    Private Function Item(F As Form, Name As String) As ToolStripItem
+        Return CType(C(F, "MAIN"), MenuStrip).Items(Name)
+    End Function
+
+    <Fact>
+    Public Sub FL_USER_PRO_PRI_2_Edit_Reopens_A_Saved_Layout_With_Its_Options_And_Signatures()
+        TestDb.Connect()
+        Dim Seen As String = ""
+        Try
+            Using F As New MT.FL_USER_PRO_PRI_2 With {.ModuleID = "AP-PO", .ModuleName = "Purchase Order", .RoleID = 1}
+                F.Show()
+                ' New: a layout named, on A5 with a letter head, its first signature line renamed.
+                TestDb.Answer(Sub() Item(F, "M_NEW").PerformClick(), Function(W)
+                                                                        If Not TypeOf W Is Reports.RPT_IN Then Return False
+                                                                        W.BeginInvoke(Sub()
+                                                                                          C(W, "C_PRO_PRINT").Text = "T24 Layout"
+                                                                                          CType(C(W, "C_PAPER"), ComboBox).SelectedIndex = 1 : CType(C(W, "C_HEADER"), ComboBox).SelectedIndex = 2
+                                                                                          CType(C(W, "DGV"), DataGridView).Rows(0).Cells(1).Value = "Ordered by"
+                                                                                          Item(W, "M_SAVE").PerformClick()
+                                                                                      End Sub)
+                                                                        Return True
+                                                                    End Function)
+                ' Edit on the saved layout, which the list selects after the save.
+                TestDb.Answer(Sub() Item(F, "M_EDIT").PerformClick(), Function(W)
+                                                                         If TypeOf W Is Reports.RPT_IN Then Seen = String.Join(" ", C(W, "C_PRO_PRINT").Text, CType(C(W, "C_PAPER"), ComboBox).SelectedIndex,
+                                                                                                                               CType(C(W, "C_HEADER"), ComboBox).SelectedIndex, CType(C(W, "DGV"), DataGridView).Rows(0).Cells(1).Value)
+                                                                         Return False
+                                                                     End Function)
+            End Using
+            Assert.Equal("T24 Layout 1 2 Ordered by", Seen)
+        Finally
+            Dim Lines As Object() = CustomModule.GetTable("dorvolio_sys_pro_pri_2", "int_line", Nothing, {"var_modid", "=", "AP-PO", "AND", "var_name", "=", "T24 Layout"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+            If Lines.Length > 0 Then CustomModule.DeleteTable("dorvolio_sys_sign", {"var_id", "=", "AP-PO", "AND", "int_line", "IN", Lines})
+            CustomModule.DeleteTable("dorvolio_sys_pro_pri_2", {"var_modid", "=", "AP-PO", "AND", "var_name", "=", "T24 Layout"})
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds a record on a new form of type TF (Fields typed in) with a ship address whose Street is
+    ''' typed, saves it, reopens it (ARR_INDEX slot Slot, as B_ID does) and presses E beside Ship To:
+    ''' gives the Street the edit dialog shows and the one dorvolio_mt_ship_addr holds.
+    ''' </summary>
+    Private Function ShipStreetReopened(Of TF As {Form, New})(FormID As String, Table As String, Slot As Integer, Fields As String()) As String()
+        Dim Id As String = "", Shown As String = Nothing, Stored As String = Nothing
+        TestDb.WithRights(FormID, {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New TF
+                        Dim L As Object = F
+                        F.Show()
+                        L.M_NEW.PerformClick()
+                        C(F, "T_NAME_EN").Text = "Test I24"
+                        For i As Integer = 0 To Fields.Length - 1 Step 2
+                            C(F, Fields(i)).Text = Fields(i + 1)
+                        Next
+                        TestDb.Answer(Sub() CType(C(F, "B_SHIP_ADD"), Button).PerformClick(), Function(W)
+                                                                                                 Dim D As MT.MT_SHIP_ADDR = TryCast(W, MT.MT_SHIP_ADDR)
+                                                                                                 If D IsNot Nothing Then D.BeginInvoke(Sub()
+                                                                                                                                           D.T_ADDR_NAME.Text = "Yard" : D.T_ADDR_2.Text = "Street 24"
+                                                                                                                                           D.B_OK.PerformClick()
+                                                                                                                                       End Sub)
+                                                                                                 Return D IsNot Nothing
+                                                                                             End Function)
+                        TestDb.CloseMessages(Sub() L.M_SAVE.PerformClick())
+                        Id = C(F, "T_ID").Text
+                    End Using
+                    Using F As New TF
+                        F.Show()
+                        CustomModule.ARR_INDEX(Slot) = CustomModule.INDEX_NUM(Table, Id, "")
+                        CType(C(F, "B_N"), Button).PerformClick()
+                        TestDb.Answer(Sub() CType(C(F, "B_SHIP_EDIT"), Button).PerformClick(), Function(W)
+                                                                                                  If TypeOf W Is MT.MT_SHIP_ADDR Then Shown = CType(W, MT.MT_SHIP_ADDR).T_ADDR_2.Text
+                                                                                                  Return False
+                                                                                              End Function)
+                    End Using
+                    Stored = Convert.ToString(TestDb.Scalar("SELECT var_addr2 FROM dorvolio_mt_ship_addr WHERE var_num = '" & Id & "'"))
+                Finally
+                    CustomModule.DeleteTable(Table, {"var_id", "=", Id})
+                    CustomModule.DeleteTable("dorvolio_mt_ship_addr", {"var_num", "=", Id})
+                End Try
+            End Sub)
+        Return {Shown, Stored}
+    End Function
+
+    <Fact>
+    Public Sub MT_VEN_And_MT_EMP_Reopen_A_Ship_Address_With_Its_Street_For_Edit()
+        TestDb.Connect()
+        Assert.Equal({"Street 24", "Street 24"}, ShipStreetReopened(Of MT.MT_VEN)("MT_VEN", "dorvolio_mt_ven", 1, {"T_CUR", "USD"}))
+        Assert.Equal({"Street 24", "Street 24"}, ShipStreetReopened(Of MT.MT_EMP)("MT_EMP", "dorvolio_mt_emp", 0, {}))
+    End Sub
 End Class
