@@ -8826,12 +8826,12 @@ DELIMITER $$
 -- = may choose another, tin_per2 = may change the options, tin_focus = the one to start with) and
 -- the signature rows of the module's templates (T1, in the grid's column order; int_line 0 = the
 -- rows of no template). P4, the form's Tag, is set while a template is edited (ADD, EDIT, COPY):
--- then every template of the module is offered. P2 (role) is not needed.
+-- then every template of the module is offered, with its own tin_per. P2 (role) is not needed.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_FL_USER_PRO_PRI_1`(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20))
 BEGIN
   IF COALESCE(P4, '') IN ('ADD', 'EDIT', 'COPY') THEN
-    SELECT T.int_line, T.var_name, T.var_desc, 1 AS tin_per1, 1 AS tin_per2, 0 AS tin_focus
+    SELECT T.int_line, T.var_name, T.var_desc, 1 AS tin_per1, T.tin_per AS tin_per2, 0 AS tin_focus
       FROM dorvolio_sys_pro_pri_2 T WHERE T.var_modid = P1 ORDER BY T.int_line;
   ELSEIF UPPER(COALESCE(P3, '')) = 'ADMIN' THEN
     SELECT T.int_line, T.var_name, T.var_desc, 1 AS tin_per1, T.tin_per AS tin_per2, COALESCE(MAX(U.tin_default), 0) AS tin_focus
