@@ -80,14 +80,15 @@ Public Class MTMastersTests
                                                                                       End Sub)
                                                                         Return True
                                                                     End Function)
-                ' Edit on the saved layout, which the list selects after the save.
+                ' Edit on the saved layout, which the list selects after the save (users may not change it).
                 TestDb.Answer(Sub() Item(F, "M_EDIT").PerformClick(), Function(W)
                                                                          If TypeOf W Is Reports.RPT_IN Then Seen = String.Join(" ", C(W, "C_PRO_PRINT").Text, CType(C(W, "C_PAPER"), ComboBox).SelectedIndex,
-                                                                                                                               CType(C(W, "C_HEADER"), ComboBox).SelectedIndex, CType(C(W, "DGV"), DataGridView).Rows(0).Cells(1).Value)
+                                                                                                                               CType(C(W, "C_HEADER"), ComboBox).SelectedIndex, CType(C(W, "DGV"), DataGridView).Rows(0).Cells(1).Value,
+                                                                                                                               CType(C(W, "K_PRO_PRINT"), CheckBox).Checked)
                                                                          Return False
                                                                      End Function)
             End Using
-            Assert.Equal("T24 Layout 1 2 Ordered by", Seen)
+            Assert.Equal("T24 Layout 1 2 Ordered by False", Seen)
         Finally
             Dim Lines As Object() = CustomModule.GetTable("dorvolio_sys_pro_pri_2", "int_line", Nothing, {"var_modid", "=", "AP-PO", "AND", "var_name", "=", "T24 Layout"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
             If Lines.Length > 0 Then CustomModule.DeleteTable("dorvolio_sys_sign", {"var_id", "=", "AP-PO", "AND", "int_line", "IN", Lines})
