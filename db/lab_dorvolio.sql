@@ -2834,6 +2834,607 @@ BEGIN
             X.P_ID;
 END$$
 
+DELIMITER ;
+
+-- The AP and AR reports whose drill-downs 013_Reports/src/CrystalView.3.vb (DoubleClickPage) has:
+-- their layouts (a summary _M1 whose rows open the detail _D1, whose rows open the document), the
+-- criteria at the parameter numbers the drill-downs set, and the routines below.
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M001D002', 'Accounts Payable', 'AP by Vendor Group', 'Payable documents by vendor group and vendor', 102, 'M001D002_M1.RPT;M001D002_D1.RPT', 'AP by Vendor Group Summary;AP by Vendor Group Detail', 'Vendor,Vendor Name;Date,Document No'),
+  ('M001D003', 'Accounts Payable', 'AP Payment Detail', 'Purchased items and accounts with what is paid of them', 103, 'M001D003_M1.RPT;M001D003_D1.RPT', 'AP Payment Summary;AP Payment Detail', 'Item,Item Name;Date,Document No'),
+  ('M001D004', 'Accounts Payable', 'AP Days', 'Days the open invoices are outstanding, by vendor', 104, 'M001D004_M1.RPT;M001D004_D1.RPT', 'AP Days Summary;AP Days Detail', 'Vendor,Vendor Name;Date,Document No'),
+  ('M001D005', 'Accounts Payable', 'AP Aging by Due', 'Open invoices by days past due, by vendor', 105, 'M001D005_M1.RPT;M001D005_D1.RPT', 'AP Aging by Due Summary;AP Aging by Due Detail', 'Vendor,Vendor Name;Date,Document No'),
+  ('M001D006', 'Accounts Payable', 'AP Invoice Group by Reference', 'Purchase invoices by vendor and reference', 106, 'M001D006_M1.RPT;M001D006_D1.RPT', 'AP Invoice by Reference Summary;AP Invoice by Reference Detail', 'Vendor,Vendor Name;Date,Document No'),
+  ('M001D007', 'Accounts Payable', 'AP Paid Down', 'Payments and the invoices they paid', 107, 'M001D007_M1.RPT', 'AP Paid Down', 'Date,Document No'),
+  ('M001D008', 'Accounts Payable', 'Vendor Balance', 'Vendors with their balance before, in and after the period', 108, 'M001D008_M1.RPT', 'Vendor Balance', 'Vendor,Vendor Name'),
+  ('M001D009', 'Accounts Payable', 'AP Refund', 'Refunds from vendors', 109, 'M001D009_M1.RPT', 'AP Refund', 'Date,Document No'),
+  ('M002D002', 'Accounts Receivable', 'AR by Customer', 'Receivable documents by customer', 202, 'M002D002_M1.RPT;M002D002_D1.RPT', 'AR by Customer Summary;AR by Customer Detail', 'Customer,Customer Name;Date,Document No'),
+  ('M002D003', 'Accounts Receivable', 'AR by Customer Group', 'Receivable documents by customer group and customer', 203, 'M002D003_M1.RPT;M002D003_D1.RPT', 'AR by Customer Group Summary;AR by Customer Group Detail', 'Customer,Customer Name;Date,Document No'),
+  ('M002D004', 'Accounts Receivable', 'AR by Location', 'Lines of invoices, returns and credit notes by location', 204, 'M002D004_M1.RPT;M002D004_D1.RPT', 'AR by Location Summary;AR by Location Detail', 'Location,Location Name;Date,Document No'),
+  ('M002D005', 'Accounts Receivable', 'AR by Item', 'Lines of invoices, returns and credit notes by item or account', 205, 'M002D005_M1.RPT;M002D005_D1.RPT', 'AR by Item Summary;AR by Item Detail', 'Item,Item Name;Date,Document No'),
+  ('M002D006', 'Accounts Receivable', 'AR Aging by Due', 'Open invoices by days past due, by customer', 206, 'M002D006_M1.RPT;M002D006_D1.RPT', 'AR Aging by Due Summary;AR Aging by Due Detail', 'Customer,Customer Name;Date,Document No'),
+  ('M002D007', 'Accounts Receivable', 'AR Invoice Group by Reference', 'Sales invoices by customer and reference', 207, 'M002D007_M1.RPT;M002D007_D1.RPT', 'AR Invoice by Reference Summary;AR Invoice by Reference Detail', 'Customer,Customer Name;Date,Document No'),
+  ('M002D008', 'Accounts Receivable', 'AR Paid Down', 'Receipts and the invoices they paid', 208, 'M002D008_M1.RPT', 'AR Paid Down', 'Date,Document No'),
+  ('M002D009', 'Accounts Receivable', 'AR Receive Detail', 'Invoices, returns and credit notes with what settles them', 209, 'M002D009_M1.RPT;M002D009_D1.RPT', 'AR Receive Summary;AR Receive Detail', 'Date,Document No;Date,Document No'),
+  ('M002D017', 'Accounts Receivable', 'Customer Balance', 'Customers with their balance before, in and after the period', 217, 'M002D017_M1.RPT', 'Customer Balance', 'Customer,Customer Name'),
+  ('M002D018', 'Accounts Receivable', 'AR Refund', 'Refunds to customers', 218, 'M002D018_M1.RPT', 'AR Refund', 'Date,Document No')
+ON DUPLICATE KEY UPDATE `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES
+  (1, 'M001D002', 1), (1, 'M001D003', 1), (1, 'M001D004', 1), (1, 'M001D005', 1), (1, 'M001D006', 1), (1, 'M001D007', 1), (1, 'M001D008', 1),
+  (1, 'M001D009', 1), (1, 'M002D002', 1), (1, 'M002D003', 1), (1, 'M002D004', 1), (1, 'M002D005', 1), (1, 'M002D006', 1), (1, 'M002D007', 1),
+  (1, 'M002D008', 1), (1, 'M002D009', 1), (1, 'M002D017', 1), (1, 'M002D018', 1);
+
+-- Each report's criteria; a date range gives three values (P1..P3), a status or check box one, a
+-- code range two, in the order of int_line.
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`)
+  SELECT R.var_id, C.int_line, C.var_name, C.var_value, C.tin_to, C.tin_all, 0
+    FROM (SELECT 'M001D002' AS var_id, 'AP' AS L UNION ALL SELECT 'M001D003', 'APL' UNION ALL SELECT 'M001D004', 'AP' UNION ALL SELECT 'M001D005', 'AP'
+          UNION ALL SELECT 'M001D006', 'APR' UNION ALL SELECT 'M001D007', 'APS' UNION ALL SELECT 'M001D008', 'APB' UNION ALL SELECT 'M001D009', 'APS'
+          UNION ALL SELECT 'M002D002', 'AR' UNION ALL SELECT 'M002D003', 'ARG' UNION ALL SELECT 'M002D004', 'ARL' UNION ALL SELECT 'M002D005', 'ARL'
+          UNION ALL SELECT 'M002D006', 'AR' UNION ALL SELECT 'M002D007', 'ARR' UNION ALL SELECT 'M002D008', 'ARS' UNION ALL SELECT 'M002D009', 'ARL'
+          UNION ALL SELECT 'M002D017', 'ARB' UNION ALL SELECT 'M002D018', 'ARS') R
+   INNER JOIN (SELECT 'AP,APL,APR,APS,APB,AR,ARL,ARG,ARR,ARS,ARB' AS L, 0 AS int_line, 'D_Dates' AS var_name, 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range' AS var_value, 1 AS tin_to, 0 AS tin_all
+               UNION ALL SELECT 'AP,APL,APR', 1, 'T_Document No', NULL, 1, 1 UNION ALL SELECT 'AP,APL,APR', 2, 'T_Reference', NULL, 1, 1
+               UNION ALL SELECT 'AP,APL', 3, 'T_Class', NULL, 1, 1 UNION ALL SELECT 'AP,APL', 4, 'C_Status', 'All;Open;Posted', 0, 0
+               UNION ALL SELECT 'AP,APL', 5, 'T_Vendor', NULL, 1, 1 UNION ALL SELECT 'AP,APL,APR', 6, 'T_Vendor Group', NULL, 1, 1
+               UNION ALL SELECT 'APL', 7, 'T_Location', NULL, 1, 1 UNION ALL SELECT 'APL', 8, 'T_Item Group', NULL, 1, 1
+               UNION ALL SELECT 'APL', 9, 'T_Item', NULL, 1, 1 UNION ALL SELECT 'APL', 10, 'T_Account', NULL, 1, 1
+               UNION ALL SELECT 'APR', 3, 'C_Status', 'All;Open;Posted', 0, 0 UNION ALL SELECT 'APR', 4, 'T_Vendor', NULL, 1, 1
+               UNION ALL SELECT 'APR', 5, 'T_Class', NULL, 1, 1
+               UNION ALL SELECT 'APS,APB', 1, 'T_Vendor', NULL, 1, 1 UNION ALL SELECT 'APS,APB', 2, 'T_Vendor Group', NULL, 1, 1
+               UNION ALL SELECT 'APS,ARS', 3, 'T_Document No', NULL, 1, 1
+               UNION ALL SELECT 'AR,ARL,ARG,ARR', 1, 'C_Status', 'All;Open;Posted', 0, 0 UNION ALL SELECT 'AR,ARL,ARG,ARR', 2, 'T_Class', NULL, 1, 1
+               UNION ALL SELECT 'AR,ARL,ARG,ARR', 3, 'T_Document No', NULL, 1, 1 UNION ALL SELECT 'AR,ARL,ARG', 4, 'T_Reference', NULL, 1, 1
+               UNION ALL SELECT 'AR,ARL', 5, 'T_Customer', NULL, 1, 1 UNION ALL SELECT 'AR,ARL,ARR', 6, 'T_Customer Group', NULL, 1, 1
+               UNION ALL SELECT 'AR,ARL,ARR', 7, 'T_Employee', NULL, 1, 1 UNION ALL SELECT 'AR,ARL,ARG,ARR', 8, 'T_Currency', NULL, 1, 1
+               UNION ALL SELECT 'ARL', 9, 'T_Location', NULL, 1, 1 UNION ALL SELECT 'ARL', 10, 'T_Item Group', NULL, 1, 1
+               UNION ALL SELECT 'ARL', 11, 'T_Item', NULL, 1, 1 UNION ALL SELECT 'ARL', 12, 'T_Account', NULL, 1, 1
+               UNION ALL SELECT 'ARL', 13, 'K_Invoices', NULL, 0, 0 UNION ALL SELECT 'ARL', 14, 'K_Returns', NULL, 0, 0
+               UNION ALL SELECT 'ARL', 15, 'K_Credit Notes', NULL, 0, 0
+               UNION ALL SELECT 'ARG', 5, 'T_Customer Group', NULL, 1, 1 UNION ALL SELECT 'ARG', 6, 'T_Employee', NULL, 1, 1
+               UNION ALL SELECT 'ARG', 7, 'T_Customer', NULL, 1, 1
+               UNION ALL SELECT 'ARR', 4, 'T_Customer', NULL, 1, 1 UNION ALL SELECT 'ARR', 5, 'T_Reference', NULL, 1, 1
+               UNION ALL SELECT 'ARS,ARB', 1, 'T_Customer', NULL, 1, 1 UNION ALL SELECT 'ARS,ARB', 2, 'T_Customer Group', NULL, 1, 1) C
+      ON FIND_IN_SET(R.L, C.L);
+
+DELIMITER $$
+
+-- The documents of an AP (M = 'AP') or AR (M = 'AR') report of the report selector, in
+-- tmp_rep_doc: the invoices, returns (with debit and credit notes), payments and refunds that are
+-- not deleted, of the period P1..P3, status S, numbers DF..DT, references RF..RT, classes CF..CT,
+-- vendors or customers VF..VT (P_VEN), their groups GF..GT, employees EF..ET and currencies UF..UT
+-- ("All" or blank: no bound). P_AMT is what the document adds to the balance, as the statements
+-- count it; P_PAID what is paid or received of an invoice, or used of a return, up to the period's
+-- end (tmp_rep_set: the payments and refunds that settle them); in the documents' currency when
+-- D2 = 1, else in the home currency D3 (P_RATE converts the document's own amounts).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_DOC`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_DOC`(IN M VARCHAR(2), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME,
+  IN S VARCHAR(50), IN DF VARCHAR(255), IN DT VARCHAR(255), IN RF VARCHAR(255), IN RT VARCHAR(255), IN CF VARCHAR(255), IN CT VARCHAR(255),
+  IN VF VARCHAR(255), IN VT VARCHAR(255), IN GF VARCHAR(255), IN GT VARCHAR(255), IN EF VARCHAR(255), IN ET VARCHAR(255), IN UF VARCHAR(255), IN UT VARCHAR(255))
+BEGIN
+  DECLARE V_TO DATE DEFAULT IF(UPPER(COALESCE(P1, 'ALL')) = 'ALL', '9999-12-31', DATE(P3));
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_doc, tmp_rep_set;
+  CREATE TEMPORARY TABLE tmp_rep_doc AS
+  SELECT X.P_MODULE, X.P_KIND, X.P_ID, X.P_DATE, X.P_DUE, X.P_VEN, COALESCE(V.var_name, C.var_name) AS P_VEN_NAME,
+         COALESCE(V.var_groupid, C.var_groupid) AS P_VEN_GRO, COALESCE(VG.var_name, CG.var_name) AS P_GRO_NAME, X.P_REF, X.P_TYPE,
+         IF(D2 = '1', X.var_cur, D3) AS P_CUR, IF(X.P_KIND IN ('Invoice', 'Refund'), 1, -1) * IF(D2 = '1', X.A, X.FA) AS P_AMT,
+         IF(D2 = '1', 1, COALESCE(X.FA / NULLIF(X.A, 0), 1)) AS P_RATE, X.C * IF(D2 = '1', 1, COALESCE(X.FA / NULLIF(X.A, 0), 1)) AS P_PAID
+    FROM (SELECT 'AP-IN' AS P_MODULE, 'Invoice' AS P_KIND, var_id AS P_ID, dat_date AS P_DATE, dat_due AS P_DUE, var_venid AS P_VEN, var_ref AS P_REF,
+                 var_type AS P_TYPE, var_claid, NULL AS var_empid, var_status, var_cur, dou_net AS A, dou_funnet AS FA,
+                 IF(var_status = 'Posted' AND COALESCE(var_carid, '') <> '', dou_net, 0) AS C FROM dorvolio_ap_in WHERE M = 'AP'
+          UNION ALL SELECT 'AP-RET', 'Return', var_id, dat_date, dat_due, var_venid, var_ref, var_type, var_claid, NULL, var_status, var_cur, dou_net, dou_funnet, 0 FROM dorvolio_ap_ret WHERE M = 'AP'
+          UNION ALL SELECT 'AP-DN', 'Return', var_id, dat_date, dat_due, var_venid, var_ref, var_type, var_claid, NULL, var_status, var_cur, dou_net, dou_funnet, 0 FROM dorvolio_ap_dn WHERE M = 'AP'
+          UNION ALL SELECT 'AP-PY', 'Payment', var_id, dat_date, dat_date, var_venid, var_ref, var_type, var_claid, NULL, var_status, var_cur, dou_amt + dou_disc, dou_funamt + dou_fundisc, 0 FROM dorvolio_ap_py WHERE M = 'AP'
+          UNION ALL SELECT 'AP-RF', 'Refund', var_id, dat_date, dat_date, var_venid, var_ref, var_type, var_claid, NULL, var_status, var_cur, dou_amt + dou_app, dou_funamt + dou_funapp, 0 FROM dorvolio_ap_rf WHERE M = 'AP'
+          UNION ALL SELECT 'AR-IN', 'Invoice', var_id, dat_date, dat_due, var_cusid, var_ref, var_type, var_claid, var_empid, var_status, var_cur, dou_net, dou_funnet, 0 FROM dorvolio_ar_in WHERE M = 'AR'
+          UNION ALL SELECT 'AR-RET', 'Return', var_id, dat_date, dat_due, var_cusid, var_ref, var_type, var_claid, var_empid, var_status, var_cur, dou_net, dou_funnet, 0 FROM dorvolio_ar_ret WHERE M = 'AR'
+          UNION ALL SELECT 'AR-CN', 'Return', var_id, dat_date, dat_due, var_cusid, var_ref, var_type, var_claid, var_empid, var_status, var_cur, dou_net, dou_funnet, 0 FROM dorvolio_ar_cn WHERE M = 'AR'
+          UNION ALL SELECT 'AR-PY', 'Payment', var_id, dat_date, dat_date, var_cusid, var_ref, var_type, var_claid, var_empid, var_status, var_cur, dou_amt + dou_disc, dou_funamt + dou_fundisc, 0 FROM dorvolio_ar_py WHERE M = 'AR'
+          UNION ALL SELECT 'AR-RF', 'Refund', var_id, dat_date, dat_date, var_cusid, var_ref, var_type, var_claid, NULL, var_status, var_cur, dou_amt + dou_app, dou_funamt + dou_funapp, 0 FROM dorvolio_ar_rf WHERE M = 'AR') X
+    LEFT JOIN dorvolio_mt_ven V ON M = 'AP' AND V.var_id = X.P_VEN LEFT JOIN dorvolio_mt_ven_gro VG ON VG.var_id = V.var_groupid
+    LEFT JOIN dorvolio_mt_cus C ON M = 'AR' AND C.var_id = X.P_VEN LEFT JOIN dorvolio_mt_cus_gro CG ON CG.var_id = C.var_groupid
+   WHERE X.var_status <> 'Deleted' AND COALESCE(S, 'All') IN ('', 'All', X.var_status) AND DORVOLIO_FUN_REP_PERIOD(X.P_DATE, P1, P2, P3)
+     AND DORVOLIO_FUN_REP_RANGE(X.P_ID, DF, DT) AND DORVOLIO_FUN_REP_RANGE(X.P_REF, RF, RT) AND DORVOLIO_FUN_REP_RANGE(X.var_claid, CF, CT)
+     AND DORVOLIO_FUN_REP_RANGE(X.P_VEN, VF, VT) AND DORVOLIO_FUN_REP_RANGE(COALESCE(V.var_groupid, C.var_groupid), GF, GT)
+     AND DORVOLIO_FUN_REP_RANGE(X.var_empid, EF, ET) AND DORVOLIO_FUN_REP_RANGE(X.var_cur, UF, UT);
+  CREATE TEMPORARY TABLE tmp_rep_set AS
+  SELECT S.P_DOC, S.P_MODULE, S.P_ID, S.P_DATE, S.A
+    FROM (SELECT D.var_docid AS P_DOC, 'AP-PY' AS P_MODULE, Y.var_id AS P_ID, Y.dat_date AS P_DATE, D.dou_amt + D.dou_app + D.dou_disc AS A, Y.var_status
+            FROM dorvolio_ap_py_det D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id WHERE M = 'AP'
+          UNION ALL SELECT D.var_docid, 'AP-PY', Y.var_id, Y.dat_date, D.dou_app, Y.var_status FROM dorvolio_ap_py_app D INNER JOIN dorvolio_ap_py Y ON Y.var_id = D.var_id WHERE M = 'AP'
+          UNION ALL SELECT D.var_refid, 'AP-RF', Y.var_id, Y.dat_date, D.dou_amt + D.dou_app, Y.var_status FROM dorvolio_ap_rf_1 D INNER JOIN dorvolio_ap_rf Y ON Y.var_id = D.var_id WHERE M = 'AP'
+          UNION ALL SELECT D.var_docid, 'AR-PY', Y.var_id, Y.dat_date, D.dou_amt + D.dou_app + D.dou_disc, Y.var_status FROM dorvolio_ar_py_det D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id WHERE M = 'AR'
+          UNION ALL SELECT D.var_docid, 'AR-PY', Y.var_id, Y.dat_date, D.dou_app, Y.var_status FROM dorvolio_ar_py_app D INNER JOIN dorvolio_ar_py Y ON Y.var_id = D.var_id WHERE M = 'AR'
+          UNION ALL SELECT D.var_refid, 'AR-RF', Y.var_id, Y.dat_date, D.dou_amt + D.dou_app, Y.var_status FROM dorvolio_ar_rf_1 D INNER JOIN dorvolio_ar_rf Y ON Y.var_id = D.var_id WHERE M = 'AR') S
+   WHERE S.var_status <> 'Deleted' AND DATE(S.P_DATE) <= V_TO AND S.P_DOC IN (SELECT P_ID FROM tmp_rep_doc WHERE P_KIND IN ('Invoice', 'Return'));
+  UPDATE tmp_rep_doc T SET T.P_PAID = T.P_PAID + T.P_RATE * (SELECT COALESCE(SUM(S.A), 0) FROM tmp_rep_set S WHERE S.P_DOC = T.P_ID)
+   WHERE T.P_KIND IN ('Invoice', 'Return');
+END$$
+
+-- The lines of the invoices, returns and credit notes in tmp_rep_doc (purchase invoices for AP), in
+-- tmp_rep_line: of locations L1..L2, item groups G1..G2 and items I1..I2 (item lines) or accounts
+-- A1..A2 (lines of "Apply to GL Account" documents, or of a credit note without item); while only
+-- items or only accounts are bounded, the other lines are left out. K1, K2, K3 ("1" or "0") list the
+-- invoices', returns' and credit notes' lines. Returns' and credit notes' quantities and amounts
+-- are negative; PD is the line's share of what is paid, received or used of its document.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_LINE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_LINE`(IN L1 VARCHAR(255), IN L2 VARCHAR(255), IN G1 VARCHAR(255), IN G2 VARCHAR(255), IN I1 VARCHAR(255), IN I2 VARCHAR(255),
+  IN A1 VARCHAR(255), IN A2 VARCHAR(255), IN K1 VARCHAR(5), IN K2 VARCHAR(5), IN K3 VARCHAR(5))
+BEGIN
+  DECLARE V_I TINYINT DEFAULT NOT (COALESCE(I1, '') IN ('', 'All') AND COALESCE(I2, '') IN ('', 'All'));
+  DECLARE V_A TINYINT DEFAULT NOT (COALESCE(A1, '') IN ('', 'All') AND COALESCE(A2, '') IN ('', 'All'));
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_line;
+  CREATE TEMPORARY TABLE tmp_rep_line AS
+  SELECT T.P_MODULE, T.P_ID, T.P_DATE, T.P_VEN, T.P_VEN_NAME, T.P_CUR, L.P_TYPE, L.P_ITE, COALESCE(I.var_name, A.var_name) AS P_ITE_NAME,
+         L.P_LOC, O.var_name AS P_LOC_NAME, IF(T.P_KIND = 'Return', -1, 1) * L.Q AS Q, IF(T.P_KIND = 'Return', -1, 1) * L.N * T.P_RATE AS N,
+         IF(T.P_KIND = 'Return', -1, 1) * L.N * T.P_RATE * LEAST(COALESCE(T.P_PAID / NULLIF(ABS(T.P_AMT), 0), 0), 1) AS PD
+    FROM tmp_rep_doc T
+   INNER JOIN (SELECT 'AP-IN' AS M, H.var_id, IF(H.var_type = 'Apply to GL Account', 'Account', 'Item') AS P_TYPE, D.var_itemid AS P_ITE, D.var_locid AS P_LOC,
+                      D.dou_qty AS Q, D.dou_net AS N FROM dorvolio_ap_in_det D INNER JOIN dorvolio_ap_in H ON H.var_id = D.var_id
+               UNION ALL SELECT 'AR-IN', H.var_id, IF(H.var_type = 'Apply to GL Account', 'Account', 'Item'), D.var_itemid, D.var_locid, D.dou_qty, D.dou_net
+                 FROM dorvolio_ar_in_det D INNER JOIN dorvolio_ar_in H ON H.var_id = D.var_id
+               UNION ALL SELECT 'AR-RET', H.var_id, IF(H.var_type = 'Apply to GL Account', 'Account', 'Item'), D.var_itemid, D.var_locid, D.dou_qty, D.dou_net
+                 FROM dorvolio_ar_ret_det D INNER JOIN dorvolio_ar_ret H ON H.var_id = D.var_id
+               UNION ALL SELECT 'AR-CN', var_id, IF(COALESCE(var_itemid, '') <> '', 'Item', 'Account'), COALESCE(NULLIF(var_itemid, ''), var_accid), var_locid, dou_qty, dou_net
+                 FROM dorvolio_ar_cn_det) L ON L.M = T.P_MODULE AND L.var_id = T.P_ID
+    LEFT JOIN dorvolio_mt_ite I ON L.P_TYPE = 'Item' AND I.var_id = L.P_ITE
+    LEFT JOIN dorvolio_mt_acc A ON L.P_TYPE = 'Account' AND A.var_id = L.P_ITE
+    LEFT JOIN dorvolio_mt_loc O ON O.var_id = L.P_LOC
+   WHERE CASE T.P_MODULE WHEN 'AR-RET' THEN K2 WHEN 'AR-CN' THEN K3 ELSE K1 END = '1'
+     AND DORVOLIO_FUN_REP_RANGE(L.P_LOC, L1, L2) AND DORVOLIO_FUN_REP_RANGE(I.var_groupid, G1, G2)
+     AND IF(L.P_TYPE = 'Item', DORVOLIO_FUN_REP_RANGE(L.P_ITE, I1, I2) AND (V_I OR NOT V_A), DORVOLIO_FUN_REP_RANGE(L.P_ITE, A1, A2) AND (V_A OR NOT V_I));
+END$$
+
+-- What an AP or AR report shows of tmp_rep_doc, tmp_rep_set and tmp_rep_line (above), by layout R:
+-- per partner (PARTNER_M, GROUP_M: by group first) and its documents (PARTNER_D); the open invoices
+-- by days since their date (DAYS_M, DAYS_D) or past due (DUE_M, DUE_D) at the period's end P3
+-- (today for All); invoices per reference (REF_M, REF_D); partner balances before, in and at the
+-- end of the period P2..P3 (BAL); payment lines (PAID); refunds (REFUND); documents with what is
+-- received or used (RECEIVE_M) and what settles them (RECEIVE_D); lines per item or account
+-- (ITEM_M, ITEM_D) or per location (LOC_M, LOC_D). D4 the sort field (a code, a name ending in
+-- "Name", "Document No" or the date), D5 A-Z / Z-A.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_DOC_SHOW`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_DOC_SHOW`(IN R VARCHAR(20), IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN D4 VARCHAR(50), IN D5 VARCHAR(5))
+BEGIN
+  DECLARE V_FROM DATE DEFAULT IF(UPPER(COALESCE(P1, 'ALL')) IN ('ALL', 'AS OF'), '1000-01-01', DATE(P2));
+  DECLARE V_ASOF DATE DEFAULT IF(UPPER(COALESCE(P1, 'ALL')) = 'ALL', CURDATE(), DATE(P3));
+  DECLARE V_Z TINYINT DEFAULT COALESCE(D5, '') = 'Z-A';
+  DECLARE V_NAME TINYINT DEFAULT COALESCE(D4, '') LIKE '%Name';
+  DECLARE V_NO TINYINT DEFAULT COALESCE(D4, '') = 'Document No';
+  IF R IN ('PARTNER_M', 'GROUP_M') THEN
+    SELECT P_VEN_GRO, P_GRO_NAME, P_VEN, P_VEN_NAME, P_CUR AS `Currency`, SUM(IF(P_KIND = 'Invoice', P_AMT, 0)) AS `Invoices`,
+           SUM(IF(P_KIND = 'Return', -P_AMT, 0)) AS `Returns`, SUM(IF(P_KIND = 'Payment', -P_AMT, 0)) AS `Payments`,
+           SUM(IF(P_KIND = 'Refund', P_AMT, 0)) AS `Refunds`, SUM(P_AMT) AS `Net Change`
+      FROM tmp_rep_doc GROUP BY P_VEN_GRO, P_GRO_NAME, P_VEN, P_VEN_NAME, P_CUR
+     ORDER BY IF(R = 'GROUP_M', P_VEN_GRO, NULL), CASE WHEN NOT V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END,
+              CASE WHEN V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END DESC, P_VEN, P_CUR;
+  ELSEIF R = 'PARTNER_D' THEN
+    SELECT P_VEN_GRO, P_VEN, P_VEN_NAME, P_MODULE, P_ID, P_DATE AS `Date`, P_REF AS `Reference`, P_CUR AS `Currency`, P_AMT AS `Amount`
+      FROM tmp_rep_doc
+     ORDER BY P_VEN_GRO, P_VEN, CASE WHEN NOT V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END,
+              CASE WHEN V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END DESC, P_ID;
+  ELSEIF R IN ('DAYS_M', 'DUE_M', 'DAYS_D', 'DUE_D') THEN
+    DROP TEMPORARY TABLE IF EXISTS tmp_rep_age;
+    CREATE TEMPORARY TABLE tmp_rep_age AS
+    SELECT *, P_AMT - P_PAID AS B, DATEDIFF(V_ASOF, IF(R LIKE 'DUE%', P_DUE, P_DATE)) AS N
+      FROM tmp_rep_doc WHERE P_KIND = 'Invoice' AND ROUND(P_AMT - P_PAID, 6) <> 0;
+    IF R = 'DAYS_M' THEN
+      SELECT P_VEN, P_VEN_NAME, P_CUR AS `Currency`, COUNT(*) AS `Invoices`, SUM(B) AS `Balance`,
+             ROUND(SUM(B * N) / NULLIF(SUM(B), 0)) AS `Average Days`, MAX(N) AS `Oldest Days`
+        FROM tmp_rep_age GROUP BY P_VEN, P_VEN_NAME, P_CUR
+       ORDER BY CASE WHEN NOT V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END, CASE WHEN V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END DESC, P_VEN, P_CUR;
+    ELSEIF R = 'DUE_M' THEN
+      SELECT P_VEN, P_VEN_NAME, P_CUR AS `Currency`, SUM(IF(N <= 0, B, 0)) AS `Current`, SUM(IF(N BETWEEN 1 AND 30, B, 0)) AS `1-30 Days`,
+             SUM(IF(N BETWEEN 31 AND 60, B, 0)) AS `31-60 Days`, SUM(IF(N BETWEEN 61 AND 90, B, 0)) AS `61-90 Days`,
+             SUM(IF(N > 90, B, 0)) AS `Over 90 Days`, SUM(B) AS `Balance`
+        FROM tmp_rep_age GROUP BY P_VEN, P_VEN_NAME, P_CUR
+       ORDER BY CASE WHEN NOT V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END, CASE WHEN V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END DESC, P_VEN, P_CUR;
+    ELSE
+      SELECT P_VEN, P_VEN_NAME, P_MODULE, P_ID, P_DATE AS `Date`, P_DUE AS `Due Date`, N AS `Days`, P_CUR AS `Currency`,
+             P_AMT AS `Amount`, P_PAID AS `Paid`, B AS `Balance`
+        FROM tmp_rep_age
+       ORDER BY P_VEN, CASE WHEN NOT V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END,
+                CASE WHEN V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END DESC, P_ID;
+    END IF;
+    DROP TEMPORARY TABLE tmp_rep_age;
+  ELSEIF R = 'REF_M' THEN
+    SELECT P_VEN, P_VEN_NAME, P_REF AS `Reference`, P_CUR AS `Currency`, COUNT(*) AS `Invoices`, SUM(P_AMT) AS `Amount`,
+           SUM(P_PAID) AS `Paid`, SUM(P_AMT - P_PAID) AS `Balance`
+      FROM tmp_rep_doc WHERE P_KIND = 'Invoice' GROUP BY P_VEN, P_VEN_NAME, P_REF, P_CUR
+     ORDER BY CASE WHEN NOT V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END, CASE WHEN V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END DESC, P_VEN, P_REF, P_CUR;
+  ELSEIF R = 'REF_D' THEN
+    SELECT P_VEN, P_VEN_NAME, P_REF AS `Reference`, P_MODULE, P_ID, P_DATE AS `Date`, P_CUR AS `Currency`, P_AMT AS `Amount`,
+           P_PAID AS `Paid`, P_AMT - P_PAID AS `Balance`
+      FROM tmp_rep_doc WHERE P_KIND = 'Invoice'
+     ORDER BY P_VEN, P_REF, CASE WHEN NOT V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END,
+              CASE WHEN V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END DESC, P_ID;
+  ELSEIF R = 'BAL' THEN
+    SELECT P_VEN AS P_ID, P_VEN_NAME, P_GRO_NAME, P_CUR AS `Currency`, SUM(IF(DATE(P_DATE) < V_FROM, P_AMT, 0)) AS `Opening`,
+           SUM(IF(DATE(P_DATE) >= V_FROM AND P_KIND = 'Invoice', P_AMT, 0)) AS `Invoices`, SUM(IF(DATE(P_DATE) >= V_FROM AND P_KIND = 'Return', -P_AMT, 0)) AS `Returns`,
+           SUM(IF(DATE(P_DATE) >= V_FROM AND P_KIND = 'Payment', -P_AMT, 0)) AS `Payments`, SUM(IF(DATE(P_DATE) >= V_FROM AND P_KIND = 'Refund', P_AMT, 0)) AS `Refunds`,
+           SUM(P_AMT) AS `Balance`
+      FROM tmp_rep_doc GROUP BY P_VEN, P_VEN_NAME, P_GRO_NAME, P_CUR
+     ORDER BY CASE WHEN NOT V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END, CASE WHEN V_Z THEN IF(V_NAME, P_VEN_NAME, P_VEN) END DESC, P_VEN, P_CUR;
+  ELSEIF R = 'PAID' THEN
+    SELECT T.P_ID, T.P_DATE AS `Date`, T.P_VEN, T.P_VEN_NAME, D.var_docid AS `Document No`, T.P_CUR AS `Currency`, D.A * T.P_RATE AS `Paid`
+      FROM tmp_rep_doc T
+     INNER JOIN (SELECT 'AP-PY' AS M, var_id, var_docid, dou_amt + dou_app + dou_disc AS A FROM dorvolio_ap_py_det
+                 UNION ALL SELECT 'AR-PY', var_id, var_docid, dou_amt + dou_app + dou_disc FROM dorvolio_ar_py_det) D ON D.M = T.P_MODULE AND D.var_id = T.P_ID
+     ORDER BY CASE WHEN NOT V_Z THEN IF(V_NO, T.P_ID, DATE_FORMAT(T.P_DATE, '%Y%m%d%H%i%s')) END,
+              CASE WHEN V_Z THEN IF(V_NO, T.P_ID, DATE_FORMAT(T.P_DATE, '%Y%m%d%H%i%s')) END DESC, T.P_ID, D.var_docid;
+  ELSEIF R = 'REFUND' THEN
+    SELECT P_ID, P_DATE AS `Date`, P_VEN, P_VEN_NAME, P_REF AS `Reference`, P_CUR AS `Currency`, P_AMT AS `Amount`
+      FROM tmp_rep_doc WHERE P_KIND = 'Refund'
+     ORDER BY CASE WHEN NOT V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END,
+              CASE WHEN V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END DESC, P_ID;
+  ELSEIF R IN ('RECEIVE_M', 'RECEIVE_D') THEN
+    DELETE FROM tmp_rep_doc WHERE P_KIND NOT IN ('Invoice', 'Return') OR P_ID NOT IN (SELECT P_ID FROM tmp_rep_line);
+    IF R = 'RECEIVE_M' THEN
+      SELECT P_MODULE, P_ID, P_DATE AS `Date`, P_VEN, P_VEN_NAME, P_CUR AS `Currency`, ABS(P_AMT) AS `Amount`, P_PAID AS `Received`,
+             ABS(P_AMT) - P_PAID AS `Left`
+        FROM tmp_rep_doc
+       ORDER BY CASE WHEN NOT V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END,
+                CASE WHEN V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END DESC, P_ID;
+    ELSE
+      SELECT X.P_DOC AS `Document No`, X.P_MODULE, X.P_ID, X.P_DATE AS `Date`, T.P_CUR AS `Currency`, X.A * T.P_RATE AS `Amount`,
+             SUM(X.A * T.P_RATE) OVER (PARTITION BY X.P_DOC ORDER BY X.Q, X.P_DATE, X.P_ID) AS `Left`
+        FROM (SELECT P_ID AS P_DOC, P_MODULE, P_ID, P_DATE, ABS(P_AMT) / P_RATE AS A, 0 AS Q FROM tmp_rep_doc
+              UNION ALL SELECT P_DOC, P_MODULE, P_ID, P_DATE, -A, 1 FROM tmp_rep_set) X
+       INNER JOIN tmp_rep_doc T ON T.P_ID = X.P_DOC
+       ORDER BY CASE WHEN NOT V_Z THEN IF(V_NO, T.P_ID, DATE_FORMAT(T.P_DATE, '%Y%m%d%H%i%s')) END,
+                CASE WHEN V_Z THEN IF(V_NO, T.P_ID, DATE_FORMAT(T.P_DATE, '%Y%m%d%H%i%s')) END DESC, X.P_DOC, X.Q, X.P_DATE, X.P_ID;
+    END IF;
+  ELSEIF R = 'ITEM_M' THEN
+    SELECT P_TYPE, P_ITE, P_ITE_NAME, P_CUR AS `Currency`, SUM(Q) AS `Quantity`, SUM(N) AS `Amount`, SUM(PD) AS `Paid`, SUM(N - PD) AS `Balance`
+      FROM tmp_rep_line GROUP BY P_TYPE, P_ITE, P_ITE_NAME, P_CUR
+     ORDER BY CASE WHEN NOT V_Z THEN IF(V_NAME, P_ITE_NAME, P_ITE) END, CASE WHEN V_Z THEN IF(V_NAME, P_ITE_NAME, P_ITE) END DESC, P_TYPE, P_ITE, P_CUR;
+  ELSEIF R = 'LOC_M' THEN
+    SELECT P_LOC, P_LOC_NAME, P_CUR AS `Currency`, SUM(Q) AS `Quantity`, SUM(N) AS `Amount`, SUM(PD) AS `Paid`, SUM(N - PD) AS `Balance`
+      FROM tmp_rep_line GROUP BY P_LOC, P_LOC_NAME, P_CUR
+     ORDER BY CASE WHEN NOT V_Z THEN IF(V_NAME, P_LOC_NAME, P_LOC) END, CASE WHEN V_Z THEN IF(V_NAME, P_LOC_NAME, P_LOC) END DESC, P_LOC, P_CUR;
+  ELSEIF R IN ('ITEM_D', 'LOC_D') THEN
+    SELECT P_TYPE, P_ITE, P_ITE_NAME, P_LOC, P_LOC_NAME, P_MODULE, P_ID, P_DATE AS `Date`, P_VEN, P_VEN_NAME, P_CUR AS `Currency`,
+           Q AS `Quantity`, N AS `Amount`, PD AS `Paid`, N - PD AS `Balance`
+      FROM tmp_rep_line
+     ORDER BY IF(R = 'ITEM_D', P_ITE, P_LOC), CASE WHEN NOT V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END,
+              CASE WHEN V_Z THEN IF(V_NO, P_ID, DATE_FORMAT(P_DATE, '%Y%m%d%H%i%s')) END DESC, P_ID;
+  END IF;
+  DROP TEMPORARY TABLE IF EXISTS tmp_rep_doc, tmp_rep_set, tmp_rep_line;
+END$$
+
+-- AP by Vendor Group (M001D002): per vendor group and vendor the period's invoices, returns and debit
+-- notes, payments and refunds (P_VEN opens the detail, _D1: the documents, P_MODULE and P_ID open one).
+-- Criteria: P1..P3 dates, P4..P5 document no, P6..P7 reference, P8..P9 class, P10 status, P11..P12
+-- vendor, P13..P14 vendor group.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('GROUP_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D002_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D002_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('PARTNER_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AP Payment Detail (M001D003): the purchase invoices' lines per item or account (P_TYPE, P_ITE open the
+-- detail, _D1: the lines, P_MODULE and P_ID open the invoice) with the share of each invoice paid.
+-- Criteria as M001D002, then P15..P16 location, P17..P18 item group, P19..P20 item, P21..P22 account.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D003_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D003_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_LINE(P15, P16, P17, P18, P19, P20, P21, P22, '1', '0', '0');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('ITEM_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D003_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D003_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_LINE(P15, P16, P17, P18, P19, P20, P21, P22, '1', '0', '0');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('ITEM_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AP Days (M001D004): the open invoices of the period per vendor, the days they are outstanding since
+-- their date at the period's end (today for All). Criteria as M001D002.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D004_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D004_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('DAYS_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D004_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D004_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('DAYS_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AP Aging by Due (M001D005): the open invoices of the period per vendor by days past due at the
+-- period's end (today for All). Criteria as M001D002.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D005_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D005_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('DUE_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D005_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D005_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P10, P4, P5, P6, P7, P8, P9, P11, P12, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('DUE_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AP Invoice Group by Reference (M001D006): the period's invoices per vendor and reference. Criteria:
+-- P1..P3 dates, P4..P5 document no, P6..P7 reference, P8 status, P9..P10 vendor, P11..P12 class,
+-- P13..P14 vendor group.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D006_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D006_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P8, P4, P5, P6, P7, P11, P12, P9, P10, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('REF_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D006_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D006_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, P8, P4, P5, P6, P7, P11, P12, P9, P10, P13, P14, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('REF_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AP Paid Down (M001D007): the period's payments, a row for each invoice paid (P_ID opens the payment).
+-- Criteria: P1..P3 dates, P4..P5 vendor, P6..P7 vendor group, P8..P9 document no.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D007_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D007_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, 'All', P8, P9, 'All', 'All', 'All', 'All', P4, P5, P6, P7, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('PAID', P1, P2, P3, D4, D5);
+END$$
+
+-- Vendor Balance (M001D008): per vendor the balance before the period, the period's documents and the
+-- balance at its end (P_ID opens the vendor). Criteria: P1..P3 dates, P4..P5 vendor, P6..P7 group.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D008_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D008_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, IF(UPPER(COALESCE(P1, 'ALL')) = 'ALL', 'All', 'AS OF'), P2, P3, 'All', 'All', 'All', 'All', 'All', 'All', 'All', P4, P5, P6, P7, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('BAL', P1, P2, P3, D4, D5);
+END$$
+
+-- AP Refund (M001D009): the period's refunds from vendors (P_ID opens one). Criteria as M001D007.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M001D009_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M001D009_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AP', D2, D3, P1, P2, P3, 'All', P8, P9, 'All', 'All', 'All', 'All', P4, P5, P6, P7, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('REFUND', P1, P2, P3, D4, D5);
+END$$
+
+-- AR by Customer (M002D002): per customer the period's invoices, returns and credit notes, receipts and
+-- refunds (P_VEN opens the detail, _D1: the documents, P_MODULE and P_ID open one). Criteria: P1..P3
+-- dates, P4 status, P5..P6 class, P7..P8 document no, P9..P10 reference, P11..P12 customer, P13..P14
+-- customer group, P15..P16 employee, P17..P18 currency.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('PARTNER_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D002_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D002_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('PARTNER_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AR by Customer Group (M002D003): as M002D002 per customer group and customer; the criteria have the
+-- customer group at P11..P12, the employee at P13..P14 and the customer at P15..P16.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D003_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D003_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P15, P16, P11, P12, P13, P14, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('GROUP_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D003_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D003_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P15, P16, P11, P12, P13, P14, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('PARTNER_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AR by Location (M002D004): the lines of the period's invoices, returns and credit notes per location
+-- (P_LOC opens the detail, _D1: the lines, P_MODULE and P_ID open the document). Criteria as M002D002,
+-- then P19..P20 location, P21..P22 item group, P23..P24 item, P25..P26 account, P27 invoices, P28
+-- returns, P29 credit notes ("1": listed).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D004_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D004_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255), IN P23 VARCHAR(255), IN P24 VARCHAR(255),
+  IN P25 VARCHAR(255), IN P26 VARCHAR(255), IN P27 VARCHAR(255), IN P28 VARCHAR(255), IN P29 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_LINE(P19, P20, P21, P22, P23, P24, P25, P26, P27, P28, P29);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('LOC_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D004_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D004_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255), IN P23 VARCHAR(255), IN P24 VARCHAR(255),
+  IN P25 VARCHAR(255), IN P26 VARCHAR(255), IN P27 VARCHAR(255), IN P28 VARCHAR(255), IN P29 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_LINE(P19, P20, P21, P22, P23, P24, P25, P26, P27, P28, P29);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('LOC_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AR by Item (M002D005): the same lines per item or account (P_TYPE, P_ITE open the detail) with the
+-- share of each document received. Criteria as M002D004.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D005_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D005_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255), IN P23 VARCHAR(255), IN P24 VARCHAR(255),
+  IN P25 VARCHAR(255), IN P26 VARCHAR(255), IN P27 VARCHAR(255), IN P28 VARCHAR(255), IN P29 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_LINE(P19, P20, P21, P22, P23, P24, P25, P26, P27, P28, P29);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('ITEM_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D005_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D005_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255), IN P23 VARCHAR(255), IN P24 VARCHAR(255),
+  IN P25 VARCHAR(255), IN P26 VARCHAR(255), IN P27 VARCHAR(255), IN P28 VARCHAR(255), IN P29 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_LINE(P19, P20, P21, P22, P23, P24, P25, P26, P27, P28, P29);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('ITEM_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AR Aging by Due (M002D006): the open invoices of the period per customer by days past due at the
+-- period's end (today for All). Criteria as M002D002.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D006_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D006_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('DUE_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D006_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D006_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('DUE_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AR Invoice Group by Reference (M002D007): the period's invoices per customer and reference; the
+-- criteria as M002D002 with the customer at P9..P10 and the reference at P11..P12.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D007_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D007_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P11, P12, P5, P6, P9, P10, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('REF_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D007_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D007_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P11, P12, P5, P6, P9, P10, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('REF_D', P1, P2, P3, D4, D5);
+END$$
+
+-- AR Paid Down (M002D008): the period's receipts, a row for each invoice paid (P_ID opens the receipt).
+-- Criteria: P1..P3 dates, P4..P5 customer, P6..P7 customer group, P8..P9 document no.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D008_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D008_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, 'All', P8, P9, 'All', 'All', 'All', 'All', P4, P5, P6, P7, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('PAID', P1, P2, P3, D4, D5);
+END$$
+
+-- AR Receive Detail (M002D009): the period's invoices, returns and credit notes with lines in the
+-- criteria, what is received or used of each and what is left (P_ID and P_MODULE open the detail, _D1:
+-- each document and the receipts and refunds that settle it). Criteria as M002D004.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D009_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D009_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255), IN P23 VARCHAR(255), IN P24 VARCHAR(255),
+  IN P25 VARCHAR(255), IN P26 VARCHAR(255), IN P27 VARCHAR(255), IN P28 VARCHAR(255), IN P29 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_LINE(P19, P20, P21, P22, P23, P24, P25, P26, P27, P28, P29);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('RECEIVE_M', P1, P2, P3, D4, D5);
+END$$
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D009_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D009_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255),
+  IN P10 VARCHAR(255), IN P11 VARCHAR(255), IN P12 VARCHAR(255), IN P13 VARCHAR(255), IN P14 VARCHAR(255),
+  IN P15 VARCHAR(255), IN P16 VARCHAR(255), IN P17 VARCHAR(255), IN P18 VARCHAR(255), IN P19 VARCHAR(255),
+  IN P20 VARCHAR(255), IN P21 VARCHAR(255), IN P22 VARCHAR(255), IN P23 VARCHAR(255), IN P24 VARCHAR(255),
+  IN P25 VARCHAR(255), IN P26 VARCHAR(255), IN P27 VARCHAR(255), IN P28 VARCHAR(255), IN P29 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, P4, P7, P8, P9, P10, P5, P6, P11, P12, P13, P14, P15, P16, P17, P18);
+  CALL DORVOLIO_PRO_REP_LINE(P19, P20, P21, P22, P23, P24, P25, P26, P27, P28, P29);
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('RECEIVE_D', P1, P2, P3, D4, D5);
+END$$
+
+-- Customer Balance (M002D017): as the Vendor Balance, per customer (P_ID opens the customer).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D017_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D017_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, IF(UPPER(COALESCE(P1, 'ALL')) = 'ALL', 'All', 'AS OF'), P2, P3, 'All', 'All', 'All', 'All', 'All', 'All', 'All', P4, P5, P6, P7, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('BAL', P1, P2, P3, D4, D5);
+END$$
+
+-- AR Refund (M002D018): the period's refunds to customers (P_ID opens one). Criteria as M002D008.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M002D018_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M002D018_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(255), IN P5 VARCHAR(255), IN P6 VARCHAR(255), IN P7 VARCHAR(255), IN P8 VARCHAR(255), IN P9 VARCHAR(255))
+BEGIN
+  CALL DORVOLIO_PRO_REP_DOC('AR', D2, D3, P1, P2, P3, 'All', P8, P9, 'All', 'All', 'All', 'All', P4, P5, P6, P7, 'All', 'All', 'All', 'All');
+  CALL DORVOLIO_PRO_REP_DOC_SHOW('REFUND', P1, P2, P3, D4, D5);
+END$$
+
 -- General Ledger Summary (M004D001_M1): the posted lines of accounts P4..P5 in the period
 -- P1..P3, one row per account (P_ACC opens its detail). D2..D5 are not used: the journals are in
 -- the home currency, the rows in account order.
