@@ -2865,8 +2865,10 @@ INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) V
   (1, 'M001D009', 1), (1, 'M002D002', 1), (1, 'M002D003', 1), (1, 'M002D004', 1), (1, 'M002D005', 1), (1, 'M002D006', 1), (1, 'M002D007', 1),
   (1, 'M002D008', 1), (1, 'M002D009', 1), (1, 'M002D017', 1), (1, 'M002D018', 1);
 
--- Each report's criteria; a date range gives three values (P1..P3), a status or check box one, a
--- code range two, in the order of int_line.
+-- Each report's criteria (R: the report and its list; C: the rows of each list, L naming the lists
+-- a row is in); a date range gives three values (P1..P3), a status or check box one, a code range
+-- two, in the order of int_line, so the drill-downs find the vendor, customer, item and others at
+-- the parameter numbers they set (see the routines).
 INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`)
   SELECT R.var_id, C.int_line, C.var_name, C.var_value, C.tin_to, C.tin_all, 0
     FROM (SELECT 'M001D002' AS var_id, 'AP' AS L UNION ALL SELECT 'M001D003', 'APL' UNION ALL SELECT 'M001D004', 'AP' UNION ALL SELECT 'M001D005', 'AP'
