@@ -2866,6 +2866,507 @@ BEGIN
    ORDER BY D.var_accid, H.dat_date, H.int_jid, D.int_line;
 END$$
 
+DELIMITER ;
+
+-- The reports of inventory (M003), the financial statements (M005) and the membership cards
+-- (M010) whose drill-down the viewer has (013_Reports/src/CrystalView.3.vb, DoubleClickPage):
+-- their groups, the reports with their layouts, the administrator's right to preview them and
+-- their criteria (P1..Pn in int_line order, as ReportForm passes them).
+INSERT IGNORE INTO `dorvolio_sys_rep_mod` (`var_id`, `int_sortor`) VALUES
+  ('Inventory Control', 3), ('Financial Statements', 5), ('Membership Card', 10);
+
+INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `var_cusid`, `int_sortor`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
+  ('M003D001', 'Inventory Control', 'Inventory Movement Lot Detail', 'Stock in and out by location, item and lot, and its lines', '', 301,
+   'M003D001_M1.RPT;M003D001_D1.RPT', 'Inventory Movement Lot Summary;Inventory Movement Detail by Location', 'Location,Item;Location,Item'),
+  ('M003D002', 'Inventory Control', 'Inventory Movement Detail', 'Stock in and out by location and item', '', 302,
+   'M003D002_M1.RPT', 'Inventory Movement Summary', 'Location,Item'),
+  ('M003D003', 'Inventory Control', 'Inventory On Hand', 'Stock on hand as of a date by location and item or batch', '', 303,
+   'M003D003_M1.RPT;M003D003_M3.RPT;M003D003_M4.RPT', 'Inventory On Hand by Location;Inventory On Hand by Batch;Inventory On Hand Value by Batch',
+   'Location,Item;Location,Item;Location,Item'),
+  ('M003D004', 'Inventory Control', 'Inventory Balance', 'Opening, in, out and closing stock of a period', '', 304,
+   'M003D004_M1.RPT;M003D004_M4.RPT;M003D004_M5.RPT', 'Inventory Balance by Location;Inventory Balance by Batch;Inventory Balance Value by Batch',
+   'Location,Item;Location,Item;Location,Item'),
+  ('M003D005', 'Inventory Control', 'Item Reorder', 'Items at or below their reorder point', '', 305, 'M003D005_M1.RPT', 'Item Reorder', 'Item,Vendor'),
+  ('M005D001', 'Financial Statements', 'Balance Sheet', 'Asset, liability and equity accounts as of a date', '', 501, 'M005D001_M1.RPT', 'Balance Sheet', 'Account'),
+  ('M005D002', 'Financial Statements', 'Balance Sheet by Month', 'Month-end balances of a year', '', 502, 'M005D002_M1.RPT', 'Balance Sheet by Month', 'Account'),
+  ('M005D004', 'Financial Statements', 'Income Statement', 'Revenue and expense accounts of a period', '', 504, 'M005D004_M1.RPT', 'Income Statement', 'Account'),
+  ('M005D005', 'Financial Statements', 'Income Statement by Month', 'Revenue and expense accounts per month of a year', '', 505, 'M005D005_M1.RPT', 'Income Statement by Month', 'Account'),
+  ('M005D007', 'Financial Statements', 'Balance Sheet with Previous Year', 'Balance sheet beside the one of a year before', '', 507, 'M005D007_M1.RPT', 'Balance Sheet with Previous Year', 'Account'),
+  ('M005D008', 'Financial Statements', 'Balance Sheet by Month with Previous Year', 'Month-end balances beside the balance of a year before', '', 508,
+   'M005D008_M1.RPT', 'Balance Sheet by Month with Previous Year', 'Account'),
+  ('M005D010', 'Financial Statements', 'Income Statement with Previous Year', 'Income statement beside the one of a year before', '', 510, 'M005D010_M1.RPT', 'Income Statement with Previous Year', 'Account'),
+  ('M010D001', 'Membership Card', 'Card History', 'Cards with what was put on and taken off them, and their balance', '', 1001, 'M010D001_M1.RPT', 'Card History', 'Card,Customer'),
+  ('M010D002', 'Membership Card', 'Card Transaction', 'Card transactions of a period', '', 1002, 'M010D002_M1.RPT', 'Card Transaction', 'Date,Card'),
+  ('M010D003', 'Membership Card', 'Card Transaction History', 'Card transactions with each card''s running balance', '', 1003,
+   'M010D003_M3.RPT', 'Card Transaction History All Column (Running Balance)', 'Card')
+ON DUPLICATE KEY UPDATE `var_name_rep` = VALUES(`var_name_rep`), `var_sd1` = VALUES(`var_sd1`), `var_sdso1` = VALUES(`var_sdso1`);
+
+INSERT IGNORE INTO `dorvolio_user_per_rep` (`int_id`, `var_modid`, `tin_view`) VALUES
+  (1, 'M003D001', 1), (1, 'M003D002', 1), (1, 'M003D003', 1), (1, 'M003D004', 1), (1, 'M003D005', 1), (1, 'M005D001', 1), (1, 'M005D002', 1),
+  (1, 'M005D004', 1), (1, 'M005D005', 1), (1, 'M005D007', 1), (1, 'M005D008', 1), (1, 'M005D010', 1), (1, 'M010D001', 1), (1, 'M010D002', 1),
+  (1, 'M010D003', 1);
+
+-- The balance sheets are as of the date (P3), the on hand stock too; M003D003's P6 is one item
+-- group; M010D001's last two (P6, P7) are the ones its drill-down leaves out.
+INSERT IGNORE INTO `dorvolio_sys_dialog_con` (`var_id`, `int_line`, `var_name`, `var_value`, `tin_to`, `tin_all`, `tin_btn`) VALUES
+  ('M003D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M003D001', 1, 'T_Location', NULL, 1, 1, 1), ('M003D001', 2, 'T_Item Group', NULL, 1, 1, 1), ('M003D001', 3, 'T_Item', NULL, 1, 1, 1),
+  ('M003D002', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M003D002', 1, 'T_Location', NULL, 1, 1, 1), ('M003D002', 2, 'T_Item Group', NULL, 1, 1, 1), ('M003D002', 3, 'T_Item', NULL, 1, 1, 1),
+  ('M003D003', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 0, 0, 0),
+  ('M003D003', 1, 'T_Location', NULL, 1, 1, 1), ('M003D003', 2, 'T_Item Group', NULL, 0, 1, 1),
+  ('M003D004', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M003D004', 1, 'T_Location', NULL, 1, 1, 1), ('M003D004', 2, 'T_Item Group', NULL, 1, 1, 1), ('M003D004', 3, 'T_Item', NULL, 1, 1, 1),
+  ('M003D005', 0, 'T_Location', NULL, 1, 1, 1), ('M003D005', 1, 'T_Item Group', NULL, 1, 1, 1), ('M003D005', 2, 'T_Item', NULL, 1, 1, 1),
+  ('M003D005', 3, 'T_Vendor', NULL, 1, 1, 1),
+  ('M005D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 0, 0, 0), ('M005D001', 1, 'T_Account', NULL, 1, 1, 1),
+  ('M005D002', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 0, 0, 0), ('M005D002', 1, 'T_Account', NULL, 1, 1, 1),
+  ('M005D004', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0), ('M005D004', 1, 'T_Account', NULL, 1, 1, 1),
+  ('M005D005', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0), ('M005D005', 1, 'T_Account', NULL, 1, 1, 1),
+  ('M005D007', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 0, 0, 0), ('M005D007', 1, 'T_Account', NULL, 1, 1, 1),
+  ('M005D008', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 0, 0, 0), ('M005D008', 1, 'T_Account', NULL, 1, 1, 1),
+  ('M005D010', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0), ('M005D010', 1, 'T_Account', NULL, 1, 1, 1),
+  ('M010D001', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0),
+  ('M010D001', 1, 'T_Card', NULL, 1, 1, 1), ('M010D001', 2, 'T_Customer', NULL, 1, 1, 1),
+  ('M010D002', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0), ('M010D002', 1, 'T_Card', NULL, 1, 1, 1),
+  ('M010D003', 0, 'D_Dates', 'All;Today;This Week;This Month;Last Month;This Year;Last Year;Range', 1, 0, 0), ('M010D003', 1, 'T_Card', NULL, 1, 1, 1);
+
+DELIMITER $$
+
+-- 1 when date D is before the period the criteria give: a range's P2 ("All" and "AS OF" have
+-- nothing before them).
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_REP_BEFORE`$$
+CREATE FUNCTION `DORVOLIO_FUN_REP_BEFORE`(D DATETIME, P1 VARCHAR(50), P2 DATETIME) RETURNS TINYINT DETERMINISTIC
+RETURN UPPER(COALESCE(P1, 'ALL')) NOT IN ('ALL', 'AS OF') AND DATE(D) < DATE(P2)$$
+
+-- The order of an inventory report's rows: by item, then location, when the sort D4 is "Item",
+-- else by location, then item.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_REP_IC_KEY`$$
+CREATE FUNCTION `DORVOLIO_FUN_REP_IC_KEY`(D4 VARCHAR(50), LOC VARCHAR(50), ITE VARCHAR(50)) RETURNS VARCHAR(110) DETERMINISTIC
+RETURN IF(D4 = 'Item', CONCAT(ITE, '|', LOC), CONCAT(LOC, '|', ITE))$$
+
+-- The stock ledger (dorvolio_sl_ic_tran) of locations P4..P5, item groups P6..P7 and items
+-- P8..P9, per location, item, batch and lot: what was on hand before the period P1..P3 (Opening)
+-- and what came in and went out in it, into the temporary table rep_ic_move the inventory
+-- summaries read.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_IC_MOVE`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_IC_MOVE`(IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50),
+  IN P6 VARCHAR(50), IN P7 VARCHAR(50), IN P8 VARCHAR(50), IN P9 VARCHAR(50))
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS rep_ic_move;
+  CREATE TEMPORARY TABLE rep_ic_move AS
+  SELECT T.var_locid AS P_LOC, L.var_name AS P_LOC_NAME, T.var_itemid AS P_ITE, I.var_name AS P_ITE_NAME, I.var_uomid AS `UOM`,
+         T.int_batchno AS P_BATCH, S.var_name AS `Lot`,
+         SUM(IF(DORVOLIO_FUN_REP_BEFORE(T.dat_date, P1, P2), T.dou_qty, 0)) AS `Opening`,
+         SUM(IF(DORVOLIO_FUN_REP_PERIOD(T.dat_date, P1, P2, P3) AND T.dou_qty > 0, T.dou_qty, 0)) AS `In`,
+         SUM(IF(DORVOLIO_FUN_REP_PERIOD(T.dat_date, P1, P2, P3) AND T.dou_qty < 0, -T.dou_qty, 0)) AS `Out`
+    FROM dorvolio_sl_ic_tran T LEFT JOIN dorvolio_mt_loc L ON L.var_id = T.var_locid
+    LEFT JOIN dorvolio_mt_ite I ON I.var_id = T.var_itemid LEFT JOIN dorvolio_sys_lot S ON S.int_lotid = T.int_lotid
+   WHERE DORVOLIO_FUN_REP_RANGE(T.var_locid, P4, P5) AND DORVOLIO_FUN_REP_RANGE(COALESCE(I.var_groupid, ''), P6, P7)
+     AND DORVOLIO_FUN_REP_RANGE(T.var_itemid, P8, P9)
+     AND (DORVOLIO_FUN_REP_BEFORE(T.dat_date, P1, P2) OR DORVOLIO_FUN_REP_PERIOD(T.dat_date, P1, P2, P3))
+   GROUP BY T.var_locid, L.var_name, T.var_itemid, I.var_name, I.var_uomid, T.int_batchno, T.int_lotid, S.var_name;
+END$$
+
+-- Inventory Movement Lot Summary (M003D001_M1): what came in and went out in the period P1..P3
+-- per location, item and lot (criteria as DORVOLIO_PRO_REP_IC_MOVE); a location's name opens its
+-- lines (M003D001_D1), another field the lines of the location's item.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50), IN P9 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(P1, P2, P3, P4, P5, P6, P7, P8, P9);
+  SELECT P_LOC, P_LOC AS P_LOC_1, P_LOC_NAME, P_ITE, P_ITE AS P_ITE_1, P_ITE_NAME, `Lot`, `UOM`, SUM(`In`) AS `In`, SUM(`Out`) AS `Out`
+    FROM rep_ic_move GROUP BY P_LOC, P_LOC_NAME, P_ITE, P_ITE_NAME, `Lot`, `UOM` HAVING `In` <> 0 OR `Out` <> 0
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END DESC, `Lot`;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+-- Inventory Movement Detail by Location (M003D001_D1_1): the stock ledger lines of locations
+-- P4..P5, item groups P6..P7, items P8..P9 and batches P18..P19 in the period P1..P3, each with
+-- the balance of its location's item (of its batch when the batch is given) from what was on hand
+-- before; P_MODULE and P_ID open the document. P10..P17 and P20 (further criteria of the reports
+-- that open it) are not used.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D001_D1_1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D001_D1_1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50), IN P9 VARCHAR(50), IN P18 VARCHAR(50), IN P19 VARCHAR(50))
+BEGIN
+  SELECT X.P_LOC, X.P_LOC_NAME, X.P_ITE, X.P_ITE_NAME, X.`Date`, X.P_MODULE, X.P_ID, X.P_BATCH, X.`Lot`, X.`In`, X.`Out`, X.`Balance`,
+         X.`Unit Cost`, X.`Amount`
+    FROM (SELECT T.var_locid AS P_LOC, L.var_name AS P_LOC_NAME, T.var_itemid AS P_ITE, I.var_name AS P_ITE_NAME, T.dat_date AS `Date`,
+                 T.var_modid AS P_MODULE, T.var_docid AS P_ID, T.int_batchno AS P_BATCH, S.var_name AS `Lot`, T.int_id,
+                 GREATEST(T.dou_qty, 0) AS `In`, GREATEST(-T.dou_qty, 0) AS `Out`,
+                 SUM(T.dou_qty) OVER (PARTITION BY T.var_locid, T.var_itemid ORDER BY T.dat_date, T.int_id) AS `Balance`,
+                 T.dou_cost AS `Unit Cost`, T.dou_qty * T.dou_cost AS `Amount`, DORVOLIO_FUN_REP_PERIOD(T.dat_date, P1, P2, P3) AS V_IN
+            FROM dorvolio_sl_ic_tran T LEFT JOIN dorvolio_mt_loc L ON L.var_id = T.var_locid
+            LEFT JOIN dorvolio_mt_ite I ON I.var_id = T.var_itemid LEFT JOIN dorvolio_sys_lot S ON S.int_lotid = T.int_lotid
+           WHERE DORVOLIO_FUN_REP_RANGE(T.var_locid, P4, P5) AND DORVOLIO_FUN_REP_RANGE(COALESCE(I.var_groupid, ''), P6, P7)
+             AND DORVOLIO_FUN_REP_RANGE(T.var_itemid, P8, P9)
+             AND (COALESCE(P18, '') IN ('', 'All') OR T.int_batchno >= P18) AND (COALESCE(P19, '') IN ('', 'All') OR T.int_batchno <= P19)
+             AND (DORVOLIO_FUN_REP_BEFORE(T.dat_date, P1, P2) OR DORVOLIO_FUN_REP_PERIOD(T.dat_date, P1, P2, P3))) X
+   WHERE X.V_IN = 1
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, X.P_LOC, X.P_ITE) END,
+            CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, X.P_LOC, X.P_ITE) END DESC, X.`Date`, X.int_id;
+END$$
+
+-- Inventory Movement Detail by Location (M003D001_D1): as M003D001_D1_1, of every batch.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D001_D1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D001_D1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50), IN P9 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_RPT_M003D001_D1_1(D1, D2, D3, D4, D5, P1, P2, P3, P4, P5, P6, P7, P8, P9, 'All', 'All');
+END$$
+
+-- Inventory Movement Summary (M003D002_M1): as M003D001_M1 per location and item.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50), IN P9 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(P1, P2, P3, P4, P5, P6, P7, P8, P9);
+  SELECT P_LOC, P_LOC AS P_LOC_1, P_LOC_NAME, P_ITE, P_ITE AS P_ITE_1, P_ITE_NAME, `UOM`, SUM(`In`) AS `In`, SUM(`Out`) AS `Out`
+    FROM rep_ic_move GROUP BY P_LOC, P_LOC_NAME, P_ITE, P_ITE_NAME, `UOM` HAVING `In` <> 0 OR `Out` <> 0
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END DESC;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+
+-- Inventory On Hand (M003D003_M1 by location and item, _M3 by batch, _M4 by batch with the
+-- batch's unit cost and value): the stock of locations P4..P5 and item group P6 as of P3 (P1
+-- "All": of every move). A location's or item's name opens the location's (item's) lines
+-- (M003D001_D1), another field those of the item (_M3, _M4: of the batch, M003D001_D1_1).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D003_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D003_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3, P4, P5, P6, P6, 'All', 'All');
+  SELECT P_LOC, P_LOC AS P_LOC_1, P_LOC_NAME, P_ITE, P_ITE AS P_ITE_1, P_ITE_NAME, `UOM`, SUM(`In` - `Out`) AS `On Hand`
+    FROM rep_ic_move GROUP BY P_LOC, P_LOC_NAME, P_ITE, P_ITE_NAME, `UOM` HAVING `On Hand` <> 0
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END DESC;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D003_M3`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D003_M3`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3, P4, P5, P6, P6, 'All', 'All');
+  SELECT P_LOC, P_LOC AS P_LOC_1, P_LOC_NAME, P_ITE, P_ITE AS P_ITE_1, P_ITE_NAME, P_BATCH, `Lot`, `UOM`, `In` - `Out` AS `On Hand`
+    FROM rep_ic_move WHERE `In` <> `Out`
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END DESC, P_BATCH;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D003_M4`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D003_M4`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3, P4, P5, P6, P6, 'All', 'All');
+  SELECT X.*, X.`On Hand` * X.`Unit Cost` AS `Value`
+    FROM (SELECT M.P_LOC, M.P_LOC AS P_LOC_1, M.P_LOC_NAME, M.P_ITE, M.P_ITE AS P_ITE_1, M.P_ITE_NAME, M.P_BATCH, M.`Lot`, M.`UOM`, M.`In` - M.`Out` AS `On Hand`,
+                 (SELECT MAX(B.dou_cost) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = M.P_ITE AND B.var_locid = M.P_LOC AND B.int_batchno = M.P_BATCH) AS `Unit Cost`
+            FROM rep_ic_move M WHERE M.`In` <> M.`Out`) X
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, X.P_LOC, X.P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, X.P_LOC, X.P_ITE) END DESC, X.P_BATCH;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+-- Inventory Balance (M003D004_M1 by location and item, _M4 by batch, _M5 by batch with the batch's
+-- unit cost and the closing value): opening, in, out and closing stock of the period P1..P3
+-- (criteria as DORVOLIO_PRO_REP_IC_MOVE). The fields open the lines as M003D003's do, of the period.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D004_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D004_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50), IN P9 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(P1, P2, P3, P4, P5, P6, P7, P8, P9);
+  SELECT P_LOC, P_LOC AS P_LOC_1, P_LOC_NAME, P_ITE, P_ITE AS P_ITE_1, P_ITE_NAME, `UOM`, SUM(`Opening`) AS `Opening`, SUM(`In`) AS `In`,
+         SUM(`Out`) AS `Out`, SUM(`Opening` + `In` - `Out`) AS `Closing`
+    FROM rep_ic_move GROUP BY P_LOC, P_LOC_NAME, P_ITE, P_ITE_NAME, `UOM` HAVING `Opening` <> 0 OR `In` <> 0 OR `Out` <> 0
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END DESC;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D004_M4`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D004_M4`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50), IN P9 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(P1, P2, P3, P4, P5, P6, P7, P8, P9);
+  SELECT P_LOC, P_LOC AS P_LOC_1, P_LOC_NAME, P_ITE, P_ITE AS P_ITE_1, P_ITE_NAME, P_BATCH, `Lot`, `UOM`, `Opening`, `In`, `Out`,
+         `Opening` + `In` - `Out` AS `Closing`
+    FROM rep_ic_move WHERE `Opening` <> 0 OR `In` <> 0 OR `Out` <> 0
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, P_LOC, P_ITE) END DESC, P_BATCH;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D004_M5`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D004_M5`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50), IN P9 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_IC_MOVE(P1, P2, P3, P4, P5, P6, P7, P8, P9);
+  SELECT X.*, X.`Closing` * X.`Unit Cost` AS `Value`
+    FROM (SELECT M.P_LOC, M.P_LOC AS P_LOC_1, M.P_LOC_NAME, M.P_ITE, M.P_ITE AS P_ITE_1, M.P_ITE_NAME, M.P_BATCH, M.`Lot`, M.`UOM`, M.`Opening`, M.`In`, M.`Out`,
+                 M.`Opening` + M.`In` - M.`Out` AS `Closing`,
+                 (SELECT MAX(B.dou_cost) FROM dorvolio_sl_ic_batch B WHERE B.var_itemid = M.P_ITE AND B.var_locid = M.P_LOC AND B.int_batchno = M.P_BATCH) AS `Unit Cost`
+            FROM rep_ic_move M WHERE M.`Opening` <> 0 OR M.`In` <> 0 OR M.`Out` <> 0) X
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, X.P_LOC, X.P_ITE) END, CASE WHEN D5 = 'Z-A' THEN DORVOLIO_FUN_REP_IC_KEY(D4, X.P_LOC, X.P_ITE) END DESC, X.P_BATCH;
+  DROP TEMPORARY TABLE rep_ic_move;
+END$$
+
+-- Item Reorder (M003D005_M1): the active items of item groups P3..P4, items P5..P6 and vendors
+-- P7..P8 that have a reorder point and hold no more than it in locations P1..P2; P_ITE opens the
+-- item. Sorted by D4 (Item, Vendor).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M003D005_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D005_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50),
+  IN P8 VARCHAR(50))
+BEGIN
+  SELECT I.var_id AS P_ITE, I.var_name AS P_ITE_NAME, I.var_groupid AS `Item Group`, I.var_uomid AS `UOM`, I.var_venid AS `Vendor`,
+         V.var_name AS `Vendor Name`, COALESCE(SUM(B.dou_qty), 0) AS `On Hand`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Qty`
+    FROM dorvolio_mt_ite I LEFT JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id AND DORVOLIO_FUN_REP_RANGE(B.var_locid, P1, P2)
+    LEFT JOIN dorvolio_mt_ven V ON V.var_id = I.var_venid
+   WHERE I.dou_order_pt > 0 AND COALESCE(I.tin_inactive, 0) = 0 AND DORVOLIO_FUN_REP_RANGE(COALESCE(I.var_groupid, ''), P3, P4)
+     AND DORVOLIO_FUN_REP_RANGE(I.var_id, P5, P6) AND DORVOLIO_FUN_REP_RANGE(COALESCE(I.var_venid, ''), P7, P8)
+   GROUP BY I.var_id, I.var_name, I.var_groupid, I.var_uomid, I.var_venid, V.var_name, I.dou_order_pt, I.dou_order_qty
+  HAVING `On Hand` <= I.dou_order_pt
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN IF(D4 = 'Vendor', CONCAT(COALESCE(I.var_venid, ''), '|', I.var_id), I.var_id) END,
+            CASE WHEN D5 = 'Z-A' THEN IF(D4 = 'Vendor', CONCAT(COALESCE(I.var_venid, ''), '|', I.var_id), I.var_id) END DESC;
+END$$
+
+-- +1 for the accounts whose balance is a debit (types 1-6 assets, 12, 13, 15 costs and expenses of
+-- dorvolio_mt_acc_type), -1 for the others, so that a statement shows each balance on its side.
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_REP_ACC_SIGN`$$
+CREATE FUNCTION `DORVOLIO_FUN_REP_ACC_SIGN`(T INT) RETURNS INT DETERMINISTIC
+RETURN IF(T IN (1, 2, 3, 4, 5, 6, 12, 13, 15), 1, -1)$$
+
+-- The month column (M1..M12, of the year of P3) a posted date D adds to in a statement by month,
+-- as the drill-down opens that month: in an income statement (P_IS = 1) the month of D, up to P3
+-- in P3's month (0: none); in a balance sheet the first month-end balance it is in (1 for an
+-- earlier year, 13: none).
+DROP FUNCTION IF EXISTS `DORVOLIO_FUN_REP_MONTH`$$
+CREATE FUNCTION `DORVOLIO_FUN_REP_MONTH`(D DATETIME, P3 DATETIME, P_IS TINYINT) RETURNS INT DETERMINISTIC
+RETURN CASE WHEN YEAR(D) <> YEAR(P3) THEN IF(P_IS = 1, 0, IF(YEAR(D) < YEAR(P3), 1, 13))
+            WHEN MONTH(D) = MONTH(P3) AND DATE(D) > DATE(P3) THEN IF(P_IS = 1, 0, MONTH(D) + 1) ELSE MONTH(D) END$$
+
+-- Balance Sheet (M005D001_M1): the balances of the asset, liability and equity accounts P4..P5
+-- (types 1-10) as of P3 (P1 "All": of every posted line); a row opens the account's detail as of
+-- that date (M004D001_D1). D4 is "Account", D5 A-Z / Z-A within each type.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(D.dou_debit - D.dou_credit) AS `Amount`
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+    INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+   WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 1 AND 10 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
+     AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3)
+   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name
+   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN D.var_accid END, CASE WHEN D5 = 'Z-A' THEN D.var_accid END DESC;
+END$$
+
+-- Balance Sheet with Previous Year (M005D007_M1): as M005D001_M1, with each balance as of the same
+-- date a year before.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D007_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D007_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(D.dou_debit - D.dou_credit) AS `Amount`,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(DATE(H.dat_date) <= DATE(P3) - INTERVAL 1 YEAR, D.dou_debit - D.dou_credit, 0)) AS `Previous Year`
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+    INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+   WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 1 AND 10 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
+     AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3)
+   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name
+   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN D.var_accid END, CASE WHEN D5 = 'Z-A' THEN D.var_accid END DESC;
+END$$
+
+-- Balance Sheet by Month (M005D002_M1): the balances of the asset, liability and equity accounts
+-- P4..P5 at each month end (M1..M12) of the year of P3, P3 itself in its month; a month opens the
+-- account's detail as of that month end, the account's name as of P3.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT T.var_name AS `Type`, X.P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 1, X.X, 0)) AS M1, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 2, X.X, 0)) AS M2,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 3, X.X, 0)) AS M3, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 4, X.X, 0)) AS M4,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 5, X.X, 0)) AS M5, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 6, X.X, 0)) AS M6,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 7, X.X, 0)) AS M7, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 8, X.X, 0)) AS M8,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 9, X.X, 0)) AS M9, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 10, X.X, 0)) AS M10,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 11, X.X, 0)) AS M11, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 12, X.X, 0)) AS M12
+    FROM (SELECT D.var_accid AS P_ACC, DORVOLIO_FUN_REP_MONTH(H.dat_date, P3, 0) AS K, D.dou_debit - D.dou_credit AS X
+            FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+           WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)) X
+    INNER JOIN dorvolio_mt_acc A ON A.var_id = X.P_ACC LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+   WHERE A.int_typeid BETWEEN 1 AND 10 AND X.K <= 12
+   GROUP BY A.int_typeid, T.var_name, X.P_ACC, A.var_name
+   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN X.P_ACC END, CASE WHEN D5 = 'Z-A' THEN X.P_ACC END DESC;
+END$$
+
+-- Balance Sheet by Month with Previous Year (M005D008_M1): as M005D002_M1, with each balance as of
+-- P3 a year before.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D008_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D008_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT T.var_name AS `Type`, X.P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 1, X.X, 0)) AS M1, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 2, X.X, 0)) AS M2,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 3, X.X, 0)) AS M3, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 4, X.X, 0)) AS M4,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 5, X.X, 0)) AS M5, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 6, X.X, 0)) AS M6,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 7, X.X, 0)) AS M7, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 8, X.X, 0)) AS M8,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 9, X.X, 0)) AS M9, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 10, X.X, 0)) AS M10,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 11, X.X, 0)) AS M11, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 12, X.X, 0)) AS M12,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(DATE(X.dat_date) <= DATE(P3) - INTERVAL 1 YEAR, X.X, 0)) AS `Previous Year`
+    FROM (SELECT D.var_accid AS P_ACC, H.dat_date, DORVOLIO_FUN_REP_MONTH(H.dat_date, P3, 0) AS K, D.dou_debit - D.dou_credit AS X
+            FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+           WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)) X
+    INNER JOIN dorvolio_mt_acc A ON A.var_id = X.P_ACC LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+   WHERE A.int_typeid BETWEEN 1 AND 10 AND X.K <= 12
+   GROUP BY A.int_typeid, T.var_name, X.P_ACC, A.var_name
+   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN X.P_ACC END, CASE WHEN D5 = 'Z-A' THEN X.P_ACC END DESC;
+END$$
+
+-- Income Statement (M005D004_M1): T0 the revenue and expense accounts P4..P5 (types 11-15) with
+-- what they took in the period P1..P3, revenue as credit and expenses as debit balances; a row
+-- opens the account's detail of the period (M004D001_D1). T1 the net profit (P_PL), which opens
+-- this statement again.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D004_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D004_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(D.dou_debit - D.dou_credit) AS `Amount`
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+    INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+   WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 11 AND 15 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
+     AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, P1, P2, P3)
+   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name
+   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN D.var_accid END, CASE WHEN D5 = 'Z-A' THEN D.var_accid END DESC;
+  SELECT 'Net Profit (Loss)' AS P_PL_NAME, COALESCE(SUM(D.dou_credit - D.dou_debit), 0) AS P_PL
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid
+   WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 11 AND 15 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
+     AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, P1, P2, P3);
+END$$
+
+-- Income Statement with Previous Year (M005D010_M1): as M005D004_M1, with the same period a year
+-- before (none for P1 "All"); the net profit opens the Income Statement (M005D004_M1).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D010_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D010_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  DECLARE V_PY TINYINT DEFAULT UPPER(COALESCE(P1, 'ALL')) <> 'ALL';
+  SELECT T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(DORVOLIO_FUN_REP_PERIOD(H.dat_date, P1, P2, P3), D.dou_debit - D.dou_credit, 0)) AS `Amount`,
+         IF(V_PY, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(DORVOLIO_FUN_REP_PERIOD(H.dat_date + INTERVAL 1 YEAR, P1, P2, P3), D.dou_debit - D.dou_credit, 0)), NULL) AS `Previous Year`
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+    INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+   WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 11 AND 15 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
+     AND (DORVOLIO_FUN_REP_PERIOD(H.dat_date, P1, P2, P3) OR V_PY AND DORVOLIO_FUN_REP_PERIOD(H.dat_date + INTERVAL 1 YEAR, P1, P2, P3))
+   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name
+   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN D.var_accid END, CASE WHEN D5 = 'Z-A' THEN D.var_accid END DESC;
+  SELECT 'Net Profit (Loss)' AS P_PL_NAME, COALESCE(SUM(IF(DORVOLIO_FUN_REP_PERIOD(H.dat_date, P1, P2, P3), D.dou_credit - D.dou_debit, 0)), 0) AS P_PL,
+         IF(V_PY, COALESCE(SUM(IF(DORVOLIO_FUN_REP_PERIOD(H.dat_date + INTERVAL 1 YEAR, P1, P2, P3), D.dou_credit - D.dou_debit, 0)), 0), NULL) AS `Previous Year`
+    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid
+   WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 11 AND 15 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5);
+END$$
+
+-- Income Statement by Month (M005D005_M1): what the revenue and expense accounts P4..P5 took in
+-- each month (M1..M12) of the year of P3, up to P3 in its month, and in the period (P_ACC_TOTAL:
+-- from the first of P2's month to P3, P1 "All": the year of P3); a month or the total opens the
+-- account's detail of that month or period.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D005_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D005_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT T.var_name AS `Type`, X.P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 1, X.X, 0)) AS M1, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 2, X.X, 0)) AS M2,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 3, X.X, 0)) AS M3, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 4, X.X, 0)) AS M4,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 5, X.X, 0)) AS M5, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 6, X.X, 0)) AS M6,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 7, X.X, 0)) AS M7, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 8, X.X, 0)) AS M8,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 9, X.X, 0)) AS M9, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 10, X.X, 0)) AS M10,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 11, X.X, 0)) AS M11, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K = 12, X.X, 0)) AS M12,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.V_TOTAL, X.X, 0)) AS P_ACC_TOTAL
+    FROM (SELECT D.var_accid AS P_ACC, DORVOLIO_FUN_REP_MONTH(H.dat_date, P3, 1) AS K, D.dou_debit - D.dou_credit AS X,
+                 IF(UPPER(COALESCE(P1, 'ALL')) = 'ALL', YEAR(H.dat_date) = YEAR(P3), DATE(H.dat_date) BETWEEN DATE_FORMAT(P2, '%Y-%m-01') AND DATE(P3)) AS V_TOTAL
+            FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
+           WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)) X
+    INNER JOIN dorvolio_mt_acc A ON A.var_id = X.P_ACC LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+   WHERE A.int_typeid BETWEEN 11 AND 15 AND (X.K > 0 OR X.V_TOTAL)
+   GROUP BY A.int_typeid, T.var_name, X.P_ACC, A.var_name
+   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN X.P_ACC END, CASE WHEN D5 = 'Z-A' THEN X.P_ACC END DESC;
+END$$
+
+-- Card History (M010D001_M1): the cards P4..P5 of customers P6..P7 with what was put on them
+-- (Refill, Adjust, Transfer In) and taken off them (Transfer Out, Refund) in the period P1..P3
+-- (pos_card_tran), and the money and points they hold at its end; P_ID (the card) opens its
+-- transactions with their running balance (M010D003_M3).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M010D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M010D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50), IN P6 VARCHAR(50), IN P7 VARCHAR(50))
+BEGIN
+  SELECT C.var_id AS P_ID, C.var_cusid AS `Customer`, U.var_name AS `Customer Name`, C.var_typeid AS `Card Type`,
+         COALESCE(SUM(IF(Y.V_IN AND Y.var_type = 'Refill', Y.A, 0)), 0) AS `Refill`, COALESCE(SUM(IF(Y.V_IN AND Y.var_type = 'Adjust', Y.A, 0)), 0) AS `Adjust`,
+         COALESCE(SUM(IF(Y.V_IN AND Y.var_type = 'Transfer' AND Y.A > 0, Y.A, 0)), 0) AS `Transfer In`,
+         COALESCE(SUM(IF(Y.V_IN AND Y.var_type = 'Transfer' AND Y.A < 0, -Y.A, 0)), 0) AS `Transfer Out`,
+         COALESCE(SUM(IF(Y.V_IN AND Y.var_type = 'Refund', -Y.A, 0)), 0) AS `Refund`, COALESCE(SUM(Y.A), 0) AS `Balance`, COALESCE(SUM(Y.PT), 0) AS `Point`
+    FROM pos_card C LEFT JOIN dorvolio_mt_cus U ON U.var_id = C.var_cusid
+    LEFT JOIN (SELECT var_cardid AS P_CARD, var_type, IF(var_type IN ('Transfer', 'Refund'), -1, 1) * COALESCE(dou_amt, 0) AS A,
+                      IF(var_type IN ('Transfer', 'Refund'), -1, 1) * COALESCE(dou_point, 0) AS PT, DORVOLIO_FUN_REP_PERIOD(dat_date, P1, P2, P3) AS V_IN, dat_date
+                 FROM pos_card_tran
+               UNION ALL SELECT var_tocardid, var_type, COALESCE(dou_amt, 0), COALESCE(dou_point, 0), DORVOLIO_FUN_REP_PERIOD(dat_date, P1, P2, P3), dat_date
+                 FROM pos_card_tran WHERE var_type = 'Transfer') Y
+      ON Y.P_CARD = C.var_id AND (Y.V_IN OR DORVOLIO_FUN_REP_BEFORE(Y.dat_date, P1, P2))
+   WHERE DORVOLIO_FUN_REP_RANGE(C.var_id, P4, P5) AND DORVOLIO_FUN_REP_RANGE(COALESCE(C.var_cusid, ''), P6, P7)
+   GROUP BY C.var_id, C.var_cusid, U.var_name, C.var_typeid
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN IF(D4 = 'Customer', CONCAT(COALESCE(U.var_name, ''), '|', C.var_id), C.var_id) END,
+            CASE WHEN D5 = 'Z-A' THEN IF(D4 = 'Customer', CONCAT(COALESCE(U.var_name, ''), '|', C.var_id), C.var_id) END DESC;
+END$$
+
+-- Card Transaction (M010D002_M1): the transactions of the period P1..P3 from or to the cards
+-- P4..P5; P_ID opens the transaction (POS_CARD_TRAN).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M010D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M010D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT T.var_id AS P_ID, T.dat_date AS `Date`, T.var_cardid AS `Card`, U.var_name AS `Customer Name`, T.var_type AS `Type`,
+         T.var_tocardid AS `To Card`, T.dou_amt AS `Amount`, T.dou_point AS `Point`, T.var_desc AS `Description`, T.var_uid AS `User`
+    FROM pos_card_tran T LEFT JOIN pos_card C ON C.var_id = T.var_cardid LEFT JOIN dorvolio_mt_cus U ON U.var_id = C.var_cusid
+   WHERE DORVOLIO_FUN_REP_PERIOD(T.dat_date, P1, P2, P3)
+     AND (DORVOLIO_FUN_REP_RANGE(T.var_cardid, P4, P5) OR T.var_type = 'Transfer' AND DORVOLIO_FUN_REP_RANGE(T.var_tocardid, P4, P5))
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN IF(D4 = 'Card', CONCAT(T.var_cardid, '|', DATE_FORMAT(T.dat_date, '%Y%m%d%H%i%s')), DATE_FORMAT(T.dat_date, '%Y%m%d%H%i%s')) END,
+            CASE WHEN D5 = 'Z-A' THEN IF(D4 = 'Card', CONCAT(T.var_cardid, '|', DATE_FORMAT(T.dat_date, '%Y%m%d%H%i%s')), DATE_FORMAT(T.dat_date, '%Y%m%d%H%i%s')) END DESC,
+            T.var_id;
+END$$
+
+-- Card Transaction History All Column (Running Balance) (M010D003_M3): each card's P4..P5
+-- transactions of the period P1..P3 (a transfer on both cards), money and points in and out, with
+-- the card's running balances from what it held before; P_ID opens the transaction.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M010D003_M3`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M010D003_M3`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  SELECT X.P_CARD, X.P_ID, X.`Date`, X.`Type`, X.`Other Card`, GREATEST(X.A, 0) AS `Amount In`, GREATEST(-X.A, 0) AS `Amount Out`, X.`Balance`,
+         GREATEST(X.PT, 0) AS `Point In`, GREATEST(-X.PT, 0) AS `Point Out`, X.`Point Balance`, X.`Description`
+    FROM (SELECT Y.*, SUM(Y.A) OVER (PARTITION BY Y.P_CARD ORDER BY Y.`Date`, Y.P_ID) AS `Balance`,
+                 SUM(Y.PT) OVER (PARTITION BY Y.P_CARD ORDER BY Y.`Date`, Y.P_ID) AS `Point Balance`
+            FROM (SELECT var_cardid AS P_CARD, var_id AS P_ID, dat_date AS `Date`, var_type AS `Type`, var_tocardid AS `Other Card`,
+                         IF(var_type IN ('Transfer', 'Refund'), -1, 1) * COALESCE(dou_amt, 0) AS A,
+                         IF(var_type IN ('Transfer', 'Refund'), -1, 1) * COALESCE(dou_point, 0) AS PT, var_desc AS `Description`
+                    FROM pos_card_tran
+                  UNION ALL SELECT var_tocardid, var_id, dat_date, var_type, var_cardid, COALESCE(dou_amt, 0), COALESCE(dou_point, 0), var_desc
+                    FROM pos_card_tran WHERE var_type = 'Transfer') Y
+           WHERE DORVOLIO_FUN_REP_RANGE(Y.P_CARD, P4, P5)
+             AND (DORVOLIO_FUN_REP_BEFORE(Y.`Date`, P1, P2) OR DORVOLIO_FUN_REP_PERIOD(Y.`Date`, P1, P2, P3))) X
+   WHERE DORVOLIO_FUN_REP_PERIOD(X.`Date`, P1, P2, P3)
+   ORDER BY CASE WHEN D5 <> 'Z-A' THEN X.P_CARD END, CASE WHEN D5 = 'Z-A' THEN X.P_CARD END DESC, X.`Date`, X.P_ID;
+END$$
+
 -- Cash Advance Request (M008D001_M1): the requests of the period P1..P3 with what is cleared and
 -- what is left; P_ID opens the request. Amounts in the request's currency when D2 = 1, else home.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M008D001_M1`$$
