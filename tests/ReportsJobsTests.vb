@@ -161,4 +161,161 @@ Public Class ReportsJobsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Report Code in layout Layout as the Report Selector prints it, once the criteria controls Criteria
+    ''' (name, value pairs) are set. Its tree lists nothing without a licence (the test above): the
+    ''' report's node is put in it and selected, which builds the report's layouts and criteria.
+    ''' </summary>
+    Private Shared Function Print(Code As String, Layout As Integer, ParamArray Criteria() As Object) As Reports.CrystalView
+        Using F As New Reports.RPT_CTRL
+            F.Show()
+            Dim Tree As TreeView = F.Controls.Find("T_TREE", True)(0)
+            Tree.SelectedNode = Tree.Nodes.Add(Code).Nodes.Add(Code, Code)
+            Dim Name As ComboBox = F.Controls.Find("C_NAME", True)(0)
+            Name.SelectedIndex = Layout
+            For i As Integer = 0 To Criteria.Length - 1 Step 2
+                Dim C As Control = F.Controls.Find(CStr(Criteria(i)), True)(0)
+                If TypeOf C Is DateTimePicker Then DirectCast(C, DateTimePicker).Value = Criteria(i + 1) Else C.Text = CStr(Criteria(i + 1))
+            Next
+            Dim V As New Reports.CrystalView With {.Name = Code, .Text = Name.Text, .RepPath = RptDir & "\" & CStr(Name.SelectedValue)}
+            V.ValueDefault.AddRange(New Object() {"ADMIN", 0S, "USD", F.Controls.Find("C_SORT", True)(0).Text, "A-Z"})
+            V.Value.AddRange(F.MyParamValue(Code))
+            Return V
+        End Using
+    End Function
+
+    ''' <summary>Show(V), failing with the message of a report that cannot be read rather than waiting on it.</summary>
+    Private Shared Function Shown(V As Reports.CrystalView) As DataGridView()
+        Dim G As DataGridView() = Nothing
+        Assert.Empty(TestDb.Answer(Sub() G = Show(V)))
+        Return G
+    End Function
+
+    ''' <summary>DoubleClick, failing with the message of a report it opens that cannot be read rather than waiting on it.</summary>
+    Private Shared Sub Drill(G As DataGridView, Row As Integer, Column As String)
+        Assert.Empty(TestDb.Answer(Sub() DoubleClick(G, Row, Column)))
+    End Sub
+
+    ''' <summary>The drill-down window V opened, the one child of Main besides V.</summary>
+    Private Shared Function Opened(Main As Form, V As Form) As Reports.CrystalView
+        Return Main.MdiChildren.OfType(Of Reports.CrystalView).Single(Function(W) W IsNot V)
+    End Function
+
+    ''' <summary>Removes the stock and the cards the inventory and card report tests add.</summary>
+    Private Shared Sub CleanDrill()
+        TestDb.Connect()
+        CustomModule.DeleteTable("dorvolio_sl_ic_tran", {"var_itemid", "=", "TRP-I"})
+        CustomModule.DeleteTable("dorvolio_ic_ia", {"var_desc", "=", "ReportsJobsTests"})
+        CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "TRP-I"})
+        CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "=", "TRP-L"})
+        CustomModule.DeleteTable("pos_card_tran", {"var_cardid", "=", "TRP-K1"})
+        CustomModule.DeleteTable("pos_card", {"var_id", "IN", New String() {"TRP-K1", "TRP-K2"}})
+    End Sub
+
+    <Fact>
+    Public Sub Inventory_Balance_By_Batch_Opens_The_Batch_Lines_And_A_Line_Opens_Its_Document()
+        CleanDrill()
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "TRP-I", "var_name", "TRP item", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "TRP-L", "var_name", "TRP store")
+        ' Adjustments: 3 in on batch 990002 before the period, 10 in on batch 990001 and 4 out of it in the period.
+        For Each A As Object() In New Object()() {New Object() {"TRP-A0", #1/5/2024#, 990002, 3}, New Object() {"TRP-A1", #3/5/2024#, 990001, 10}, New Object() {"TRP-A2", #4/5/2024#, 990001, -4}}
+            CustomModule.InsertTable("dorvolio_ic_ia", "var_id", A(0), "dat_date", A(1), "var_status", "Posted", "var_desc", "ReportsJobsTests")
+            CustomModule.InsertTable("dorvolio_sl_ic_tran", "var_modid", "IC-IA", "var_docid", A(0), "int_line", 1, "var_itemid", "TRP-I", "var_locid", "TRP-L",
+                                     "int_batchno", A(2), "dat_date", A(1), "dou_qty", A(3), "dou_cost", 2)
+        Next
+        Try
+            Using Main As New MT.MAIN
+                CustomModule.F = Main : Main.Show()
+                Using V As Reports.CrystalView = Print("M003D004", 1, "C_Dates", "Range", "D_Dates", #3/1/2024#, "TO_D_Dates", #4/30/2024#,
+                                                       "T_LOCATION", "TRP-L", "TO_T_LOCATION", "TRP-L", "T_ITEM", "TRP-I", "TO_T_ITEM", "TRP-I")
+                    Dim Batches As DataGridView = Shown(V)(0)
+                    Assert.Equal({"990001|0|10|4|6", "990002|3|0|0|3"}, Rows(Batches, "P_BATCH", "Opening", "In", "Out", "Closing"))
+                    Drill(Batches, 0, "Closing")
+                    Dim Lines As Reports.CrystalView = Opened(Main, V)
+                    Assert.EndsWith("M003D001_D1_1.RPT", Lines.RepPath)
+                    Dim G As DataGridView = Shown(Lines)(0)
+                    Assert.Equal({"TRP-A1|10|0|10", "TRP-A2|0|4|6"}, Rows(G, "P_ID", "In", "Out", "Balance"))
+                    Drill(G, 1, "Out")
+                    Dim Doc As Form = Main.MdiChildren.OfType(Of Lib3.IC_IA).Single
+                    Assert.Equal("TRP-A2", Doc.Controls.Find("T_ID", True)(0).Text)
+                    Doc.Close()
+                    Lines.Close()
+                End Using
+            End Using
+        Finally
+            CleanDrill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Income_Statement_By_Month_Opens_The_Accounts_Detail_Of_The_Month_Clicked()
+        Clean()
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP1", "var_name", "TRP cost", "int_typeid", 13)
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP2", "var_name", "TRP sales", "int_typeid", 11)
+        ' Sales of 100 in February and 70 in March; costs of 5 in March and 9 after the period's end.
+        For Each J As Object() In New Object()() {New Object() {"TRP-J1", #2/10/2024#, "TRP2", 0, 100}, New Object() {"TRP-J2", #3/5/2024#, "TRP2", 0, 70},
+                                   New Object() {"TRP-J3", #3/1/2024#, "TRP1", 5, 0}, New Object() {"TRP-J4", #3/20/2024#, "TRP1", 9, 0}}
+            CustomModule.InsertTable("dorvolio_gl_je", "var_id", J(0), "dat_date", J(1), "var_status", "Posted", "var_desc", "ReportsJobsTests")
+            Dim Jid As Object = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", J(0)}, Nothing, Nothing)(0)(0)
+            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 1, "var_accid", J(2), "dou_debit", J(3), "dou_credit", J(4))
+        Next
+        Try
+            Using Main As New MT.MAIN
+                CustomModule.F = Main : Main.Show()
+                Using V As Reports.CrystalView = Print("M005D005", 0, "C_Dates", "Range", "D_Dates", #1/1/2024#, "TO_D_Dates", #3/15/2024#,
+                                                       "T_ACCOUNT", "TRP1", "TO_T_ACCOUNT", "TRP2")
+                    Dim Months As DataGridView = Shown(V)(0)
+                    Assert.Equal({"TRP2|100|70|170", "TRP1|0|5|5"}, Rows(Months, "P_ACC", "M2", "M3", "P_ACC_TOTAL"))
+                    Drill(Months, 0, "M2")
+                    Dim Detail As Reports.CrystalView = Opened(Main, V)
+                    Assert.EndsWith("M004D001_D1.RPT", Detail.RepPath)
+                    Dim Lines As DataGridView = Shown(Detail)(0)
+                    Assert.Equal({"TRP2|TRP-J1|-100"}, Rows(Lines, "P_ACC", "P_ID", "Balance"))
+                    Drill(Lines, 0, "Credit")
+                    Dim Journal As GL_JE = Main.MdiChildren.OfType(Of GL_JE).Single
+                    Assert.Equal("TRP-J1", Journal.T_ID.Text)
+                    Journal.Close()
+                    Detail.Close()
+                End Using
+            End Using
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Card_History_Opens_The_Cards_Running_Balance_And_A_Transaction_Opens_It()
+        CleanDrill()
+        CustomModule.InsertTable("pos_card", "var_id", "TRP-K1", "var_typeid", "TRP")
+        CustomModule.InsertTable("pos_card", "var_id", "TRP-K2", "var_typeid", "TRP")
+        ' 100 put on TRP-K1 before the period; in it 30 moved to TRP-K2 and 20 refunded.
+        For Each T As Object() In New Object()() {New Object() {"TRP-T1", #1/5/2024#, "Refill", "", 100}, New Object() {"TRP-T2", #2/5/2024#, "Transfer", "TRP-K2", 30},
+                                   New Object() {"TRP-T3", #3/5/2024#, "Refund", "", 20}}
+            CustomModule.InsertTable("pos_card_tran", "var_id", T(0), "dat_date", T(1), "var_cardid", "TRP-K1", "var_type", T(2), "var_tocardid", T(3),
+                                     "dou_amt", T(4), "dou_point", 0)
+        Next
+        Try
+            Using Main As New MT.MAIN
+                CustomModule.F = Main : Main.Show()
+                Using V As Reports.CrystalView = Print("M010D001", 0, "C_Dates", "Range", "D_Dates", #2/1/2024#, "TO_D_Dates", #3/31/2024#,
+                                                       "T_CARD", "TRP-K1", "TO_T_CARD", "TRP-K2")
+                    Dim Cards As DataGridView = Shown(V)(0)
+                    Assert.Equal({"TRP-K1|0|30|20|50", "TRP-K2|30|0|0|30"}, Rows(Cards, "P_ID", "Transfer In", "Transfer Out", "Refund", "Balance"))
+                    Drill(Cards, 0, "Balance")
+                    Dim History As Reports.CrystalView = Opened(Main, V)
+                    Assert.EndsWith("M010D003_M3.RPT", History.RepPath)
+                    Dim G As DataGridView = Shown(History)(0)
+                    Assert.Equal({"TRP-T1|100|0|100", "TRP-T2|0|30|70", "TRP-T3|0|20|50"}, Rows(G, "P_ID", "Amount In", "Amount Out", "Balance"))
+                    Drill(G, 1, "P_ID")
+                    Dim Tran As Form = Main.MdiChildren.OfType(Of POS.POS_CARD_TRAN).Single
+                    Assert.Equal("TRP-T2", Tran.Controls.Find("T_ID", True)(0).Text)
+                    Tran.Close()
+                    History.Close()
+                End Using
+            End Using
+        Finally
+            CleanDrill()
+        End Try
+    End Sub
+
 End Class
