@@ -3126,7 +3126,7 @@ CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M003D005_M1`(IN D1 VARCHAR(50), IN D2 VAR
   IN P8 VARCHAR(50))
 BEGIN
   SELECT I.var_id AS P_ITE, I.var_name AS P_ITE_NAME, I.var_groupid AS `Item Group`, I.var_uomid AS `UOM`, I.var_venid AS `Vendor`,
-         V.var_name AS `Vendor Name`, COALESCE(SUM(B.dou_qty), 0) AS `On Hand`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Qty`
+         V.var_name AS `Vendor Name`, COALESCE(SUM(B.dou_qty), 0) * 1e0 AS `On Hand`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Qty`
     FROM dorvolio_mt_ite I LEFT JOIN dorvolio_sl_ic_batch B ON B.var_itemid = I.var_id AND DORVOLIO_FUN_REP_RANGE(B.var_locid, P1, P2)
     LEFT JOIN dorvolio_mt_ven V ON V.var_id = I.var_venid
    WHERE I.dou_order_pt > 0 AND COALESCE(I.tin_inactive, 0) = 0 AND DORVOLIO_FUN_REP_RANGE(COALESCE(I.var_groupid, ''), P3, P4)
