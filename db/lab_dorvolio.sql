@@ -6331,7 +6331,8 @@ END$$
 
 
 -- Invoice P1's instalments again: the unpaid ones of each schedule are worked out anew from what
--- is still owed (P2 decimals), equal principal over the same number of instalments.
+-- is still owed (P2 decimals), equal principal over the same number of instalments, and their
+-- balances with them.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_REGEN`$$
 CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_REGEN`(IN P1 VARCHAR(50), IN P2 INT)
 BEGIN
@@ -6347,13 +6348,17 @@ BEGIN
                                 ROUND(V_LEFT - ROUND(V_LEFT / V_N, P2) * (V_N - 1), P2), ROUND(V_LEFT / V_N, P2)),
            D.dou_total = ROUND(D.dou_principal + D.dou_interest, P2)
      WHERE D.var_id = P1;
+    SELECT dou_balance INTO @AR_BAL FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line LIMIT 1;
+    UPDATE dorvolio_ar_py_sd_det SET dou_balance = ROUND(@AR_BAL, P2), dou_balance_after = ROUND(@AR_BAL := @AR_BAL - dou_principal, P2)
+     WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line;
   END IF;
   DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_sd;
 END$$
 
--- Rounds the unpaid instalments of invoice P1 (P2 0 up, 1 down, else nearest) to a multiple of
--- P4, the last one taking the difference so the total stays; P3 decimals. Undo (P2 0 of
--- DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO) spreads the principal evenly again.
+-- Rounds the unpaid instalments of invoice P1 (P2 as AR_PY_SD_ROUND lists it: 0 nearest, 1 up,
+-- 2 down) to a multiple of P4, the last one taking the difference so the total stays, and works
+-- their balances again; P3 decimals. Undo (P2 0 of DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO) spreads
+-- the principal evenly again.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND`$$
 CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND`(IN P1 VARCHAR(50), IN P2 INT, IN P3 INT, IN P4 DOUBLE)
 BEGIN
@@ -6363,7 +6368,7 @@ BEGIN
   SELECT COALESCE(SUM(dou_principal), 0), MAX(int_line) INTO V_TOTAL, V_LAST
     FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0;
   UPDATE dorvolio_ar_py_sd_det
-     SET dou_principal = ROUND(CASE P2 WHEN 0 THEN CEILING(dou_principal / V_STEP) WHEN 1 THEN FLOOR(dou_principal / V_STEP)
+     SET dou_principal = ROUND(CASE P2 WHEN 1 THEN CEILING(dou_principal / V_STEP) WHEN 2 THEN FLOOR(dou_principal / V_STEP)
                                     ELSE ROUND(dou_principal / V_STEP) END * V_STEP, P3)
    WHERE var_id = P1 AND dou_paid + dou_wave = 0 AND int_line <> V_LAST;
   UPDATE dorvolio_ar_py_sd_det
@@ -6371,6 +6376,9 @@ BEGIN
                                                         WHERE var_id = P1 AND dou_paid + dou_wave = 0 AND int_line <> V_LAST) X), P3)
    WHERE var_id = P1 AND int_line = V_LAST;
   UPDATE dorvolio_ar_py_sd_det SET dou_total = ROUND(dou_principal + dou_interest, P3) WHERE var_id = P1 AND dou_paid + dou_wave = 0;
+  SELECT dou_balance INTO @AR_BAL FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line LIMIT 1;
+  UPDATE dorvolio_ar_py_sd_det SET dou_balance = ROUND(@AR_BAL, P3), dou_balance_after = ROUND(@AR_BAL := @AR_BAL - dou_principal, P3)
+   WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line;
 END$$
 
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO`$$

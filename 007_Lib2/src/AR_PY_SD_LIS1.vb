@@ -499,7 +499,7 @@ Public Class AR_PY_SD_LIS1
                                     ' principal so the balance ends at exactly 0. When the rate is
                                     ' above 0, interest drops by the same amount, so principal
                                     ' plus interest still equals the fixed payment. With a zero
-                                    ' rate only the principal is adjusted.
+                                    ' rate only the principal is adjusted, and the total due with it.
                                     If DT_IN1_DET_Line = Int_Term Then
                                         Total_Principal_Sch = ToDouble(Total_Principal_Sch + Total_Balance_Sch, P_DEC_AMT_FOR)
                                         If Dou_Rate_Per > 0 Then
@@ -509,7 +509,7 @@ Public Class AR_PY_SD_LIS1
                                     End If
 
                                     With Ds.Tables(1).Rows
-                                        .Add(L_1.Text.Trim, 1, Int_Line, DT_IN1_DET_Code + DT_IN1_DET_Line, ToDateTime(ScheduleDate), Total_Principal, Total_Principal_Sch, Total_Interest_Sch, Total_Payment_Sch, Total_Balance_Sch, 0.0, MyDayofMonthDatabase(CDate(Last_Sch_Date), ScheduleDate, Var_Period, Var_Method), 0)
+                                        .Add(L_1.Text.Trim, 1, Int_Line, DT_IN1_DET_Code + DT_IN1_DET_Line, ToDateTime(ScheduleDate), Total_Principal, Total_Principal_Sch, Total_Interest_Sch, ToDouble(Total_Principal_Sch + Total_Interest_Sch, P_DEC_AMT_FOR), Total_Balance_Sch, 0.0, MyDayofMonthDatabase(CDate(Last_Sch_Date), ScheduleDate, Var_Period, Var_Method), 0)
                                     End With
                                 Next
                             End If

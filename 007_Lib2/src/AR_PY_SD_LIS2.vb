@@ -226,7 +226,7 @@ Public Class AR_PY_SD_LIS2
             MaxSchedule_Num += 1
             DGV1.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) P_PAID = ToDouble(P_PAID + r.Cells("Payment Amt").Value, P_DEC_AMT_FOR))
         End If
-        If IsNothing(P_RES1) Or IsDBNull(P_RES1) Then
+        If IsNothing(P_RES1) Or Information.IsDBNull(P_RES1) Then
             P_RES1 = CType(L_3.Text.Trim, Date).Date
         Else
             P_RES1 = CType(P_RES1, Date).Date
