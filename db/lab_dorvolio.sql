@@ -2923,7 +2923,7 @@ DELIMITER ;
 
 -- Headers, in the columns the forms read (Field) and write. var_status: Open, Posted, Deleted
 -- (quotations also Close - Won/Close - Lost); var_pmtstatus: Unpaid, Partially Paid, Fully Paid
--- (quotations and orders: Partially Received, Fully Received as they are invoiced). var_so and
+-- (quotations and orders: Unpaid, Partially Received, Fully Received as they are invoiced). var_so and
 -- var_po: the source order or quotation and the customer's order. int_jid: the journal of a
 -- posted document.
 CREATE TABLE IF NOT EXISTS `dorvolio_ar_quo` (
@@ -6054,8 +6054,8 @@ BEGIN
 END$$
 
 -- Invoiced status of quotation or order P2 (P1 AR-QUO, AR-SO): Fully Received when nothing is
--- left to invoice (or, for a quotation, to order), Partially Received when some is; an order
--- passes the question on to its quotation.
+-- left to invoice (or, for a quotation, to order), Partially Received when some is, Unpaid when
+-- none is yet; an order passes the question on to its quotation.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`$$
 CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
 BEGIN
@@ -6066,7 +6066,7 @@ BEGIN
   SELECT COALESCE(SUM(GREATEST(dou_orderqty, 0) + GREATEST(dou_orderfoc, 0)), 0), COALESCE(SUM(dou_qty + dou_foc), 0)
     INTO V_LEFT, V_ALL FROM dorvolio_tmp_ar_open;
   DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
-  SET @S = IF(V_ALL = 0 OR V_LEFT >= V_ALL, NULL, IF(V_LEFT <= 0, 'Fully Received', 'Partially Received'));
+  SET @S = IF(V_ALL = 0 OR V_LEFT >= V_ALL, 'Unpaid', IF(V_LEFT <= 0, 'Fully Received', 'Partially Received'));
   IF P1 = 'AR-QUO' THEN
     UPDATE dorvolio_ar_quo SET var_pmtstatus = @S WHERE var_id = P2;
   ELSE
