@@ -3327,7 +3327,7 @@ BEGIN
                        (SELECT var_uomid FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_sal = 1 ORDER BY tin_def DESC, int_line LIMIT 1),
                        (SELECT var_uomid FROM dorvolio_mt_ite WHERE var_id = P3), '');
   SELECT V_UOM AS DEF_UOM, COALESCE(NULLIF(I.var_desc_sal, ''), I.var_name, '') AS DEF_DESC,
-         COALESCE(I.tin_vat, 0) AS DEF_VAT, COALESCE(I.tin_sct, 0) AS DEF_SCT,
+         I.tin_vat AS DEF_VAT, I.tin_sct AS DEF_SCT,
          COALESCE((SELECT P.dou_price FROM dorvolio_mt_ite_pri P WHERE P.var_id = P3 AND P.var_pricecode = P5 AND P.var_cur = V_CUR
                      AND P.var_uomid = I.var_uomid LIMIT 1) * (SELECT U.dou_con FROM dorvolio_mt_ite_uom U WHERE U.var_id = P3 AND U.var_uomid = V_UOM), 0) AS DEF_COM_PRICE
     FROM dorvolio_mt_ite I WHERE I.var_id = P3;
@@ -6010,19 +6010,23 @@ DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
 BEGIN
   DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_det AS
+    SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
+    UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID;
+  -- The union widens the flags to TINYINT(4); as TINYINT(1) they read as ticks in the grids.
+  ALTER TABLE dorvolio_tmp_ar_det MODIFY tin_vat TINYINT(1), MODIFY tin_wht TINYINT(1);
   IF P1 IN ('AR-QUO', 'AR-SO') AND P2 = 'Apply to GL Account' THEN
     SELECT D.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_claid, '') AS var_claid,
            D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline
-      FROM (SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
-            UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID) D
+      FROM dorvolio_tmp_ar_det D
       LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
      ORDER BY D.int_line;
   ELSEIF P1 IN ('AR-QUO', 'AR-SO') THEN
     SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
            COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty, D.dou_price, D.dou_amt, D.dou_disper,
            D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, D.dou_comprice
-      FROM (SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
-            UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID) D
+      FROM dorvolio_tmp_ar_det D
       LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
      ORDER BY D.int_line;
   ELSEIF P2 = 'Apply to GL Account' THEN
@@ -6046,6 +6050,7 @@ BEGIN
       FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
      WHERE D.var_id = V_ID ORDER BY D.int_line;
   END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
   SELECT COALESCE(S.var_name, '')
     FROM (SELECT var_cusid, var_shipid FROM dorvolio_ar_quo WHERE P1 = 'AR-QUO' AND var_id = V_ID
           UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_so WHERE P1 = 'AR-SO' AND var_id = V_ID
