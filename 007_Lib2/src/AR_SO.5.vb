@@ -52,13 +52,16 @@ Partial Public Class AR_SO
                         ' reference.
                         T_SO.Text = CODE(0)
 
-                        SELECTED.ForEach(Sub(R As DataGridViewRow)
-                                         End Sub)
+                        ' Lines taken earlier from a picked quotation make way for its lines now.
+                        CODE.ForEach(Sub(Id As String)
+                                         DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow AndAlso NullOK(R.Cells("Num").Value) = Id).ToList.ForEach(Sub(R) DGV.Rows.Remove(R))
+                                     End Sub)
 
                         Call (From DR As DataRow In OBJSYS.Tables(1).Rows).ToList.ForEach(Sub(DR As DataRow)
-
+                                                                                     DGV.Rows.Add(DR.ItemArray.Take(DGV.ColumnCount).ToArray)
                                                                                      End Sub)
 
+                        Calculate_Tax()
                         Calculate_Master()
 
                     End If
