@@ -117,7 +117,7 @@ Partial Public Class AR_CN
                     With DLG
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-                        .Pro_Param.Add(ROW.Cells("Item Id").Value)
+                        .Pro_Param.Add(ROW.Cells("Location Id").Value)
                         .Pro_Param.Add("TRUE")
                         .ShowDialog()
                         Select Case .DialogResult

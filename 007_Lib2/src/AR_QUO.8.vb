@@ -104,7 +104,7 @@ Partial Public Class AR_QUO
                     With F
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-                        .Pro_Param.Add(rs.Cells("Item Id").Value)
+                        .Pro_Param.Add(rs.Cells("Location Id").Value)
                         .Pro_Param.Add("TRUE")
                         .ShowDialog()
                         Select Case .DialogResult

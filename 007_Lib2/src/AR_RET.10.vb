@@ -79,7 +79,7 @@ Partial Public Class AR_RET
                     Dim LIST As New CustomClass.DIALOG
                     With LIST
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-                        .Pro_Param.Add(CRow.Cells("Item Id").Value)
+                        .Pro_Param.Add(CRow.Cells("Location Id").Value)
                         .Pro_Param.Add("TRUE")
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             Dim CR As DataGridViewRow = .dgv.SelectedRows(0)
