@@ -127,6 +127,8 @@ Partial Public Class AR_IN
                                 Exit Sub
                             End If
                     End Select
+                    ' The list's marker is the one DoubleClick_KeyPress reads.
+                    If Not IsNothing(.CTRL) Then CTRL = .CTRL
                 End With
                 ' The list is added as a child before it is sized and shown, so its location is
                 ' relative to this form.
@@ -173,8 +175,6 @@ Partial Public Class AR_IN
         Dim SHOW As Form = TryCast(Controls("SHOW"), Form)
         SHOW.Close()
         Refresh()
-        ' This branches on this form's CTRL field, not on the .CTRL set on the list in
-        ' OnKeyDownCell.
         Select Case CTRL
             Case CTRL_KEYPRESS.T_EMP : MyAddNewEmployee()
             Case CTRL_KEYPRESS.T_PRI_COD : MyAddNewPriceCode()
