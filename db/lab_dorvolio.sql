@@ -6454,7 +6454,7 @@ BEGIN
   SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
          ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
                                       WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
-                         - COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
                                       WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
     FROM (SELECT 'Sales Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ar_ret WHERE var_cusid = P1 AND var_status = 'Posted'
           UNION ALL SELECT 'Credit Note', var_id, dou_net, dat_date FROM dorvolio_ar_cn WHERE var_cusid = P1 AND var_status = 'Posted'
