@@ -245,6 +245,172 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Schedule_Of_Equal_Payments_Closes_On_The_Invoice_And_Rounds_Up_As_Chosen()
+        WithSales(Sub()
+                      CustomModule.InsertTable("dorvolio_mt_pmt_term_sd", "var_id", "TAR-T", "int_id", 1, "var_period", "Monthly", "var_method", "Accrue by Payment Period",
+                                               "var_type", "REMAINING BALANCE", "var_cal_type", "Equal Payment", "int_term", 3, "dou_rate_per", 0, "var_desc", "AR test")
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      Dim Due = Function() CustomModule.GetTable("dorvolio_ar_py_sd_det", "CONCAT_WS('|', dou_principal, dou_total, dou_balance, dou_balance_after)", "dat_date", {"var_id", "=", Inv}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray
+                      Using S As New Lib2.AR_PY_SD_LIS1
+                          C(S, "L_1").Text = Inv : C(S, "L_2").Tag = "TAR-C" : C(S, "L_3").Text = Today.ToString("dd-MMM-yyyy")
+                          C(S, "L_4").Text = "110.00" : C(S, "L_CUR1").Text = "USD"
+                          Answer(Sub()
+                                     S.Show()
+                                     S.Click_AutoGenenrate()
+                                 End Sub,
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_PY_SD_AUTO Then Return False
+                                     C(Box, "T_TERM").Text = "TAR-T"
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                          ' The last instalment's total due takes the 36.66 of principal left.
+                          Assert.Equal({"36.67|36.67|110|73.33", "36.67|36.67|73.33|36.66", "36.66|36.66|36.66|0"}, Due())
+                          ' Rounded up to whole units, as the dialog's "Round Up" says; the balances follow.
+                          Answer(Sub() S.Click_Rounding(False),
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_PY_SD_ROUND Then Return False
+                                     CType(C(Box, "C_ROUND2"), ComboBox).SelectedIndex = 1
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                          Assert.Equal({"37|37|110|73", "37|37|73|36", "36|36|36|0"}, Due())
+                          ' Undone, the principal is spread evenly again and the balances with it.
+                          Answer(Sub() S.Click_Rounding(True))
+                          Assert.Equal({"36.67|36.67|110|73.33", "36.67|36.67|73.33|36.66", "36.66|36.66|36.66|0"}, Due())
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Schedule_Added_By_Hand_Spreads_The_Invoice_Over_Its_Instalments()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      Using S As New Lib2.AR_PY_SD_LIS2
+                          C(S, "L_1").Text = Inv : C(S, "L_2").Tag = "TAR-C" : C(S, "L_3").Text = Today.ToString("dd-MMM-yyyy") : C(S, "L_CUR1").Text = "USD"
+                          Answer(Sub()
+                                     S.Show()
+                                     S.Click_New(False)
+                                 End Sub,
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_PY_SD Then Return False
+                                     For Each Pick As String() In {({"C_TYPE", "Recurring"}), ({"C_CAL_TYPE", "Equal Principle"}), ({"C_PERIOD", "Monthly"}),
+                                                                   ({"C_PMT_TYPE_1", "Remaining Balance"}), ({"C_METH", "Accrue by Payment Period"})}
+                                         CType(C(Box, Pick(0)), ComboBox).SelectedItem = Pick(1)
+                                     Next
+                                     C(Box, "T_TERM").Text = "3"
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                      End Using
+                      Dim Lines As DataTable = CustomModule.GetTable("dorvolio_ar_py_sd_det", "dou_principal", "dat_date", {"var_id", "=", Inv}, Nothing, Nothing)
+                      Assert.Equal({36.67, 36.67, 36.66}, Lines.Rows.Cast(Of DataRow).Select(Function(R) CDbl(R(0))).ToArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Quotation_Reopens_With_Its_VAT_Ticks_And_Closes_Before_Any_Order()
+        WithSales(Sub()
+                      Dim Q As Lib2.AR_QUO = Nothing
+                      Answer(Sub() Q = New Lib2.AR_QUO)
+                      Using Q
+                          Answer(Sub()
+                                     NewDocument(Q) : AddLine(Q, 3, 10)
+                                     Q.Click_Save()
+                                 End Sub)
+                          Dim Quo As String = C(Q, "T_ID").Text
+                          ' A line of the item takes its VAT tick as a tick; so does the saved line reopened.
+                          Assert.Equal(True, Q.MyDefUomAndPrice("TAR-I", "")(0)("DEF_VAT"))
+                          Answer(Sub() Q.Pagination(Quo, "General Item Sale"))
+                          Assert.Equal(True, Q.DGV.Rows(0).Cells("VAT").Value)
+                          Answer(Sub() Q.Click_Mark())
+                          Assert.Equal("Close - Lost", Value("dorvolio_ar_quo", "var_status", "var_id", "=", Quo))
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Order_Takes_The_Lines_Of_The_Quotation_Picked_In_The_Finder()
+        WithSales(Sub()
+                      Dim Quo As String
+                      Dim Q As Lib2.AR_QUO = Nothing
+                      Answer(Sub() Q = New Lib2.AR_QUO)
+                      Using Q
+                          Answer(Sub()
+                                     NewDocument(Q) : AddLine(Q, 3, 10)
+                                     Q.Click_Save()
+                                 End Sub)
+                          Quo = C(Q, "T_ID").Text
+                      End Using
+                      Dim S As Lib2.AR_SO = Nothing
+                      Answer(Sub() S = New Lib2.AR_SO)
+                      Using S
+                          Answer(Sub()
+                                     NewDocument(S) : S.Click_PO()
+                                 End Sub,
+                                 Function(Box)
+                                     If TypeOf Box IsNot CustomClass.SYS_GEN Then Return False
+                                     Dim G As DataGridView = C(Box, "DGV")
+                                     G.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("COL_1").Value) = Quo).Cells("COL_C1").Value = True
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                          Assert.Equal(Quo, C(S, "T_SO").Text)
+                          Assert.Equal({"TAR-I|3|" & Quo}, S.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) R.Cells("Item Id").Value & "|" & R.Cells("Qty").Value & "|" & R.Cells("Num").Value).ToArray)
+                          Assert.Equal("33.00", CType(C(S, "T_TOTAL"), CustomTextBox).T_1.Text)
+                          Answer(Sub() S.Click_Save())
+                          Dim Ord As String = C(S, "T_ID").Text
+                          Assert.Equal(3.0, CDbl(Value("dorvolio_ar_so_det", "dou_qty", "var_id", "=", Ord)))
+                          ' Reopened, the line keeps its VAT tick.
+                          Answer(Sub() S.Pagination(Ord, "General Item Sale"))
+                          Assert.Equal(True, S.DGV.Rows(0).Cells("VAT").Value)
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Location_Lookup_Of_A_Line_Searches_The_Location_Typed()
+        WithSales(Sub()
+                      For Each Make As Func(Of Form) In New Func(Of Form)() {Function() New Lib2.AR_QUO, Function() New Lib2.AR_CN, Function() New Lib2.AR_RET}
+                          Dim F As Object = Nothing
+                          Answer(Sub() F = Make())
+                          Using CType(F, Form)
+                              Answer(Sub()
+                                         NewDocument(F)
+                                         Dim G As DataGridView = C(F, "DGV")
+                                         Dim R As DataGridViewRow = G.Rows(G.Rows.Add())
+                                         R.Cells("Item Id").Value = "TAR-I" : R.Cells("Location Id").Value = "TAR-"
+                                         G.CurrentCell = R.Cells("Location Id")
+                                         C(F, "BTN_GRID").Tag = "Location Id"
+                                         F.BTN_GRID_Click(Nothing, EventArgs.Empty)
+                                     End Sub)
+                              Assert.Equal("TAR-L", CType(C(F, "DGV"), DataGridView).Rows(0).Cells("Location Id").Value)
+                          End Using
+                      Next
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Invoice_Line_Location_Picked_From_Its_List_Leaves_The_Employee_Alone()
+        WithSales(Sub()
+                      Dim I As Lib2.AR_IN = Nothing
+                      Answer(Sub() I = New Lib2.AR_IN)
+                      Using I
+                          Answer(Sub()
+                                     NewDocument(I) : AddLine(I, 1, 10)
+                                     I.DGV.CurrentCell = I.DGV.Rows(0).Cells("Location Id")
+                                     I.DGV.BeginEdit(True)
+                                     Dim Box As TextBox = C(I, "TXT_GRID")
+                                     Box.Text = "TAR-"
+                                     I.OnKeyDownCell(Box, New KeyEventArgs(Keys.F12))
+                                 End Sub)
+                          Assert.Equal("TAR-L", I.DGV.Rows(0).Cells("Location Id").Value)
+                          Assert.Equal("TAR-E", C(I, "T_EMP").Text)
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Credit_Note_Posted_Takes_The_Stock_Back_And_Applied_Lowers_What_The_Invoice_Owes()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)
@@ -387,6 +553,70 @@ Public Class ARJobsTests
                       Assert.Equal("Posted", Value("dorvolio_ar_rf", "var_status", "var_id", "=", Rf))
                       Assert.Equal({"1100|11|0", "1000|0|11"}, Journal("dorvolio_ar_rf", Rf))
                       Assert.Equal("Fully Paid", Value("dorvolio_ar_cn", "var_pmtstatus", "var_id", "=", Cn))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Receipt_Of_Part_Of_An_Invoice_Reopens_With_What_It_Took()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(2, 10)
+                      Dim Rc As String
+                      Dim P As Lib2.AR_PY = Nothing
+                      Answer(Sub() P = New Lib2.AR_PY)
+                      Using P
+                          Answer(Sub()
+                                     P.Show() : CType(C(P, "M_NEW"), ToolStripMenuItem).PerformClick()
+                                     P.MyGenerateFromSales(Inv)
+                                     Dim R As DataGridViewRow = CType(C(P, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).First(Function(X) CStr(X.Cells(0).Value) = Inv)
+                                     R.Cells(9).Value = 6.0 : P.Calculate_Detail(9, R.Index)
+                                     P.Click_Save()
+                                     P.Click_Post()
+                                 End Sub)
+                          Rc = C(P, "T_ID").Text
+                          Assert.Equal(6.0, CDbl(Value("dorvolio_ar_py", "dou_amt", "var_id", "=", Rc)))
+                          Answer(Sub()
+                                     CustomModule.ARR_INDEX(21) = CustomModule.INDEX_NUM("dorvolio_ar_py", Rc, "")
+                                     CType(C(P, "B_N"), Button).PerformClick()
+                                 End Sub)
+                          Assert.Equal(Rc, C(P, "T_ID").Text)
+                          Assert.Equal(6.0, CDbl(CType(C(P, "DGV"), DataGridView).Rows(0).Cells(9).Value))
+                          Assert.Equal("6.00", CType(C(P, "T_CASH"), CustomTextBox).T_1.Text)
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Refund_Applied_To_Accounts_Uses_Up_The_Credit_A_Receipt_Can_Apply()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(2, 10)
+                      Dim Cn As String
+                      Dim N As Lib2.AR_CN = Nothing
+                      Answer(Sub() N = New Lib2.AR_CN)
+                      Using N
+                          Answer(Sub()
+                                     NewDocument(N) : AddLine(N, 1, 10)
+                                     N.Click_Save()
+                                     N.Click_Post()
+                                 End Sub)
+                          Cn = C(N, "T_ID").Text
+                      End Using
+                      ' Of its 11, 2 go back in cash and 1 to account 4200, as the refund's Apply to GL leaves them.
+                      Dim F As Lib2.AR_RF = Nothing
+                      Answer(Sub() F = New Lib2.AR_RF)
+                      Using F
+                          Answer(Sub()
+                                     F.Show() : F.Click_New()
+                                     F.MyGenerateFromDocument(Cn, "dorvolio_ar_cn")
+                                     Dim G As DataGridView = C(F, "DGV")
+                                     G.Rows(0).Cells(9).Value = 2.0 : G.Rows(0).Cells(8).Value = 1.0 : F.Calculate_Detail(9, 0)
+                                     CType(C(F, "DT_TEMP"), DataTable).Rows.Add(Nothing, Cn, 1, "4200", "", "", 1.0, 1.0)
+                                     F.Click_Save()
+                                     F.Click_Post()
+                                 End Sub)
+                          Assert.Equal({"1100|3|0", "4200|0|1", "1000|0|2"}, Journal("dorvolio_ar_rf", C(F, "T_ID").Text))
+                      End Using
+                      Dim Credits As DataTable = CustomModule.GetProcedure("DORVOLIO_PRO_LOAD_PY_APP_PRESS", "P1", "TAR-C", "P2", "", "P3", Inv, "P4", "AR-PY", "P5", 2).Tables(0)
+                      Assert.Equal({Cn & "|8"}, Credits.Rows.Cast(Of DataRow).Select(Function(R) R("Entry No") & "|" & R("Balance")).ToArray)
                   End Sub)
     End Sub
 
