@@ -4027,7 +4027,7 @@ DELIMITER ;
 
 -- Headers, in the columns the forms read (Field) and write. var_status: Open, Posted, Deleted
 -- (quotations also Close - Won/Close - Lost); var_pmtstatus: Unpaid, Partially Paid, Fully Paid
--- (quotations and orders: Partially Received, Fully Received as they are invoiced). var_so and
+-- (quotations and orders: Unpaid, Partially Received, Fully Received as they are invoiced). var_so and
 -- var_po: the source order or quotation and the customer's order. int_jid: the journal of a
 -- posted document.
 CREATE TABLE IF NOT EXISTS `dorvolio_ar_quo` (
@@ -4431,7 +4431,7 @@ BEGIN
                        (SELECT var_uomid FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_sal = 1 ORDER BY tin_def DESC, int_line LIMIT 1),
                        (SELECT var_uomid FROM dorvolio_mt_ite WHERE var_id = P3), '');
   SELECT V_UOM AS DEF_UOM, COALESCE(NULLIF(I.var_desc_sal, ''), I.var_name, '') AS DEF_DESC,
-         COALESCE(I.tin_vat, 0) AS DEF_VAT, COALESCE(I.tin_sct, 0) AS DEF_SCT,
+         I.tin_vat AS DEF_VAT, I.tin_sct AS DEF_SCT,
          COALESCE((SELECT P.dou_price FROM dorvolio_mt_ite_pri P WHERE P.var_id = P3 AND P.var_pricecode = P5 AND P.var_cur = V_CUR
                      AND P.var_uomid = I.var_uomid LIMIT 1) * (SELECT U.dou_con FROM dorvolio_mt_ite_uom U WHERE U.var_id = P3 AND U.var_uomid = V_UOM), 0) AS DEF_COM_PRICE
     FROM dorvolio_mt_ite I WHERE I.var_id = P3;
@@ -7114,19 +7114,23 @@ DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(100), IN P3 VARCHAR(255))
 BEGIN
   DECLARE V_ID VARCHAR(50) DEFAULT SUBSTRING_INDEX(COALESCE(P3, ''), ';', 1);
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
+  CREATE TEMPORARY TABLE dorvolio_tmp_ar_det AS
+    SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
+    UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID;
+  -- The union widens the flags to TINYINT(4); as TINYINT(1) they read as ticks in the grids.
+  ALTER TABLE dorvolio_tmp_ar_det MODIFY tin_vat TINYINT(1), MODIFY tin_wht TINYINT(1);
   IF P1 IN ('AR-QUO', 'AR-SO') AND P2 = 'Apply to GL Account' THEN
     SELECT D.var_itemid, COALESCE(A.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_claid, '') AS var_claid,
            D.dou_amt, D.dou_disper, D.dou_disdol, D.dou_net, D.tin_vat, D.tin_wht, D.int_poline
-      FROM (SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
-            UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID) D
+      FROM dorvolio_tmp_ar_det D
       LEFT JOIN dorvolio_mt_acc A ON A.var_id = D.var_itemid
      ORDER BY D.int_line;
   ELSEIF P1 IN ('AR-QUO', 'AR-SO') THEN
     SELECT D.var_itemid, COALESCE(I.var_name, '') AS var_name, COALESCE(D.txt_desc, '') AS txt_desc, COALESCE(D.var_locid, '') AS var_locid,
            COALESCE(D.var_claid, '') AS var_claid, COALESCE(D.var_uomid, '') AS var_uomid, D.dou_qty, D.dou_price, D.dou_amt, D.dou_disper,
            D.dou_disdol, D.dou_net, D.dou_foc, D.tin_vat, D.tin_wht, D.dou_orderqty, D.dou_orderfoc, D.int_poline, D.dou_comprice
-      FROM (SELECT * FROM dorvolio_ar_quo_det WHERE P1 = 'AR-QUO' AND var_id = V_ID
-            UNION ALL SELECT * FROM dorvolio_ar_so_det WHERE P1 = 'AR-SO' AND var_id = V_ID) D
+      FROM dorvolio_tmp_ar_det D
       LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid
      ORDER BY D.int_line;
   ELSEIF P2 = 'Apply to GL Account' THEN
@@ -7150,6 +7154,7 @@ BEGIN
       FROM dorvolio_ar_in_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_itemid LEFT JOIN dorvolio_sys_lot L ON L.int_lotid = D.int_lotid
      WHERE D.var_id = V_ID ORDER BY D.int_line;
   END IF;
+  DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_det;
   SELECT COALESCE(S.var_name, '')
     FROM (SELECT var_cusid, var_shipid FROM dorvolio_ar_quo WHERE P1 = 'AR-QUO' AND var_id = V_ID
           UNION ALL SELECT var_cusid, var_shipid FROM dorvolio_ar_so WHERE P1 = 'AR-SO' AND var_id = V_ID
@@ -7158,8 +7163,8 @@ BEGIN
 END$$
 
 -- Invoiced status of quotation or order P2 (P1 AR-QUO, AR-SO): Fully Received when nothing is
--- left to invoice (or, for a quotation, to order), Partially Received when some is; an order
--- passes the question on to its quotation.
+-- left to invoice (or, for a quotation, to order), Partially Received when some is, Unpaid when
+-- none is yet; an order passes the question on to its quotation.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`$$
 CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_PMT_STATUS_1_AR`(IN P1 VARCHAR(20), IN P2 VARCHAR(50))
 BEGIN
@@ -7170,7 +7175,7 @@ BEGIN
   SELECT COALESCE(SUM(GREATEST(dou_orderqty, 0) + GREATEST(dou_orderfoc, 0)), 0), COALESCE(SUM(dou_qty + dou_foc), 0)
     INTO V_LEFT, V_ALL FROM dorvolio_tmp_ar_open;
   DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_open;
-  SET @S = IF(V_ALL = 0 OR V_LEFT >= V_ALL, NULL, IF(V_LEFT <= 0, 'Fully Received', 'Partially Received'));
+  SET @S = IF(V_ALL = 0 OR V_LEFT >= V_ALL, 'Unpaid', IF(V_LEFT <= 0, 'Fully Received', 'Partially Received'));
   IF P1 = 'AR-QUO' THEN
     UPDATE dorvolio_ar_quo SET var_pmtstatus = @S WHERE var_id = P2;
   ELSE
@@ -7435,7 +7440,8 @@ END$$
 
 
 -- Invoice P1's instalments again: the unpaid ones of each schedule are worked out anew from what
--- is still owed (P2 decimals), equal principal over the same number of instalments.
+-- is still owed (P2 decimals), equal principal over the same number of instalments, and their
+-- balances with them.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_REGEN`$$
 CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_REGEN`(IN P1 VARCHAR(50), IN P2 INT)
 BEGIN
@@ -7451,13 +7457,17 @@ BEGIN
                                 ROUND(V_LEFT - ROUND(V_LEFT / V_N, P2) * (V_N - 1), P2), ROUND(V_LEFT / V_N, P2)),
            D.dou_total = ROUND(D.dou_principal + D.dou_interest, P2)
      WHERE D.var_id = P1;
+    SELECT dou_balance INTO @AR_BAL FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line LIMIT 1;
+    UPDATE dorvolio_ar_py_sd_det SET dou_balance = ROUND(@AR_BAL, P2), dou_balance_after = ROUND(@AR_BAL := @AR_BAL - dou_principal, P2)
+     WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line;
   END IF;
   DROP TEMPORARY TABLE IF EXISTS dorvolio_tmp_ar_sd;
 END$$
 
--- Rounds the unpaid instalments of invoice P1 (P2 0 up, 1 down, else nearest) to a multiple of
--- P4, the last one taking the difference so the total stays; P3 decimals. Undo (P2 0 of
--- DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO) spreads the principal evenly again.
+-- Rounds the unpaid instalments of invoice P1 (P2 as AR_PY_SD_ROUND lists it: 0 nearest, 1 up,
+-- 2 down) to a multiple of P4, the last one taking the difference so the total stays, and works
+-- their balances again; P3 decimals. Undo (P2 0 of DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO) spreads
+-- the principal evenly again.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND`$$
 CREATE PROCEDURE `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND`(IN P1 VARCHAR(50), IN P2 INT, IN P3 INT, IN P4 DOUBLE)
 BEGIN
@@ -7467,7 +7477,7 @@ BEGIN
   SELECT COALESCE(SUM(dou_principal), 0), MAX(int_line) INTO V_TOTAL, V_LAST
     FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0;
   UPDATE dorvolio_ar_py_sd_det
-     SET dou_principal = ROUND(CASE P2 WHEN 0 THEN CEILING(dou_principal / V_STEP) WHEN 1 THEN FLOOR(dou_principal / V_STEP)
+     SET dou_principal = ROUND(CASE P2 WHEN 1 THEN CEILING(dou_principal / V_STEP) WHEN 2 THEN FLOOR(dou_principal / V_STEP)
                                     ELSE ROUND(dou_principal / V_STEP) END * V_STEP, P3)
    WHERE var_id = P1 AND dou_paid + dou_wave = 0 AND int_line <> V_LAST;
   UPDATE dorvolio_ar_py_sd_det
@@ -7475,6 +7485,9 @@ BEGIN
                                                         WHERE var_id = P1 AND dou_paid + dou_wave = 0 AND int_line <> V_LAST) X), P3)
    WHERE var_id = P1 AND int_line = V_LAST;
   UPDATE dorvolio_ar_py_sd_det SET dou_total = ROUND(dou_principal + dou_interest, P3) WHERE var_id = P1 AND dou_paid + dou_wave = 0;
+  SELECT dou_balance INTO @AR_BAL FROM dorvolio_ar_py_sd_det WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line LIMIT 1;
+  UPDATE dorvolio_ar_py_sd_det SET dou_balance = ROUND(@AR_BAL, P3), dou_balance_after = ROUND(@AR_BAL := @AR_BAL - dou_principal, P3)
+   WHERE var_id = P1 AND dou_paid + dou_wave = 0 ORDER BY dat_date, int_line;
 END$$
 
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_AR_PY_SD_ROUND_UNDO`$$
@@ -7545,7 +7558,7 @@ BEGIN
   SELECT C.var_doctype AS `Type`, C.var_id AS `Entry No`,
          ROUND(C.dou_net - COALESCE((SELECT SUM(A.dou_app) FROM dorvolio_ar_py_app A INNER JOIN dorvolio_ar_py H ON H.var_id = A.var_id
                                       WHERE A.var_docid = C.var_id AND A.var_doctype = C.var_doctype AND H.var_status <> 'Deleted' AND H.var_id <> P2), 0)
-                         - COALESCE((SELECT SUM(R.dou_amt) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
+                         - COALESCE((SELECT SUM(R.dou_amt + R.dou_app) FROM dorvolio_ar_rf_1 R INNER JOIN dorvolio_ar_rf H ON H.var_id = R.var_id
                                       WHERE R.var_refid = C.var_id AND H.var_status <> 'Deleted'), 0), COALESCE(P5, 2)) AS `Balance`
     FROM (SELECT 'Sales Return' AS var_doctype, var_id, dou_net, dat_date FROM dorvolio_ar_ret WHERE var_cusid = P1 AND var_status = 'Posted'
           UNION ALL SELECT 'Credit Note', var_id, dou_net, dat_date FROM dorvolio_ar_cn WHERE var_cusid = P1 AND var_status = 'Posted'
