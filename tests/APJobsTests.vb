@@ -221,6 +221,25 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
+    Public Sub Location_Lookup_Of_A_Debit_Note_Or_Return_Line_Searches_The_Location_Typed()
+        WithMasters(Sub()
+                        For Each F As Object In New Form() {New Lib1.AP_DN, New Lib1.AP_RET}
+                            Using CType(F, Form)
+                                Answer(Sub()
+                                           F.Show()
+                                           Dim G As DataGridView = Ctl(F, "DGV")
+                                           Line(G, "Item Id", "APT-I", "Location Id", "APT-")
+                                           G.CurrentCell = G.Rows(0).Cells("Location Id")
+                                           CType(Ctl(F, "BTN_GRID"), Control).Tag = "Location Id"
+                                           F.BTN_GRID_Click(Nothing, EventArgs.Empty)
+                                       End Sub)
+                                Assert.Equal("APT-L", CType(Ctl(F, "DGV"), DataGridView).Rows(0).Cells("Location Id").Value)
+                            End Using
+                        Next
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Purchase_Post_Takes_The_Additional_Cost_Into_The_Stock_Cost()
         WithMasters(Sub()
                         Dim Id As String = PostedPurchase(10, 5, Sub(P)

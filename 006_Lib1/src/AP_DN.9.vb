@@ -85,7 +85,7 @@ Partial Public Class AP_DN
                     With fInv
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-                        .Pro_Param.Add(c.Cells("Item Id").Value)
+                        .Pro_Param.Add(c.Cells("Location Id").Value)
                         .Pro_Param.Add("TRUE")
                         .ShowDialog()
                         Select Case .DialogResult

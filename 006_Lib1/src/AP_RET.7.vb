@@ -243,9 +243,7 @@ Partial Public Class AP_RET
                     Dim DIA As New DIALOG
                     With DIA
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-                        ' The location lookup is keyed by the row's item, not by the current
-                        ' location value.
-                        .Pro_Param.Add(DGV_ROW.Cells("Item Id").Value)
+                        .Pro_Param.Add(DGV_ROW.Cells("Location Id").Value)
                         .Pro_Param.Add("TRUE")
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             Dim DIA_ROW As DataGridViewRow = .dgv.SelectedRows(0)
