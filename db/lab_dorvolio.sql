@@ -9545,7 +9545,8 @@ BEGIN
     -- Items (SYS_IE_ITE, SHEET1): T0 the items, T1 their base units, T2 the account mappings,
     -- T3 units, T4 item groups, T5 accounts, T6 vendors, T7 the additional costs (their names
     -- head the extra COGS columns), T8 the numbering formats of items by format id ('DEFAULT' the
-    -- module's own), T9 price codes, T10 currencies, T11 the default accounts of the groups.
+    -- module's own), T9 the items' optional fields (id, name: the columns of SHEET5), T10 their
+    -- values (field, item), T11 the default accounts of the groups.
     SELECT var_id AS `Item ID`, var_itemcode AS `Item Code`, var_barcode AS `Barcode`, var_create, dat_create FROM dorvolio_mt_ite;
     SELECT var_id, var_uomid, tin_pur, tin_sal FROM dorvolio_mt_ite_uom WHERE tin_def = 1;
     SELECT var_type, var_groupid, var_subgroupid FROM dorvolio_mt_acc_set;
@@ -9556,9 +9557,29 @@ BEGIN
     SELECT var_id, var_name FROM dorvolio_sys_add_cost ORDER BY int_line;
     SELECT IF(var_modid = 'MT-ITE', 'DEFAULT', var_modid) AS `Prefix ID`, var_id, int_length, int_lastid
       FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE' OR var_type = 'MT-ITE';
+    SELECT int_id, var_name FROM dorvolio_mt_of WHERE tin_ite = 1;
+    SELECT int_id, var_num FROM dorvolio_mt_of_value WHERE var_modid = 'MT_ITE';
+    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
+  ELSEIF M = 'MT_ITE_IMP_ITE_UOM' THEN
+    -- Units of the items (SYS_IE_ITE, SHEET2): T0 those on file (item, unit), T1 the items with
+    -- their base unit, T2 the units.
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite;
+    SELECT var_id, var_name FROM dorvolio_mt_uom;
+  ELSEIF M = 'MT_ITE_IMP_ITE_ASS' THEN
+    -- Assemblies (SHEET3): T0 the components on file, T1 the items with their type, T2 the units
+    -- of the items.
+    SELECT var_id, var_itemid, var_uomid_ass, var_uomid FROM dorvolio_mt_ite_ass;
+    SELECT var_id, var_type FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
+  ELSEIF M = 'MT_ITE_IMP_ITE_PRI' THEN
+    -- Prices (SHEET4): T0 those on file, T1 the items, T2 the units of the items, T3 the price
+    -- codes (the price columns), T4 the currencies.
+    SELECT var_id, var_pricecode, var_uomid, var_cur FROM dorvolio_mt_ite_pri;
+    SELECT var_id, var_name FROM dorvolio_mt_ite;
+    SELECT var_id, var_uomid FROM dorvolio_mt_ite_uom;
     SELECT var_id, var_name FROM dorvolio_mt_pri_cod;
     SELECT var_id, var_name FROM dorvolio_mt_cur;
-    SELECT var_type, var_groupid, var_subgroupid, var_accid FROM dorvolio_mt_acc_set WHERE var_type LIKE '%-GRO';
   ELSEIF M = 'MT_VEN' THEN
     -- Vendors: T0 vendors, T1 account mappings, T2 currencies, T3 terms, T4 payment methods,
     -- T5 vendor groups, T6 accounts, T7 the MT-VEN numbering, T8 the vendors' optional fields
@@ -9804,8 +9825,11 @@ BEGIN
       FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
      WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
   ELSEIF M = 'MT_ITE' THEN
-    -- Item List: SHEET1 as SYS_IE_ITE imports it, the extra COGS columns headed by the names of
-    -- the additional costs AC1..AC5.
+    -- Item List: the sheets as SYS_IE_ITE imports them. SHEET1 the items, the extra COGS columns
+    -- headed by the names of the additional costs AC1..AC5; SHEET2 the units other than the base
+    -- one; SHEET3 the components of the assemblies; SHEET4 the prices of an item's unit and
+    -- currency, one column per price code; SHEET5 the values of the items' optional fields, one
+    -- column per field.
     SET @IMP_EXP_SQL = 'SELECT I.var_id AS `Item ID`, I.var_itemcode AS `Item Code`, I.var_barcode AS `Barcode`, I.var_type AS `Item Type`,
         I.var_name AS `Item Name`, I.var_name_other AS `Item Name (Second Language)`, I.var_uomid AS `UOM Code`,
         I.var_groupid AS `Item Group Code`, I.dou_order_pt AS `Reorder Point`, I.dou_order_qty AS `Reorder Quantity`, I.var_img AS `Image`,
@@ -9825,6 +9849,25 @@ BEGIN
             UNION ALL SELECT 14, 'FA_ACCU_DEPRE', 'NA', 'Accumulated Depreciation' UNION ALL SELECT 15, 'FA_DEPRE_EXP', 'NA', 'Depreciation Expense') T),
       ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
     SET @IMP_EXP_F = F, @IMP_EXP_L = L;
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+    SELECT var_id AS `Item ID`, var_uomid AS `UOM Code`, dou_con AS `Conversion`, CAST(tin_pur AS SIGNED) AS `Purchases`,
+           CAST(tin_sal AS SIGNED) AS `Sales`, int_level AS `Level`
+      FROM dorvolio_mt_ite_uom WHERE tin_def = 0 AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id, int_line;
+    SELECT var_id AS `Assembly Item ID`, var_itemid AS `Component Item ID`, var_uomid_ass AS `Assembly UOM Code`,
+           var_uomid AS `Component UOM Code`, dou_qty AS `Quantity`
+      FROM dorvolio_mt_ite_ass WHERE (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id, int_line;
+    SET @IMP_EXP_SQL = CONCAT('SELECT P.var_id AS `Item ID`, I.var_name AS `Item Name`, P.var_uomid AS `UOM Code`, P.var_cur AS `Currency Code`',
+      COALESCE((SELECT GROUP_CONCAT(CONCAT(', MAX(IF(P.var_pricecode = ', QUOTE(var_id), ', P.dou_price, NULL)) AS `', REPLACE(var_id, '`', ''), '`')
+        ORDER BY var_id SEPARATOR '') FROM dorvolio_mt_pri_cod), ''),
+      ' FROM dorvolio_mt_ite_pri P INNER JOIN dorvolio_mt_ite I ON I.var_id = P.var_id WHERE COALESCE(P.var_prog_type, '''') = ''''',
+      ' AND (? IS NULL OR P.var_id >= ?) AND (? IS NULL OR P.var_id <= ?) GROUP BY P.var_id, I.var_name, P.var_uomid, P.var_cur',
+      ' ORDER BY P.var_id, P.var_uomid, P.var_cur');
+    PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
+    SET @IMP_EXP_SQL = CONCAT('SELECT I.var_id AS `Item ID`, I.var_name AS `Item Name`',
+      COALESCE((SELECT GROUP_CONCAT(CONCAT(', (SELECT var_value FROM dorvolio_mt_of_value WHERE int_id = ', int_id,
+        ' AND var_modid = ''MT_ITE'' AND var_num = I.var_id) AS `', REPLACE(var_name, '`', ''), '`') ORDER BY int_sortor, int_id SEPARATOR '')
+        FROM dorvolio_mt_of WHERE tin_ite = 1), ''),
+      ' FROM dorvolio_mt_ite I WHERE (? IS NULL OR I.var_id >= ?) AND (? IS NULL OR I.var_id <= ?) ORDER BY I.var_id');
     PREPARE S FROM @IMP_EXP_SQL; EXECUTE S USING @IMP_EXP_F, @IMP_EXP_F, @IMP_EXP_L, @IMP_EXP_L; DEALLOCATE PREPARE S;
   ELSEIF M = 'MT_ITE_1' THEN
     -- Inventory Balance: the stock on hand of each item by location, in its base unit.
