@@ -157,6 +157,66 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Items with units, assemblies, prices and an optional field: the Item List's sheets go back in
+    ' through the item import with every section ticked; the deleted unit, component and field
+    ' value come back, the price changed in SHEET4 is stored with a line of price history, the
+    ' unchanged price of the other item gets none.
+    <Fact>
+    Public Sub Item_List_Export_Then_Item_Import_Brings_Units_Assemblies_And_Prices_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim Items As Object() = {"IEA3", "IEI3"}
+        Dim Clean As Action = Sub()
+                                  For Each T As String In {"dorvolio_mt_ite", "dorvolio_mt_ite_uom", "dorvolio_mt_ite_ass", "dorvolio_mt_ite_pri", "dorvolio_mt_ite_pri_his"}
+                                      CustomModule.DeleteTable(T, {"var_id", "IN", Items})
+                                  Next
+                                  CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "IN", Items})
+                                  CustomModule.DeleteTable("dorvolio_mt_of_value", {"int_id", "=", 9901})
+                              End Sub
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "IEU3", "var_name", "IE Piece")
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "IEB3", "var_name", "IE Box")
+        CustomModule.InsertTable("dorvolio_mt_of", "int_id", 9901, "var_name", "IE Colour", "tin_ite", 1)
+        For Each Item As String() In {({"IEA3", "IE Kit 3", "Inventory Assembly"}), ({"IEI3", "IE Part 3", "Inventory Part"})}
+            CustomModule.InsertTable("dorvolio_mt_ite", "var_id", Item(0), "var_name", Item(1), "var_type", Item(2), "var_uomid", "IEU3")
+            CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", Item(0), "var_uomid", "IEU3", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Next
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI3", "var_uomid", "IEB3", "int_line", 2, "dou_con", 12, "tin_sal", 0)
+        CustomModule.InsertTable("dorvolio_mt_ite_ass", "var_id", "IEA3", "var_itemid", "IEI3", "var_uomid_ass", "IEU3", "var_uomid", "IEB3", "int_line", 1, "dou_qty", 3)
+        CustomModule.InsertTable("dorvolio_mt_ite_pri", "var_id", "IEA3", "var_pricecode", "RETAIL", "var_uomid", "IEU3", "var_cur", "USD", "int_line", 1, "dou_price", 9)
+        CustomModule.InsertTable("dorvolio_mt_ite_pri", "var_id", "IEI3", "var_pricecode", "RETAIL", "var_uomid", "IEB3", "var_cur", "USD", "int_line", 1, "dou_price", 28)
+        CustomModule.InsertTable("dorvolio_mt_of_value", "int_id", 9901, "var_modid", "MT_ITE", "var_num", "IEI3", "var_value", "Red")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.MT_ITE, "item"), FilePath, "EXP_GENERAL", "IEA3", "IEI3")
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Row As Func(Of String, Integer, Object()) = Function(S, R) Enumerable.Range(1, Book.Workbook.Worksheets(S).Dimension.End.Column).Select(Function(C) Book.Workbook.Worksheets(S).Cells(R, C).Value).ToArray
+                Assert.Equal({"IEI3", "IEB3", 12.0, 1.0, 0.0, 0.0}, Row("SHEET2", 2))
+                Assert.Equal({"IEA3", "IEI3", "IEU3", "IEB3", 3.0}, Row("SHEET3", 2))
+                Assert.Equal({"Item ID", "Item Name", "UOM Code", "Currency Code", "RETAIL"}, Row("SHEET4", 1))
+                Assert.Equal({"IEI3", "IE Part 3", "IEB3", "USD", 28.0}, Row("SHEET4", 3))
+                Assert.Equal({"IEI3", "IE Part 3", "Red"}, Row("SHEET5", 3))
+            End Using
+            SetCells(FilePath, "SHEET4", 3, 5, 30)
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_uomid", "=", "IEB3"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_ass", {"var_id", "=", "IEA3"})
+            CustomModule.DeleteTable("dorvolio_mt_of_value", {"int_id", "=", 9901})
+            Dim Import As New SYS_IE_ITE(SYS_IE_ITE.IMP_EXP.IMP, SYS_IE_ITE.FORM_NAME.MT_ITE, "item")
+            For i As Integer = 0 To 4
+                CType(Import.Controls.Find("K_LIST", True)(0), CheckedListBox).SetItemChecked(i, True)
+            Next
+            Run(Import, FilePath, "ImportItems")
+            Assert.Equal({12D, True, False, False}, CustomModule.GetTable("dorvolio_mt_ite_uom", "dou_con, tin_pur, tin_sal, tin_def", Nothing, {"var_id", "=", "IEI3", "AND", "var_uomid", "=", "IEB3"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI3", "IEU3", "IEB3", 3.0}, CustomModule.GetTable("dorvolio_mt_ite_ass", "var_itemid, var_uomid_ass, var_uomid, dou_qty", Nothing, {"var_id", "=", "IEA3"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal(30.0, CustomModule.GetTable("dorvolio_mt_ite_pri", "dou_price", Nothing, {"var_id", "=", "IEI3", "AND", "var_pricecode", "=", "RETAIL", "AND", "var_uomid", "=", "IEB3"}, Nothing, Nothing).Rows(0)(0))
+            Assert.Equal({30.0}, CustomModule.GetTable("dorvolio_mt_ite_pri_his", "dou_price", Nothing, {"var_id", "IN", Items}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) CDbl(R(0))).ToArray)
+            Assert.Equal("Red", CustomModule.GetTable("dorvolio_mt_of_value", "var_value", Nothing, {"int_id", "=", 9901, "AND", "var_num", "=", "IEI3"}, Nothing, Nothing).Rows(0)(0))
+        Finally
+            Clean()
+            CustomModule.DeleteTable("dorvolio_mt_of", {"int_id", "=", 9901})
+            CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "IN", New Object() {"IEU3", "IEB3"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Customers (the customer list's Export and Import): the exported sheet goes back in; the
     ' deleted customer comes back with its group and codes, and the phone changed in the sheet.
     <Fact>

@@ -53,13 +53,14 @@ Partial Public Class SYS_IE_ITE
                     Case FORM_NAME.ItemImport
                         ' Each table is paired by position with the WHERE clause at the same
                         ' index, so both arrays must keep the same order. dorvolio_mt_ite_uom appears
-                        ' twice, once keyed by default unit and once by unit id.
+                        ' twice, once keyed by default unit and once by unit id; the second is quoted,
+                        ' so that Data fills a table of its own and keeps Data.Tables(i) beside Adapters(i).
                         Adapters = CustomModule.MySqlDataAdapter( _
                             { _
                                 "dorvolio_mt_ite", _
                                 "dorvolio_mt_ite_uom", _
                                 "dorvolio_mt_acc_set", _
-                                "dorvolio_mt_ite_uom", _
+                                "`dorvolio_mt_ite_uom`", _
                                 "dorvolio_mt_ite_ass", _
                                 "dorvolio_mt_ite_pri", _
                                 "dorvolio_mt_ite_pri_his", _

@@ -387,10 +387,9 @@ Partial Public Class SYS_IE_ITE
                         MsgBox("Invalid Currency Code: '" & drr("Currency Code") & "' in Sheet4 Line Number: " & .PriceTable.Rows.IndexOf(drr) + 2, vbExclamation, AppMsg) : EndProcess() : Exit Sub
                     End If
 
-                    ' Item IDs are de-duplicated and joined with "','" into one argument. For
-                    ' example, IDs A1, A1 and B2 become A1','B2, which matches the quoted-list
-                    ' form the separator produces.
-                    .ExistingPrices = GetProcedure("DORVOLIO_PRO_LOAD_MT_ITE_PRI_HIS", "P1", String.Join("','", .PriceTable.Rows.Cast(Of DataRow).Select(Function(row) row("Item ID")).Distinct.ToArray)).Tables(0)
+                    ' Item IDs are de-duplicated and joined into one quoted list. For example, IDs
+                    ' A1, A1 and B2 become 'A1','B2', the list form the procedure takes.
+                    .ExistingPrices = GetProcedure("DORVOLIO_PRO_LOAD_MT_ITE_PRI_HIS", "P1", "'" & String.Join("','", .PriceTable.Rows.Cast(Of DataRow).Select(Function(row) row("Item ID")).Distinct.ToArray) & "'").Tables(0)
                     ' Existing prices are keyed on four columns, so each incoming row can be
                     ' matched to a stored price before ImportPriceRow runs.
                     .ExistingPrices.PrimaryKey = New DataColumn() {.ExistingPrices.Columns(0), .ExistingPrices.Columns(1), .ExistingPrices.Columns(2), .ExistingPrices.Columns(3)}

@@ -209,9 +209,9 @@ Partial Public Class SYS_IE_ITE
                 End If
 
                 ' Values are placed by position, so their order must follow the column order
-                ' of the form's Tables(1). The trailing Level value falls back to 0 when it
-                ' does not convert.
-                Owner.OwnerForm.Data.Tables(1).Rows.Add(matcher.ItemRow("Item ID"), matcher.ItemRow("UOM Code"), Max_Number, matcher.ItemRow("Conversion"), matcher.ItemRow("Purchases"), matcher.ItemRow("Sales"), 0, ToDouble(matcher.ItemRow("Level"), 0))
+                ' of the form's Tables(1); the 0/1 flags go in as the Booleans of its tin_ columns.
+                ' The trailing Level value falls back to 0 when it does not convert.
+                Owner.OwnerForm.Data.Tables(1).Rows.Add(matcher.ItemRow("Item ID"), matcher.ItemRow("UOM Code"), Max_Number, matcher.ItemRow("Conversion"), ToBoolean(matcher.ItemRow("Purchases")), ToBoolean(matcher.ItemRow("Sales")), 0, ToDouble(matcher.ItemRow("Level"), 0))
             End Sub
 
             Public Sub ResetProgress()

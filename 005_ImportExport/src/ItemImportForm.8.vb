@@ -84,13 +84,13 @@ Partial Public Class SYS_IE_ITE
         End If
     End Sub
 
-    ' The highest level, assembly line and price line of an item. Nullable results make Max
+    ' The highest level, assembly line and price line of an item. Object results make Max
     ' return Nothing (read as 0) for an item that has no line yet.
-    Private Shared Function GetLineNumber1(ByVal row As DataRow) As Integer?
+    Private Shared Function GetLineNumber1(ByVal row As DataRow) As Object
         Return CInt(ToDouble(row(2), 0))
     End Function
 
-    Private Shared Function GetLineNumber2(ByVal row As DataRow) As Integer?
+    Private Shared Function GetLineNumber2(ByVal row As DataRow) As Object
         Return CInt(ToDouble(row(4), 0))
     End Function
 
