@@ -217,6 +217,44 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' An import refuses its file from its worker thread, as Import starts it: the message shows on
+    ' the UI thread, modal, and an I typed at it (Mono's box fails on it) leaves it to its answer.
+    <Fact>
+    Public Sub Import_Worker_Shows_Its_Message_On_The_UI_Thread()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Using Book As New ExcelPackage
+            With Book.Workbook.Worksheets.Add("SHEET1")
+                .Cells(1, 1).Value = "var_id" : .Cells(1, 2).Value = "var_name" : .Cells(2, 2).Value = "IE No Code"
+            End With
+            Book.SaveAs(New FileInfo(FilePath))
+        End Using
+        Dim Seen As New List(Of Object())
+        Try
+            Using F As New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.MT_CUR, "currency")
+                F.Show()
+                F.GetType().GetField("FilePath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, FilePath)
+                Dim Worker As New Threading.Thread(AddressOf F.IMP_GENERAL) With {.IsBackground = True}
+                Dim Texts As List(Of String) = TestDb.Answer(Sub()
+                                                                 Worker.Start()
+                                                                 Dim Until As Date = Now.AddSeconds(10)
+                                                                 While Worker.IsAlive AndAlso Now < Until
+                                                                     Application.DoEvents()
+                                                                 End While
+                                                             End Sub, Function(Box)
+                                                                           ' The I as the box's loop gets it (WM_CHAR), through the message filters.
+                                                                           Dim Key As Message = Message.Create(Box.Handle, &H102, New IntPtr(AscW("I")), IntPtr.Zero)
+                                                                           Seen.Add({Not Box.InvokeRequired, Application.FilterMessage(Key)})
+                                                                           Return False
+                                                                       End Function)
+                Assert.Equal({"The name cannot be blank. Please specify a name in line number: 2"}, Texts)
+                Assert.Equal({True, True}, Seen.Single)
+            End Using
+        Finally
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Customers (the customer list's Export and Import): the exported sheet goes back in; the
     ' deleted customer comes back with its group and codes, and the phone changed in the sheet.
     <Fact>
