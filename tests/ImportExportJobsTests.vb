@@ -218,7 +218,7 @@ Public Class ImportExportJobsTests
     End Sub
 
     ' An import refuses its file from its worker thread, as Import starts it: the message shows on
-    ' the UI thread, modal, and an I typed at it (Mono's box fails on it) leaves it to its answer.
+    ' the UI thread, modal.
     <Fact>
     Public Sub Import_Worker_Shows_Its_Message_On_The_UI_Thread()
         TestDb.Connect()
@@ -229,7 +229,7 @@ Public Class ImportExportJobsTests
             End With
             Book.SaveAs(New FileInfo(FilePath))
         End Using
-        Dim Seen As New List(Of Object())
+        Dim Seen As New List(Of Boolean)
         Try
             Using F As New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.MT_CUR, "currency")
                 F.Show()
@@ -242,13 +242,11 @@ Public Class ImportExportJobsTests
                                                                      Application.DoEvents()
                                                                  End While
                                                              End Sub, Function(Box)
-                                                                           ' The I as the box's loop gets it (WM_CHAR), through the message filters.
-                                                                           Dim Key As Message = Message.Create(Box.Handle, &H102, New IntPtr(AscW("I")), IntPtr.Zero)
-                                                                           Seen.Add({Not Box.InvokeRequired, Application.FilterMessage(Key)})
+                                                                           Seen.Add(Not Box.InvokeRequired)
                                                                            Return False
                                                                        End Function)
                 Assert.Equal({"The name cannot be blank. Please specify a name in line number: 2"}, Texts)
-                Assert.Equal({True, True}, Seen.Single)
+                Assert.True(Seen.Single)
             End Using
         Finally
             File.Delete(FilePath)

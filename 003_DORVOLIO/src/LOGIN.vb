@@ -18,7 +18,20 @@ Public Class LOGIN
     ''' </summary>
     Shared Sub New()
         AddHandler Application.Idle, Sub() Application.OpenForms.Cast(Of Form).ToList.ForEach(AddressOf GC.SuppressFinalize)
+        Application.AddMessageFilter(New MessageBoxKeys)
     End Sub
+
+    ''' <summary>
+    ''' Under Mono a message box takes an I typed at it for its Ignore button and, having none,
+    ''' fails and ends the program: the key is dropped there.
+    ''' </summary>
+    Private Class MessageBoxKeys
+        Implements IMessageFilter
+        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            Dim Target As Control = Control.FromHandle(m.HWnd)
+            Return m.Msg = &H102 AndAlso "Ii".Contains(ChrW(m.WParam.ToInt32)) AndAlso Target IsNot Nothing AndAlso Target.TopLevelControl IsNot Nothing AndAlso Target.TopLevelControl.GetType.Name = "MessageBoxForm"
+        End Function
+    End Class
 
     Public Sub LOGIN_Load(sender As Object, e As EventArgs) Handles Me.Load
         MyIcon(Me)

@@ -7,23 +7,6 @@ Friend Module ImportExportModule
     Friend Function MsgBox(Prompt As Object, Optional Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional Title As Object = Nothing) As MsgBoxResult
         Dim Owner As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault
         If Owner IsNot Nothing AndAlso Owner.InvokeRequired Then Return Owner.Invoke(New Func(Of MsgBoxResult)(Function() MsgBox(Prompt, Buttons, Title)))
-        Dim Filter As New IgnoreKeyFilter
-        Application.AddMessageFilter(Filter)
-        Try
-            Return Interaction.MsgBox(Prompt, Buttons, Title)
-        Finally
-            Application.RemoveMessageFilter(Filter)
-        End Try
+        Return Interaction.MsgBox(Prompt, Buttons, Title)
     End Function
-
-    ''' <summary>
-    ''' Drops the I typed while a box is open: Mono's box takes it for its Ignore button, fails on a
-    ''' box without one, and the failure ends the program.
-    ''' </summary>
-    Private Class IgnoreKeyFilter
-        Implements IMessageFilter
-        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
-            Return m.Msg = &H102 AndAlso "Ii".Contains(ChrW(m.WParam.ToInt32))
-        End Function
-    End Class
 End Module
