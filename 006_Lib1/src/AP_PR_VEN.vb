@@ -88,14 +88,14 @@ Public Class AP_PR_VEN
                                           If DGV1.SelectedRows(0).Cells("var_type").Value = "Apply to GL Account" Then
 
                                               UpdateTable("dorvolio_ap_pr_det",
-                                                          {"var_accid", "=", r1.Cells("Account ID").Value,
-                                                           "AND", "int_poline", "=", r1.Cells("Line").Value},
+                                                          {"var_itemid", "=", r1.Cells("Account ID").Value,
+                                                           "AND", "int_poline", "=", r1.Cells("Line").Value, "AND", "var_id", "=", Param.Item(0)},
                                                           {"var_venid", r1.Cells("Vendor ID").Value})
 
                                           Else
                                               UpdateTable("dorvolio_ap_pr_det",
                                                           {"var_itemid", "=", r1.Cells("Item ID").Value,
-                                                           "AND", "int_poline", "=", r1.Cells("Line").Value},
+                                                           "AND", "int_poline", "=", r1.Cells("Line").Value, "AND", "var_id", "=", Param.Item(0)},
                                                           {"var_venid", r1.Cells("Vendor ID").Value})
 
                                           End If
@@ -160,10 +160,10 @@ Public Class AP_PR_VEN
 
                     DTab = GetTable("dorvolio_ap_pr_det T1 " _
                                         & "LEFT JOIN dorvolio_mt_ven T2 ON T1.var_venid = T2.var_id " _
-                                        & "LEFT JOIN dorvolio_mt_acc T3 ON T1.var_accid = T3.var_id",
+                                        & "LEFT JOIN dorvolio_mt_acc T3 ON T1.var_itemid = T3.var_id",
                                         "COALESCE(T1.var_venid, '') `Vendor ID`, " _
                                         & "COALESCE(T2.var_name, '') AS `Vendor Name`, " _
-                                        & "COALESCE(T1.var_accid, '') `Account ID`, " _
+                                        & "COALESCE(T1.var_itemid, '') `Account ID`, " _
                                         & "COALESCE(T3.var_name, '') AS `Account Name`, " _
                                         & "T1.dou_net AS `Grand Total`, T1.int_poline AS `Line`",
                                         "T1.var_venid DESC",
