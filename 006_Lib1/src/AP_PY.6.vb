@@ -162,8 +162,9 @@ Partial Public Class AP_PY
 
     Sub RemoveZero()
         If C_TYPE.Text.Trim = "Apply to Purchase Invoice" Then
-            ' Drops invoice lines whose cash amount is zero.
-            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) ToDouble(X.Cells(9).Value, P_DEC_AMT_FOR) = 0).ToList.ForEach(AddressOf Remove_Zero)
+            ' Drops the invoice lines the save did not write: no cash, discount or credit applied.
+            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) ToDouble(X.Cells(9).Value, P_DEC_AMT_FOR) = 0 AndAlso ToDouble(X.Cells(8).Value, P_DEC_AMT_FOR) = 0 AndAlso
+                                                         ToDouble(X.Cells(11).Value, P_DEC_AMT_FOR) = 0).ToList.ForEach(AddressOf Remove_Zero)
         End If
     End Sub
 
