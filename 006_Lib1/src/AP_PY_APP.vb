@@ -82,6 +82,9 @@ Public Class AP_PY_APP
     End Sub
 
     Private Sub DGV_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGV1.CellEndEdit, DGV2.CellEndEdit
+        ' Mono ends the edit of the empty last row before that row joins the grid (its cells still
+        ' read empty here), so the row is read once it has joined.
+        BeginInvoke(New Action(Sub()
         Dim Grid As DataGridView = sender
         Dim Cell As DataGridViewCell = Grid(e.ColumnIndex, e.RowIndex)
         If Cell.OwningColumn Is COL_ACC Then
@@ -90,6 +93,7 @@ Public Class AP_PY_APP
             Cell.Value = ToDouble(Cell.Value, DecAmt)
         End If
         Calculate()
+                               End Sub))
     End Sub
 
     Private Sub DGV2_UserDeletedRow(sender As Object, e As DataGridViewRowEventArgs) Handles DGV2.UserDeletedRow
