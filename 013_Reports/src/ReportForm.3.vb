@@ -192,6 +192,8 @@ Partial Public Class RPT_CTRL
         ' From picker is passed for both ends.
         Dim aFrom_Date As DateTimePicker = TryCast(ControlPanel.Controls("D_Dates"), DateTimePicker)
         Dim aTo_Date As DateTimePicker = TryCast(ControlPanel.Controls("TO_D_Dates"), DateTimePicker)
+        ' Only "Range" lets the user set the dates, as a restored "Range" does in MyInitializeCriteria.
+        EnableCtrl(aCombo.Text.Trim = "Range", aFrom_Date, If(IsNothing(aTo_Date), aFrom_Date, aTo_Date))
         'Change value DateTime Picker 
         LoadSysDateRange(aCombo, aFrom_Date, If(IsNothing(aTo_Date), aFrom_Date, aTo_Date))
         'Change The Dataset Value 
