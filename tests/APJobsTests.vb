@@ -50,7 +50,9 @@ Public Class APJobsTests
             "DELETE D FROM dorvolio_ap_rf_1 D JOIN dorvolio_ap_rf H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_rf WHERE var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_ret_det D JOIN dorvolio_ap_ret H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_ret WHERE var_venid = 'APT-V'",
             "DELETE FROM dorvolio_sl_ic_tran WHERE var_itemid = 'APT-I'", "DELETE FROM dorvolio_sl_ic_batch WHERE var_itemid = 'APT-I'",
+            "DELETE D FROM dorvolio_ap_py_app D JOIN dorvolio_ap_py H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_py_det D JOIN dorvolio_ap_py H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_py WHERE var_venid = 'APT-V'",
+            "DELETE FROM dorvolio_ap_pr_det WHERE var_id LIKE 'APT-PR%'", "DELETE FROM dorvolio_ap_pr WHERE var_id LIKE 'APT-PR%'",
             "DELETE D FROM dorvolio_ap_in_ac D JOIN dorvolio_ap_in H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_in_det D JOIN dorvolio_ap_in H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_in WHERE var_venid = 'APT-V'",
             "DELETE D FROM dorvolio_ap_po_det D JOIN dorvolio_ap_po H ON H.var_id = D.var_id WHERE H.var_venid = 'APT-V'", "DELETE FROM dorvolio_ap_po WHERE var_venid = 'APT-V'",
@@ -280,6 +282,90 @@ Public Class APJobsTests
                             Sql("DELETE FROM dorvolio_cb_car WHERE var_id = 'APT-CAR'")
                         End Try
                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_Request_GL_Lines_Go_To_The_Vendor_Picked_And_Become_An_Order()
+        WithMasters(Sub()
+                        For Each R In {"APT-PR1", "APT-PR2"}
+                            CustomModule.InsertTable("dorvolio_ap_pr", "var_id", R, "var_type", "Apply to GL Account", "var_status", "Open", "dat_date", Now, "var_cur", "USD")
+                        Next
+                        CustomModule.InsertTable("dorvolio_ap_pr_det", "var_id", "APT-PR1", "int_line", 1, "int_poline", 1, "var_type", "Apply to GL Account", "var_itemid", "6100", "dou_amt", 250, "dou_net", 250, "var_venid", "")
+                        CustomModule.InsertTable("dorvolio_ap_pr_det", "var_id", "APT-PR1", "int_line", 2, "int_poline", 2, "var_type", "Apply to GL Account", "var_itemid", "5200", "dou_amt", 120, "dou_net", 120, "var_venid", "")
+                        CustomModule.InsertTable("dorvolio_ap_pr_det", "var_id", "APT-PR2", "int_line", 1, "int_poline", 1, "var_type", "Apply to GL Account", "var_itemid", "6100", "dou_amt", 80, "dou_net", 80, "var_venid", "")
+                        Dim Lines As String() = Nothing
+                        Using F As New Lib1.AP_PR
+                            F.Show()
+                            CType(Ctl(F, "T_ID"), TextBox).Text = "APT-PR1"
+                            ' The request's two GL lines are listed in the dialog; the vendor typed on them, OK.
+                            Answer(Sub() F.Click_Transaction(Ctl(F, "M_T1")),
+                                   Function(Box)
+                                       If TypeOf Box IsNot Lib1.AP_PR_VEN Then Return False
+                                       Dim G As DataGridView = Ctl(Box, "DGV2")
+                                       If Not G.Columns.Contains("Account ID") Then Box.BeginInvoke(New Action(AddressOf Box.Close)) : Return True
+                                       Lines = G.Rows.Cast(Of DataGridViewRow).Select(Function(R) CStr(R.Cells("Account ID").Value) & "|" & CStr(R.Cells("Account Name").Value)).ToArray
+                                       G.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(R) R.Cells("Vendor ID").Value = "APT-V")
+                                       CType(Ctl(Box, "B_OK"), Button).PerformClick()
+                                       Return True
+                                   End Function)
+                        End Using
+                        Assert.Equal({"6100|Depreciation Expense", "5200|Inventory Usage"}, Lines)
+                        Using O As Lib1.AP_PO = CType(CustomModule.F, Form).MdiChildren.OfType(Of Lib1.AP_PO).Single
+                            Answer(AddressOf O.Click_Save)
+                            Assert.Equal({"6100|250|APT-PR1", "5200|120|APT-PR1"}, CustomModule.GetTable("dorvolio_ap_po_det", "var_itemid, dou_net, var_poid", "int_line", {"var_id", "=", Txt(O, "T_ID")}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
+                        End Using
+                        ' The other request's line of the same account and number keeps no vendor.
+                        Assert.Equal("", Scalar("SELECT var_venid FROM dorvolio_ap_pr_det WHERE var_id = 'APT-PR2'"))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Payment_Saved_Again_Keeps_A_Purchase_Paid_Only_By_A_GL_Credit_And_Posts()
+        WithMasters(Sub()
+                        Dim First As String = PostedPurchase(10, 10), Second As String = PostedPurchase(10, 10)
+                        Using F As New Lib1.AP_PY
+                            F.Show()
+                            CType(Ctl(F, "M_NEW"), ToolStripMenuItem).PerformClick()
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            F.Load_Press("APT-V", "***NEW***")
+                            Dim G As DataGridView = Ctl(F, "DGV")
+                            G.Rows(0).Cells(9).Value = 50.0 : F.Calculate_Detail(9, 0)
+                            ' The second purchase gets no cash, only 30 applied to account 4300.
+                            G.CurrentCell = G.Rows(1).Cells(0)
+                            Answer(AddressOf F.Click_Credit_GLAcc,
+                                   Function(Box)
+                                       If TypeOf Box IsNot Lib1.AP_PY_APP Then Return False
+                                       CType(Ctl(Box, "DGV2"), DataGridView).Rows.Add("4300", "", "Rebate", 30.0)
+                                       CType(Ctl(Box, "B_OK"), Button).PerformClick()
+                                       Return True
+                                   End Function)
+                            Answer(AddressOf F.Click_Save)
+                            Answer(AddressOf F.Click_Save)
+                            Dim Id As String = Txt(F, "T_ID")
+                            Assert.Equal({First & "|50|0", Second & "|0|30"}, CustomModule.GetTable("dorvolio_ap_py_det", "var_docid, dou_amt, dou_app", "int_line", {"var_id", "=", Id}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)).ToArray)
+                            Answer(AddressOf F.Click_Post)
+                            ' Payables 80 against cash 50 and the 30 of account 4300.
+                            Assert.Equal("Posted|80|80", Scalar("SELECT CONCAT(H.var_status, '|', SUM(D.dou_debit), '|', SUM(D.dou_credit)) FROM dorvolio_gl_je_det D JOIN dorvolio_ap_py H ON H.int_jid = D.int_jid WHERE H.var_id = '" & Id & "'"))
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Credit_And_GL_Acc_Names_The_Account_Typed_In_The_Empty_Last_Row()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        TestDb.Connect()
+        Using F As New Lib1.AP_PY_APP
+            F.Params.AddRange({"APT-V", "PY1", "IN1", 2, 2, 4, 1.0})
+            F.DT_TEMP = CustomModule.GetTable("dorvolio_ap_py_app", "*", Nothing, {"var_id", "=", "-"}, Nothing, Nothing)
+            F.Show()
+            F.T.SelectedTab = F.T_2
+            F.DGV2.CurrentCell = F.DGV2.Rows(0).Cells(F.COL_ACC.Index)
+            F.DGV2.BeginEdit(False)
+            F.DGV2.EditingControl.Text = "4300"
+            F.DGV2.EndEdit()
+            Application.DoEvents()
+            Assert.Equal("4300|Discount Received", F.DGV2.Rows(0).Cells(0).Value & "|" & F.DGV2.Rows(0).Cells(1).Value)
+        End Using
     End Sub
 
 End Class

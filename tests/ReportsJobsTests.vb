@@ -232,6 +232,23 @@ Public Class ReportsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Report_Selector_Range_Lets_The_User_Set_The_Dates()
+        TestDb.Connect()
+        Using F As New Reports.RPT_CTRL
+            F.Show()
+            ' The tree lists no report without a licence: the report is hung in it as the tree would.
+            Dim Tree As TreeView = F.Controls.Find("T_TREE", True).Single
+            Tree.SelectedNode = Tree.Nodes.Add("Accounts Payable").Nodes.Add("M001D001", "AP Summary", 0)
+            Dim Dates As ComboBox = F.Controls.Find("C_Dates", True).Single
+            Dim Pickers = {"D_Dates", "TO_D_Dates"}.Select(Function(N) F.Controls.Find(N, True).Single)
+            Dates.SelectedItem = "Range"
+            Assert.True(Pickers.All(Function(P) P.Enabled))
+            Dates.SelectedItem = "This Month"
+            Assert.False(Pickers.Any(Function(P) P.Enabled))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Customer_Statement_Shows_The_Running_Balance_And_What_Is_Left_On_Each_Invoice()
         Clean()
         CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "TRPC", "var_name", "TRP customer")
