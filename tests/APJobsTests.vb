@@ -223,6 +223,25 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
+    Public Sub Debit_Note_To_A_GL_Account_Saves_And_Posts()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_DN
+                            F.Show()
+                            F.Click_New()
+                            CType(Ctl(F, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            Line(Ctl(F, "DGV"), "Account Id", "4300", "Amount", 40)
+                            F.Calculate_Detail(4, 0)
+                            F.Calculate_Tax()
+                            Answer(AddressOf F.Click_Save)
+                            Answer(AddressOf F.Click_Post)
+                            ' The vendor (2000) owes back the 40 credited to the account.
+                            Assert.Equal("2000:40:0|4300:0:40", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_dn H ON H.int_jid = D.int_jid", "CONCAT(D.var_accid, ':', ROUND(D.dou_debit, 2) + 0E0, ':', ROUND(D.dou_credit, 2) + 0E0)", "D.var_accid", {"H.var_id", "=", Txt(F, "T_ID")}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0))))
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Location_Lookup_Of_A_Debit_Note_Or_Return_Line_Searches_The_Location_Typed()
         WithMasters(Sub()
                         For Each F As Object In New Form() {New Lib1.AP_DN, New Lib1.AP_RET}

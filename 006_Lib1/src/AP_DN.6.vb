@@ -244,13 +244,12 @@ Partial Public Class AP_DN
     If CustomClass.CustomModule.MyDisallowMultiCurrency(CustomClass.CustomModule.Enum_People.VENDOR, _
                                       T_CUR.Text.Trim, "'" + String.Join("','", lMTCUR.Select(Function(s) MySql.Data.MySqlClient.MySqlHelper.EscapeString(s))) + "'") = True Then Return True
 
-    ' Each line needs exactly one side non-zero. Debit 100 with credit 0 passes. Debit 0 with
-    ' credit 0 fails, and so does debit 50 with credit 50.
+    ' Each line needs its one side, the amount, non-zero: the GL lines of a debit note have no
+    ' Debit and Credit columns.
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
     r.Visible = True AndAlso Not r.IsNewRow AndAlso _
-    ((CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_DEBIT).Value Is Nothing, 0.0, r.Cells(COL_DEBIT).Value)) = 0.0 And CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_CREDIT).Value Is Nothing, 0.0, r.Cells(COL_CREDIT).Value)) = 0.0) OrElse _
-    (CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_DEBIT).Value Is Nothing, 0.0, r.Cells(COL_DEBIT).Value)) <> 0.0 And CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_CREDIT).Value Is Nothing, 0.0, r.Cells(COL_CREDIT).Value)) <> 0.0)) _
-    Select r.Cells(COL_DEBIT)).FirstOrDefault()
+    CustomClass.CustomModule.ToDouble(IIf(r.Cells(COL_AMOUNT).Value Is Nothing, 0.0, r.Cells(COL_AMOUNT).Value)) = 0.0 _
+    Select r.Cells(COL_AMOUNT)).FirstOrDefault()
     If IsNothing(rowError) = False Then
      Loading_Message(MSG_TYPE.INVALID, MSG_KEY.INVALID_DEBIT_CREDIT)
      DGV.CurrentCell = rowError
