@@ -99,6 +99,30 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub Row_Picked_From_The_F12_List_Stays_Over_The_Text_Typed_In_The_Cell()
+        ' The form has its BindingContext already, as the document forms have.
+        Using F As New Form With {.BindingContext = New BindingContext}
+            Dim G As CustomDataGridView = Grid(F, "Location Id")
+            G.Rows.Add("X")
+            F.Show()
+            G.CurrentCell = G.Rows(0).Cells(0)
+            G.BeginEdit(True)
+            G.EditingControl.Text = "MAIN"
+            G.EditingControl.Focus()
+            ' The list as the document forms open it on F12: hosted in the form, its rows focused.
+            Dim Choices As New DataTable
+            Choices.Columns.Add("Location Code")
+            Choices.Rows.Add("MAIN") : Choices.Rows.Add("MAIN-WH")
+            Dim L As New SHOW With {.TopLevel = False, .Pro_DT = Choices, .Pro_TextBox = G.EditingControl}
+            F.Controls.Add(L) : L.Show() : L.dgv.Focus()
+            G.CurrentCell.Value = L.dgv.Rows(1).Cells(0).Value
+            L.Close() : G.Focus()
+            G.EndEdit()
+            Assert.Equal("MAIN-WH", G.Rows(0).Cells(0).Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Amount_Box_Takes_Numbers_Reads_Its_Value_And_Passes_T_1_Events()
         Dim T As New CustomTextBox With {.CustomTextBoxInputNumber = True}
         Dim Key As New KeyPressEventArgs("a"c)

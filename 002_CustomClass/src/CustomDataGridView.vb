@@ -348,6 +348,15 @@ Public Class CustomDataGridView
     Private Sub EditBox_KeyDown(sender As Object, e As KeyEventArgs) Handles EditBox.KeyDown
         If e.KeyCode = Keys.F12 Then Commit_NewRow()
     End Sub
+
+    ''' <summary>
+    ''' The edit ends when the focus goes to another control of the form, as on .NET. Mono ends it
+    ''' on Leave, which it does not raise when the focus goes into a form hosted in this one (the
+    ''' F12 list), so the typed text overwrote the row picked from the list.
+    ''' </summary>
+    Private Sub EditBox_LostFocus(sender As Object, e As EventArgs) Handles EditBox.LostFocus
+        If Not ContainsFocus AndAlso FindForm().ContainsFocus Then EndEdit()
+    End Sub
 #End Region
 
     ''' <summary>
