@@ -653,6 +653,34 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Shipment_Double_Clicked_In_The_History_Of_Its_Invoice_Opens_In_The_Shipment_Form()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(3, 10)
+                      ' The main window is up, as in the program: the modal history disables it.
+                      CType(CustomModule.F, Form).Show()
+                      Dim L As Lib2.AR_SM_LIS = Nothing
+                      Answer(Sub() L = New Lib2.AR_SM_LIS)
+                      Using L
+                          Answer(Sub() L.Show())
+                          Dim G As DataGridView = C(L, "DGV")
+                          G.ClearSelection() : G.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(1).Value) = Inv).Selected = True
+                          CustomModule.InsertTable("dorvolio_ar_sm", "var_id", "SM-TAR", "var_type", "AR-IN", "var_cusid", "TAR-C", "dat_date", Today, "var_status", "In Progress")
+                          CustomModule.InsertTable("dorvolio_ar_sm_det", "var_id", "SM-TAR", "int_line", 1, "var_poid", Inv, "int_poline", 1, "var_itemid", "TAR-I", "dou_qtyord", 3, "dou_qtyprev", 0, "dou_qty", 2)
+                          ' The history is modal: its shipment is double-clicked while it is up.
+                          Answer(Sub() CType(C(L, "M_VIEW_1"), ToolStripMenuItem).PerformClick(),
+                                 Function(W)
+                                     If TypeOf W Is Lib2.AR_SM_HIS Then CType(W, Lib2.AR_SM_HIS).DGV_CellDoubleClick(W, New DataGridViewCellEventArgs(0, 0))
+                                     Return False
+                                 End Function)
+                      End Using
+                      Using S As Lib2.AR_SM = CType(CustomModule.F, Form).MdiChildren.OfType(Of Lib2.AR_SM).Single
+                          Assert.Equal("SM-TAR", C(S, "T_ID").Text)
+                          Assert.Equal(2.0, CDbl(CType(C(S, "DGV"), DataGridView).Rows(0).Cells("COL_QTY").Value))
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Receipt_Takes_Part_In_Cash_And_Applies_A_Credit_Note_For_The_Rest()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)

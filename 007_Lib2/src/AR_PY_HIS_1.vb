@@ -94,7 +94,8 @@ Public Class AR_PY_HIS_1
                 .Show()
                 ' The first grid column supplies the key, so the procedure must return it first.
                 ARR_INDEX(21) = INDEX_NUM("dorvolio_ar_py", R.Cells(0).Value, "")
-                .B_N.PerformClick()
+                ' Mono ignores B_N.PerformClick while this modal window disables the other forms.
+                .Pagination_Click(.B_N, EventArgs.Empty)
             End With
             DialogResult = Windows.Forms.DialogResult.OK
         End With

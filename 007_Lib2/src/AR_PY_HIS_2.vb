@@ -68,6 +68,8 @@ Public Class AR_PY_HIS_2
             Dim DGVRow As DataGridViewRow = DGV1.Rows(e.RowIndex)
             Dim K As Object = DGVRow.Cells(0).Value
             ' The first cell's code picks which entry form opens.
+            ' Each is loaded through Pagination_Click: Mono ignores B_N.PerformClick while this modal
+            ' window disables the other forms.
             If K = "AR-PY" Then
                 ' A True result stops here and opens nothing.
                 If MyPermission(FrmRep.AR_PY, Permission.Edit, "AR_PY") = True Then : Exit Sub : End If
@@ -79,7 +81,7 @@ Public Class AR_PY_HIS_2
                     .MdiParent = F
                     .Show()
                     ARR_INDEX(21) = INDEX_NUM("dorvolio_ar_py", DGVRow.Cells("Entry No").Value, "")
-                    .B_N.PerformClick()
+                    .Pagination_Click(.B_N, EventArgs.Empty)
                 End With
             ElseIf K = "AR-RF" Then
                 If MyPermission(FrmRep.AR_PY, Permission.Edit, "AR_RF") = True Then : Exit Sub : End If
@@ -92,7 +94,7 @@ Public Class AR_PY_HIS_2
                     .MdiParent = F
                     .Show()
                     ARR_INDEX(22) = INDEX_NUM("dorvolio_ar_rf", DGVRow.Cells("Entry No").Value, "")
-                    .B_N.PerformClick()
+                    .Pagination_Click(.B_N, EventArgs.Empty)
                 End With
             End If
             ' This closes a modal dialog, even when the code matches neither type.

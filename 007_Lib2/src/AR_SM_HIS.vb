@@ -43,7 +43,8 @@ Public Class AR_SM_HIS
             .Show()
             .WindowState = FormWindowState.Normal
             ARR_INDEX(20) = INDEX_NUM("dorvolio_ar_sm", DGV.Rows(e.RowIndex).Cells("Shipment No").Value, "")
-            .B_N.PerformClick()
+            ' Mono ignores B_N.PerformClick while this modal window disables the other forms.
+            .Pagination_Click(.B_N, EventArgs.Empty)
         End With
         DialogResult = DialogResult.OK
     End Sub
