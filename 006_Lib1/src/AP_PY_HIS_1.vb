@@ -86,7 +86,7 @@ Public Class AP_PY_HIS_1
             .Show()
             ' Cell 0 of the row is the payment key, so it must stay the first column.
             ARR_INDEX(10) = INDEX_NUM("dorvolio_ap_py", R.Cells(0).Value, "")
-            .B_N.PerformClick()
+            .Pagination_Click(.B_N, EventArgs.Empty)
         End With
         ' When the dialog is shown modally, this closes it.
         DialogResult = Windows.Forms.DialogResult.OK

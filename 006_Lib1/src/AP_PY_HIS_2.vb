@@ -73,7 +73,7 @@ Public Class AP_PY_HIS_2
                         .BringToFront() : .MdiParent = F : .Show()
                         ' The index is stored before B_N is clicked.
                         ARR_INDEX(10) = INDEX_NUM("dorvolio_ap_py", _r_.Cells("Entry No").Value, "")
-                        .B_N.PerformClick()
+                        .Pagination_Click(.B_N, EventArgs.Empty)
                     End With
                 Case "AP-RF"
                     If MyPermission(0, 0, "AP_RF") = True Then Exit Sub
@@ -82,7 +82,7 @@ Public Class AP_PY_HIS_2
                     With _f_
                         .StartPosition = FormStartPosition.Manual : .BringToFront() : .MdiParent = F : .Show()
                         ARR_INDEX(11) = INDEX_NUM("dorvolio_ap_rf", _r_.Cells("Entry No").Value, "")
-                        .B_N.PerformClick()
+                        .Pagination_Click(.B_N, EventArgs.Empty)
                     End With
             End Select
             ' Any data row closes a modal window, even one that matches neither type.
