@@ -249,10 +249,11 @@ Public Class APJobsTests
                                 Answer(Sub()
                                            F.Show()
                                            Dim G As DataGridView = Ctl(F, "DGV")
-                                           Line(G, "Item Id", "APT-I", "Location Id", "APT-")
+                                           Line(G, "Item Id", "APT-I")
                                            G.CurrentCell = G.Rows(0).Cells("Location Id")
-                                           CType(Ctl(F, "BTN_GRID"), Control).Tag = "Location Id"
-                                           F.BTN_GRID_Click(Nothing, EventArgs.Empty)
+                                           ' Typed in the cell (not its value until the edit ends), then F5.
+                                           G.BeginEdit(True) : G.EditingControl.Text = "APT-"
+                                           F.OnKeyDownCell(G.EditingControl, New KeyEventArgs(Keys.F5))
                                        End Sub)
                                 Assert.Equal("APT-L", CType(Ctl(F, "DGV"), DataGridView).Rows(0).Cells("Location Id").Value)
                             End Using

@@ -345,6 +345,14 @@ Public Class CustomDataGridView
         If IsCurrentCellInEditMode OrElse BeginEdit(False) Then NotifyCurrentCellDirty(True) : EndEdit() : CurrentCell = Rows(R).Cells(C)
     End Sub
 
+    ''' <summary>
+    ''' The button's lookups (F5 clicks it too) search the cell's value, which the text typed in the
+    ''' cell is not until the edit ends: it ends first, so the row picked is not overwritten either.
+    ''' </summary>
+    Private Sub Commit_Typed() Handles BTN.Click
+        If IsCurrentCellInEditMode AndAlso Not CurrentCell.OwningRow.IsNewRow Then EndEdit()
+    End Sub
+
     Private Sub EditBox_KeyDown(sender As Object, e As KeyEventArgs) Handles EditBox.KeyDown
         If e.KeyCode = Keys.F12 Then Commit_NewRow()
     End Sub
