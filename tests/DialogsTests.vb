@@ -36,6 +36,17 @@ Public Class DialogsTests
                 Assert.Equal(DialogResult.OK, Result)
                 Assert.Equal("TDLG1", D.dgv.SelectedRows(0).Cells(0).Value)
             End Using
+            ' Down in the search box, then Return (Pick), takes the row below the first.
+            Using D As New DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
+                D.Pro_Param.Add("TDLG")
+                D.Pro_Param.Add("TRUE")
+                AddHandler D.Shown, Sub()
+                                        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D.Controls.Find("T_SEARCH", True)(0), {New KeyEventArgs(Keys.Down)})
+                                        D.Pick()
+                                    End Sub
+                Assert.Equal(0, TestDb.CloseMessages(Sub() D.ShowDialog()))
+                Assert.Equal("TDLG2", D.dgv.SelectedRows(0).Cells(0).Value)
+            End Using
         Finally
             CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "LIKE", "TDLG%"})
         End Try

@@ -76,10 +76,13 @@ Public Class DIALOG
         If dgv.RowCount > 0 Then SelectRow(dgv, 0)
     End Sub
 
-    ''' <summary>Makes row Index the current and only selected row of Grid.</summary>
+    ''' <summary>
+    ''' Makes row Index the current and only selected row of Grid. (Mono's GetFirstColumn gives a
+    ''' column of an earlier binding, so the arrows moved the selection but not the row Return picks.)
+    ''' </summary>
     Friend Shared Sub SelectRow(Grid As DataGridView, Index As Integer)
         Grid.ClearSelection()
-        Dim Col As DataGridViewColumn = Grid.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+        Dim Col As DataGridViewColumn = Grid.Columns.Cast(Of DataGridViewColumn).FirstOrDefault(Function(C) C.Visible)
         If Col IsNot Nothing Then Grid.CurrentCell = Grid.Rows(Index).Cells(Col.Index)
         Grid.ClearSelection()
         Grid.Rows(Index).Selected = True
