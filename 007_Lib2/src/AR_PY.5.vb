@@ -198,9 +198,10 @@ Partial Public Class AR_PY
         DT_TEMP.Rows.Clear() : DGV.Rows.Clear()
         If Exist("dorvolio_ar_py", "var_id", {"var_id", "=", Num}, New String() {}, False) Then
             Dim ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_PY", {"P1", Num, "P2", Type, "P3", "AR-PY"})
-            Loading = True
+            ' The saved lines are shown as stored: adding them must not run Calculate_Detail.
+            RemoveHandler DGV.CellValueChanged, AddressOf DGV_Changed
             ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(R) DGV.Rows.Add(R.ItemArray))
-            Loading = False
+            AddHandler DGV.CellValueChanged, AddressOf DGV_Changed
             If ds.Tables.Count > 1 Then ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(R) DT_TEMP.Rows.Add(R.ItemArray))
             DT_TEMP.AcceptChanges()
             L_PMT.Text = ""

@@ -61,8 +61,6 @@ Partial Public Class AR_PY
         TXT_CLA = T_CLA
     End Enum
     Dim Changed As Boolean
-    ''' <summary>True while Pagination puts a saved receipt's lines in the grid, which shows them as saved.</summary>
-    Dim Loading As Boolean
     Dim FUN_AR_NET As Double
     Private P_DEC_AMT_FOR As Integer
     Private P_DEC_AMT_FUN As Integer

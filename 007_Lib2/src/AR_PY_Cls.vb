@@ -201,7 +201,7 @@ Partial Public Class AR_PY
         End Select
     End Sub
     Public Sub DGV_Changed(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged
-        If (e.ColumnIndex <> -1) And (e.RowIndex <> -1) And Not Loading Then
+        If (e.ColumnIndex <> -1) And (e.RowIndex <> -1) Then
             ' Changed lets only the first value change after CellBeginEdit run Calculate_Detail,
             ' so any cell changes made while that runs do not start it again. Column 10 clears the
             ' flag first, so it always recalculates.
