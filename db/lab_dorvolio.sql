@@ -3755,21 +3755,34 @@ CREATE FUNCTION `DORVOLIO_FUN_REP_MONTH`(D DATETIME, P3 DATETIME, P_IS TINYINT) 
 RETURN CASE WHEN YEAR(D) <> YEAR(P3) THEN IF(P_IS = 1, 0, IF(YEAR(D) < YEAR(P3), 1, 13))
             WHEN MONTH(D) = MONTH(P3) AND DATE(D) > DATE(P3) THEN IF(P_IS = 1, 0, MONTH(D) + 1) ELSE MONTH(D) END$$
 
--- Balance Sheet (M005D001_M1): the balances of the asset, liability and equity accounts P4..P5
--- (types 1-10) as of P3 (P1 "All": of every posted line); a row opens the account's detail as of
--- that date (M004D001_D1). D4 is "Account", D5 A-Z / Z-A within each type.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D001_M1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
-  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+-- The balances of the asset, liability and equity accounts P4..P5 (types 1-10) as of P3 (P1 "All":
+-- of every posted line), and as of the same date a year before, into the temporary table rep_gl_bs
+-- the balance sheets read (M005D001_M1, M005D007_M1).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_GL_BS`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_GL_BS`(IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
 BEGIN
-  SELECT T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(D.dou_debit - D.dou_credit) AS `Amount`
+  DROP TEMPORARY TABLE IF EXISTS rep_gl_bs;
+  CREATE TEMPORARY TABLE rep_gl_bs AS
+  SELECT A.int_typeid, T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(D.dou_debit - D.dou_credit) AS `Amount`,
+         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(DATE(H.dat_date) <= DATE(P3) - INTERVAL 1 YEAR, D.dou_debit - D.dou_credit, 0)) AS `Previous Year`
     FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
     INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
    WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 1 AND 10 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
      AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3)
-   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name
-   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN D.var_accid END, CASE WHEN D5 = 'Z-A' THEN D.var_accid END DESC;
+   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name;
+END$$
+
+-- Balance Sheet (M005D001_M1): the balances of DORVOLIO_PRO_REP_GL_BS; a row opens the account's
+-- detail as of that date (M004D001_D1). D4 is "Account", D5 A-Z / Z-A within each type.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D001_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D001_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_GL_BS(P1, P2, P3, P4, P5);
+  SELECT `Type`, P_ACC, P_ACC_NAME, `Amount` FROM rep_gl_bs
+   ORDER BY int_typeid, CASE WHEN D5 <> 'Z-A' THEN P_ACC END, CASE WHEN D5 = 'Z-A' THEN P_ACC END DESC;
+  DROP TEMPORARY TABLE rep_gl_bs;
 END$$
 
 -- Balance Sheet with Previous Year (M005D007_M1): as M005D001_M1, with each balance as of the same
@@ -3778,47 +3791,21 @@ DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D007_M1`$$
 CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D007_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
   IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
 BEGIN
-  SELECT T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(D.dou_debit - D.dou_credit) AS `Amount`,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(DATE(H.dat_date) <= DATE(P3) - INTERVAL 1 YEAR, D.dou_debit - D.dou_credit, 0)) AS `Previous Year`
-    FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
-    INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
-   WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 1 AND 10 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
-     AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3)
-   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name
-   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN D.var_accid END, CASE WHEN D5 = 'Z-A' THEN D.var_accid END DESC;
+  CALL DORVOLIO_PRO_REP_GL_BS(P1, P2, P3, P4, P5);
+  SELECT `Type`, P_ACC, P_ACC_NAME, `Amount`, `Previous Year` FROM rep_gl_bs
+   ORDER BY int_typeid, CASE WHEN D5 <> 'Z-A' THEN P_ACC END, CASE WHEN D5 = 'Z-A' THEN P_ACC END DESC;
+  DROP TEMPORARY TABLE rep_gl_bs;
 END$$
 
--- Balance Sheet by Month (M005D002_M1): the balances of the asset, liability and equity accounts
--- P4..P5 at each month end (M1..M12) of the year of P3, P3 itself in its month; a month opens the
--- account's detail as of that month end, the account's name as of P3.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D002_M1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
-  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+-- The balances of the asset, liability and equity accounts P4..P5 at each month end (M1..M12) of
+-- the year of P3, P3 itself in its month, and as of P3 a year before, into the temporary table
+-- rep_gl_bs the balance sheets by month read (M005D002_M1, M005D008_M1).
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_GL_BS_MONTH`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_GL_BS_MONTH`(IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
 BEGIN
-  SELECT T.var_name AS `Type`, X.P_ACC, A.var_name AS P_ACC_NAME,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 1, X.X, 0)) AS M1, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 2, X.X, 0)) AS M2,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 3, X.X, 0)) AS M3, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 4, X.X, 0)) AS M4,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 5, X.X, 0)) AS M5, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 6, X.X, 0)) AS M6,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 7, X.X, 0)) AS M7, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 8, X.X, 0)) AS M8,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 9, X.X, 0)) AS M9, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 10, X.X, 0)) AS M10,
-         DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 11, X.X, 0)) AS M11, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 12, X.X, 0)) AS M12
-    FROM (SELECT D.var_accid AS P_ACC, DORVOLIO_FUN_REP_MONTH(H.dat_date, P3, 0) AS K, D.dou_debit - D.dou_credit AS X
-            FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
-           WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)) X
-    INNER JOIN dorvolio_mt_acc A ON A.var_id = X.P_ACC LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
-   WHERE A.int_typeid BETWEEN 1 AND 10 AND X.K <= 12
-   GROUP BY A.int_typeid, T.var_name, X.P_ACC, A.var_name
-   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN X.P_ACC END, CASE WHEN D5 = 'Z-A' THEN X.P_ACC END DESC;
-END$$
-
--- Balance Sheet by Month with Previous Year (M005D008_M1): as M005D002_M1, with each balance as of
--- P3 a year before.
-DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D008_M1`$$
-CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D008_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
-  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
-BEGIN
-  SELECT T.var_name AS `Type`, X.P_ACC, A.var_name AS P_ACC_NAME,
+  DROP TEMPORARY TABLE IF EXISTS rep_gl_bs;
+  CREATE TEMPORARY TABLE rep_gl_bs AS
+  SELECT A.int_typeid, T.var_name AS `Type`, X.P_ACC, A.var_name AS P_ACC_NAME,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 1, X.X, 0)) AS M1, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 2, X.X, 0)) AS M2,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 3, X.X, 0)) AS M3, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 4, X.X, 0)) AS M4,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 5, X.X, 0)) AS M5, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 6, X.X, 0)) AS M6,
@@ -3831,8 +3818,31 @@ BEGIN
            WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)) X
     INNER JOIN dorvolio_mt_acc A ON A.var_id = X.P_ACC LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
    WHERE A.int_typeid BETWEEN 1 AND 10 AND X.K <= 12
-   GROUP BY A.int_typeid, T.var_name, X.P_ACC, A.var_name
-   ORDER BY A.int_typeid, CASE WHEN D5 <> 'Z-A' THEN X.P_ACC END, CASE WHEN D5 = 'Z-A' THEN X.P_ACC END DESC;
+   GROUP BY A.int_typeid, T.var_name, X.P_ACC, A.var_name;
+END$$
+
+-- Balance Sheet by Month (M005D002_M1): the month-end balances of DORVOLIO_PRO_REP_GL_BS_MONTH; a
+-- month opens the account's detail as of that month end, the account's name as of P3.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D002_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D002_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_GL_BS_MONTH(P3, P4, P5);
+  SELECT `Type`, P_ACC, P_ACC_NAME, M1, M2, M3, M4, M5, M6, M7, M8, M9, M10, M11, M12 FROM rep_gl_bs
+   ORDER BY int_typeid, CASE WHEN D5 <> 'Z-A' THEN P_ACC END, CASE WHEN D5 = 'Z-A' THEN P_ACC END DESC;
+  DROP TEMPORARY TABLE rep_gl_bs;
+END$$
+
+-- Balance Sheet by Month with Previous Year (M005D008_M1): as M005D002_M1, with each balance as of
+-- P3 a year before.
+DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_RPT_M005D008_M1`$$
+CREATE PROCEDURE `DORVOLIO_PRO_REP_RPT_M005D008_M1`(IN D1 VARCHAR(50), IN D2 VARCHAR(5), IN D3 VARCHAR(10), IN D4 VARCHAR(50), IN D5 VARCHAR(5),
+  IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
+BEGIN
+  CALL DORVOLIO_PRO_REP_GL_BS_MONTH(P3, P4, P5);
+  SELECT `Type`, P_ACC, P_ACC_NAME, M1, M2, M3, M4, M5, M6, M7, M8, M9, M10, M11, M12, `Previous Year` FROM rep_gl_bs
+   ORDER BY int_typeid, CASE WHEN D5 <> 'Z-A' THEN P_ACC END, CASE WHEN D5 = 'Z-A' THEN P_ACC END DESC;
+  DROP TEMPORARY TABLE rep_gl_bs;
 END$$
 
 -- Income Statement (M005D004_M1): T0 the revenue and expense accounts P4..P5 (types 11-15) with
