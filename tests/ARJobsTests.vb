@@ -88,9 +88,14 @@ Public Class ARJobsTests
 
     ''' <summary>A new invoice of Qty of TAR-I at Price, saved and posted through AR_IN; its number.</summary>
     Private Shared Function PostedInvoice(Qty As Double, Price As Double) As String
-        Dim I As Lib2.AR_IN = Nothing
-        Answer(Sub() I = New Lib2.AR_IN)
-        Using I
+        Return Posted(Of Lib2.AR_IN)(Qty, Price)
+    End Function
+
+    ''' <summary>A document of form TF (invoice, credit note) with a line of Qty at Price, saved and posted; its id.</summary>
+    Private Shared Function Posted(Of TF As {Form, New})(Qty As Double, Price As Double) As String
+        Dim I As Object = Nothing
+        Answer(Sub() I = New TF)
+        Using CType(I, Form)
             Answer(Sub()
                        NewDocument(I) : AddLine(I, Qty, Price)
                        I.Click_Save()
@@ -525,17 +530,7 @@ Public Class ARJobsTests
     Public Sub Refund_Pays_A_Credit_Note_Back_In_Cash()
         WithSales(Sub()
                       PostedInvoice(1, 10)
-                      Dim Cn As String
-                      Dim N As Lib2.AR_CN = Nothing
-                      Answer(Sub() N = New Lib2.AR_CN)
-                      Using N
-                          Answer(Sub()
-                                     NewDocument(N) : AddLine(N, 1, 10)
-                                     N.Click_Save()
-                                     N.Click_Post()
-                                 End Sub)
-                          Cn = C(N, "T_ID").Text
-                      End Using
+                      Dim Cn As String = Posted(Of Lib2.AR_CN)(1, 10)
                       ' The refund made from the credit note takes all 11 of it back.
                       Dim Rf As String
                       Dim F As Lib2.AR_RF = Nothing
@@ -589,17 +584,7 @@ Public Class ARJobsTests
     Public Sub Refund_Applied_To_Accounts_Uses_Up_The_Credit_A_Receipt_Can_Apply()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)
-                      Dim Cn As String
-                      Dim N As Lib2.AR_CN = Nothing
-                      Answer(Sub() N = New Lib2.AR_CN)
-                      Using N
-                          Answer(Sub()
-                                     NewDocument(N) : AddLine(N, 1, 10)
-                                     N.Click_Save()
-                                     N.Click_Post()
-                                 End Sub)
-                          Cn = C(N, "T_ID").Text
-                      End Using
+                      Dim Cn As String = Posted(Of Lib2.AR_CN)(1, 10)
                       ' Of its 11, 2 go back in cash and 1 to account 4200, as the refund's Apply to GL leaves them.
                       Dim F As Lib2.AR_RF = Nothing
                       Answer(Sub() F = New Lib2.AR_RF)
@@ -684,17 +669,7 @@ Public Class ARJobsTests
     Public Sub Receipt_Takes_Part_In_Cash_And_Applies_A_Credit_Note_For_The_Rest()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)
-                      Dim Cn As String
-                      Dim N As Lib2.AR_CN = Nothing
-                      Answer(Sub() N = New Lib2.AR_CN)
-                      Using N
-                          Answer(Sub()
-                                     NewDocument(N) : AddLine(N, 1, 10)
-                                     N.Click_Save()
-                                     N.Click_Post()
-                                 End Sub)
-                          Cn = C(N, "T_ID").Text
-                      End Using
+                      Dim Cn As String = Posted(Of Lib2.AR_CN)(1, 10)
                       ' 11 in cash, the credit note's 11 applied to the same invoice (AR_PY_APP).
                       Dim Rc As String
                       Dim P As Lib2.AR_PY = Nothing

@@ -26,7 +26,8 @@ Public Class MastersJobsTests
 
     ''' <summary>
     ''' Adds a record on a new form of type TF (Fields typed in, one ship address through MT_SHIP_ADDR),
-    ''' saves it, reopens it on a fresh form as B_ID does (ARR_INDEX slot Slot) and checks what came back.
+    ''' saves it, reopens it on a fresh form as B_ID does (ARR_INDEX slot Slot) and checks what came back,
+    ''' the address's Street too as E beside Ship To shows it and dorvolio_mt_ship_addr holds it.
     ''' </summary>
     Private Sub AddWithShipAddressAndReopen(Of TF As {Form, New})(FormID As String, Table As String, Slot As Integer, NameBox As String, Fields As String())
         Dim Id As String = ""
@@ -42,7 +43,7 @@ Public Class MastersJobsTests
                             C(F, Fields(i)).Text = Fields(i + 1)
                         Next
                         OnDialog(Of MT.MT_SHIP_ADDR)(Sub(D)
-                                                         D.T_ADDR_NAME.Text = "Warehouse A" : D.T_ADDR.Text = "Street 271"
+                                                         D.T_ADDR_NAME.Text = "Warehouse A" : D.T_ADDR.Text = "Street 271" : D.T_ADDR_2.Text = "Street 24"
                                                          D.B_OK.PerformClick()
                                                      End Sub, Sub() CType(C(F, "B_SHIP_ADD"), Button).PerformClick())
                         TestDb.CloseMessages(Sub() L.M_SAVE.PerformClick())
@@ -53,6 +54,12 @@ Public Class MastersJobsTests
                         CustomModule.ARR_INDEX(Slot) = CustomModule.INDEX_NUM(Table, Id, "")
                         CType(C(F, "B_N"), Button).PerformClick()
                         Assert.Equal({Id, "Test I11", "Warehouse A", "Street 271"}, {"T_ID", NameBox, "T_ADDR_NAME", "T_SHIP"}.Select(Function(N) C(F, N).Text))
+                        Dim Street As String = Nothing
+                        TestDb.Answer(Sub() CType(C(F, "B_SHIP_EDIT"), Button).PerformClick(), Function(W)
+                                                                                                  If TypeOf W Is MT.MT_SHIP_ADDR Then Street = CType(W, MT.MT_SHIP_ADDR).T_ADDR_2.Text
+                                                                                                  Return False
+                                                                                              End Function)
+                        Assert.Equal({"Street 24", "Street 24"}, {Street, Convert.ToString(TestDb.Scalar("SELECT var_addr2 FROM dorvolio_mt_ship_addr WHERE var_num = '" & Id & "'"))})
                     End Using
                 Finally
                     CustomModule.DeleteTable(Table, {"var_id", "=", Id})

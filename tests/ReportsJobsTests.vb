@@ -24,24 +24,6 @@ Public Class ReportsJobsTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>
-    ''' Report Code as the report selector's Print shows it (the tree that lists it needs a licence, so
-    ''' the report is chosen by its id): its first layout and sort, its criteria with each box named
-    ''' in Boxes given the text that follows it.
-    ''' </summary>
-    Private Shared Function Print(F As Reports.RPT_CTRL, Code As String, ParamArray Boxes() As String) As Reports.CrystalView
-        F.MyReportOption(Code, 0)
-        F.MyInitializeCriteria(Code, 0)
-        For i As Integer = 0 To Boxes.Length - 1 Step 2
-            F.Controls.Find(Boxes(i), True).Single.Text = Boxes(i + 1)
-        Next
-        Dim Layout As ComboBox = F.Controls.Find("C_NAME", True).Single
-        Dim V As New Reports.CrystalView With {.Name = Code, .Text = Layout.Text, .RepPath = RptDir & "\" & Layout.SelectedValue}
-        V.ValueDefault.AddRange(New Object() {"ADMIN", 0S, "USD", F.Controls.Find("C_SORT", True).Single.Text, F.Controls.Find("C_SORT_1", True).Single.Text})
-        V.Value.AddRange(F.MyParamValue(Code))
-        Return V
-    End Function
-
     ''' <summary>Removes the rows these tests add (also what a broken run left).</summary>
     Private Shared Sub Clean()
         TestDb.Connect()
@@ -103,23 +85,22 @@ Public Class ReportsJobsTests
         CustomModule.InsertTable("dorvolio_ap_py", "var_id", "TRP-P1", "var_venid", "TRPV", "dat_date", #3/20/2024#, "var_cur", "USD", "dou_amt", 60, "dou_funamt", 60, "var_status", "Posted")
         CustomModule.InsertTable("dorvolio_ap_py_det", "var_id", "TRP-P1", "int_line", 1, "var_docid", "TRP-A1", "dou_amt", 60)
         Try
-            Using Main As New MT.MAIN, F As New Reports.RPT_CTRL
+            Using Main As New MT.MAIN
                 CustomModule.F = Main : Main.Show()
-                F.Show()
-                Dim V As Reports.CrystalView = Print(F, "M001D002", "T_VENDOR", "TRPV", "TO_T_VENDOR", "TRPW")
-                Dim Summary As DataGridView = Show(V)(0)
-                Assert.Equal({"|TRPW|7|0|7", "TRPG|TRPV|140|60|80"}, Rows(Summary, "P_VEN_GRO", "P_VEN", "Invoices", "Payments", "Net Change"))
-                DoubleClick(Summary, 1, "P_VEN_NAME")
-                Dim Detail As Reports.CrystalView = Main.MdiChildren.OfType(Of Reports.CrystalView).Single(Function(W) W IsNot V)
-                Assert.EndsWith("M001D002_D1.RPT", Detail.RepPath)
-                Dim Documents As DataGridView = Show(Detail)(0)
-                Assert.Equal({"AP-IN|TRP-A1|100", "AP-IN|TRP-A2|40", "AP-PY|TRP-P1|-60"}, Rows(Documents, "P_MODULE", "P_ID", "Amount"))
-                DoubleClick(Documents, 1, "P_ID")
-                Dim Invoice As Lib1.AP_IN = Main.MdiChildren.OfType(Of Lib1.AP_IN).Single
-                Assert.Equal("TRP-A2", Invoice.Controls.Find("T_ID", True).Single.Text)
-                Invoice.Close()
-                Detail.Close()
-                V.Close()
+                Using V As Reports.CrystalView = Print("M001D002", 0, "T_VENDOR", "TRPV", "TO_T_VENDOR", "TRPW")
+                    Dim Summary As DataGridView = Shown(V)(0)
+                    Assert.Equal({"|TRPW|7|0|7", "TRPG|TRPV|140|60|80"}, Rows(Summary, "P_VEN_GRO", "P_VEN", "Invoices", "Payments", "Net Change"))
+                    Drill(Summary, 1, "P_VEN_NAME")
+                    Dim Detail As Reports.CrystalView = Opened(Main, V)
+                    Assert.EndsWith("M001D002_D1.RPT", Detail.RepPath)
+                    Dim Documents As DataGridView = Shown(Detail)(0)
+                    Assert.Equal({"AP-IN|TRP-A1|100", "AP-IN|TRP-A2|40", "AP-PY|TRP-P1|-60"}, Rows(Documents, "P_MODULE", "P_ID", "Amount"))
+                    Drill(Documents, 1, "P_ID")
+                    Dim Invoice As Lib1.AP_IN = Main.MdiChildren.OfType(Of Lib1.AP_IN).Single
+                    Assert.Equal("TRP-A2", Invoice.Controls.Find("T_ID", True).Single.Text)
+                    Invoice.Close()
+                    Detail.Close()
+                End Using
             End Using
         Finally
             Clean()
@@ -137,23 +118,22 @@ Public Class ReportsJobsTests
         CustomModule.InsertTable("dorvolio_ar_py", "var_id", "TRP-R1", "var_cusid", "TRPC", "dat_date", #3/20/2024#, "var_cur", "USD", "dou_amt", 60, "dou_funamt", 60, "var_status", "Posted")
         CustomModule.InsertTable("dorvolio_ar_py_det", "var_id", "TRP-R1", "int_line", 1, "var_docid", "TRP-I1", "dou_amt", 60)
         Try
-            Using Main As New MT.MAIN, F As New Reports.RPT_CTRL
+            Using Main As New MT.MAIN
                 CustomModule.F = Main : Main.Show()
-                F.Show()
-                Dim V As Reports.CrystalView = Print(F, "M002D009", "T_CUSTOMER", "TRPC", "TO_T_CUSTOMER", "TRPC")
-                Dim Summary As DataGridView = Show(V)(0)
-                Assert.Equal({"AR-IN|TRP-I1|100|60|40", "AR-IN|TRP-I2|40|0|40"}, Rows(Summary, "P_MODULE", "P_ID", "Amount", "Received", "Left"))
-                DoubleClick(Summary, 0, "P_ID")
-                Dim Detail As Reports.CrystalView = Main.MdiChildren.OfType(Of Reports.CrystalView).Single(Function(W) W IsNot V)
-                Assert.EndsWith("M002D009_D1.RPT", Detail.RepPath)
-                Dim Settled As DataGridView = Show(Detail)(0)
-                Assert.Equal({"AR-IN|TRP-I1|100", "AR-PY|TRP-R1|40"}, Rows(Settled, "P_MODULE", "P_ID", "Left"))
-                DoubleClick(Settled, 1, "P_ID")
-                Dim Receipt As Lib2.AR_PY = Main.MdiChildren.OfType(Of Lib2.AR_PY).Single
-                Assert.Equal("TRP-R1", Receipt.Controls.Find("T_ID", True).Single.Text)
-                Receipt.Close()
-                Detail.Close()
-                V.Close()
+                Using V As Reports.CrystalView = Print("M002D009", 0, "T_CUSTOMER", "TRPC", "TO_T_CUSTOMER", "TRPC")
+                    Dim Summary As DataGridView = Shown(V)(0)
+                    Assert.Equal({"AR-IN|TRP-I1|100|60|40", "AR-IN|TRP-I2|40|0|40"}, Rows(Summary, "P_MODULE", "P_ID", "Amount", "Received", "Left"))
+                    Drill(Summary, 0, "P_ID")
+                    Dim Detail As Reports.CrystalView = Opened(Main, V)
+                    Assert.EndsWith("M002D009_D1.RPT", Detail.RepPath)
+                    Dim Settled As DataGridView = Shown(Detail)(0)
+                    Assert.Equal({"AR-IN|TRP-I1|100", "AR-PY|TRP-R1|40"}, Rows(Settled, "P_MODULE", "P_ID", "Left"))
+                    Drill(Settled, 1, "P_ID")
+                    Dim Receipt As Lib2.AR_PY = Main.MdiChildren.OfType(Of Lib2.AR_PY).Single
+                    Assert.Equal("TRP-R1", Receipt.Controls.Find("T_ID", True).Single.Text)
+                    Receipt.Close()
+                    Detail.Close()
+                End Using
             End Using
         Finally
             Clean()
