@@ -85,14 +85,14 @@ Public Class AP_PY_APP
         ' Mono ends the edit of the empty last row before that row joins the grid (its cells still
         ' read empty here), so the row is read once it has joined.
         BeginInvoke(New Action(Sub()
-        Dim Grid As DataGridView = sender
-        Dim Cell As DataGridViewCell = Grid(e.ColumnIndex, e.RowIndex)
-        If Cell.OwningColumn Is COL_ACC Then
-            Grid(COL_ACC_NAME.Index, e.RowIndex).Value = AccountName(Cell.Value)
-        ElseIf Cell.OwningColumn Is COL_APP OrElse Cell.OwningColumn Is COL_AMT Then
-            Cell.Value = ToDouble(Cell.Value, DecAmt)
-        End If
-        Calculate()
+                                   Dim Grid As DataGridView = sender
+                                   Dim Cell As DataGridViewCell = Grid(e.ColumnIndex, e.RowIndex)
+                                   If Cell.OwningColumn Is COL_ACC Then
+                                       Grid(COL_ACC_NAME.Index, e.RowIndex).Value = AccountName(Cell.Value)
+                                   ElseIf Cell.OwningColumn Is COL_APP OrElse Cell.OwningColumn Is COL_AMT Then
+                                       Cell.Value = ToDouble(Cell.Value, DecAmt)
+                                   End If
+                                   Calculate()
                                End Sub))
     End Sub
 

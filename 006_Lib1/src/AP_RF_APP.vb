@@ -58,12 +58,12 @@ Public Class AP_RF_APP
         ' Mono ends the edit of the empty last row before that row joins the grid (its cells still
         ' read empty here), so the row is read once it has joined.
         BeginInvoke(New Action(Sub()
-        If e.ColumnIndex = COL_ACC.Index Then
-            DGV1(COL_ACC_NAME.Index, e.RowIndex).Value = AccountName(DGV1(e.ColumnIndex, e.RowIndex).Value)
-        ElseIf e.ColumnIndex = COL_AMT.Index Then
-            DGV1(e.ColumnIndex, e.RowIndex).Value = ToDouble(DGV1(e.ColumnIndex, e.RowIndex).Value, DecAmt)
-        End If
-        Calculate()
+                                   If e.ColumnIndex = COL_ACC.Index Then
+                                       DGV1(COL_ACC_NAME.Index, e.RowIndex).Value = AccountName(DGV1(e.ColumnIndex, e.RowIndex).Value)
+                                   ElseIf e.ColumnIndex = COL_AMT.Index Then
+                                       DGV1(e.ColumnIndex, e.RowIndex).Value = ToDouble(DGV1(e.ColumnIndex, e.RowIndex).Value, DecAmt)
+                                   End If
+                                   Calculate()
                                End Sub))
     End Sub
 
