@@ -3568,7 +3568,7 @@ BEGIN
    WHERE DORVOLIO_FUN_REP_RANGE(T.var_locid, P4, P5) AND DORVOLIO_FUN_REP_RANGE(COALESCE(I.var_groupid, ''), P6, P7)
      AND DORVOLIO_FUN_REP_RANGE(T.var_itemid, P8, P9)
      AND (DORVOLIO_FUN_REP_BEFORE(T.dat_date, P1, P2) OR DORVOLIO_FUN_REP_PERIOD(T.dat_date, P1, P2, P3))
-   GROUP BY T.var_locid, L.var_name, T.var_itemid, I.var_name, I.var_uomid, T.int_batchno, T.int_lotid, S.var_name;
+   GROUP BY T.var_locid, L.var_name, T.var_itemid, I.var_name, I.var_uomid, T.int_batchno, IFNULL(T.int_lotid, 0), S.var_name;
 END$$
 
 -- Inventory Movement Lot Summary (M003D001_M1): what came in and went out in the period P1..P3

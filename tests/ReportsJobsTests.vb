@@ -339,6 +339,29 @@ Public Class ReportsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Inventory_Balance_By_Batch_Shows_A_Batch_In_One_Row_Whatever_Document_Wrote_Its_Lot()
+        CleanDrill()
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "TRP-I", "var_name", "TRP item", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "TRP-L", "var_name", "TRP store")
+        ' Batch 990001: 10 in by an adjustment (no lot stored as NULL), 4 out by a sale (no lot stored as 0).
+        CustomModule.InsertTable("dorvolio_sl_ic_tran", "var_modid", "IC-IA", "var_docid", "TRP-A1", "int_line", 1, "var_itemid", "TRP-I", "var_locid", "TRP-L",
+                                 "int_batchno", 990001, "dat_date", #3/5/2024#, "dou_qty", 10, "dou_cost", 2)
+        CustomModule.InsertTable("dorvolio_sl_ic_tran", "var_modid", "AR-IN", "var_docid", "TRP-S1", "int_line", 1, "var_itemid", "TRP-I", "var_locid", "TRP-L",
+                                 "int_batchno", 990001, "int_lotid", 0, "dat_date", #3/6/2024#, "dou_qty", -4, "dou_cost", 2)
+        Try
+            Using Main As New MT.MAIN
+                CustomModule.F = Main : Main.Show()
+                Using V As Reports.CrystalView = Print("M003D004", 1, "C_Dates", "Range", "D_Dates", #3/1/2024#, "TO_D_Dates", #4/30/2024#,
+                                                       "T_LOCATION", "TRP-L", "TO_T_LOCATION", "TRP-L", "T_ITEM", "TRP-I", "TO_T_ITEM", "TRP-I")
+                    Assert.Equal({"990001|0|10|4|6"}, Rows(Shown(V)(0), "P_BATCH", "Opening", "In", "Out", "Closing"))
+                End Using
+            End Using
+        Finally
+            CleanDrill()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Income_Statement_By_Month_Opens_The_Accounts_Detail_Of_The_Month_Clicked()
         Clean()
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP1", "var_name", "TRP cost", "int_typeid", 13)
