@@ -3757,20 +3757,22 @@ RETURN CASE WHEN YEAR(D) <> YEAR(P3) THEN IF(P_IS = 1, 0, IF(YEAR(D) < YEAR(P3),
 
 -- The balances of the asset, liability and equity accounts P4..P5 (types 1-10) as of P3 (P1 "All":
 -- of every posted line), and as of the same date a year before, into the temporary table rep_gl_bs
--- the balance sheets read (M005D001_M1, M005D007_M1).
+-- the balance sheets read (M005D001_M1, M005D007_M1). The revenue and expense accounts (11-15) give
+-- one equity line, the earnings up to that date (Net Profit (Loss), no account).
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_GL_BS`$$
 CREATE PROCEDURE `DORVOLIO_PRO_REP_GL_BS`(IN P1 VARCHAR(50), IN P2 DATETIME, IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
 BEGIN
   DROP TEMPORARY TABLE IF EXISTS rep_gl_bs;
   CREATE TEMPORARY TABLE rep_gl_bs AS
-  SELECT A.int_typeid, T.var_name AS `Type`, D.var_accid AS P_ACC, A.var_name AS P_ACC_NAME,
+  SELECT A.int_typeid, T.var_name AS `Type`, A.P_ACC, A.var_name AS P_ACC_NAME,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(D.dou_debit - D.dou_credit) AS `Amount`,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(DATE(H.dat_date) <= DATE(P3) - INTERVAL 1 YEAR, D.dou_debit - D.dou_credit, 0)) AS `Previous Year`
     FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
-    INNER JOIN dorvolio_mt_acc A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+    INNER JOIN (SELECT var_id, IF(int_typeid > 10, NULL, var_id) AS P_ACC, IF(int_typeid > 10, 'Net Profit (Loss)', var_name) AS var_name,
+               LEAST(int_typeid, 10) AS int_typeid FROM dorvolio_mt_acc) A ON A.var_id = D.var_accid LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
    WHERE H.var_status = 'Posted' AND A.int_typeid BETWEEN 1 AND 10 AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)
      AND DORVOLIO_FUN_REP_PERIOD(H.dat_date, IF(UPPER(P1) = 'ALL', 'All', 'AS OF'), P2, P3)
-   GROUP BY A.int_typeid, T.var_name, D.var_accid, A.var_name;
+   GROUP BY A.int_typeid, T.var_name, A.P_ACC, A.var_name;
 END$$
 
 -- Balance Sheet (M005D001_M1): the balances of DORVOLIO_PRO_REP_GL_BS; a row opens the account's
@@ -3799,13 +3801,14 @@ END$$
 
 -- The balances of the asset, liability and equity accounts P4..P5 at each month end (M1..M12) of
 -- the year of P3, P3 itself in its month, and as of P3 a year before, into the temporary table
--- rep_gl_bs the balance sheets by month read (M005D002_M1, M005D008_M1).
+-- rep_gl_bs the balance sheets by month read (M005D002_M1, M005D008_M1); the earnings as in
+-- DORVOLIO_PRO_REP_GL_BS.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_REP_GL_BS_MONTH`$$
 CREATE PROCEDURE `DORVOLIO_PRO_REP_GL_BS_MONTH`(IN P3 DATETIME, IN P4 VARCHAR(50), IN P5 VARCHAR(50))
 BEGIN
   DROP TEMPORARY TABLE IF EXISTS rep_gl_bs;
   CREATE TEMPORARY TABLE rep_gl_bs AS
-  SELECT A.int_typeid, T.var_name AS `Type`, X.P_ACC, A.var_name AS P_ACC_NAME,
+  SELECT A.int_typeid, T.var_name AS `Type`, A.P_ACC, A.var_name AS P_ACC_NAME,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 1, X.X, 0)) AS M1, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 2, X.X, 0)) AS M2,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 3, X.X, 0)) AS M3, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 4, X.X, 0)) AS M4,
          DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 5, X.X, 0)) AS M5, DORVOLIO_FUN_REP_ACC_SIGN(A.int_typeid) * SUM(IF(X.K <= 6, X.X, 0)) AS M6,
@@ -3816,9 +3819,10 @@ BEGIN
     FROM (SELECT D.var_accid AS P_ACC, H.dat_date, DORVOLIO_FUN_REP_MONTH(H.dat_date, P3, 0) AS K, D.dou_debit - D.dou_credit AS X
             FROM dorvolio_gl_je_det D INNER JOIN dorvolio_gl_je H ON H.int_jid = D.int_jid
            WHERE H.var_status = 'Posted' AND DORVOLIO_FUN_REP_RANGE(D.var_accid, P4, P5)) X
-    INNER JOIN dorvolio_mt_acc A ON A.var_id = X.P_ACC LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
+    INNER JOIN (SELECT var_id, IF(int_typeid > 10, NULL, var_id) AS P_ACC, IF(int_typeid > 10, 'Net Profit (Loss)', var_name) AS var_name,
+               LEAST(int_typeid, 10) AS int_typeid FROM dorvolio_mt_acc) A ON A.var_id = X.P_ACC LEFT JOIN dorvolio_mt_acc_type T ON T.var_id = A.int_typeid
    WHERE A.int_typeid BETWEEN 1 AND 10 AND X.K <= 12
-   GROUP BY A.int_typeid, T.var_name, X.P_ACC, A.var_name;
+   GROUP BY A.int_typeid, T.var_name, A.P_ACC, A.var_name;
 END$$
 
 -- Balance Sheet by Month (M005D002_M1): the month-end balances of DORVOLIO_PRO_REP_GL_BS_MONTH; a

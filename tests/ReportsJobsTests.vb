@@ -398,6 +398,33 @@ Public Class ReportsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Balance_Sheets_Carry_The_Earnings_In_Equity_So_They_Balance_In_Each_Month()
+        Clean()
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP1", "var_name", "TRP cash", "int_typeid", 1)
+        CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP2", "var_name", "TRP sales", "int_typeid", 11)
+        ' Sales of 120 for cash in February, 30 of them returned in March.
+        For Each J As Object() In New Object()() {New Object() {"TRP-J1", #2/10/2024#, "TRP1", "TRP2", 120}, New Object() {"TRP-J2", #3/5/2024#, "TRP2", "TRP1", 30}}
+            CustomModule.InsertTable("dorvolio_gl_je", "var_id", J(0), "dat_date", J(1), "var_status", "Posted", "var_desc", "ReportsJobsTests")
+            Dim Jid As Object = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", J(0)}, Nothing, Nothing)(0)(0)
+            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 1, "var_accid", J(2), "dou_debit", J(4))
+            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 2, "var_accid", J(3), "dou_credit", J(4))
+        Next
+        Try
+            Using Main As New MT.MAIN
+                CustomModule.F = Main : Main.Show()
+                Using V As Reports.CrystalView = Print("M005D001", 0, "C_Dates", "Range", "TO_D_Dates", #3/31/2024#, "T_ACCOUNT", "TRP1", "TO_T_ACCOUNT", "TRP2")
+                    Assert.Equal({"Cash and Bank|TRP cash|90", "Equity|Net Profit (Loss)|90"}, Rows(Shown(V)(0), "Type", "P_ACC_NAME", "Amount"))
+                End Using
+                Using V As Reports.CrystalView = Print("M005D002", 0, "C_Dates", "Range", "TO_D_Dates", #3/31/2024#, "T_ACCOUNT", "TRP1", "TO_T_ACCOUNT", "TRP2")
+                    Assert.Equal({"TRP1|0|120|90", "|0|120|90"}, Rows(Shown(V)(0), "P_ACC", "M1", "M2", "M3"))
+                End Using
+            End Using
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Card_History_Opens_The_Cards_Running_Balance_And_A_Transaction_Opens_It()
         CleanDrill()
         CustomModule.InsertTable("pos_card", "var_id", "TRP-K1", "var_typeid", "TRP")
