@@ -79,7 +79,7 @@ Partial Public Class SYS_IE
 
                 ' Each entry of SHEET1 and its lines of SHEET2 become rows of ImportedRecords and
                 ' FundingRows, in the columns table 11 lists.
-                .ReceiptRows.Rows.Cast(Of DataRow).ToList().ForEach(Sub(r) AddSheetDocument(IMP.ImportDataSet.Tables(11), r, IMP.LocationTable, IMP.ImportedRecords, IMP.FundingRows, IMP.ImportDataSet.Tables(0), IMP.ImportDataSet.Tables(12)))
+                .ReceiptRows.Rows.Cast(Of DataRow).ToList().ForEach(Sub(r) AddSheetDocument(IMP.ImportDataSet.Tables(11), r, IMP.LocationTable, IMP.ImportedRecords, IMP.FundingRows, IMP.ImportDataSet.Tables(0), IMP.ImportDataSet.Tables(12), IMP.FundPrecision))
 
                 Dim DR As DataRow = .ReceiptRows.Rows.Cast(Of DataRow).Where(AddressOf .IsNewEntry).Select(AddressOf SelectPostedEntryRow).FirstOrDefault
 

@@ -37,7 +37,7 @@ Partial Public Class SYS_IE
             End If
             ' Each quotation of SHEET1 and its lines of SHEET2 become rows of ImportTable and
             ' FundsTable, from the sheets' values as they were typed.
-            ReferenceRows.Rows.Cast(Of DataRow).ToList.ForEach(Sub(y) AddSheetDocument(ReferenceData.Tables(12), y, SourceRows, ImportTable, FundsTable, ReferenceData.Tables(0), ReferenceData.Tables(13)))
+            ReferenceRows.Rows.Cast(Of DataRow).ToList.ForEach(Sub(y) AddSheetDocument(ReferenceData.Tables(12), y, SourceRows, ImportTable, FundsTable, ReferenceData.Tables(0), ReferenceData.Tables(13), CurrencyPrecision))
             ' Sheet1 values are trimmed, padded and lowercased before any lookup below, so the
             ' checks compare the same form the reference data holds. PadLeft never shortens a
             ' value. For example, an entry number of "42" with UnitPrecision 5 becomes "00042",

@@ -50,7 +50,7 @@ Partial Public Class SYS_IE
             Dim _Entry As DataRow
             ' Each order of SHEET1 and its lines of SHEET2 become rows of DtSO and DtSOD.
             DtSheet1.Rows.Cast(Of DataRow).ToList.ForEach(Sub(R)
-                                                              AddSheetDocument(DsDB.Tables(12), R, DtSheet2, DtSO, DtSOD, DsDB.Tables(0), DsDB.Tables(13))
+                                                              AddSheetDocument(DsDB.Tables(12), R, DtSheet2, DtSO, DtSOD, DsDB.Tables(0), DsDB.Tables(13), RecAMT)
                                                           End Sub)
 
             If IsUserCancel Then

@@ -290,9 +290,13 @@ Partial Public Class SYS_IE
     ''' Headers and Lines. A document or line kept already (OldHeaders found by {Entry No, "Open"},
     ''' OldLines by {Entry No, Line}) starts from its stored values; then it takes the sheets'
     ''' columns (Columns: var_sheet, var_col, var_field of dorvolio_sys_imp_exp_col). A blank cell
-    ''' leaves the field empty; a tick (VAT, WHT) is 1 or 0 in the sheet.
+    ''' leaves the field empty; a tick (VAT, WHT) is 1 or 0 in the sheet. Then, as the document's
+    ''' window saves it, each home-currency amount (dou_fun*) is its amount times the rate (0 or
+    ''' less counts as 1) in Dec decimals, a line's net its sub total less its discount, what the
+    ''' lines leave of the document's discount and taxes goes to its last line, and a line takes
+    ''' the document's type.
     ''' </summary>
-    Friend Shared Sub AddSheetDocument(ByVal Columns As DataTable, ByVal Header As DataRow, ByVal Sheet2 As DataTable, ByVal Headers As DataTable, ByVal Lines As DataTable, ByVal OldHeaders As DataTable, ByVal OldLines As DataTable)
+    Friend Shared Sub AddSheetDocument(ByVal Columns As DataTable, ByVal Header As DataRow, ByVal Sheet2 As DataTable, ByVal Headers As DataTable, ByVal Lines As DataTable, ByVal OldHeaders As DataTable, ByVal OldLines As DataTable, ByVal Dec As Integer)
         Dim Fill As Action(Of DataRow, DataRow, String) = Sub(Target, Source, Sheet)
                                                               For Each M As DataRow In Columns.Select("var_sheet = '" & Sheet & "' AND var_field <> ''")
                                                                   If Not Source.Table.Columns.Contains(M("var_col")) Then Continue For
@@ -304,14 +308,25 @@ Partial Public Class SYS_IE
         Dim H As DataRow = Headers.NewRow
         If Old IsNot Nothing Then H.ItemArray = Headers.Columns.Cast(Of DataColumn).Select(Function(C) Old(C.ColumnName)).ToArray
         Fill(H, Header, "SHEET1")
+        Dim Rate As Double = If(ToDouble(H("dou_rate")) <= 0, 1, ToDouble(H("dou_rate")))
+        Dim ToFun As Action(Of DataRow, String, String) = Sub(R, Fun, Amount) If R.Table.Columns.Contains(Fun) AndAlso R.Table.Columns.Contains(Amount) Then R(Fun) = ToDouble(ToDouble(R(Amount)) * Rate, Dec)
+        For Each F As String In {"sub", "disdol", "taxdol", "taxdol1", "net"} : ToFun(H, "dou_fun" & F, "dou_" & F) : Next
         Headers.Rows.Add(H)
+        Dim Doc As New List(Of DataRow)
         For Each L As DataRow In Sheet2.Rows.Cast(Of DataRow).Where(Function(X) NullOK(X("Entry No")) = NullOK(Header("Entry No")))
             Dim OldLine As DataRow = OldLines.Rows.Find({NullOK(L("Entry No")), ToDouble(L("Line"), 0)})
             Dim D As DataRow = Lines.NewRow
             If OldLine IsNot Nothing Then D.ItemArray = Lines.Columns.Cast(Of DataColumn).Select(Function(C) OldLine(C.ColumnName)).ToArray
             Fill(D, L, "SHEET2")
-            Lines.Rows.Add(D)
+            For Each F As String In {"cost", "price", "comprice", "disdol", "taxdol", "taxdol1"} : ToFun(D, "dou_fun" & F, "dou_" & F) : Next
+            ToFun(D, "dou_funsub", "dou_amt")
+            If Lines.Columns.Contains("var_type") Then D("var_type") = H("var_type")
+            Lines.Rows.Add(D) : Doc.Add(D)
         Next
+        For Each F As String In {"dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1"}
+            If Doc.Count > 0 Then Doc.Last()(F) = ToDouble(ToDouble(Doc.Last()(F)) + ToDouble(H(F)) - Doc.Sum(Function(D) ToDouble(D(F))), Dec)
+        Next
+        Doc.ForEach(Sub(D) D("dou_funnet") = ToDouble(ToDouble(D("dou_funsub")) - ToDouble(D("dou_fundisdol")), Dec))
     End Sub
 #End Region
 
