@@ -520,6 +520,24 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Employees: an Employee ID that is not in the database is a new employee, added with the
+    ' name and salary of its row.
+    <Fact>
+    Public Sub Employee_Import_Adds_A_New_Employee_ID()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEEMP2", "var_name", "IE Dara")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "EXP_GENERAL", "IEEMP2", "IEEMP2")
+            SetCells(FilePath, "SHEET1", 2, 1, "IEEMP3", 2, 2, "IE Vanna", 2, 3, "IEEMP3", 2, 8, "750")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "ImportEmployees")
+            Assert.Equal({"IE Vanna", "IE Vanna", 750.0, False}, CustomModule.GetTable("dorvolio_mt_emp", "var_name, var_info1, num_info1, tin_inactive", Nothing, {"var_id", "=", "IEEMP3"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "IN", New String() {"IEEMP2", "IEEMP3"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Item groups (the item group form's Export and Import): a remark and a sale account typed in
     ' the sheet are kept, the inventory account stays.
     <Fact>

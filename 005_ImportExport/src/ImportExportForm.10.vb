@@ -22,6 +22,7 @@ Partial Public Class SYS_IE
             Dim Progress As Integer
 
             _dataSet.Tables(0).Rows.Clear()
+            SetColumnDefaults(_dataSet.Tables(0))
 
             Dim DtExcel = ExcelToDatatable(FilePath, "SHEET1")
             ' The sheet's rows start Unchanged, as a filled table's do, so the rows found below can
@@ -123,6 +124,9 @@ Partial Public Class SYS_IE
                     DtEmp = dt.Tables(0)
 
                     RowIndex = DtEmp.Rows.IndexOf(DtEmp.Rows.Find(rw.Code))
+                    ' An ID not in the database is a new employee, named as the employee window
+                    ' names one: its row goes with the rows written and is marked Added below.
+                    If RowIndex < 0 Then DtEmp = _dataSet.Tables(0) : RowIndex = DtEmp.Rows.IndexOf(DtEmp.Rows.Add(rw.Code)) : DtEmp.Rows(RowIndex).Item("var_name") = rw.Name.ItemCode
                     DtEmp.Rows(RowIndex).Item("var_code") = rw.Code
                     DtEmp.Rows(RowIndex).Item("var_info1") = rw.Name.ItemCode
                     DtEmp.Rows(RowIndex).Item("var_info4") = rw.EmpID.ItemCode
