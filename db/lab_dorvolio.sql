@@ -10657,11 +10657,11 @@ BEGIN
     IF M = 'MT_VEN_GRO' THEN SELECT var_id FROM dorvolio_mt_ven_gro; ELSE SELECT var_id FROM dorvolio_mt_cus_gro; END IF;
     SELECT var_groupid FROM dorvolio_mt_acc_set WHERE var_type = IF(M = 'MT_VEN_GRO', 'AP-GRO', 'AR-GRO') AND var_subgroupid = 'NA';
     SELECT 'GL_ACCOUNT' AS var_type, P1 AS var_form, var_id FROM dorvolio_mt_acc WHERE tin_inactive = 0;
-  ELSEIF M = 'AP_PO' THEN
-    -- T0 orders (id, status), T1 vendors with their currency, T2 classes, T3 employees,
+  ELSEIF M IN ('AP_PO', 'AP_PR') THEN
+    -- T0 orders or requests (id, status), T1 vendors with their currency, T2 classes, T3 employees,
     -- T4 locations, T5 items, T6 units of the items, T7 decimals of each currency, T8 those of
     -- the home currency, T9 payment terms.
-    SELECT var_id, var_status FROM dorvolio_ap_po;
+    IF M = 'AP_PR' THEN SELECT var_id, var_status FROM dorvolio_ap_pr; ELSE SELECT var_id, var_status FROM dorvolio_ap_po; END IF;
     SELECT var_id, var_name, var_cur FROM dorvolio_mt_ven WHERE tin_inactive = 0;
     SELECT var_id, var_name FROM dorvolio_mt_cla WHERE tin_inactive = 0;
     SELECT var_id, var_name FROM dorvolio_mt_emp WHERE tin_inactive = 0;
@@ -10953,6 +10953,18 @@ BEGIN
            D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
            D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`
       FROM dorvolio_ap_po H INNER JOIN dorvolio_ap_po_det D ON D.var_id = H.var_id
+     WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
+  ELSEIF M = 'AP_PR' THEN
+    -- SHEET1 the requests, SHEET2 their lines, each with the vendor picked for it.
+    SELECT var_id AS `Entry No`, var_type AS `Type`, var_empid AS `Employee ID`, COALESCE(var_claid, '') AS `Class ID`,
+           dat_date AS `Date (dd-MMM-YYYY)`, dat_due AS `Due Date (dd-MMM-YYYY)`, dou_rate AS `Exchange Rate`, COALESCE(var_ref, '') AS `Reference`,
+           COALESCE(var_desc, '') AS `Remark`, dou_disper AS `Discount %`, dou_taxper AS `VAT %`, dou_taxper1 AS `WHT %`
+      FROM dorvolio_ap_pr WHERE var_status = 'Open' AND (F IS NULL OR var_id >= F) AND (L IS NULL OR var_id <= L) ORDER BY var_id;
+    SELECT D.var_id AS `Entry No`, D.int_poline AS `PO Line No`, D.var_itemid AS `Item ID`, COALESCE(D.txt_desc, '') AS `Description`,
+           D.var_locid AS `Location ID`, COALESCE(D.var_claid, '') AS `Class ID`, D.var_uomid AS `Uom ID`, D.dou_qty AS `Quantity`,
+           D.dou_foc AS `FOC`, D.dou_cost AS `Cost`, D.dou_amt AS `Sub Total`, D.dou_disper AS `Discount %`, D.dou_disdol AS `Discount $`,
+           D.dou_net AS `Grand Total`, CAST(D.tin_vat AS SIGNED) AS `VAT (0 OR 1)`, CAST(D.tin_wht AS SIGNED) AS `WHT (0 OR 1)`, D.var_venid AS `Vendor ID`
+      FROM dorvolio_ap_pr H INNER JOIN dorvolio_ap_pr_det D ON D.var_id = H.var_id
      WHERE H.var_status = 'Open' AND (F IS NULL OR H.var_id >= F) AND (L IS NULL OR H.var_id <= L) ORDER BY D.var_id, D.int_line;
   ELSEIF M = 'MT_ITE' THEN
     -- Item List: the sheets as SYS_IE_ITE imports them. SHEET1 the items, the extra COGS columns

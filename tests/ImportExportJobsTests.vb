@@ -645,6 +645,41 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Purchase requests (the purchase request's Export and Import): the deleted request comes back
+    ' as AP_PR saved it, its requester, its currency (the line's vendor's), its line's vendor and
+    ' home amounts.
+    <Fact>
+    Public Sub Purchase_Request_Export_Then_Import_Brings_The_Request_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV12", "var_name", "IE Vendor 12", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE12", "var_name", "IE Requester 12")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI12", "var_name", "IE Item 12", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI12", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Dim Header As String = "var_type, var_empid, var_status, var_cur, dou_sub, dou_net, dou_funsub, dou_funnet"
+        Dim Line As String = "var_type, int_line, var_itemid, var_locid, var_uomid, dou_qty, dou_cost, dou_amt, dou_net, dou_funcost, dou_funsub, dou_funnet, var_venid"
+        Try
+            CustomModule.InsertTable("dorvolio_ap_pr", "var_id", "IEPR1", "var_type", "Purchase Inventory", "var_empid", "IEE12", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_sub", 37.5, "dou_net", 37.5, "dou_funsub", 37.5, "dou_funnet", 37.5)
+            CustomModule.InsertTable("dorvolio_ap_pr_det", "var_id", "IEPR1", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI12", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 3, "dou_cost", 12.5, "dou_amt", 37.5, "dou_net", 37.5, "dou_funcost", 12.5, "dou_funsub", 37.5, "dou_funnet", 37.5, "var_venid", "IEV12")
+            Dim Saved As Object() = CustomModule.GetTable("dorvolio_ap_pr", Header, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray
+            Dim SavedLine As Object() = CustomModule.GetTable("dorvolio_ap_pr_det", Line, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_PR, "purchase request"), FilePath, "EXP_GENERAL", "IEPR1", "IEPR1")
+            CustomModule.DeleteTable("dorvolio_ap_pr_det", {"var_id", "=", "IEPR1"})
+            CustomModule.DeleteTable("dorvolio_ap_pr", {"var_id", "=", "IEPR1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_PR, "purchase request"), FilePath, "ImportPurchaseRequests")
+            Assert.Equal(Saved, CustomModule.GetTable("dorvolio_ap_pr", Header, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal(SavedLine, CustomModule.GetTable("dorvolio_ap_pr_det", Line, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_pr_det", {"var_id", "=", "IEPR1"})
+            CustomModule.DeleteTable("dorvolio_ap_pr", {"var_id", "=", "IEPR1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI12"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI12"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE12"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV12"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Main items (MT_ITE_MAIN's Export and Import): a main item renamed in the sheet keeps its id,
     ' its item is named after it again and keeps its attribute's name and value as the form saves.
     <Fact>

@@ -402,10 +402,28 @@ Partial Public Class SYS_IE
 
     ''' <summary>
     ''' Tags a purchase request row with the first check it fails, in the "Is Exist" column the
-    ''' import reads: PPMS (type), ADMG (employee), Company Mas (class).
+    ''' import reads: PPMS (type), ADMG (employee), Company Mas (class); a line (SHEET2) with
+    ''' Merchandise (location), Class ID, Vendor ID, Product Mas (item) or Uom Mas. A deleted
+    ''' request gets the Remark the import looks for.
     ''' </summary>
     Private Sub CheckDataExist(ByVal Dr As DataRow)
         If Not Dr.Table.Columns.Contains("Is Exist") Then Dr.Table.Columns.Add("Is Exist")
+        Dr("Is Exist") = ""
+        If Dr.Table.Columns.Contains("Item ID") Then
+            If Not ExistRecord("dorvolio_mt_loc", {"var_id"}, {Dr("Location ID")}) Then
+                Dr("Is Exist") = "Merchandise"
+            ElseIf NullOK(Dr("Class ID")) <> "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {Dr("Class ID")}) Then
+                Dr("Is Exist") = "Class ID"
+            ElseIf Not ExistRecord("dorvolio_mt_ven", {"var_id"}, {Dr("Vendor ID")}) Then
+                Dr("Is Exist") = "Vendor ID"
+            ElseIf Not ExistRecord("dorvolio_mt_ite", {"var_id"}, {Dr("Item ID")}) Then
+                Dr("Is Exist") = "Product Mas"
+            ElseIf Not ExistRecord("dorvolio_mt_ite_uom", {"var_id", "var_uomid"}, {Dr("Item ID"), Dr("Uom ID")}) Then
+                Dr("Is Exist") = "Uom Mas"
+            End If
+            Exit Sub
+        End If
+        Dr("Remark") = If(ExistRecord("dorvolio_ap_pr", {"var_id", "var_status"}, {Dr("Entry No"), "Deleted"}), "Purchase Request Is Not Found", NullOK(Dr("Remark")))
         If NullOK(Dr("Type")) <> "Purchase Inventory" Then
             Dr("Is Exist") = "PPMS"
         ElseIf Not ExistRecord("dorvolio_mt_emp", {"var_id"}, {Dr("Employee ID")}) Then

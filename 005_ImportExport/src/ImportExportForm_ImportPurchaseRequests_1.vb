@@ -57,6 +57,7 @@ Partial Public Class SYS_IE
             Dt_Sheet1.Rows.Cast(Of DataRow).ToList.ForEach(Sub(Dr As DataRow)
                                                                 CheckDataExist(Dr)
                                                             End Sub)
+            Dt_Sheet2.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf CheckDataExist)
             ' Each check below reports only the first matching row and stops the import. The
             ' checks run in this order, so an earlier kind of error hides later ones.
             Dim DrFind As DataRow = (From D As DataRow In Dt_Sheet1.Rows Where D("Remark") = "Purchase Request Is Not Found" Select D).FirstOrDefault
@@ -133,6 +134,19 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
+            ' Each request is built as the purchase order import builds an order, in the currency
+            ' of its lines' vendor as on AP_PR; then its requester and each line's vendor are set.
+            Dim Context As New ImportContext7 With {.Owner = Me, .Ds = DsCompany, .DtMaster = Dt_1, .DtDetail = Dt_2, .DtSheet1 = Dt_Sheet1, .DtSheet2 = Dt_Sheet2, .IntQty = MaxQty, .IntAmt = MaxAmt}
+            Dt_Sheet1.Columns.Add("Term") : Dt_Sheet1.Columns.Add("Vendor ID")
+            For Each Dr As DataRow In Dt_Sheet1.Rows
+                Dr("Vendor ID") = (From D As DataRow In Dt_Sheet2.Rows Where D("Entry No") = Dr("Entry No") Select D("Vendor ID")).FirstOrDefault
+                Context.Validate3(Dr)
+                Dt_1.Rows(Dt_1.Rows.Count - 1)("var_empid") = Dr("Employee ID")
+            Next
+            For Each Dr As DataRow In Dt_2.Rows
+                Dr("var_venid") = (From D As DataRow In Dt_Sheet2.Rows Where D("Entry No") = Dr("var_id") Select D("Vendor ID")).ElementAt(Dr("int_line") - 1)
+            Next
+
             Dim RowCount As Integer = Dt_1.Rows.Count
             Dim RowIndex As Integer = 1
             BeginInvoke(New UiCallback(Sub() LoadingPB1_5("Save...")))
@@ -178,10 +192,10 @@ Partial Public Class SYS_IE
             BeginInvoke(New UiCallback(Sub() LoadingPB1_5("Save item...")))
             Dt_2.AcceptChanges()
             Dt_2.Rows.Cast(Of DataRow).ToList.ForEach(Sub(DrM As DataRow)
-                                                          ' Only item rows whose merchandise_id and class_id
-                                                          ' pair is absent from Tables(1) become inserts. The
+                                                          ' Only the lines of the requests written (LstID), whose
+                                                          ' stored lines are deleted below, become inserts. The
                                                           ' others stay Unchanged, so Update skips them.
-                                                          If IsNothing((From D As DataRow In DsCompany.Tables(1).Rows Where D("merchandise_id") = DrM("merchandise_id") AndAlso D("class_id") = DrM("class_id")).FirstOrDefault) Then
+                                                          If LstID.Contains(DrM("var_id")) Then
                                                               DrM.SetAdded()
                                                           End If
                                                       End Sub)
@@ -201,6 +215,7 @@ Partial Public Class SYS_IE
             _dataAdapters(1).Update(Dt_2)
 
             Dt_1.Rows.Cast(Of DataRow).ToList.ForEach(Sub(D As DataRow)
+                                                          ExecuteProcedue("DORVOLIO_PRO_UPDATE_PMT_STATUS_1", "P1", "AP-PR", "P2", D("var_id"), "P3", D("var_cur"))
                                                       End Sub)
 
             BeginInvoke(New UiCallback(Sub() LoadingPB1_100()))
