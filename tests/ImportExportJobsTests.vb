@@ -520,6 +520,24 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Employees: an Employee ID that is not in the database is a new employee, added with the
+    ' name and salary of its row.
+    <Fact>
+    Public Sub Employee_Import_Adds_A_New_Employee_ID()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEEMP2", "var_name", "IE Dara")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "EXP_GENERAL", "IEEMP2", "IEEMP2")
+            SetCells(FilePath, "SHEET1", 2, 1, "IEEMP3", 2, 2, "IE Vanna", 2, 3, "IEEMP3", 2, 8, "750")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "ImportEmployees")
+            Assert.Equal({"IE Vanna", "IE Vanna", 750.0, False}, CustomModule.GetTable("dorvolio_mt_emp", "var_name, var_info1, num_info1, tin_inactive", Nothing, {"var_id", "=", "IEEMP3"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "IN", New String() {"IEEMP2", "IEEMP3"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Item groups (the item group form's Export and Import): a remark and a sale account typed in
     ' the sheet are kept, the inventory account stays.
     <Fact>
@@ -595,6 +613,69 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI10"})
             CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI10"})
             CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV9"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Purchase invoices: an invoice the import adds holds its home-currency amounts and its lines
+    ' the invoice's type, as the invoice saved in its window does, so posting it finds its lines.
+    <Fact>
+    Public Sub Purchase_Invoice_Import_Adds_The_Home_Amounts_And_Line_Type()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV11", "var_name", "IE Vendor 11", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI11", "var_name", "IE Item 11", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI11", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Try
+            CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IEPI2", "var_type", "Purchase Inventory", "var_venid", "IEV11", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_sub", 56.8, "dou_net", 56.8)
+            CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IEPI2", "int_line", 1, "var_itemid", "IEI11", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 4, "dou_cost", 14.2, "dou_amt", 56.8, "dou_net", 56.8)
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "EXP_GENERAL", "IEPI2", "IEPI2")
+            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI2"})
+            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IEPI2"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
+            Assert.Equal({56.8, 56.8}, CustomModule.GetTable("dorvolio_ap_in", "dou_funsub, dou_funnet", Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"Purchase Inventory", 14.2, 56.8, 56.8}, CustomModule.GetTable("dorvolio_ap_in_det", "var_type, dou_funcost, dou_funsub, dou_funnet", Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI2"})
+            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IEPI2"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI11"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI11"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV11"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Purchase requests (the purchase request's Export and Import): the deleted request comes back
+    ' as AP_PR saved it, its requester, its currency (the line's vendor's), its line's vendor and
+    ' home amounts.
+    <Fact>
+    Public Sub Purchase_Request_Export_Then_Import_Brings_The_Request_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV12", "var_name", "IE Vendor 12", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE12", "var_name", "IE Requester 12")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI12", "var_name", "IE Item 12", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI12", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Dim Header As String = "var_type, var_empid, var_status, var_cur, dou_sub, dou_net, dou_funsub, dou_funnet"
+        Dim Line As String = "var_type, int_line, var_itemid, var_locid, var_uomid, dou_qty, dou_cost, dou_amt, dou_net, dou_funcost, dou_funsub, dou_funnet, var_venid"
+        Try
+            CustomModule.InsertTable("dorvolio_ap_pr", "var_id", "IEPR1", "var_type", "Purchase Inventory", "var_empid", "IEE12", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_sub", 37.5, "dou_net", 37.5, "dou_funsub", 37.5, "dou_funnet", 37.5)
+            CustomModule.InsertTable("dorvolio_ap_pr_det", "var_id", "IEPR1", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI12", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 3, "dou_cost", 12.5, "dou_amt", 37.5, "dou_net", 37.5, "dou_funcost", 12.5, "dou_funsub", 37.5, "dou_funnet", 37.5, "var_venid", "IEV12")
+            Dim Saved As Object() = CustomModule.GetTable("dorvolio_ap_pr", Header, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray
+            Dim SavedLine As Object() = CustomModule.GetTable("dorvolio_ap_pr_det", Line, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_PR, "purchase request"), FilePath, "EXP_GENERAL", "IEPR1", "IEPR1")
+            CustomModule.DeleteTable("dorvolio_ap_pr_det", {"var_id", "=", "IEPR1"})
+            CustomModule.DeleteTable("dorvolio_ap_pr", {"var_id", "=", "IEPR1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_PR, "purchase request"), FilePath, "ImportPurchaseRequests")
+            Assert.Equal(Saved, CustomModule.GetTable("dorvolio_ap_pr", Header, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal(SavedLine, CustomModule.GetTable("dorvolio_ap_pr_det", Line, Nothing, {"var_id", "=", "IEPR1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_pr_det", {"var_id", "=", "IEPR1"})
+            CustomModule.DeleteTable("dorvolio_ap_pr", {"var_id", "=", "IEPR1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI12"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI12"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE12"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV12"})
             File.Delete(FilePath)
         End Try
     End Sub
