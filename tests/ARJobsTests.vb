@@ -416,6 +416,31 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Invoice_To_GL_Accounts_Saves_And_Posts_Its_Lines_Against_The_Receivable()
+        WithSales(Sub()
+                      Dim I As Lib2.AR_IN = Nothing
+                      Answer(Sub() I = New Lib2.AR_IN)
+                      Using I
+                          Answer(Sub()
+                                     NewDocument(I)
+                                     CType(C(I, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                                     For Each Line As Object() In {New Object() {"4000", 200}, New Object() {"4100", 50}}
+                                         Dim R As DataGridViewRow = I.DGV.Rows(I.DGV.Rows.Add())
+                                         R.Cells("Account Id").Value = Line(0) : R.Cells("Amount").Value = Line(1)
+                                         I.Calculate_Detail(4, R.Index)
+                                     Next
+                                     I.Calculate_Tax()
+                                     I.Click_Save()
+                                     I.Click_Post()
+                                 End Sub)
+                          Dim Inv As String = C(I, "T_ID").Text
+                          Assert.Equal("Posted", Value("dorvolio_ar_in", "var_status", "var_id", "=", Inv))
+                          Assert.Equal({"1100|250|0", "4000|0|200", "4100|0|50"}, Journal("dorvolio_ar_in", Inv))
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Credit_Note_Posted_Takes_The_Stock_Back_And_Applied_Lowers_What_The_Invoice_Owes()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)

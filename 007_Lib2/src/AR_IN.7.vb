@@ -638,7 +638,7 @@ Partial Public Class AR_IN
                                            "'" & String.Join("','", DtInAll.Select(Function(V) MySqlHelper.EscapeString(V))) & "'") = True Then Return True
 
                 'BACKUP FOR COA CAN APPLY BUDGET
-                FindCell = (From DGVRow As DataGridViewRow In DGV.Rows Where DGVRow.Cells("Amount").Value.ToString.Trim <> "0.00" _
+                FindCell = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso DGVRow.Cells("Amount").Value.ToString.Trim <> "0.00" _
                     AndAlso (DGVRow.Cells("Account Id").Value.ToString.Trim = "")
                     Select DGVRow.Cells("Account Id")).FirstOrDefault
                 ' Only the exact text 0.00 counts as a zero amount. A blank account next to 0,
