@@ -4259,7 +4259,7 @@ CREATE TABLE IF NOT EXISTS `dorvolio_ar_py_sd` (
   `int_term` int NOT NULL DEFAULT 0,
   `dou_type_amt` double NOT NULL DEFAULT 0,
   `dou_other1` double NOT NULL DEFAULT 0,
-  `var_per` varchar(5) DEFAULT NULL,
+  `var_per` varchar(50) DEFAULT NULL,
   `var_cal_type` varchar(50) DEFAULT NULL,
   PRIMARY KEY (`var_id`, `int_sdid`, `int_id`)
 );
@@ -7420,8 +7420,9 @@ DELIMITER $$
 
 -- Instalment schedules of invoice P3: P1 'AR-PY-SD1' (AR_PY_SD_LIS1): T0 the instalments (Line,
 -- Date, the eight amounts, Status and the schedule Code), T1 the settings, T2 the holidays;
--- P1 'AR-PY-SD' (AR_PY_SD_LIS2): T0 one row a schedule in its grid's columns, T1 the principal,
--- interest and total of all instalments, T2 the settings, T3 the holidays.
+-- P1 'AR-PY-SD' (AR_PY_SD_LIS2): T0 one row a schedule in its grid's columns, as Edit Last Payment
+-- reads them back (Type One-time when no period is kept, the payment's figure and unit as '10 %'),
+-- T1 the principal, interest and total of all instalments, T2 the settings, T3 the holidays.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_LOAD_DETAIL_AR_SD`$$
 CREATE PROCEDURE `DORVOLIO_PRO_LOAD_DETAIL_AR_SD`(IN P1 VARCHAR(20), IN P3 VARCHAR(255))
 BEGIN
@@ -7434,9 +7435,9 @@ BEGIN
            D.int_id AS `Code`
       FROM dorvolio_ar_py_sd_det D WHERE D.var_id = P3 ORDER BY D.dat_date, D.int_line;
   ELSE
-    SELECT S.int_id AS `Num`, S.dat_start AS `Date`, COALESCE(S.var_desc, '') AS `Description`, COALESCE(S.var_pmttype, '') AS `Type`,
+    SELECT S.int_id AS `Num`, S.dat_start AS `Date`, COALESCE(S.var_desc, '') AS `Description`, IF(COALESCE(S.var_period, '') = '', 'One-time', 'Recurring') AS `Type`,
            COALESCE(S.var_cal_type, '') AS `Payment Calculation Type`, COALESCE(S.var_period, '') AS `Installment Period`,
-           S.int_term AS `No. of Period (Term)`, COALESCE(S.var_per, '') AS `Payment Type`, S.dou_type_amt AS `Payment (Amount or %)`,
+           S.int_term AS `No. of Period (Term)`, COALESCE(S.var_pmttype, '') AS `Payment Type`, CONCAT(S.dou_type_amt, ' ', COALESCE(S.var_per, '')) AS `Payment (Amount or %)`,
            S.dou_rate AS `Interest Rate (p.a)`, COALESCE(S.var_method, '') AS `Interest Accrual Method`,
            COALESCE(T.dou_total, 0) AS `Payment Amt`, COALESCE(T.dou_paid, 0) AS `Paid Amt`, ROUND(COALESCE(T.dou_total - T.dou_paid, 0), 6) AS `Balance Due`
       FROM dorvolio_ar_py_sd S

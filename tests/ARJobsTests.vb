@@ -313,6 +313,73 @@ Public Class ARJobsTests
                   End Sub)
     End Sub
 
+    ''' <summary>Payment Schedule of invoice Inv (AR_PY_SD_LIS2): Add Payment, or Edit Last Payment, with OnForm answering its dialog.</summary>
+    Private Shared Sub Schedule(Inv As String, Edit As Boolean, OnForm As Func(Of Form, Boolean))
+        Using S As New Lib2.AR_PY_SD_LIS2
+            C(S, "L_1").Text = Inv : C(S, "L_2").Tag = "TAR-C" : C(S, "L_3").Text = Today.ToString("dd-MMM-yyyy") : C(S, "L_CUR1").Text = "USD"
+            Answer(Sub()
+                       S.Show()
+                       S.Click_New(Edit)
+                   End Sub, Function(Box) TypeOf Box Is Lib2.AR_PY_SD AndAlso OnForm(Box))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Schedule_Dialog_Stays_Open_With_What_Was_Typed_When_OK_Is_Refused()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      Dim Open As Boolean
+                      ' OK with no Type is refused ("Type is invalid."); a moment later (the dialog's loop has had its turn) the
+                      ' dialog must still be up with the term typed: the Type is picked and OK pressed again.
+                      Dim Later As New Timer With {.Interval = 200}
+                      Schedule(Inv, False, Function(Box)
+                                               C(Box, "T_TERM").Text = "2"
+                                               AddHandler Later.Tick, Sub()
+                                                                          Later.Stop()
+                                                                          Open = Box.Visible AndAlso C(Box, "T_TERM").Text = "2"
+                                                                          If Not Open Then Return
+                                                                          For Each Pick As String() In {({"C_TYPE", "Recurring"}), ({"C_CAL_TYPE", "Equal Principle"}), ({"C_PERIOD", "Monthly"}),
+                                                                                                        ({"C_PMT_TYPE_1", "Remaining Balance"}), ({"C_METH", "Accrue by Payment Period"})}
+                                                                              CType(C(Box, Pick(0)), ComboBox).SelectedItem = Pick(1)
+                                                                          Next
+                                                                          CType(C(Box, "B_OK"), Button).PerformClick()
+                                                                      End Sub
+                                               Box.BeginInvoke(New Action(Sub()
+                                                                              CType(C(Box, "B_OK"), Button).PerformClick()
+                                                                              Later.Start()
+                                                                          End Sub))
+                                               Return True
+                                           End Function)
+                      Later.Dispose()
+                      Assert.True(Open, String.Join(" | ", Messages))
+                      Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM dorvolio_ar_py_sd_det WHERE var_id = '" & Inv & "'")))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Schedule_Edited_Reopens_With_Its_Type_Payment_Type_And_Amount()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      ' Recurring, 2 monthly payments of an absolute amount of 100.
+                      Schedule(Inv, False, Function(Box)
+                                               For Each Pick As String() In {({"C_TYPE", "Recurring"}), ({"C_CAL_TYPE", "Equal Principle"}), ({"C_PERIOD", "Monthly"}),
+                                                                             ({"C_PMT_TYPE_1", "Absolute"}), ({"C_PMT_TYPE_2", "Amount"}), ({"C_METH", "Accrue by Payment Period"})}
+                                                   CType(C(Box, Pick(0)), ComboBox).SelectedItem = Pick(1)
+                                               Next
+                                               C(Box, "T_TERM").Text = "2" : C(Box, "T_PMT_TYPE").Text = "100" : C(Box, "T_AMT").Text = "100.00"
+                                               CType(C(Box, "B_OK"), Button).PerformClick()
+                                               Return True
+                                           End Function)
+                      Dim Shown As String = Nothing
+                      Schedule(Inv, True, Function(Box)
+                                              Shown = String.Join("|", {"C_TYPE", "C_PMT_TYPE_1", "C_PMT_TYPE_2", "T_PMT_TYPE", "T_TERM"}.Select(Function(N) C(Box, N).Text))
+                                              Box.BeginInvoke(New Action(AddressOf Box.Close))
+                                              Return True
+                                          End Function)
+                      Assert.Equal("Recurring|Absolute|Amount|100|2", Shown)
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub Quotation_Reopens_With_Its_VAT_Ticks_And_Closes_Before_Any_Order()
         WithSales(Sub()

@@ -29,8 +29,8 @@ Public Class AR_PY_SD
     End Sub
 
     ''' <summary>
-    ''' B_OK carries DialogResult.Cancel from the designer, so every failed check must set None or
-    ''' the dialog closes as cancelled.
+    ''' Only the last branch closes the dialog, with OK; every failed check keeps DialogResult None and
+    ''' the dialog open.
     ''' </summary>
     Public Sub B_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_OK.Click
         Dim d_Amt As Double = ToDouble(T_AMT.Text.Trim, Param(0))
