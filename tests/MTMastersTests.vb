@@ -95,4 +95,15 @@ Public Class MTMastersTests
             CustomModule.DeleteTable("dorvolio_sys_pro_pri_2", {"var_modid", "=", "AP-PO", "AND", "var_name", "=", "T24 Layout"})
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FL_USER_PRO_PRI_2_Shows_Its_Default_And_System_Template_Columns_On_The_Grid()
+        TestDb.Connect()
+        Using F As New MT.FL_USER_PRO_PRI_2 With {.ModuleID = "AR-IN", .ModuleName = "Sales Invoice", .RoleID = 1}
+            F.Show() : Application.DoEvents()
+            Dim G As DataGridView = C(F, "DGV1")
+            ' The last of them ends inside the grid, so the ticks can be reached.
+            Assert.InRange(G.GetColumnDisplayRectangle(3, False).Right, 1, G.DisplayRectangle.Right)
+        End Using
+    End Sub
 End Class

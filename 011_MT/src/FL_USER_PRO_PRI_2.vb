@@ -27,11 +27,8 @@ Public Class FL_USER_PRO_PRI_2
             {10, 15, 15, 10, 6}, _
             {"Assign", "Default Selected Template", "System Template"}, _
             {0, 0, 0})
-        ' The name column takes the spare width. The check box columns size to their headers.
+        ' The columns share the grid's width by their weights, so the check box columns stay on it.
         DGV1.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-        DGV1.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader
-        DGV1.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader
-        DGV1.Columns(3).AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader
 
         ' The hidden Line column holds the template key. Delete, edit, copy and reselect after a
         ' reload all read it from Cells(4).
