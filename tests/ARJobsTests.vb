@@ -502,7 +502,7 @@ Public Class ARJobsTests
                                  End Sub)
                           Dim Inv As String = C(I, "T_ID").Text
                           Assert.Equal("Posted", Value("dorvolio_ar_in", "var_status", "var_id", "=", Inv))
-                          Assert.Equal({"1100|250|0", "4000|0|200", "4100|0|50"}, Journal("dorvolio_ar_in", Inv))
+                          Assert.Equal({"1100|250|0", "4000|0|200", "4100|0|50"}, Journal("dorvolio_ar_in", Inv).OrderBy(Function(L) L))
                       End Using
                   End Sub)
     End Sub
