@@ -221,7 +221,18 @@ Public Class ARJobsTests
                                  Function(Box)
                                      If TypeOf Box IsNot Lib2.AR_PY_SD_AUTO Then Return False
                                      C(Box, "T_TERM").Text = "TAR-T"
-                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     ' A first date before the invoice's is refused and the dialog stays up with the term typed; the
+                                     ' date put right, OK closes it.
+                                     Dim First As DateTimePicker = C(Box, "D_DATE")
+                                     First.Value = Today.AddDays(-1)
+                                     Box.BeginInvoke(New Action(Sub()
+                                                                    CType(C(Box, "B_OK"), Button).PerformClick()
+                                                                    Box.BeginInvoke(New Action(Sub()
+                                                                                                   Assert.True(Box.Visible AndAlso C(Box, "T_TERM").Text = "TAR-T")
+                                                                                                   First.Value = Today
+                                                                                                   CType(C(Box, "B_OK"), Button).PerformClick()
+                                                                                               End Sub))
+                                                                End Sub))
                                      Return True
                                  End Function)
                       End Using

@@ -50,7 +50,6 @@ Partial Class AR_PY_SD_AUTO
         'B_OK
         '
         Me.B_OK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.B_OK.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.B_OK.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.B_OK.Location = New System.Drawing.Point(226, 105)
         Me.B_OK.Name = "B_OK"

@@ -62,11 +62,9 @@ Public Class AR_PY_SD_AUTO
             If D_DATE.Value.Date < P_DATE Then
                 MsgBox("The next payment date must occur on or after invoice date of " & P_DATE.ToString("dd-MMM-yyyy") & ".", MsgBoxStyle.Exclamation, AppMsg)
                 D_DATE.Focus()
-                ' The designer sets B_OK's DialogResult to Cancel; None keeps the dialog open so
-                ' the date can be corrected.
+                ' None keeps the dialog open so the date can be corrected.
                 .DialogResult = Windows.Forms.DialogResult.None
             Else
-                ' Replaces the designer's Cancel so the caller receives OK.
                 .DialogResult = Windows.Forms.DialogResult.OK
             End If
 
