@@ -111,6 +111,27 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
+    Public Sub Purchase_Unit_Cost_Typed_With_Decimals_Commits_After_A_New_Item_Is_Picked()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_IN
+                            F.Show()
+                            F.Click_New()
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            Dim G As DataGridView = Ctl(F, "DGV")
+                            G.Rows.Add()
+                            ' The item, without a cost of its own, picked with F12, then 2 and 4.5 typed.
+                            For Each Typed As String() In {({"Item Id", "APT-I"}), ({"Qty", "2"}), ({"Unit Cost", "4.5"})}
+                                G.CurrentCell = G.Rows(0).Cells(Typed(0))
+                                G.BeginEdit(True) : G.EditingControl.Text = Typed(1)
+                                If Typed(0) = "Item Id" Then F.OnKeyDownCell(G.EditingControl, New KeyEventArgs(Keys.F12)) Else G.EndEdit()
+                            Next
+                            Assert.False(G.IsCurrentCellInEditMode)
+                            Assert.Equal("4.5|9", G.Rows(0).Cells("Unit Cost").Value & "|" & G.Rows(0).Cells("Amount").Value)
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Purchase_Post_Receives_Stock_At_Cost_With_A_Balanced_Journal_And_Unpost_Undoes_It()
         WithMasters(Sub()
                         Dim Id As String = PostedPurchase(10, 5)
@@ -237,6 +258,32 @@ Public Class APJobsTests
                             Answer(AddressOf F.Click_Post)
                             ' The vendor (2000) owes back the 40 credited to the account.
                             Assert.Equal("2000:40:0|4300:0:40", String.Join("|", CustomModule.GetTable("dorvolio_gl_je_det D JOIN dorvolio_ap_dn H ON H.int_jid = D.int_jid", "CONCAT(D.var_accid, ':', ROUND(D.dou_debit, 2) + 0E0, ':', ROUND(D.dou_credit, 2) + 0E0)", "D.var_accid", {"H.var_id", "=", Txt(F, "T_ID")}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0))))
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Debit_Note_Of_The_Other_Type_Loads_Over_A_Line_Showing_Its_Lookup_Button()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_DN
+                            F.Show()
+                            F.Click_New()
+                            CType(Ctl(F, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            Line(Ctl(F, "DGV"), "Account Id", "4300", "Amount", 40)
+                            Answer(AddressOf F.Click_Save)
+                            Dim Id As String = Txt(F, "T_ID")
+                            ' A new item note whose current cell shows the lookup button (as a window brought back by
+                            ' the menu does), then the GL note picked (as its list picks: ARR_INDEX(9) and Next).
+                            F.Click_New()
+                            Dim G As DataGridView = Ctl(F, "DGV")
+                            Line(G, "Item Id", "APT-I")
+                            G.CurrentCell = G.Rows(0).Cells("Item Id")
+                            Assert.True(CType(G, CustomClass.CustomDataGridView).att_Button.Visible)
+                            CustomModule.ARR_INDEX(9) = CustomModule.INDEX_NUM("dorvolio_ap_dn", Id)
+                            Assert.Empty(Answer(AddressOf CType(Ctl(F, "B_N"), Button).PerformClick))
+                            G.Refresh()
+                            Assert.Equal("Apply to GL Account|4300", Txt(F, "C_TYPE") & "|" & G.Rows(0).Cells("Account Id").Value)
                         End Using
                     End Sub)
     End Sub

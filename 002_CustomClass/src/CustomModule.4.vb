@@ -175,6 +175,10 @@ Partial Public Module CustomModule
                                        New Object() {"var_modid", "=", ModuleCode, "AND", "var_type", "IN", New String() {TypeName, ""}}, Nothing, Nothing)
         Dim Typed = Dt.Rows.Cast(Of DataRow).Where(Function(R) NullOK(R("var_type")) <> "").ToList
         Dim G As DataGridView = CType(Grid, DataGridView)
+        ' Mono drops the columns before the rows, and the current cell leaving with the rows (hiding the
+        ' lookup button) then paints the grid without columns: the current cell leaves first.
+        If G.IsCurrentCellInEditMode Then G.CancelEdit()
+        G.CurrentCell = Nothing
         G.Columns.Clear()
         Dim Buttons As New List(Of Integer), Doubles As New List(Of Integer), DoubleFormats As New List(Of String), Ints As New List(Of Integer), IntFormats As New List(Of String)
         For Each R As DataRow In If(Typed.Count > 0, Typed, Dt.Rows.Cast(Of DataRow).ToList)
@@ -185,6 +189,7 @@ Partial Public Module CustomModule
             Col.Visible = ToBoolean(R("tin_visible"))
             Col.ReadOnly = ToBoolean(R("tin_readonly"))
             Col.SortMode = DataGridViewColumnSortMode.NotSortable
+            If NullOK(R("var_coltype")).ToUpper = "DOUBLE" Then Col.CellTemplate = New DoubleCell
             Dim Index As Integer = G.Columns.Add(Col)
             Dim Fmt As String = NullOK(R("var_format"))
             Select Case NullOK(R("var_coltype")).ToUpper
@@ -203,6 +208,17 @@ Partial Public Module CustomModule
             End With
         End If
     End Sub
+
+    ''' <summary>
+    ''' A cell of a DOUBLE column keeps a whole number written into it as a Double: Mono parses the
+    ''' typed text as the type of the value the cell holds, so 4.5 typed over a picked 0 was refused.
+    ''' </summary>
+    Private Class DoubleCell
+        Inherits DataGridViewTextBoxCell
+        Protected Overrides Function SetValue(rowIndex As Integer, value As Object) As Boolean
+            Return MyBase.SetValue(rowIndex, If(TypeOf value Is Integer, CDbl(value), value))
+        End Function
+    End Class
 
     ''' <summary>
     ''' Pages the master list: runs Pro_ProcedureName with Pro_Param as P1, P2, ... (after
