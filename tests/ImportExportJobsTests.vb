@@ -617,8 +617,8 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
-    ' Purchase invoices: an invoice the import adds holds its home-currency amounts and its lines
-    ' the invoice's type, as the invoice saved in its window does, so posting it finds its lines.
+    ' Purchase invoices: an invoice the import adds holds its home-currency amounts and its creator,
+    ' and its lines the invoice's type, as the invoice saved in its window does, so posting it finds its lines.
     <Fact>
     Public Sub Purchase_Invoice_Import_Adds_The_Home_Amounts_And_Line_Type()
         TestDb.Connect()
@@ -633,7 +633,7 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI2"})
             CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IEPI2"})
             Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
-            Assert.Equal({56.8, 56.8}, CustomModule.GetTable("dorvolio_ap_in", "dou_funsub, dou_funnet", Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({56.8, 56.8, "ADMIN"}, CustomModule.GetTable("dorvolio_ap_in", "dou_funsub, dou_funnet, var_create", Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray)
             Assert.Equal({"Purchase Inventory", 14.2, 56.8, 56.8}, CustomModule.GetTable("dorvolio_ap_in_det", "var_type, dou_funcost, dou_funsub, dou_funnet", Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray)
         Finally
             CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI2"})

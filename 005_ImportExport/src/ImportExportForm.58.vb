@@ -308,6 +308,7 @@ Partial Public Class SYS_IE
         Dim H As DataRow = Headers.NewRow
         If Old IsNot Nothing Then H.ItemArray = Headers.Columns.Cast(Of DataColumn).Select(Function(C) Old(C.ColumnName)).ToArray
         Fill(H, Header, "SHEET1")
+        If Old Is Nothing Then H("var_create") = UID : H("dat_create") = Now Else H("var_modify") = UID : H("dat_modify") = Now
         Dim Rate As Double = If(ToDouble(H("dou_rate")) <= 0, 1, ToDouble(H("dou_rate")))
         Dim ToFun As Action(Of DataRow, String, String) = Sub(R, Fun, Amount) If R.Table.Columns.Contains(Fun) AndAlso R.Table.Columns.Contains(Amount) Then R(Fun) = ToDouble(ToDouble(R(Amount)) * Rate, Dec)
         For Each F As String In {"sub", "disdol", "taxdol", "taxdol1", "net"} : ToFun(H, "dou_fun" & F, "dou_" & F) : Next
