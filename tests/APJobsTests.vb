@@ -132,6 +132,25 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
+    Public Sub Purchase_Unit_Cost_Emptied_Leaves_Edit_And_Clears_The_Amount()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_IN
+                            F.Show()
+                            F.Click_New()
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            Dim G As DataGridView = Ctl(F, "DGV")
+                            Line(G, "Item Id", "APT-I", "Qty", 2, "Unit Cost", 4.5, "Amount", 9.0)
+                            ' The cost's text selected and deleted, then Return.
+                            G.CurrentCell = G.Rows(0).Cells("Unit Cost")
+                            G.BeginEdit(True) : G.EditingControl.Text = ""
+                            G.EndEdit()
+                            Assert.False(G.IsCurrentCellInEditMode)
+                            Assert.Equal(0.0, CDbl(G.Rows(0).Cells("Amount").Value))
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Purchase_Post_Receives_Stock_At_Cost_With_A_Balanced_Journal_And_Unpost_Undoes_It()
         WithMasters(Sub()
                         Dim Id As String = PostedPurchase(10, 5)

@@ -211,12 +211,17 @@ Partial Public Module CustomModule
 
     ''' <summary>
     ''' A cell of a DOUBLE column keeps a whole number written into it as a Double: Mono parses the
-    ''' typed text as the type of the value the cell holds, so 4.5 typed over a picked 0 was refused.
+    ''' typed text as the type of the value the cell holds, so 4.5 typed over a picked 0 was refused;
+    ''' and an emptied cell takes the style's null value, as in .NET, where Mono refused the "".
     ''' </summary>
     Private Class DoubleCell
         Inherits DataGridViewTextBoxCell
         Protected Overrides Function SetValue(rowIndex As Integer, value As Object) As Boolean
             Return MyBase.SetValue(rowIndex, If(TypeOf value Is Integer, CDbl(value), value))
+        End Function
+        Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle, formattedValueTypeConverter As ComponentModel.TypeConverter, valueTypeConverter As ComponentModel.TypeConverter) As Object
+            If "".Equals(formattedValue) Then Return cellStyle.DataSourceNullValue
+            Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
         End Function
     End Class
 
