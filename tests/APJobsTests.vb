@@ -151,6 +151,23 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
+    Public Sub Purchase_Grid_Keeps_The_Focus_After_The_Location_Message()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_IN
+                            F.Show()
+                            F.Click_New()
+                            CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                            Dim G As DataGridView = Ctl(F, "DGV")
+                            Line(G, "Item Id", "APT-I", "Uom Id", "PCS", "Qty", 5, "Unit Cost", 2)
+                            G.Focus()
+                            ' Save with no location says so and goes to the line's Location, where typing goes on.
+                            Assert.Equal({"Location is invalid."}, Answer(AddressOf F.Click_Save))
+                            Assert.Equal("Location Id|True", G.CurrentCell.OwningColumn.Name & "|" & G.Focused)
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Purchase_Post_Receives_Stock_At_Cost_With_A_Balanced_Journal_And_Unpost_Undoes_It()
         WithMasters(Sub()
                         Dim Id As String = PostedPurchase(10, 5)

@@ -148,7 +148,11 @@ Partial Public Module CustomModule
             Case 1 : Style = MsgBoxStyle.Information
             Case Else : Style = If(Ask, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, MsgBoxStyle.Exclamation)
         End Select
+        ' Mono gives the focus back to no control when the box closes (.NET to the one that had it), so keys typed next went nowhere.
+        Dim Had As Control = Application.OpenForms.Cast(Of Control).FirstOrDefault(Function(W) W.ContainsFocus)
+        Do While Had IsNot Nothing AndAlso Not Had.Focused : Had = Had.Controls.Cast(Of Control).FirstOrDefault(Function(C) C.ContainsFocus) : Loop
         Dim Answer As MsgBoxResult = MsgBox(MessageText(CType(K, MSG_KEY), A, Ask), Style, AppMsg)
+        If Had IsNot Nothing AndAlso Not Had.ContainsFocus Then Had.Focus()
         Return Ask AndAlso Answer = MsgBoxResult.Yes
     End Function
 
