@@ -389,6 +389,53 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
+    Public Sub Payment_At_Entry_Of_A_Riel_Purchase_Reopens_At_The_Purchase_Rate()
+        WithMasters(Sub()
+                        Try
+                            Sql("INSERT INTO dorvolio_mt_cur (var_id, var_name, var_type, tin_inactive, tin_default) VALUES ('KHR', 'Riel', 'Home To Foreign', 0, 0)")
+                            Sql("CALL DORVOLIO_PRO_UPDATE_CUR_RATE('KHR', 4000)")
+                            Sql("INSERT INTO dorvolio_mt_acc (var_id, var_name, int_typeid, var_cur, tin_inactive) VALUES ('APT-K', 'Riel cash', 1, 'KHR', 0)")
+                            Sql("UPDATE dorvolio_mt_ven SET var_cur = 'KHR' WHERE var_id = 'APT-V'")
+                            Dim Id As String
+                            Using F As New Lib1.AP_IN
+                                F.Show()
+                                F.Click_New()
+                                CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V" : CType(Ctl(F, "T_CUR"), TextBox).Text = "KHR" : F.MyCurrency(2)
+                                Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Qty", 1, "Unit Cost", 40000)
+                                F.Calculate_Detail(7, 0)
+                                F.Calculate_Tax()
+                                Answer(AddressOf F.Click_Save)
+                                Answer(AddressOf F.Click_Post)
+                                Id = Txt(F, "T_ID")
+                            End Using
+                            Dim Pay As Form = Nothing
+                            Using F As New Lib1.AP_IN, T As New Timer With {.Interval = 200}
+                                F.Show()
+                                CustomModule.ARR_INDEX(7) = CustomModule.INDEX_NUM("dorvolio_ap_in", Id, "")
+                                CType(Ctl(F, "B_N"), Button).PerformClick()
+                                AddHandler T.Tick, Sub()
+                                                       For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal AndAlso Not "Paid".Equals(W.Tag)).ToList
+                                                           Box.Tag = "Paid"
+                                                           If TypeOf Box Is Lib1.AP_IN_PY Then Pay = Box : CType(Ctl(Box, "T_ACC"), TextBox).Text = "APT-K" : Box.BeginInvoke(New Action(AddressOf CType(Ctl(Box, "M_SAVE"), ToolStripMenuItem).PerformClick)) Else Box.Controls.OfType(Of Button).FirstOrDefault?.PerformClick()
+                                                       Next
+                                                   End Sub
+                                T.Start()
+                                F.Click_Paid(Id)
+                                Pay.Dispose()
+                            End Using
+                            Using P As New Lib1.AP_PY
+                                P.Show()
+                                CustomModule.ARR_INDEX(10) = CustomModule.INDEX_NUM("dorvolio_ap_py", Scalar("SELECT var_id FROM dorvolio_ap_py_det WHERE var_docid = '" & Id & "'"), "")
+                                CType(Ctl(P, "B_N"), Button).PerformClick()
+                                Assert.Equal("Exchange Rate : 1 USD = 4000 KHR", CType(Ctl(P, "L_RATE"), Label).Text)
+                            End Using
+                        Finally
+                            Sql("DELETE FROM dorvolio_mt_acc WHERE var_id = 'APT-K'") : Sql("DELETE FROM dorvolio_mt_cur_rate WHERE var_id = 'KHR'") : Sql("DELETE FROM dorvolio_mt_cur WHERE var_id = 'KHR'")
+                        End Try
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Purchase_Paid_From_A_Cash_Advance_Is_Settled_Against_The_Advance()
         WithMasters(Sub()
                         Sql("DELETE FROM dorvolio_cb_car WHERE var_id = 'APT-CAR'")

@@ -599,6 +599,50 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Receipt_Taken_With_A_Riel_Invoice_Reopens_At_The_Invoice_Rate()
+        WithSales(Sub()
+                      Try
+                          CustomModule.InsertTable("dorvolio_mt_cur", "var_id", "KHR", "var_name", "Riel", "var_type", "Home To Foreign", "tin_inactive", 0, "tin_default", 0)
+                          CustomModule.ExecuteProcedue("DORVOLIO_PRO_UPDATE_CUR_RATE", "P1", "KHR", "P2", 4000)
+                          CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TAR-K", "var_name", "Riel cash", "int_typeid", 1, "var_cur", "KHR", "tin_inactive", 0)
+                          CustomModule.UpdateTable("dorvolio_mt_cus", {"var_id", "=", "TAR-C"}, "var_cur", "KHR")
+                          Dim Inv As String, Rc As String
+                          Dim I As Lib2.AR_IN = Nothing
+                          Answer(Sub() I = New Lib2.AR_IN)
+                          Using I
+                              Answer(Sub()
+                                         NewDocument(I) : C(I, "T_CUR").Text = "KHR" : I.MyCurrency(2) : AddLine(I, 1, 40000)
+                                         I.Click_Save()
+                                     End Sub)
+                              Inv = C(I, "T_ID").Text
+                              ' The whole 44,000 riels taken into the riel cash account.
+                              Answer(Sub() I.Click_Paid(Inv),
+                                     Function(Box)
+                                         If TypeOf Box IsNot Lib2.AR_IN_PY Then Return False
+                                         If Not "Saved".Equals(Box.Tag) Then Box.Tag = "Saved" : C(Box, "T_ACC").Text = "TAR-K" : Box.BeginInvoke(New Action(Sub() CType(C(Box, "M_SAVE"), ToolStripMenuItem).PerformClick()))
+                                         Return True
+                                     End Function)
+                          End Using
+                          Rc = CStr(Value("dorvolio_ar_py_det", "var_id", "var_docid", "=", Inv))
+                          Dim P As Lib2.AR_PY = Nothing
+                          Answer(Sub() P = New Lib2.AR_PY)
+                          Using P
+                              Answer(Sub()
+                                         P.Show()
+                                         CustomModule.ARR_INDEX(21) = CustomModule.INDEX_NUM("dorvolio_ar_py", Rc, "")
+                                         CType(C(P, "B_N"), Button).PerformClick()
+                                     End Sub)
+                              Assert.Equal("Exchange Rate : 1 USD = 4000 KHR", C(P, "L_RATE").Text)
+                          End Using
+                      Finally
+                          CustomModule.DeleteTable("dorvolio_mt_acc", {"var_id", "=", "TAR-K"})
+                          CustomModule.DeleteTable("dorvolio_mt_cur_rate", {"var_id", "=", "KHR"})
+                          CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "=", "KHR"})
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Sales_Return_From_The_Invoice_Posted_Takes_The_Stock_Back_At_Its_Cost_And_Unposted_Takes_It_Out()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)

@@ -24,7 +24,7 @@ Partial Public Class AP_IN
         Dim FRM As New AP_IN_PY
         With FRM
             ' The payment dialog gets these values in this order: id, invoice total, vendor,
-            ' currency, rate, then the three decimal settings.
+            ' currency, rate, the three decimal settings, then the rate as entered.
             .Param.Add(T_ID.Text.Trim)
             .Param.Add(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR))
             .Param.Add(T_VEN.Text.Trim)
@@ -33,6 +33,7 @@ Partial Public Class AP_IN
             .Param.Add(P_DEC_AMT_FOR)
             .Param.Add(P_DEC_AMT_FUN)
             .Param.Add(P_DEC_RATE_FOR)
+            .Param.Add(ToDouble(T_RATE2.Text.Trim, P_DEC_RATE_FOR))
             .D_DATE.Value = D_DATE.Value
             .T_CLA.Text = T_CLA.Text.Trim
             .T_CLA_NAME.Text = T_CLA_NAME.Text.Trim

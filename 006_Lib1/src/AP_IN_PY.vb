@@ -113,7 +113,7 @@ Public Class AP_IN_PY
 
         Try
             ' Param layout expected from the caller: 0 invoice id, 1 invoice amount, 2 vendor id,
-            ' 3 currency code, 4 exchange rate, 5 to 7 decimal places. A short list lands in the
+            ' 3 currency code, 4 exchange rate, 5 to 7 decimal places, 8 rate as entered. A short list lands in the
             ' Catch below and is shown as a parameter error.
             T_DISC.T_2.Text = Param(3)
             T_CASH.T_2.Text = Param(3)
@@ -298,6 +298,7 @@ Public Class AP_IN_PY
                                       "tin_paid", 1,
                                       "var_cur", Param(3),
                                       "dou_rate", Param(4),
+                                      "dou_rate1", Param(8),
                                       "dou_funapp", 0,
                                       "dou_fundisc", DiscERD,
                                       "dou_funamt", DiscFUN,
@@ -344,6 +345,7 @@ Public Class AP_IN_PY
                                       "tin_paid", 1,
                                       "var_cur", Param(3),
                                       "dou_rate", Param(4),
+                                      "dou_rate1", Param(8),
                                       "dou_funapp", 0,
                                       "dou_fundisc", DiscERD,
                                       "dou_funamt", DiscFUN,

@@ -29,6 +29,7 @@ Partial Public Class AR_IN
             .Param.Add(P_DEC_AMT_FOR)
             .Param.Add(P_DEC_AMT_FUN)
             .Param.Add(P_DEC_RATE_FOR)
+            .Param.Add(ToDouble(T_RATE2.Text.Trim, P_DEC_RATE_FOR))
             .D_DATE.Value = D_DATE.Value
             .T_CLA.Text = T_CLA.Text.Trim
             .T_CLA_NAME.Text = T_CLA_NAME.Text.Trim
