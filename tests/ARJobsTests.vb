@@ -205,6 +205,30 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Invoice_Of_A_Customer_With_An_Overdue_Invoice_Is_Refused_And_Shows_Its_Outstanding_Invoices()
+        WithSales(Sub()
+                      Dim Old As String = PostedInvoice(1, 10)
+                      CustomModule.UpdateTable("dorvolio_ar_in", {"var_id", "=", Old}, "dat_due", Today.AddDays(-1))
+                      CustomModule.InsertTable("dorvolio_mt_pmt_term", "var_id", "TAR-D", "int_daydue", 30)
+                      CustomModule.UpdateTable("dorvolio_mt_cus", {"var_id", "=", "TAR-C"}, "var_term", "TAR-D")
+                      Try
+                          Using I As New Lib2.AR_IN
+                              ' Yes to "view the invoice details" opens the outstanding invoices; the save stays refused.
+                              Dim Msgs = Answer(Sub()
+                                                    NewDocument(I) : AddLine(I, 1, 10)
+                                                    I.Click_Save()
+                                                End Sub)
+                              Assert.Contains(Msgs, Function(M) M.StartsWith("The old invoice is over due date."))
+                              Assert.Contains("Outstanding Invoice", Msgs)
+                          End Using
+                          Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM dorvolio_ar_in WHERE var_cusid = 'TAR-C'")))
+                      Finally
+                          CustomModule.DeleteTable("dorvolio_mt_pmt_term", {"var_id", "=", "TAR-D"})
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schedule_From_A_Term_Has_Instalments_Adding_Up_To_The_Invoice()
         WithSales(Sub()
                       ' Three monthly instalments of equal principal, no interest.

@@ -87,7 +87,16 @@ Partial Public Class AR_IN
                 ElseIf DtCust("tin_overduedate") = 0 And DtCust("int_daydue") > 0 And DtCust("tin_existoverduedate") = 1 Then
                     If MsgBox("The old invoice is over due date. Operation not allowed!" & vbCrLf & "Do you want to view the invoice details?",
                               vbCritical + vbYesNo + vbQuestion, AppMsg) = vbYes Then
+                        ' The customer's outstanding invoices, as the customer window's history shows them.
+                        Using His As New MT.MT_IN_HIS
+                            His.Params.AddRange({T_CUS.Text.Trim, P_DEC_AMT_FOR, "MT-CUS"})
+                            His.L_CUS_ID.Text = "Customer" : His.L_CUS.Text = T_CUS.Text.Trim & " - " & T_CUS_NAME.Text.Trim : His.L_TERM.Text = T_TERM.Text.Trim
+                            For Each L As Label In {His.L_METH, His.L_CREDIT, His.L_CREDIT_TEM, His.L_CREDIT_TOTAL, His.L_OUT, His.L_BAL} : L.Text = "" : Next
+                            For Each L As Label In {His.L_CUR1, His.L_CUR2, His.L_CUR3, His.L_CUR4, His.L_CUR5, His.L_CUR6, His.L_CUR7} : L.Text = T_CUR.Text.Trim : Next
+                            His.ShowDialog()
+                        End Using
                     End If
+                    Return True
                 End If
             End If
         End If
