@@ -94,6 +94,14 @@ Public Class ICJobsTests
         Next
     End Sub
 
+    ''' <summary>Types Text into the cell Column of the first line of Grid and presses F12 there, answering what it asks.</summary>
+    Private Shared Sub PressF12(Frm As Object, Grid As DataGridView, Column As String, Text As String)
+        Grid.CurrentCell = Grid.Rows(0).Cells(Column) : Grid.BeginEdit(True)
+        Grid.EditingControl.Text = Text
+        Answer(Sub() Frm.OnKeyDownCell(Grid.EditingControl, New KeyEventArgs(Keys.F12)))
+        Grid.EndEdit()
+    End Sub
+
     <Fact>
     Public Sub IC_TF_Moves_Stock_At_Cost_When_Posted_And_Back_When_Unposted()
         WithStock(Sub()
@@ -221,6 +229,18 @@ Public Class ICJobsTests
                           Assert.Equal({16.0, 5.0}, {Qoh("ICT-1", "ICT-A"), Qoh("ICT-2", "ICT-B")})
                           Assert.Equal(4.0, ToDouble(Scalar("SELECT dou_cost FROM dorvolio_sl_ic_batch WHERE var_itemid = 'ICT-2'")))
                           Assert.Equal({"1200:0:12", "5200:0:8", "1200:20:0"}, Journal("dorvolio_ic_ip", ID))
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IC_IP_F12_On_The_Unit_Lists_The_Units_Of_The_Line_Item()
+        WithStock(Sub()
+                      Using Frm As New Lib3.IC_IP
+                          Dim G As DataGridView = Frm.Controls.Find("DGV1", True)(0)
+                          NewDocument(Frm, G, {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A"})
+                          PressF12(Frm, G, "Uom Id", "BO")
+                          Assert.Equal("BOX", G.Rows(0).Cells("Uom Id").Value)
                       End Using
                   End Sub)
     End Sub

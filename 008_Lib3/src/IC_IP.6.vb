@@ -296,8 +296,7 @@ Partial Public Class IC_IP
                                 .Pro_AddNew = True
                                 .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
                                 .Pro_Param.Add(TXT.Text.Trim)
-                                ' Cell 0 of the current row is passed as the second parameter.
-                                .Pro_Param.Add(NullOK(row.Cells(0).Value))
+                                .Pro_Param.Add(NullOK(row.Cells("Item Id").Value))
                             Case "Lot Number"
                                 CTRL = CTRL_KEYPRESS.T_LOT_NUM
                                 Dim row = DGV.Rows(DGV.CurrentCell.RowIndex)
