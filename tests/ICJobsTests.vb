@@ -216,6 +216,17 @@ Public Class ICJobsTests
     End Sub
 
     <Fact>
+    Public Sub IC_ICUOM_F12_On_The_To_Unit_Lists_The_Units_Of_The_To_Item()
+        WithStock(Sub()
+                      Using Frm As New Lib3.IC_ICUOM
+                          NewDocument(Frm, Frm.DGV, {"From Item Id", "ICT-2", "From Uom Id", "PCS", "To Item Id", "ICT-1"})
+                          PressF12(Frm, Frm.DGV, "To Uom Id", "BO")
+                          Assert.Equal("BOX", Frm.DGV.Rows(0).Cells("To Uom Id").Value)
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IC_IP_Gives_The_Components_Cost_To_The_Product()
         WithStock(Sub()
                       Using Frm As New Lib3.IC_IP

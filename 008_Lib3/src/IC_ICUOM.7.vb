@@ -55,7 +55,7 @@ Partial Public Class IC_ICUOM
                         Case "To Uom Id"
                             Me.CTRL = CTRL_KEYPRESS.T_TO_ITE_UOM : Dim R As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex) : F.Pro_AddNew = True
                             F.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
-                            F.Pro_Param.Add(TXT_GRID.Text.Trim) : F.Pro_Param.Add(NullOK(R.Cells(0).Value))
+                            F.Pro_Param.Add(TXT_GRID.Text.Trim) : F.Pro_Param.Add(NullOK(R.Cells("To Item Id").Value))
 
                         ' The lot lookup has no add-new button and is filtered by the row's From
                         ' Location Id and From Item Id.
