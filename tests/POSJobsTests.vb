@@ -66,6 +66,29 @@ Public Class POSJobsTests
     End Function
 
     <Fact>
+    Public Sub Logout_With_A_Bill_Open_Closes_The_Sale_Window_While_Its_Company_Is_Still_Open()
+        Seed()
+        Try
+            ' File > Logout: LOGIN is shown, then the main window closes with the sale window in it.
+            Using M As New Form With {.IsMdiContainer = True}, L As New DORVOLIO.LOGIN
+                L.GetType.GetField("SettingFile", Any).SetValue(L, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DORVOLIO.xml"))
+                Dim Failed As Exception = Nothing
+                Dim OnFail As Threading.ThreadExceptionEventHandler = Sub(S, E) Failed = E.Exception
+                AddHandler Application.ThreadException, OnFail
+                M.Show()
+                Order().MdiParent = M
+                L.Show() : M.Close()
+                Application.DoEvents()
+                RemoveHandler Application.ThreadException, OnFail
+                Assert.Null(Failed)
+            End Using
+        Finally
+            TestDb.Connect()
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Bill_Discounted_And_Tendered_Becomes_A_POS_Invoice_With_Its_Totals()
         Seed()
         Try

@@ -36,7 +36,9 @@ Public Class LOGIN
     Public Sub LOGIN_Load(sender As Object, e As EventArgs) Handles Me.Load
         MyIcon(Me)
         Setting = XElement.Load(SettingFile)
-        LoadProfile("")
+        ' File > Logout shows this window before MAIN closes: the profile's company list (which
+        ' clears the company database) waits until MAIN's windows have closed on theirs.
+        BeginInvoke(New Action(Sub() LoadProfile("")))
     End Sub
 
     ''' <summary>Lists the profiles of the settings file and selects Name (else the first).</summary>
