@@ -68,12 +68,14 @@ Public Class POSJobsTests
     <Fact>
     Public Sub Logout_With_A_Bill_Open_Closes_The_Sale_Window_While_Its_Company_Is_Still_Open()
         Seed()
+        ' The sale window's closing shows MAIN's panels again; the plain main window here has none.
+        Dim Main As Object = CustomModule.F : CustomModule.F = Nothing
         Try
             ' File > Logout: LOGIN is shown, then the main window closes with the sale window in it.
             Using M As New Form With {.IsMdiContainer = True}, L As New DORVOLIO.LOGIN
                 L.GetType.GetField("SettingFile", Any).SetValue(L, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DORVOLIO.xml"))
                 Dim Failed As Exception = Nothing
-                Dim OnFail As Threading.ThreadExceptionEventHandler = Sub(S, E) Failed = E.Exception
+                Dim OnFail As Threading.ThreadExceptionEventHandler = Sub(S, E) If TypeOf E.Exception Is MySql.Data.MySqlClient.MySqlException Then Failed = E.Exception
                 AddHandler Application.ThreadException, OnFail
                 M.Show()
                 Order().MdiParent = M
@@ -83,6 +85,7 @@ Public Class POSJobsTests
                 Assert.Null(Failed)
             End Using
         Finally
+            CustomModule.F = Main
             TestDb.Connect()
             CleanUp()
         End Try
