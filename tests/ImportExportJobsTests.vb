@@ -283,6 +283,27 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Vendors (the vendor list's Export and Import): the deleted vendor comes back with its payment
+    ' method and the other codes it was saved with.
+    <Fact>
+    Public Sub Vendor_Export_Then_Import_Brings_The_Vendor_Back()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_pmt_meth", "var_id", "IEVM", "var_name", "IE Method")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEVEN1", "var_name", "IE VENDOR", "var_cur", "USD", "var_accid", "2000", "var_pmttype", "IEVM", "dou_limit", 500)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.Vendor, "vendor"), FilePath, "EXP_GENERAL", "IEVEN1", "IEVEN1")
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEVEN1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.Vendor, "vendor"), FilePath, "ImportVendors")
+            Assert.Equal({"IE VENDOR", "USD", "2000", "IEVM", 500.0}, CustomModule.GetTable("dorvolio_mt_ven", "var_name, var_cur, var_accid, var_pmttype, dou_limit", Nothing, {"var_id", "=", "IEVEN1"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEVEN1"})
+            CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", "IEVEN1"})
+            CustomModule.DeleteTable("dorvolio_mt_pmt_meth", {"var_id", "=", "IEVM"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' VAT return (Excel report M007D006 of the report selector, as it runs it): the month's posted
     ' purchase and sales invoices fill the return's template through the Excel stand-in.
     <Fact>

@@ -29,7 +29,7 @@ Partial Public Class SYS_IE
                 .PrimaryKey = New DataColumn() {P.DbTables.Tables(3).Columns(0)}
             End With
             With P.DbTables.Tables(4)
-                .PrimaryKey = New DataColumn() {P.DbTables.Tables(4).Columns(0), P.DbTables.Tables(4).Columns(1)}
+                .PrimaryKey = New DataColumn() {P.DbTables.Tables(4).Columns(0)}
             End With
             With P.DbTables.Tables(5)
                 .PrimaryKey = New DataColumn() {P.DbTables.Tables(5).Columns(0)}
