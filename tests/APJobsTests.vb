@@ -364,25 +364,25 @@ Public Class APJobsTests
                     End Sub)
     End Sub
 
+    ''' <summary>Purchase Id reopened in AP_IN and paid at entry: Fill fills the payment dialog, which is then saved; other boxes are answered.</summary>
+    Private Shared Sub PayAtEntry(Id As String, Fill As Action(Of Form))
+        Using F As New Lib1.AP_IN
+            F.Show()
+            CustomModule.ARR_INDEX(7) = CustomModule.INDEX_NUM("dorvolio_ap_in", Id, "")
+            CType(Ctl(F, "B_N"), Button).PerformClick()
+            Answer(Sub() F.Click_Paid(Id), Function(Box)
+                                               If TypeOf Box IsNot Lib1.AP_IN_PY Then Return False
+                                               If Not "Paid".Equals(Box.Tag) Then Box.Tag = "Paid" : Fill(Box) : Box.BeginInvoke(New Action(AddressOf CType(Ctl(Box, "M_SAVE"), ToolStripMenuItem).PerformClick))
+                                               Return True
+                                           End Function)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Payment_At_Entry_Of_A_Posted_Purchase_Settles_It()
         WithMasters(Sub()
                         Dim Id As String = PostedPurchase(10, 10)
-                        Dim Pay As Form = Nothing
-                        Using F As New Lib1.AP_IN, T As New Timer With {.Interval = 200}
-                            F.Show()
-                            CustomModule.ARR_INDEX(7) = CustomModule.INDEX_NUM("dorvolio_ap_in", Id, "")
-                            CType(Ctl(F, "B_N"), Button).PerformClick()
-                            AddHandler T.Tick, Sub()
-                                                   For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal AndAlso Not "Paid".Equals(W.Tag)).ToList
-                                                       Box.Tag = "Paid"
-                                                       If TypeOf Box Is Lib1.AP_IN_PY Then Pay = Box : CType(Ctl(Box, "C_PAID"), CheckBox).Checked = True : Box.BeginInvoke(New Action(AddressOf CType(Ctl(Box, "M_SAVE"), ToolStripMenuItem).PerformClick)) Else Box.Controls.OfType(Of Button).FirstOrDefault?.PerformClick()
-                                                   Next
-                                               End Sub
-                            T.Start()
-                            F.Click_Paid(Id)
-                            Pay.Dispose()
-                        End Using
+                        PayAtEntry(Id, Sub(Box) CType(Ctl(Box, "C_PAID"), CheckBox).Checked = True)
                         ' The whole 110 is paid in cash from the invoice, and the payment posted with its journal.
                         Assert.Equal("Fully Paid|Posted|110", Scalar("SELECT CONCAT(I.var_pmtstatus, '|', P.var_status, '|', P.dou_amt + 0) FROM dorvolio_ap_in I JOIN dorvolio_ap_py_det D ON D.var_docid = I.var_id JOIN dorvolio_ap_py P ON P.var_id = D.var_id WHERE I.var_id = '" & Id & "'"))
                     End Sub)
@@ -408,21 +408,7 @@ Public Class APJobsTests
                                 Answer(AddressOf F.Click_Post)
                                 Id = Txt(F, "T_ID")
                             End Using
-                            Dim Pay As Form = Nothing
-                            Using F As New Lib1.AP_IN, T As New Timer With {.Interval = 200}
-                                F.Show()
-                                CustomModule.ARR_INDEX(7) = CustomModule.INDEX_NUM("dorvolio_ap_in", Id, "")
-                                CType(Ctl(F, "B_N"), Button).PerformClick()
-                                AddHandler T.Tick, Sub()
-                                                       For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Modal AndAlso Not "Paid".Equals(W.Tag)).ToList
-                                                           Box.Tag = "Paid"
-                                                           If TypeOf Box Is Lib1.AP_IN_PY Then Pay = Box : CType(Ctl(Box, "T_ACC"), TextBox).Text = "APT-K" : Box.BeginInvoke(New Action(AddressOf CType(Ctl(Box, "M_SAVE"), ToolStripMenuItem).PerformClick)) Else Box.Controls.OfType(Of Button).FirstOrDefault?.PerformClick()
-                                                       Next
-                                                   End Sub
-                                T.Start()
-                                F.Click_Paid(Id)
-                                Pay.Dispose()
-                            End Using
+                            PayAtEntry(Id, Sub(Box) CType(Ctl(Box, "T_ACC"), TextBox).Text = "APT-K")
                             Using P As New Lib1.AP_PY
                                 P.Show()
                                 CustomModule.ARR_INDEX(10) = CustomModule.INDEX_NUM("dorvolio_ap_py", Scalar("SELECT var_id FROM dorvolio_ap_py_det WHERE var_docid = '" & Id & "'"), "")

@@ -610,19 +610,26 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
-    ' Purchase invoices (the purchase invoice's Export and Import): the remark and the line's cost
-    ' typed in the sheet replace the open invoice's, its vendor and status kept.
+    ' Purchase invoices (the purchase invoice's Export and Import): an invoice the import adds holds
+    ' its home-currency amounts and its creator, and its lines the invoice's type, as the invoice saved
+    ' in its window does, so posting it finds its lines; the remark and the line's cost typed in the
+    ' sheet then replace the open invoice's, its vendor and status kept.
     <Fact>
-    Public Sub Purchase_Invoice_Export_Then_Import_Updates_The_Invoice()
+    Public Sub Purchase_Invoice_Export_Then_Import_Adds_And_Updates_The_Invoice()
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV9", "var_name", "IE Vendor 9", "var_cur", "USD")
         CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI10", "var_name", "IE Item 10", "var_type", "Inventory Part", "var_uomid", "PCS")
         CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI10", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
         Try
-            CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IEPI1", "var_type", "Purchase Inventory", "var_venid", "IEV9", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_net", 20)
+            CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IEPI1", "var_type", "Purchase Inventory", "var_venid", "IEV9", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_sub", 20, "dou_net", 20)
             CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IEPI1", "int_line", 1, "var_itemid", "IEI10", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 10, "dou_amt", 20, "dou_net", 20)
             Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "EXP_GENERAL", "IEPI1", "IEPI1")
+            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI1"})
+            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IEPI1"})
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
+            Assert.Equal({20.0, 20.0, "ADMIN"}, CustomModule.GetTable("dorvolio_ap_in", "dou_funsub, dou_funnet, var_create", Nothing, {"var_id", "=", "IEPI1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"Purchase Inventory", 10.0, 20.0, 20.0}, CustomModule.GetTable("dorvolio_ap_in_det", "var_type, dou_funcost, dou_funsub, dou_funnet", Nothing, {"var_id", "=", "IEPI1"}, Nothing, Nothing).Rows(0).ItemArray)
             SetCells(FilePath, "SHEET1", 2, 9, "IE remark")
             SetCells(FilePath, "SHEET2", 2, 11, "12")
             Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
@@ -634,34 +641,6 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI10"})
             CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI10"})
             CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV9"})
-            File.Delete(FilePath)
-        End Try
-    End Sub
-
-    ' Purchase invoices: an invoice the import adds holds its home-currency amounts and its creator,
-    ' and its lines the invoice's type, as the invoice saved in its window does, so posting it finds its lines.
-    <Fact>
-    Public Sub Purchase_Invoice_Import_Adds_The_Home_Amounts_And_Line_Type()
-        TestDb.Connect()
-        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
-        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV11", "var_name", "IE Vendor 11", "var_cur", "USD")
-        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI11", "var_name", "IE Item 11", "var_type", "Inventory Part", "var_uomid", "PCS")
-        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI11", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
-        Try
-            CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IEPI2", "var_type", "Purchase Inventory", "var_venid", "IEV11", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_sub", 56.8, "dou_net", 56.8)
-            CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IEPI2", "int_line", 1, "var_itemid", "IEI11", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 4, "dou_cost", 14.2, "dou_amt", 56.8, "dou_net", 56.8)
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "EXP_GENERAL", "IEPI2", "IEPI2")
-            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI2"})
-            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IEPI2"})
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
-            Assert.Equal({56.8, 56.8, "ADMIN"}, CustomModule.GetTable("dorvolio_ap_in", "dou_funsub, dou_funnet, var_create", Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray)
-            Assert.Equal({"Purchase Inventory", 14.2, 56.8, 56.8}, CustomModule.GetTable("dorvolio_ap_in_det", "var_type, dou_funcost, dou_funsub, dou_funnet", Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray)
-        Finally
-            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IEPI2"})
-            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IEPI2"})
-            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI11"})
-            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI11"})
-            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV11"})
             File.Delete(FilePath)
         End Try
     End Sub

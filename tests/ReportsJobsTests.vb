@@ -24,6 +24,14 @@ Public Class ReportsJobsTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A posted journal Id of Day moving Amount from account Credit to account Debit (removed by Clean).</summary>
+    Private Shared Sub PostedJournal(Id As String, Day As Date, Debit As String, Credit As String, Amount As Double)
+        CustomModule.InsertTable("dorvolio_gl_je", "var_id", Id, "dat_date", Day, "var_status", "Posted", "var_desc", "ReportsJobsTests")
+        Dim Jid As Object = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", Id}, Nothing, Nothing)(0)(0)
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 1, "var_accid", Debit, "dou_debit", Amount)
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 2, "var_accid", Credit, "dou_credit", Amount)
+    End Sub
+
     ''' <summary>Removes the rows these tests add (also what a broken run left).</summary>
     Private Shared Sub Clean()
         TestDb.Connect()
@@ -147,10 +155,7 @@ Public Class ReportsJobsTests
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP2", "var_name", "TRP sales")
         Dim Dates As Date() = {#3/5/2024#, #4/5/2024#, #5/5/2024#}, Amounts As Double() = {100, 50, 7}
         For i As Integer = 0 To 2
-            CustomModule.InsertTable("dorvolio_gl_je", "var_id", "TRP-J" & i + 1, "dat_date", Dates(i), "var_status", "Posted", "var_desc", "ReportsJobsTests")
-            Dim Jid As Object = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", "TRP-J" & i + 1}, Nothing, Nothing)(0)(0)
-            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 1, "var_accid", "TRP1", "dou_debit", Amounts(i))
-            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 2, "var_accid", "TRP2", "dou_credit", Amounts(i))
+            PostedJournal("TRP-J" & i + 1, Dates(i), "TRP1", "TRP2", Amounts(i))
         Next
         Try
             Using Main As New MT.MAIN, V As New Reports.CrystalView With {.Name = "M004D001", .Text = "General Ledger Summary", .RepPath = RptDir & "\M004D001_M1.RPT"}
@@ -403,12 +408,8 @@ Public Class ReportsJobsTests
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP1", "var_name", "TRP cash", "int_typeid", 1)
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TRP2", "var_name", "TRP sales", "int_typeid", 11)
         ' Sales of 120 for cash in February, 30 of them returned in March.
-        For Each J As Object() In New Object()() {New Object() {"TRP-J1", #2/10/2024#, "TRP1", "TRP2", 120}, New Object() {"TRP-J2", #3/5/2024#, "TRP2", "TRP1", 30}}
-            CustomModule.InsertTable("dorvolio_gl_je", "var_id", J(0), "dat_date", J(1), "var_status", "Posted", "var_desc", "ReportsJobsTests")
-            Dim Jid As Object = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", J(0)}, Nothing, Nothing)(0)(0)
-            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 1, "var_accid", J(2), "dou_debit", J(4))
-            CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", Jid, "int_line", 2, "var_accid", J(3), "dou_credit", J(4))
-        Next
+        PostedJournal("TRP-J1", #2/10/2024#, "TRP1", "TRP2", 120)
+        PostedJournal("TRP-J2", #3/5/2024#, "TRP2", "TRP1", 30)
         Try
             Using Main As New MT.MAIN
                 CustomModule.F = Main : Main.Show()
