@@ -181,6 +181,7 @@ Partial Public Module CustomModule
             Case 10 : Return A & " does not exist anymore."
             Case 11 : Return If(A = "", "The value is invalid.", A & " is invalid.")
             Case 12 : Return If(A = "", "No data found.", "No " & A & " found.")
+            Case 15 : Return If(Args.Length < 2, "The amount is more than the amount due.", "The " & Args(0) & " is more than the amount due of the " & Args(1) & " invoice.")
             Case 16 : Return If(A = "", "Please fill in the required fields.", A & " is required.")
             Case 22 : Return A & " not found."
             Case Else : Return If(A = "", "The operation could not be completed.", A)

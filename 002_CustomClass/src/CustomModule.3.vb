@@ -157,7 +157,7 @@ Partial Public Module CustomModule
         zWarning = 3
     End Enum
 
-    ''' <summary>Message template, see MessageText: 0 saved, 1 deleted, 2 updated, 3 completed, 4 already exists, 5-8 confirm delete/post/repost/delete posted, 9 free text, 10 no longer exists, 11 invalid, 12 no data, 13 posted, 16 required, 22 not found.</summary>
+    ''' <summary>Message template, see MessageText: 0 saved, 1 deleted, 2 updated, 3 completed, 4 already exists, 5-8 confirm delete/post/repost/delete posted, 9 free text, 10 no longer exists, 11 invalid, 12 no data, 13 posted, 15 more than the amount due, 16 required, 22 not found.</summary>
     Public Enum MSG_KEY
         ACTION_SUCCESS_1 = 3
         ADD = 0
@@ -447,7 +447,7 @@ Partial Public Module CustomModule
         text11 = 11
         text13 = 11
         text14 = 11
-        text15 = 9
+        text15 = 15
         text23 = 11
         TIME_CONNECT = 9
         tmsg004 = 11
