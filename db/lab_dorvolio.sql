@@ -2355,7 +2355,7 @@ DELIMITER ;
 -- working folder (General Setting > Image Path sets another).
 INSERT IGNORE INTO `dorvolio_sys_config` (`var_id`, `var_name`, `var_desc`) VALUES
   ('IMG_PATH', 'File\\IMG_STORE', NULL), ('TAX_BF_DISC', 'FALSE', NULL), ('POST_ONE_TIME', 'FALSE', NULL),
-  ('STOCK_NEGATIVE', 'FALSE', NULL), ('RECEIVE', 'FALSE', NULL), ('ISSUE', 'FALSE', NULL), ('CLASS', 'FALSE', NULL),
+  ('STOCK_NEGATIVE', 'FALSE', NULL), ('RECEIVE', 'FALSE', NULL), ('ISSUE', 'TRUE', NULL), ('CLASS', 'FALSE', NULL),
   ('MULTI_CURRENCY', 'FALSE', NULL), ('EXC_SATURDAY', 'FALSE', NULL), ('EXC_SUNDAY', 'FALSE', NULL),
   ('EXC_HOLIDAY', 'FALSE', NULL), ('EXC_SD_TYPE', '2', NULL), ('EXC_SD_INTEREST', 'Actual', NULL),
   ('LOT_NUMBER', 'FALSE', NULL), ('DEFAULT_VAT', 'FALSE', '10'),
