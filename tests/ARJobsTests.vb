@@ -543,6 +543,26 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub GL_Invoice_With_A_Line_Of_An_Amount_And_No_Account_Is_Refused_With_The_Empty_Account_Message()
+        WithSales(Sub()
+                      Using I As New Lib2.AR_IN
+                          Dim Msgs = Answer(Sub()
+                                                NewDocument(I)
+                                                CType(C(I, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                                                For Each Account As String In {"4000", Nothing}
+                                                    Dim R As DataGridViewRow = I.DGV.Rows(I.DGV.Rows.Add())
+                                                    R.Cells("Account Id").Value = Account : R.Cells("Amount").Value = 50
+                                                    I.Calculate_Detail(4, R.Index)
+                                                Next
+                                                I.Click_Save()
+                                            End Sub)
+                          Assert.Contains("Please fill in the required fields.", Msgs)
+                      End Using
+                      Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM dorvolio_ar_in WHERE var_cusid = 'TAR-C'")))
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Credit_Note_Posted_Takes_The_Stock_Back_And_Applied_Lowers_What_The_Invoice_Owes()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)

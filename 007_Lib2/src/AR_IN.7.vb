@@ -648,7 +648,7 @@ Partial Public Class AR_IN
 
                 'BACKUP FOR COA CAN APPLY BUDGET
                 FindCell = (From DGVRow As DataGridViewRow In DGV.Rows Where Not DGVRow.IsNewRow AndAlso DGVRow.Cells("Amount").Value.ToString.Trim <> "0.00" _
-                    AndAlso (DGVRow.Cells("Account Id").Value.ToString.Trim = "")
+                    AndAlso (NullOK(DGVRow.Cells("Account Id").Value).Trim = "")
                     Select DGVRow.Cells("Account Id")).FirstOrDefault
                 ' Only the exact text 0.00 counts as a zero amount. A blank account next to 0,
                 ' 0.000 or any other amount is rejected.
