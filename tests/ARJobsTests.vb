@@ -563,6 +563,26 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub GL_Invoice_Line_Typed_Amount_First_On_The_New_Row_Saves_Its_Net()
+        WithSales(Sub()
+                      Using I As New Lib2.AR_IN
+                          Answer(Sub()
+                                     NewDocument(I)
+                                     CType(C(I, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                                     ' 50 typed in the new row's Amount, Tab, then the account.
+                                     I.DGV.CurrentCell = I.DGV.Rows(0).Cells("Amount")
+                                     I.DGV.BeginEdit(True)
+                                     I.DGV.EditingControl.Text = "50"
+                                     I.DGV.CurrentCell = I.DGV.Rows(0).Cells("Disc %")
+                                     I.DGV.Rows(0).Cells("Account Id").Value = "4100"
+                                     I.Click_Save()
+                                 End Sub)
+                          Assert.Equal(50.0, CDbl(Value("dorvolio_ar_in_det", "dou_net", "var_id", "=", C(I, "T_ID").Text)))
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Credit_Note_Posted_Takes_The_Stock_Back_And_Applied_Lowers_What_The_Invoice_Owes()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)

@@ -312,6 +312,22 @@ Public Class CustomDataGridView
     Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
         MyBase.OnCurrentCellChanged(e)
         Show_Button()
+        Dim Ended As DataGridViewCellEventArgs = EndedOnNewRow
+        EndedOnNewRow = Nothing
+        If Ended IsNot Nothing AndAlso Ended.RowIndex <> NewRowIndex Then MyBase.OnCellEndEdit(Ended)
+    End Sub
+
+    Private EndedOnNewRow As DataGridViewCellEventArgs
+
+    ''' <summary>
+    ''' Mono ends the edit of a cell of the new row while the row is still the placeholder, whose
+    ''' cells read empty, and commits the row only afterwards (.NET commits it once the cell is typed
+    ''' in), so the forms skipped what was typed there (a GL line's amount typed before its account
+    ''' got no net). That CellEndEdit is raised once Mono has committed the row and moved the
+    ''' current cell onto the new placeholder.
+    ''' </summary>
+    Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
+        If e.RowIndex = NewRowIndex Then EndedOnNewRow = e Else MyBase.OnCellEndEdit(e)
     End Sub
 
     Protected Overrides Sub OnScroll(e As ScrollEventArgs)
