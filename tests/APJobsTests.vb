@@ -523,4 +523,24 @@ Public Class APJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub GL_Line_Amount_Typed_In_The_Empty_Last_Row_Gets_Its_Net()
+        WithMasters(Sub()
+                        For Each F As Object In {New Lib1.AP_PR, New Lib1.AP_PO, New Lib1.AP_IN, New Lib1.AP_DN}
+                            Using CType(F, Form)
+                                F.Show()
+                                F.Click_New()
+                                CType(Ctl(F, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                                ' Line 1's amount typed before its account: 50, Return.
+                                Dim G As DataGridView = Ctl(F, "DGV")
+                                G.CurrentCell = G.Rows(0).Cells("Amount")
+                                G.BeginEdit(True) : G.EditingControl.Text = "50"
+                                G.EndEdit()
+                                Application.DoEvents()
+                                Assert.Equal(F.GetType.Name & "|50", F.GetType.Name & "|" & G.Rows(0).Cells(7).Value)
+                            End Using
+                        Next
+                    End Sub)
+    End Sub
+
 End Class
