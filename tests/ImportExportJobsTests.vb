@@ -340,6 +340,35 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Purchase and sale records (Excel reports M007D001 and M007D002 of the report selector): the
+    ' quantities of the month are summed in the KHR row too, a fractional one (1.5) among them.
+    <Fact>
+    Public Sub Purchase_And_Sale_Records_Total_A_Fractional_Quantity()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IERECP1", "var_venid", "", "var_status", "Posted", "dat_date", New Date(2019, 7, 10), "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IERECP1", "int_line", 1, "dou_qty", 1.5, "dou_funnet", 15, "tin_vat", 1)
+        CustomModule.InsertTable("dorvolio_ar_in", "var_id", "IERECS1", "var_cusid", "", "var_status", "Posted", "dat_date", New Date(2019, 7, 12), "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_ar_in_det", "var_id", "IERECS1", "int_line", 1, "dou_qty", 1.5, "dou_funnet", 30, "tin_vat", 1)
+        Try
+            For Each Id As String In {"M007D001", "M007D002"}
+                Run(New SYS_IE(SYS_IE.IMP_EXP.Excel_Report, SYS_IE.FORM_NAME.XLS_SHW_REP, "record") With {.RPT_ID = Id, .RPT_NAME = 0, .RPT_TYPE = 0,
+                    .RPT_PARAM = {"D1", "ADMIN", "D2", 0, "D3", "USD", "D4", "Date", "D5", "A-Z", "P1", New Date(2019, 7, 1)}}, FilePath, "EXP_RPT_" & Id)
+                Using Book As New ExcelPackage(New FileInfo(FilePath))
+                    Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets(1)
+                    Assert.Equal({1.5, 1.5}, {CDbl(Sheet.Cells(Sheet.Dimension.End.Row - 1, 6).Value), CDbl(Sheet.Cells(Sheet.Dimension.End.Row, 6).Value)})
+                End Using
+                File.Delete(FilePath)
+            Next
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_in_det", {"var_id", "=", "IERECS1"})
+            CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IERECS1"})
+            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "=", "IERECP1"})
+            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "=", "IERECP1"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Tax on salary (Excel report M007D004 of the report selector, as it runs it): an employee's
     ' salary of the month is listed in riels with the tax of its bracket (10% less 175,000 riels).
     <Fact>

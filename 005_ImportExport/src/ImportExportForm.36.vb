@@ -518,9 +518,8 @@ Partial Public Class SYS_IE
                                 .SetValue(RowIndex + 1, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0, Double.Parse(r(ColumnIndex)))))
                                 If ColumnIndex = Data.Tables(TableIndex).Columns.IndexOf("Qty") Then 'FOR Total Qty '
                                     ' The KHR row keeps the plain quantity count with no exchange
-                                    ' rate applied. Int32.Parse throws on fractional quantities
-                                    ' such as 2.5.
-                                    .SetValue(RowIndex + 2, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0.0, Int32.Parse(r(ColumnIndex)))))
+                                    ' rate applied.
+                                    .SetValue(RowIndex + 2, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0.0, Double.Parse(r(ColumnIndex)))))
                                 Else
                                     ' The KHR total is the USD column sum times the rate from the
                                     ' first row of the exchange table. For example, 150.25 USD at
@@ -534,7 +533,7 @@ Partial Public Class SYS_IE
                         Else
                             .SetValue(RowIndex + 1, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0, Double.Parse(r(ColumnIndex)))))
                             If ColumnIndex = Data.Tables(TableIndex).Columns.IndexOf("Qty") Then 'FOR Total Qty '
-                                .SetValue(RowIndex + 2, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0.0, Int32.Parse(r(ColumnIndex)))))
+                                .SetValue(RowIndex + 2, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0.0, Double.Parse(r(ColumnIndex)))))
                             Else
                                 .SetValue(RowIndex + 2, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0, Double.Parse(r(ColumnIndex)))) * If(dtExch.Tables(TableIndex).Rows.Count > 0, dtExch.Tables(TableIndex).Rows(0)(0), 1))
                             End If
