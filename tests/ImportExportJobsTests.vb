@@ -674,6 +674,38 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Purchase invoice in a foreign currency (1 USD = 4000 IEK, Home To Foreign): the invoice
+    ' imported under another number holds the rates of the invoice its window saved, so it reopens
+    ' with the same exchange rate line.
+    <Fact>
+    Public Sub Purchase_Invoice_Import_Keeps_The_Exchange_Rate_Of_A_Foreign_Currency()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cur", "var_id", "IEK", "var_name", "IE Riel", "var_type", "Home To Foreign")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV13", "var_name", "IE Vendor 13", "var_cur", "IEK")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI13", "var_name", "IE Item 13", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI13", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        Dim Fields As String = "var_venid, var_cur, dou_rate, dou_rate1, dou_funnet"
+        Try
+            CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IEPI2", "var_type", "Purchase Inventory", "var_venid", "IEV13", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "IEK", "dou_rate", 0.00025, "dou_rate1", 4000, "dou_sub", 40000, "dou_net", 40000, "dou_funsub", 10, "dou_funnet", 10)
+            CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IEPI2", "int_line", 1, "var_itemid", "IEI13", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 20000, "dou_amt", 40000, "dou_net", 40000)
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "EXP_GENERAL", "IEPI2", "IEPI2")
+            SetCells(FilePath, "SHEET1", 2, 1, "IEPI3")
+            SetCells(FilePath, "SHEET2", 2, 1, "IEPI3")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
+            Assert.Equal(CustomModule.GetTable("dorvolio_ap_in", Fields, Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray,
+                         CustomModule.GetTable("dorvolio_ap_in", Fields, Nothing, {"var_id", "=", "IEPI3"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "IN", New String() {"IEPI2", "IEPI3"}})
+            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "IN", New String() {"IEPI2", "IEPI3"}})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI13"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI13"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV13"})
+            CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "=", "IEK"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Purchase requests (the purchase request's Export and Import): the deleted request comes back
     ' as AP_PR saved it, its requester, its currency (the line's vendor's), its line's vendor and
     ' home amounts.

@@ -291,10 +291,11 @@ Partial Public Class SYS_IE
     ''' OldLines by {Entry No, Line}) starts from its stored values; then it takes the sheets'
     ''' columns (Columns: var_sheet, var_col, var_field of dorvolio_sys_imp_exp_col). A blank cell
     ''' leaves the field empty; a tick (VAT, WHT) is 1 or 0 in the sheet. Then, as the document's
-    ''' window saves it, each home-currency amount (dou_fun*) is its amount times the rate (0 or
-    ''' less counts as 1) in Dec decimals, a line's net its sub total less its discount, what the
-    ''' lines leave of the document's discount and taxes goes to its last line, and a line takes
-    ''' the document's type.
+    ''' window saves it, the rate it shows (dou_rate1) is the inverse of the rate for a Home To
+    ''' Foreign currency, else the rate, in the currency's rate decimals; each home-currency amount
+    ''' (dou_fun*) is its amount times the rate (0 or less counts as 1) in Dec decimals, a line's
+    ''' net its sub total less its discount, what the lines leave of the document's discount and
+    ''' taxes goes to its last line, and a line takes the document's type.
     ''' </summary>
     Friend Shared Sub AddSheetDocument(ByVal Columns As DataTable, ByVal Header As DataRow, ByVal Sheet2 As DataTable, ByVal Headers As DataTable, ByVal Lines As DataTable, ByVal OldHeaders As DataTable, ByVal OldLines As DataTable, ByVal Dec As Integer)
         Dim Fill As Action(Of DataRow, DataRow, String) = Sub(Target, Source, Sheet)
@@ -310,6 +311,9 @@ Partial Public Class SYS_IE
         Fill(H, Header, "SHEET1")
         If Old Is Nothing Then H("var_create") = UID : H("dat_create") = Now Else H("var_modify") = UID : H("dat_modify") = Now
         Dim Rate As Double = If(ToDouble(H("dou_rate")) <= 0, 1, ToDouble(H("dou_rate")))
+        For Each C As DataRow In GetTable("dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id", "C.var_type, COALESCE(D.int_rate, 4)", Nothing, {"C.var_id", "=", NullOK(H("var_cur"))}, Nothing, Nothing).Rows
+            H("dou_rate1") = ToDouble(If(NullOK(C(0)) = "Home To Foreign", 1 / Rate, Rate), CInt(C(1)))
+        Next
         Dim ToFun As Action(Of DataRow, String, String) = Sub(R, Fun, Amount) If R.Table.Columns.Contains(Fun) AndAlso R.Table.Columns.Contains(Amount) Then R(Fun) = ToDouble(ToDouble(R(Amount)) * Rate, Dec)
         For Each F As String In {"sub", "disdol", "taxdol", "taxdol1", "net"} : ToFun(H, "dou_fun" & F, "dou_" & F) : Next
         Headers.Rows.Add(H)
