@@ -674,32 +674,50 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
-    ' Purchase invoice in a foreign currency (1 USD = 4000 IEK, Home To Foreign): the invoice
-    ' imported under another number holds the rates of the invoice its window saved, so it reopens
-    ' with the same exchange rate line.
+    ' Documents in a foreign currency (1 USD = 4000 IEK, Home To Foreign): a purchase invoice,
+    ' order and debit note, a sales invoice and a credit note, each imported under another number,
+    ' hold the rates of the one their window saved, so they reopen with the same exchange rate line.
     <Fact>
-    Public Sub Purchase_Invoice_Import_Keeps_The_Exchange_Rate_Of_A_Foreign_Currency()
+    Public Sub Document_Import_Keeps_The_Exchange_Rate_Of_A_Foreign_Currency()
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         CustomModule.InsertTable("dorvolio_mt_cur", "var_id", "IEK", "var_name", "IE Riel", "var_type", "Home To Foreign")
         CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV13", "var_name", "IE Vendor 13", "var_cur", "IEK")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS13", "var_name", "IE Customer 13", "var_cur", "IEK")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE13", "var_name", "IE Seller 13")
         CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI13", "var_name", "IE Item 13", "var_type", "Inventory Part", "var_uomid", "PCS")
         CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI13", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
-        Dim Fields As String = "var_venid, var_cur, dou_rate, dou_rate1, dou_funnet"
+        CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "IEI13", "var_locid", "MAIN", "int_batchno", 99913, "dou_qty", 5, "dou_cost", 2, "dat_date", New Date(2024, 3, 1))
+        Dim Fields As String = "var_cur, dou_rate, dou_rate1, dou_funnet"
+        Dim Vendor As Object() = {"Purchase Inventory", "dou_cost", "var_venid", "IEV13"}
+        Dim Customer As Object() = {"General Item Sale", "dou_price", "var_cusid", "IECUS13", "var_empid", "IEE13", "var_pricecode", "RETAIL"}
+        ' Form, table, import; then the type, the line's cost or price column and the party.
+        Dim Docs As Object()() = {New Object() {SYS_IE.FORM_NAME.AP_IN, "dorvolio_ap_in", "ImportApInventory"}.Concat(Vendor).ToArray,
+                                  New Object() {SYS_IE.FORM_NAME.AP_PO, "dorvolio_ap_po", "ImportPurchaseOrders"}.Concat(Vendor).ToArray,
+                                  New Object() {SYS_IE.FORM_NAME.AP_DN, "dorvolio_ap_dn", "ImportApDebitNotes"}.Concat(Vendor).ToArray,
+                                  New Object() {SYS_IE.FORM_NAME.AR_IN, "dorvolio_ar_in", "ImportArEntries"}.Concat(Customer).ToArray,
+                                  New Object() {SYS_IE.FORM_NAME.AR_CN, "dorvolio_ar_cn", "ImportArCashEntries"}.Concat(Customer).ToArray}
         Try
-            CustomModule.InsertTable("dorvolio_ap_in", "var_id", "IEPI2", "var_type", "Purchase Inventory", "var_venid", "IEV13", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "IEK", "dou_rate", 0.00025, "dou_rate1", 4000, "dou_sub", 40000, "dou_net", 40000, "dou_funsub", 10, "dou_funnet", 10)
-            CustomModule.InsertTable("dorvolio_ap_in_det", "var_id", "IEPI2", "int_line", 1, "var_itemid", "IEI13", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 20000, "dou_amt", 40000, "dou_net", 40000)
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "EXP_GENERAL", "IEPI2", "IEPI2")
-            SetCells(FilePath, "SHEET1", 2, 1, "IEPI3")
-            SetCells(FilePath, "SHEET2", 2, 1, "IEPI3")
-            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AP_IN, "purchase"), FilePath, "ImportApInventory")
-            Assert.Equal(CustomModule.GetTable("dorvolio_ap_in", Fields, Nothing, {"var_id", "=", "IEPI2"}, Nothing, Nothing).Rows(0).ItemArray,
-                         CustomModule.GetTable("dorvolio_ap_in", Fields, Nothing, {"var_id", "=", "IEPI3"}, Nothing, Nothing).Rows(0).ItemArray)
+            For Each D As Object() In Docs
+                CustomModule.InsertTable(D(1), New Object() {"var_id", "IEFX1", "var_type", D(3), "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "IEK", "dou_rate", 0.00025, "dou_rate1", 4000, "dou_sub", 40000, "dou_net", 40000, "dou_funsub", 10, "dou_funnet", 10}.Concat(D.Skip(5)).ToArray)
+                CustomModule.InsertTable(D(1) & "_det", "var_id", "IEFX1", "int_line", 1, "var_itemid", "IEI13", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, D(4), 20000, "dou_amt", 40000, "dou_net", 40000)
+                Run(New SYS_IE(SYS_IE.IMP_EXP.Export, D(0), "document"), FilePath, "EXP_GENERAL", "IEFX1", "IEFX1")
+                SetCells(FilePath, "SHEET1", 2, 1, "IEFX2")
+                SetCells(FilePath, "SHEET2", 2, 1, "IEFX2")
+                Run(New SYS_IE(SYS_IE.IMP_EXP.Import, D(0), "document"), FilePath, D(2))
+                Assert.Equal(CustomModule.GetTable(D(1), Fields, Nothing, {"var_id", "=", "IEFX1"}, Nothing, Nothing).Rows(0).ItemArray,
+                             CustomModule.GetTable(D(1), Fields, Nothing, {"var_id", "=", "IEFX2"}, Nothing, Nothing).Rows(0).ItemArray)
+            Next
         Finally
-            CustomModule.DeleteTable("dorvolio_ap_in_det", {"var_id", "IN", New String() {"IEPI2", "IEPI3"}})
-            CustomModule.DeleteTable("dorvolio_ap_in", {"var_id", "IN", New String() {"IEPI2", "IEPI3"}})
+            For Each D As Object() In Docs
+                CustomModule.DeleteTable(D(1) & "_det", {"var_id", "IN", New String() {"IEFX1", "IEFX2"}})
+                CustomModule.DeleteTable(D(1), {"var_id", "IN", New String() {"IEFX1", "IEFX2"}})
+            Next
+            CustomModule.DeleteTable("dorvolio_sl_ic_batch", {"var_itemid", "=", "IEI13"})
             CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI13"})
             CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI13"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE13"})
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS13"})
             CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV13"})
             CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "=", "IEK"})
             File.Delete(FilePath)

@@ -34,7 +34,7 @@ Partial Public Class SYS_IE
                 ' stay unchanged.
                 .EntryTable = _dataSet.Tables(0).Copy
                 .DetailTable = _dataSet.Tables(1).Copy
-                OrderColumns(.EntryTable, "var_id", "var_type", "var_venid", "var_claid", "var_term", "var_ref", "var_desc", "var_po", "var_create", "var_modify", "dat_create", "dat_modify", "dat_date", "dat_due", "dou_sub", "dou_disper", "dou_disdol", "dou_taxper", "dou_taxdol", "dou_taxper1", "dou_taxdol1", "dou_net", "var_cur", "dou_rate", "dou_funsub", "dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1", "dou_funnet")
+                OrderColumns(.EntryTable, "var_id", "var_type", "var_venid", "var_claid", "var_term", "var_ref", "var_desc", "var_po", "var_create", "var_modify", "dat_create", "dat_modify", "dat_date", "dat_due", "dou_sub", "dou_disper", "dou_disdol", "dou_taxper", "dou_taxdol", "dou_taxper1", "dou_taxdol1", "dou_net", "var_cur", "dou_rate", "dou_rate1", "dou_funsub", "dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1", "dou_funnet")
                 OrderColumns(.DetailTable, "var_id", "var_type", "int_line", "var_jobid", "var_itemid", "txt_desc", "var_locid", "var_claid", "var_uomid", "dou_qty", "dou_cost", "dou_amt", "dou_disper", "dou_disdol", "dou_taxper", "dou_taxdol", "dou_taxper1", "dou_taxdol1", "dou_net", "dou_foc", "tin_vat", "tin_wht", "int_poline", "dou_funcost", "dou_funsub", "dou_fundisdol", "dou_funtaxdol", "dou_funtaxdol1", "dou_funnet")
                 .EntryTable.Columns("var_status").DefaultValue = "Open"
                 .ExistingTable = ExcelToDatatable(FilePath, "SHEET1")

@@ -241,6 +241,7 @@ Partial Public Class SYS_IE
                                  netprice,
                                  var_cur,
                                  exc_rat,
+                                 ShownRate(var_cur, exc_rat),
                                  dou_funsub,
                                  dou_fundisdol,
                                  dou_funtaxdol,

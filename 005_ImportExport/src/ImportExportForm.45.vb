@@ -92,7 +92,7 @@ Partial Public Class SYS_IE
                 ' when a date cell cannot be converted.
                 HeaderTable.Rows.Add(.Item("Entry No"), .Item("Type"), .Item("Customer ID"), .Item("Employee ID"), .Item("Price Code"),
                              .Item("Class ID"), .Item("Term"), .Item("Reference"), .Item("Remark"), .Item("PO Number"), .Item("Quotation / SO Number"), .Item("Ship To Address ID"), .Item("Ship To Address"), .Item("Prefix ID"), UID, UID, Now, Now, CDate(.Item("Date (dd-MMM-YYYY)")), CDate(.Item("Due Date (dd-MMM-YYYY)")), totals.SubTotal,
-                             ToDouble(.Item("Discount %"), P_DEC_PER_SYS), totals.TotalDiscount, totals.VatPercent, totals.VatSubTotal, totals.DiscountRate, totals.SctSubTotal, netTotal, currencyCode, totals.ExchangeRate, funSubTotal, funDiscount, funVat, funSct, funTotal)
+                             ToDouble(.Item("Discount %"), P_DEC_PER_SYS), totals.TotalDiscount, totals.VatPercent, totals.VatSubTotal, totals.DiscountRate, totals.SctSubTotal, netTotal, currencyCode, totals.ExchangeRate, ShownRate(currencyCode, totals.ExchangeRate), funSubTotal, funDiscount, funVat, funSct, funTotal)
             End With : End Sub
         Function IsNewOpenEntry(ByVal r As DataRow) As Boolean
             Dim filter As New OpenEntryFilter

@@ -402,7 +402,7 @@ Partial Public Class SYS_IE
             ' when a date cell cannot be parsed under the current culture.
             InvoiceTable.Rows.Add(groupScope.Entry("Entry No"), groupScope.Entry("Type"), groupScope.Entry("Customer ID"), groupScope.Entry("Employee ID"), groupScope.Entry("Price Code"), groupScope.Entry("Class ID"), groupScope.Entry("Term"), groupScope.Entry("Reference"), groupScope.Entry("Remark"), groupScope.Entry("PO Number"), groupScope.Entry("Quotation / SO Number"),
                          groupScope.Entry("Ship To Address ID"), groupScope.Entry("Ship To Address"), UID, UID, Now, Now, CDate(groupScope.Entry("Date (dd-MMM-YYYY)")), CDate(groupScope.Entry("Due Date (dd-MMM-YYYY)")), totals.SubTotal,
-                         ToDouble(groupScope.Entry("Discount %"), P_DEC_PER_SYS), totals.DiscountTotal, totals.VatDiscountPercent, totals.VatSubTotal, totals.DiscountPercent, totals.SctSubTotal, grandTotal, currency, totals.ExchangeRate, baseSubTotal, baseDiscount, baseVat, baseSct, baseGrandTotal)
+                         ToDouble(groupScope.Entry("Discount %"), P_DEC_PER_SYS), totals.DiscountTotal, totals.VatDiscountPercent, totals.VatSubTotal, totals.DiscountPercent, totals.SctSubTotal, grandTotal, currency, totals.ExchangeRate, ShownRate(currency, totals.ExchangeRate), baseSubTotal, baseDiscount, baseVat, baseSct, baseGrandTotal)
 
         End Sub
 

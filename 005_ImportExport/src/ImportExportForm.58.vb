@@ -311,9 +311,7 @@ Partial Public Class SYS_IE
         Fill(H, Header, "SHEET1")
         If Old Is Nothing Then H("var_create") = UID : H("dat_create") = Now Else H("var_modify") = UID : H("dat_modify") = Now
         Dim Rate As Double = If(ToDouble(H("dou_rate")) <= 0, 1, ToDouble(H("dou_rate")))
-        For Each C As DataRow In GetTable("dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id", "C.var_type, COALESCE(D.int_rate, 4)", Nothing, {"C.var_id", "=", NullOK(H("var_cur"))}, Nothing, Nothing).Rows
-            H("dou_rate1") = ToDouble(If(NullOK(C(0)) = "Home To Foreign", 1 / Rate, Rate), CInt(C(1)))
-        Next
+        H("dou_rate1") = ShownRate(H("var_cur"), Rate)
         Dim ToFun As Action(Of DataRow, String, String) = Sub(R, Fun, Amount) If R.Table.Columns.Contains(Fun) AndAlso R.Table.Columns.Contains(Amount) Then R(Fun) = ToDouble(ToDouble(R(Amount)) * Rate, Dec)
         For Each F As String In {"sub", "disdol", "taxdol", "taxdol1", "net"} : ToFun(H, "dou_fun" & F, "dou_" & F) : Next
         Headers.Rows.Add(H)
@@ -333,6 +331,19 @@ Partial Public Class SYS_IE
         Next
         Doc.ForEach(Sub(D) D("dou_funnet") = ToDouble(ToDouble(D("dou_funsub")) - ToDouble(D("dou_fundisdol")), Dec))
     End Sub
+
+    ''' <summary>
+    ''' The rate a document's window shows and saves (dou_rate1) for its rate Rate (0 or less
+    ''' counts as 1) in currency Cur: the inverse of the rate for a Home To Foreign currency, else
+    ''' the rate, in the currency's rate decimals; 1 for a currency not on file.
+    ''' </summary>
+    Friend Shared Function ShownRate(ByVal Cur As Object, ByVal Rate As Double) As Double
+        If Rate <= 0 Then Rate = 1
+        For Each C As DataRow In GetTable("dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id", "C.var_type, COALESCE(D.int_rate, 4)", Nothing, {"C.var_id", "=", NullOK(Cur)}, Nothing, Nothing).Rows
+            Return ToDouble(If(NullOK(C(0)) = "Home To Foreign", 1 / Rate, Rate), CInt(C(1)))
+        Next
+        Return 1
+    End Function
 #End Region
 
 End Class

@@ -103,7 +103,7 @@ Partial Public Class SYS_IE
                        "var_create", UID, "dat_create", Now, "dat_date", CDate(r("Date (dd-MMM-YYYY)")), "dat_due", CDate(r("Due Date (dd-MMM-YYYY)")),
                        "dou_sub", Totals.SubTotalSum, "dou_disper", ToDouble(r("Discount %"), P_DEC_PER_SYS), "dou_disdol", Totals.TotalDiscount,
                        "dou_taxper", VatRate, "dou_taxdol", Vat, "dou_taxper1", WhtRate, "dou_taxdol1", Wht, "dou_net", Net,
-                       "var_cur", Currency, "dou_rate", Totals.ExchangeRate, "dou_rate1", 1, "dou_funsub", FunSub, "dou_fundisdol", FunDisc,
+                       "var_cur", Currency, "dou_rate", Totals.ExchangeRate, "dou_rate1", ShownRate(Currency, Totals.ExchangeRate), "dou_funsub", FunSub, "dou_fundisdol", FunDisc,
                        "dou_funtaxdol", FunVat, "dou_funtaxdol1", FunWht, "dou_funnet", ToDouble(Net * Totals.ExchangeRate, BaseAmountDecimals))
             DtMaster.Rows.Add(Header)
         End Sub
