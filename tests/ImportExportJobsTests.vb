@@ -674,14 +674,16 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
-    ' Documents in a foreign currency (1 USD = 4000 IEK, Home To Foreign): a purchase invoice,
-    ' order and debit note, a sales invoice and a credit note, each imported under another number,
-    ' hold the rates of the one their window saved, so they reopen with the same exchange rate line.
+    ' Documents in a foreign currency (1 USD = 4000 IEK, Home To Foreign, 4 rate decimals as the
+    ' Currency window gives it): a purchase invoice, order and debit note, a sales invoice and a
+    ' credit note, each imported under another number, hold the rates and home net of the one their
+    ' window saved, so they reopen with the same exchange rate line.
     <Fact>
     Public Sub Document_Import_Keeps_The_Exchange_Rate_Of_A_Foreign_Currency()
         TestDb.Connect()
         Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         CustomModule.InsertTable("dorvolio_mt_cur", "var_id", "IEK", "var_name", "IE Riel", "var_type", "Home To Foreign")
+        CustomModule.ExecuteProcedue("DORVOLIO_PRO_UPDATE_CUR_DEC", "P1", "IEK")
         CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV13", "var_name", "IE Vendor 13", "var_cur", "IEK")
         CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS13", "var_name", "IE Customer 13", "var_cur", "IEK")
         CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE13", "var_name", "IE Seller 13")
@@ -719,6 +721,7 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE13"})
             CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS13"})
             CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV13"})
+            CustomModule.DeleteTable("dorvolio_sys_decimal", {"var_id", "=", "IEK"})
             CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "=", "IEK"})
             File.Delete(FilePath)
         End Try

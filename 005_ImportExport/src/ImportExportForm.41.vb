@@ -37,7 +37,7 @@ Partial Public Class SYS_IE
             Dim lr3 As DataRow = lst.Where(AddressOf pr).LastOrDefault
             ' Home-currency values are entry-currency values multiplied by this rate. For
             ' example, a discount of 10 at a rate of 4000 becomes 40000.
-            Dim exc_rat As Double = ToDouble(r("Exchange Rate"), ErrorCount)
+            Dim exc_rat As Double = ToDoubleNoRound(r("Exchange Rate"))
 
             Dim netprice As Double
             Dim dou_funsub, dou_fundisdol, dou_funtaxdol, dou_funtaxdol1, dou_funnet As Double

@@ -44,7 +44,7 @@ Partial Public Class SYS_IE
                     If SysNegativeMsg("AR-IN", NullOK(.Item("Entry No")), "SAVE") = True Then HasErrors = True : Exit Sub
                 End If
                 totals.FirstRow = totals.EntryRows.Where(AddressOf SYS_IE.IsFirstRowCandidate).LastOrDefault
-                totals.ExchangeRate = ToDouble(.Item("Exchange Rate"), DefaultRate)
+                totals.ExchangeRate = ToDoubleNoRound(.Item("Exchange Rate"))
                 totals.EntryRows.ForEach(AddressOf totals.AccumulateEntryRow)
                 totals.VatPercent = ToDouble(.Item("VAT %"), P_DEC_PER_SYS)
                 totals.DiscountRate = ToDouble(.Item("SCT %"), P_DEC_PER_SYS)

@@ -331,8 +331,8 @@ Partial Public Class SYS_IE
             totals.GroupRows = LineSourceTable.Rows.Cast(Of DataRow).Where(AddressOf totals.IsSameEntry).ToList
             totals.FirstRow = totals.GroupRows.Where(AddressOf se).LastOrDefault
             Dim lastRow As DataRow = totals.GroupRows.Where(AddressOf sf).LastOrDefault
-            ' The rate is rounded to the currency's rate decimals before any base amount uses it.
-            totals.ExchangeRate = ToDouble(groupScope.Entry("Exchange Rate"), ExchangeRateDecimals)
+            ' The rate is taken unrounded, as the credit note's window saves it.
+            totals.ExchangeRate = ToDoubleNoRound(groupScope.Entry("Exchange Rate"))
 
             ' This must run before the header tax calculation, which reads the subtotals it
             ' gathers.
