@@ -339,7 +339,8 @@ Partial Public Class SYS_IE
     ''' </summary>
     Friend Shared Function ShownRate(ByVal Cur As Object, ByVal Rate As Double) As Double
         If Rate <= 0 Then Rate = 1
-        For Each C As DataRow In GetTable("dorvolio_mt_cur C LEFT JOIN dorvolio_sys_decimal D ON D.var_id = C.var_id", "C.var_type, COALESCE(D.int_rate, 4)", Nothing, {"C.var_id", "=", NullOK(Cur)}, Nothing, Nothing).Rows
+        ' The currency's format and rate decimals, as the Exchange Rates window reads them.
+        For Each C As DataRow In GetProcedure("DORVOLIO_PRO_LOAD_EXC_RAT", "P1", "EXCHANGE_RATE;" & NullOK(Cur)).Tables(1).Rows
             Return ToDouble(If(NullOK(C(0)) = "Home To Foreign", 1 / Rate, Rate), CInt(C(1)))
         Next
         Return 1
