@@ -86,6 +86,17 @@ Public Class ARJobsTests
         F.Calculate_Tax()
     End Sub
 
+    ''' <summary>A new GL invoice in AR_IN with a line of each {Account, Amount}, as the grid's cell edits do.</summary>
+    Private Shared Sub NewGlInvoice(I As Lib2.AR_IN, ParamArray Lines As Object()())
+        NewDocument(I)
+        CType(C(I, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+        For Each Line As Object() In Lines
+            Dim R As DataGridViewRow = I.DGV.Rows(I.DGV.Rows.Add())
+            R.Cells("Account Id").Value = Line(0) : R.Cells("Amount").Value = Line(1)
+            I.Calculate_Detail(4, R.Index)
+        Next
+    End Sub
+
     ''' <summary>A new invoice of Qty of TAR-I at Price, saved and posted through AR_IN; its number.</summary>
     Private Shared Function PostedInvoice(Qty As Double, Price As Double) As String
         Return Posted(Of Lib2.AR_IN)(Qty, Price)
@@ -524,13 +535,7 @@ Public Class ARJobsTests
                       Answer(Sub() I = New Lib2.AR_IN)
                       Using I
                           Answer(Sub()
-                                     NewDocument(I)
-                                     CType(C(I, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
-                                     For Each Line As Object() In {New Object() {"4000", 200}, New Object() {"4100", 50}}
-                                         Dim R As DataGridViewRow = I.DGV.Rows(I.DGV.Rows.Add())
-                                         R.Cells("Account Id").Value = Line(0) : R.Cells("Amount").Value = Line(1)
-                                         I.Calculate_Detail(4, R.Index)
-                                     Next
+                                     NewGlInvoice(I, {"4000", 200}, {"4100", 50})
                                      I.Calculate_Tax()
                                      I.Click_Save()
                                      I.Click_Post()
@@ -547,13 +552,7 @@ Public Class ARJobsTests
         WithSales(Sub()
                       Using I As New Lib2.AR_IN
                           Dim Msgs = Answer(Sub()
-                                                NewDocument(I)
-                                                CType(C(I, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
-                                                For Each Account As String In {"4000", Nothing}
-                                                    Dim R As DataGridViewRow = I.DGV.Rows(I.DGV.Rows.Add())
-                                                    R.Cells("Account Id").Value = Account : R.Cells("Amount").Value = 50
-                                                    I.Calculate_Detail(4, R.Index)
-                                                Next
+                                                NewGlInvoice(I, {"4000", 50}, {Nothing, 50})
                                                 I.Click_Save()
                                             End Sub)
                           Assert.Contains("Please fill in the required fields.", Msgs)
@@ -567,8 +566,7 @@ Public Class ARJobsTests
         WithSales(Sub()
                       Using I As New Lib2.AR_IN
                           Answer(Sub()
-                                     NewDocument(I)
-                                     CType(C(I, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                                     NewGlInvoice(I)
                                      ' 50 typed in the new row's Amount, Tab, then the account.
                                      I.DGV.CurrentCell = I.DGV.Rows(0).Cells("Amount")
                                      I.DGV.BeginEdit(True)
