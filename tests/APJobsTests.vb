@@ -71,12 +71,13 @@ Public Class APJobsTests
         End Try
     End Sub
 
-    ''' <summary>A purchase of Qty pieces at Cost (10% VAT on the line) saved and posted through AP_IN; its number.</summary>
-    Private Shared Function PostedPurchase(Qty As Double, Cost As Double, Optional BeforePost As Action(Of Lib1.AP_IN) = Nothing) As String
+    ''' <summary>A purchase of Qty pieces at Cost (10% VAT on the line) in Currency (else the vendor's) saved and posted through AP_IN; its number.</summary>
+    Private Shared Function PostedPurchase(Qty As Double, Cost As Double, Optional BeforePost As Action(Of Lib1.AP_IN) = Nothing, Optional Currency As String = Nothing) As String
         Using F As New Lib1.AP_IN
             F.Show()
             F.Click_New()
             CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+            If Currency IsNot Nothing Then CType(Ctl(F, "T_CUR"), TextBox).Text = Currency : F.MyCurrency(2)
             CType(Ctl(F, "TXT_HIDE"), TextBox())(1).Text = "10"
             Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Qty", Qty, "Unit Cost", Cost, "VAT", True)
             F.Calculate_Detail(7, 0)
@@ -396,18 +397,7 @@ Public Class APJobsTests
                             Sql("CALL DORVOLIO_PRO_UPDATE_CUR_RATE('KHR', 4000)")
                             Sql("INSERT INTO dorvolio_mt_acc (var_id, var_name, int_typeid, var_cur, tin_inactive) VALUES ('APT-K', 'Riel cash', 1, 'KHR', 0)")
                             Sql("UPDATE dorvolio_mt_ven SET var_cur = 'KHR' WHERE var_id = 'APT-V'")
-                            Dim Id As String
-                            Using F As New Lib1.AP_IN
-                                F.Show()
-                                F.Click_New()
-                                CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V" : CType(Ctl(F, "T_CUR"), TextBox).Text = "KHR" : F.MyCurrency(2)
-                                Line(Ctl(F, "DGV"), "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Qty", 1, "Unit Cost", 40000)
-                                F.Calculate_Detail(7, 0)
-                                F.Calculate_Tax()
-                                Answer(AddressOf F.Click_Save)
-                                Answer(AddressOf F.Click_Post)
-                                Id = Txt(F, "T_ID")
-                            End Using
+                            Dim Id As String = PostedPurchase(1, 40000, Currency:="KHR")
                             PayAtEntry(Id, Sub(Box) CType(Ctl(Box, "T_ACC"), TextBox).Text = "APT-K")
                             Using P As New Lib1.AP_PY
                                 P.Show()

@@ -97,6 +97,18 @@ Public Class ARJobsTests
         Next
     End Sub
 
+    ''' <summary>Receipt Rc reopened in AR_PY through its navigation, its boxes answered.</summary>
+    Private Shared Function OpenedReceipt(Rc As String) As Lib2.AR_PY
+        Dim P As Lib2.AR_PY = Nothing
+        Answer(Sub()
+                   P = New Lib2.AR_PY
+                   P.Show()
+                   CustomModule.ARR_INDEX(21) = CustomModule.INDEX_NUM("dorvolio_ar_py", Rc, "")
+                   CType(C(P, "B_N"), Button).PerformClick()
+               End Sub)
+        Return P
+    End Function
+
     ''' <summary>A new invoice of Qty of TAR-I at Price, saved and posted through AR_IN; its number.</summary>
     Private Shared Function PostedInvoice(Qty As Double, Price As Double) As String
         Return Posted(Of Lib2.AR_IN)(Qty, Price)
@@ -645,15 +657,8 @@ Public Class ARJobsTests
                       Assert.Equal(22.0, CDbl(Value("dorvolio_ar_py", "dou_amt", "var_id", "=", Rc)))
                       Assert.Equal(22.0, CDbl(CustomModule.GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AR-IN", "P2", Inv, "P3", 2)))
                       ' Posted from the receipts form like any other receipt.
-                      Dim P As Lib2.AR_PY = Nothing
-                      Answer(Sub() P = New Lib2.AR_PY)
-                      Using P
-                          Answer(Sub()
-                                     P.Show()
-                                     CustomModule.ARR_INDEX(21) = CustomModule.INDEX_NUM("dorvolio_ar_py", Rc, "")
-                                     CType(C(P, "B_N"), Button).PerformClick()
-                                     P.Click_Post()
-                                 End Sub)
+                      Using P As Lib2.AR_PY = OpenedReceipt(Rc)
+                          Answer(AddressOf P.Click_Post)
                       End Using
                       Assert.Equal({"1000|22|0", "1100|0|22"}, Journal("dorvolio_ar_py", Rc))
                       Assert.Equal("Fully Paid", Value("dorvolio_ar_in", "var_pmtstatus", "var_id", "=", Inv))
@@ -686,14 +691,7 @@ Public Class ARJobsTests
                                      End Function)
                           End Using
                           Rc = CStr(Value("dorvolio_ar_py_det", "var_id", "var_docid", "=", Inv))
-                          Dim P As Lib2.AR_PY = Nothing
-                          Answer(Sub() P = New Lib2.AR_PY)
-                          Using P
-                              Answer(Sub()
-                                         P.Show()
-                                         CustomModule.ARR_INDEX(21) = CustomModule.INDEX_NUM("dorvolio_ar_py", Rc, "")
-                                         CType(C(P, "B_N"), Button).PerformClick()
-                                     End Sub)
+                          Using P As Lib2.AR_PY = OpenedReceipt(Rc)
                               Assert.Equal("Exchange Rate : 1 USD = 4000 KHR", C(P, "L_RATE").Text)
                           End Using
                       Finally
