@@ -149,7 +149,8 @@ Partial Public Module CustomModule
             Case Else : Style = If(Ask, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, MsgBoxStyle.Exclamation)
         End Select
         ' Mono gives the focus back to no control when the box closes (.NET to the one that had it), so keys typed next went nowhere.
-        Dim Had As Control = Application.OpenForms.Cast(Of Control).FirstOrDefault(Function(W) W.ContainsFocus)
+        ' Only the windows' own thread looks: a worker's message (an export's) would walk the windows while that thread closes one.
+        Dim Had As Control = If(TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext, Application.OpenForms.Cast(Of Control).FirstOrDefault(Function(W) W.ContainsFocus), Nothing)
         Do While Had IsNot Nothing AndAlso Not Had.Focused : Had = Had.Controls.Cast(Of Control).FirstOrDefault(Function(C) C.ContainsFocus) : Loop
         Dim Answer As MsgBoxResult = MsgBox(MessageText(CType(K, MSG_KEY), A, Ask), Style, AppMsg)
         If Had IsNot Nothing AndAlso Not Had.ContainsFocus Then Had.Focus()
@@ -183,6 +184,7 @@ Partial Public Module CustomModule
             Case 12 : Return If(A = "", "No data found.", "No " & A & " found.")
             Case 15 : Return If(Args.Length < 2, "The amount is more than the amount due.", "The " & Args(0) & " is more than the amount due of the " & Args(1) & " invoice.")
             Case 16 : Return If(A = "", "Please fill in the required fields.", A & " is required.")
+            Case 17 : Return "There is nothing to save."
             Case 22 : Return A & " not found."
             Case Else : Return If(A = "", "The operation could not be completed.", A)
         End Select

@@ -510,7 +510,7 @@ Partial Public Module CustomModule
         NoDataSelected = 12
         NoItem = 12
         NoResult = 12
-        NOTHING_SAVE = 12
+        NOTHING_SAVE = 17
         READ_NOTHING = 12
         UnableToFindData = 12
         WARNING_NO_Record = 12
