@@ -593,6 +593,31 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Order_Line_Typed_Qty_First_On_The_New_Row_Takes_Its_Item_And_Saves()
+        WithSales(Sub()
+                      Dim S As Lib2.AR_SO = Nothing
+                      Answer(Sub() S = New Lib2.AR_SO)
+                      Using S
+                          Answer(Sub()
+                                     NewDocument(S)
+                                     ' 3 typed in the new row's Qty, Tab, then the item by F12.
+                                     S.DGV.CurrentCell = S.DGV.Rows(0).Cells("Qty")
+                                     S.DGV.BeginEdit(True)
+                                     S.DGV.EditingControl.Text = "3"
+                                     S.DGV.CurrentCell = S.DGV.Rows(0).Cells("Price")
+                                     S.DGV.CurrentCell = S.DGV.Rows(0).Cells("Item Id")
+                                     S.DGV.BeginEdit(True)
+                                     S.DGV.EditingControl.Text = "TAR-I"
+                                     S.OnKeyDownCell(S.DGV.EditingControl, New KeyEventArgs(Keys.F12))
+                                     S.DGV.Rows(0).Cells("Location Id").Value = "TAR-L"
+                                     S.Click_Save()
+                                 End Sub)
+                          Assert.Equal("3|10|30", String.Join("|", {"dou_qty", "dou_price", "dou_amt"}.Select(Function(F) CDbl(Value("dorvolio_ar_so_det", F, "var_id", "=", C(S, "T_ID").Text)))))
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Credit_Note_Posted_Takes_The_Stock_Back_And_Applied_Lowers_What_The_Invoice_Owes()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(2, 10)

@@ -249,7 +249,7 @@ Partial Public Class AR_SO
         Dim ROW_AMT = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList
         ' This keeps rows whose cell 1 is not empty once trailing spaces are trimmed. Any
         ' non-empty string compares above "".
-        Dim ROW_TXN = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso String.Compare(x.Cells(1).Value.ToString.TrimEnd, "") > 0).ToList
+        Dim ROW_TXN = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso String.Compare(NullOK(x.Cells(1).Value).TrimEnd, "") > 0).ToList
         If Tax_Bf_Disc = True Then
 
             Select Case C_TYPE.Text.Trim
