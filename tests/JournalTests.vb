@@ -49,6 +49,22 @@ Public Class JournalTests
     End Sub
 
     <Fact>
+    Public Sub Debit_Typed_In_The_Empty_Last_Row_Is_In_The_Total()
+        WithJournals(Sub()
+                         Using F As New GL_JE
+                             F.Show()
+                             F.M_NEW.PerformClick()
+                             ' 20.5 typed in the new row's Debit, Tab.
+                             F.DGV.CurrentCell = F.DGV.Rows(0).Cells("Debit")
+                             F.DGV.BeginEdit(True)
+                             F.DGV.EditingControl.Text = "20.5"
+                             F.DGV.CurrentCell = F.DGV.Rows(0).Cells("Credit")
+                             Assert.Equal("20.50", F.T_DEBIT.Text)
+                         End Using
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Post_Posts_Only_The_Ticked_Documents()
         WithJournals(Sub()
                          For Each Id As String In {"TJE-A", "TJE-B"}

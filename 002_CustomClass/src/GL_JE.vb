@@ -305,7 +305,7 @@ Public Class GL_JE
                                End Sub))
     End Sub
 
-    Private Sub DGV_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged
+    Private Sub DGV_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged, DGV.CellEndEdit
         If e.RowIndex >= 0 AndAlso {"Debit", "Credit"}.Contains(DGV.Columns(e.ColumnIndex).Name) Then Calculate_Total()
     End Sub
 
