@@ -4532,7 +4532,8 @@ BEGIN
 END$$
 
 -- Home cost of one unit P2 of item P1 at location P3 on date P4: the average cost of the stock on
--- hand (every location when none is there), times the size of the unit.
+-- hand (every location when none is there; the newest batch's cost at P3 when there is no stock on
+-- hand), times the size of the unit.
 DROP FUNCTION IF EXISTS `DORVOLIO_FUN_ITEM_COST`$$
 CREATE FUNCTION `DORVOLIO_FUN_ITEM_COST`(P1 VARCHAR(50), P2 VARCHAR(50), P3 VARCHAR(50), P4 VARCHAR(20)) RETURNS DOUBLE
 BEGIN
@@ -4542,7 +4543,8 @@ BEGIN
   IF V_COST IS NULL THEN
     SELECT SUM(dou_qty * dou_cost) / NULLIF(SUM(dou_qty), 0) INTO V_COST FROM dorvolio_sl_ic_batch WHERE var_itemid = P1 AND dou_qty > 0;
   END IF;
-  RETURN COALESCE(V_COST, 0) * COALESCE((SELECT dou_con FROM dorvolio_mt_ite_uom WHERE var_id = P1 AND var_uomid = P2), 1);
+  RETURN COALESCE(V_COST, (SELECT dou_cost FROM dorvolio_sl_ic_batch WHERE var_itemid = P1 AND var_locid = P3 ORDER BY dat_date DESC, int_batchno DESC LIMIT 1), 0)
+         * COALESCE((SELECT dou_con FROM dorvolio_mt_ite_uom WHERE var_id = P1 AND var_uomid = P2), 1);
 END$$
 
 -- Takes quantity P_QTY (base unit) of item P_ITEM out of stock at location P_LOC for line P_LINE

@@ -628,6 +628,19 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Credit_Note_Of_An_Item_Out_Of_Stock_Takes_It_Back_At_The_Cost_Of_Its_Newest_Batch()
+        WithSales(Sub()
+                      ' After the 20 at 4, 5 at 6; all 25 go out.
+                      CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "TAR-I", "var_locid", "TAR-L", "int_batchno", 2, "int_lotid", 0, "dou_qty", 5, "dou_cost", 6, "dat_date", #1/1/2021#)
+                      PostedInvoice(25, 10)
+                      Dim Cn As String = Posted(Of Lib2.AR_CN)(1, 10)
+                      ' The unit back in at the 6 of the newest batch, and the next invoice takes it out at 6.
+                      Assert.Equal({"1100|0|11", "4000|10|0", "2100|1|0", "1200|6|0", "5000|0|6"}, Journal("dorvolio_ar_cn", Cn))
+                      Assert.Equal({"1100|11|0", "4000|0|10", "2100|0|1", "5000|6|0", "1200|0|6"}, Journal("dorvolio_ar_in", PostedInvoice(1, 10)))
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Receipt_Taken_With_The_Invoice_Settles_It_And_Posts_From_The_Receipts()
         WithSales(Sub()
                       Dim Inv As String
