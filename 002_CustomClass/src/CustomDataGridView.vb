@@ -160,6 +160,21 @@ Public Class CustomDataGridView
             _IsAllowUserToDeleteCells = value
         End Set
     End Property
+
+    ''' <summary>
+    ''' Mono takes the new row as being added once the current cell is on it, and turning the new row
+    ''' off there left it so for good: no new row came back when it was turned on again (an item's
+    ''' Price grid after New and Save). The current cell leaves the new row first, which ends that.
+    ''' </summary>
+    Public Shadows Property AllowUserToAddRows As Boolean
+        Get
+            Return MyBase.AllowUserToAddRows
+        End Get
+        Set(value As Boolean)
+            If Not value AndAlso CurrentCell IsNot Nothing AndAlso CurrentCell.OwningRow.IsNewRow Then CurrentCell = Nothing
+            MyBase.AllowUserToAddRows = value
+        End Set
+    End Property
 #End Region
 
     ''' <summary>
