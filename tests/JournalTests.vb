@@ -16,7 +16,7 @@ Public Class JournalTests
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TJE1", "var_name", "TJE1")
         CustomModule.InsertTable("dorvolio_mt_acc", "var_id", "TJE2", "var_name", "TJE2")
         Try
-            TestDb.WithRights("GL_JE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_post", 1}, Action)
+            TestDb.WithRights("GL_JE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_preview", 1, "tin_post", 1}, Action)
         Finally
             Dim Jids As Object() = CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_desc", "=", "JournalTests"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
             CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "IN", Jids})
@@ -61,6 +61,26 @@ Public Class JournalTests
                              F.DGV.CurrentCell = F.DGV.Rows(0).Cells("Credit")
                              Assert.Equal("20.50", F.T_DEBIT.Text)
                          End Using
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Print_Window_Closed_Without_Preview_Puts_Back_The_Stored_Signatures()
+        WithJournals(Sub()
+                         Dim Stored As Func(Of String()) = Function() CustomModule.GetTable("dorvolio_sys_sign", "var_desc1", "int_sortor", {"var_id", "=", "GL-JE", "AND", "int_line", "=", 0}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray
+                         Dim Before As String() = Stored()
+                         Using F As New GL_JE
+                             F.Show()
+                             ' Print: a signature edited in the print window, then Close without Preview.
+                             TestDb.Answer(Sub() F.Click_Preview(), Function(W)
+                                                                          Dim Rep As Reports.RPT_JE = TryCast(W, Reports.RPT_JE)
+                                                                          If Rep Is Nothing Then Return False
+                                                                          Rep.DGV.Rows(0).Cells(1).Value = "Edited"
+                                                                          Rep.Close()
+                                                                          Return True
+                                                                      End Function)
+                         End Using
+                         Assert.Equal(Before, Stored())
                      End Sub)
     End Sub
 

@@ -388,7 +388,7 @@ Public Class RPT_IA_LIS
                 ' 3… in table order.
                 Call (From DR As DataRow In DTS.Tables(1).Rows Where ToDouble(DR.Item(7), 0) = ToDouble(r0.Value, 0)).ToList.ForEach(Sub(r)
                                                                                                                                     i = i + 1
-                                                                                                                                    Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(r0.Value, 0), i, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)), ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
+                                                                                                                                    Ds.Tables(0).Rows.Add("IC-IA-LIS", ToDouble(r0.Value, 0), i, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)), ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
                                                                                                                                 End Sub)
                 ' AcceptChanges followed by SetModified makes the adapter issue UPDATEs, not
                 ' INSERTs, for these keys.

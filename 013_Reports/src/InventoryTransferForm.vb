@@ -376,7 +376,7 @@ Public Class RPT_TF
                 ' order 1 to n.
                 DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r As DataRow) ToDouble(r.Item(7), 0) = ToDouble(_signatureCell.Value, 0)).ToList.ForEach(Sub(r)
                                                                                                                                                                  _copiedRowCount += 1
-                                                                                                                                                                 Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(_signatureCell.Value, 0), _copiedRowCount, NullOK(r.Item(1)), NullOK(r.Item(2)), NullOK(r.Item(3)), ToBoolean(r.Item(0)), ToBoolean(r.Item(4)), ToBoolean(r.Item(5)), ToBoolean(r.Item(6)))
+                                                                                                                                                                 Ds.Tables(0).Rows.Add(NullOK(Param(1)), ToDouble(_signatureCell.Value, 0), _copiedRowCount, NullOK(r.Item(1)), NullOK(r.Item(2)), NullOK(r.Item(3)), ToBoolean(r.Item(0)), ToBoolean(r.Item(4)), ToBoolean(r.Item(5)), ToBoolean(r.Item(6)))
                                                                                                                                                              End Sub)
                 Ds.Tables(0).AcceptChanges()
                 ' The rows already exist in the database. AcceptChanges followed by SetModified

@@ -358,7 +358,7 @@ Public Class RPT_JE
                 Dim I As Integer = 0
                 Call (From r1 As DataRow In DTS.Tables(1).Rows Where ToDouble(r1(7), 0) = ToDouble(CellResetSign.Value, 0)).ToList.ForEach(Sub(r1)
                                                                                                                                         I += 1
-                                                                                                                                        Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(CellResetSign.Value, 0), I, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
+                                                                                                                                        Ds.Tables(0).Rows.Add(NullOK(Param(1)), ToDouble(CellResetSign.Value, 0), I, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
                                                                                                                                     End Sub)
                 ' AcceptChanges followed by SetModified makes the adapter issue UPDATEs keyed on
                 ' var_id, int_line and int_sortor rather than INSERTs.

@@ -4,8 +4,8 @@ Public Class RPT_PY_SD
 
 #Region "Property"
     ''' <summary>
-    ''' Read by position: Param(0) to Param(2) are passed to the report and Param(3) is used as
-    ''' var_id on reset.
+    ''' Read by position: Param(0) to Param(2) are passed to the report; the signature lines
+    ''' are keyed "AR-PY-SD".
     ''' </summary>
     Public Property Param As List(Of Object)
     Public Property UserID As String
@@ -393,8 +393,8 @@ ToBoolean(r.Cells(6).Value))
                   Where r1(7) = ToDouble(SIGN.Value, 0)).ToList.ForEach(Sub(r1)
                                                                             t = t + 1
                                                                             ' t counts from 1 in the same order Save numbers
-                                                                            ' int_sortor. Param(3) supplies var_id.
-                                                                            Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(SIGN.Value, 0), t, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
+                                                                            ' int_sortor. var_id is "AR-PY-SD", as Save keys it.
+                                                                            Ds.Tables(0).Rows.Add("AR-PY-SD", ToDouble(SIGN.Value, 0), t, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
                                                                         End Sub)
             Ds.Tables(0).AcceptChanges()
             ' AcceptChanges followed by SetModified turns the freshly added rows into Modified

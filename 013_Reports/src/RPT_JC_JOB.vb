@@ -313,7 +313,7 @@ Partial Public Class RPT_JC_JOB
             ' written back in order, numbered from 1.
             DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) ToDouble(r.Item(7), 0) = ToDouble(ic.Value, 0)).ToList.ForEach(Sub(r As DataRow)
                                                                                                                                Count += 1
-                                                                                                                               Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(ic.Value, 0), Count, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)),
+                                                                                                                               Ds.Tables(0).Rows.Add(NullOK(Param(1)), ToDouble(ic.Value, 0), Count, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)),
                                                                                                                                                      ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
                                                                                                                            End Sub)
             ' AcceptChanges followed by SetModified makes the adapter issue UPDATEs for existing

@@ -383,7 +383,7 @@ Public Class RPT_SM
             Call (From r As DataRow In DTS.Tables(1).Rows
                   Where ToDouble(r.Item(7), 0) = ToDouble(c.Value, 0)).ToList.ForEach(Sub(r)
                                                                                       Count += 1
-                                                                                      Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(c.Value, 0), Count, NullOK(r.Item(1)), NullOK(r.Item(2)), NullOK(r.Item(3)), ToBoolean(r.Item(0)), ToBoolean(r.Item(4)), ToBoolean(r.Item(5)), ToBoolean(r.Item(6)))
+                                                                                      Ds.Tables(0).Rows.Add("AR-SM", ToDouble(c.Value, 0), Count, NullOK(r.Item(1)), NullOK(r.Item(2)), NullOK(r.Item(3)), ToBoolean(r.Item(0)), ToBoolean(r.Item(4)), ToBoolean(r.Item(5)), ToBoolean(r.Item(6)))
                                                                                   End Sub)
             ' AcceptChanges followed by SetModified makes Update send UPDATE statements for these
             ' rows rather than INSERTs. Each row then overwrites the matching var_id, int_line and
