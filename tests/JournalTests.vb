@@ -65,6 +65,21 @@ Public Class JournalTests
     End Sub
 
     <Fact>
+    Public Sub Total_Keeps_The_Last_Line_When_The_Main_Window_Gets_Its_Binding_Context()
+        WithJournals(Sub()
+                         Using F As New GL_JE
+                             F.Show()
+                             F.M_NEW.PerformClick()
+                             F.DGV.Rows.Add("TJE1", "", "", 125.5, 0, "")
+                             F.DGV.Rows.Add("TJE2", "", "", 0, 125.5, "")
+                             ' As the first report viewer shown gives the main window one.
+                             F.BindingContext = New BindingContext
+                             Assert.Equal({"125.50", "125.50"}, {F.T_DEBIT.Text, F.T_CREDIT.Text})
+                         End Using
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Print_Window_Closed_Without_Preview_Puts_Back_The_Stored_Signatures()
         WithJournals(Sub()
                          Dim Stored As Func(Of String()) = Function() CustomModule.GetTable("dorvolio_sys_sign", "var_desc1", "int_sortor", {"var_id", "=", "GL-JE", "AND", "int_line", "=", 0}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray

@@ -412,6 +412,23 @@ Public Class CustomDataGridView
         Next
     End Sub
 
+    Private Rebinding As Boolean
+    ''' <summary>
+    ''' Mono takes an unbound grid's new row out and puts it back when the binding context changes
+    ''' (the first report viewer shown gives the main window one). While it is out the last line
+    ''' counts as the new row, so a RowsRemoved handler left that line out (a journal's Credit
+    ''' total after a preview); no line is removed there, so RowsRemoved is not raised.
+    ''' </summary>
+    Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
+        Rebinding = DataSource Is Nothing
+        MyBase.OnBindingContextChanged(e)
+        Rebinding = False
+    End Sub
+
+    Protected Overrides Sub OnRowsRemoved(e As DataGridViewRowsRemovedEventArgs)
+        If Not Rebinding Then MyBase.OnRowsRemoved(e)
+    End Sub
+
     ''' <summary>
     ''' Mono gives the keyboard to a control it selects only while the form still holds the focus.
     ''' Once Escape has hidden the editing box, or a lookup dialog has closed, nothing holds it, so

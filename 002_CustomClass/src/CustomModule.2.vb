@@ -137,6 +137,10 @@ Partial Public Module CustomModule
     ''' False. Left out, the kind follows the key and the key shows the text as it is.
     ''' </summary>
     Public Function Loading_Message(Optional Type As Object = -1, Optional Key As Object = MSG_KEY.Show, Optional Arg1 As Object = Nothing, Optional Arg2 As Object = Nothing) As Boolean
+        ' A worker's message (an export's) is shown on the windows' thread, as ImportExportModule.MsgBox does: under Mono
+        ' two boxes on two threads disable each other, so neither can be answered.
+        Dim Owner As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault
+        If Owner IsNot Nothing AndAlso Owner.InvokeRequired Then Return CBool(Owner.Invoke(New Func(Of Boolean)(Function() Loading_Message(Type, Key, Arg1, Arg2))))
         Dim A() As String = Flatten({Arg1, Arg2}).Select(Function(X) NullOK(X).Trim).ToArray
         Dim K As Integer = CInt(Key), T As Integer = CInt(Type)
         ' No kind given: the kind of the key (saved/updated information, confirm question, error text, else a warning).
