@@ -153,8 +153,7 @@ Partial Public Module CustomModule
             Case Else : Style = If(Ask, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, MsgBoxStyle.Exclamation)
         End Select
         ' Mono gives the focus back to no control when the box closes (.NET to the one that had it), so keys typed next went nowhere.
-        ' Only the windows' own thread looks: a worker's message (an export's) would walk the windows while that thread closes one.
-        Dim Had As Control = If(TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext, Application.OpenForms.Cast(Of Control).FirstOrDefault(Function(W) W.ContainsFocus), Nothing)
+        Dim Had As Control = Application.OpenForms.Cast(Of Control).FirstOrDefault(Function(W) W.ContainsFocus)
         Do While Had IsNot Nothing AndAlso Not Had.Focused : Had = Had.Controls.Cast(Of Control).FirstOrDefault(Function(C) C.ContainsFocus) : Loop
         Dim Answer As MsgBoxResult = MsgBox(MessageText(CType(K, MSG_KEY), A, Ask), Style, AppMsg)
         If Had IsNot Nothing AndAlso Not Had.ContainsFocus Then Had.Focus()
