@@ -138,6 +138,7 @@ Namespace DevComponents.DotNetBar.Keyboard
         Private Sub NewPad()
             Pad = New Form With {.FormBorderStyle = FormBorderStyle.FixedToolWindow, .ShowInTaskbar = False,
                 .TopMost = True, .StartPosition = FormStartPosition.Manual}
+            KeyboardControl.Show()
             Pad.Controls.Add(KeyboardControl)
             AddHandler Pad.FormClosing, AddressOf Pad_FormClosing
         End Sub
@@ -148,7 +149,7 @@ Namespace DevComponents.DotNetBar.Keyboard
             KeyboardControl.Target = control
             Pad.Text = Text
             Dim owner As Form = If(TryCast(control, Form), control.FindForm())
-            If owner IsNot Nothing AndAlso owner IsNot Pad.Owner Then AddHandler owner.VisibleChanged, AddressOf Owner_VisibleChanged
+            If owner IsNot Nothing AndAlso owner IsNot Pad.Owner Then AddHandler owner.FormClosed, AddressOf Owner_FormClosed
             Pad.Owner = owner
             Pad.Bounds = New Rectangle(FloatingLocation, FloatingSize)
             ' A window shown before its modal owner's message loop starts (from the owner's Load)
@@ -162,9 +163,14 @@ Namespace DevComponents.DotNetBar.Keyboard
             If owner IsNot Nothing AndAlso owner.Modal AndAlso owner.IsHandleCreated Then owner.BeginInvoke(ShowPad) Else ShowPad()
         End Sub
 
-        ''' <summary>The keypad goes with its owner when the owner is hidden (a dialog that closes).</summary>
-        Private Sub Owner_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs)
-            If Not DirectCast(sender, Form).Visible AndAlso Not Pad.IsDisposed Then Pad.Hide()
+        ''' <summary>The keypad closes with its owner (a dialog that closes, a window closed; Mono closes
+        ''' no owned window), since a keypad left open, even hidden, keeps the program running. The next
+        ''' ShowKeyboard makes it anew.</summary>
+        Private Sub Owner_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+            If Pad.IsDisposed Then Return
+            Pad.Controls.Remove(KeyboardControl)
+            KeyboardControl.Hide()
+            Pad.Dispose()
         End Sub
 
         ''' <summary>Closing the keypad hides it for the next ShowKeyboard. When its owner closes, it

@@ -129,6 +129,25 @@ Public Class POSJobsTests
     End Sub
 
     <Fact>
+    Public Sub Tender_Cancelled_Leaves_No_Keypad_Window_To_Keep_The_Program_Running()
+        Seed()
+        Try
+            Using P As POS.POS_SALE_RES = Order()
+                Answer(Sub() Click(Member(P, "B_TENDER")), Function(W)
+                                                               If TypeOf W IsNot POS.POS_CHANGE_PRICE Then Return False
+                                                               Application.DoEvents()
+                                                               Click(W.Controls.Find("B_CANCEL", True)(0))
+                                                               Return True
+                                                           End Function)
+            End Using
+            ' The program ends when its last window closes: a keypad left open, even hidden, keeps it running.
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(W) W.Controls.OfType(Of DevComponents.DotNetBar.Keyboard.VirtualKeyboard).Any)
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Split_Bill_Moves_The_Ticked_Item_To_A_New_Bill_And_Totals_Both()
         Seed()
         Try

@@ -188,7 +188,7 @@ Partial Public Module CustomModule
             Case 15 : Return If(Args.Length < 2, "The amount is more than the amount due.", "The " & Args(0) & " is more than the amount due of the " & Args(1) & " invoice.")
             Case 16 : Return If(A = "", "Please fill in the required fields.", A & " is required.")
             Case 17 : Return "There is nothing to save."
-            Case 22 : Return A & " not found."
+            Case 22 : Return If(A = "", "The information was not found.", A & " not found.")
             Case Else : Return If(A = "", "The operation could not be completed.", A)
         End Select
     End Function
