@@ -51,12 +51,17 @@ Public Class POSJobsTests
         CustomModule.DeleteTable("pos_otl_gro", "var_id", "=", "T-PG")
     End Sub
 
-    ''' <summary>The sale window on table T-P1 with T-PA once and T-PB twice (its plus button).</summary>
-    Private Shared Function Order() As POS.POS_SALE_RES
+    ''' <summary>The sale window on table T-P1, or a new take-away order, with T-PA once and T-PB twice (its plus button).</summary>
+    Private Shared Function Order(Optional TakeAway As Boolean = False) As POS.POS_SALE_RES
         Dim P As New POS.POS_SALE_RES
         P.Show()
-        CType(Tile(P.OTL_GRO, "T-PG"), MyOtlGroup).Performclick()
-        Click(Tile(P.OTL, "T-P1"))
+        If TakeAway Then
+            Click(Member(P, "B_TAKE_AWAY"))
+            P.GetType.GetMethod("CLICK_NEW_TAKE_AWAY", Any).Invoke(P, {Nothing, EventArgs.Empty})
+        Else
+            CType(Tile(P.OTL_GRO, "T-PG"), MyOtlGroup).Performclick()
+            Click(Tile(P.OTL, "T-P1"))
+        End If
         CType(Tile(P.ITE_GRO, "T-PIG"), MyGroup).Performclick()
         Click(Tile(P.ITE, "T-PA"))
         Click(Tile(P.ITE, "T-PB"))
@@ -64,6 +69,32 @@ Public Class POSJobsTests
         P.GetType.GetMethod("DGV_CellClick", Any).Invoke(P, {G, New DataGridViewCellEventArgs(G.Columns("QTY_PLUS").Index, 1)})
         Return P
     End Function
+
+    ''' <summary>10% off the bill.</summary>
+    Private Shared Sub Discount(P As POS.POS_SALE_RES)
+        ' Only T-PA takes the discount (1), and VAT follows on its 9; T-PB's 10 stays in the totals.
+        Answer(Sub() Click(Member(P, "B_DIS")), Function(W)
+                                                    If TypeOf W IsNot POS.POS_CHANGE_DIS_INV Then Return False
+                                                    Click(W.Controls.Find("L_10", True)(0))
+                                                    Click(W.Controls.Find("B_OK", True)(0))
+                                                    Return True
+                                                End Function)
+        Assert.Equal("1.00", CType(Member(P, "T_DIS"), Label).Text)
+    End Sub
+
+    ''' <summary>50 received, keyed on the tender dialog's keypad.</summary>
+    Private Shared Sub Tender(P As POS.POS_SALE_RES)
+        ' The change due is printed on the receipt (the printer stand-in file).
+        Answer(Sub() Click(Member(P, "B_TENDER")), Function(W)
+                                                       If TypeOf W IsNot POS.POS_CHANGE_PRICE Then Return False
+                                                       Dim Pad As Control = Member(W, "TouchKeyboard1").KeyboardControl
+                                                       For Each K As String In {"5", "0"}
+                                                           Click(Pad.Controls.Cast(Of Control).First(Function(B) B.Text = K))
+                                                       Next
+                                                       Click(W.Controls.Find("B_OK", True)(0))
+                                                       Return True
+                                                   End Function)
+    End Sub
 
     <Fact>
     Public Sub Logout_With_A_Bill_Open_Closes_The_Sale_Window_While_Its_Company_Is_Still_Open()
@@ -96,24 +127,7 @@ Public Class POSJobsTests
         Seed()
         Try
             Using P As POS.POS_SALE_RES = Order()
-                ' 10% off the bill: only T-PA takes it (1), and VAT follows on its 9; T-PB's 10 stays in the totals.
-                Answer(Sub() Click(Member(P, "B_DIS")), Function(W)
-                                                            If TypeOf W IsNot POS.POS_CHANGE_DIS_INV Then Return False
-                                                            Click(W.Controls.Find("L_10", True)(0))
-                                                            Click(W.Controls.Find("B_OK", True)(0))
-                                                            Return True
-                                                        End Function)
-                Assert.Equal("1.00", CType(Member(P, "T_DIS"), Label).Text)
-                ' 50 received, keyed on the dialog's keypad: the change due is printed on the receipt (the printer stand-in file).
-                Answer(Sub() Click(Member(P, "B_TENDER")), Function(W)
-                                                               If TypeOf W IsNot POS.POS_CHANGE_PRICE Then Return False
-                                                               Dim Pad As Control = Member(W, "TouchKeyboard1").KeyboardControl
-                                                               For Each K As String In {"5", "0"}
-                                                                   Click(Pad.Controls.Cast(Of Control).First(Function(B) B.Text = K))
-                                                               Next
-                                                               Click(W.Controls.Find("B_OK", True)(0))
-                                                               Return True
-                                                           End Function)
+                Discount(P) : Tender(P)
             End Using
             Dim Vat As Double = Math.Round(9 * CDbl(Scalar("SELECT dou_vat FROM pos_tax LIMIT 1")) / 100, 2)
             Dim Inv As DataTable = CustomModule.GetTable("pos_ar_in", "var_id, dou_sub, dou_disdol, dou_taxdol, dou_net", Nothing, {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
@@ -124,6 +138,31 @@ Public Class POSJobsTests
             Dim Receipt As String() = IO.File.ReadAllLines(IO.Path.Combine(Application.StartupPath, "Printer", "Receipt.txt"))
             Assert.Equal("Change Due : " & CustomModule.ToDoubleFormat(50 - (19 + Vat), 2), Receipt(Receipt.Length - 2))
         Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Take_Away_Bill_Tendered_Totals_Its_Lines_Not_Their_Unit_Prices()
+        Seed()
+        Dim Id As String = ""
+        Try
+            Using P As POS.POS_SALE_RES = Order(TakeAway:=True)
+                Discount(P)
+                ' A third T-PB after the discount: the bill's totals are worked out again from its lines.
+                Dim G As DataGridView = Member(P, "DGV")
+                P.GetType.GetMethod("DGV_CellClick", Any).Invoke(P, {G, New DataGridViewCellEventArgs(G.Columns("QTY_PLUS").Index, 1)})
+                Tender(P)
+                ' The order takes its number at the tender.
+                Id = P.TAKE_AWAY.OTL_SELECTED.Name
+            End Using
+            ' T-PA 10 + T-PB 3 x 5: a sub-total of 25, of which T-PA's discount of 1 is 4%.
+            Dim Inv As DataTable = CustomModule.GetTable("pos_ar_in", "dou_sub, dou_disper", Nothing, {"var_otlid", "=", Id}, Nothing, Nothing)
+            Assert.Equal({25.0, 4.0}, {Inv(0)(0), Inv(0)(1)}.Select(Function(x) CDbl(x)))
+        Finally
+            For Each T As String In {"pos_ar_in_det", "pos_ar_in", "pos_bill_det", "pos_bill"}
+                CustomModule.DeleteTable(T, "var_otlid", "=", Id)
+            Next
             CleanUp()
         End Try
     End Sub

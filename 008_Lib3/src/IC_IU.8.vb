@@ -77,10 +77,8 @@ Partial Public Class IC_IU
                             .Pro_Param.Add(TXT_GRID.Text.Trim)
                             .Pro_Param.Add("TRUE")
                         Case "Usage Type"
-                            CTRL = CTRL_KEYPRESS.T_TYPE
-                            .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-                            .Pro_Param.Add(TXT_GRID.Text.Trim)
-                            .Pro_Param.Add("TRUE")
+                            BTN_GRID.PerformClick()
+                            Exit Sub
                         Case "Location Id"
                             CTRL = CTRL_KEYPRESS.T_LOC
                             .Pro_AddNew = True

@@ -221,7 +221,7 @@ Partial Public Class POS_SALE_RES
         ' Only lines with an item id count toward the totals.
         Dim BILL_DETAIL As List(Of DataRow) = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) n("var_itemid") IsNot DBNull.Value).ToList
         BILL_DETAIL.ForEach(Sub(x)
-                                _SUBTOTAL += ToDouble(x("dou_price"), POS_DEC_AMT)
+                                _SUBTOTAL += ToDouble(x("dou_sub"), POS_DEC_AMT)
                                 _DISPER += ToDouble(x("dou_disdol"), POS_DEC_AMT)
                                 _VATAMT += ToDouble(x("dou_taxdol"), POS_DEC_AMT)
                                 _SCTAMT += ToDouble(x("dou_taxdol1"), POS_DEC_AMT)
