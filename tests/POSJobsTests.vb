@@ -37,11 +37,10 @@ Public Class POSJobsTests
         Next
     End Sub
 
-    Private Shared Sub CleanUp()
-        CustomModule.DeleteTable("pos_ar_in_det", "var_otlid", "=", "T-P1")
-        CustomModule.DeleteTable("pos_ar_in", "var_otlid", "=", "T-P1")
-        For Each T As String In {"pos_bill_det", "pos_bill"}
-            CustomModule.DeleteTable(T, "var_otlid", "=", "T-P1")
+    ''' <summary>The seed, and the bills and invoices of table T-P1 or of the take-away order Otl.</summary>
+    Private Shared Sub CleanUp(Optional Otl As String = "T-P1")
+        For Each T As String In {"pos_ar_in_det", "pos_ar_in", "pos_bill_det", "pos_bill"}
+            CustomModule.DeleteTable(T, "var_otlid", "=", Otl)
         Next
         For Each T As String In {"dorvolio_mt_ite_pri", "dorvolio_mt_ite_uom", "dorvolio_mt_ite"}
             CustomModule.DeleteTable(T, "var_id", "IN", {"T-PA", "T-PB"})
@@ -65,10 +64,15 @@ Public Class POSJobsTests
         CType(Tile(P.ITE_GRO, "T-PIG"), MyGroup).Performclick()
         Click(Tile(P.ITE, "T-PA"))
         Click(Tile(P.ITE, "T-PB"))
-        Dim G As DataGridView = Member(P, "DGV")
-        P.GetType.GetMethod("DGV_CellClick", Any).Invoke(P, {G, New DataGridViewCellEventArgs(G.Columns("QTY_PLUS").Index, 1)})
+        PlusOne(P)
         Return P
     End Function
+
+    ''' <summary>One more T-PB: the plus button of its line, the second.</summary>
+    Private Shared Sub PlusOne(P As POS.POS_SALE_RES)
+        Dim G As DataGridView = Member(P, "DGV")
+        P.GetType.GetMethod("DGV_CellClick", Any).Invoke(P, {G, New DataGridViewCellEventArgs(G.Columns("QTY_PLUS").Index, 1)})
+    End Sub
 
     ''' <summary>10% off the bill.</summary>
     Private Shared Sub Discount(P As POS.POS_SALE_RES)
@@ -150,8 +154,7 @@ Public Class POSJobsTests
             Using P As POS.POS_SALE_RES = Order(TakeAway:=True)
                 Discount(P)
                 ' A third T-PB after the discount: the bill's totals are worked out again from its lines.
-                Dim G As DataGridView = Member(P, "DGV")
-                P.GetType.GetMethod("DGV_CellClick", Any).Invoke(P, {G, New DataGridViewCellEventArgs(G.Columns("QTY_PLUS").Index, 1)})
+                PlusOne(P)
                 Tender(P)
                 ' The order takes its number at the tender.
                 Id = P.TAKE_AWAY.OTL_SELECTED.Name
@@ -160,10 +163,7 @@ Public Class POSJobsTests
             Dim Inv As DataTable = CustomModule.GetTable("pos_ar_in", "dou_sub, dou_disper", Nothing, {"var_otlid", "=", Id}, Nothing, Nothing)
             Assert.Equal({25.0, 4.0}, {Inv(0)(0), Inv(0)(1)}.Select(Function(x) CDbl(x)))
         Finally
-            For Each T As String In {"pos_ar_in_det", "pos_ar_in", "pos_bill_det", "pos_bill"}
-                CustomModule.DeleteTable(T, "var_otlid", "=", Id)
-            Next
-            CleanUp()
+            CleanUp(Id)
         End Try
     End Sub
 
