@@ -57,7 +57,7 @@ Partial Public Class IC_IU
                             .Pro_Param.Add(TXT_GRID.Text.Trim)
                             .Pro_Param.Add("TRUE")
                         Case "Apply to AC Id"
-                            CTRL = CTRL_KEYPRESS.T_APP_AC
+                            CTRL = CTRL_KEYPRESS.T_ACC
                             .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SYS_ADD_COST"
                             .Pro_Param.Add(TXT_GRID.Text.Trim)
                             .Pro_Param.Add("TRUE")

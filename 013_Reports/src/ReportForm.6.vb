@@ -49,7 +49,7 @@ Partial Public Class RPT_CTRL
                     Select Case CurrentTextBox.Name.ToUpper
                         ' Master-data lists get "TRUE" as a second parameter. Document-number
                         ' lists below get only the search text.
-                        Case "T_CURRENCY", "TO_T_CURRENCY" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PRI_COD" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
+                        Case "T_CURRENCY", "TO_T_CURRENCY" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUR" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
                         Case "T_PRICECODE", "TO_T_PRICECODE" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PRI_COD" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
                         Case "T_PAYMENTMETHOD", "TO_T_PAYMENTMETHOD" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PMT_METH" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
                         Case "T_TERM", "TO_T_TERM" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PMT_TERM" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
