@@ -37,9 +37,13 @@ Public Class MT_COM_ADD
                     Me.DialogResult = Windows.Forms.DialogResult.None
                     Exit Sub
                 Else
-                    ' The database name is the current local time to the second, with a 12-hour
-                    ' clock ("hh"), and the same value becomes the company's var_id.
-                    NewDatabase = Now.ToString("yyyy_MM_dd_hh_mm_ss")
+                    If Bw.IsBusy Then
+                        Me.DialogResult = Windows.Forms.DialogResult.None
+                        Exit Sub
+                    End If
+                    ' The database name is the current local time to the second, with a 24-hour
+                    ' clock ("HH"), and the same value becomes the company's var_id.
+                    NewDatabase = Now.ToString("yyyy_MM_dd_HH_mm_ss")
 
                     Con = New MySqlConnection(CompanyConString())
                     Cmd = New MySqlCommand
@@ -142,6 +146,7 @@ Public Class MT_COM_ADD
             Mb.ImportFromFile(Application.StartupPath & "\lab_dorvolio.sql")
         Catch ex As Exception
             MyCloseConnection()
+            e.Cancel = True
             MsgBox(ex.Message, vbOKOnly + vbCritical, AppMsg)
         End Try
     End Sub
@@ -149,7 +154,7 @@ Public Class MT_COM_ADD
     Sub MyRunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         MyCloseConnection()
 
-        If IsNothing(Mb.LastError) Then
+        If Not e.Cancelled AndAlso IsNothing(Mb.LastError) Then
             TP2_PRO1.Value = TP2_PRO1.Maximum
             Me.Refresh()
 
@@ -163,7 +168,7 @@ Public Class MT_COM_ADD
                         "tin_inactive", If(K_INA.Checked, 1, 0))
 
             MsgBox("The new company was successfully created.", vbInformation + vbOKOnly, AppMsg)
-        Else
+        ElseIf Not IsNothing(Mb.LastError) Then
             MsgBox("Create New Company with error(s)." & vbCrLf & vbCrLf & Mb.LastError.ToString, vbOKOnly + vbCritical, AppMsg)
         End If
 
