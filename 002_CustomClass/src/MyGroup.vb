@@ -30,7 +30,9 @@ Public Class MyGroup
         If Not IsNothing(Image) Then
             G = GET_IMG(Image)
         ElseIf FileExists(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_GRO_DEF.PNG") Then
-            G = GET_IMG(SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_GRO_DEF.PNG"))
+            Using D As Bitmap = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_GRO_DEF.PNG")
+                G = GET_IMG(D)
+            End Using
         End If
         If Not IsNothing(G) Then
             Dim X As Integer = (Height - G.Width) / 2
@@ -39,9 +41,15 @@ Public Class MyGroup
             ' GET_IMG returns a new bitmap on every paint, so it is released here.
             G.Dispose()
         End If
-        pe.Graphics.FillRectangle(New SolidBrush(If(IsEnter Or IsSelected, POS_COLOR1, Color.White)), R)
-        pe.Graphics.DrawString(Text, New Font("Khmer OS System", Font.Size), New SolidBrush(If(IsEnter Or IsSelected, _ForeColor_Seleted, ForeColor)), R, Txt_Center)
-        pe.Graphics.DrawRectangle(New Pen(Color.FromArgb(30, 34, 43, 53)), 0, 0, Width - 1, Height - 1)
+        Using BackBrush As New SolidBrush(If(IsEnter Or IsSelected, POS_COLOR1, Color.White))
+            pe.Graphics.FillRectangle(BackBrush, R)
+        End Using
+        Using TxtFont As New Font("Khmer OS System", Font.Size), TxtBrush As New SolidBrush(If(IsEnter Or IsSelected, _ForeColor_Seleted, ForeColor))
+            pe.Graphics.DrawString(Text, TxtFont, TxtBrush, R, Txt_Center)
+        End Using
+        Using BorderPen As New Pen(Color.FromArgb(30, 34, 43, 53))
+            pe.Graphics.DrawRectangle(BorderPen, 0, 0, Width - 1, Height - 1)
+        End Using
     End Sub
 
     ''' <summary>
@@ -73,6 +81,8 @@ Public Class MyGroup
             Dim g As Graphics = Graphics.FromImage(B2)
             g.InterpolationMode = InterpolationMode.HighQualityBicubic
             g.DrawImage(B1, 0, 0, B2.Width, B2.Height)
+            g.Dispose()
+            B1.Dispose()
             Return B2
         Catch ex As Exception
             Return Nothing
