@@ -32,11 +32,14 @@ Public Class MyHome
         Dim X As Integer = If(IsNothing(G), 70, G.Width)
         Dim R As New Rectangle(0, X + 10, Width, Height - X - 10)
         Dim Txt_Center As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Near}
-        pe.Graphics.DrawString(Text, Font, New SolidBrush(If(IsEnter, POS_COLOR1, POS_COLOR2)), R, Txt_Center)
+        Using Br As New SolidBrush(If(IsEnter, POS_COLOR1, POS_COLOR2))
+            pe.Graphics.DrawString(Text, Font, Br, R, Txt_Center)
+        End Using
         If Not IsNothing(G) Then
             ' Centres the picture horizontally. For example, (100 - 70) / 2 = 15.
             Dim Start As Integer = (Width - X) / 2
             pe.Graphics.DrawImage(G, Start, 0)
+            G.Dispose()
         End If
     End Sub
 
@@ -46,8 +49,10 @@ Public Class MyHome
     Private Function GET_IMG(b As Bitmap) As Bitmap
         Dim B1 As New Bitmap(b)
         Dim B2 As New Bitmap(70, 70)
-        Dim g As Graphics = Graphics.FromImage(B2)
-        g.DrawImage(B1, 0, 0, B2.Width, B2.Height)
+        Using g As Graphics = Graphics.FromImage(B2)
+            g.DrawImage(B1, 0, 0, B2.Width, B2.Height)
+        End Using
+        B1.Dispose()
         Return B2
     End Function
 
