@@ -44,13 +44,18 @@ Public Class MyItem
             .Alignment = StringAlignment.Center,
             .LineAlignment = StringAlignment.Center
         }
-        pe.Graphics.DrawString(Text, F, New SolidBrush(ForeColor), R, Txt_Center2)
+        Using TB As New SolidBrush(ForeColor)
+            pe.Graphics.DrawString(Text, F, TB, R, Txt_Center2)
+        End Using
+        F.Dispose()
 
         Dim G As Bitmap = Nothing
         If Not IsNothing(Image) Then
             G = GET_IMG(Image)
         ElseIf FileExists(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_DEF.PNG") Then
-            G = GET_IMG(SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_DEF.PNG"))
+            Using D As Bitmap = SafeImageFromFile(Application.StartupPath & "\File\IMG\SYS_MENU\ITE_DEF.PNG")
+                G = GET_IMG(D)
+            End Using
         End If
         If Not IsNothing(G) Then
             Dim X As Integer = (Width - G.Width) / 2
@@ -69,14 +74,20 @@ Public Class MyItem
             textSize = TextRenderer.MeasureText(PRICE_STR, Font)
             ' The badge is sized to the price text and sits 1px in from the top-right corner.
             Dim R_P As New Rectangle(Width - textSize.Width - 1, 1, textSize.Width, textSize.Height + 2)
-            pe.Graphics.FillRectangle(New SolidBrush(POS_COLOR1), R_P)
-            pe.Graphics.DrawString(PRICE_STR, Font, New SolidBrush(Color.White), R_P, Txt_Center)
+            Using PB As New SolidBrush(POS_COLOR1), WB As New SolidBrush(Color.White)
+                pe.Graphics.FillRectangle(PB, R_P)
+                pe.Graphics.DrawString(PRICE_STR, Font, WB, R_P, Txt_Center)
+            End Using
         End If
 
         If IsEnter Then
-            pe.Graphics.DrawRectangle(New Pen(POS_COLOR1, 2), 1, 1, Width - 2, Height - 2)
+            Using P As New Pen(POS_COLOR1, 2)
+                pe.Graphics.DrawRectangle(P, 1, 1, Width - 2, Height - 2)
+            End Using
         Else
-            pe.Graphics.DrawRectangle(New Pen(POS_COLOR3, 1), 0, 0, Width - 1, Height - 1)
+            Using P As New Pen(POS_COLOR3, 1)
+                pe.Graphics.DrawRectangle(P, 0, 0, Width - 1, Height - 1)
+            End Using
         End If
     End Sub
 
@@ -107,6 +118,8 @@ Public Class MyItem
             Dim g As Graphics = Graphics.FromImage(B2)
             g.InterpolationMode = InterpolationMode.HighQualityBicubic
             g.DrawImage(B1, 0, 0, B2.Width, B2.Height)
+            g.Dispose()
+            B1.Dispose()
             Return B2
         Catch ex As Exception
             Return Nothing
