@@ -16,32 +16,45 @@ Public Class MyLabel
     End Sub
     Protected Overrides Sub OnPaint(pe As System.Windows.Forms.PaintEventArgs)
         If IsEnter Or IsSelected Then
-            pe.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(222, 37, 37)), 20, 8, Width - 20, 30)
+            Using RB As New SolidBrush(Color.FromArgb(222, 37, 37))
+                pe.Graphics.FillRectangle(RB, 20, 8, Width - 20, 30)
+            End Using
         End If
         Dim S As New StringFormat() With {.Alignment = StringAlignment.Near, .LineAlignment = StringAlignment.Center}
         ' Text starts at x = 70, which leaves room for the 30x30 icon drawn at (20, 8) inside the
         ' highlight bar.
         Dim r As New Rectangle(70, 0, Width - 70, Height)
 
-        pe.Graphics.DrawString(Me.Text, Font, New SolidBrush(If(IsEnter Or IsSelected, Color.White, POS_COLOR2)), r, S)
+        Using TB As New SolidBrush(If(IsEnter Or IsSelected, Color.White, POS_COLOR2))
+            pe.Graphics.DrawString(Me.Text, Font, TB, r, S)
+        End Using
         Dim IMG As Bitmap = If(IsEnter Or IsSelected, IMG2, IMG1)
-        If Not IsNothing(IMG) Then pe.Graphics.DrawImage(GET_IMG(IMG), 20, 8)
+        If Not IsNothing(IMG) Then
+            Using SIMG As Bitmap = GET_IMG(IMG)
+                pe.Graphics.DrawImage(SIMG, 20, 8)
+            End Using
+        End If
         Dim Pen As New Pen(Color.FromArgb(180, 222, 222, 222), 2)
         ' Only the first label in the parent draws a top line, so stacked labels share one
         ' separator between them.
         If Parent.Controls.IndexOf(Me) = 0 Then pe.Graphics.DrawLine(Pen, 0, 1, Width, 1)
         pe.Graphics.DrawLine(Pen, 0, Height - 2, Width, Height - 2)
+        Pen.Dispose()
         ' The badge appears only for counts above zero. It is right-aligned in the same rectangle
         ' as the text, in a bold font 2 points larger.
         If _REM_COUNT > 0 Then
             Dim S1 As New StringFormat() With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
-            pe.Graphics.DrawString(_REM_COUNT.ToString("N0"), New Font(Font.FontFamily, Font.Size + 2, FontStyle.Bold), New SolidBrush(If(IsEnter Or IsSelected, Color.White, Color.FromArgb(222, 37, 37))), r, S1)
+            Using F As New Font(Font.FontFamily, Font.Size + 2, FontStyle.Bold), SB As New SolidBrush(If(IsEnter Or IsSelected, Color.White, Color.FromArgb(222, 37, 37)))
+                pe.Graphics.DrawString(_REM_COUNT.ToString("N0"), F, SB, r, S1)
+            End Using
         End If
     End Sub
     Private Function GET_IMG(ByVal B As Bitmap) As Bitmap
         Dim B2 As Bitmap = New Bitmap(B), B3 As New Bitmap(30, 30), G As Graphics = Graphics.FromImage(B3)
         ' This draws at 31x31 into a 30x30 bitmap, so the extra pixel row and column are clipped.
         G.DrawImage(B2, 0, 0, B3.Width + 1, B3.Height + 1)
+        G.Dispose()
+        B2.Dispose()
         Return B3
     End Function
     Protected Overrides Sub OnMouseEnter(e As System.EventArgs)
