@@ -31,9 +31,12 @@ Public Class MyOtl
             End If
         End If
 
-        pe.Graphics.DrawRectangle(New Pen(Back_Color), 0, 0, Me.Width - 1, Me.Height - 1)
+        Using BP As New Pen(Back_Color)
+            pe.Graphics.DrawRectangle(BP, 0, 0, Me.Width - 1, Me.Height - 1)
+        End Using
 
-        Dim S1 = TextRenderer.MeasureText(Me.Text, New Font("Khmer OS System", 12))
+        Dim NAME_FONT As New Font("Khmer OS System", 12)
+        Dim S1 = TextRenderer.MeasureText(Me.Text, NAME_FONT)
         ' The bottom three text-line heights hold a one-line name band and a two-line status below
         ' it. For example, Height 150 and S1.Height 20 give R at y 88 and R1 at y 108, 40 high.
         Dim R As New Rectangle(1, Height - S1.Height * 3 - 2, Width - 2, S1.Height)
@@ -45,15 +48,20 @@ Public Class MyOtl
             Back_Color = POS_COLOR1
         End If
 
-        pe.Graphics.FillRectangle(New SolidBrush(Back_Color), R)
-        pe.Graphics.DrawString(Me.Text, New Font("Khmer OS System", 12), New SolidBrush(Color.White), R, S)
+        Dim BB As New SolidBrush(Back_Color), WB As New SolidBrush(Color.White)
+        pe.Graphics.FillRectangle(BB, R)
+        pe.Graphics.DrawString(Me.Text, NAME_FONT, WB, R, S)
+        NAME_FONT.Dispose()
 
         Dim TXT = If(DAT_START = Nothing, "Available", DAT_START.ToString("dd-MMM-yyyy hh:mm:ss tt"))
-        pe.Graphics.DrawString(TXT, Me.Font, New SolidBrush(Back_Color), R1, S)
+        pe.Graphics.DrawString(TXT, Me.Font, BB, R1, S)
+        BB.Dispose()
+        WB.Dispose()
         Dim IMG_PATH = If(DAT_START = Nothing, Application.StartupPath & "\File\IMG\SYS_MENU\OTL_DEF.PNG", Application.StartupPath & "\File\IMG\SYS_MENU\OTL_DEF_BUSY.PNG")
         If FileExists(IMG_PATH) Then
             Dim IMG1 As Bitmap = SafeImageFromFile(IMG_PATH)
-            Dim TB As New TextureBrush(GET_IMG(IMG1))
+            Dim IMG2 As Bitmap = GET_IMG(IMG1)
+            Dim TB As New TextureBrush(IMG2)
             ' The image is centred in the area above the bands.
             Dim IMG_X As Integer = Width / 2 - IMG1.Width / 2, IMG_Y As Integer = ((Height - S1.Height * 3 - 2) / 2) - IMG1.Height / 2
             pe.Graphics.DrawImage(IMG1, IMG_X, IMG_Y)
@@ -62,8 +70,12 @@ Public Class MyOtl
                 S.LineAlignment = StringAlignment.Center
                 ' The guest count is right-aligned in the strip left of the image, and only for
                 ' busy tables.
-                pe.Graphics.DrawString(CUS_COUNT, Font, New SolidBrush(POS_COLOR1), New Rectangle(0, IMG_Y, IMG_X, IMG1.Height), S)
+                Using CB As New SolidBrush(POS_COLOR1)
+                    pe.Graphics.DrawString(CUS_COUNT, Font, CB, New Rectangle(0, IMG_Y, IMG_X, IMG1.Height), S)
+                End Using
             End If
+            TB.Dispose()
+            IMG2.Dispose()
             IMG1.Dispose()
         End If
     End Sub
@@ -71,6 +83,8 @@ Public Class MyOtl
         Dim B2 As Bitmap = New Bitmap(B), B3 As New Bitmap(50, 50), G As Graphics = Graphics.FromImage(B3)
         G.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         G.DrawImage(B2, 0, 0, B3.Width, B3.Height)
+        G.Dispose()
+        B2.Dispose()
         Return B3
     End Function
     Protected Overrides Sub OnClick(e As System.EventArgs)
