@@ -61,9 +61,12 @@ Public Class MyOtlGroup
 
             ' GET_IMG scales the picture to the picture area's size, so one tile of the brush
             ' fills rect_img.
-            Dim TXBRUSH As New TextureBrush(GET_IMG())
+            Dim BUFFER_IMG As Bitmap = GET_IMG()
+            Dim TXBRUSH As New TextureBrush(BUFFER_IMG)
 
             pe.Graphics.FillRectangle(TXBRUSH, rect_img)
+            TXBRUSH.Dispose()
+            BUFFER_IMG.Dispose()
         Else
 
             If FileExists(Application.StartupPath() & "\File\IMG\SYS_MENU\OTL_GRO_DEF.PNG") Then
@@ -77,8 +80,10 @@ Public Class MyOtlGroup
         End If
         ' Text uses the selected colour while the pointer is over the item or while it is
         ' selected.
-        pe.Graphics.DrawString(Text, New Font("Khmer OS System", 12), New System.Drawing.SolidBrush(If(IsEnter Or IsSelected, _ForeColor_Seleted, Me.ForeColor)), rect, myS)
-        pe.Graphics.DrawRectangle(New Pen(Color.FromArgb(30, 34, 43, 53)), 0, 0, Width - 1, Height - 1)
+        Using TXT_FONT As New Font("Khmer OS System", 12), TXT_BRUSH As New System.Drawing.SolidBrush(If(IsEnter Or IsSelected, _ForeColor_Seleted, Me.ForeColor)), BORDER_PEN As New Pen(Color.FromArgb(30, 34, 43, 53))
+            pe.Graphics.DrawString(Text, TXT_FONT, TXT_BRUSH, rect, myS)
+            pe.Graphics.DrawRectangle(BORDER_PEN, 0, 0, Width - 1, Height - 1)
+        End Using
 
     End Sub
 
@@ -92,6 +97,8 @@ Public Class MyOtlGroup
         Dim GR As Graphics = Graphics.FromImage(BUFFER)
         GR.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
         GR.DrawImage(IMG, 0, 0, BUFFER.Width, BUFFER.Height)
+        GR.Dispose()
+        IMG.Dispose()
         Return BUFFER
     End Function
 
