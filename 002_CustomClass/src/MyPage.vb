@@ -88,6 +88,7 @@ Public Class MyPage
         ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, Me.Height * 2))
         ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
         ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, Me.Height * 2))
+        If TBL IsNot Nothing Then TBL.Dispose()
         Controls.Clear()
         TBL = New MyTableLayoutPanel
         TBL.Dock = DockStyle.Fill
