@@ -31,6 +31,7 @@ Public Class MyTakeAway
         Dim P As Point = Me.PointToClient(MousePosition)
         ' A click inside REC_LOC shows the address popup and does not select the order.
         If REC_LOC.Contains(P) Then
+            If popup1 IsNot Nothing Then popup1.Dispose()
             popup1 = New ToolStripDropDown
             popup1.Items.Clear()
             Dim TBL As New MyTableLayoutPanel
@@ -91,6 +92,7 @@ Public Class MyTakeAway
         B.DAT_START = Me.DAT_START
         B.CUS_ID = Me.CUS_ID
         B.CUS_NAME = Me.CUS_NAME
+        B.CUS_TEL = Me.CUS_TEL
         B.CUS_ADDR = Me.CUS_ADDR
         B.DS = Me.DS
         B.BILL_SELECTED = Me.BILL_SELECTED
