@@ -99,6 +99,7 @@ Public Class MYREMINDER
             ' This is skipped if any step above fails, so the title keeps the previous category.
             Me.Text = "Reminder - " & TryCast(sender, Button).Text.Trim
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
     End Sub
 
