@@ -65,7 +65,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
             'Check employee name is blank or not.
-            InvalidRow = DtExcel.AsEnumerable.Cast(Of DataRow).Where(Function(x) x.Item("Employee ID").Trim <> "" AndAlso x.Item("Employee Name Eng").Trim = "").FirstOrDefault
+            InvalidRow = DtExcel.AsEnumerable.Cast(Of DataRow).Where(Function(x) NullOK(x.Item("Employee ID"), "").Trim <> "" AndAlso NullOK(x.Item("Employee Name Eng"), "").Trim = "").FirstOrDefault
             If Not IsNothing(InvalidRow) Then
                 MsgBox("The name cannot be blank. Please specify a name in line number: " & DtExcel.Rows.IndexOf(InvalidRow) + 2, vbExclamation, AppMsg)
                 EndProcess()
@@ -75,14 +75,14 @@ Partial Public Class SYS_IE
             ' Only the first repeated name is reported. Unlike the other checks, this one lets the
             ' user continue, with No as the default button.
             Dim DupRow = DtExcel.AsEnumerable.Cast(Of DataRow) _
-                        .Where(Function(x) x.Item("Employee ID").Trim <> "" AndAlso x.Item("Employee Name Eng").Trim <> "") _
+                        .Where(Function(x) NullOK(x.Item("Employee ID"), "").Trim <> "" AndAlso NullOK(x.Item("Employee Name Eng"), "").Trim <> "") _
                         .GroupBy(Function(x) New With {Key .ItemCode = x.Item("Employee Name Eng")}, Function(x) x, Function(Name, Rows) New With {Name, Rows}) _
                         .Where(Function(x) x.Rows.Count > 1).FirstOrDefault
 
             If Not IsNothing(DupRow) Then
                 ' LastOrDefault makes the message point at the last line carrying the repeated
                 ' name, not the first.
-                InvalidRow = (From dr As DataRow In DtExcel.Rows Where dr("Employee Name Eng") = DupRow.Name.ItemCode Select dr).LastOrDefault
+                InvalidRow = (From dr As DataRow In DtExcel.Rows Where NullOK(dr("Employee Name Eng")) = DupRow.Name.ItemCode Select dr).LastOrDefault
                 If MsgBox("The employee name: '" & DupRow.Name.ItemCode & "' is already existed in line number: " & DtExcel.Rows.IndexOf(InvalidRow) + 2 & vbCrLf & _
                        "Do you want to continue?", CType(vbQuestion + vbYesNo + vbDefaultButton2, MsgBoxStyle), AppMsg) = vbNo Then
                     EndProcess()
@@ -151,7 +151,8 @@ Partial Public Class SYS_IE
 
             RowCount = _dataSet.Tables(0).Rows.Count
             Progress = 1
-            Me.BeginInvoke(New UiCallback(Sub() StartProcess(RowCount, Progress)))
+            Dim FirstTotal As Integer = RowCount : Dim FirstStep As Integer = Progress
+            Me.BeginInvoke(New UiCallback(Sub() StartProcess(FirstTotal, FirstStep)))
 
             ' AcceptChanges sets every row to Unchanged first, because SetAdded and SetModified
             ' below throw on a row in any other state.
@@ -159,7 +160,8 @@ Partial Public Class SYS_IE
             'Check employee record is exist, then set record is modified otherwise, is added.
             For Each r As DataRow In _dataSet.Tables(0).Rows
                 ' BeginInvoke queues the update on the form's thread and does not wait for it.
-                Me.BeginInvoke(New UiCallback(Sub() UpdateCount(Progress)))
+                Dim CurrentStep As Integer = Progress
+                Me.BeginInvoke(New UiCallback(Sub() UpdateCount(CurrentStep)))
                 Progress += 1
                 ' In update mode, existing IDs are marked Modified so the adapter issues UPDATEs.
                 ' Otherwise existing rows stay Unchanged and the adapter skips them, so only new
@@ -230,10 +232,10 @@ Partial Public Class SYS_IE
                         OrgLvDay = itm.Item(2)
                         OTRate = itm.Item(3)
                         HoldDel = itm.Item(6)
-                        StartDate = itm.Item(7)
-                        EndDate = itm.Item(8)
-                        EndDate2 = itm.Item(9)
-                        HoldDate = itm.Item(10)
+                        StartDate = NullOK(itm.Item(7), "")
+                        EndDate = NullOK(itm.Item(8), "")
+                        EndDate2 = NullOK(itm.Item(9), "")
+                        HoldDate = NullOK(itm.Item(10), "")
 
                         IsNullEndDate = True
 
@@ -248,12 +250,12 @@ Partial Public Class SYS_IE
                             ' When no row for this employee and type has the same Hold/Deduct
                             ' value, an open row with blank var_info3 and int_info1 is looked up
                             ' instead.
-                            MatchRows = _dataSet.Tables(1).Select(String.Format("var_ref1 = '{0}' AND var_info2 = '{1}' AND var_info3 = '{2}' AND int_info1 =''", EmpNo, WType, ""))
                             If IsValidEmpCode(dt, EmpNo) Then
                                 ' The eleven values follow the table's column order, with employee
                                 ' number and waiting type first and the rest blank.
                                 _dataSet.Tables(1).Rows.Add(EmpNo, WType, "", "", "", "", "", "", "", "", "")
                             End If
+                            MatchRows = _dataSet.Tables(1).Select(String.Format("var_ref1 = '{0}' AND var_info2 = '{1}' AND var_info3 = '{2}' AND int_info1 =''", EmpNo, WType, ""))
                         End If
 
                         MatchRows.FirstOrDefault.Item(5) = OTRate 'OT Rate
