@@ -44,7 +44,7 @@ Partial Public Class SYS_IE
                 ' settings from the line above. With no row, the defaults stand.
                 If .Ds.Tables(8).Rows.Count > 0 Then
                     .IntQty = .Ds.Tables(8)(0)("int_qty")
-                    IntCost = .Ds.Tables(8)(0)("int_cost")
+                    IntCost = .Ds.Tables(8)(0)("int_cost") : .IntUnitCost = IntCost
                     .IntAmt = .Ds.Tables(8)(0)("int_amt")
                 End If
 
@@ -80,7 +80,7 @@ Partial Public Class SYS_IE
                 dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .Validate7).Select(AddressOf SelectTermRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The term: '" & CustomModule.NullOK(dr("Term")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Term") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .Validate8).Select(AddressOf SelectClassRow).FirstOrDefault
+                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(Function(r) .Validate8(r) AndAlso CustomModule.SysClass(CustomModule.NullOK(r("Class ID")))).Select(AddressOf SelectClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
                     ' A missing class is an error only when SysClass returns True for that id.
                     ' Otherwise the row passes.
@@ -92,7 +92,7 @@ Partial Public Class SYS_IE
                 dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate9).Select(AddressOf SelectLocationRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The location id: '" & CustomModule.NullOK(dr("Location ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number : " & CStr(.DtSheet2.Columns.IndexOf("Location ID") + 1) & vbCrLf & "- Record Number : " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate10).Select(AddressOf SelectDetailClassRow).FirstOrDefault
+                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(Function(r) .Validate10(r) AndAlso CustomModule.SysClass(CustomModule.NullOK(r("Class ID")))).Select(AddressOf SelectDetailClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
                     If CustomModule.SysClass(CustomModule.NullOK(dr("Class ID"))) Then
                         MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & CStr(.DtSheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
