@@ -60,6 +60,7 @@ Partial Public Class SYS_IE
                 If .ImportDataSet.Tables(8).Rows.Count > 0 Then
                     .ErrorCount = .ImportDataSet.Tables(8)(0)("int_qty")
                     IP_COST = .ImportDataSet.Tables(8)(0)("int_cost")
+                    .CostPrecision = IP_COST
                     .FundPrecision = .ImportDataSet.Tables(8)(0)("int_amt")
                 End If
 
@@ -126,7 +127,7 @@ Partial Public Class SYS_IE
                     Exit Sub
                 End If
 
-                DR = .ReceiptRows.Rows.Cast(Of DataRow).Where(AddressOf .IsUnknownClass).Select(AddressOf SelectClassRow).FirstOrDefault
+                DR = .ReceiptRows.Rows.Cast(Of DataRow).Where(Function(r) .IsUnknownClass(r) AndAlso SysClass(NullOK(r("Class ID")))).Select(AddressOf SelectClassRow).FirstOrDefault
 
                 If Not IsNothing(DR) Then
                     ' An unknown class is rejected only when SysClass returns True for it.
@@ -150,7 +151,7 @@ Partial Public Class SYS_IE
                     Exit Sub
                 End If
 
-                DR = .LocationTable.Rows.Cast(Of DataRow).Where(AddressOf .IsClassMissing).Select(AddressOf SelectDetailClassRow).FirstOrDefault
+                DR = .LocationTable.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissing(r) AndAlso SysClass(NullOK(r("Class ID")))).Select(AddressOf SelectDetailClassRow).FirstOrDefault
 
                 If Not IsNothing(DR) Then
                     If SysClass(NullOK(DR("Class ID"))) Then
