@@ -86,10 +86,10 @@ Partial Public Class SYS_IE
                     EndProcess()
                     Exit Sub
                 End If
-                dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissing).Select(Function(dr) dr).FirstOrDefault
+                dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissing).Where(Function(dr) SysClass(NullOK(dr("Class ID")))).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
-                    ' Only the first row that fails ClassMissing reaches SysClass. When SysClass
-                    ' returns False, the import carries on.
+                    ' Every row that fails ClassMissing reaches SysClass. A row for which SysClass
+                    ' returns False does not stop the import.
                     If SysClass(NullOK(dr_find("Class ID"))) Then
                         msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet1." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
                         MsgBox(String.Concat(msg), 48, AppMsg)
@@ -104,7 +104,7 @@ Partial Public Class SYS_IE
                     EndProcess()
                     Exit Sub
                 End If
-                dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissingForItem).Select(Function(dr) dr).FirstOrDefault
+                dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissingForItem).Where(Function(dr) SysClass(NullOK(dr("Class ID")))).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     If SysClass(NullOK(dr_find("Class ID"))) Then
                         msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number: ", .ReceiptTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
