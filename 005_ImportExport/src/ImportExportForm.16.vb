@@ -45,7 +45,7 @@ Partial Public Class SYS_IE
             ThreadFunction.DefaultRate = 6
             If ThreadFunction.DataSet.Tables(8).Rows.Count > 0 Then
                 ThreadFunction.ErrorCount = ThreadFunction.DataSet.Tables(8)(0)("int_qty")
-                intPrice = ThreadFunction.DataSet.Tables(8)(0)("int_price")
+                ThreadFunction.DefaultPrice = ThreadFunction.DataSet.Tables(8)(0)("int_price")
                 ThreadFunction.RateDecimals = ThreadFunction.DataSet.Tables(8)(0)("int_amt")
             End If
 
@@ -117,7 +117,7 @@ Partial Public Class SYS_IE
             '----------------- Database ------------------------
 
             '----------------- Excel Sheet 1 --------------------------
-            dr = ThreadFunction.LineTable.Rows.Cast(Of DataRow).Where(AddressOf ThreadFunction.IsClassMissing).Select(Function(p) p).FirstOrDefault
+            dr = ThreadFunction.LineTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsClassMissing(p) AndAlso SysClass(NullOK(p("Class ID")))).Select(Function(p) p).FirstOrDefault
             If Not IsNothing(dr) Then
                 ' A missing class is reported only when SysClass returns True for the value;
                 ' otherwise the import goes on to the term check.
@@ -150,7 +150,7 @@ Partial Public Class SYS_IE
                 Return
             End If
 
-            dr = ThreadFunction.EntriesTable.Rows.Cast(Of DataRow).Where(AddressOf ThreadFunction.IsLineClassMissing).Select(Function(p) p).FirstOrDefault
+            dr = ThreadFunction.EntriesTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsLineClassMissing(p) AndAlso SysClass(NullOK(p("Class ID")))).Select(Function(p) p).FirstOrDefault
             If Not IsNothing(dr) Then
                 If SysClass(NullOK(dr("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
