@@ -52,6 +52,7 @@ Partial Public Class SYS_IE
             If obj.Database.Tables(8).Rows.Count > 0 Then
                 obj.QuantityDecimals = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_qty")
                 Price = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_price")
+                obj.PriceDecimals = Price
                 obj.BaseAmountDecimals = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_amt")
             End If
 
@@ -135,12 +136,12 @@ Partial Public Class SYS_IE
 
             ' Check Class
             DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
-              Where(AddressOf obj.IsClassMissing).Select(Function(x) x).FirstOrDefault()
+              Where(Function(x) obj.IsClassMissing(x) AndAlso SysClass(NullOK(x.Item("Class ID")))).Select(Function(x) x).FirstOrDefault()
 
             If Not IsNothing(DxExitOrder) Then
-                ' Only the first row flagged by IsClassMissing is tested. If SysClass returns
-                ' False for its class id, the check passes without looking at later rows. The same
-                ' applies to the Sheet2 class check.
+                ' A row flagged by IsClassMissing fails only when SysClass returns True for its
+                ' class id; every flagged row is tested. The same applies to the Sheet2 class
+                ' check.
                 If SysClass(NullOK(DxExitOrder.Item("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine &
                            "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
@@ -176,7 +177,7 @@ Partial Public Class SYS_IE
 
             ' Check Class
             DxExitOrder = obj.LineSourceTable.Rows.Cast(Of DataRow)().
-             Where(AddressOf obj.IsClassMissing2).Select(Function(x) x).FirstOrDefault()
+             Where(Function(x) obj.IsClassMissing2(x) AndAlso SysClass(NullOK(x.Item("Class ID")))).Select(Function(x) x).FirstOrDefault()
 
             If Not IsNothing(DxExitOrder) Then
                 If SysClass(NullOK(DxExitOrder.Item("Class ID"))) Then
