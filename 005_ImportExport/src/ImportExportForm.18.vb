@@ -48,6 +48,7 @@ Partial Public Class SYS_IE
                 Dim objReader As StreamReader = Nothing
                 For Each FileName In FilePaths
                     objReader = New StreamReader(FileName)
+                    Try
                     Dim ctr As Boolean = True
                     While ctr = True
                         Dim sLine As String
@@ -89,6 +90,9 @@ Partial Public Class SYS_IE
                             End If
                         End If
                     End While
+                    Finally
+                        objReader.Close()
+                    End Try
                 Next
                 If objReader IsNot Nothing Then
                     objReader.Close()
