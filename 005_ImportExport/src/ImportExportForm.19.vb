@@ -60,7 +60,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
             'ClassID
-            ir = f.LookupTable.Rows.Cast(Of DataRow).Where(AddressOf f.IsClassUnknown).Select(Function(x) x).FirstOrDefault
+            ir = f.LookupTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassUnknown(x) AndAlso SysClass(NullOK(x("Class ID")))).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(ir) Then
                 ' An unknown class is rejected only when SysClass returns True for it. Otherwise
                 ' the row is let through.
@@ -92,7 +92,7 @@ Partial Public Class SYS_IE
                 EndProcess()
                 Exit Sub
             End If
-            ir = f.SourceTable.Rows.Cast(Of DataRow).Where(AddressOf f.IsClassNotFound).Select(Function(x) x).FirstOrDefault
+            ir = f.SourceTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassNotFound(x) AndAlso SysClass(NullOK(x("Class ID")))).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(ir) Then
                 If SysClass(NullOK(ir("Class ID"))) Then
                     MsgBox("The class id: '" + NullOK(ir("Class ID")) + "' is not found in Sheet2." + vbNewLine +
