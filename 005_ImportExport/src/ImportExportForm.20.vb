@@ -99,7 +99,7 @@ Partial Public Class SYS_IE
                 Dim drRate = LookupData.Tables(4).Rows.Find(dr("var_id"))
                 ' The default of 2 is replaced by int_amt of the base currency's row in table 4,
                 ' when one is found.
-                If Not IsNothing(drRate) Then SkippedCount = drRate("int_amt")
+                If Not IsNothing(drRate) Then DecimalPlaces = drRate("int_amt")
             End If
 
             ' - Only One Foreign Currency In Each Entry
@@ -116,7 +116,7 @@ Partial Public Class SYS_IE
             End If
 
             ' - Validate Class ID                 
-            dr = (From x As DataRow In ItemLines.Rows Where ValidateClsID(x) Select x).FirstOrDefault
+            dr = (From x As DataRow In ItemLines.Rows Where ValidateClsID(x) AndAlso SysClass(NullOK(x("Class ID"))) Select x).FirstOrDefault
             If Not IsNothing(dr) Then
                 ' A row that fails ValidateClsID is only rejected when SysClass is true for its
                 ' class id. Otherwise it passes.
@@ -183,7 +183,8 @@ Partial Public Class SYS_IE
             For Each EntryRow As DataRow In GlRows.Rows
                 ' BeginInvoke queues the progress update on the form's thread without waiting for
                 ' it.
-                Me.BeginInvoke(New ProgressCallback(Sub() UpdateProgress(ProcessedRecords)))
+                Dim CurrentStep As Integer = ProcessedRecords
+                Me.BeginInvoke(New ProgressCallback(Sub() UpdateProgress(CurrentStep)))
                 ProcessedRecords += 1
                 ' Update mode marks existing Open entries Modified and all others Added. Every id
                 ' goes on the list whose detail lines are deleted later.
@@ -226,7 +227,8 @@ Partial Public Class SYS_IE
             SourceEntries.Rows.Cast(Of DataRow).ToList.ForEach(Sub(x)
                                                                    x.SetAdded()
                                                                    ProcessedRecords += 1
-                                                                   Me.BeginInvoke(New ProgressCallback(Sub() UpdateProgress(ProcessedRecords)))
+                                                                   Dim CurrentStep As Integer = ProcessedRecords
+                                                                   Me.BeginInvoke(New ProgressCallback(Sub() UpdateProgress(CurrentStep)))
                                                                End Sub)
 
             '----------------------------------------------------------------------------------------------------------------------
