@@ -45,9 +45,12 @@ Partial Public Class SYS_IE
             dt = _dataSet.Tables(0).Clone
 
             Dim srFile As StreamReader = Nothing
+            Dim lineRefs As New Dictionary(Of DataRow, String)
 
             For Each FilePath In FilePaths
                 srFile = New StreamReader(FilePath)
+                Using srFile
+                Dim lineNo As Integer = 0
                 Dim sLine As String
                 Dim str_array() As String
 
@@ -59,6 +62,7 @@ Partial Public Class SYS_IE
                     If sLine Is Nothing Then
                         isSuccess = False
                     Else
+                        lineNo += 1
                         ' Quotes are removed only after splitting, so a pipe inside quotes still
                         ' separates fields.
                         str_array = sLine.Split("|") ' Create string array and add data from lines
@@ -70,13 +74,15 @@ Partial Public Class SYS_IE
                         If str_array.Count = 17 Or str_array.Count = 18 Then
                             ' Currency is always USD and the group is always MT_CUS_CustGroupID,
                             ' whatever the file holds.
-                            dt.Rows.Add(str_array(0), str_array(3), "", "USD", "", str_array(1), MT_CUS_CustGroupID,
+                            Dim newRow As DataRow = dt.Rows.Add(str_array(0), str_array(3), "", "USD", "", str_array(1), MT_CUS_CustGroupID,
                                              "", "", 0, "", str_array(8), "", "", "", "", "", "", "",
                                              str_array(4), str_array(5), str_array(6), "", "", "", "", "",
                                              0, 0, 0, 0, 0, UID, UID, Now, Now)
+                            lineRefs(newRow) = lineNo & " (" & Path.GetFileName(FilePath) & ")"
                         End If
                     End If
                 Loop
+                End Using
             Next
 
             If srFile IsNot Nothing Then
@@ -88,9 +94,9 @@ Partial Public Class SYS_IE
             Dim row As DataRow = Nothing
 
             row = (From r In dt.AsEnumerable
-                   Where IsDBNull(r("var_slnm"))).FirstOrDefault
+                   Where IsDBNull(r("var_slnm")) OrElse r("var_slnm").ToString = "").FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("The name cannot be blank. Please specify a name in line number: " & dt.Rows.IndexOf(row) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                MsgBox("The name cannot be blank. Please specify a name in line number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()
                 Exit Sub
             End If
@@ -114,7 +120,7 @@ Partial Public Class SYS_IE
             row = (From r In dt.AsEnumerable
                    Where f1.IsCurrencyMissing(r)).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("Invalid Currency Code: '" & row("var_cur") & "' in Line Number: " & dt.Rows.IndexOf(row) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                MsgBox("Invalid Currency Code: '" & row("var_cur") & "' in Line Number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()
                 Exit Sub
             End If
@@ -122,7 +128,7 @@ Partial Public Class SYS_IE
             row = (From r In dt.AsEnumerable
                    Where f1.IsPriceCodeMissing(r)).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("Invalid Price Code: '" & row("var_pricecode") & "' in Line Number: " & dt.Rows.IndexOf(row) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                MsgBox("Invalid Price Code: '" & row("var_pricecode") & "' in Line Number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()
                 Exit Sub
             End If
@@ -130,7 +136,7 @@ Partial Public Class SYS_IE
             row = (From r In dt.AsEnumerable
                    Where f1.IsGroupIdMissing(r)).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("Invalid Customer Group Code: '" & row("var_groupid") & "' in Line Number: " & dt.Rows.IndexOf(row) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                MsgBox("Invalid Customer Group Code: '" & row("var_groupid") & "' in Line Number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()
                 Exit Sub
             End If
