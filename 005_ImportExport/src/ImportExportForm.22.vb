@@ -74,6 +74,7 @@ Partial Public Class SYS_IE
             Dim IP_FILE As StreamReader = Nothing
             For Each path_string In FilePaths
                 IP_FILE = New StreamReader(path_string)
+                Try
                 Dim sLine As String
                 Dim blnCont As Boolean = True
 
@@ -188,6 +189,9 @@ Partial Public Class SYS_IE
                     End If
 
                 End While
+                Finally
+                    IP_FILE.Dispose()
+                End Try
 
             Next
 
