@@ -241,6 +241,7 @@ Partial Public Class SYS_IE
             cmb = New MySqlCommandBuilder(_dataAdapters(1))
             _dataAdapters(1).Update(EXP.FundingTable)
 
+            cmb = New MySqlCommandBuilder(_dataAdapters(2))
             _dataAdapters(2).Update(EXP.DetailTable)
 
             Me.BeginInvoke(New UiCallback(AddressOf EXP.ResetFormTitle))
