@@ -107,7 +107,7 @@ Partial Public Class SYS_IE
 
 
             ROW = (From efs As DataRow In ExistingTable.Rows
-                   Where (IsDBNull(efs.Item(0)) AndAlso efs.Item(0) < 0)).FirstOrDefault
+                   Where (Not IsDBNull(efs.Item(0)) AndAlso efs.Item(0) < 0)).FirstOrDefault
             If Not IsNothing(ROW) Then
                 MsgBox("Invalid field id: " & NullOK(ROW.Item(0)) & " in line :" & ExistingTable.Rows.IndexOf(ROW) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
@@ -134,14 +134,14 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
             ROW = (From efs As DataRow In ExistingTable.Rows
-                   Where (IsDBNull(efs.Item(0)) AndAlso ExistingTable.Rows.Cast(Of DataRow).Where(Function(x) IsDBNull(x.Item(0)) AndAlso x.Item(0) = efs.Item(0) AndAlso x.Item(2) = efs.Item(2)).Count > 1)).FirstOrDefault
+                   Where (IsDBNull(efs.Item(0)) AndAlso ExistingTable.Rows.Cast(Of DataRow).Where(Function(x) IsDBNull(x.Item(0)) AndAlso x.Item(2) = efs.Item(2)).Count > 1)).FirstOrDefault
             If Not IsNothing(ROW) Then
                 MsgBox("The Duplicate Value: " & ExistingTable.Rows.IndexOf(ROW) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
             ExistingTable.Rows.Cast(Of DataRow).ToList.ForEach(Sub(s2)
-                                                                   If (IsDBNull(s2.Item(0))) Then
+                                                                   If (Not IsDBNull(s2.Item(0))) Then
                                                                        If (_dataSet.Tables(1).Rows.Find(CInt(CInt(s2.Item(0)) * 1000 + CInt(s2.Item(1))))) Is Nothing Then
                                                                        End If
                                                                    End If
@@ -250,7 +250,7 @@ Partial Public Class SYS_IE
                 ExportDataSet = New DataSet
                 ExportDataSet.Tables.Add(DATA_TABLE)
             End If
-            Dim excelpackge As New ExcelPackage
+            Using excelpackge As New ExcelPackage
             Dim xs As ExcelWorkbook = excelpackge.Workbook
             Dim Security As New DORVOLIOSecurity
             ExportDataSet.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(DR)
@@ -292,6 +292,7 @@ Partial Public Class SYS_IE
             Next
             Dim FI As New FileInfo(FilePath)
             excelpackge.SaveAs(FI)
+            End Using
             Me.BeginInvoke(New ProgressCallback(AddressOf Th_Count_ProgressBar_Close))
             CloseForm("export")
         Catch ex As Exception
