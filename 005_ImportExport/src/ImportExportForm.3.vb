@@ -18,7 +18,7 @@ Partial Public Class SYS_IE
             ' joined into the procedure name.
             Dim dsResult As DataSet = GetProcedure("DORVOLIO_PRO_REP_RPT_" & RPT_ID & "_" & If(RPT_TYPE = 0, "M", "D") & RPT_NAME + 1, RPT_PARAM)
 
-            Dim NewPkg As New ExcelPackage
+            Using NewPkg As New ExcelPackage
             Dim wbc2 As ExcelWorkbook = NewPkg.Workbook
             Dim wsc2 As ExcelWorksheet = wbc2.Worksheets.Add("SHEET1")
 
@@ -355,6 +355,7 @@ Partial Public Class SYS_IE
             ' Save the new workbook.
             Dim objFI As FileInfo = New FileInfo(FilePath)
             NewPkg.SaveAs(objFI)
+            End Using
             ' The finish call is queued only after SaveAs returns. A failed save goes to the Catch
             ' block instead.
             Me.BeginInvoke(New UiCallback(Sub() Exp_Rpt_Finish()))
