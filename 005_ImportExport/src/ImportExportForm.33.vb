@@ -33,6 +33,8 @@ Partial Public Class SYS_IE
         ' Excel is late bound, so every member call below is resolved at run time and needs Excel
         ' installed on the machine.
         Dim xlApp As Object = CreateObject("EXCEL.APPLICATION")
+        Dim xlBook As Object = Nothing
+        Try
         Dim sFileName As String = Application.StartupPath + "\File\RPT\EXCEL_TEMPLATE\"
         Select Case wsOrder
             Case 0
@@ -46,7 +48,7 @@ Partial Public Class SYS_IE
         End Select
         ' SaveAs below writes to FilePath, so the template on disk is changed only if FilePath is
         ' the same path.
-        Dim xlBook As Object = xlApp.WorkBooks.Open(sFileName)
+        xlBook = xlApp.WorkBooks.Open(sFileName)
         ' WS_NAME must match a sheet in the chosen template, or the COM call fails.
         Dim xlSheet As Object = xlBook.WorkSheets(WS_NAME)
 
@@ -121,13 +123,12 @@ Partial Public Class SYS_IE
                                 ' writes 400000.
                                 xlSheet.Range("P34").Value = If(ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F11"))) = 0, "គ្មាន Nil", ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F13"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1)) ' LOCAL SALES of goods F3
                                 xlSheet.Range("P35").Value = If(ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F14"))) = 0, "គ្មាន Nil", ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F16"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1)) ' EXPORT SALES of goods F4
-                                xlSheet.Range("P36").Value = If(ds.Tables(i).AsEnumerable.Sum(Function(x) CInt(x("F17"))) = 0, "គ្មាន Nil", ds.Tables(i).AsEnumerable.Sum(Function(x) CInt(x("F18"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1)) ' OTHERS Activities F5
+                                xlSheet.Range("P36").Value = If(ds.Tables(i).AsEnumerable.Sum(Function(x) CInt(x("F17"))) = 0, "គ្មាន Nil", ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F18"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1)) ' OTHERS Activities F5
                                 ' The VAT is 10% of the converted sum. For example, a sum of 100
                                 ' at rate 4000 writes 40000.
                                 xlSheet.Range("X35").Value = If(ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F9"))) = 0, "គ្មាន Nil", ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F9"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1) * 0.1) ' TOTAL VALUE ADDED TAX ON LOCAL SALES F6 VAT
-                                ' CInt rounds each row to a whole number before summing, so
-                                ' fractional amounts are lost here.
-                                xlSheet.Range("X36").Value = If(ds.Tables(i).AsEnumerable.Sum(Function(x) CInt(x("F10"))) = 0, "គ្មាន Nil", ds.Tables(i).AsEnumerable.Sum(Function(x) CInt(x("F10"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1) * 0.1) ' TOTAL VALUE ADDED TAX ON EXPORT SALES F7 VAT  
+                                ' CDbl keeps each row's fractional amount before summing.
+                                xlSheet.Range("X36").Value = If(ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F10"))) = 0, "គ្មាន Nil", ds.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F10"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1) * 0.1) ' TOTAL VALUE ADDED TAX ON EXPORT SALES F7 VAT  
                                 ' X37 reads back X32, X35 and X36, so it must stay after those
                                 ' three writes. It adds whichever of the three are not the Nil
                                 ' marker, and is the Nil marker only when all three are. For
@@ -137,7 +138,7 @@ Partial Public Class SYS_IE
                             ' These four cells come from dsMain, not ds, so they are still written
                             ' when the ds table has no rows.
                             xlSheet.Range("P39").Value = If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F18"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F18"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1)) ' TOTAL MANUAL Sales of Goods F12
-                            xlSheet.Range("P40").Value = If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x("F19"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x("F19")))) ' GENERAL VAT ENTITLEMENT F13
+                            xlSheet.Range("P40").Value = If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F19"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F19")))) ' GENERAL VAT ENTITLEMENT F13
                             xlSheet.Range("P41").Value = If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F20"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x("F20"))) * If(dsRate.Tables(i).Rows.Count > 0, dsRate.Tables(i).Rows(0).Item(0), 1)) ' AMOUNT FOR PROPER INVENTORY F14              
                             ' Here the 10% is applied per row inside the sum, and the rate is
                             ' applied afterwards.
@@ -189,11 +190,11 @@ Partial Public Class SYS_IE
                                         ' zero is shown as the Nil marker.
                                         z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Count = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Count), If(dsMain.Tables(i).AsEnumerable.Count = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Count))
                                     Case 1
-                                        z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CInt(x.Item("F09"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CDbl(x.Item("F13")))), If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F09"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F13")))))
+                                        z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CInt(x.Item("F09"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CDbl(x.Item("F13")))), If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F09"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x.Item("F13")))))
                                     Case 2
-                                        z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CInt(x.Item("F16"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CDbl(x.Item("F20")))), If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F16"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F20")))))
+                                        z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CInt(x.Item("F16"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CDbl(x.Item("F20")))), If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F16"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x.Item("F20")))))
                                     Case 3
-                                        z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CInt(x.Item("F17"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CDbl(x.Item("F21")))), If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F17"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F21")))))
+                                        z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CInt(x.Item("F17"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CDbl(x.Item("F21")))), If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F17"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x.Item("F21")))))
                                     Case 4
                                         z.Value = If(m <> 5, If(dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CInt(x.Item("F18"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Where(Function(x) x.Item("F10") <> 0).Sum(Function(x) CDbl(x.Item("F24")))), If(dsMain.Tables(i).AsEnumerable.Sum(Function(x) CInt(x.Item("F18"))) = 0, "គ្មាន Nil", dsMain.Tables(i).AsEnumerable.Sum(Function(x) CDbl(x.Item("F24")))))
                                     Case 5
@@ -242,6 +243,11 @@ Partial Public Class SYS_IE
         ' Save the Excel book
         Dim t1 As New IO.FileInfo(FilePath)
         xlBook.SaveAs(t1)
+        Catch
+            If xlBook IsNot Nothing Then xlBook.Close()
+            xlApp.Quit()
+            Throw
+        End Try
         ' The workbook is closed and Excel quits before the file is opened again, so the saved
         ' file is not still held by this Excel instance.
         xlBook.Close()
