@@ -425,10 +425,8 @@ Partial Public Class SYS_IE
                             .Style.HorizontalAlignment = ExcelHorizontalAlignment.Right
                         End With
                         With .Cells(RowIndex + 6 + ColumnIndex, Dataset.Tables(TableIndex).Columns.IndexOf("KHR"))
-                            ' This sum reads the eighth column by position, not by name.
-                            ' Reordering the procedure's columns changes what is summed here
-                            ' without any error.
-                            .Value = Dataset.Tables(TableIndex).AsEnumerable.Where(Function(x) x.Field(Of String)(0) = (ColumnIndex + 1)).Sum(Function(n) n.Field(Of Double)(7))
+                            ' Sums the KHR field for rows of this category only.
+                            .Value = Dataset.Tables(TableIndex).AsEnumerable.Where(Function(x) x.Field(Of String)(0) = (ColumnIndex + 1)).Sum(Function(n) n.Field(Of Double)("KHR"))
                             .Style.HorizontalAlignment = ExcelHorizontalAlignment.Right
                         End With
                         With .Cells(RowIndex + 6 + ColumnIndex, Dataset.Tables(TableIndex).Columns.Count)
