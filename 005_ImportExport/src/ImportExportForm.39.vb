@@ -31,7 +31,7 @@ Partial Public Class SYS_IE
 
             'gán vào amount và discount giá gốc cũng đã tính discount
             Lines.ForEach(Sub(d)
-                              d!amount = ToDouble(d!org_amount * (1 - d!dis / P_DEC_PER_SYS), CostPrecision)  'cập  nhật amount bằng org_amount  * (1-  %discount)
+                              d!amount = ToDouble(d!org_amount * (1 - d!dis / 100), CostPrecision)  'cập  nhật amount bằng org_amount  * (1-  %discount)
                           End Sub)
             Dim VatRate As Double = ToDouble(r("VAT %"), P_DEC_PER_SYS)
             Dim WhtRate As Double = ToDouble(r("WHT %"), P_DEC_PER_SYS)
@@ -259,7 +259,11 @@ Partial Public Class SYS_IE
                         End If
                         c_row = c_raql.Where(Function(r1)
                                                  Dim c_r = Importer.SourceTable.Rows.Find({r1("PO Number"), r1("PO Line No"), r1("Item ID"), r1("Location ID"), r1("Uom ID")})
-                                                 Return ToDouble(c_r("dou_rec") + c_r("dou_qty"), Importer.ErrorCount) < ToDouble(r1("Received"), Importer.ErrorCount)
+                                                 If ToDouble(c_r("dou_rec") + c_r("dou_qty"), Importer.ErrorCount) < ToDouble(r1("Received"), Importer.ErrorCount) Then
+                                                     ValidationMessage = "The quantity received cannot bigger than quantity ordered plus quantity already received." & vbCrLf & "- Available quantity : " & ToDouble(c_r("dou_rec") + c_r("dou_qty"), Importer.ErrorCount) & " " & r1("Uom ID") & vbCrLf & "- Actually quantity you were input : " & ToDouble(r1("Received"), Importer.ErrorCount) & " " & r1("Uom ID") & vbCrLf & "Operation not allowed!"
+                                                     Return True
+                                                 End If
+                                                 Return False
                                              End Function).Select(Function(r1)
                                                                       Return r1
                                                                   End Function).FirstOrDefault
