@@ -13,7 +13,7 @@ Partial Public Class SYS_IE
             ' + binds tighter than &, so 1 is added to RPT_NAME before it is joined into the
             ' procedure name.
             Dim _dsRPT As DataSet = CustomClass.CustomModule.GetProcedure("DORVOLIO_PRO_REP_RPT_" & RPT_ID & "_" & If(RPT_TYPE = 0, "M", "D") & "" & RPT_NAME + 1, RPT_PARAM)
-            Dim pk As New ExcelPackage
+            Using pk As New ExcelPackage
             Dim exl As ExcelWorkbook = pk.Workbook
 
             Dim Sht As ExcelWorksheet = exl.Worksheets.Add("SHEET1")
@@ -243,6 +243,7 @@ Partial Public Class SYS_IE
                         Sht.SetValue(intRow, 1, strTypeName)
                         Sht.Cells(intRow, 1).Style.Font.Bold = True
                         intRow += 1
+                        intstartrow = intRow
                     End If
                     Sht.SetValue(intRow, 1, drP("var_name"))
                     For i As Integer = 6 To dtProFitLoss.Columns.Count - 1
@@ -301,6 +302,7 @@ Partial Public Class SYS_IE
             pk.SaveAs(fi)
             Me.BeginInvoke(New UiCallback(AddressOf thred.Compltet))
             CloseForm("export")
+            End Using
         Catch ex As Exception
             ' Any failure in the query, the sheet building or the save ends here, and the message
             ' shows the exception text.
