@@ -30,9 +30,9 @@ Partial Public Class SYS_IE
             ' Selects the detail lines whose "Entry No" matches this header. With no matches,
             ' every sum is 0 and no detail rows are added.
             Dim lst As List(Of DataRow) = (From r1 As DataRow In ReceiptTable.Rows Where NullOK(r1("Entry No")) = NullOK(r("Entry No"))).ToList
-            ' lr2 picks the line that absorbs the VAT and WHT remainder. When it is Nothing,
-            ' every line gets zero VAT and WHT, even though the header totals are still
-            ' computed.
+            ' lr2 picks the line that absorbs the VAT remainder and lr3 the WHT remainder.
+            ' When one is Nothing, every line gets zero of that tax, even though the header
+            ' totals are still computed.
             Dim lr2 As DataRow = lst.Where(AddressOf pq).LastOrDefault
             Dim lr3 As DataRow = lst.Where(AddressOf pr).LastOrDefault
             ' Home-currency values are entry-currency values multiplied by this rate. For
@@ -130,8 +130,8 @@ Partial Public Class SYS_IE
                                     vat = 0
                                 End If
 
-                                If Not IsNothing(lr2) And ToBoolean(r1("WHT (0 OR 1)")) Then
-                                    If lst.IndexOf(r1) = lst.IndexOf(lr2) Then
+                                If Not IsNothing(lr3) And ToBoolean(r1("WHT (0 OR 1)")) Then
+                                    If lst.IndexOf(r1) = lst.IndexOf(lr3) Then
                                         wht_r = ToDouble(wht_tot * 100 / grand_total, P_DEC_PER_SYS)
                                         wht = wht_tot
                                     Else
