@@ -158,7 +158,7 @@ Partial Public Class SYS_IE
                 CDate(holder.Row("Date (dd-MMM-YYYY)")),
                 CDate(holder.Row("Due Date (dd-MMM-YYYY)")),
                 CDate(holder.Row("Valid From (dd-MMM-YYYY)")),
-                CDate(holder.Row("Valid From (dd-MMM-YYYY)")),
+                CDate(holder.Row("Valid Until (dd-MMM-YYYY)")),
                 totals.SubTotal,
                 ToDouble(holder.Row("Discount %"), P_DEC_PER_SYS),
                 totals.DiscountTotal,
