@@ -241,7 +241,7 @@ Partial Public Class SYS_IE
 
             ' An entry is invalid when its debit and credit are both nonzero; both amounts are
             ' first rounded to the currency's decimal places, looked up just above.
-            Return (CustomModule.ToDouble(filter.EntryRow.Item("Debit"), DecimalPlaces) <> 0 And CustomModule.ToDouble(filter.EntryRow.Item("Credit"), DecimalPlaces) <> 0) Or (CLng(CustomModule.ToDouble(filter.EntryRow.Item("Debit"), DecimalPlaces) < 0) Or CLng(CustomModule.ToDouble(filter.EntryRow.Item("Credit"), DecimalPlaces))) < 0
+            Return (CustomModule.ToDouble(filter.EntryRow.Item("Debit"), DecimalPlaces) <> 0 And CustomModule.ToDouble(filter.EntryRow.Item("Credit"), DecimalPlaces) <> 0) Or (CustomModule.ToDouble(filter.EntryRow.Item("Debit"), DecimalPlaces) < 0 Or CustomModule.ToDouble(filter.EntryRow.Item("Credit"), DecimalPlaces) < 0)
 
         End Function
         Public Function IsUnbalanced(r As GroupTotals(Of DataRow, Double, Double)) As Boolean
