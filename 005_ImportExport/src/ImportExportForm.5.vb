@@ -21,7 +21,8 @@ Partial Public Class SYS_IE
             Dt = GetProcedure("DORVOLIO_PRO_REP_RPT_" & RPT_ID & "_" & If(RPT_TYPE = 0, "M", "D") & CStr(RPT_NAME + 1), RPT_PARAM)
 
             'EXPORT EXCEL
-            Dim Excel As New ExcelPackage : Dim WB As ExcelWorkbook = Excel.Workbook
+            Using Excel As New ExcelPackage
+            Dim WB As ExcelWorkbook = Excel.Workbook
             For i As Integer = 0 To Dt.Tables.Count - 1
                 ' There is one sheet per result table. The first is SHEET1, the name the imports
                 ' read.
@@ -36,7 +37,8 @@ Partial Public Class SYS_IE
                 drc = Dt.Tables(i).Rows.Count : dri = 1
                 Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("EXPORT REPORT", "LOADING...", drc, False, True)))
                 For Each dr As DataRow In Dt.Tables(i).Rows
-                    Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("EXPORT REPORT", "EXPORT LINE: " & dri & " OF " & drc, drc, True, False)))
+                    Dim line As Integer = dri : Dim total As Integer = drc
+                    Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("EXPORT REPORT", "EXPORT LINE: " & line & " OF " & total, total, True, False)))
                     dri += 1
                     Dt.Tables(i).Columns.Cast(Of DataColumn).ToList.ForEach(Sub(col)
                                                                                 Select Case col.DataType
@@ -56,10 +58,11 @@ Partial Public Class SYS_IE
             Next
 
             Dim info As New FileInfo(FilePath) : Excel.SaveAs(info)
+            End Using
             Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("EXPORT REPORT", "COMPLETED", Dt.Tables.Count, True, False)))
             CloseForm("export")
         Catch ex As Exception
-            EndProcess() : Call Loading_Message(MSG_TYPE.Success, MSG_KEY.Common_File_Msg, {ex.Message})
+            EndProcess() : Call Loading_Message(MSG_TYPE.MSG_Error, MSG_KEY.Common_File_Msg, {ex.Message})
         End Try
     End Sub
 #End Region 'DONE
