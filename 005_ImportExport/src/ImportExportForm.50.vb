@@ -291,6 +291,7 @@ Partial Public Class SYS_IE
             Dim writer As DiscountCalculator.LedgerWriter
             Dim builder As MySqlCommandBuilder
             Dim lineDiscount, lineTax As Double
+            Dim lastLine As Integer = lines.FindLastIndex(Function(l) l("dou_sub") <> 0)
             ' A header with no detail lines is removed from HeaderTable instead of getting an
             ' output row.
             If lines.Count > 0 Then
@@ -317,8 +318,8 @@ Partial Public Class SYS_IE
                     ' percentage below would divide by this subtotal.
                     If lines(i)("dou_sub") = 0 Then Continue For
                     If discount > 0 Then
-                        If i = lines.Count - 1 Then
-                            ' The last line takes whatever discount is left rather than its
+                        If i = lastLine Then
+                            ' The last line with a subtotal takes whatever discount is left rather than its
                             ' percentage share, so the line discounts always add up to the header
                             ' discount. Example: subtotal 200 and discount 10 give 5%; lines of
                             ' 120 and 80 get 6, then the remaining 4.
@@ -341,7 +342,7 @@ Partial Public Class SYS_IE
                     If tax > 0 Then
                         ' As with the discount, the last line takes the tax remainder so the line
                         ' taxes add up to the header tax.
-                        If i = lines.Count - 1 Then
+                        If i = lastLine Then
                             lines(i)("dou_taxdol") = ToDouble(lines(i)("dou_taxdol") + tax, CInt(RoundingDigits))
                             lines(i)("dou_taxper") = ToDouble(lines(i)("dou_taxdol") * 100 / lines(i)("dou_net"), P_DEC_PER_SYS)
                         Else
@@ -374,7 +375,7 @@ Partial Public Class SYS_IE
             c.Row("dou_fundisdol") = TotalDiscount
             ' The header percentage is computed against the subtotal rounded to 2 places. Example:
             ' a discount of 5 on 250 gives 2.
-            c.Row("dou_disper") = ToDouble(TotalDiscount * 100 / ToDouble(c.Row("dou_sub"), 2), 2)
+            c.Row("dou_disper") = If(ToDouble(c.Row("dou_sub"), 2) = 0, 0, ToDouble(TotalDiscount * 100 / ToDouble(c.Row("dou_sub"), 2), 2))
         End Sub
 
         Public Function IsNewOpenOrder(r As DataRow) As Boolean
