@@ -146,7 +146,7 @@ Partial Public Class SYS_IE
                 ' currency and rate. Allocated then equals total, so no change is recorded.
                 If calc.AllocatedAmount < total Then
                     Dim remaining As Double = total - calc.AllocatedAmount
-                    DetailTable.Rows.Add(entry.SourceRow("Entry No"), "M001", "USD", "1", remaining, remaining, remaining)
+                    DetailTable.Rows.Add(entry.SourceRow("Entry No"), "M001", "USD", "1", remaining, remaining, CustomModule.ToDouble(remaining * calc.ExchangeRate, CInt(ConversionPrecision)))
                     calc.AllocatedAmount = total
                     changeAmount = 0
                     changeConverted = 0
