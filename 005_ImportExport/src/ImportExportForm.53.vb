@@ -234,7 +234,7 @@ Partial Public Class SYS_IE
             Public ItemId As String
 
             Public Function MatchesCodeRow(ByVal r2 As DataRow) As Boolean
-                Return UCase(r2("var_id")) <> ItemId And UCase(r2("var_itemcode")) = ItemCode
+                Return UCase(r2("var_id")) <> ItemId And UCase(NullOK(r2("var_itemcode"))) = ItemCode
             End Function
 
             Public Function MatchesItemCodeText(ByVal r2 As DataRow) As Boolean
@@ -249,7 +249,7 @@ Partial Public Class SYS_IE
             Public BarcodeItemId As String
 
             Public Function MatchesBarcodeRow(ByVal r2 As DataRow) As Boolean
-                Return UCase(r2("var_id")) <> BarcodeItemId And UCase(r2("var_barcode")) = Barcode
+                Return UCase(r2("var_id")) <> BarcodeItemId And UCase(NullOK(r2("var_barcode"))) = Barcode
             End Function
 
             Public Function MatchesBarcodeText(ByVal r2 As DataRow) As Boolean
