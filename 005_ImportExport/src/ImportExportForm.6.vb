@@ -36,14 +36,13 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            ' A 10-digit Item Id above 2147483647 passes IsNumeric, but Integer.Parse then throws.
-            ' The Catch block reports that error.
+            ' A 10-digit Item Id can be above 2147483647, so it is parsed as a Long.
             DR = (From Table1 In DT_Header.Rows.Cast(Of DataRow)() Where (IsNothing(Table1.Item("Item Id")) OrElse
                                                                          Len(Table1.Item("Item Id")) <> 10 OrElse
                                                           NotIsEnglish(Table1.Item("Item Id")) OrElse
                                                         Not IsEnglish(Table1.Item("Item Id")) OrElse
                                                            Not IsNumeric(Table1.Item("Item Id")) OrElse
-                                                           Integer.Parse(Table1.Item("Item Id")) <= 0)).FirstOrDefault
+                                                           Long.Parse(Table1.Item("Item Id")) <= 0)).FirstOrDefault
             If Not IsNothing(DR) Then
                 MsgBox("Invalid Item Id: '" & DR.Item("Item Id") & "' in line number: " & DT_Header.Rows.IndexOf(DR) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
