@@ -149,7 +149,7 @@ Partial Public Class SYS_IE
                         _dataAdapters = MySqlDataAdapter(New String() {"dorvolio_gl_je", "dorvolio_gl_je_det"}, Me.FormName.ToString, New String() {"int_jid = @int_jid", "int_jid = @int_jid"}, _dataSet)
                     Case FORM_NAME.POS_ARIN_IMP
                         C_TYPE.Items.Add("Text file (*.txt)")
-                        _dataAdapters = MySqlDataAdapter(New String() {"pos_ar_in", "pos_ar_in_det", "pos_ar_in_pay_met", "pos_sys_tem_ar_in"}, "AR_IN_POS", New String() {"var_id = @var_id", "var_id = @var_id", "var_salid = @var_salid", "int_line", "@int_line"}, _dataSet)
+                        _dataAdapters = MySqlDataAdapter(New String() {"pos_ar_in", "pos_ar_in_det", "pos_ar_in_pay_met", "pos_sys_tem_ar_in"}, "AR_IN_POS", New String() {"var_id = @var_id", "var_id = @var_id", "var_salid = @var_salid", "int_line = @int_line"}, _dataSet)
                     Case FORM_NAME.POS_OTL_GRO_IMP
                         ' The point-of-sale and school cases pass a fixed name string instead of
                         ' FormName.ToString.
