@@ -318,9 +318,10 @@ Partial Class SYS_IE_ITE
         Public HeaderRow As DataRow
 
         Sub ApplyHeaderName(c As DataColumn)
-            ' Each column takes the text of its own cell in HeaderRow. Two columns with the same
+            ' Each column takes the text of its own cell in HeaderRow; an empty cell keeps the
+            ' column's current name. Two columns with the same
             ' header text raise DuplicateNameException.
-            c.ColumnName = HeaderRow(c.ColumnName)
+            If Not IsDBNull(HeaderRow(c.ColumnName)) Then c.ColumnName = HeaderRow(c.ColumnName)
         End Sub
 
         Function IsNotHeaderRow(r As DataRow) As Boolean
