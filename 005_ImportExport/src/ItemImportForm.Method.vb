@@ -102,7 +102,7 @@ Partial Public Class SYS_IE_ITE
     Public Sub EXP_GENERAL()
         Try
             Dim ds = GetProcedure("DORVOLIO_PRO_IMP_EXP_2", "P1", Me.FormName.ToString(), "P2", Me.RangeFrom, "P3", Me.RangeTo)
-            Dim pkg As New ExcelPackage
+            Using pkg As New ExcelPackage
             Dim wb As ExcelWorkbook = pkg.Workbook
             Dim x As Integer
             For x = 0 To ds.Tables.Count - 1
@@ -123,12 +123,13 @@ Partial Public Class SYS_IE_ITE
                                    Me.PercentLabel.Text = "0.00%"
                                End Sub)
                 For Each r As DataRow In ds.Tables(x).Rows
+                    Dim curIrc As Integer = irc
                     Me.BeginInvoke(Sub()
                                        ' Progress is the share of rows written, e.g. row 50 of 200
                                        ' gives 25; an empty table never enters this loop, so rc is
                                        ' never zero here.
-                                       Me.ImportProgressBar.Value = (irc / rc) * 100
-                                       lblLoading.Text = "Please Wait... " & "(Processing Line: " & Format(irc, "#,##0") & ")"
+                                       Me.ImportProgressBar.Value = (curIrc / rc) * 100
+                                       lblLoading.Text = "Please Wait... " & "(Processing Line: " & Format(curIrc, "#,##0") & ")"
                                        PercentLabel.Text = CDec(ImportProgressBar.Value).ToString("#,##0.00") & "%"
                                    End Sub)
                     ' Row 1 holds the headers, so the counter is advanced before writing and the
@@ -147,6 +148,7 @@ Partial Public Class SYS_IE_ITE
             Dim sFile As New FileInfo(FilePath)
             ' The workbook reaches disk only here, after every result set has been added.
             pkg.SaveAs(sFile)
+            End Using
 
             Me.BeginInvoke(Sub()
                                Me.ImportProgressBar.Value = 0
