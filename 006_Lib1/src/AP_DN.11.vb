@@ -75,7 +75,7 @@ Partial Public Class AP_DN
                 ' The percent is recalculated from the confirmed amount and the base. For example,
                 ' 50 on 1000 gives 5. This keeps the label and TXT_HIDE matched to the amount
                 ' actually entered.
-                MyDbl = ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / MyVal, P_DEC_PER_SYS)
+                MyDbl = If(MyVal = 0, 0, ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / MyVal, P_DEC_PER_SYS))
                 ' A zero amount gives 0%, so the percent typed in the dialog is used instead.
                 If MyDbl = 0 Then MyDbl = ToDouble(F.T_PER.Text.Trim, P_DEC_PER)
                 L_DISC.Text = "Disc. (" & ToDouble(MyDbl, P_DEC_PER) & "%)"
@@ -89,6 +89,7 @@ Partial Public Class AP_DN
 
                 Calculate_Tax()
             End If
+            F.Dispose()
         ElseIf sender Is B_VAT Then
             Dim MyDbl As Double
 
@@ -139,13 +140,14 @@ Partial Public Class AP_DN
 
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     T_VAT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                    MyDbl = ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / MyVal, P_DEC_PER_SYS)
+                    MyDbl = If(MyVal = 0, 0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / MyVal, P_DEC_PER_SYS))
                     If MyDbl = 0 Then MyDbl = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     L_VAT.Text = "VAT (" & ToDouble(MyDbl, P_DEC_PER) & "%)"
                     TXT_HIDE(1).Text = MyDbl
 
                     Calculate_Tax()
                 End If
+                .Dispose()
             End With
         ElseIf sender Is B_WHT Then
             Dim MyDbl As Double
@@ -196,13 +198,14 @@ Partial Public Class AP_DN
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     T_WHT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
 
-                    MyDbl = ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / MyVal, P_DEC_PER_SYS)
+                    MyDbl = If(MyVal = 0, 0, ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / MyVal, P_DEC_PER_SYS))
                     If MyDbl = 0 Then MyDbl = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     L_WHT.Text = "WHT (" & ToDouble(MyDbl, P_DEC_PER) & "%)"
                     TXT_HIDE(2).Text = MyDbl
 
                     Calculate_Tax()
                 End If
+                .Dispose()
             End With
         ElseIf sender Is B_RATE Then
             If MyPermission(CustomModule.FrmRep.Form, Permission.Add, "MT_EXC_RAT") = True Then Exit Sub
@@ -223,6 +226,7 @@ Partial Public Class AP_DN
                     MyCurrency(2)
                     Calculate_Master()
                 End If
+                .Dispose()
             End With
         Else
             ' This branch runs only for B_PAID, since the other four senders are handled above.
@@ -244,6 +248,7 @@ Partial Public Class AP_DN
                 .L_CUR3.Text = T_CUR.Text.Trim
 
                 .ShowDialog()
+                .Dispose()
             End With
         End If
     End Sub
