@@ -142,8 +142,8 @@ Partial Public Class AP_DN
             Public Sub td(ByVal r As DataGridViewRow)
                 With r
                     ' The tax base is the amount in cell 8; when Tax_Bf_Disc is false, cell 10 is
-                    ' subtracted first and the result is rounded to 2 places.
-                    Dim baseAmt As Double = If(tc.ta.Tax_Bf_Disc, ToDouble(.Cells(8).Value, tc.ta.P_DEC_AMT_FOR), ToDouble(ToDouble(.Cells(8).Value, tc.ta.P_DEC_AMT_FOR) - ToDouble(.Cells(10).Value, tc.ta.P_DEC_AMT_FOR), 2))
+                    ' subtracted first and the result is rounded to P_DEC_AMT_FOR places.
+                    Dim baseAmt As Double = If(tc.ta.Tax_Bf_Disc, ToDouble(.Cells(8).Value, tc.ta.P_DEC_AMT_FOR), ToDouble(ToDouble(.Cells(8).Value, tc.ta.P_DEC_AMT_FOR) - ToDouble(.Cells(10).Value, tc.ta.P_DEC_AMT_FOR), tc.ta.P_DEC_AMT_FOR))
                     Dim vatAmt, vatPer As Double
                     Dim whtAmt, whtPer As Double
                     ' A zero base gives zero rate and zero tax, which also keeps the remainder
@@ -187,8 +187,8 @@ Partial Public Class AP_DN
                     ' Values are converted with the rate in sw and rounded to home-currency
                     ' decimals. Example: 12.50 at rate 35.5 gives 443.75.
                     costFun = ToDouble(ToDouble(.Cells(7).Value, tc.ta.P_DEC_COST_FOR) * tc.sw, tc.ta.P_DEC_COST_FUN)
-                    amountFun = ToDouble(ToDouble(.Cells(8).Value, tc.ta.P_DEC_COST_FOR) * tc.sw, tc.ta.P_DEC_AMT_FUN)
-                    dueFun = ToDouble(ToDouble(.Cells(10).Value, tc.ta.P_DEC_COST_FOR) * tc.sw, tc.ta.P_DEC_AMT_FUN)
+                    amountFun = ToDouble(ToDouble(.Cells(8).Value, tc.ta.P_DEC_AMT_FOR) * tc.sw, tc.ta.P_DEC_AMT_FUN)
+                    dueFun = ToDouble(ToDouble(.Cells(10).Value, tc.ta.P_DEC_AMT_FOR) * tc.sw, tc.ta.P_DEC_AMT_FUN)
                     vatFun = ToDouble(vatAmt * tc.sw, tc.ta.P_DEC_AMT_FUN) : whtFun = ToDouble(whtAmt * tc.sw, tc.ta.P_DEC_AMT_FUN)
                     ' Each row's converted amounts are subtracted from the running figures sx, sy
                     ' and sz. If these start at the document totals, what is left after all rows
