@@ -203,7 +203,7 @@ Partial Public Class AP_DN
                     ' A copy starts unposted and unpaid. Status and payment labels are cleared,
                     ' paid is set to zero and balance is set to the copied total.
                     ClearCtrl(New Control() {L_STATUS, L_PMT}, True)
-                    ARR_INDEX(7) = -1
+                    ARR_INDEX(9) = -1
                     Enable(True)
                     EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_VIEW, M_T)
                     T_PAID.T_1.Text = ToDoubleFormat(0, P_DEC_AMT_FOR)
@@ -269,10 +269,10 @@ Partial Public Class AP_DN
                         ' rounded to P_DEC_AMT_FUN places. For example, a sub-total of 100.00 at
                         ' rate 4100 gives 410000.
                         D1 = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
-                        D2 = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
-                        D3 = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
-                        D4 = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
-                        D5 = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
+                        D2 = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
+                        D3 = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
+                        D4 = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
+                        D5 = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
                         ' Detail rows are written before the header update and before
                         ' DORVOLIO_PRO_POST_AP_DN_2 runs, so both see the current lines.
                         Insert_Detail(T_ID.Text.Trim)
