@@ -110,6 +110,7 @@ Partial Public Class AP_DN
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
     r.Visible = True AndAlso Not r.IsNewRow AndAlso _
+    CustomClass.CustomModule.SysClass(CustomClass.CustomModule.NullOK(r.Cells(COL_CLASS).Value)) = True AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_CLASS).Value Is Nothing, "", r.Cells(COL_CLASS).Value)) Is Nothing _
     Select r.Cells(COL_CLASS)).FirstOrDefault()
     ' A class missing from the active list is reported only when SysClass returns True for that
@@ -222,6 +223,7 @@ Partial Public Class AP_DN
 
     rowError = (From r As DataGridViewRow In DGV.Rows Where _
     r.Visible = True AndAlso Not r.IsNewRow AndAlso _
+    CustomClass.CustomModule.SysClass(CustomClass.CustomModule.NullOK(r.Cells(COL_CLASS).Value)) = True AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_CLASS).Value Is Nothing, "", r.Cells(COL_CLASS).Value)) Is Nothing _
     Select r.Cells(COL_CLASS)).FirstOrDefault()
     If IsNothing(rowError) = False Then
