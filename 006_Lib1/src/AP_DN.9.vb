@@ -129,6 +129,7 @@ Partial Public Class AP_DN
                                     ' and taxes keep the item defaults.
                                     Dim y = MyDefUomAndPrice(CStr(c.Cells("Item Id").Value), CStr(c.Cells("Uom Id").Value))
                                     c.Cells(7).Value = y(1)
+                                    Calculate_Detail(7, c.Index)
                                 End If
                             Case Windows.Forms.DialogResult.Cancel
                                 MyAddNewItem(False, c)
