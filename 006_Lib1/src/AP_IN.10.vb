@@ -101,9 +101,8 @@ Partial Public Class AP_IN
         Sub wg(ByVal r As DataGridViewRow)
             Dim vatAmount, vatRate, whtAmount, whtRate As Double
             ' When tax is taken before discount, the base is the gross amount in cell 8. Otherwise
-            ' it is gross minus the discount in cell 10, rounded to 2 decimals rather than
-            ' P_DEC_AMT_FOR.
-            Dim taxBase = If(Me.wf.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, CType(Me.wf.P_DEC_AMT_FOR, Integer)), ToDouble(ToDouble(r.Cells(8).Value, CType(Me.wf.P_DEC_AMT_FOR, Integer)) - ToDouble(r.Cells(10).Value, CType(Me.wf.P_DEC_AMT_FOR, Integer)), 2))
+            ' it is gross minus the discount in cell 10, rounded to P_DEC_AMT_FOR.
+            Dim taxBase = If(Me.wf.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, CType(Me.wf.P_DEC_AMT_FOR, Integer)), ToDouble(ToDouble(r.Cells(8).Value, CType(Me.wf.P_DEC_AMT_FOR, Integer)) - ToDouble(r.Cells(10).Value, CType(Me.wf.P_DEC_AMT_FOR, Integer)), CType(Me.wf.P_DEC_AMT_FOR, Integer)))
             ' A zero base leaves all four tax values at zero, which avoids dividing by zero when
             ' the rate is derived. The running totals are not reduced either, so the share of a
             ' marked row with a zero base is never assigned to a row.
@@ -185,7 +184,7 @@ Partial Public Class AP_IN
                 Dim whtAmount As Double
                 Dim whtRate As Double
 
-                Dim taxBase = If(Me.wi.wf.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)), ToDouble(ToDouble(r.Cells(8).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)) - ToDouble(r.Cells(10).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)), 2))
+                Dim taxBase = If(Me.wi.wf.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)), ToDouble(ToDouble(r.Cells(8).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)) - ToDouble(r.Cells(10).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)), CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)))
                 If taxBase = 0 Then
                     vatRate = 0
                     vatAmount = 0
@@ -227,7 +226,7 @@ Partial Public Class AP_IN
                     r.Cells("Line").Value = Me.wh
                 End If
                 Dim costLocal As Double = ToDouble(ToDouble(r.Cells(7).Value, Me.wi.wf.P_DEC_COST_FOR) * Me.wi.wb, Me.wi.wf.P_DEC_COST_FUN)
-                Dim amountLocal As Double = ToDouble(ToDouble(r.Cells(8).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)) * Me.wi.wb, Me.wi.wf.P_DEC_COST_FUN)
+                Dim amountLocal As Double = ToDouble(ToDouble(r.Cells(8).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)) * Me.wi.wb, CType(Me.wi.wf.P_DEC_AMT_FUN, Integer))
                 Dim discountLocal As Double = ToDouble(ToDouble(r.Cells(10).Value, CType(Me.wi.wf.P_DEC_AMT_FOR, Integer)) * Me.wi.wb, CType(Me.wi.wf.P_DEC_AMT_FUN, Integer))
                 Dim vatLocal As Double = ToDouble(vatAmount * Me.wi.wb, CType(Me.wi.wf.P_DEC_AMT_FUN, Integer))
                 Dim whtLocal As Double = ToDouble(whtAmount * Me.wi.wb, CType(Me.wi.wf.P_DEC_AMT_FUN, Integer))
