@@ -97,6 +97,7 @@ Partial Public Class AP_IN
                         If C_TYPE.Text.Trim = "Purchase Inventory" Then
                             Dim L As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value)
                             rr.Cells(7).Value = L(1)
+                            Call Calculate_Detail(7, rr.Index)
                         End If
 
 
@@ -233,7 +234,7 @@ Partial Public Class AP_IN
     End Sub
 
     ''' <summary>
-    ''' TXT_HIDE must hold at least three text boxes before this runs. The location and quantity
+    ''' TXT_HIDE must hold at least five text boxes before this runs. The location and quantity
     ''' labels are restored to their captions rather than blanked.
     ''' </summary>
     Sub Clear()
@@ -243,7 +244,7 @@ Partial Public Class AP_IN
                                  , T_WHT.T_1, T_TOTAL.T_1, T_TOTAL_FUN.T_1, T_PAID.T_1, T_BAL.T_1 _
                                  , T_SUB.T_2, T_DISC.T_2, T_VAT.T_2, T_WHT.T_2, T_TOTAL.T_2 _
                                  , T_PAID.T_2, T_BAL.T_2, T_RATE1, T_RATE2, L_VAT _
-                                  , TXT_HIDE(0), TXT_HIDE(1), TXT_HIDE(2), DGV, T_CUR, T_PO, L_PMT_1, T_CAR}, True)
+                                  , TXT_HIDE(0), TXT_HIDE(1), TXT_HIDE(2), TXT_HIDE(3), TXT_HIDE(4), DGV, T_CUR, T_PO, L_PMT_1, T_CAR}, True)
 
         T_LOC.Text = "Location"
         T_LOC_ALL.Text = "All Locations"
