@@ -51,11 +51,11 @@ Partial Public Class AP_IN
             ' For example, with P_DEC_AMT_FOR = 2, 100.005 rounds to about 100.01, and 100.01 *
             ' 4.1 = 410.041 rounds to 410.04 when P_DEC_AMT_FUN = 2.
             Dim L_DOU_FUNSUB As Double = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * L_RATE1, P_DEC_AMT_FUN)
-            Dim L_DOU_FUNDISDOL As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * L_RATE1, P_DEC_AMT_FUN)
-            Dim L_DOU_FUNTAXDOL As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * L_RATE1, P_DEC_AMT_FUN)
-            Dim L_DOU_FUN_WHT As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * L_RATE1, P_DEC_AMT_FUN)
+            Dim L_DOU_FUNDISDOL As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * L_RATE1, P_DEC_AMT_FUN)
+            Dim L_DOU_FUNTAXDOL As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * L_RATE1, P_DEC_AMT_FUN)
+            Dim L_DOU_FUN_WHT As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * L_RATE1, P_DEC_AMT_FUN)
 
-            Dim L_DOU_FUNNET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * L_RATE1, P_DEC_AMT_FUN)
+            Dim L_DOU_FUNNET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * L_RATE1, P_DEC_AMT_FUN)
 
             If M_SAVE.Tag = "" Then
                 ' The lines are written before the header row. A failure in InsertTable does not
