@@ -315,6 +315,8 @@ Partial Public Class AP_IN
                         ' Changing the unit fetches the price for that unit into column 7.
                         Dim DEF_UOM_AND_PRICE As List(Of Object) = MyDefUomAndPrice(ROW_DGV.Cells("Item Id").Value, ROW_DGV.Cells("Uom Id").Value)
                         ROW_DGV.Cells(7).Value = DEF_UOM_AND_PRICE(1)
+                        Calculate_Detail(7, ROW_DGV.Index)
+                        Calculate_Tax()
                     End If
 
                     TEMP.Close()
