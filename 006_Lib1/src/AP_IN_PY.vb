@@ -131,7 +131,8 @@ Public Class AP_IN_PY
                           ", COALESCE(T1.dou_disc, 0), COALESCE(T1.dou_amt, 0), COALESCE(T1.var_prefix, '')" & _
                           ", dat_date, COALESCE(T1.var_id, '')", Nothing, _
                           {"T4.var_docid", "=", Param(0), "AND", _
-                           "T1.tin_paid", "=", 1}, Nothing, Nothing)
+                           "T1.tin_paid", "=", 1, "AND", _
+                           "T1.var_status", "<>", "Deleted"}, Nothing, Nothing)
             ' A paid payment already linked to this invoice is loaded for editing. Its id goes
             ' into T_ID so that saving updates it.
             If DS.Rows.Count > 0 Then
