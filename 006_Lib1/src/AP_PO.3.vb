@@ -115,10 +115,10 @@ Partial Public Class AP_PO
             ' amount decimals. Example: 12.345 rounded to 12.35 at 2 decimals, times rate 4000
             ' gives 49400.
             Dim P_FUNSUB As Double = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE, P_DEC_AMT_FUN)
-            Dim P_FUNDISC As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE, P_DEC_AMT_FUN)
-            Dim P_FUNVAT As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE, P_DEC_AMT_FUN)
-            Dim P_FUNWH As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE, P_DEC_AMT_FUN)
-            Dim P_FUNTOTAL As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE, P_DEC_AMT_FUN)
+            Dim P_FUNDISC As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE, P_DEC_AMT_FUN)
+            Dim P_FUNVAT As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE, P_DEC_AMT_FUN)
+            Dim P_FUNWH As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE, P_DEC_AMT_FUN)
+            Dim P_FUNTOTAL As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE, P_DEC_AMT_FUN)
             If M_SAVE.Tag = "" Then
                 Insert_Detail(ID)
                 InsertTable("dorvolio_ap_po", "var_id", ID, "var_type", C_TYPE.Text.Trim, "var_venid", T_VEN.Text.Trim, "var_claid", T_CLA.Text.Trim, "var_term", T_TERM.Text.Trim, "var_ref", T_REF.Text.Trim, _
