@@ -116,7 +116,7 @@ Partial Public Class AP_PO
     Public Sub Button_Click(sender As Object, e As EventArgs) Handles B_ID.Click, B_VEN.Click, B_TERM.Click, B_CLA.Click, B_SA.Click
         Try
             If sender Is B_ID Then
-                With New DIALOG
+                Using Dlg As New DIALOG : With Dlg
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_AP_PO"
                     .Pro_Param.Add(T_ID.Text.Trim)
                     If .ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -129,9 +129,9 @@ Partial Public Class AP_PO
                         ARR_INDEX(6) = INDEX_NUM("dorvolio_ap_po", CStr(Row.Cells(0).Value), "")
                         B_N.PerformClick()
                     End If
-                End With
+                End With : End Using
             ElseIf sender Is B_VEN Then
-                With New DIALOG
+                Using Dlg As New DIALOG : With Dlg
                     ' The second parameter "TRUE" is passed to every vendor, term and class
                     ' lookup. A Yes result means the user asked to add a new entry rather than
                     ' pick one.
@@ -155,9 +155,9 @@ Partial Public Class AP_PO
                         Case Windows.Forms.DialogResult.Yes
                             MyAddNewVendor()
                     End Select
-                End With
+                End With : End Using
             ElseIf sender Is B_TERM Then
-                With New DIALOG
+                Using Dlg As New DIALOG : With Dlg
                     .Pro_AddNew = True : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PMT_TERM" : .Pro_Param.Add(T_TERM.Text.Trim) : .Pro_Param.Add("TRUE")
                     .ShowDialog()
                     Select Case .DialogResult
@@ -170,9 +170,9 @@ Partial Public Class AP_PO
                         Case Windows.Forms.DialogResult.Yes
                             MyAddNewTerm()
                     End Select
-                End With
+                End With : End Using
             ElseIf sender Is B_CLA Then
-                With New DIALOG
+                Using Dlg As New DIALOG : With Dlg
                     .Pro_AddNew = True : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA" : .Pro_Param.Add(T_CLA.Text.Trim) : .Pro_Param.Add("TRUE")
                     .ShowDialog()
                     Select Case .DialogResult
@@ -185,9 +185,9 @@ Partial Public Class AP_PO
                             ' through Temp_AddNew.
                             MyAddNewClass(Nothing)
                     End Select
-                End With
+                End With : End Using
             ElseIf sender Is B_SA Then
-                With New DIALOG
+                Using Dlg As New DIALOG : With Dlg
                     ' Ship addresses are looked up under "MT-VEN" for the vendor in T_VEN, so a
                     ' vendor should be chosen first.
                     .Pro_AddNew = True : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR" : .Pro_Param.Add(T_SA.Text.Trim) : .Pro_Param.Add("MT-VEN") : .Pro_Param.Add(T_VEN.Text.Trim)
@@ -200,7 +200,7 @@ Partial Public Class AP_PO
                         Case Windows.Forms.DialogResult.Yes
                             MyAddNewShipAddress()
                     End Select
-                End With
+                End With : End Using
             End If
         Catch ex As Exception
             Loading_Message(MSG_TYPE.E, MSG_KEY.ERROR_15, ex.Message)
