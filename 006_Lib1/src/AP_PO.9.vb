@@ -65,6 +65,7 @@ Partial Public Class AP_PO
                             Case Windows.Forms.DialogResult.Yes
                                 MyAddNewItem(True, RowDetail)
                         End Select
+                        .Dispose()
                     End With
                 Case "AC Id"
                     Dim AC As New CustomClass.DIALOG
@@ -77,6 +78,7 @@ Partial Public Class AP_PO
                             RowDetail.Cells("AC Id").Value = ROW.Cells(0).Value
                             RowDetail.Cells("AC Name").Value = ROW.Cells(1).Value
                         End If
+                        .Dispose()
                     End With
                 Case "Batch No"
                     Dim BATCH As New CustomClass.DIALOG
@@ -89,6 +91,7 @@ Partial Public Class AP_PO
                             RowDetail.Cells("Batch No").Value = ROW.Cells(0).Value
                             RowDetail.Cells("Location Id").Value = ROW.Cells(1).Value
                         End If
+                        .Dispose()
                     End With
                 Case "Description"
                     Dim DESCRIPTION As Windows.Forms.DataGridViewCell = DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Description")
@@ -96,6 +99,7 @@ Partial Public Class AP_PO
                     If DESC.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         DESCRIPTION.Value = DESC.T_DESC.Text.TrimEnd
                     End If
+                    DESC.Dispose()
                 Case "Location Id"
                     Dim LOC = New CustomClass.DIALOG
                     With LOC
@@ -111,6 +115,7 @@ Partial Public Class AP_PO
                             Case Windows.Forms.DialogResult.Yes
                                 MyAddNewLocation(RowDetail)
                         End Select
+                        .Dispose()
                     End With
                 Case "Class Id"
                     Dim LS = New CustomClass.DIALOG
@@ -127,6 +132,7 @@ Partial Public Class AP_PO
                             Case Windows.Forms.DialogResult.Yes
                                 MyAddNewClass(RowDetail)
                         End Select
+                        .Dispose()
                     End With
                 Case "Uom Id"
                     Dim UOM = New CustomClass.DIALOG
@@ -146,10 +152,12 @@ Partial Public Class AP_PO
                                     ' they are.
                                     Dim LS_UOM As List(Of Object) = MyDefUomAndPrice(RowDetail.Cells("Item Id").Value, RowDetail.Cells("Uom Id").Value)
                                     RowDetail.Cells(7).Value = LS_UOM(1)
+                                    Calculate_Detail(7, RowDetail.Index)
                                 End If
                             Case Windows.Forms.DialogResult.Yes
                                 MyAddNewItem(False, RowDetail)
                         End Select
+                        .Dispose()
                     End With
                 Case "Account Id"
                     Dim ACC As New CustomClass.DIALOG
@@ -170,6 +178,7 @@ Partial Public Class AP_PO
                                 RowDetail.Cells("Class Id").Value = RowUP.Cells("Class Id").Value
                             End If
                         End If
+                        .Dispose()
                     End With
                 Case "Tax Code"
                     Dim TAX = New CustomClass.DIALOG
@@ -187,6 +196,7 @@ Partial Public Class AP_PO
                             Calculate_Detail(15, DGV.CurrentCell.RowIndex)
                             Calculate_Tax()
                         End If
+                        .Dispose()
                     End With
             End Select
 
