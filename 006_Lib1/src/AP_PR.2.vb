@@ -62,7 +62,7 @@ Partial Public Class AP_PR
     Public T_RATE1 As New TextBox
     Public T_RATE2 As New TextBox
     Public Sub MyAddNewEmployee()
-        Dim frm As New MT.MT_EMP
+        Using frm As New MT.MT_EMP
         Dim xrd As DataTable
         With frm
             .StartPosition = FormStartPosition.CenterScreen
@@ -81,9 +81,10 @@ Partial Public Class AP_PR
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewClass(ByVal rr As DataGridViewRow)
-        Dim frm As New MT.MT_CLA
+        Using frm As New MT.MT_CLA
         With frm
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -100,9 +101,10 @@ Partial Public Class AP_PR
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewLocation(ByVal rr As DataGridViewRow)
-        Dim frm As New MT.MT_LOC
+        Using frm As New MT.MT_LOC
         With frm
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -113,9 +115,10 @@ Partial Public Class AP_PR
                 rr.Cells("Location Id").Value = rcl.Cells(0).Value
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewVendor(ByVal rr As DataGridViewRow)
-        Dim frm As New MT.MT_VEN
+        Using frm As New MT.MT_VEN
         Dim xrd As DataTable
         With frm
             .StartPosition = FormStartPosition.CenterScreen
@@ -136,9 +139,10 @@ Partial Public Class AP_PR
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewItem(ByVal P1 As Boolean, ByVal rr As DataGridViewRow)
-        Dim frm As New MT.MT_ITE
+        Using frm As New MT.MT_ITE
         Dim xrd As DataTable
         With frm
             .StartPosition = FormStartPosition.CenterScreen
@@ -205,11 +209,13 @@ Partial Public Class AP_PR
                             ' lookup passes an empty unit.
                             Dim rt As List(Of Object) = MyDefUomAndPrice(CStr(rr.Cells("Item Id").Value), CStr(rr.Cells("Uom Id").Value))
                             rr.Cells(7).Value = rt(1)
+                            Calculate_Detail(7, rr.Index)
                         End If
                     End If
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyCurrency(ByVal P_ACTION As Integer)
         Dim ds As DataSet
