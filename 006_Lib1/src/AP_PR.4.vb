@@ -257,10 +257,11 @@ Partial Public Class AP_PR
                     Dim ROW1 = DGV.Rows(DGV.CurrentCell.RowIndex)
                     ROW1.Cells("Uom Id").Value = ROW.Cells(0).Value
                     If C_TYPE.Text.Trim = "Purchase Inventory" Then
-                        ' Choosing a unit re-prices column 7 for that item and unit. Only the
-                        ' price cell is set here.
+                        ' Choosing a unit re-prices column 7 for that item and unit. The line
+                        ' and tax are then recalculated from that column.
                         Dim ARR = MyDefUomAndPrice(ROW1.Cells("Item Id").Value, ROW1.Cells("Uom Id").Value)
                         ROW1.Cells(7).Value = ARR(1)
+                        Calculate_Detail(7, ROW1.Index) : Calculate_Tax()
                     End If
                     F.Close()
                 Case CTRL_KEYPRESS.T_AC
