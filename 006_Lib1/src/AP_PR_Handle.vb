@@ -169,11 +169,11 @@ Partial Public Class AP_PR
             Public Sub AddInventoryRow(r As DataGridViewRow)
                 Dim DiscountFun, CostFun, AmountFun, VatFun, WhtFun As Double
                 ' With Tax_Bf_Disc the tax base is the gross amount. Otherwise the discount
-                ' comes off first, rounded to two places. Example: 100.00 less 5.00 gives a
+                ' comes off first, rounded to P_DEC_AMT_FOR places. Example: 100.00 less 5.00 gives a
                 ' base of 95.00, so 7% VAT is 6.65.
                 Dim TaxBase As Double = If(State.Owner.Tax_Bf_Disc, _
                     ToDouble(r.Cells(8).Value, CInt(State.Owner.P_DEC_AMT_FOR)), _
-                    ToDouble(ToDouble(r.Cells(8).Value, CInt(State.Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(State.Owner.P_DEC_AMT_FOR)), 2))
+                    ToDouble(ToDouble(r.Cells(8).Value, CInt(State.Owner.P_DEC_AMT_FOR)) - ToDouble(r.Cells(10).Value, CInt(State.Owner.P_DEC_AMT_FOR)), CInt(State.Owner.P_DEC_AMT_FOR)))
                 Dim VatAmount, VatPercent, WhtAmount, WhtPercent As Double
 
                 ' A zero tax base gets no VAT or WHT and leaves the remainders untouched,
@@ -234,8 +234,8 @@ Partial Public Class AP_PR
                 ' Each functional value is the foreign value times Rate, rounded again.
                 ' Example: 100.00 at a Rate of 35.5 is 3550.00.
                 CostFun = ToDouble(ToDouble(r.Cells(7).Value, State.Owner.P_DEC_COST_FOR) * State.Rate, State.Owner.P_DEC_COST_FUN)
-                AmountFun = ToDouble(ToDouble(r.Cells(8).Value, State.Owner.P_DEC_COST_FOR) * State.Rate, CInt(State.Owner.P_DEC_AMT_FUN))
-                DiscountFun = ToDouble(ToDouble(r.Cells(10).Value, State.Owner.P_DEC_COST_FOR) * State.Rate, CInt(State.Owner.P_DEC_AMT_FUN))
+                AmountFun = ToDouble(ToDouble(r.Cells(8).Value, CInt(State.Owner.P_DEC_AMT_FOR)) * State.Rate, CInt(State.Owner.P_DEC_AMT_FUN))
+                DiscountFun = ToDouble(ToDouble(r.Cells(10).Value, CInt(State.Owner.P_DEC_AMT_FOR)) * State.Rate, CInt(State.Owner.P_DEC_AMT_FUN))
                 VatFun = ToDouble(VatAmount * State.Rate, CInt(State.Owner.P_DEC_AMT_FUN))
                 WhtFun = ToDouble(WhtAmount * State.Rate, CInt(State.Owner.P_DEC_AMT_FUN))
                 State.RemainingDiscountFun = ToDouble(State.RemainingDiscountFun - DiscountFun, CInt(State.Owner.P_DEC_AMT_FUN))
