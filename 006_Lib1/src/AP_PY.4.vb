@@ -68,9 +68,9 @@ Partial Public Class AP_PY
                                         "var_modify", UID, _
                                         "dat_modify", Now, _
                                         "dat_date", D_DATE.Value.Date + Now.TimeOfDay, _
-                                        "dou_disc", CDbl(T_DISC.T_1.Text.Trim), _
-                                        "dou_app", CDbl(T_APP.T_1.Text.Trim), _
-                                        "dou_amt", CDbl(T_CASH.T_1.Text.Trim), _
+                                        "dou_disc", ToDoubleNoRound(T_DISC.T_1.Text.Trim), _
+                                        "dou_app", ToDoubleNoRound(T_APP.T_1.Text.Trim), _
+                                        "dou_amt", ToDoubleNoRound(T_CASH.T_1.Text.Trim), _
                                         "dou_net", ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_APP.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR), _
                                         "var_cur", T_CUR.Text.Trim, _
                                         "dou_rate", ToDoubleNoRound(T_RATE1.Text.Trim), _
@@ -91,7 +91,7 @@ Partial Public Class AP_PY
                 End If
             End If
         Catch ex As Exception
-            ' Any exception, including CDbl on a non-numeric amount box, ends here as a stop
+            ' Any exception ends here as a stop
             ' message. Steps that already ran are not undone by this method.
             Loading_Message(MSG_TYPE.Stop1, MSG_KEY.NoteEmpty, ex.Message)
         End Try
@@ -186,6 +186,7 @@ Partial Public Class AP_PY
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 End If
             End With
+            F.Dispose()
             ' This runs after the refund dialog closes, whatever result it returns.
             ARR_INDEX(10) = INDEX_NUM("dorvolio_ap_py", T_ID.Text.Trim, "")
             B_N.PerformClick()
