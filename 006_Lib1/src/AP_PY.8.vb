@@ -66,14 +66,14 @@ Partial Public Class AP_PY
                         ' On Purchase Inventory, Enter in columns 6 to 13 jumps to the first cell
                         ' of the last row; the RowCount check keeps Rows(-1) from being read on an
                         ' empty grid.
-                        If {6, 7, 8, 9, 10, 11, 12, 13}.Contains(DGV.CurrentCell.ColumnIndex) Then
+                        If DGV.CurrentCell IsNot Nothing AndAlso {6, 7, 8, 9, 10, 11, 12, 13}.Contains(DGV.CurrentCell.ColumnIndex) Then
                             If DGV.RowCount > 0 Then DGV.CurrentCell = DGV.Rows(DGV.RowCount - 1).Cells(0) : Exit Sub 'cell cuoi cung
                         End If
                     Case "Additional Costing"
                     Case "Apply to GL Account"
                 End Select
             Case Keys.Delete
-                Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
+                If DGV.CurrentCell IsNot Nothing Then Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
         End Select
     End Sub
     Sub DGV_Changed(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellValueChanged
