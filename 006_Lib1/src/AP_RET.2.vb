@@ -54,10 +54,10 @@ Partial Public Class AP_RET
             ' rounded to functional decimals. For example, 12.5 at rate 3 gives 37.5 before the
             ' final rounding.
             Dim DOU_FUNSUB As Double = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
-            Dim DOU_FUNDISC As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
-            Dim DOU_FUNTAX As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
-            Dim DOU_FUNWHT As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
-            Dim DOU_FUNNET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
+            Dim DOU_FUNDISC As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
+            Dim DOU_FUNTAX As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
+            Dim DOU_FUNWHT As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
+            Dim DOU_FUNNET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * P_DOU_RATE, P_DEC_AMT_FUN)
             '============================
             If M_SAVE.Tag = "" Then
 
