@@ -71,6 +71,7 @@ Partial Public Class AP_RET
                 End If
             End If
         End With
+        F_VEN.Dispose()
     End Sub
 
     Public Sub MyAddNewClass(rr As DataGridViewRow)
@@ -90,6 +91,7 @@ Partial Public Class AP_RET
                 End If
             End If
         End With
+        F_CLA.Dispose()
     End Sub
 
     Public Sub MyAddNewTerm()
@@ -105,6 +107,7 @@ Partial Public Class AP_RET
                 D_DUE.Value = CustomModule.SysDueDate(T_TERM.Text.Trim(), D_DATE.Value.Date)
             End If
         End With
+        F_TERM.Dispose()
     End Sub
 
     Public Sub MyCurrency(P_ACTION As Integer)
