@@ -83,10 +83,10 @@ Partial Public Class AP_RET
                         ' Each foreign amount is rounded first, then multiplied by Rate, then
                         ' rounded again to functional decimals.
                         Dim DOU_SUB As Double = ToDouble(ToDouble(Me.T_SUB.T_1.Text.Trim(), P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
-                        Dim DOU_DISDOL As Double = ToDouble(ToDouble(Me.T_DISC.T_1.Text.Trim(), P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
-                        Dim DOU_TAXDOL As Double = ToDouble(ToDouble(Me.T_VAT.T_1.Text.Trim(), P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
-                        Dim DOU_TAXDOL1 As Double = ToDouble(ToDouble(Me.T_WHT.T_1.Text.Trim(), P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
-                        Dim DOU_NET As Double = ToDouble(ToDouble(Me.T_TOTAL.T_1.Text.Trim(), P_DEC_COST_FOR) * Rate, P_DEC_AMT_FUN)
+                        Dim DOU_DISDOL As Double = ToDouble(ToDouble(Me.T_DISC.T_1.Text.Trim(), P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
+                        Dim DOU_TAXDOL As Double = ToDouble(ToDouble(Me.T_VAT.T_1.Text.Trim(), P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
+                        Dim DOU_TAXDOL1 As Double = ToDouble(ToDouble(Me.T_WHT.T_1.Text.Trim(), P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
+                        Dim DOU_NET As Double = ToDouble(ToDouble(Me.T_TOTAL.T_1.Text.Trim(), P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)
                         ' The order is detail rows, then the header, then the repost procedure,
                         ' then the payment status, so each step sees the saved data of the one
                         ' before.
