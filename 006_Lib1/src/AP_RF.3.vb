@@ -171,7 +171,7 @@ Partial Public Class AP_RF
         Dim _for As Double = ToDouble(_pmtamt + _appby, P_DEC_AMT_FOR)
         T_AMT.T_1.Text = ToDoubleFormat(_pmtamt, P_DEC_AMT_FOR)
         T_APP.T_1.Text = ToDoubleFormat(_appby, P_DEC_AMT_FOR)
-        T_TOTAL.T_1.Text = ToDoubleFormat(_for, P_DEC_AMT_FUN)
+        T_TOTAL.T_1.Text = ToDoubleFormat(_for, P_DEC_AMT_FOR)
         T_TOTAL_FUN.T_1.Text = ToDoubleFormat(_for * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
     End Sub
 
