@@ -16,7 +16,7 @@ Partial Public Class AR_CN
             Dim ROW As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Item Id"
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
@@ -71,9 +71,10 @@ Partial Public Class AR_CN
                                 MyAddNewItem(True, ROW)
                         End Select
                     End With
+                    End Using
 
                 Case "Uom Id"
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
@@ -102,18 +103,20 @@ Partial Public Class AR_CN
 
 
                     End With
+                    End Using
 
                 Case "Description"
                     Dim ROW_D As DataGridViewCell = DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Description")
                     ' The description editor opens with trailing spaces removed. Cancelling leaves
                     ' the cell unchanged.
-                    Dim DLG As New DESC(NullOK(ROW_D.Value).TrimEnd)
+                    Using DLG As New DESC(NullOK(ROW_D.Value).TrimEnd)
                     If DLG.ShowDialog() = DialogResult.OK Then
                         ROW_D.Value = DLG.T_DESC.Text.TrimEnd
                     End If
+                    End Using
 
                 Case "Location Id"
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
@@ -128,9 +131,10 @@ Partial Public Class AR_CN
                                 MyAddNewLocation(ROW)
                         End Select
                     End With
+                    End Using
 
                 Case "Class Id"
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
@@ -145,9 +149,10 @@ Partial Public Class AR_CN
                                 MyAddNewClass(ROW)
                         End Select
                     End With
+                    End Using
 
                 Case "Account Id"
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
@@ -170,10 +175,11 @@ Partial Public Class AR_CN
                                 MyAddNewAccount(ROW)
                         End Select
                     End With
+                    End Using
 
                 ' Pro_AddNew is not set here, so only OK is handled.
                 Case "Lot Number"
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_LOT"
                         .Pro_Param.Add(NullOK(ROW.Cells("Lot Number").Value))
@@ -189,8 +195,9 @@ Partial Public Class AR_CN
                                 ROW.Cells("Lot Number").Value = _ROW.Cells(1).Value
                         End Select
                     End With
+                    End Using
                 Case "Job No."
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_JOB"
                         .Pro_Param.Add(ROW.Cells("Job No.").Value)
@@ -207,9 +214,10 @@ Partial Public Class AR_CN
                                 ROW.Cells("Job No.").Value = _ROW.Cells(0).Value
                         End Select
                     End With
+                    End Using
 
                 Case "Job Task No."
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_TASK"
                         .Pro_Param.Add(NullOK(ROW.Cells("Job Task No.").Value))
@@ -225,9 +233,10 @@ Partial Public Class AR_CN
                                 ROW.Cells("Job Task No.").Value = _ROW.Cells(0).Value
                         End Select
                     End With
+                    End Using
 
                 Case "Job Planning Line No."
-                    Dim DLG As New DIALOG
+                    Using DLG As New DIALOG
                     With DLG
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_JPL"
                         .Pro_Param.Add(NullOK(ROW.Cells("Job Planning Line No.").Value))
@@ -240,6 +249,7 @@ Partial Public Class AR_CN
                                 ROW.Cells("Job Planning Line No.").Value = _ROW.Cells(0).Value
                         End Select
                     End With
+                    End Using
             End Select
 
             ' Commits the values written above, in case the cell is still in edit mode. Focus then
