@@ -92,6 +92,7 @@ Partial Public Class AR_CN
                     Call Calculate_Tax()
                 End If
             End With
+            F2.Dispose()
         End If
 
         If (sender Is B_VAT) Then
@@ -123,6 +124,7 @@ Partial Public Class AR_CN
                     Call Calculate_Tax()
                 End If
             End With
+            F2.Dispose()
         End If
 
         If (sender Is B_WHT) Then
@@ -150,6 +152,7 @@ Partial Public Class AR_CN
                     Call Calculate_Tax()
                 End If
             End With
+            F2.Dispose()
         End If
 
         If (sender Is B_PAID) Then
@@ -170,6 +173,7 @@ Partial Public Class AR_CN
                 .L_CUR2.Text = T_CUR.Text.Trim
                 .L_CUR3.Text = T_CUR.Text.Trim
                 .ShowDialog()
+                .Dispose()
             End With
         End If
 
@@ -191,6 +195,7 @@ Partial Public Class AR_CN
                     Call MyCurrency(2)
                     Call Calculate_Master()
                 End If
+                .Dispose()
             End With
         End If
     End Sub
