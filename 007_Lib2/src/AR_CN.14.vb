@@ -237,7 +237,7 @@ Partial Public Class AR_CN
                     Else
                         r.Cells("Disc %").Value = wp
                         r.Cells("Disc").Value = CtrlGrd.ToDouble(wp / 100 * Qte, wv.P_DEC_AMT_FOR)
-                        wt = CtrlGrd.ToDouble(wt - CtrlGrd.ToDouble(r.Cells("Disc").Value, wv.P_DEC_AMT_FOR), 2)
+                        wt = CtrlGrd.ToDouble(wt - CtrlGrd.ToDouble(r.Cells("Disc").Value, wv.P_DEC_AMT_FOR), wv.P_DEC_AMT_FOR)
                     End If
                 End If
             End If
