@@ -41,7 +41,7 @@ Partial Public Class AR_CN
     Sub MyAddNewEmployee()
         ' A True result means the user may not add, so the dialog never opens.
         If MyPermission(FrmRep.NONE, Permission.M_CAN_ADD, "MT_EMP") Then : Exit Sub : End If
-        Dim _F As New MT.MT_EMP
+        Using _F As New MT.MT_EMP
         With _F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -63,11 +63,12 @@ Partial Public Class AR_CN
             End If
 
         End With
+        End Using
     End Sub
 
     Sub MyAddNewPriceCode()
         If MyPermission(FrmRep.NONE, Permission.M_CAN_ADD, "MT_PRI_COD") Then : Exit Sub : End If
-        Dim _F As New MT.MT_PRI_COD
+        Using _F As New MT.MT_PRI_COD
         With _F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -85,6 +86,7 @@ Partial Public Class AR_CN
                 End If
             End If
         End With
+        End Using
     End Sub
 
 End Class
