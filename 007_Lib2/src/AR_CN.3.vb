@@ -250,6 +250,7 @@ Partial Public Class AR_CN
                             Dim DEF_PRC As DataRow = TryCast(PRC(0), DataRow)
                             rr.Cells("Comparative Price").Value = DEF_PRC("DEF_COM_PRICE")
                             rr.Cells(7).Value = PRC(1)
+                            Calculate_Detail(7, rr.Index)
                         End If
                     End If
                 End If
