@@ -55,7 +55,7 @@ Partial Public Class AR_CN
         Dim MyDt As DataTable
         MyDt = GetProcedure("DORVOLIO_PRO_LOAD_BATCH", "P1", P1).Tables(0)
         ' Reads row 0, columns 0 and 1, so an empty result throws.
-        Return {MyDt(0)(0), MyDt(0)(1)}
+        Return {MyDt.Rows(0)(0), MyDt.Rows(0)(1)}
     End Function
     Sub Enable(ByVal Enable As Boolean)
         EnableCtrl(Enable, B_DISC, B_WHT, B_VAT, B_CLA, B_CUS, B_PRI_COD, B_TERM, C_TYPE,
@@ -127,10 +127,10 @@ Partial Public Class AR_CN
             ' rounded to home amount decimals: 100.00 at rate 4100 gives 410000.
             Dim MyCurRate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)),
                 MyFunSub As Double = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * MyCurRate, P_DEC_AMT_FUN),
-                MyFunDisDol As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * MyCurRate, P_DEC_AMT_FUN),
-                MyFunVatDol As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * MyCurRate, P_DEC_AMT_FUN),
-                MyFunWhtDol As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * MyCurRate, P_DEC_AMT_FUN),
-                MyFunNet As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * MyCurRate, P_DEC_AMT_FUN)
+                MyFunDisDol As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * MyCurRate, P_DEC_AMT_FUN),
+                MyFunVatDol As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * MyCurRate, P_DEC_AMT_FUN),
+                MyFunWhtDol As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * MyCurRate, P_DEC_AMT_FUN),
+                MyFunNet As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * MyCurRate, P_DEC_AMT_FUN)
             If M_SAVE.Tag = "" Then
                 ' Detail lines are written before the header row, on both the insert and the
                 ' update path.
