@@ -21,7 +21,7 @@ Partial Public Class AR_CN
 
                     ' The row is kept and only its status changes to Deleted.
                     UpdateTable("dorvolio_ar_cn", {"var_id", "=", T_ID.Text.Trim}, {"var_status", "Deleted"})
-                    MyLog(ModuleType.AR, ActionType.Edit, T_ID.Text.Trim)
+                    MyLog(ModuleType.AR, ActionType.Delete, T_ID.Text.Trim)
                     Loading_Message(MSG_TYPE.Complete, MSG_KEY.Complete_Delete_01, {"credit note", T_ID.Text.Trim})
                     ' The index is set before B_N is clicked, which follows.
                     ARR_INDEX(Type_Manu.AR_CN) = INDEX_NUM("dorvolio_ar_cn", T_ID.Text.Trim)
