@@ -271,7 +271,7 @@ Partial Public Class AR_IN
                             ' the one whose order is Sequence + Num. of Term - 1. For example,
                             ' start sequence 3 with 2 terms gives order 4. A non-numeric value
                             ' counts as 0.
-                            drT = GetTable("sch_term T1", "COALESCE(T1.var_id, ''), T1.dat_start, T1.dat_acc_end", Nothing, _
+                            drT = GetTable("sch_term T1", "COALESCE(T1.var_id, ''), T1.dat_end, T1.dat_acc_end", Nothing, _
                                            New Object() {"T1.var_term_type", "=", If(drT.Rows.Count = 1, NullOK(drT(0)(0)), ""), _
                                            "AND", "T1.int_order", "=", ToDouble(dgr.Cells("Sequence").Value, 0) + ToDouble(r.Cells("Num. of Term").Value, 0) - 1}, Nothing, Nothing)
                             ' Without exactly one matching term, the end fields are cleared rather
