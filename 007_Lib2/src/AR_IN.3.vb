@@ -257,6 +257,7 @@ Partial Public Class AR_IN
                             Dim dr As DataRow = TryCast(lst(0), DataRow)
                             rr.Cells("Comparative Price").Value = dr("DEF_COM_PRICE")
                             rr.Cells(7).Value = lst(1)
+                            Calculate_Detail(7, rr.Index)
                         End If
                     End If
 
