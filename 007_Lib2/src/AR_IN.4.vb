@@ -144,10 +144,10 @@ Partial Public Class AR_IN
             ' home-currency amount decimals. For example, 100.00 at a rate of 4100 gives 410000 in
             ' home currency.
             P_FUN_SUB = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RAT, P_DEC_AMT_FUN)
-            P_FUN_DIS = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * P_RAT, P_DEC_AMT_FUN)
-            P_FUN_VAT = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * P_RAT, P_DEC_AMT_FUN)
-            P_FUN_WHT = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * P_RAT, P_DEC_AMT_FUN)
-            P_FUN_NET = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * P_RAT, P_DEC_AMT_FUN)
+            P_FUN_DIS = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RAT, P_DEC_AMT_FUN)
+            P_FUN_VAT = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RAT, P_DEC_AMT_FUN)
+            P_FUN_WHT = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RAT, P_DEC_AMT_FUN)
+            P_FUN_NET = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RAT, P_DEC_AMT_FUN)
             If M_SAVE.Tag = "" Then
                 ' The detail lines are written before the header in both the insert and update
                 ' paths.
