@@ -102,7 +102,7 @@ Partial Public Class AR_IN
         Try
             Dim MyGen As New SYS_GEN
             With MyGen
-                .Text = "Finder - Quotation"
+                .Text = "Finder - Sales Order"
                 .ModuleId = "AR-IN"
 
                 Dim aHsF As List(Of DataGridViewRow) = (From u As DataGridViewRow In DGV.Rows Where u.Cells(0).Value <> Nothing And u.Cells(0).Value = True).ToList
