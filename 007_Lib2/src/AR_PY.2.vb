@@ -123,6 +123,7 @@ Partial Public Class AR_PY
         End With
     End Sub
     Sub MyAddNewAccount(ByVal rr As Subitem)
+        If MyPermission(FrmRep.MT, Permission.Add, "MT_ACC") = True Then Exit Sub
         Dim FR As New MT.MT_ACC
         With FR
             .StartPosition = FormStartPosition.CenterScreen
