@@ -117,9 +117,8 @@ Partial Public Class AR_PY
 
             If M_SAVE.Tag = "" Then
                 Insert_Detail(RECEIPT_ID)
-                ' The dou_disc, dou_app and dou_amt fields take the raw box values through CDbl,
-                ' which throws on empty or non-numeric text. The Catch reports that as a save
-                ' error, but Insert_Detail has already run by then. The dat_date field is the
+                ' The dou_disc, dou_app and dou_amt fields take the box values through
+                ' ToDoubleNoRound, unrounded. The dat_date field is the
                 ' picked date plus the current time of day. The dou_funar field takes FUN_AR_NET
                 ' as last set elsewhere in the class; this method does not compute it.
                 InsertTable("dorvolio_ar_py", {"var_id", RECEIPT_ID,
@@ -135,9 +134,9 @@ Partial Public Class AR_PY
                                           "var_create", UID,
                                           "dat_create", Now,
                                           "dat_date", D_DATE.Value.Date.Add(Now.TimeOfDay),
-                                          "dou_disc", CDbl(T_DISC.T_1.Text.Trim),
-                                          "dou_app", CDbl(T_APP.T_1.Text.Trim),
-                                          "dou_amt", CDbl(T_CASH.T_1.Text.Trim),
+                                          "dou_disc", ToDoubleNoRound(T_DISC.T_1.Text.Trim),
+                                          "dou_app", ToDoubleNoRound(T_APP.T_1.Text.Trim),
+                                          "dou_amt", ToDoubleNoRound(T_CASH.T_1.Text.Trim),
                                           "dou_net", ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_APP.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR),
                                           "var_cur", T_CUR.Text.Trim,
                                           "dou_rate", ToDoubleNoRound(T_RATE1.Text.Trim),
@@ -176,9 +175,9 @@ Partial Public Class AR_PY
                              "var_modify", UID,
                              "dat_modify", Now,
                              "dat_date", D_DATE.Value.Date.Add(Now.TimeOfDay),
-                             "dou_disc", CDbl(T_DISC.T_1.Text.Trim),
-                             "dou_app", CDbl(T_APP.T_1.Text.Trim),
-                             "dou_amt", CDbl(T_CASH.T_1.Text.Trim),
+                             "dou_disc", ToDoubleNoRound(T_DISC.T_1.Text.Trim),
+                             "dou_app", ToDoubleNoRound(T_APP.T_1.Text.Trim),
+                             "dou_amt", ToDoubleNoRound(T_CASH.T_1.Text.Trim),
                              "dou_net", ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_APP.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR),
                              "var_cur", T_CUR.Text.Trim,
                              "dou_rate", ToDoubleNoRound(T_RATE1.Text.Trim),
