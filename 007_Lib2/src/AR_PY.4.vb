@@ -393,7 +393,7 @@ Partial Public Class AR_PY
                     ' No matching rows closes the list and shows a message. Exactly one row is
                     ' picked at once without waiting for the user.
                     Select Case .DGV.RowCount
-                        Case 0 : .Close() : Loading_Message(MSG_TYPE.Information, MSG_KEY.Already_Exist)
+                        Case 0 : .Close() : Loading_Message(MSG_TYPE.Information, MSG_KEY.No_Data_Found)
                         Case 1 : Call DoubleClick_KeyPress(GRID)
                     End Select
                 End With
