@@ -41,6 +41,10 @@ Partial Public Class AR_PY
 
                 If Loading_Message(MSG_TYPE._Question, MSG_KEY.Repost, "receipt", T_ID.Text.Trim) = True Then
 
+                    Dim DISC_V As Double = CDbl(T_DISC.T_1.Text.Trim)
+                    Dim APP_V As Double = CDbl(T_APP.T_1.Text.Trim)
+                    Dim CASH_V As Double = CDbl(T_CASH.T_1.Text.Trim)
+
                     'update reference
                     ExecuteProcedue("DORVOLIO_PRO_UPDATE_PMT_STATUS",
                                                  "P1", "AR-PY",
@@ -72,9 +76,8 @@ Partial Public Class AR_PY
                     Insert_Detail(T_ID.Text.Trim)
 
 
-                    ' CDbl throws on empty or non-numeric amount text. The Catch shows the
-                    ' message, but the status update and Insert_Detail above have already run by
-                    ' then.
+                    ' CDbl throws on empty or non-numeric amount text. The amounts are converted
+                    ' before the status update and Insert_Detail, so nothing is written then.
                     UpdateTable("dorvolio_ar_py", New Object() {"var_id", "=", T_ID.Text.Trim},
                                              "var_type", C_TYPE.Text.Trim,
                                              "var_accid", T_ACC.Text.Trim,
@@ -87,9 +90,9 @@ Partial Public Class AR_PY
                                              "var_modify", UID,
                                              "dat_modify", Now,
                                              "dat_date", D_DATE.Value.Date.Add(Now.TimeOfDay),
-                                             "dou_disc", CDbl(T_DISC.T_1.Text.Trim),
-                                             "dou_app", CDbl(T_APP.T_1.Text.Trim),
-                                             "dou_amt", CDbl(T_CASH.T_1.Text.Trim),
+                                             "dou_disc", DISC_V,
+                                             "dou_app", APP_V,
+                                             "dou_amt", CASH_V,
                                              "dou_net", ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_APP.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR),
                                              "var_cur", T_CUR.Text.Trim,
                                              "dou_rate", ToDoubleNoRound(T_RATE1.Text.Trim),
@@ -320,9 +323,8 @@ Partial Public Class AR_PY
                         .Params.Add(P_DEC_AMT_FOR)
                         .Params.Add(P_DEC_AMT_FUN)
                         .Params.Add(P_DEC_RATE_FOR)
-                        ' Here the rate is passed at 2 places, while the invoice path passes it
-                        ' unrounded.
-                        .Params.Add(ToDouble(T_RATE1.Text.Trim, 2))
+                        ' Here the rate is passed unrounded, as in the invoice path.
+                        .Params.Add(CustomClass.CustomModule.ToDoubleNoRound(T_RATE1.Text.Trim))
                         .DT_TEMP = Me.DT_TEMP.Copy
 
                         .L_1.Text = T_ID.Text.Trim
