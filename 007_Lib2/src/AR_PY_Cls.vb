@@ -40,8 +40,8 @@ Partial Public Class AR_PY
                 Case Else
                     If DGV.RowCount > 0 Then
                         DGV.CurrentCell = DGV.Rows(DGV.RowCount - 1).Cells(0)
-                        Exit Sub
                     End If
+                    Exit Sub
             End Select
 
             Me.Controls.Add(Temp)
@@ -197,7 +197,7 @@ Partial Public Class AR_PY
                 Exit Sub
             Case Keys.Delete
                 ' Delete reruns the calculation for the current cell.
-                Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
+                If DGV.CurrentCell IsNot Nothing Then Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
         End Select
     End Sub
     Public Sub DGV_Changed(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellValueChanged
