@@ -332,7 +332,7 @@ Public Class AR_PY_SD_LIS1
                         total = If(Var_Amt_Per = "%", ToDouble(Total_ORG_AMT * Dou_Type_Per / 100, P_DEC_AMT_FOR), ToDouble(Dou_Type_Per, P_DEC_AMT_FOR))
                         If Var_Type.ToUpper = "UP TO" Then
                             total = CDbl(ToDoubleFormat(total - Balance_Due_Line, P_DEC_AMT_FOR))
-                        ElseIf Var_Type = "REMAINING BALANCE" Then
+                        ElseIf Var_Type.ToUpper = "REMAINING BALANCE" Then
                             total = Balance_Due
                         End If
 
