@@ -44,7 +44,7 @@ Public Class AR_PY_SD_PAY
         If DGV1.SelectedRows.Count > 0 Then
             _DGV = DGV1.SelectedRows(0)
             Dim _dbData As DataTable
-            _dbData = GetTable("dorvolio_ar_in T1 LEFT JOIN dorvolio_sys_decimal T2 ON T1.var_cur = T2.var_id", "T2.int_amt", Nothing, New Object() {"T1.var_id", "=", _DGV.Cells(0).Value}, Nothing, Nothing)
+            _dbData = GetTable("dorvolio_ar_in T1 LEFT JOIN dorvolio_sys_decimal T2 ON T1.var_cur = T2.var_id", "COALESCE(T2.int_amt, 0) AS `int_amt`", Nothing, New Object() {"T1.var_id", "=", _DGV.Cells(0).Value}, Nothing, Nothing)
             Dim _Amt As Integer
             ' _Amt stays 0 when the invoice is not found.
             If _dbData.Rows.Count > 0 Then _Amt = _dbData(0)("int_amt")
