@@ -9,7 +9,7 @@ Partial Public Class AR_QUO
         ' A True result from the permission check stops here, before the master form is created or
         ' shown.
         If MyPermission(FrmRep.NULL_, Permission.ADD, "MT_CUS") = True Then Exit Sub
-        Dim F As New MT.MT_CUS
+        Using F As New MT.MT_CUS
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -41,10 +41,11 @@ Partial Public Class AR_QUO
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewClass(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.NULL_, Permission.ADD, "MT_CLA") = True Then Exit Sub
-        Dim F As New MT.MT_CLA
+        Using F As New MT.MT_CLA
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -66,10 +67,11 @@ Partial Public Class AR_QUO
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewTerm()
         If MyPermission(FrmRep.NULL_, Permission.ADD, "MT_PMT_TERM") = True Then Exit Sub
-        Dim F As New MT.MT_PMT_TERM
+        Using F As New MT.MT_PMT_TERM
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -83,10 +85,11 @@ Partial Public Class AR_QUO
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewLocation(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.NULL_, Permission.ADD, "MT_LOC") = True Then Exit Sub
-        Dim F As New MT.MT_LOC
+        Using F As New MT.MT_LOC
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -98,6 +101,7 @@ Partial Public Class AR_QUO
                 If DT.Rows.Count > 0 Then rr.Cells("Location Id").Value = DT(0).Item(0)
             End If
         End With
+        End Using
     End Sub
     ''' <summary>
     ''' When P1 is True a new item fills the row. When False, the row's existing item is opened, and
@@ -105,7 +109,7 @@ Partial Public Class AR_QUO
     ''' </summary>
     Public Sub MyAddNewItem(ByVal P1 As Boolean, ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.NULL_, Permission.ADD, "MT_ITE") = True Then Exit Sub
-        Dim F As New MT.MT_ITE
+        Using F As New MT.MT_ITE
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -152,15 +156,17 @@ Partial Public Class AR_QUO
                             Dim R1 As DataRow = TryCast(AR(0), DataRow)
                             rr.Cells("Comparative Price").Value = R1.Item("DEF_COM_PRICE")
                             rr.Cells(7).Value = AR(1)
+                            Call Calculate_Detail(7, rr.Index)
                         End If
                     End If
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewAccount(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.NULL_, Permission.ADD, "MT_ACC") = True Then Exit Sub
-        Dim F As New MT.MT_ACC
+        Using F As New MT.MT_ACC
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -175,6 +181,7 @@ Partial Public Class AR_QUO
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyShipAddress()
         Dim DT As DataTable = GetTable("dorvolio_mt_ship_addr", "COALESCE(var_id, ''), COALESCE(var_name, ''), COALESCE(var_addr, '')", Nothing, {"var_type", "=", "MT-CUS", "AND", "var_num", "=", T_CUS.Text.Trim, "AND", "tin_default", "=", 1}, Nothing, Nothing)
