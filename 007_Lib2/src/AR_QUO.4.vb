@@ -72,10 +72,10 @@ Partial Public Class AR_QUO
             ' 410000, rounded to P_DEC_AMT_FUN places.
             RAMT = IIf(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
             VAR_FUN_SUBTOTAL = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * RAMT, P_DEC_AMT_FUN)
-            VAR_FUN_DISC = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * RAMT, P_DEC_AMT_FUN)
-            VAR_FUN_VAT = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * RAMT, P_DEC_AMT_FUN)
-            VAR_FUN_WHT = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * RAMT, P_DEC_AMT_FUN)
-            VAR_FUN_NETTOTAL = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * RAMT, P_DEC_AMT_FUN)
+            VAR_FUN_DISC = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * RAMT, P_DEC_AMT_FUN)
+            VAR_FUN_VAT = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * RAMT, P_DEC_AMT_FUN)
+            VAR_FUN_WHT = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * RAMT, P_DEC_AMT_FUN)
+            VAR_FUN_NETTOTAL = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * RAMT, P_DEC_AMT_FUN)
             If M_SAVE.Tag = "" Then
                 Insert_Detail(QUO)
                 ' Each date column stores the picked date combined with the current time of day.
