@@ -292,7 +292,7 @@ Partial Public Class AR_QUO
                     ' When the amount column is edited, the price is derived back from it. For
                     ' example, qty 4 and amount 100 give price 25.
                     If ColInd = 8 Then
-                        Row.Cells(7).Value = ToDouble(ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR) / QTY, P_DEC_COST_FOR)
+                        If QTY <> 0 Then Row.Cells(7).Value = ToDouble(ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR) / QTY, P_DEC_COST_FOR)
                         AMT = ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR)
                     Else
                         Row.Cells(8).Value = AMT
@@ -374,9 +374,8 @@ Partial Public Class AR_QUO
         ' WHT is added to the total, not subtracted. For example, sub 1000 - disc 100 + VAT 63 +
         ' WHT 20 = 983.
         TOTAL = ToDouble(CLS.SUB - CLS.DISC + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-        ' The raw rate is used here with no fallback to 1, so a blank or zero rate gives a
-        ' functional total of 0.
-        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(TOTAL * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
+        ' A rate of zero or less is treated as 1, the same as when the lines are saved.
+        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(TOTAL * If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)), P_DEC_AMT_FUN)
         T_TOTAL.T_1.Text = ToDoubleFormat(TOTAL, P_DEC_AMT_FOR)
         T_PAID.T_1.Text = ToDoubleFormat(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR)
         T_BAL.T_1.Text = ToDoubleFormat(TOTAL - ToDouble(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
