@@ -64,6 +64,7 @@ Partial Public Class AR_QUO
                 ' refreshed only after uploading is done.
                 MyAttachFile("AR_QUO\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
             End With
+            FORM.Dispose()
         ElseIf sender Is M_IMP Then
             ' A True result ends the handler before the import dialog opens. The check is keyed by
             ' the upper-cased form name.
@@ -74,6 +75,7 @@ Partial Public Class AR_QUO
                 .Text = "Quotation"
                 .ShowDialog()
             End With
+            FORM.Dispose()
         ElseIf sender Is M_EXP Then
             If MyPermission(FrmRep.IMPORT_EXPORT, Permission.Export, UCase(Me.Name)) = True Then Exit Sub
             Dim FORM As IE.SYS_IE
@@ -82,6 +84,7 @@ Partial Public Class AR_QUO
                 .Text = "Quotation"
                 .ShowDialog()
             End With
+            FORM.Dispose()
         ElseIf sender Is M_CLOSE Then
             Me.Close()
         End If
@@ -103,7 +106,7 @@ Partial Public Class AR_QUO
     Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_CLA.Click, B_CUS.Click, B_ID.Click, B_SA.Click, B_EMP.Click, B_TERM.Click, B_PRI_COD.Click
         Try
             If sender Is B_ID Then
-                Dim FORM As DIALOG = New DIALOG
+                Using FORM As DIALOG = New DIALOG
                 With FORM
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_AR_QUO"
                     .Pro_Param.Add(T_ID.Text.Trim)
@@ -119,8 +122,9 @@ Partial Public Class AR_QUO
                         B_N.PerformClick()
                     End If
                 End With
+                End Using
             ElseIf sender Is B_CUS Then
-                Dim FORM As DIALOG = New DIALOG
+                Using FORM As DIALOG = New DIALOG
                 With FORM
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUS"
@@ -152,8 +156,9 @@ Partial Public Class AR_QUO
                             MyAddNewCustomer()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_EMP Then
-                Dim FORM As DIALOG = New DIALOG
+                Using FORM As DIALOG = New DIALOG
                 With FORM
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -170,8 +175,9 @@ Partial Public Class AR_QUO
                             MyAddNewEmployee()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_PRI_COD Then
-                Dim FORM As DIALOG = New DIALOG
+                Using FORM As DIALOG = New DIALOG
                 With FORM
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PRI_COD"
@@ -186,8 +192,9 @@ Partial Public Class AR_QUO
                             MyAddNewPriceCode()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_TERM Then
-                Dim FORM As DIALOG = New DIALOG
+                Using FORM As DIALOG = New DIALOG
                 With FORM
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PMT_TERM"
@@ -203,8 +210,9 @@ Partial Public Class AR_QUO
                             MyAddNewTerm()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_CLA Then
-                Dim FORM As DIALOG = New DIALOG
+                Using FORM As DIALOG = New DIALOG
                 With FORM
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
@@ -220,8 +228,9 @@ Partial Public Class AR_QUO
                             MyAddNewClass(Nothing)
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_SA Then
-                Dim FORM As DIALOG = New DIALOG
+                Using FORM As DIALOG = New DIALOG
                 With FORM
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR"
@@ -244,6 +253,7 @@ Partial Public Class AR_QUO
                             MyAddNewShipAddress()
                     End Select
                 End With
+                End Using
             End If
         Catch ex As Exception : Loading_Message(MSG_TYPE.ERROR_MESSAGE, MSG_KEY.LOAD_FAILED, ex.Message) : End Try
     End Sub
