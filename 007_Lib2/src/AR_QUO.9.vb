@@ -138,7 +138,7 @@ Partial Public Class AR_QUO
                 End Select
             Case Keys.Delete
                 ' Delete recalculates the line of the current cell.
-                Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
+                If DGV.CurrentCell IsNot Nothing Then Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
         End Select
     End Sub
 
@@ -244,7 +244,7 @@ Partial Public Class AR_QUO
                     T_DISC.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
                     ' The percent is worked back from the amount. For example, 50 off a sum of
                     ' 1000 gives 5%, rounded to P_DEC_PER_SYS places.
-                    Dim Disc_Per_After As Double = ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / sum, P_DEC_PER_SYS)
+                    Dim Disc_Per_After As Double = If(sum = 0, 0.0, ToDouble(ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100 / sum, P_DEC_PER_SYS))
                     ' When the worked percent comes out as 0, the percent typed in the dialog is
                     ' kept instead.
                     If Disc_Per_After = 0 Then
@@ -303,7 +303,7 @@ Partial Public Class AR_QUO
                     T_VAT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
                     ' This percent is taken over AMT_VAT, not Grand_Detail, so it stays on the
                     ' same base as the dialog.
-                    Dim VAT_Per_After As Double = ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / AMT_VAT, P_DEC_PER_SYS)
+                    Dim VAT_Per_After As Double = If(AMT_VAT = 0, 0.0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / AMT_VAT, P_DEC_PER_SYS))
                     If VAT_Per_After = 0 Then
                         VAT_Per_After = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     End If
@@ -349,7 +349,7 @@ Partial Public Class AR_QUO
                     T_WHT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
                     ' The specific tax percent is taken over Grand_Detail. The VAT percent uses
                     ' the base that includes discount and specific tax.
-                    Dim WHT_Per_After As Double = ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / sum, P_DEC_PER_SYS)
+                    Dim WHT_Per_After As Double = If(sum = 0, 0.0, ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / sum, P_DEC_PER_SYS))
                     If WHT_Per_After = 0 Then
                         WHT_Per_After = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
                     End If
