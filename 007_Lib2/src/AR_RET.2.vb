@@ -91,7 +91,7 @@ Partial Public Class AR_RET
         ' Each quick add does nothing when MyPermission returns True.
         If MyPermission(FrmRep.Form, Permission.View, "MT_EMP") Then Exit Sub
 
-        Dim _MT_EMP As New MT_EMP
+        Using _MT_EMP As New MT_EMP
         With _MT_EMP
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -114,11 +114,12 @@ Partial Public Class AR_RET
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewPriceCode()
         If MyPermission(FrmRep.Form, Permission.View, "MT_PRI_COD") Then Exit Sub
 
-        Dim _MT_PRI_COD As New MT_PRI_COD
+        Using _MT_PRI_COD As New MT_PRI_COD
         With _MT_PRI_COD
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -136,6 +137,7 @@ Partial Public Class AR_RET
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewShipAddress()
         If MyPermission(FrmRep.Form, Permission.View, "MT_CUS") Then Exit Sub
@@ -145,7 +147,7 @@ Partial Public Class AR_RET
                                  New Object() {"var_id", "=", T_CUS.Text.Trim, _
                                                "AND", "COALESCE(tin_inactive, 0)", "=", 0}) Then Exit Sub
 
-        Dim _MT_SHIP_ADDR As New MT_SHIP_ADDR
+        Using _MT_SHIP_ADDR As New MT_SHIP_ADDR
         With _MT_SHIP_ADDR
             .Text = "Add Shipping Address Information"
             .StartPosition = FormStartPosition.CenterScreen
@@ -188,5 +190,6 @@ Partial Public Class AR_RET
                 T_SA_NAME.Text = .T_ADDR.Text.Trim
             End If
         End With
+        End Using
     End Sub
 End Class
