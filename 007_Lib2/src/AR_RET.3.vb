@@ -12,7 +12,7 @@ Partial Public Class AR_RET
         ' form changes.
         If MyPermission(FrmRep.NONE, Permission.Add, "MT_CUS") = True Then Exit Sub
 
-        Dim OBJ As New MT.MT_CUS
+        Using OBJ As New MT.MT_CUS
         With OBJ
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -48,6 +48,7 @@ Partial Public Class AR_RET
                 End If
             End If
         End With
+        End Using
 
     End Sub
 
@@ -58,7 +59,7 @@ Partial Public Class AR_RET
     Public Sub MyAddNewClass(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.NONE, Permission.Add, "MT_CLA") = True Then Exit Sub
 
-        Dim OBJ As New MT.MT_CLA
+        Using OBJ As New MT.MT_CLA
         With OBJ
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -77,13 +78,14 @@ Partial Public Class AR_RET
                 End If
             End If
         End With
+        End Using
 
     End Sub
 
     Public Sub MyAddNewTerm()
         If MyPermission(FrmRep.NONE, Permission.Add, "MT_PMT_TERM") = True Then Exit Sub
 
-        Dim OBJ As New MT.MT_PMT_TERM
+        Using OBJ As New MT.MT_PMT_TERM
         With OBJ
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -97,6 +99,7 @@ Partial Public Class AR_RET
                 End If
             End If
         End With
+        End Using
     End Sub
 
     Public Sub MyShipAddress()
