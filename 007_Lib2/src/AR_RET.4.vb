@@ -44,10 +44,10 @@ Partial Public Class AR_RET
             ' Each foreign amount is rounded first, then converted and rounded to functional
             ' decimals. For example, 10.50 at rate 1.2 with 2 functional decimals gives 12.60.
             Dim M_FUN_SUB As Double = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * M_GAI, P_DEC_AMT_FUN)
-            Dim M_FUNDISDOL As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * M_GAI, P_DEC_AMT_FUN)
-            Dim M_FUN_TAX_DOL As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * M_GAI, P_DEC_AMT_FUN)
-            Dim M_FUNTAXDOL1 As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * M_GAI, P_DEC_AMT_FUN)
-            Dim M_FUNNET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * M_GAI, P_DEC_AMT_FUN)
+            Dim M_FUNDISDOL As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * M_GAI, P_DEC_AMT_FUN)
+            Dim M_FUN_TAX_DOL As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * M_GAI, P_DEC_AMT_FUN)
+            Dim M_FUNTAXDOL1 As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * M_GAI, P_DEC_AMT_FUN)
+            Dim M_FUNNET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * M_GAI, P_DEC_AMT_FUN)
             If M_SAVE.Tag = "" Then
                 ' Detail lines are written before the header row in both the insert and the update
                 ' branch.
@@ -151,7 +151,8 @@ Partial Public Class AR_RET
         Try
             ' A True result from MyEditVendor aborts the apply.
             If MyEditVendor(0) Then Exit Sub
-            With New CustomClass.APP_DOC
+            Using M_DLG As New CustomClass.APP_DOC
+            With M_DLG
                 ' APP_DOC reads these parameters by position, so their order must be kept. The
                 ' unrounded rate comes before the decimals, and the rounded rate comes last.
                 .Param.Add("AR-RET")
@@ -199,6 +200,7 @@ Partial Public Class AR_RET
                     B_N.PerformClick()
                 End If
             End With
+            End Using
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Critical, MSG_KEY.SAVE_ERR, New String() {ex.Message})
         End Try
