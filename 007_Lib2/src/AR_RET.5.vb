@@ -67,10 +67,10 @@ Partial Public Class AR_RET
                         ' Each foreign amount is rounded to its own decimals, multiplied by RATE,
                         ' then rounded again to P_DEC_AMT_FUN places.
                         Dim dblSUB As Double = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
-                        Dim dblDisDolr As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
-                        Dim dblVatDolr As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
-                        Dim dblWhtDolr As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
-                        Dim dblNet As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
+                        Dim dblDisDolr As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
+                        Dim dblVatDolr As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
+                        Dim dblWhtDolr As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
+                        Dim dblNet As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
 
                         ' The detail is written first, then the header, and only then are the
                         ' posting and payment-status procedures called, so they run against the
@@ -217,6 +217,7 @@ Partial Public Class AR_RET
     Sub Click_PO()
         Try
             Dim OBJ_FORM_FINDER As New CustomClass.SYS_GEN
+            Using OBJ_FORM_FINDER
             With OBJ_FORM_FINDER
                 .Text = "Finder - Sale Invoice"
                 .ModuleId = "AR-RET"
@@ -269,8 +270,9 @@ Partial Public Class AR_RET
 
                 OBJ_FORM_FINDER = Nothing
             End With
+            End Using
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Custom, {})
+            Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Custom, {ex.Message})
 
         End Try
     End Sub
