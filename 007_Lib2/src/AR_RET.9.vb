@@ -11,7 +11,7 @@ Partial Public Class AR_RET
     Public Sub Button_Click(sender As Object, e As System.EventArgs) Handles B_ID.Click, B_CUS.Click, B_CLA.Click, B_EMP.Click, B_TERM.Click, B_SA.Click, B_PRI_COD.Click
         Try
             If sender Is B_ID Then
-                Dim MY_SELECT As New DIALOG
+                Using MY_SELECT As New DIALOG
                 With MY_SELECT
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_AR_RET"
                     .Pro_Param.Add(T_ID.Text.Trim)
@@ -23,9 +23,10 @@ Partial Public Class AR_RET
                         B_N.PerformClick()
                     End If
                 End With
+                End Using
 
             ElseIf sender Is B_CUS Then
-                Dim MY_SELECT As New DIALOG
+                Using MY_SELECT As New DIALOG
                 With MY_SELECT
                     ' Pro_AddNew lets the dialog return DialogResult.Yes, which is handled below
                     ' as the add-new path. The B_ID branch does not set it and reacts only to OK.
@@ -58,8 +59,9 @@ Partial Public Class AR_RET
                             MyAddNewCustomer()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_EMP Then
-                Dim MY_SELECT As New DIALOG
+                Using MY_SELECT As New DIALOG
                 With MY_SELECT
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -77,8 +79,9 @@ Partial Public Class AR_RET
                             MyAddNewEmployee()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_PRI_COD Then
-                Dim MY_SELECT As New DIALOG
+                Using MY_SELECT As New DIALOG
                 With MY_SELECT
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PRI_COD"
@@ -94,8 +97,9 @@ Partial Public Class AR_RET
                             MyAddNewPriceCode()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_TERM Then
-                Dim MY_SELECT As New DIALOG
+                Using MY_SELECT As New DIALOG
                 With MY_SELECT
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PMT_TERM"
@@ -112,8 +116,9 @@ Partial Public Class AR_RET
                             MyAddNewTerm()
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_CLA Then
-                Dim MY_SELECT As New DIALOG
+                Using MY_SELECT As New DIALOG
                 With MY_SELECT
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
@@ -129,8 +134,9 @@ Partial Public Class AR_RET
                             MyAddNewClass(Nothing)
                     End Select
                 End With
+                End Using
             ElseIf sender Is B_SA Then
-                Dim MY_SELECT As New DIALOG
+                Using MY_SELECT As New DIALOG
                 With MY_SELECT
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_SHIP_ADDR"
@@ -153,6 +159,7 @@ Partial Public Class AR_RET
                             MyAddNewShipAddress()
                     End Select
                 End With
+                End Using
             End If
 
         Catch ex As Exception
