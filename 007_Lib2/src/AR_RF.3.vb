@@ -174,7 +174,7 @@ Partial Public Class AR_RF
         T_AMT.T_1.Text = ToDoubleFormat(DblAmt, P_DEC_AMT_FOR)
         T_APP.T_1.Text = ToDoubleFormat(DblApp, P_DEC_AMT_FOR)
         T_TOTAL.T_1.Text = ToDoubleFormat(DblPay, P_DEC_AMT_FUN)
-        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(DblPay * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
+        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(DblPay * If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)), P_DEC_AMT_FUN)
     End Sub
 
     Public Sub Calculate_AutoPay(ByVal Balance As Double())
