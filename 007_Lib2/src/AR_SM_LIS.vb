@@ -179,6 +179,7 @@ Public Class AR_SM_LIS
                     ' The name part is added only when column 5 is not empty, e.g. "C001 - Name".
                     .L_4.Text = DR.Cells(4).Value & If(DR.Cells(5).Value <> "", " - " & DR.Cells(5).Value, "")
                     .ShowDialog()
+                    .Dispose()
                 End With
             End If
         ElseIf sender Is M_VIEW_2 Then
@@ -254,6 +255,7 @@ Public Class AR_SM_LIS
                     T_VEN_NAME.Text = DR.Cells(1).Value
                     Load_Data()
                 End If
+                .Dispose()
             End With
         End If
     End Sub
