@@ -165,7 +165,7 @@ Partial Public Class AR_SO
                 End Select
             Case Keys.Delete
                 ' Delete recalculates only the current line; tax is not recalculated here.
-                Calculate_Detail(DGV.CurrentCell.ColumnIndex _
+                If DGV.CurrentCell IsNot Nothing Then Calculate_Detail(DGV.CurrentCell.ColumnIndex _
                              , DGV.CurrentCell.RowIndex)
         End Select
     End Sub
@@ -296,7 +296,7 @@ Partial Public Class AR_SO
                         T_DISC.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
                         ' The stored percentage is derived back from the accepted amount against
                         ' the same base, e.g. 50 off a base of 1,000 gives 5%.
-                        Dim PER_DISC = ToDouble((ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100) / T_ITE.total, P_DEC_PER_SYS)
+                        Dim PER_DISC = If(T_ITE.total = 0, 0.0, ToDouble((ToDouble(T_DISC.T_1.Text, P_DEC_AMT_FOR) * 100) / T_ITE.total, P_DEC_PER_SYS))
 
                         ' A derived 0% (no amount entered) falls back to the percentage typed in
                         ' the dialog.
@@ -361,8 +361,8 @@ Partial Public Class AR_SO
                     If .ShowDialog = DialogResult.OK Then
                         T_VAT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
 
-                        Dim PER_VAT = ToDouble((ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100) / T_ITE.total _
-                                                                                    , P_DEC_PER_SYS)
+                        Dim PER_VAT = If(T_ITE.total = 0, 0.0, ToDouble((ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100) / T_ITE.total _
+                                                                                    , P_DEC_PER_SYS))
                         If PER_VAT = 0 Then : PER_VAT = ToDouble(.T_PER.Text.Trim, P_DEC_PER) : End If
 
                         L_VAT.Text = "VAT (" & ToDouble(PER_VAT, P_DEC_PER) & "%)"
@@ -414,8 +414,8 @@ Partial Public Class AR_SO
                     If .ShowDialog = DialogResult.OK Then
 
                         T_WHT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                        Dim PER_WHT = ToDouble((ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100) / T_ITE.total _
-                                                                                    , P_DEC_PER_SYS)
+                        Dim PER_WHT = If(T_ITE.total = 0, 0.0, ToDouble((ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100) / T_ITE.total _
+                                                                                    , P_DEC_PER_SYS))
                         If PER_WHT = 0 Then : PER_WHT = ToDouble(.T_PER.Text.Trim, P_DEC_PER) : End If
 
                         L_WHT.Text = "ST (" & ToDouble(PER_WHT, P_DEC_PER) & "%)"
