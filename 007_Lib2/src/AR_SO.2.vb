@@ -113,7 +113,7 @@ Partial Public Class AR_SO
         ' A True result from MyPermission ends the method before any dialog opens.
         If MyPermission(FrmRep.None, Permission.AddNew, "MT_EMP") Then Exit Sub
 
-        Dim OBJ As MT.MT_EMP = New MT.MT_EMP
+        Using OBJ As MT.MT_EMP = New MT.MT_EMP
         With OBJ
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -140,11 +140,12 @@ Partial Public Class AR_SO
                 End If
             End If
         End With
+        End Using
     End Sub
     Public Sub MyAddNewPriceCode()
         If MyPermission(FrmRep.None, Permission.AddNew, "MT_PRI_COD") Then Exit Sub
 
-        Dim OBJ As MT.MT_PRI_COD = New MT.MT_PRI_COD
+        Using OBJ As MT.MT_PRI_COD = New MT.MT_PRI_COD
         With OBJ
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -164,13 +165,14 @@ Partial Public Class AR_SO
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewShipAddress()
         If MyPermission(FrmRep.None, Permission.AddNew, "MT_CUS") Then Exit Sub
         ' The customer must exist and be active before an address can be added for it.
         If InvalidTextBoxDatabase(T_CUS, {"Customer"}, "dorvolio_mt_cus", "var_id", {"var_id", "=", T_CUS.Text.Trim(), "AND", "COALESCE(tin_inactive, 0)", "=", 0}) Then Exit Sub
 
-        Dim OBJ As MT.MT_SHIP_ADDR = New MT.MT_SHIP_ADDR
+        Using OBJ As MT.MT_SHIP_ADDR = New MT.MT_SHIP_ADDR
         With OBJ
             .Text = "Add Shipping Address Information"
             .StartPosition = FormStartPosition.CenterScreen
@@ -229,5 +231,6 @@ Partial Public Class AR_SO
                 T_SA_NAME.Text = .T_ADDR.Text.Trim()
             End If
         End With
+        End Using
     End Sub
 End Class
