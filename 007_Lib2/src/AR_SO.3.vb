@@ -8,7 +8,7 @@ Partial Public Class AR_SO
 #Region "ADD"
     Sub MyAddNewCustomer()
         If MyPermission(FrmRep.MT_CUS_LOOK_UP, Permission.AllowAddNew, "MT_CUS") Then Exit Sub
-        Dim F As New MT.MT_CUS
+        Using F As New MT.MT_CUS
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -41,10 +41,11 @@ Partial Public Class AR_SO
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewClass(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.MT_CLA_LOOK_UP, Permission.AllowAddNew, "MT_CLA") Then Exit Sub
-        Dim F As New MT.MT_CLA
+        Using F As New MT.MT_CLA
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -67,10 +68,11 @@ Partial Public Class AR_SO
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewTerm()
         If MyPermission(FrmRep.MT_PMT_TERM_LOOK_UP, Permission.AllowAddNew, "MT_PMT_TERM") Then Exit Sub
-        Dim F As New MT.MT_PMT_TERM
+        Using F As New MT.MT_PMT_TERM
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -85,10 +87,11 @@ Partial Public Class AR_SO
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewLocation(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.MT_LOC_LOOK_UP, Permission.AllowAddNew, "MT_LOC") Then Exit Sub
-        Dim F As New MT.MT_LOC
+        Using F As New MT.MT_LOC
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -102,6 +105,7 @@ Partial Public Class AR_SO
                 End If
             End If
         End With
+        End Using
     End Sub
     ''' <summary>
     ''' When P1 is False, the existing item on rr is opened so a UOM can be picked for it.
@@ -109,7 +113,7 @@ Partial Public Class AR_SO
     Sub MyAddNewItem(ByVal P1 As Boolean, ByVal rr As DataGridViewRow) '----P1 IS INDICATE THAT TO ADDNEW ITEM OVER THAT DGV, P1 = 1 LOOKUP TEXT INSERT 
         Dim RU As DataRow, RUL As List(Of Object)
         If MyPermission(FrmRep.MT_ITE_LOOK_UP, Permission.AllowAddNew, "MT_ITE") Then Exit Sub
-        Dim F As New MT.MT_ITE
+        Using F As New MT.MT_ITE
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -164,15 +168,17 @@ Partial Public Class AR_SO
                             Dim RU1 As DataRow = TryCast(RUL1(0), DataRow)
                             rr.Cells("Comparative Price").Value = RU1("DEF_COM_PRICE")
                             rr.Cells(7).Value = RUL1(1)
+                            Calculate_Detail(7, rr.Index)
                         End If
                     End If
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewAccount(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.MT_ACC_LOOK_UP, Permission.AllowAddNew, "MT_ACC") Then Exit Sub
-        Dim F As New MT.MT_ACC
+        Using F As New MT.MT_ACC
         With F
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -193,6 +199,7 @@ Partial Public Class AR_SO
                 End If
             End If
         End With
+        End Using
     End Sub
 #End Region
     Sub MyShipAddress()
