@@ -17,6 +17,7 @@ Partial Public Class IC_IA
     ''' </summary>
     Private P_DEC_QTY_FUN As Integer = 5
     Private P_DEC_COST_FUN As Integer = 5
+    Private P_DEF_CUR As String = ""
 
     Public Sub New()
         InitializeComponent()
@@ -37,6 +38,7 @@ Partial Public Class IC_IA
 
             If dsDec.Tables(1).Rows.Count > 0 Then
                 T_CUR.Text = dsDec.Tables(1)(0)("var_id")
+                P_DEF_CUR = T_CUR.Text
             End If
 
             ' LEFT JOIN so headers with no class still load, with an empty class name.
@@ -62,7 +64,7 @@ Partial Public Class IC_IA
     Sub MyAddNewClass(ByVal rr As DataGridViewRow)
         ' A True result stops here before the class form opens.
         If MyPermission(FrmRep.NONE, Permission.View_Tab, "MT_CLA") Then Exit Sub
-        Dim F As New MT.MT_CLA()
+        Using F As New MT.MT_CLA()
 
         With F
             .StartPosition = FormStartPosition.CenterScreen
@@ -88,5 +90,6 @@ Partial Public Class IC_IA
                 End With
             End If
         End With
+        End Using
     End Sub
 End Class
