@@ -13,7 +13,7 @@ Partial Public Class IC_IA
     Public Sub MyAddNewLocation(rr As DataGridViewRow)
         If MyPermission(CustomClass.CustomModule.FrmRep.FRM_REP, CustomClass.CustomModule.Permission.VIEW, "MT_LOC") Then Exit Sub
 
-        Dim T As New MT.MT_LOC
+        Using T As New MT.MT_LOC
         With T
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -29,12 +29,13 @@ Partial Public Class IC_IA
                 If MyTable.Rows.Count > 0 Then rr.Cells(DGV.CurrentCell.ColumnIndex).Value = MyTable.AsEnumerable.ElementAtOrDefault(0)(0)
             End If
         End With
+        End Using
     End Sub
 
     Public Sub MyAddNewItem(P1 As Boolean, rr As DataGridViewRow)
         If MyPermission(CustomClass.CustomModule.FrmRep.FRM_REP, CustomClass.CustomModule.Permission.VIEW, "MT_ITE") Then Exit Sub
 
-        Dim T As New MT.MT_ITE
+        Using T As New MT.MT_ITE
         With T
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -96,6 +97,7 @@ Partial Public Class IC_IA
                 End If
             End If
         End With
+        End Using
     End Sub
 
 #End Region
@@ -111,6 +113,7 @@ Partial Public Class IC_IA
         ClearCtrl(New Control() {D_DATE, L_STATUS, T_REF, T_REM, T_CLA, T_CLA_NAME, DGV}, True)
         T_LOC.Text = "Location"
         T_LOC_ALL.Text = "All Locations"
+        T_CUR.Text = P_DEF_CUR
         ' The number 0 is converted to the text "0".
         T_QOH.Text = 0
         T_QOH_ALL.Text = 0
@@ -129,7 +132,7 @@ Partial Public Class IC_IA
         ARR_INDEX(27) = -1
         ' Enable(True) above turns every menu on; these stay off until the document has been
         ' saved.
-        EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_ATTACH, M_VIEW)
+        EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_ACTION_1, M_ACTION_2, M_ATTACH, M_VIEW)
     End Sub
 
 #End Region
@@ -272,7 +275,7 @@ Partial Public Class IC_IA
 
     Public Sub Click_Copy_From()
         Dim MyTemp As String = T_ID.Text.Trim
-        Dim T As New DIALOG
+        Using T As New DIALOG
         With T
             .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_IC_IA"
             .Pro_Param.Add("")
@@ -297,6 +300,7 @@ Partial Public Class IC_IA
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
             End If
         End With
+        End Using
     End Sub
 
     ''' <summary>
