@@ -16,7 +16,7 @@ Partial Public Class IC_IA
 
             Select Case BTN_GRID.Tag
                 Case "Lot Number"
-                    Dim MyDIA As New DIALOG
+                    Using MyDIA As New DIALOG
                     With MyDIA
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_LOT"
                         .Pro_Param.Add(NullOK(DGV_R.Cells("Lot Number").Value))
@@ -32,9 +32,10 @@ Partial Public Class IC_IA
                             GoTo AJA
                         End If
                     End With
+                    End Using
 
                 Case "Item Id"
-                    Dim MyDIA As New DIALOG
+                    Using MyDIA As New DIALOG
                     With MyDIA
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
@@ -102,17 +103,19 @@ Partial Public Class IC_IA
                         End Select
 
                     End With
+                    End Using
 
                     GoTo AJA
                 Case "Description"
                     Dim TXT As DataGridViewCell = DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Description")
-                    Dim DESC As New DESC(NullOK(TXT.Value).TrimEnd)
+                    Using DESC As New DESC(NullOK(TXT.Value).TrimEnd)
                     If DESC.ShowDialog = Windows.Forms.DialogResult.OK Then
                         TXT.Value = DESC.T_DESC.Text.TrimEnd
                     End If
+                    End Using
 
                 Case "Location Id"
-                    Dim MyDIA As New DIALOG
+                    Using MyDIA As New DIALOG
                     With MyDIA
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
@@ -127,11 +130,12 @@ Partial Public Class IC_IA
                                 MyAddNewLocation(DGV_R)
                         End Select
                     End With
+                    End Using
 
                     GoTo AJA
                 Case "Class Id"
 
-                    Dim MyDIA As New DIALOG
+                    Using MyDIA As New DIALOG
                     With MyDIA
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
@@ -146,9 +150,10 @@ Partial Public Class IC_IA
                                 MyAddNewClass(DGV_R)
                         End Select
                     End With
+                    End Using
                     GoTo AJA
                 Case "Uom Id"
-                    Dim MyDIA As New DIALOG
+                    Using MyDIA As New DIALOG
                     With MyDIA
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
@@ -163,9 +168,10 @@ Partial Public Class IC_IA
                                 MyAddNewItem(False, DGV_R)
                         End Select
                     End With
+                    End Using
                     GoTo AJA
                 Case "Batch No"
-                    Dim MyDIA As New DIALOG
+                    Using MyDIA As New DIALOG
                     With MyDIA
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_BATCH"
                         .Pro_Param.Add(DGV_R.Cells("Batch No").Value)
@@ -179,6 +185,7 @@ Partial Public Class IC_IA
                             GoTo AJA
                         End If
                     End With
+                    End Using
                 Case "Adjustment Type"
 
                     ' The pop-up is an embedded form (TopLevel False) added to this form's
