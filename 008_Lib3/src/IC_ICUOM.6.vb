@@ -16,7 +16,7 @@ Partial Public Class IC_ICUOM
             Dim Row As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Lot Number"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_LOT"
                         .Pro_Param.Add(CustomClass.CustomModule.NullOK(Row.Cells("Lot Number").Value))
@@ -31,8 +31,9 @@ Partial Public Class IC_ICUOM
                             Row.Cells("Lot Number").Value = R.Cells(1).Value
                         End If
                     End With
+                    End Using
                 Case "From Item Id"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
@@ -89,8 +90,9 @@ Partial Public Class IC_ICUOM
                                 MyAddNewItem(True, Row)
                         End Select
                     End With
+                    End Using
                 Case "To Item Id"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
@@ -120,18 +122,20 @@ Partial Public Class IC_ICUOM
                                 MyAddNewItem(True, Row)
                         End Select
                     End With
+                    End Using
                 Case "Description"
 
                     ' Description is edited in its own form. Trailing spaces are trimmed, and a
                     ' cancel leaves the value unchanged.
                     With DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Description")
-                        Dim F As New CustomClass.DESC(NullOK(.Value).TrimEnd)
+                        Using F As New CustomClass.DESC(NullOK(.Value).TrimEnd)
                         If F.ShowDialog() = Windows.Forms.DialogResult.OK Then
                             .Value = F.T_DESC.Text.TrimEnd
                         End If
+                        End Using
                     End With
                 Case "From Location Id"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
@@ -152,8 +156,9 @@ Partial Public Class IC_ICUOM
                                 MyAddNewLocation(Row)
                         End Select
                     End With
+                    End Using
                 Case "To Location Id"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
@@ -168,8 +173,9 @@ Partial Public Class IC_ICUOM
                                 MyAddNewLocation(Row)
                         End Select
                     End With
+                    End Using
                 Case "Class Id"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
@@ -184,8 +190,9 @@ Partial Public Class IC_ICUOM
                                 MyAddNewClass(Row)
                         End Select
                     End With
+                    End Using
                 Case "From Uom Id"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
@@ -203,8 +210,9 @@ Partial Public Class IC_ICUOM
                                 MyAddNewItem(False, Row)
                         End Select
                     End With
+                    End Using
                 Case "To Uom Id"
-                    Dim Dia As New CustomClass.DIALOG
+                    Using Dia As New CustomClass.DIALOG
                     With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
@@ -220,6 +228,7 @@ Partial Public Class IC_ICUOM
                                 MyAddNewItem(False, Row)
                         End Select
                     End With
+                    End Using
                 Case "Conversion Type"
                     Dim F As New CustomClass.SHOW
                     With F
