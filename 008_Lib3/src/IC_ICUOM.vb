@@ -17,6 +17,7 @@ Partial Public Class IC_ICUOM
     ''' Fallback used when the decimals query returns no row for quantity precision.
     ''' </summary>
     Dim P_DEC_QTY_FUN As Integer = 5
+    Dim P_DEF_CUR As String = ""
     Public Sub New()
         InitializeComponent()
         Try
@@ -32,6 +33,7 @@ Partial Public Class IC_ICUOM
             ' The second result table holds the base currency; if it is empty T_CUR stays blank.
             If DS.Tables(1).Rows.Count > 0 Then
                 T_CUR.Text = DS.Tables(1)(0).Item("var_id")
+                P_DEF_CUR = T_CUR.Text
             End If
 
             TableName = "dorvolio_ic_icuom T1 LEFT JOIN dorvolio_mt_cla T2 ON T1.var_claid = T2.var_id"
@@ -58,7 +60,7 @@ Partial Public Class IC_ICUOM
         ' A True result ends here, so the class form opens only when this check returns False.
         If MyPermission(FrmRep.None, Permission.View, "MT_CLA") = True Then Exit Sub
 
-        Dim f As New MT.MT_CLA
+        Using f As New MT.MT_CLA
         With f
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -92,5 +94,6 @@ Partial Public Class IC_ICUOM
                 End If
             End If
         End With
+        End Using
     End Sub
 End Class
