@@ -12,6 +12,7 @@ Partial Public Class IC_IP
     Dim P_DEC_QTY As Integer = 5
     Dim P_DEC_AMT As Integer = 2
     Dim P_DEC_PER As Integer = 5
+    Dim P_DEF_CUR As String = ""
 
     Private WithEvents BTN_GRID As System.Windows.Forms.Button
     Private WithEvents BTN_GRID_1 As System.Windows.Forms.Button
@@ -34,7 +35,7 @@ Partial Public Class IC_IP
                 P_DEC_AMT = dsDec.Tables(0)(0)("int_amt")
                 P_DEC_PER = dsDec.Tables(0)(0)("int_per")
             End If
-            If dsDec.Tables(1).Rows.Count > 0 Then T_CUR.Text = dsDec.Tables(1)(0)("var_id")
+            If dsDec.Tables(1).Rows.Count > 0 Then P_DEF_CUR = dsDec.Tables(1)(0)("var_id") : T_CUR.Text = P_DEF_CUR
 
             TableName = "dorvolio_ic_ip T1 LEFT JOIN dorvolio_mt_cla T2 ON T1.var_claid = T2.var_id"
             OrderBy = "T1.var_id"
@@ -58,7 +59,7 @@ Partial Public Class IC_IP
         ' A True result from MyPermission ends the method before the form opens.
         If MyPermission(CustomClass.CustomModule.FrmRep.Frm, Permission.Open, "MT_ACC") = True Then Exit Sub
 
-        Dim MT As New MT.MT_ACC
+        Using MT As New MT.MT_ACC
         With MT
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -77,11 +78,12 @@ Partial Public Class IC_IP
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewClass(ByVal rr As DataGridViewRow)
         If MyPermission(CustomClass.CustomModule.FrmRep.Frm, Permission.Open, "MT_CLA") = True Then Exit Sub
 
-        Dim MT As New MT.MT_CLA
+        Using MT As New MT.MT_CLA
         With MT
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -102,11 +104,12 @@ Partial Public Class IC_IP
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewLocation(ByVal rr As DataGridViewRow)
         If MyPermission(CustomClass.CustomModule.FrmRep.Frm, Permission.Open, "MT_LOC") = True Then Exit Sub
 
-        Dim MT As New MT.MT_LOC
+        Using MT As New MT.MT_LOC
         With MT
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -121,11 +124,12 @@ Partial Public Class IC_IP
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub MyAddNewItem(ByVal P1 As Boolean, ByVal rr As DataGridViewRow)
         If MyPermission(CustomClass.CustomModule.FrmRep.Frm, Permission.Open, "MT_ITE") = True Then Exit Sub
 
-        Dim MT As New MT.MT_ITE
+        Using MT As New MT.MT_ITE
         With MT
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -185,6 +189,7 @@ Partial Public Class IC_IP
                 End If
             End If
         End With
+        End Using
     End Sub
     Sub Enable(Enable As Boolean)
         EnableCtrl(Enable, C_TYPE, D_DATE, T_REF, T_REM, T_CLA, B_CLA)
@@ -193,6 +198,7 @@ Partial Public Class IC_IP
     Sub Clear()
         ClearCtrl(New Control() {D_DATE, L_STATUS, T_REF, T_REM, T_CLA, T_CLA_NAME, DGV1, DGV2}, True)
         T_LOC.Text = "Location" : T_LOC_ALL.Text = "All Locations"
+        T_CUR.Text = P_DEF_CUR
         ' The integer 0 is converted to the text "0".
         T_QOH.Text = 0 : T_QOH_ALL.Text = 0
     End Sub
