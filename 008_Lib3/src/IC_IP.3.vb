@@ -97,6 +97,7 @@ Partial Public Class IC_IP
                 ' These actions need a stored record ID, so they stay off until the copy is saved.
                 EnableCtrl(False, {M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2})
             End If
+            .Dispose()
         End With
     End Sub
 #End Region 'COPY_FROM
