@@ -70,9 +70,10 @@ Partial Public Class IC_IP
                 With Table_Lot
                     .PrimaryKey = {Table_Lot.Columns(0), Table_Lot.Columns(1), Table_Lot.Columns(2)}
                 End With
-                ' For component rows the lot key is built from column 1 for the item, column 8 for
-                ' the location and column 4 for the lot, and the error points at column 4.
-                Cell = (From Row As DataGridViewRow In Row1 Where InvalidLineCode(Table_Lot, {Row.Cells(1).Value, Row.Cells(8).Value, Row.Cells(4).Value}, False) Select Row.Cells(4)).FirstOrDefault
+                ' For component rows the lot key is built from column 1 for the item, column 2 for
+                ' the location and column 13 (Lot) for the lot, and the error points at column 16
+                ' (Lot Number).
+                Cell = (From Row As DataGridViewRow In Row1 Where InvalidLineCode(Table_Lot, {Row.Cells(1).Value, Row.Cells(2).Value, Row.Cells(13).Value}, False) Select Row.Cells(16)).FirstOrDefault
                 If Not IsNothing(Cell) Then
                     Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Lot Number")
                     TC.SelectedIndex = 0
