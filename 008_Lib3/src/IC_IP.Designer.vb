@@ -131,7 +131,7 @@ Partial Class IC_IP
         '
         Me.M_ACTION.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_ACTION_1, Me.M_ACTION_2})
         Me.M_ACTION.Name = "M_ACTION"
-        Me.M_ACTION.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Q), System.Windows.Forms.Keys)
+        Me.M_ACTION.ShortcutKeys = System.Windows.Forms.Keys.None
         Me.M_ACTION.Size = New System.Drawing.Size(42, 20)
         Me.M_ACTION.Text = "Post"
         '
@@ -151,7 +151,7 @@ Partial Class IC_IP
         'M_VIEW
         '
         Me.M_VIEW.Name = "M_VIEW"
-        Me.M_VIEW.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Q), System.Windows.Forms.Keys)
+        Me.M_VIEW.ShortcutKeys = System.Windows.Forms.Keys.None
         Me.M_VIEW.Size = New System.Drawing.Size(87, 20)
         Me.M_VIEW.Text = "View Journal"
         '
