@@ -11,6 +11,7 @@ Partial Public Class IC_IU
     ''' Default of 5 is kept when the procedure returns no rows in its first table.
     ''' </summary>
     Dim P_DEC_QTY_FUN As Integer = 5
+    Dim P_DEF_CUR As String = ""
 
     Sub New()
         InitializeComponent()
@@ -21,7 +22,7 @@ Partial Public Class IC_IU
             ' never placed on the form; it only holds the currency value for Ctr.
             Dim DsRate = CustomClass.CustomModule.GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FUN", "P2", "")
             If DsRate.Tables(0).Rows.Count > 0 Then P_DEC_QTY_FUN = DsRate.Tables(0)(0)("int_qty")
-            If DsRate.Tables(1).Rows.Count > 0 Then T_CUR.Text = DsRate.Tables(1)(0)("var_id")
+            If DsRate.Tables(1).Rows.Count > 0 Then T_CUR.Text = DsRate.Tables(1)(0)("var_id") : P_DEF_CUR = T_CUR.Text
             '3. Gán các control
             TableName = "dorvolio_ic_iu T1 LEFT JOIN dorvolio_mt_cla T2 ON T1.var_claid = T2.var_id"
             OrderBy = "T1.var_id"
@@ -64,6 +65,7 @@ Partial Public Class IC_IU
                 End If
             End If
         End With
+        oAcc.Dispose()
     End Sub
 
 End Class
