@@ -6,7 +6,7 @@ Partial Public Class IC_IU
     Public Sub MyAddNewClass(ByVal rr As DataGridViewRow)
         ' A True result from MyPermission means the action is refused.
         If MyPermission(FrmRep.Frm, Permission.View, "MT_CLA") Then Exit Sub
-        Dim F1 As MT.MT_CLA = New MT.MT_CLA
+        Using F1 As MT.MT_CLA = New MT.MT_CLA
         With F1
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -31,10 +31,11 @@ Partial Public Class IC_IU
             End If
 
         End With
+        End Using
     End Sub
     Public Sub MyAddNewLocation(ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.Frm, Permission.View, "MT_LOC") Then Exit Sub
-        Dim F1 As MT.MT_LOC = New MT.MT_LOC
+        Using F1 As MT.MT_LOC = New MT.MT_LOC
         With F1
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -49,6 +50,7 @@ Partial Public Class IC_IU
                 End If
             End If
         End With
+        End Using
     End Sub
     ''' <summary>
     ''' P1 True adds a new item; False opens the row's existing item on its second tab to pick a
@@ -56,7 +58,7 @@ Partial Public Class IC_IU
     ''' </summary>
     Public Sub MyAddNewItem(ByVal P1 As Boolean, ByVal rr As DataGridViewRow)
         If MyPermission(FrmRep.Frm, Permission.View, "MT_ITE") Then Exit Sub
-        Dim F1 As MT.MT_ITE = New MT.MT_ITE
+        Using F1 As MT.MT_ITE = New MT.MT_ITE
         With F1
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -127,6 +129,7 @@ Partial Public Class IC_IU
                 End If
             End If
         End With
+        End Using
     End Sub
 
     Public Sub Enable(ByVal Enable As Boolean)
@@ -137,6 +140,7 @@ Partial Public Class IC_IU
         ClearCtrl({D_DATE, L_STATUS, T_REF, T_REM, T_CLA, T_CLA_NAME, DGV}, True)
         T_LOC.Text = "Location"
         T_LOC_ALL.Text = "All Locations"
+        T_CUR.Text = P_DEF_CUR
         T_QOH.Text = 0
         T_QOH_ALL.Text = 0
     End Sub
