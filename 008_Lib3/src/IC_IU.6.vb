@@ -143,7 +143,7 @@ Partial Public Class IC_IU
         ElseIf sender Is M_TEMPLATE Then
             Call Click_Template()
         ElseIf sender Is M_ATTACH Then
-            Dim MT As New MT.MT_UPLOAD
+            Using MT As New MT.MT_UPLOAD
             With MT
                 .Param.Add("IC_IU")
                 .Param.Add(Me.T_ID.Text.Trim)
@@ -152,6 +152,7 @@ Partial Public Class IC_IU
                 ' been added.
                 MyAttachFile("IC_IU\" + Me.T_ID.Text.Trim, Me.L_STATUS.Text.Trim, Me.M_ATTACH)
             End With
+            End Using
         ElseIf sender Is M_CLOSE Then
             Me.Close()
         End If
@@ -167,7 +168,7 @@ Partial Public Class IC_IU
     Sub Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_ID.Click, B_CLA.Click
         Try
             If sender Is B_ID Then
-                Dim Show As New DIALOG
+                Using Show As New DIALOG
                 With Show
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_IC_IU"
                     .Pro_Param.Add(Me.T_ID.Text.Trim)
@@ -180,8 +181,9 @@ Partial Public Class IC_IU
                         Me.B_N.PerformClick()
                     End If
                 End With
+                End Using
             ElseIf sender Is B_CLA Then
-                Dim FRM As New DIALOG
+                Using FRM As New DIALOG
                 With FRM
                     .Pro_AddNew = True
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
@@ -201,6 +203,7 @@ Partial Public Class IC_IU
                     End Select
 
                 End With
+                End Using
 
             End If
 
