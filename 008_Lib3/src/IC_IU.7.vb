@@ -14,7 +14,7 @@ Partial Public Class IC_IU
             ' no change but still ends the edit below.
             Select Case BTN_GRID.Tag
                 Case "Job No."
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_JOB"
                         .Pro_Param.Add(SEL.Cells("Job No.").Value)
@@ -34,10 +34,11 @@ Partial Public Class IC_IU
                             End With
                         End If
                     End With
+                    End Using
 
 
                 Case "Job Task No."
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_TASK"
                         .Pro_Param.Add(NullOK(SEL.Cells("Job Task No.").Value))
@@ -56,10 +57,11 @@ Partial Public Class IC_IU
                             End With
                         End If
                     End With
+                    End Using
 
 
                 Case "Job Planning Line No."
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_JPL"
                         .Pro_Param.Add(NullOK(SEL.Cells("Job Planning Line No.").Value))
@@ -73,10 +75,11 @@ Partial Public Class IC_IU
                             End With
                         End If
                     End With
+                    End Using
 
 
                 Case "Lot Number"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_LOT"
                         .Pro_Param.Add(NullOK(SEL.Cells("Lot Number").Value))
@@ -94,9 +97,10 @@ Partial Public Class IC_IU
                             End With
                         End If
                     End With
+                    End Using
 
                 Case "Item Id"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
@@ -141,9 +145,10 @@ Partial Public Class IC_IU
                                 MyAddNewItem(True, SEL)
                         End Select
                     End With
+                    End Using
 
                 Case "Usage Acc. Id"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
@@ -159,9 +164,10 @@ Partial Public Class IC_IU
                                 MyAddNewAccount(SEL)
                         End Select
                     End With
+                    End Using
 
                 Case "Apply to Item Id"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
@@ -189,9 +195,10 @@ Partial Public Class IC_IU
                                 MyAddNewItem(True, SEL)
                         End Select
                     End With
+                    End Using
 
                 Case "Apply to AC Id"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SYS_ADD_COST"
                         .Pro_Param.Add(SEL.Cells("Apply to AC Id").Value)
@@ -203,10 +210,11 @@ Partial Public Class IC_IU
                             End With
                         End If
                     End With
+                    End Using
 
                     'ค้นหาและวางตำแหน่งของ หมายเลขชุดกระทบยอด Apply To
                 Case "Apply to Batch No"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_BATCH"
                         .Pro_Param.Add(SEL.Cells("Apply to Batch No").Value)
@@ -218,15 +226,17 @@ Partial Public Class IC_IU
                             End With
                         End If
                     End With
+                    End Using
 
                 Case "Description"
                     ' Trailing spaces are trimmed both when loading and when saving, so they are
                     ' never stored in the cell.
                     Dim DescCell As DataGridViewCell = DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Description")
-                    Dim _OBJ As New CustomClass.DESC(NullOK(DescCell.Value).TrimEnd)
+                    Using _OBJ As New CustomClass.DESC(NullOK(DescCell.Value).TrimEnd)
                     If _OBJ.ShowDialog = DialogResult.OK Then DescCell.Value = _OBJ.T_DESC.Text.TrimEnd
+                    End Using
                 Case "Location Id"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
@@ -241,9 +251,10 @@ Partial Public Class IC_IU
                                 MyAddNewLocation(SEL)
                         End Select
                     End With
+                    End Using
 
                 Case "Class Id"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
@@ -258,9 +269,10 @@ Partial Public Class IC_IU
                                 MyAddNewClass(SEL)
                         End Select
                     End With
+                    End Using
 
                 Case "Uom Id"
-                    Dim _OBJ As New CustomClass.DIALOG
+                    Using _OBJ As New CustomClass.DIALOG
                     With _OBJ
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
@@ -276,6 +288,7 @@ Partial Public Class IC_IU
                                 MyAddNewItem(False, SEL)
                         End Select
                     End With
+                    End Using
                 Case "Usage Type"
 
                     Dim MySHOW As New CustomClass.SHOW
