@@ -103,7 +103,8 @@ Partial Class IC_IU
         'M_ACTION
         Me.M_ACTION.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_ACTION_1, Me.M_ACTION_2})
         Me.M_ACTION.Name = "M_ACTION"
-        Me.M_ACTION.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Q), System.Windows.Forms.Keys)
+        Me.M_ACTION.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) _
+            Or System.Windows.Forms.Keys.P), System.Windows.Forms.Keys)
         Me.M_ACTION.Size = New System.Drawing.Size(42, 20)
         Me.M_ACTION.Text = "Post"
         'M_ACTION_1
@@ -117,7 +118,7 @@ Partial Class IC_IU
         Me.M_ACTION_2.Text = "Delete Posted Transaction"
         'M_VIEW
         Me.M_VIEW.Name = "M_VIEW"
-        Me.M_VIEW.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Q), System.Windows.Forms.Keys)
+        Me.M_VIEW.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.J), System.Windows.Forms.Keys)
         Me.M_VIEW.Size = New System.Drawing.Size(87, 20)
         Me.M_VIEW.Text = "View Journal"
         'M_ATTACH
