@@ -73,7 +73,7 @@ Public Class IC_IU_TEM
 
         ' A True result from MyPermission means access is refused.
         If MyPermission(FrmRep.PROPERTY_ITEM, Permission.ACCESS, "MT_ITE") Then Exit Sub
-        Dim Frm As New MT.MT_ITE
+        Using Frm As New MT.MT_ITE
         With Frm
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -120,6 +120,7 @@ Public Class IC_IU_TEM
             End If
 
         End With
+        End Using
     End Sub
     Public Sub Enable(ByVal Enable As Boolean)
         EnableCtrl(Enable, T_REF, T_REM)
@@ -194,9 +195,7 @@ Public Class IC_IU_TEM
                 Insert_Detail(Num)
                 UpdateTable("dorvolio_ic_iu_form_1", {"var_id", "=", Num}, _
                             "var_name", T_REF.Text.Trim, _
-                            "var_desc", T_REM.Text.Trim, _
-                            "var_create", UID, _
-                            "dat_create", Now)
+                            "var_desc", T_REM.Text.Trim)
                 MyLog(ModuleType.IC_IU_TEMPLATE, ActionType.UPDATE_ACTION, T_ID.Text.Trim)
                 Loading_Message(MSG_TYPE.COMPLETE_MESSAGE, MSG_KEY.COMPLETE_UPDATE, "internal usage template", Num)
             End If
@@ -251,7 +250,7 @@ Public Class IC_IU_TEM
     ''' </summary>
     Public Sub Click_Copy_From()
         Dim Num As String = T_ID.Text.Trim
-        Dim D As New DIALOG
+        Using D As New DIALOG
         With D
             .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_IC_IU_TEM"
             .Pro_Param.Add("")
@@ -273,6 +272,7 @@ Public Class IC_IU_TEM
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH)
             End If
         End With
+        End Using
     End Sub
     ''' <summary>
     ''' The grid and text fields are kept. Only the number and tag are reset, so the next save
@@ -294,10 +294,10 @@ Public Class IC_IU_TEM
 
         ''''Check Linenumber
 
-        If InvalidLineNumber(DGV) Then Return True
         ' The pending cell edit is committed first so that the checks see what was just typed.
         DGV.EndEdit()
         DGV.Select()
+        If InvalidLineNumber(DGV) Then Return True
 
         Dim Num_ITEM As String() = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow) _
             Where Not r.IsNewRow Select NullOK(r.Cells(0).Value)).ToArray
@@ -459,13 +459,14 @@ Public Class IC_IU_TEM
         ElseIf sender Is M_COPY_2 Then
             Click_Copy_From()
         ElseIf sender Is M_ATTACH Then
-            Dim frm1 As New MT.MT_UPLOAD
+            Using frm1 As New MT.MT_UPLOAD
             With frm1
                 .Param.Add("IC_IU_TEM")
                 .Param.Add(T_ID.Text.Trim)
                 .ShowDialog()
                 MyAttachFile("IC_IU_TEM\" & T_ID.Text.Trim, "", M_ATTACH)
             End With
+            End Using
         ElseIf sender Is M_CLOSE Then
             Me.Close()
         End If
@@ -474,7 +475,7 @@ Public Class IC_IU_TEM
     Public Sub Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ID.Click
         Try
             If sender Is B_ID Then
-                Dim D As New DIALOG
+                Using D As New DIALOG
                 With D
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_IC_IU_TEM"
                     .Pro_Param.Add(T_ID.Text.Trim)
@@ -484,6 +485,7 @@ Public Class IC_IU_TEM
                         B_N.PerformClick()
                     End If
                 End With
+                End Using
             End If
         Catch ex As Exception
             Loading_Message(MSG_TYPE.ERROR_MESSAGE, MSG_KEY.ERROR_COM_REF_CORE, ex.Message)
@@ -544,7 +546,7 @@ Public Class IC_IU_TEM
             Dim rr As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Item Id"
-                    Dim F As New DIALOG
+                    Using F As New DIALOG
                     With F
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
@@ -562,14 +564,16 @@ Public Class IC_IU_TEM
                                 MyAddNewItem(True, rr)
                         End Select
                     End With
+                    End Using
                 Case "Description"
                     Dim C As DataGridViewCell = DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Description")
-                    Dim D As New DESC(NullOK(C.Value).TrimEnd)
+                    Using D As New DESC(NullOK(C.Value).TrimEnd)
                     If D.ShowDialog = Windows.Forms.DialogResult.OK Then
                         C.Value = D.T_DESC.Text.TrimEnd
                     End If
+                    End Using
                 Case "Uom Id"
-                    Dim F As New DIALOG
+                    Using F As New DIALOG
                     With F
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
@@ -584,6 +588,7 @@ Public Class IC_IU_TEM
                                 MyAddNewItem(False, rr)
                         End Select
                     End With
+                    End Using
 
             End Select
             DGV.EndEdit()
