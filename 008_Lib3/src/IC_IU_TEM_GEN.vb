@@ -61,6 +61,7 @@ Public Class IC_IU_TEM_GEN
 
                 With NewF
                     .ShowDialog()
+                    .Dispose()
                 End With
                 ' Reloads after the create dialog closes so a new template shows up. The dialog's
                 ' result is not checked, so this reload always runs.
@@ -109,6 +110,7 @@ Public Class IC_IU_TEM_GEN
                         End With
                     End If
                 End With
+                f.Dispose()
             ElseIf sender Is .B_LOC Then
                 Dim f As New DIALOG
 
@@ -124,6 +126,7 @@ Public Class IC_IU_TEM_GEN
                         End With
                     End If
                 End With
+                f.Dispose()
             ElseIf sender Is .B_JOB Then
                 Dim f As New DIALOG
 
@@ -145,6 +148,7 @@ Public Class IC_IU_TEM_GEN
                         End With
                     End If
                 End With
+                f.Dispose()
             ElseIf sender Is .B_TASK Then
                 Dim f As New DIALOG
 
@@ -160,6 +164,7 @@ Public Class IC_IU_TEM_GEN
                         End With
                     End If
                 End With
+                f.Dispose()
             End If
         End With
 
