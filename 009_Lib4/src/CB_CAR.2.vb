@@ -119,6 +119,7 @@ Partial Public Class CB_CAR
 
             End If
         End With
+        Frm.Dispose()
 
     End Sub
 
@@ -153,6 +154,7 @@ Partial Public Class CB_CAR
 
             End If
         End With
+        Frm.Dispose()
 
     End Sub
 
@@ -184,6 +186,7 @@ Partial Public Class CB_CAR
 
             End If
         End With
+        Frm.Dispose()
 
     End Sub
 
@@ -229,6 +232,7 @@ Partial Public Class CB_CAR
                 End If
             End If
         End With
+        Frm.Dispose()
     End Sub
 
 #End Region
