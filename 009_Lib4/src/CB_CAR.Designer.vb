@@ -231,7 +231,7 @@ Partial Class CB_CAR
         '
         Me.M_ACTION.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_ACTION_1, Me.M_ACTION_2})
         Me.M_ACTION.Name = "M_ACTION"
-        Me.M_ACTION.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Q), System.Windows.Forms.Keys)
+        Me.M_ACTION.ShortcutKeys = System.Windows.Forms.Keys.None
         Me.M_ACTION.Size = New System.Drawing.Size(42, 20)
         Me.M_ACTION.Text = "Post"
         '
