@@ -48,6 +48,7 @@ Public Class MT_DATE_SET
             Loading_Message(MSG_TYPE.Data_Information, MSG_KEY.Data_Saved)
             Edited = False
         Catch ex As Exception
+            Me.DialogResult = DialogResult.None
             Loading_Message(MSG_TYPE.Critical_Information, MSG_KEY.MsgBox, ex.Message)
         End Try
     End Sub
