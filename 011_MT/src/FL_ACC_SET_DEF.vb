@@ -123,6 +123,7 @@ Public Class FL_ACC_SET_DEF
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, AppMsg)
                 Case MsgBoxResult.Yes
                     Me.M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
@@ -163,7 +164,7 @@ Public Class FL_ACC_SET_DEF
             ' On OK, the dialog's first two columns are copied into the account and name cells.
             Select Case sender.Tag
                 Case "Account Id"
-                    Dim ACC As New DIALOG
+                    Using ACC As New DIALOG
                     With ACC
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                         .Pro_Param.Add(cRow.Cells(1).Value)
@@ -174,6 +175,7 @@ Public Class FL_ACC_SET_DEF
                             cRow.Cells(2).Value = selectedRow.Cells(1).Value
                         End If
                     End With
+                    End Using
                 Case Else
             End Select
             dgv.Focus()
@@ -213,10 +215,12 @@ Public Class FL_ACC_SET_DEF
                             .Pro_Param.Add("TRUE")
                         End With
                     Case "Conversion"
+                        F.Dispose()
                         Exit Sub
                     Case Else
                         If dgv_f.RowCount > 0 Then
                             dgv_f.CurrentCell = dgv_f.Rows(dgv_f.RowCount - 1).Cells(0)
+                            F.Dispose()
                             Exit Sub
                         End If
                 End Select
