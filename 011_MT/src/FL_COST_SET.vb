@@ -54,14 +54,16 @@ Public Class FL_COST_SET
             Ds.Tables(1).AcceptChanges()
             Ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(ByVal r As DataRow)
                                                                   r.SetModified()
+                                                              End Sub)
+            '=============================================================================================================================
+            Dim CB = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(1))
+            Da(1).Update(Ds.Tables(1))
+            Ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(ByVal r As DataRow)
                                                                   ' The account id is built from the row id, e.g. id 3
                                                                   ' with name "Freight" renames "COGS-3" to
                                                                   ' "Additional Costing: Freight".
                                                                   UpdateTable("dorvolio_sys_def_acc", New Object() {"var_id", "=", "COGS-" & r(0)}, {"var_name", "Additional Costing: " & r(1)})
                                                               End Sub)
-            '=============================================================================================================================
-            Dim CB = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(1))
-            Da(1).Update(Ds.Tables(1))
             Loading_Message(MSG_TYPE.SUCC, MSG_KEY.S_UPDATE)
             ' This is cleared only after a successful save, so a failed save still prompts on
             ' close.
@@ -76,6 +78,7 @@ Public Class FL_COST_SET
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.YesNoCancel, AppMsg)
                 Case MsgBoxResult.Yes
                     M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
