@@ -61,7 +61,7 @@ Public Class FL_SET
             ' K_CUR stays enabled only when multiple currency was off at load, so the currency
             ' check runs only on the first switch-on.
             If K_CUR.Checked And K_CUR.Enabled Then
-                If T_CUR.InvalidTextBoxDatabase({"Currency"}, "dorvolio_mt_cur", "var_id", "var_id", "=", T_CUR.Text.Trim, "AND", "tin_inactive", "=", 0) Then T_CUR.Focus() : Exit Sub
+                If T_CUR.InvalidTextBoxDatabase({"Currency"}, "dorvolio_mt_cur", "var_id", "var_id", "=", T_CUR.Text.Trim, "AND", "tin_inactive", "=", 0) Then Me.DialogResult = Windows.Forms.DialogResult.None : T_CUR.Focus() : Exit Sub
             End If
 
             ' Each flag is sent as the text "TRUE" or "FALSE".
@@ -107,6 +107,7 @@ Public Class FL_SET
                 Next
             End If
         Catch ex As Exception
+            Me.DialogResult = Windows.Forms.DialogResult.None
             Loading_Message(MSG_TYPE.WARNING, MSG_KEY.WARNING_LOAD_DATA, ex.Message)
         End Try
     End Sub
@@ -165,7 +166,8 @@ Public Class FL_SET
     Public Sub Button_Click(sender As Object, e As EventArgs) Handles B_CUR.Click
         Try
             If sender Is B_CUR Then
-                With New DIALOG
+                Using dlg As New DIALOG
+                With dlg
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUR"
                     .Pro_Param.Add(T_CUR.Text.Trim)
                     .Pro_Param.Add("TRUE")
@@ -175,6 +177,7 @@ Public Class FL_SET
                         End With
                     End If
                 End With
+                End Using
             End If
         Catch ex As Exception
             Loading_Message(MSG_TYPE.WARNING, MSG_KEY.WARNING_LOAD_DATA, ex.Message)
