@@ -485,6 +485,7 @@ Public Class FL_USER_LOG
                 ' The dialog is modal, so this handler returns only after the export window
                 ' closes.
                 .ShowDialog()
+                .Dispose()
             End With
         Else
             Me.Close()
