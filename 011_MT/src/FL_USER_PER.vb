@@ -192,6 +192,7 @@ Public Class FL_USER_PER
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, AppMsg)
                 Case MsgBoxResult.Yes
                     M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.No
                     DialogResult = Windows.Forms.DialogResult.Cancel
                 Case MsgBoxResult.Cancel
@@ -385,11 +386,13 @@ Public Class FL_USER_PER
                     ' These grids have no read-only cells, so the flag column is set straight on
                     ' the bound table.
                     dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r As DataRow) r(4) = Checked)
+                    Edited = True
                     DGV2.DataSource = dt
                 Case 2
 
                     Dim dt As DataTable = TryCast(DGV3.DataSource, DataTable)
                     dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r As DataRow) r(2) = Checked)
+                    Edited = True
                     DGV3.DataSource = dt
             End Select
         End If
