@@ -174,8 +174,9 @@ Public Class FL_USER_PRO
 
             Select Case msg
                 Case MsgBoxResult.Yes
-                    ' A failed save still lets the form close, because e.Cancel stays False.
+                    ' A failed save leaves Edited set and keeps the form open with its edits.
                     M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.No
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                 Case MsgBoxResult.Cancel
@@ -207,6 +208,7 @@ Public Class FL_USER_PRO
                 Ds.Tables(0).Rows.Add(Params(0), "SYS10", ToDouble(T_SYS10.Text.Trim), K_SYS10.Checked)
 
                 'SAVE DEFAULT PREFIX
+                Ds.Tables(1).Rows.Clear()
                 Ds.Tables(1).Rows.Add(Params(0), NullOK(C_SYS1.SelectedValue), "AP-PY")
                 Ds.Tables(1).Rows.Add(Params(0), NullOK(C_SYS2.SelectedValue), "AR-IN")
                 Ds.Tables(1).Rows.Add(Params(0), NullOK(C_SYS3.SelectedValue), "AR-PY")
