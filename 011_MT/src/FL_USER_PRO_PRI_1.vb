@@ -60,7 +60,7 @@ Public Class FL_USER_PRO_PRI_1
         If Edited Then
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, AppMsg)
                 ' MsgBox returns 6 for Yes, 7 for No and 2 for Cancel.
-                Case 6 : M_SAVE.PerformClick()
+                Case 6 : M_SAVE.PerformClick() : If Edited Then e.Cancel = True
                 Case 7 : Me.DialogResult = Windows.Forms.DialogResult.Cancel
                 Case 2 : Me.DialogResult = Windows.Forms.DialogResult.None
             End Select
@@ -197,14 +197,14 @@ Public Class FL_USER_PRO_PRI_1
                                  Ds.Tables(0).Rows.Add(Frm.RoleID, ToDouble(r1.Cells(4).Value), Frm.ModuleID, _
                                                        IIf(Frm.K_CHANGE.Checked, 1, 0), ToBoolean(r1.Cells(2).Value)))
 
-                DeleteTable("dorvolio_user_pro_pri", "int_id", "=", Me.T_NAME.Tag)
+                DeleteTable("dorvolio_user_pro_pri", "int_id", "=", Me.T_NAME.Tag, "AND", "var_modid", "=", Frm.ModuleID)
                 ' The builder attaches generated INSERT, UPDATE and DELETE commands to Da(0), and
                 ' it must exist before Update even though the variable is never read.
                 Dim CmdBuilder As New MySqlCommandBuilder(Da(0))
                 Da(0).Update(Ds.Tables(0))
                 Loading_Message(MSG_TYPE.Information, MSG_KEY.Save)
             End If
-            Frm = Nothing : DGV1.EndEdit() : DGV1.Select()
+            Frm.Dispose() : Frm = Nothing : DGV1.EndEdit() : DGV1.Select()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Critical, MSG_KEY.Unknown, ex.Message)
         End Try
@@ -248,7 +248,7 @@ Public Class FL_USER_PRO_PRI_1
                                                         Where(Function(r1) ToBoolean(r1.Cells(0).Value)). _
                                                         Select(Function(r1) NullOK(r1.Cells(1).Value)))
 
-                Frm = Nothing : DGV1.EndEdit() : DGV1.Select()
+                Frm.Dispose() : Frm = Nothing : DGV1.EndEdit() : DGV1.Select()
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.Critical, MSG_KEY.Unknown, ex.Message)
             End Try
