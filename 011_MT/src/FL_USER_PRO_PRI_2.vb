@@ -139,6 +139,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
                 'TEMPLATE PAYMENT
             Case "AP-PY", "AR-PY"
                 Dim f As New RPT_PY
@@ -174,6 +175,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "AR-PY-SD"
                 Dim f As New RPT_PY_SD
                 With f
@@ -207,6 +209,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "AP-RF", "AR-RF"
                 Dim f As New RPT_RF
                 With f
@@ -241,6 +244,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "AP-VS", "AR-CS"
                 Dim f As New RPT_CS
                 With f
@@ -274,6 +278,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "IC-TF", "IC-IU", "IC-IP", "IC-ICUOM", "IC-IA"
                 Dim f As New RPT_TF
                 With f
@@ -307,6 +312,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "IC-IA-LIS"
                 Dim f As New RPT_IA_LIS
                 With f
@@ -339,6 +345,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "CB-CAR", "CB-CAC"
                 Dim f As New RPT_CB_CAR
                 With f
@@ -374,6 +381,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "AR-SM"
                 Dim f As New RPT_SM
                 With f
@@ -405,6 +413,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "JC-JOB"
                 Dim f As New RPT_JC_JOB
                 With f
@@ -437,6 +446,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "JC-JOB-TEM"
                 Dim f As New RPT_JC_JOB_TEM
                 With f
@@ -469,6 +479,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
             Case "GL-JE"
                 Dim f As New RPT_JE
                 With f
@@ -501,6 +512,7 @@ Public Class FL_USER_PRO_PRI_2
                         Call Load_Data(.MAX_LINE)
                     End If
                 End With
+                f.Dispose()
         End Select
     End Sub
 
