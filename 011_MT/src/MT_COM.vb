@@ -176,6 +176,7 @@ Public Class MT_COM
                 ' ShowDialog blocks, so the attachment list is reloaded after the upload dialog
                 ' closes.
                 MyAttachFile("MT_COM\" & NullOK(Custom_Database), "", M_ATTACH)
+                .Dispose()
             End With
         Else
             Me.Close()
@@ -186,7 +187,9 @@ Public Class MT_COM
 #Region "Load Image from Computer"
 
     Sub MyAttachCTMS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CTMS_ATTACH.Click
-        Dim IMG_PATH As String = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", , New Object() {"var_id", "=", "IMG_PATH"}).Rows(0).Item(0)
+        Dim IMG_PATH As String = ""
+        Dim TB As DataTable = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", , New Object() {"var_id", "=", "IMG_PATH"})
+        If TB.Rows.Count > 0 Then IMG_PATH = TB.Rows(0).Item(0)
 
         If DirectoryExists(IMG_PATH) = True Then
             Dim OFD As New OpenFileDialog
@@ -240,7 +243,7 @@ Public Class MT_COM
     Sub T_NAME_1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles T_ADDR_1.TextChanged, T_ADDR_2.TextChanged, _
                                                                                     T_EMAIL.TextChanged, T_FAX.TextChanged, T_HEAD.TextChanged, _
                                                                                      T_NAME_1.TextChanged, T_NAME_2.TextChanged, T_TAX.TextChanged, _
-                                                                                    T_TEL.TextChanged, T_WEB.TextChanged
+                                                                                    T_TEL.TextChanged, T_WEB.TextChanged, T_DESC_IN.TextChanged, T_DESC_QUO.TextChanged
         ' Only typing counts as an edit; text set in code while loading leaves Edited False.
         If sender.Focused = True Then Edited = True
     End Sub
@@ -256,8 +259,9 @@ Public Class MT_COM
         If Edited Then
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AppMsg)
                 Case MsgBoxResult.Yes
-                    ' Yes saves through the same path as the Save menu, then closing goes on.
+                    ' Yes saves through the same path as the Save menu; closing goes on only if the save cleared Edited.
                     M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
