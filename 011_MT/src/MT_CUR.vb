@@ -4,6 +4,9 @@ Public Class MT_CUR
 
     Dim Edited As Boolean
 
+    ' Code used by the last load, reused by page moves.
+    Dim Filter_ID As String = ""
+
     Dim Da() As MySqlDataAdapter
     Dim Ds As DataSet
 
@@ -43,8 +46,9 @@ Public Class MT_CUR
         Param = New List(Of Object)
 
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUR"
+        Filter_ID = T_ID.Text.Trim
         With Pro_Param
-            .Add(T_ID.Text.Trim) : .Add("FALSE")
+            .Add(Filter_ID) : .Add("FALSE")
         End With
 
         Pagination_GridView(Me.DGV, Me.T_Page, Me.L_Page, 2, 0)
@@ -124,6 +128,9 @@ Public Class MT_CUR
 
                 If Permission_Save() Then Exit Sub
 
+                ' Grid edits tracked before a new currency is added stay pending for the next save.
+                Dim Pending As Boolean = Not T_ID.Text.Trim = "" AndAlso Ls.Count > 0
+
                 ' *** Update Individual Data ***
                 If Not T_ID.Text.Trim = "" Then
                     InsertTable("dorvolio_mt_cur", {"var_id", T_ID.Text.Trim, "var_name", T_NAME.Text.Trim, "var_symbol", T_SYMBOL.Text.Trim, "var_desc", T_DESC.Text.Trim _
@@ -195,10 +202,10 @@ Public Class MT_CUR
                 ' This point is reached only after a successful save. Early exits and exceptions
                 ' leave the fields, Ls and Edited as they were.
                 ClearCtrl({T_ID, T_NAME, T_SYMBOL, T_DESC, K_INA}, True)
-                Ls.Clear()
+                If Not Pending Then Ls.Clear()
                 C_TYPE.SelectedIndex = -1
 
-                Edited = False
+                Edited = Pending
 
             Catch Ex As Exception
                 Loading_Message(MSG_TYPE.Critical, MSG_KEY.Exception, {Ex.Message})
@@ -232,6 +239,7 @@ Public Class MT_CUR
                         ' Refreshes the attachment menu for this code after the upload dialog
                         ' closes.
                         MyAttachFile("MT_CUR\" & NullOK(ROW.Cells(0).Value), "", Me.M_ATTACH)
+                        .Dispose()
                     End With
                 End If
             End If
@@ -265,10 +273,12 @@ Public Class MT_CUR
             If F.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Loading()
             End If
+            F.Dispose()
         ElseIf sender Is M_EXPORT Then
             If MyPermission(FrmRep.MT, Permission.Export, UCase(Me.Name)) Then Exit Sub
             Dim F As IE.SYS_IE : F = New IE.SYS_IE(IE.SYS_IE.IMP_EXP.Export, IE.SYS_IE.FORM_NAME.MT_CUR, "currency") : F.Text = "Currency"
             F.ShowDialog()
+            F.Dispose()
         ElseIf sender Is M_CLOSE Then
             Me.Close()
         End If
@@ -280,8 +290,8 @@ Public Class MT_CUR
     End Sub
 
     Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
-        ' Param(0) is refreshed from T_ID before every page move.
-        Param(0) = T_ID.Text.Trim
+        ' Param(0) is refreshed from the code of the last load before every page move.
+        Param(0) = Filter_ID
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1
