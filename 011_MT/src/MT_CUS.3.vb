@@ -36,6 +36,7 @@ Partial Public Class MT_CUS
         Try
             ' The typed id is captured first, because moving to the copied record overwrites T_ID.
             Dim KEY As String = T_ID.Text.Trim, dig As New DIALOG, r As DataGridViewRow
+            Using dig
             With dig
                 .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUS"
                 .Pro_Param.Add("")
@@ -60,6 +61,7 @@ Partial Public Class MT_CUS
                     EnableCtrl(False, M_DELETE, M_PRINT, M_ATTACH, M_COPY_1, M_KEY)
                 End If
             End With
+            End Using
         Catch ex As Exception
             Loading_Message(MSG_TYPE.MsgError, MSG_KEY.MsgErrorText, ex.Message)
         End Try
