@@ -183,9 +183,9 @@ Partial Public Class MT_CUS
                     DGV_SHIP.SelectionMode = DataGridViewSelectionMode.FullRowSelect
                     DGV_SHIP.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
-                    ' Row values are copied by position from ItemArray.
+                    ' Row values are copied by column name into the four grid columns.
                     DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(F)
-                                                                     DGV_SHIP.Rows.Add(F.ItemArray)
+                                                                     DGV_SHIP.Rows.Add(F("var_id"), F("var_name"), F("var_addr"), F("tin_default"))
                                                                  End Sub)
                     ' With no visible rows, FirstOrDefault gives Nothing and no cell becomes
                     ' current.
@@ -194,14 +194,18 @@ Partial Public Class MT_CUS
                     .Controls.Add(DGV_SHIP)
                     .Size = New Size(600, 500) : .StartPosition = FormStartPosition.CenterScreen
                     .ShowInTaskbar = False : .MaximizeBox = False : .MinimizeBox = False : .FormBorderStyle = FormBorderStyle.FixedSingle
-                    If .ShowDialog = DialogResult.OK Then
-                        ' This needs a selected row. Without one, SelectedRows(0) throws and the
-                        ' Catch reports it.
-                        Dim Drow As DataGridViewRow = DGV_SHIP.SelectedRows(0)
-                        T_ADDR_NAME.Tag = Drow.Cells(0).Value : T_ADDR_NAME.Text = Drow.Cells(1).Value
-                        T_SHIP.Text = Drow.Cells(2).Value : K_SHIP.Checked = Drow.Cells(3).Value
-                        EnableCtrl(True, T_SHIP, B_SHIP_EDIT, B_SHIP_DEL, K_SHIP)
-                    End If
+                    Try
+                        If .ShowDialog = DialogResult.OK Then
+                            ' This needs a selected row. Without one, SelectedRows(0) throws and the
+                            ' Catch reports it.
+                            Dim Drow As DataGridViewRow = DGV_SHIP.SelectedRows(0)
+                            T_ADDR_NAME.Tag = Drow.Cells(0).Value : T_ADDR_NAME.Text = Drow.Cells(1).Value
+                            T_SHIP.Text = Drow.Cells(2).Value : K_SHIP.Checked = Drow.Cells(3).Value
+                            EnableCtrl(True, T_SHIP, B_SHIP_EDIT, B_SHIP_DEL, K_SHIP)
+                        End If
+                    Finally
+                        .Dispose()
+                    End Try
                 End With
             ElseIf sender Is B_SEARCH Then
                 ' P6 to P11 come from C_LIST items 1 to 6, and item 0 is never passed. The dates
@@ -261,9 +265,13 @@ Partial Public Class MT_CUS
                         If ADDR.K_SHIP.Checked Then
                             DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(F) F("tin_default") = False)
                         End If
-                        ' The new id is the row count plus one, so three rows give id 4. It is
-                        ' stored in T_ADDR_NAME.Tag and later used to find this row again.
+                        ' The new id starts at the row count plus one and is raised past any id
+                        ' already in use. It is stored in T_ADDR_NAME.Tag and later used to find
+                        ' this row again.
                         Dim ID As Integer = DT_SHIP.Rows.Count + 1
+                        Do While DT_SHIP.Select("var_id = '" & ID & "'").Length > 0
+                            ID += 1
+                        Loop
                         ' The values are positional and must follow the column order of DT_SHIP,
                         ' ending with the default flag.
                         DT_SHIP.Rows.Add(ID, ADDR.T_ADDR_NAME.Text.Trim, ADDR.T_ADDR.Text.Trim, ADDR.T_ADDR_1.Text.Trim, ADDR.T_ADDR_2.Text.Trim,
