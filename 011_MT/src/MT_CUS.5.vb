@@ -291,18 +291,21 @@ Partial Public Class MT_CUS
         End With
     End Sub
     Sub MyAttachCTMS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CTMS_ATTACH.Click
-        ' This takes the first row of the IMG_PATH setting and throws if there is none. The
+        ' This takes the first row of the IMG_PATH setting, or an empty path if there is none. The
         ' configured folder only decides whether attaching is allowed. The picture itself is
         ' always copied under the startup folder.
-        Dim sPath As String = CStr(GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)(0)(0))
+        Dim sPath As String = ""
+        Dim TB As DataTable = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)
+        If TB.Rows.Count > 0 Then sPath = CStr(TB(0)(0))
         If DirectoryExists(sPath) = True Then
             Dim _OFD As New OpenFileDialog()
             _OFD.Filter = "(Image Files)|*.jpg;*.jpeg;*.jpe;*.png;*.bmp;*.gif;*.ico|JPEG |*.jpg;*.jpeg;*.jpe|PNG |*.png|BMP |*.bmp|GIF |*.gif|ICO |*.ico"
             If _OFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 sPath = Application.StartupPath & "\File\IMG\MT_CUS"
-                If DirectoryExists(sPath) = True Then
-                    ' The folder is emptied and recreated so it holds only one picture, always
-                    ' named "1" plus the source extension, for example "1.png".
+                If DirectoryExists(sPath) = True AndAlso System.IO.Path.GetDirectoryName(_OFD.FileName) <> sPath Then
+                    ' Unless the picture is chosen from it, the folder is emptied and recreated so
+                    ' it holds only one picture, always named "1" plus the source extension, for
+                    ' example "1.png".
                     My.Computer.FileSystem.DeleteDirectory(sPath, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 End If
                 My.Computer.FileSystem.CreateDirectory(sPath)
@@ -358,7 +361,7 @@ Partial Public Class MT_CUS
                 ' Any open template window is closed and a fresh one is shown modally, so the
                 ' fields set below always start from a new record.
                 If IsNothing(_FrmChild) = False Then _FrmChild.Close()
-                Dim _Frm As MT_TEM_TC = New MT_TEM_TC
+                Using _Frm As MT_TEM_TC = New MT_TEM_TC
                 With _Frm
                     .FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
                     .MinimizeBox = False
@@ -387,11 +390,12 @@ Partial Public Class MT_CUS
                         B_N.PerformClick()
                     End If
                 End With
+                End Using
             Else
                 If MyPermission(FrmRep.NONE, Permission.None, "MT_TEM_ODD") = True Then Exit Sub
                 Dim _FrmChild As Form = GetChild("MT_TEM_ODD", "MT_TEM_ODD")
                 If IsNothing(_FrmChild) = False Then _FrmChild.Close()
-                Dim _Frm As MT_TEM_ODD = New MT_TEM_ODD
+                Using _Frm As MT_TEM_ODD = New MT_TEM_ODD
                 With _Frm
                     .FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
                     .MinimizeBox = False
@@ -410,6 +414,7 @@ Partial Public Class MT_CUS
                         B_N.PerformClick()
                     End If
                 End With
+                End Using
             End If
 
 
