@@ -454,6 +454,33 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Journal entry: a line with an unknown class is refused even when an earlier line has a
+    ' blank class (allowed while the CLASS setting does not ask for one); nothing is imported.
+    <Fact>
+    Public Sub Journal_Import_Refuses_A_Later_Line_With_An_Unknown_Class()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_gl_je", "int_jid", 99972, "var_id", "IEJV2", "var_modid", "GL-JE", "dat_date", New Date(2024, 3, 8), "var_desc", "IE rent", "var_cur", "USD", "var_status", "Open")
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99972, "int_line", 1, "var_accid", "1000", "dou_debit", 70, "dou_credit", 0)
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99972, "int_line", 2, "var_accid", "4000", "dou_debit", 0, "dou_credit", 70)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "EXP_GENERAL", "99972", "99972")
+            CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", 99972})
+            CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", 99972})
+            SetCells(FilePath, "SHEET2", 3, 3, "IEZZ")
+            TestDb.Messages.Clear()
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "ImportGlJournalEntries")
+            Assert.Contains(TestDb.Messages, Function(m) m.Contains("The class id: 'IEZZ'"))
+            Assert.Equal(0, CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", "IEJV2"}, Nothing, Nothing).Rows.Count)
+        Finally
+            For Each Jid As Object In CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", "IEJV2", "OR", "int_jid", "=", 99972}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToList
+                CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", Jid})
+                CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", Jid})
+            Next
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Sales invoice: the export's two sheets go back in through the invoice import (its stock
     ' check staged for the entry); the deleted invoice comes back open with its line and totals.
     <Fact>
@@ -584,6 +611,24 @@ Public Class ImportExportJobsTests
             Assert.Equal({"IE Vanna", "IE Vanna", 750.0, False}, CustomModule.GetTable("dorvolio_mt_emp", "var_name, var_info1, num_info1, tin_inactive", Nothing, {"var_id", "=", "IEEMP3"}, Nothing, Nothing).Rows(0).ItemArray)
         Finally
             CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "IN", New String() {"IEEMP2", "IEEMP3"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Employees: a sheet row with a name but no Employee ID is left out; the employees above and
+    ' below it are still imported.
+    <Fact>
+    Public Sub Employee_Import_Leaves_Out_A_Row_Without_An_Employee_ID()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEEMP4", "var_name", "IE Rith")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "EXP_GENERAL", "IEEMP4", "IEEMP4")
+            SetCells(FilePath, "SHEET1", 2, 8, "800", 3, 2, "IE Note")
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.Employee, "employee"), FilePath, "ImportEmployees")
+            Assert.Equal({"IE Rith", 800.0}, CustomModule.GetTable("dorvolio_mt_emp", "var_name, num_info1", Nothing, {"var_id", "=", "IEEMP4"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEEMP4"})
             File.Delete(FilePath)
         End Try
     End Sub
