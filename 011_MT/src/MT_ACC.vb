@@ -138,6 +138,7 @@ Public Class MT_ACC
                             Row.Cells("Account Type").Value = r.Cells(0).Value
                             Row.Cells("Account Type Name").Value = r.Cells(1).Value
                         End If
+                        .Dispose()
                     End With
                 Case "Currency"
                     Dim DIA_FORM As New DIALOG
@@ -149,6 +150,7 @@ Public Class MT_ACC
                             Dim r As DataGridViewRow = .dgv.SelectedRows(0)
                             Row.Cells("Currency").Value = r.Cells(0).Value
                         End If
+                        .Dispose()
                     End With
             End Select
             DGV.Select()
@@ -174,6 +176,7 @@ Public Class MT_ACC
                         T_ACC_TYPE.Text = Row.Cells(0).Value
                         T_ACC_TYPE_NAME.Text = Row.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
             Else
                 Dim DIA_FORM As New DIALOG
@@ -185,6 +188,7 @@ Public Class MT_ACC
                         Dim Row As DataGridViewRow = .dgv.SelectedRows(0)
                         T_CUR.Text = Row.Cells(0).Value
                     End If
+                    .Dispose()
                 End With
             End If
         Catch ex As Exception
@@ -574,6 +578,7 @@ Public Class MT_ACC
                         .ShowDialog()
                         ' Uses the same "MT_ACC\code" key as DGV_CellEnter.
                         Call MyAttachFile("MT_ACC\" & NullOK(Row.Cells(0).Value), , M_ATTACH)
+                        .Dispose()
                     End With
                 End If
             End If
