@@ -78,6 +78,49 @@ Public Class MastersJobsTests
         AddWithShipAddressAndReopen(Of MT.MT_CUS)("MT_CUS", "dorvolio_mt_cus", 2, "T_NAME_EN", {"T_CUR", "USD", "T_PRICECODE", "RETAIL"})
     End Sub
 
+    ''' <summary>Adds a ship address named Name on the customer form F through MT_SHIP_ADDR, as the default when Def.</summary>
+    Private Sub AddShip(F As Form, Name As String, Street As String, Def As Boolean)
+        OnDialog(Of MT.MT_SHIP_ADDR)(Sub(D)
+                                         D.T_ADDR_NAME.Text = Name : D.T_ADDR.Text = Street : D.T_ADDR_1.Text = Name & " dock" : D.K_SHIP.Checked = Def
+                                         D.B_OK.PerformClick()
+                                     End Sub, Sub() CType(C(F, "B_SHIP_ADD"), Button).PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub MT_CUS_Ship_List_Picks_An_Address_And_A_New_Address_After_A_Delete_Takes_A_Free_Id()
+        Dim Id As String = ""
+        TestDb.WithRights("MT_CUS", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New MT.MT_CUS
+                        Dim L As Object = F
+                        F.Show()
+                        L.M_NEW.PerformClick()
+                        C(F, "T_NAME_EN").Text = "Test H8" : C(F, "T_CUR").Text = "USD" : C(F, "T_PRICECODE").Text = "RETAIL"
+                        AddShip(F, "Yard 1", "Street 1", True) : AddShip(F, "Yard 2", "Street 2", False) : AddShip(F, "Yard 3", "Street 3", False)
+                        ' Ship To's list: Yard 1 picked, with its default flag on the check box.
+                        TestDb.Answer(Sub() CType(C(F, "B_SHIP_LIST"), Button).PerformClick(), Function(W)
+                                                                                                  Dim G As DataGridView = W.Controls.OfType(Of DataGridView).FirstOrDefault
+                                                                                                  If G Is Nothing Then Return False
+                                                                                                  G.CurrentCell = G.Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells(1).Value) = "Yard 1").Cells(1)
+                                                                                                  W.DialogResult = DialogResult.OK
+                                                                                                  Return True
+                                                                                              End Function)
+                        Assert.Equal({"Yard 1", "Street 1", "True"}, {C(F, "T_ADDR_NAME").Text, C(F, "T_SHIP").Text, CType(C(F, "K_SHIP"), CheckBox).Checked.ToString})
+                        ' Yard 1 deleted, then Yard 4 added: it must not take the id of Yard 3.
+                        TestDb.Answer(Sub() CType(C(F, "B_SHIP_DEL"), Button).PerformClick())
+                        AddShip(F, "Yard 4", "Street 4", False)
+                        TestDb.CloseMessages(Sub() L.M_SAVE.PerformClick())
+                        Id = C(F, "T_ID").Text
+                    End Using
+                    Assert.Equal("2 Yard 2,3 Yard 3,4 Yard 4", Convert.ToString(TestDb.Scalar("SELECT GROUP_CONCAT(CONCAT(var_id, ' ', var_name) ORDER BY var_name) FROM dorvolio_mt_ship_addr WHERE var_type = 'MT-CUS' AND var_num = '" & Id & "'")))
+                Finally
+                    CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", Id})
+                    CustomModule.DeleteTable("dorvolio_mt_ship_addr", {"var_num", "=", Id, "AND", "var_type", "=", "MT-CUS"})
+                End Try
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub MT_EMP_Saves_An_Employee_With_Its_Ship_Address_And_Reopens_It()
         AddWithShipAddressAndReopen(Of MT.MT_EMP)("MT_EMP", "dorvolio_mt_emp", 0, "T_NAME_EN", {})
