@@ -110,6 +110,29 @@ Public Class SettingsJobsTests
     End Sub
 
     <Fact>
+    Public Sub MT_CUR_Keeps_A_Grid_Edit_Made_Before_Adding_A_Currency_And_Saves_It_On_Close()
+        Dim Tables As String() = {"dorvolio_mt_cur", "dorvolio_mt_cur_rate", "dorvolio_sys_decimal"}
+        Dim Clean = Sub() Tables.ToList.ForEach(Sub(T) DeleteTable(T, {"var_id", "IN", New String() {"TSC", "TSD"}}))
+        Clean()
+        Try
+            Using C As New MT.MT_CUR
+                C.Show()
+                M(C, "T_ID").Text = "TSC" : M(C, "T_NAME").Text = "Test Coin" : M(C, "C_TYPE").SelectedIndex = 0
+                Click(C, "M_SAVE")
+                ' The symbol is changed on the grid, then another currency is added before saving it.
+                Row(C, "TSC").Cells(2).Value = "T"
+                M(C, "T_ID").Text = "TSD" : M(C, "T_NAME").Text = "Test Dime" : M(C, "C_TYPE").SelectedIndex = 0
+                Click(C, "M_SAVE")
+                Click(C, "M_CLOSE")
+            End Using
+            Assert.Equal("Test Dime", Value("dorvolio_mt_cur", "var_name", "var_id", "=", "TSD"))
+            Assert.Equal("T", Value("dorvolio_mt_cur", "var_symbol", "var_id", "=", "TSC"))
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MT_DEC_Sets_The_Decimals_A_Currency_Amount_Rounds_To()
         InsertTable("dorvolio_mt_cur", "var_id", "TSD", "var_name", "Test Dec", "var_type", "Home To Foreign", "tin_inactive", 0)
         ExecuteProcedue("DORVOLIO_PRO_UPDATE_CUR_DEC", "P1", "TSD")
