@@ -97,6 +97,38 @@ Public Class MTMastersTests
     End Sub
 
     <Fact>
+    Public Sub FL_USER_PRO_PRI_1_Saving_One_Module_Keeps_The_Layouts_Of_The_Others()
+        TestDb.Connect()
+        Dim Clean = Sub()
+                        CustomModule.DeleteTable("dorvolio_user_pro_pri", {"int_id", "=", 908})
+                        CustomModule.DeleteTable("dorvolio_sys_pro_pri_2", {"int_line", "IN", New Object() {9081, 9082}})
+                    End Sub
+        Clean()
+        CustomModule.InsertTable("dorvolio_sys_pro_pri_2", "var_modid", "AP-PO", "int_line", 9081, "var_name", "T8 Order")
+        CustomModule.InsertTable("dorvolio_sys_pro_pri_2", "var_modid", "AR-IN", "int_line", 9082, "var_name", "T8 Invoice")
+        CustomModule.InsertTable("dorvolio_user_pro_pri", "int_id", 908, "int_line", 9081, "var_modid", "AP-PO")
+        CustomModule.InsertTable("dorvolio_user_pro_pri", "int_id", 908, "int_line", 9082, "var_modid", "AR-IN")
+        Try
+            Using F As New MT.FL_USER_PRO_PRI_1
+                C(F, "T_NAME").Tag = 908
+                F.Show()
+                ' The layouts of Purchase Order are opened from the lookup button of its template cell and kept as they are.
+                Dim G As DataGridView = C(F, "DGV1")
+                Dim R As DataGridViewRow = G.Rows.Cast(Of DataGridViewRow).Single(Function(X) CStr(X.Cells(0).Value) = "AP-PO")
+                G.CurrentCell = R.Cells(2)
+                TestDb.Answer(Sub() F.MyButton_Click(CType(G, CustomClass.CustomDataGridView).att_Button, EventArgs.Empty), Function(W)
+                                                                                                                                If Not TypeOf W Is MT.FL_USER_PRO_PRI_2 Then Return False
+                                                                                                                                W.BeginInvoke(Sub() Item(W, "M_DONE").PerformClick())
+                                                                                                                                Return True
+                                                                                                                            End Function)
+            End Using
+            Assert.Equal("AP-PO 9081,AR-IN 9082", Convert.ToString(TestDb.Scalar("SELECT GROUP_CONCAT(CONCAT(var_modid, ' ', int_line) ORDER BY var_modid) FROM dorvolio_user_pro_pri WHERE int_id = 908")))
+        Finally
+            Clean()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FL_USER_PRO_PRI_2_Shows_Its_Default_And_System_Template_Columns_On_The_Grid()
         TestDb.Connect()
         Using F As New MT.FL_USER_PRO_PRI_2 With {.ModuleID = "AR-IN", .ModuleName = "Sales Invoice", .RoleID = 1}
