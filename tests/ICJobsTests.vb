@@ -245,6 +245,25 @@ Public Class ICJobsTests
     End Sub
 
     <Fact>
+    Public Sub IC_IP_With_Lot_Numbers_Saves_A_Component_Of_A_Lot_The_Location_Holds()
+        WithStock(Sub()
+                      InsertTable("dorvolio_sl_ic_batch", "var_itemid", "ICT-1", "var_locid", "ICT-A", "int_batchno", 900002, "int_lotid", 77, "dou_qty", 5, "dou_cost", 3)
+                      System_EnableLotNumber = True
+                      Try
+                          Using Frm As New Lib3.IC_IP
+                              Dim Products As DataGridView = Frm.Controls.Find("DGV2", True)(0)
+                              NewDocument(Frm, Frm.Controls.Find("DGV1", True)(0), {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A", "Uom Id", "PCS", "Quantity", 4, "Lot", 77, "Lot Number", "L77"})
+                              Products.Rows(Products.Rows.Add()).SetValues("Item", "ICT-2", "ICT-B", "PCS", 0, "Test product", Nothing, Nothing, 5, Nothing, Nothing, 100)
+                              Click(Frm, "M_SAVE")
+                              Assert.Equal("Open", Ctl(Frm, "L_STATUS").Text)
+                          End Using
+                      Finally
+                          System_EnableLotNumber = False
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IC_IP_F12_On_The_Unit_Lists_The_Units_Of_The_Line_Item()
         WithStock(Sub()
                       Using Frm As New Lib3.IC_IP
