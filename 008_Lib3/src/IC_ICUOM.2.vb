@@ -22,6 +22,7 @@ Partial Public Class IC_ICUOM
                 End If
             End If
         End With
+        _FORM.Dispose()
     End Sub
     ''' <summary>
     ''' P1 True picks or adds an item and fills that side's defaults. P1 False opens the item's unit
@@ -29,7 +30,7 @@ Partial Public Class IC_ICUOM
     ''' </summary>
     Public Sub MyAddNewItem(ByVal P1 As Boolean, ByVal rr As DataGridViewRow)
         If (MyPermission(FrmRep.Lib3, Permission.Permission, "MT_ITE")) Then Exit Sub
-        Dim _FORM As New MT.MT_ITE
+        Using _FORM As New MT.MT_ITE
 
         With _FORM
             .StartPosition = FormStartPosition.CenterScreen
@@ -133,6 +134,7 @@ Partial Public Class IC_ICUOM
                 End If
             End If
         End With
+        End Using
     End Sub
     ''' <summary>
     ''' T_ID and the detail grid are not toggled here.
@@ -149,6 +151,7 @@ Partial Public Class IC_ICUOM
         ClearCtrl(New Control() {D_DATE, L_STATUS, T_REF, T_REM, T_CLA, T_CLA_NAME, DGV}, True)
         T_LOC.Text = "Location"
         T_LOC_ALL.Text = "All Locations"
+        T_CUR.Text = P_DEF_CUR
         T_QOH.Text = 0
         T_QOH_ALL.Text = 0
     End Sub
@@ -304,6 +307,7 @@ Partial Public Class IC_ICUOM
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, Me.M_ACTION_1, Me.M_ACTION_2)
             End If
         End With
+        _DIALOG.Dispose()
     End Sub
     Public Sub Click_Copy_To()
         ' The shown content is kept and saved as a new document with a fresh id.
