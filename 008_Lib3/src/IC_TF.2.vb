@@ -14,6 +14,7 @@ Partial Public Class IC_TF
     ''' Stays 5 when the procedure returns no decimals row.
     ''' </summary>
     Dim P_DEC_QTY_FUN As Integer = 5
+    Dim P_DEF_CUR As String = ""
     Public Sub New()
         InitializeComponent()
         '================================ GRID ========================================
@@ -30,6 +31,7 @@ Partial Public Class IC_TF
             ' The second result set holds the default currency; if it is empty, T_CUR stays empty.
             If DsLoad.Tables(1).Rows.Count > 0 Then
                 T_CUR.Text = DsLoad.Tables(1)(0)("var_id")
+                P_DEF_CUR = T_CUR.Text
             End If
 
             ' The LEFT JOIN keeps transfers that have no class, and their class name comes back
