@@ -97,6 +97,7 @@ Partial Public Class IC_TF
         ClearCtrl({D_DATE, L_STATUS, T_REF, T_REM, T_CLA, T_CLA_NAME, DGV}, True)
         T_LOC.Text = "Location"
         T_LOC_ALL.Text = "All Locations"
+        T_CUR.Text = P_DEF_CUR
         ' The integer is converted to the text "0".
         T_QOH.Text = 0
         T_QOH_ALL.Text = 0
