@@ -296,6 +296,35 @@ Public Class ICJobsTests
     End Sub
 
     <Fact>
+    Public Sub A_New_Document_Opened_After_One_In_Another_Currency_Is_Saved_In_The_Default_Currency()
+        WithStock(Sub()
+                      Dim Saved As New Dictionary(Of String, String)
+                      For Each Doc As Object() In New List(Of Object()) From {
+                              New Object() {"ic_tf", New Lib3.IC_TF, New Object() {"Item Id", "ICT-1", "Uom Id", "PCS", "Quantity", 5, "From Location Id", "ICT-A", "To Location Id", "ICT-B"}},
+                              New Object() {"ic_iu", New Lib3.IC_IU, New Object() {"Item Id", "ICT-1", "Uom Id", "PCS", "Quantity", 4, "Location Id", "ICT-A", "Usage Type", "Apply to GL Account"}},
+                              New Object() {"ic_icuom", New Lib3.IC_ICUOM, New Object() {"From Item Id", "ICT-1", "From Item Name", "Test item", "From Location Id", "ICT-A", "From Uom Id", "BOX", "Quantity", 1,
+                                                               "To Item Id", "ICT-2", "To Location Id", "ICT-B", "To Uom Id", "PCS", "Conversion Type", "Big To Small", "Conversion Factor", 12}},
+                              New Object() {"ic_ia", New Lib3.IC_IA, New Object() {"Item Id", "ICT-1", "Adjustment Type", "Quantity", "Uom Id", "PCS", "Location Id", "ICT-A", "Quantity", 5, "Cost", 4}},
+                              New Object() {"ic_ip", New Lib3.IC_IP, New Object() {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A", "Uom Id", "PCS", "Quantity", 4}}}
+                          InsertTable("dorvolio_" & Doc(0), "var_id", "ZZ-ICT", "var_desc", "ICJobsTests", "var_cur", "EUR", "dat_date", Today)
+                          Using Frm As Form = Doc(1)
+                              Frm.Show()
+                              CType(Ctl(Frm, "B_L"), Button).PerformClick()
+                              Assert.Equal("ZZ-ICT", Ctl(Frm, "T_ID").Text)
+                              NewDocument(Frm, Ctl(Frm, If(Doc(0) = "ic_ip", "DGV1", "DGV")), Doc(2))
+                              If Doc(0) = "ic_ip" Then
+                                  Dim Products As DataGridView = Ctl(Frm, "DGV2")
+                                  Products.Rows(Products.Rows.Add()).SetValues("Item", "ICT-2", "ICT-B", "PCS", 0, "Test product", Nothing, Nothing, 5, Nothing, Nothing, 100)
+                              End If
+                              Click(Frm, "M_SAVE")
+                              Saved(Doc(0)) = CStr(Scalar("SELECT COALESCE(MAX(var_cur), '') FROM dorvolio_" & Doc(0) & " WHERE var_id = '" & Ctl(Frm, "T_ID").Text & "' AND var_id <> 'ZZ-ICT'"))
+                          End Using
+                      Next
+                      Assert.Equal("ic_tf ic_iu ic_icuom ic_ia ic_ip: USD USD USD USD USD", String.Join(" ", Saved.Keys) & ": " & String.Join(" ", Saved.Values))
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CB_CAR_Posts_The_Advance_And_CB_CAC_Clears_What_Comes_Back()
         WithStock(Sub()
                       InsertTable("dorvolio_mt_emp", "var_id", "ICT-E", "var_name", "Test employee", "tin_inactive", 0)
