@@ -200,6 +200,21 @@ Public Class ICJobsTests
     End Sub
 
     <Fact>
+    Public Sub IC_IU_TEM_Saved_Again_Keeps_Who_Created_It_And_When()
+        WithStock(Sub()
+                      Using Frm As New Lib3.IC_IU_TEM
+                          NewDocument(Frm, Frm.DGV, {"Item Id", "ICT-1", "Uom Id", "PCS", "Quantity", 2})
+                          Click(Frm, "M_SAVE")
+                          Dim ID As String = Ctl(Frm, "T_ID").Text
+                          UpdateTable("dorvolio_ic_iu_form_1", {"var_id", "=", ID}, "var_create", "ICT-USER", "dat_create", #1/2/2020#)
+                          Ctl(Frm, "T_REF").Text = "Changed"
+                          Click(Frm, "M_SAVE")
+                          Assert.Equal({"Changed", "ICT-USER", "2020-01-02"}, Rows("SELECT var_name, var_create, DATE_FORMAT(dat_create, '%Y-%m-%d') FROM dorvolio_ic_iu_form_1 WHERE var_id = '" & ID & "'").Rows(0).ItemArray.Select(Function(V) CStr(V)).ToArray)
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IC_ICUOM_Converts_A_Box_Into_Twelve_Pieces_Of_Another_Item_At_The_Same_Cost()
         WithStock(Sub()
                       InsertTable("dorvolio_sl_ic_batch", "var_itemid", "ICT-1", "var_locid", "ICT-A", "int_batchno", 900002, "dou_qty", 24, "dou_cost", 3)
