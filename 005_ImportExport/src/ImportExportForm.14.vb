@@ -114,7 +114,7 @@ Partial Public Class SYS_IE
                        "- Column Number : " & SourceRows.Columns.IndexOf("Location ID") + 1 & vbNewLine & _
                        "- Record Number : " & SourceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
-            dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(10).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 Select y).FirstOrDefault
+            dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(10).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 AndAlso SysClass(NullOK(y.Item("Class ID"))) Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then
                 If SysClass(NullOK(dr_bk.Item("Class ID"))) = True Then
                     MsgBox("The class id: '" & NullOK(dr_bk.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
@@ -141,7 +141,7 @@ Partial Public Class SYS_IE
                        "- Record Number : " & SourceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
 
-            Dim RecordCount As Integer = ImportTable.Rows.Count : Dim ProcessedCount As Integer = 1 : Me.BeginInvoke(CType(Sub() System_Change(RecordCount, ProcessedCount, FormName), UiCallback))
+            Dim RecordCount As Integer = ImportTable.Rows.Count : Dim ProcessedCount As Integer = 1 : Dim Total As Integer = RecordCount : Dim CurrentStep As Integer = ProcessedCount : Me.BeginInvoke(CType(Sub() System_Change(Total, CurrentStep, FormName), UiCallback))
             ' SetAdded and SetModified throw unless a row is Unchanged, so the pending states must
             ' be cleared first. Rows that are never marked stay Unchanged, and Update skips them.
             ImportTable.AcceptChanges()
