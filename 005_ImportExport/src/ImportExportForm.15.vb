@@ -101,7 +101,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")})).Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")}) AndAlso SysClass(NullOK(c("Class ID")))).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 If SysClass(NullOK(_Entry("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet1." & vbNewLine & "- Column Number: " & DtSheet1.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet1.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
@@ -125,7 +125,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")})).Select(Function(c) c).FirstOrDefault
+            _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")}) AndAlso SysClass(NullOK(c("Class ID")))).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
                 If SysClass(NullOK(_Entry("Class ID"))) Then
                     MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet2." & vbNewLine & "- Column Number: " & DtSheet2.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet2.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
@@ -160,16 +160,17 @@ Partial Public Class SYS_IE
             Dim TotalRecords As Integer = DtSO.Rows.Count
             Dim ImportedCount As Integer = 1
             ' BeginInvoke queues the call on the UI thread and returns at once. The lambda holds
-            ' ImportedCount itself, not a copy, so the bar may show a later count than the one at
-            ' posting time.
-            Me.BeginInvoke(New ProgressCallback(Sub() InitialProgress(TotalRecords, ImportedCount)))
+            ' copies of the counts, so the bar shows the ones at posting time.
+            Dim FirstTotal As Integer = TotalRecords : Dim FirstStep As Integer = ImportedCount
+            Me.BeginInvoke(New ProgressCallback(Sub() InitialProgress(FirstTotal, FirstStep)))
             ' SetAdded and SetModified only work on rows in the Unchanged state. AcceptChanges
             ' puts every row there first.
             DtSO.AcceptChanges()
             Dim AddedCount As Integer = 0
             Dim AddSO As New List(Of Object)
             For Each RowSo As DataRow In DtSO.Rows
-                Me.BeginInvoke(New ProgressCallback(Sub() SetValueProgress(ImportedCount)))
+                Dim CurrentStep As Integer = ImportedCount
+                Me.BeginInvoke(New ProgressCallback(Sub() SetValueProgress(CurrentStep)))
                 ImportedCount += 1
                 'Check entry no ถ้ามีซ้ำจะ update ถ้าไม่มีจะ add 
                 If UpdateModeRadio.Checked = True Then
