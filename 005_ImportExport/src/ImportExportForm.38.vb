@@ -59,6 +59,7 @@ Partial Public Class SYS_IE
                 Public RowNumber As Integer
                 Public ExchangeRate As Double
                 Public GroupFirstRow As DataRow
+                Public GroupWhtFirstRow As DataRow
                 Public TotalDiscount As Double
                 Public VatDiscountTotal As Double
                 Public WhtDiscountTotal As Double
@@ -152,8 +153,8 @@ Partial Public Class SYS_IE
 
                         ' Withholding is spread the same way as VAT, from its own pool and
                         ' percentage, and only across rows flagged WHT.
-                        If Not IsNothing(GroupFirstRow) And CustomModule.ToBoolean(r1("WHT (0 OR 1)")) Then
-                            If RowList.IndexOf(r1) = RowList.IndexOf(GroupFirstRow) Then
+                        If Not IsNothing(GroupWhtFirstRow) And CustomModule.ToBoolean(r1("WHT (0 OR 1)")) Then
+                            If RowList.IndexOf(r1) = RowList.IndexOf(GroupWhtFirstRow) Then
                                 whtDiscountPercent = CustomModule.ToDouble(GroupWhtDiscountAmount * 100 / grandTotal, CustomModule.P_DEC_PER_SYS)
                                 whtDiscountAmount = GroupWhtDiscountAmount
                             Else
