@@ -89,6 +89,7 @@ Partial Public Class SYS_IE
             Totals.GroupDiscountAmount = Vat : Totals.GroupDiscountPercent = VatRate
             Totals.GroupWhtDiscountAmount = Wht : Totals.GroupWhtDiscountPercent = WhtRate
             Totals.GroupFirstRow = Totals.RowList.Where(AddressOf pq).LastOrDefault
+            Totals.GroupWhtFirstRow = Totals.RowList.Where(AddressOf pr).LastOrDefault
             Totals.NetDiscountTotal = FunDisc : Totals.NetVatDiscount = FunVat : Totals.NetWhtDiscount = FunWht
             Totals.RowNumber = 1
             Totals.RowList.ForEach(AddressOf Totals.AddOutputRow)
