@@ -99,12 +99,11 @@ Partial Public Class SYS_IE
     Public Sub EXP_RPT_M007D004()
         Try
             Dim fileInf As IO.FileInfo
-            Dim Rpt_ExcelPackage As ExcelPackage
             Dim Rpt_ExcelWorkbook As ExcelWorkbook
             Dim Rpt_ExcelWorkSheet1 As ExcelWorksheet
             Dim Rpt_ExcelWorkSheet2 As ExcelWorksheet
 
-            Rpt_ExcelPackage = New ExcelPackage()
+            Using Rpt_ExcelPackage As New ExcelPackage()
             Rpt_ExcelWorkbook = Rpt_ExcelPackage.Workbook
             ' Sheets are added in this order, so "Salary Resident" is the first tab.
             Rpt_ExcelWorkSheet1 = Rpt_ExcelWorkbook.Worksheets.Add("Salary Resident")
@@ -114,6 +113,7 @@ Partial Public Class SYS_IE
             '---Set Save And Path This Area---'
             fileInf = New IO.FileInfo(FilePath)
             Rpt_ExcelPackage.SaveAs(fileInf)
+            End Using
             CloseForm("export")
             ' The form closes first, and then the saved file opens in the application associated
             ' with its extension.
