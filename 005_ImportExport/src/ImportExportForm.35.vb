@@ -10,7 +10,7 @@ Partial Public Class SYS_IE
         Try
 
             Dim fi As FileInfo
-            Dim xlPackage As New ExcelPackage
+            Using xlPackage As New ExcelPackage
             Dim wb As ExcelWorkbook = xlPackage.Workbook
             Dim ws_resident As ExcelWorksheet = wb.Worksheets.Add("WHT_Resident")
             Dim ws_nonresident As ExcelWorksheet = wb.Worksheets.Add("WHT_Non_Resident")
@@ -22,6 +22,7 @@ Partial Public Class SYS_IE
             ' Saving comes before closing the dialog and opening the file, so a failed save skips
             ' both and reaches the error message.
             xlPackage.SaveAs(fi)
+            End Using
             CloseForm("export")
             System.Diagnostics.Process.Start(FilePath)
         Catch ex As Exception
