@@ -23,7 +23,7 @@ Partial Public Class SYS_IE
         Dim RecordCount As Integer
         Dim Values As String() = {"Date", "Rec / Inv/ Custom No.", "Suppliers", "VAT No.", "Description", "Qty", "Purchase", "Taxable Value", "VAT", "Taxable", "VAT", "Total (VAT Inclusive)", "PV/BV No."}
         Dim AlternateValues As String() = {"Date", "Rec / Inv / Custom No.", "Clients", "VAT No.", "Description", "Qty", "VAT Exempt Sales", "USD", "Custom Rate", "KHR", "Sale Value", "VAT", "Sale Value", "VAT", "Total (VAT Inclusive)"}
-        Dim pk As New ExcelPackage()
+        Using pk As New ExcelPackage()
         Dim wb As ExcelWorkbook = pk.Workbook
         Dim Worksheet As ExcelWorksheet = wb.Worksheets.Add(WS_NAME)
         For TableIndex As Integer = 0 To Data.Tables.Count - 1
@@ -573,6 +573,7 @@ Partial Public Class SYS_IE
         ' The workbook is saved to FilePath only after every table has been written.
         Dim newFile As New FileInfo(FilePath)
         pk.SaveAs(newFile)
+        End Using
         BeginInvoke(UpdMarq, "Report is completing...")
         ' The export form is closed before the saved file is opened.
         CloseForm("export")
