@@ -59,6 +59,34 @@ Public Class ImportExportTests
         End Try
     End Sub
 
+    ' Purchase orders (the order's Export and Import): a line that bears withholding tax but no VAT
+    ' takes the order's withholding tax, so the lines add up to the header.
+    <Fact>
+    Public Sub Purchase_Order_Import_Puts_The_Withholding_Tax_On_Its_Line()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV38", "var_name", "IE Vendor 38", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI38", "var_name", "IE Item 38", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI38", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_ap_po", "var_id", "IEPO38", "var_type", "Purchase Inventory", "var_venid", "IEV38", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper1", 10)
+        CustomModule.InsertTable("dorvolio_ap_po_det", "var_id", "IEPO38", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI38", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 10, "dou_amt", 20, "dou_net", 20, "tin_wht", 1)
+        Try
+            Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Export, ImportExport.SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "EXP_GENERAL", "IEPO38", "IEPO38")
+            CustomModule.DeleteTable("dorvolio_ap_po_det", {"var_id", "=", "IEPO38"})
+            CustomModule.DeleteTable("dorvolio_ap_po", {"var_id", "=", "IEPO38"})
+            Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Import, ImportExport.SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "ImportPurchaseOrders")
+            Assert.Equal({2.0, 2.0}, CustomModule.GetTable("dorvolio_ap_po", "dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEPO38"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({10.0, 2.0, 2.0}, CustomModule.GetTable("dorvolio_ap_po_det", "dou_taxper1, dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEPO38"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ap_po_det", {"var_id", "=", "IEPO38"})
+            CustomModule.DeleteTable("dorvolio_ap_po", {"var_id", "=", "IEPO38"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI38"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI38"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV38"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ''' <summary>Shows Dialog, sets FilePath (and the range) as OK does after the file dialog, then runs its worker Work.</summary>
     Private Shared Sub Run(Dialog As Form, FilePath As String, Work As String, ParamArray Range() As String)
         Using F As Form = Dialog
