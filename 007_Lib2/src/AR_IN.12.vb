@@ -48,7 +48,7 @@ Partial Public Class AR_IN
                         ' The end term's order is start sequence + number of terms - 1. For
                         ' example, sequence 3 with 2 terms gives order 4. A non-numeric cell
                         ' counts as 0.
-                        DT1 = GetTable("sch_term T1", "COALESCE(T1.var_id, ''), T1.dat_start, T1.dat_acc_end", Nothing, _
+                        DT1 = GetTable("sch_term T1", "COALESCE(T1.var_id, ''), T1.dat_end, T1.dat_acc_end", Nothing, _
                                        New Object() {"T1.var_term_type", "=", If(DT1.Rows.Count = 1, NullOK(DT1(0)(0)), ""), _
                                        "AND", "T1.int_order", "=", ToDouble(objRow.Cells("Sequence").Value, 0) + ToDouble(.Cells("Num. of Term").Value, 0) - 1}, Nothing, Nothing)
                         ' The end fields are filled only on a single match. Otherwise they are
