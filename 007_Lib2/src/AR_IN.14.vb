@@ -200,7 +200,7 @@ Partial Public Class AR_IN
                     Else
                         r.Cells("Disc %").Value = tu
                         r.Cells("Disc").Value = ToDouble(tu / 100 * iAmount, ua.P_DEC_AMT_FOR)
-                        ty = ToDouble(ty - ToDouble(r.Cells("Disc").Value, ua.P_DEC_AMT_FOR), 2)
+                        ty = ToDouble(ty - ToDouble(r.Cells("Disc").Value, ua.P_DEC_AMT_FOR), ua.P_DEC_AMT_FOR)
                     End If
                 End If
             End If
