@@ -346,6 +346,31 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Schedule_From_A_Term_Of_One_Remaining_Balance_Takes_All_The_Invoice_Owes()
+        WithSales(Sub()
+                      ' One payment of what is left, as the term screen stores its type.
+                      CustomModule.InsertTable("dorvolio_mt_pmt_term_sd", "var_id", "TAR-T", "int_id", 1, "var_period", "", "var_method", "Accrue Daily",
+                                               "var_type", "Remaining Balance", "var_cal_type", "", "int_term", 1, "dou_rate_per", 0, "var_desc", "AR test")
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      Using S As New Lib2.AR_PY_SD_LIS1
+                          C(S, "L_1").Text = Inv : C(S, "L_2").Tag = "TAR-C" : C(S, "L_3").Text = Today.ToString("dd-MMM-yyyy")
+                          C(S, "L_4").Text = "110.00" : C(S, "L_CUR1").Text = "USD"
+                          Answer(Sub()
+                                     S.Show()
+                                     S.Click_AutoGenenrate()
+                                 End Sub,
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_PY_SD_AUTO Then Return False
+                                     C(Box, "T_TERM").Text = "TAR-T"
+                                     CType(C(Box, "B_OK"), Button).PerformClick()
+                                     Return True
+                                 End Function)
+                      End Using
+                      Assert.Equal({"110|110|0"}, CustomModule.GetTable("dorvolio_ar_py_sd_det", "CONCAT_WS('|', dou_principal, dou_total, dou_balance_after)", "dat_date", {"var_id", "=", Inv}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schedule_Added_By_Hand_Spreads_The_Invoice_Over_Its_Instalments()
         WithSales(Sub()
                       Dim Inv As String = PostedInvoice(1, 100)
@@ -662,6 +687,26 @@ Public Class ARJobsTests
                       ' The unit back in at the 6 of the newest batch, and the next invoice takes it out at 6.
                       Assert.Equal({"1100|0|11", "4000|10|0", "2100|1|0", "1200|6|0", "5000|0|6"}, Journal("dorvolio_ar_cn", Cn))
                       Assert.Equal({"1100|11|0", "4000|0|10", "2100|0|1", "5000|6|0", "1200|0|6"}, Journal("dorvolio_ar_in", PostedInvoice(1, 10)))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Credit_Note_Deleted_Is_Logged_As_A_Deletion()
+        WithSales(Sub()
+                      Dim N As Lib2.AR_CN = Nothing
+                      Answer(Sub() N = New Lib2.AR_CN)
+                      Using N
+                          Answer(Sub()
+                                     NewDocument(N) : AddLine(N, 1, 10)
+                                     N.Click_Save()
+                                 End Sub)
+                          Dim Cn As String = C(N, "T_ID").Text
+                          Dim Last As Object = Scalar("SELECT COALESCE(MAX(int_id), 0) FROM dorvolio_user_log")
+                          ' Delete, its question answered Yes.
+                          Answer(Sub() N.Click_Delete())
+                          Assert.Equal("Deleted", Value("dorvolio_ar_cn", "var_status", "var_id", "=", Cn))
+                          Assert.Equal("Delete", CStr(Scalar("SELECT COALESCE(MAX(var_action), '') FROM dorvolio_user_log WHERE var_id = '" & Cn & "' AND int_id > " & CInt(Last))))
+                      End Using
                   End Sub)
     End Sub
 
