@@ -210,6 +210,7 @@ Partial Public Class CB_CAR
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW)
             End If
         End With
+        CP.Dispose()
     End Sub
 
     Public Sub Click_Copy_To()
