@@ -157,6 +157,7 @@ Partial Public Class CB_CAR
             .L_CUR3.Text = T_CUR.Text.Trim
             .ShowDialog()
         End With
+        DG.Dispose()
     End Sub
     Public Sub Click_Transaction(ByVal sender As ToolStripMenuItem)
         If sender Is M_T1 Then
@@ -213,6 +214,7 @@ Partial Public Class CB_CAR
                 ' just added.
                 MyAttachFile("CB_CAR\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
             End With
+            DG.Dispose()
         ElseIf sender Is M_HISTORY Then
             Click_History()
         ElseIf sender Is M_T1 Then
@@ -243,6 +245,7 @@ Partial Public Class CB_CAR
                     B_N.PerformClick()
                 End If
             End With
+            DG.Dispose()
         ElseIf sender Is B_EMP Then
             Dim DG As New DIALOG
             With DG
@@ -262,6 +265,7 @@ Partial Public Class CB_CAR
                         MyAddNewEmployee()
                 End Select
             End With
+            DG.Dispose()
         ElseIf sender Is B_METH Then
             Dim DG As New DIALOG
             With DG
@@ -278,6 +282,7 @@ Partial Public Class CB_CAR
                         MyAddNewMethod()
                 End Select
             End With
+            DG.Dispose()
         ElseIf sender Is B_ACC Then
             Dim DG As New DIALOG
             With DG
@@ -300,6 +305,7 @@ Partial Public Class CB_CAR
                         MyAddNewAccount(T_ACC)
                 End Select
             End With
+            DG.Dispose()
         ElseIf sender Is B_ACC_PRE Then
             Dim DG As New DIALOG
             With DG
@@ -317,6 +323,7 @@ Partial Public Class CB_CAR
                         MyAddNewAccount(T_ACC_PRE)
                 End Select
             End With
+            DG.Dispose()
         ElseIf sender Is B_CLA Then
             Dim DG As New DIALOG
             With DG
@@ -334,6 +341,7 @@ Partial Public Class CB_CAR
                         MyAddNewClass()
                 End Select
             End With
+            DG.Dispose()
         ElseIf sender Is B_RATE Then
             ' Opening the rate screen needs add permission on exchange rates.
             If MyPermission(FrmRep.GL_JE, Permission.Add, "MT_EXC_RAT") Then Exit Sub
@@ -354,6 +362,7 @@ Partial Public Class CB_CAR
                     Calculate_Master()
                 End If
             End With
+            DG.Dispose()
         End If
     End Sub
 
