@@ -154,6 +154,7 @@ Partial Public Class IC_IP
                 .ShowDialog()
                 ' The attachment state is refreshed after the dialog closes, whatever its result.
                 MyAttachFile("IC_IP\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
+                .Dispose()
             End With
         ElseIf sender Is M_CLOSE Then
             Me.Close()
@@ -188,6 +189,7 @@ Partial Public Class IC_IP
                             B_N.PerformClick()
                         End With
                     End If
+                    .Dispose()
                 End With
             ElseIf sender Is B_CLA Then
                 With New DIALOG
@@ -207,6 +209,7 @@ Partial Public Class IC_IP
                         Case System.Windows.Forms.DialogResult.Yes
                             MyAddNewClass(Nothing)
                     End Select
+                    .Dispose()
                 End With
             End If
         Catch ex As Exception
