@@ -36,6 +36,7 @@ Partial Public Class IC_IP
                             row.Cells("Lot Number").Value = r.Cells(1).Value
                         End If
                     End With
+                    w.Dispose()
 
                 Case "Item Id"
                     Dim w = New CustomClass.DIALOG
@@ -75,6 +76,7 @@ Partial Public Class IC_IP
                                 MyAddNewItem(True, row)
                         End Select
                     End With
+                    w.Dispose()
 
                 Case "Account Id"
                     Dim w = New CustomClass.DIALOG
@@ -93,6 +95,7 @@ Partial Public Class IC_IP
                                 MyAddNewAccount(row)
                         End Select
                     End With
+                    w.Dispose()
 
                 Case "Description"
                     ' Trailing spaces are trimmed going in and coming out. Cancelling leaves the
@@ -100,6 +103,7 @@ Partial Public Class IC_IP
                     Dim cellDesc = dgv.Rows(dgv.CurrentCell.RowIndex).Cells("Description")
                     Dim f As DESC = New DESC(NullOK(cellDesc.Value).TrimEnd)
                     If f.ShowDialog = DialogResult.OK Then cellDesc.Value = f.T_DESC.Text.TrimEnd
+                    f.Dispose()
 
                 Case "Location Id"
                     Dim w = New CustomClass.DIALOG
@@ -117,6 +121,7 @@ Partial Public Class IC_IP
                                 MyAddNewLocation(row)
                         End Select
                     End With
+                    w.Dispose()
 
                 Case "Class Id"
                     Dim w = New CustomClass.DIALOG
@@ -134,6 +139,7 @@ Partial Public Class IC_IP
                                 MyAddNewClass(row)
                         End Select
                     End With
+                    w.Dispose()
 
 
                 Case "Uom Id"
@@ -153,6 +159,7 @@ Partial Public Class IC_IP
                                 MyAddNewItem(False, row)
                         End Select
                     End With
+                    w.Dispose()
 
                 ' The Type list is shown as an embedded SHOW form rather than a modal dialog. Exit
                 ' Sub below skips EndEdit and Select, so focus stays in the popup until a choice
