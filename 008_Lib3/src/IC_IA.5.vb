@@ -146,6 +146,7 @@ Partial Public Class IC_IA
                 ' The attachment state is refreshed after the upload dialog closes, so newly added
                 ' files are reflected at once.
                 Call MyAttachFile("IC_IA\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
+                .Dispose()
             End With
         ElseIf sender Is M_CLOSE Then
             Me.Close()
@@ -174,6 +175,7 @@ Partial Public Class IC_IA
                             B_N.PerformClick()
                         End With
                     End If
+                    .Dispose()
                 End With
             ElseIf sender Is B_CLA Then
                 With New DIALOG
@@ -193,6 +195,7 @@ Partial Public Class IC_IA
                         Case Windows.Forms.DialogResult.Yes
                             Call MyAddNewClass(Nothing)
                     End Select
+                    .Dispose()
                 End With
             End If
         Catch ex As Exception
