@@ -47,6 +47,7 @@ Partial Public Class IC_ICUOM
                 ' state is refreshed for the record path "IC_ICUOM\<ID>".
                 MyAttachFile("IC_ICUOM\" & T_ID.Text.Trim, L_STATUS.Text.Trim, M_ATTACH)
             End With
+            MT.Dispose()
         Else
             If sender Is M_CLOSE Then Me.Close()
         End If
@@ -71,6 +72,7 @@ Partial Public Class IC_ICUOM
                         B_N.PerformClick()
                     End If
                 End With
+                D.Dispose()
                 '---------------------------------------------------------------------------------------------------
             Else
                 If sender Is B_CLA Then
@@ -94,6 +96,7 @@ Partial Public Class IC_ICUOM
                                 MyAddNewClass(Nothing)
                         End Select
                     End With
+                    D.Dispose()
                     '----------------------------------------------------------------------------------------------------------
                 End If
             End If
