@@ -37,6 +37,7 @@ Partial Public Class IC_IU
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
             End If
         End With
+        DIALOG.Dispose()
     End Sub
     Sub Click_Copy_To()
         T_ID.Text = "***NEW***"
@@ -142,6 +143,7 @@ Partial Public Class IC_IU
                 T_CLA_NAME.Text = .T_CLA_NAME.Text.Trim
             End If
         End With
+        _New.Dispose()
     End Sub
 
 End Class
