@@ -153,10 +153,10 @@ Partial Public Class AP_DN
             ' 4100 gives 51250.
             Dim tmpRate1 As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
             tsq = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * tmpRate1, P_DEC_AMT_FUN)
-            tCos = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * tmpRate1, P_DEC_AMT_FUN)
-            tTax = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * tmpRate1, P_DEC_AMT_FUN)
-            tTax1 = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * tmpRate1, P_DEC_AMT_FUN)
-            tNet = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * tmpRate1, P_DEC_AMT_FUN)
+            tCos = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * tmpRate1, P_DEC_AMT_FUN)
+            tTax = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * tmpRate1, P_DEC_AMT_FUN)
+            tTax1 = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * tmpRate1, P_DEC_AMT_FUN)
+            tNet = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * tmpRate1, P_DEC_AMT_FUN)
             '---------------------------------------------------------------------------------------
             If M_SAVE.Tag = "" Then
                 ' The details are written before the header. The stored dates use the picker's
