@@ -15,7 +15,7 @@ Partial Public Class AP_PO
 
                 ' With Tax_Bf_Disc the tax base is the gross amount, otherwise it is amount less
                 ' discount. Example: amount 1000, discount 100, VAT 7% gives base 900 and VAT 63.
-                Dim taxBase As Double = If(aat.aar.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, aat.aar.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, aat.aar.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, aat.aar.P_DEC_AMT_FOR), 2))
+                Dim taxBase As Double = If(aat.aar.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, aat.aar.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, aat.aar.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, aat.aar.P_DEC_AMT_FOR), aat.aar.P_DEC_AMT_FOR))
                 Dim vatAmount As Double, vatPercent As Double, whtAmount As Double, whtPercent As Double
                 ' A zero base gives zero tax and leaves aaj and aak untouched, which also avoids
                 ' dividing by zero in the percent formulas below.
@@ -63,8 +63,8 @@ Partial Public Class AP_PO
                 ' aan is the rate to the home currency. Example: a discount of 100 at 35.5 gives
                 ' 3550, rounded to P_DEC_AMT_FUN.
                 costFun = ToDouble(ToDouble(r.Cells(7).Value, aat.aar.P_DEC_COST_FOR) * aat.aan, aat.aar.P_DEC_COST_FUN)
-                amountFun = ToDouble(ToDouble(r.Cells(8).Value, aat.aar.P_DEC_COST_FOR) * aat.aan, aat.aar.P_DEC_AMT_FUN)
-                discountFun = ToDouble(ToDouble(r.Cells(10).Value, aat.aar.P_DEC_COST_FOR) * aat.aan, aat.aar.P_DEC_AMT_FUN)
+                amountFun = ToDouble(ToDouble(r.Cells(8).Value, aat.aar.P_DEC_AMT_FOR) * aat.aan, aat.aar.P_DEC_AMT_FUN)
+                discountFun = ToDouble(ToDouble(r.Cells(10).Value, aat.aar.P_DEC_AMT_FOR) * aat.aan, aat.aar.P_DEC_AMT_FUN)
                 vatFun = ToDouble(vatAmount * aat.aan, aat.aar.P_DEC_AMT_FUN)
                 whtFun = ToDouble(whtAmount * aat.aan, aat.aar.P_DEC_AMT_FUN)
                 ' aao, aap and aaq are reduced by each row's converted amount, so after all rows
@@ -98,8 +98,7 @@ Partial Public Class AP_PO
                 If other IsNot Nothing Then aav = other.aav
             End Sub
             ''' <summary>
-            ''' Same as aau but for GL rows: the amount is in cell 4 and the discount in cell 6, and
-            ''' the no-discount base is rounded to P_DEC_AMT_FOR instead of 2 places.
+            ''' Same as aau but for GL rows: the amount is in cell 4 and the discount in cell 6.
             ''' </summary>
             Public Sub aax(ByVal r As DataGridViewRow)
                 Dim amount As Double, amountFun As Double, discountFun As Double, vatFun As Double, whtFun As Double
