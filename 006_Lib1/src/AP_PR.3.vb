@@ -70,10 +70,10 @@ Partial Public Class AP_PR
             ' 410000, rounded to P_DEC_AMT_FUN places.
             Dim P_RATE1 As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
             Dim P_FUN_SUB As Double = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE1, P_DEC_AMT_FUN)
-            Dim P_FUN_DIS As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE1, P_DEC_AMT_FUN)
-            Dim P_FUN_VAT As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE1, P_DEC_AMT_FUN)
-            Dim P_FUN_WHT As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE1, P_DEC_AMT_FUN)
-            Dim P_FUN_NET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * P_RATE1, P_DEC_AMT_FUN)
+            Dim P_FUN_DIS As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE1, P_DEC_AMT_FUN)
+            Dim P_FUN_VAT As Double = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE1, P_DEC_AMT_FUN)
+            Dim P_FUN_WHT As Double = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE1, P_DEC_AMT_FUN)
+            Dim P_FUN_NET As Double = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * P_RATE1, P_DEC_AMT_FUN)
 
             If Me.M_SAVE.Tag = "" Then
                 ' Details are written before the header row, on insert and on update alike.
