@@ -283,6 +283,7 @@ Partial Public Class AP_DN
                         ' Changing the unit refetches the price for that item and unit pair.
                         Dim DEF_ARR = MyDefUomAndPrice(DGV_DET.Cells("Item Id").Value, DGV_DET.Cells("Uom Id").Value)
                         DGV_DET.Cells(7).Value = DEF_ARR(1)
+                        Calculate_Detail(7, DGV_DET.Index)
                     End If
                     SHOW.Close()
                 Case CTRL_KEYPRESS.T_AC
