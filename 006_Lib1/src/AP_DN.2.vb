@@ -137,7 +137,7 @@ Partial Public Class AP_DN
                         Dim r As DataGridViewRow = .DGV1.Rows(.DGV1.CurrentCell.RowIndex)
                         rr.Cells("Uom Id").Value = r.Cells(0).Value
                         ' Picking a UOM changes the price only for Purchase Inventory notes.
-                        If C_TYPE.Text.Trim = "Purchase Inventory" Then Dim Ll As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value) : rr.Cells(7).Value = Ll(1)
+                        If C_TYPE.Text.Trim = "Purchase Inventory" Then Dim Ll As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value) : rr.Cells(7).Value = Ll(1) : Calculate_Detail(7, rr.Index)
                     End If
                 End If
             End If
