@@ -278,6 +278,7 @@ Partial Public Class AP_PO
                                 Dim MyRow As System.Collections.Generic.List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value)
                                 ' The price is looked up again for the newly chosen unit.
                                 rr.Cells(7).Value = MyRow(1)
+                                Calculate_Detail(7, rr.Index)
                             End If
 
                         End With
