@@ -62,7 +62,7 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(4).Value))
+                            Where Not My_Line.IsNewRow AndAlso SysClass(NullOK(My_Line.Cells(4).Value)) AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(4).Value))
                             Select My_Line.Cells(4)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     ' A class not found among active classes blocks the save only when SysClass
@@ -167,7 +167,7 @@ Partial Public Class AP_PO
                 MyDT = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
                 MyDT.PrimaryKey = {MyDT.Columns(0)}
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
-                            Where Not My_Line.IsNewRow AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(3).Value))
+                            Where Not My_Line.IsNewRow AndAlso SysClass(NullOK(My_Line.Cells(3).Value)) AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(3).Value))
                             Select My_Line.Cells(3)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
                     If SysClass(NullOK(D_Result.Value)) Then
