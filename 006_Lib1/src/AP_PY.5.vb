@@ -125,10 +125,10 @@ Partial Public Class AP_PY
                 Dt_ACCOUNT = GetTable("dorvolio_mt_cla", "var_id", Nothing, {"tin_inactive", "=", 0}, Nothing, Nothing)
                 Dt_ACCOUNT.PrimaryKey = {Dt_ACCOUNT.Columns(0)}
 
-                ' Only the first row not found among active classes is tested with SysClass. Rows
-                ' after it are not examined.
+                ' The first row that SysClass returns True for and that is not found among active
+                ' classes is reported.
                 ER1 = (From R As DataGridViewRow In DGV.Rows
-                        Where Not R.IsNewRow AndAlso Dt_ACCOUNT.Rows.Contains(Nz(R.Cells(2).Value, "")) = False
+                        Where Not R.IsNewRow AndAlso SysClass(NullOK(R.Cells(2).Value)) AndAlso Dt_ACCOUNT.Rows.Contains(Nz(R.Cells(2).Value, "")) = False
                         Select R.Cells(2)).FirstOrDefault
 
                 If IsNothing(ER1) = False Then
