@@ -412,6 +412,74 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
+    Public Sub Payment_At_Entry_After_The_First_Was_Deleted_Makes_A_New_Payment()
+        WithMasters(Sub()
+                        Dim Id As String = PostedPurchase(10, 10)
+                        ' The purchase was paid at entry once, and that payment deleted.
+                        CustomModule.InsertTable("dorvolio_ap_py", "var_id", "APT-PYD", "var_type", "Apply to Purchase Invoice", "var_venid", "APT-V", "var_status", "Deleted", "tin_paid", 1, "var_accid", "1000", "var_prefix", Scalar("SELECT DORVOLIO_FUN_PREFIX_CUSTOM_DEF('ADMIN', 'AP-PY')"), "dou_amt", 110, "dou_net", 110, "var_cur", "USD", "dat_date", Now)
+                        CustomModule.InsertTable("dorvolio_ap_py_det", "var_id", "APT-PYD", "int_line", 1, "var_docid", Id, "dou_amt", 110)
+                        PayAtEntry(Id, Sub(Box) CType(Ctl(Box, "C_PAID"), CheckBox).Checked = True)
+                        ' A new payment of the whole 110 is posted and settles the purchase; the deleted one stays as it was.
+                        Assert.Equal("Fully Paid|Posted|110|0", Scalar("SELECT CONCAT(I.var_pmtstatus, '|', P.var_status, '|', P.dou_amt + 0, '|', P.var_id = 'APT-PYD') FROM dorvolio_ap_in I JOIN dorvolio_ap_py_det D ON D.var_docid = I.var_id JOIN dorvolio_ap_py P ON P.var_id = D.var_id WHERE I.var_id = '" & Id & "' AND P.var_status <> 'Deleted'"))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Save_Refuses_An_Invalid_Line_Class_Below_A_Line_Without_Class()
+        WithMasters(Sub()
+                        For Each F As Object In {New Lib1.AP_DN, New Lib1.AP_IN, New Lib1.AP_PO}
+                            Using CType(F, Form)
+                                F.Show()
+                                F.Click_New()
+                                CType(Ctl(F, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                                CType(Ctl(F, "T_VEN"), TextBox).Text = "APT-V"
+                                ' Line 1 has no class (none is required), line 2 a class that does not exist.
+                                Line(Ctl(F, "DGV"), "Account Id", "4300", "Amount", 40, "Class Id", "")
+                                Line(Ctl(F, "DGV"), "Account Id", "4300", "Amount", 20, "Class Id", "APT-NONE")
+                                F.Calculate_Detail(4, 0)
+                                F.Calculate_Detail(4, 1)
+                                F.Calculate_Tax()
+                                Dim Said As String = String.Join(" ", Answer(AddressOf F.Click_Save))
+                                Assert.Equal(F.GetType.Name & "|True|0", F.GetType.Name & "|" & Said.Contains("Class") & "|" &
+                                             Scalar("SELECT (SELECT COUNT(*) FROM dorvolio_ap_dn WHERE var_venid = 'APT-V') + (SELECT COUNT(*) FROM dorvolio_ap_in WHERE var_venid = 'APT-V') + (SELECT COUNT(*) FROM dorvolio_ap_po WHERE var_venid = 'APT-V')"))
+                            End Using
+                        Next
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_In_A_Currency_Of_Whole_Costs_Converts_The_Amounts_It_Stores()
+        WithMasters(Sub()
+                        Try
+                            Sql("INSERT INTO dorvolio_mt_cur (var_id, var_name, var_type, tin_inactive, tin_default) VALUES ('APX', 'AP test money', 'Home To Foreign', 0, 0)")
+                            Sql("INSERT INTO dorvolio_sys_decimal (var_id, int_amt, int_rate, int_per, int_qty, int_cost, int_price) VALUES ('APX', 2, 4, 2, 2, 0, 2)")
+                            Sql("CALL DORVOLIO_PRO_UPDATE_CUR_RATE('APX', 2)")
+                            Sql("UPDATE dorvolio_mt_ven SET var_cur = 'APX' WHERE var_id = 'APT-V'")
+                            ' One piece at 12 with 10% VAT: VAT 1.20 and total 13.20 (costs in whole units, amounts in cents), in dollars at 2 to the dollar.
+                            Dim Id As String = PostedPurchase(1, 12, Currency:="APX")
+                            Assert.Equal("1.2|13.2|0.6|6.6", Scalar("SELECT CONCAT(dou_taxdol + 0, '|', dou_net + 0, '|', dou_funtaxdol + 0, '|', dou_funnet + 0) FROM dorvolio_ap_in WHERE var_id = '" & Id & "'"))
+                        Finally
+                            Sql("DELETE FROM dorvolio_mt_cur_rate WHERE var_id = 'APX'") : Sql("DELETE FROM dorvolio_sys_decimal WHERE var_id = 'APX'") : Sql("DELETE FROM dorvolio_mt_cur WHERE var_id = 'APX'")
+                        End Try
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Payment_Grid_Without_Lines_Takes_The_Delete_Key()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_PY
+                            F.Show()
+                            CType(Ctl(F, "M_NEW"), ToolStripMenuItem).PerformClick()
+                            CType(Ctl(F, "C_TYPE"), ComboBox).SelectedItem = "Apply to Purchase Invoice"
+                            Dim G As DataGridView = Ctl(F, "DGV")
+                            ' The vendor owes nothing: no lines, so no current cell.
+                            Assert.Equal(0, G.Rows.Count)
+                            F.DGV_KeyDown(G, New KeyEventArgs(Keys.Delete))
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Purchase_Paid_From_A_Cash_Advance_Is_Settled_Against_The_Advance()
         WithMasters(Sub()
                         Sql("DELETE FROM dorvolio_cb_car WHERE var_id = 'APT-CAR'")
