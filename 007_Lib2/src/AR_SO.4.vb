@@ -83,10 +83,10 @@ Partial Public Class AR_SO
             ' Each amount is rounded once before conversion and again to P_DEC_AMT_FUN afterwards.
             ' For example, a subtotal of 100.00 at rate 4100 gives 410000.
             MYCOST_1 = ToDouble(ToDouble(T_SUB.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
-            MYQTY_1 = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
-            MYQTY_3 = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
-            MYCOST_2 = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
-            MYCOST_4 = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_COST_FOR) * RATE, P_DEC_AMT_FUN)
+            MYQTY_1 = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
+            MYQTY_3 = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
+            MYCOST_2 = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
+            MYCOST_4 = ToDouble(ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR) * RATE, P_DEC_AMT_FUN)
 
             If M_SAVE.Tag = "" Then
 
