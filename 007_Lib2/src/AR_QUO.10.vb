@@ -129,8 +129,8 @@ Partial Public Class AR_QUO
                 costFun = ToDouble(ToDouble(r.Cells(7).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, FRM.FRM.P_DEC_COST_FUN)
                 otherCostFun = ToDouble(ToDouble(r.Cells(18).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, FRM.FRM.P_DEC_COST_FUN)
 
-                amtFun = ToDouble(ToDouble(r.Cells(8).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
-                discFun = ToDouble(ToDouble(r.Cells(10).Value, FRM.FRM.P_DEC_COST_FOR) * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
+                amtFun = ToDouble(ToDouble(r.Cells(8).Value, FRM.FRM.P_DEC_AMT_FOR) * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
+                discFun = ToDouble(ToDouble(r.Cells(10).Value, FRM.FRM.P_DEC_AMT_FOR) * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
 
                 vatAmtFun = ToDouble(vatAmt * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
                 whtAmtFun = ToDouble(whtAmt * FRM.DIS_RATE, CInt(FRM.FRM.P_DEC_AMT_FUN))
