@@ -91,8 +91,8 @@ Partial Public Class AR_RET
                 d2 = ToDouble(ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
 
                 d4 = ToDouble(ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
-                d5 = ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
-                d1 = ToDouble(ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                d5 = ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                d1 = ToDouble(ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
 
                 d3 = ToDouble(vatAmount * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
 
