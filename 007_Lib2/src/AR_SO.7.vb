@@ -150,7 +150,7 @@ Partial Public Class AR_SO
                     ' Editing the foreign total works the unit price back as total / quantity.
                     ' Example: a total of 100 with quantity 4 gives 25.
                     If ColInd = 8 Then 'TOTAL_FRN
-                        Row.Cells(7).Value = ToDouble(ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR) / GROSS, P_DEC_COST_FOR)
+                        If GROSS <> 0 Then Row.Cells(7).Value = ToDouble(ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR) / GROSS, P_DEC_COST_FOR)
                         TOTAL = ToDouble(Row.Cells(8).Value, P_DEC_AMT_FOR)
                     Else
                         Row.Cells(8).Value = TOTAL
@@ -235,8 +235,8 @@ Partial Public Class AR_SO
         ' Net is subtotal minus discount plus VAT plus WHT. Example: 1000 - 50 + 72.10 + 30 =
         ' 1052.10.
         Net = ToDouble(T_SUB.T_1.Text.Trim - T_DISC.T_1.Text.Trim + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-        ' Here the rate is used as typed, with no fallback to 1.
-        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(Net * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
+        ' A rate of zero or less is treated as 1, the same as when the order is saved.
+        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(Net * If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)), P_DEC_AMT_FUN)
         T_TOTAL.T_1.Text = ToDoubleFormat(Net, P_DEC_AMT_FOR)
 
         T_PAID.T_1.Text = ToDoubleFormat(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR)
