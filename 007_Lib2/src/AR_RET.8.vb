@@ -138,7 +138,7 @@ Partial Public Class AR_RET
                     ' Editing the amount works the unit cost back out. Editing any other column
                     ' works the amount out from qty times cost.
                     If ColInd = 8 Then
-                        DG.Cells(7).Value = ToDouble(ToDouble(DG.Cells(8).Value, P_DEC_AMT_FOR) / DP, P_DEC_COST_FOR)
+                        If DP <> 0 Then DG.Cells(7).Value = ToDouble(ToDouble(DG.Cells(8).Value, P_DEC_AMT_FOR) / DP, P_DEC_COST_FOR)
                         CO = ToDouble(DG.Cells(8).Value, P_DEC_AMT_FOR)
                     Else
                         DG.Cells(8).Value = CO
@@ -192,9 +192,8 @@ Partial Public Class AR_RET
         ' For example, sub 100.00, less discount 5.00, plus VAT 9.50 and ST 0 gives a total of
         ' 104.50.
         Dim TT_TOTAL As Double = ToDouble(TT_SUB - TT_DISC + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-        ' The rate is used as it stands here, with no fallback to 1. A zero rate gives a home
-        ' total of 0.
-        Me.T_TOTAL_FUN.T_1.Text = ToDoubleFormat(TT_TOTAL * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
+        ' A rate of zero or less is treated as 1, the same as when the return is saved.
+        Me.T_TOTAL_FUN.T_1.Text = ToDoubleFormat(TT_TOTAL * If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)), P_DEC_AMT_FUN)
         T_TOTAL.T_1.Text = ToDoubleFormat(TT_TOTAL, P_DEC_AMT_FOR)
         T_PAID.T_1.Text = ToDoubleFormat(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR)
         ' Balance is the total less the amount applied, as loaded in Pagination.
