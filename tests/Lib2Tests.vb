@@ -71,6 +71,48 @@ Public Class Lib2Tests
     End Sub
 
     <Fact>
+    Public Sub Quotation_Amount_Typed_On_A_Line_Of_No_Quantity_Keeps_The_Price()
+        Using Q As Lib2.AR_QUO = Quotation({"A", 0.0, 0.0, Nothing, Nothing})
+            Dim R As DataGridViewRow = Q.DGV.Rows(0)
+            R.Cells("Qty").Value = 0.0 : R.Cells("Price").Value = 5.0 : R.Cells("Amount").Value = 100.0
+            Q.Calculate_Detail(8, 0)
+            Assert.Equal(5.0, CDbl(R.Cells("Price").Value))
+            Assert.Equal(100.0, CDbl(R.Cells("Net").Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Quotation_Discount_And_ST_Taken_On_Lines_Of_No_Amount_Stay_Numbers()
+        Using Q As Lib2.AR_QUO = Quotation({"A", 0.0, 0.0, Nothing, Nothing})
+            ' The discount dialog is answered OK as it opens, empty.
+            TestDb.Answer(Sub() Q.B_DISC_Click(Member(Q, "B_DISC"), EventArgs.Empty))
+            Assert.Equal("0", CType(Member(Q, "TXT_HIDE"), TextBox())(0).Text)
+            Assert.Equal("Disc. (0%)", CType(Member(Q, "L_DISC"), Label).Text)
+            Assert.Equal(0.0, CDbl(Q.DGV.Rows(0).Cells("Disc").Value))
+            ' So is the ST taken on them.
+            TestDb.Answer(Sub() Q.B_DISC_Click(Member(Q, "B_WHT"), EventArgs.Empty))
+            Assert.Equal("0", CType(Member(Q, "TXT_HIDE"), TextBox())(2).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Refund_Takes_The_Delete_Key_On_Its_Empty_Grid()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        TestDb.Connect()
+        If CustomModule.F Is Nothing Then CustomModule.F = New Form With {.IsMdiContainer = True}
+        Dim F As Lib2.AR_RF = Nothing
+        TestDb.CloseMessages(Sub() F = New Lib2.AR_RF)
+        Using F
+            TestDb.CloseMessages(Sub()
+                                     F.Show() : F.Click_New()
+                                 End Sub)
+            Dim G As DataGridView = Member(F, "DGV")
+            Assert.Null(G.CurrentCell)
+            F.DGV_KeyDown(G, New KeyEventArgs(Keys.Delete))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Invoice_Receipt_Takes_What_Other_Receipts_And_The_Discount_Leave_Open()
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         TestDb.Connect()
