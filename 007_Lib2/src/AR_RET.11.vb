@@ -157,7 +157,7 @@ Partial Public Class AR_RET
 
                 End Select
             Case Keys.Delete
-                Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
+                If DGV.CurrentCell IsNot Nothing Then Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
             Case Else
 
         End Select
