@@ -11,7 +11,7 @@ Imports ImportExport
 ''' </summary>
 Public Class ImportExportJobsTests
 
-    Private Shared Sub Run(Dialog As Form, FilePath As String, Work As String, ParamArray Range() As String)
+    Friend Shared Sub Run(Dialog As Form, FilePath As String, Work As String, ParamArray Range() As String)
         Using F As Form = Dialog
             F.Show()
             F.GetType().GetField("FilePath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, FilePath)

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports OfficeOpenXml
 Imports Xunit
 
@@ -43,10 +42,10 @@ Public Class ImportExportTests
         CustomModule.InsertTable("dorvolio_ap_dn", "var_id", "IEDN41", "var_type", "Purchase Inventory", "var_venid", "IEV41", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper1", 10)
         CustomModule.InsertTable("dorvolio_ap_dn_det", "var_id", "IEDN41", "int_line", 1, "var_itemid", "IEI41", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 10, "dou_amt", 20, "dou_net", 20, "tin_wht", 1)
         Try
-            Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Export, ImportExport.SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "EXP_GENERAL", "IEDN41", "IEDN41")
+            ImportExportJobsTests.Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Export, ImportExport.SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "EXP_GENERAL", "IEDN41", "IEDN41")
             CustomModule.DeleteTable("dorvolio_ap_dn_det", {"var_id", "=", "IEDN41"})
             CustomModule.DeleteTable("dorvolio_ap_dn", {"var_id", "=", "IEDN41"})
-            Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Import, ImportExport.SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "ImportApDebitNotes")
+            ImportExportJobsTests.Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Import, ImportExport.SYS_IE.FORM_NAME.AP_DN, "debit note"), FilePath, "ImportApDebitNotes")
             Assert.Equal({2.0, 2.0}, CustomModule.GetTable("dorvolio_ap_dn", "dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEDN41"}, Nothing, Nothing).Rows(0).ItemArray)
             Assert.Equal({10.0, 2.0, 2.0}, CustomModule.GetTable("dorvolio_ap_dn_det", "dou_taxper1, dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEDN41"}, Nothing, Nothing).Rows(0).ItemArray)
         Finally
@@ -71,10 +70,10 @@ Public Class ImportExportTests
         CustomModule.InsertTable("dorvolio_ap_po", "var_id", "IEPO38", "var_type", "Purchase Inventory", "var_venid", "IEV38", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper1", 10)
         CustomModule.InsertTable("dorvolio_ap_po_det", "var_id", "IEPO38", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI38", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 10, "dou_amt", 20, "dou_net", 20, "tin_wht", 1)
         Try
-            Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Export, ImportExport.SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "EXP_GENERAL", "IEPO38", "IEPO38")
+            ImportExportJobsTests.Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Export, ImportExport.SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "EXP_GENERAL", "IEPO38", "IEPO38")
             CustomModule.DeleteTable("dorvolio_ap_po_det", {"var_id", "=", "IEPO38"})
             CustomModule.DeleteTable("dorvolio_ap_po", {"var_id", "=", "IEPO38"})
-            Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Import, ImportExport.SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "ImportPurchaseOrders")
+            ImportExportJobsTests.Run(New ImportExport.SYS_IE(ImportExport.SYS_IE.IMP_EXP.Import, ImportExport.SYS_IE.FORM_NAME.AP_PO, "purchase order"), FilePath, "ImportPurchaseOrders")
             Assert.Equal({2.0, 2.0}, CustomModule.GetTable("dorvolio_ap_po", "dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEPO38"}, Nothing, Nothing).Rows(0).ItemArray)
             Assert.Equal({10.0, 2.0, 2.0}, CustomModule.GetTable("dorvolio_ap_po_det", "dou_taxper1, dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEPO38"}, Nothing, Nothing).Rows(0).ItemArray)
         Finally
@@ -85,25 +84,6 @@ Public Class ImportExportTests
             CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV38"})
             File.Delete(FilePath)
         End Try
-    End Sub
-
-    ''' <summary>Shows Dialog, sets FilePath (and the range) as OK does after the file dialog, then runs its worker Work.</summary>
-    Private Shared Sub Run(Dialog As Form, FilePath As String, Work As String, ParamArray Range() As String)
-        Using F As Form = Dialog
-            F.Show()
-            F.GetType().GetField("FilePath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, FilePath)
-            If Range.Length = 2 Then
-                F.GetType().GetField("RangeFrom", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, Range(0))
-                F.GetType().GetField("RangeTo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, Range(1))
-            End If
-            TestDb.CloseMessages(Sub()
-                                     CallByName(F, Work, CallType.Method)
-                                     Dim Until As Date = Now.AddSeconds(10)
-                                     While F.Visible AndAlso Now < Until
-                                         Application.DoEvents()
-                                     End While
-                                 End Sub)
-        End Using
     End Sub
 
 End Class
