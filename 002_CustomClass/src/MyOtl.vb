@@ -60,8 +60,6 @@ Public Class MyOtl
         Dim IMG_PATH = If(DAT_START = Nothing, Application.StartupPath & "\File\IMG\SYS_MENU\OTL_DEF.PNG", Application.StartupPath & "\File\IMG\SYS_MENU\OTL_DEF_BUSY.PNG")
         If FileExists(IMG_PATH) Then
             Dim IMG1 As Bitmap = SafeImageFromFile(IMG_PATH)
-            Dim IMG2 As Bitmap = GET_IMG(IMG1)
-            Dim TB As New TextureBrush(IMG2)
             ' The image is centred in the area above the bands.
             Dim IMG_X As Integer = Width / 2 - IMG1.Width / 2, IMG_Y As Integer = ((Height - S1.Height * 3 - 2) / 2) - IMG1.Height / 2
             pe.Graphics.DrawImage(IMG1, IMG_X, IMG_Y)
@@ -74,19 +72,9 @@ Public Class MyOtl
                     pe.Graphics.DrawString(CUS_COUNT, Font, CB, New Rectangle(0, IMG_Y, IMG_X, IMG1.Height), S)
                 End Using
             End If
-            TB.Dispose()
-            IMG2.Dispose()
             IMG1.Dispose()
         End If
     End Sub
-    Private Function GET_IMG(ByVal B As Bitmap) As Bitmap
-        Dim B2 As Bitmap = New Bitmap(B), B3 As New Bitmap(50, 50), G As Graphics = Graphics.FromImage(B3)
-        G.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-        G.DrawImage(B2, 0, 0, B3.Width, B3.Height)
-        G.Dispose()
-        B2.Dispose()
-        Return B3
-    End Function
     Protected Overrides Sub OnClick(e As System.EventArgs)
         Dim OTL_SEL As CTR_OTL = Me.Parent.Parent
         ' The details are reloaded on every click, before cloning, so the selected copy carries
