@@ -321,7 +321,7 @@ Partial Public Module CustomModule
         DateTo.Value = T1
     End Sub
 
-    Private Function SysConfig(ID As String) As String
+    Public Function SysConfig(ID As String) As String
         Dim Dt As DataTable = GetTable("dorvolio_sys_config", "var_name", Nothing, {"var_id", "=", ID}, Nothing, Nothing)
         Return If(Dt.Rows.Count = 0, "", NullOK(Dt.Rows(0)(0)))
     End Function

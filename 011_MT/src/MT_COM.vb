@@ -187,9 +187,7 @@ Public Class MT_COM
 #Region "Load Image from Computer"
 
     Sub MyAttachCTMS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CTMS_ATTACH.Click
-        Dim IMG_PATH As String = ""
-        Dim TB As DataTable = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", , New Object() {"var_id", "=", "IMG_PATH"})
-        If TB.Rows.Count > 0 Then IMG_PATH = TB.Rows(0).Item(0)
+        Dim IMG_PATH As String = SysConfig("IMG_PATH")
 
         If DirectoryExists(IMG_PATH) = True Then
             Dim OFD As New OpenFileDialog

@@ -294,9 +294,7 @@ Partial Public Class MT_CUS
         ' This takes the first row of the IMG_PATH setting, or an empty path if there is none. The
         ' configured folder only decides whether attaching is allowed. The picture itself is
         ' always copied under the startup folder.
-        Dim sPath As String = ""
-        Dim TB As DataTable = GetTable("dorvolio_sys_config", "COALESCE(var_name,'')", Nothing, {"var_id", "=", "IMG_PATH"}, Nothing, Nothing)
-        If TB.Rows.Count > 0 Then sPath = CStr(TB(0)(0))
+        Dim sPath As String = SysConfig("IMG_PATH")
         If DirectoryExists(sPath) = True Then
             Dim _OFD As New OpenFileDialog()
             _OFD.Filter = "(Image Files)|*.jpg;*.jpeg;*.jpe;*.png;*.bmp;*.gif;*.ico|JPEG |*.jpg;*.jpeg;*.jpe|PNG |*.png|BMP |*.bmp|GIF |*.gif|ICO |*.ico"
