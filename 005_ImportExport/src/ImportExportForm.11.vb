@@ -82,11 +82,8 @@ Partial Public Class SYS_IE
 
                 dr = .DtSheet1.Rows.Cast(Of DataRow).Where(Function(r) .Validate8(r) AndAlso CustomModule.SysClass(CustomModule.NullOK(r("Class ID")))).Select(AddressOf SelectClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
-                    ' A missing class is an error only when SysClass returns True for that id.
-                    ' Otherwise the row passes.
-                    If CustomModule.SysClass(CustomModule.NullOK(dr("Class ID"))) Then
-                        MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
-                    End If
+                    ' The query above takes only rows for which SysClass returns True.
+                    MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
                 End If
 
                 dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate9).Select(AddressOf SelectLocationRow).FirstOrDefault
@@ -94,9 +91,7 @@ Partial Public Class SYS_IE
 
                 dr = .DtSheet2.Rows.Cast(Of DataRow).Where(Function(r) .Validate10(r) AndAlso CustomModule.SysClass(CustomModule.NullOK(r("Class ID")))).Select(AddressOf SelectDetailClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
-                    If CustomModule.SysClass(CustomModule.NullOK(dr("Class ID"))) Then
-                        MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & CStr(.DtSheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
-                    End If
+                    MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & CStr(.DtSheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
                 End If
 
                 dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate11).Select(AddressOf SelectItemRow).FirstOrDefault

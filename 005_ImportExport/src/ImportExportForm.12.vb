@@ -130,15 +130,12 @@ Partial Public Class SYS_IE
                 DR = .ReceiptRows.Rows.Cast(Of DataRow).Where(Function(r) .IsUnknownClass(r) AndAlso SysClass(NullOK(r("Class ID")))).Select(AddressOf SelectClassRow).FirstOrDefault
 
                 If Not IsNothing(DR) Then
-                    ' An unknown class is rejected only when SysClass returns True for it.
-                    ' Otherwise the import continues.
-                    If SysClass(NullOK(DR("Class ID"))) Then
-                        MsgBox("The class id: '" & NullOK(DR("Class ID")) & "' is not found in Sheet1." & _
-                               vbNewLine & "- Column Number: " & .ReceiptRows.Columns.IndexOf("Class ID") + 1 & _
-                               vbNewLine & "- Record Number: " & .ReceiptRows.Rows.IndexOf(DR) + 2, MsgBoxStyle.Exclamation, AppMsg)
-                        EndProcess()
-                        Exit Sub
-                    End If
+                    ' The query above takes only rows for which SysClass returns True.
+                    MsgBox("The class id: '" & NullOK(DR("Class ID")) & "' is not found in Sheet1." & _
+                           vbNewLine & "- Column Number: " & .ReceiptRows.Columns.IndexOf("Class ID") + 1 & _
+                           vbNewLine & "- Record Number: " & .ReceiptRows.Rows.IndexOf(DR) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                    EndProcess()
+                    Exit Sub
                 End If
 
                 DR = .LocationTable.Rows.Cast(Of DataRow).Where(AddressOf .IsUnknownLocation).Select(AddressOf SelectLocationRow).FirstOrDefault
@@ -154,13 +151,11 @@ Partial Public Class SYS_IE
                 DR = .LocationTable.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissing(r) AndAlso SysClass(NullOK(r("Class ID")))).Select(AddressOf SelectDetailClassRow).FirstOrDefault
 
                 If Not IsNothing(DR) Then
-                    If SysClass(NullOK(DR("Class ID"))) Then
-                        MsgBox("The class id: '" & NullOK(DR("Class ID")) & "' is not found in Sheet2." & _
-                               vbNewLine & "- Column Number: " & .LocationTable.Columns.IndexOf("Class ID") + 1 & _
-                               vbNewLine & "- Record Number: " & .LocationTable.Rows.IndexOf(DR) + 2, MsgBoxStyle.Exclamation, AppMsg)
-                        EndProcess()
-                        Exit Sub
-                    End If
+                    MsgBox("The class id: '" & NullOK(DR("Class ID")) & "' is not found in Sheet2." & _
+                           vbNewLine & "- Column Number: " & .LocationTable.Columns.IndexOf("Class ID") + 1 & _
+                           vbNewLine & "- Record Number: " & .LocationTable.Rows.IndexOf(DR) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                    EndProcess()
+                    Exit Sub
                 End If
 
                 DR = .LocationTable.Rows.Cast(Of DataRow).Where(AddressOf .IsUnknownAccount).Select(AddressOf SelectAccountRow).FirstOrDefault

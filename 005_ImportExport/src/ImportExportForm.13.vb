@@ -88,14 +88,11 @@ Partial Public Class SYS_IE
                 End If
                 dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissing).Where(Function(dr) SysClass(NullOK(dr("Class ID")))).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
-                    ' Every row that fails ClassMissing reaches SysClass. A row for which SysClass
-                    ' returns False does not stop the import.
-                    If SysClass(NullOK(dr_find("Class ID"))) Then
-                        msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet1." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
-                        MsgBox(String.Concat(msg), 48, AppMsg)
-                        EndProcess()
-                        Exit Sub
-                    End If
+                    ' The query above takes only rows for which SysClass returns True.
+                    msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet1." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
+                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    EndProcess()
+                    Exit Sub
                 End If
                 dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .LocationMissing).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
@@ -106,12 +103,10 @@ Partial Public Class SYS_IE
                 End If
                 dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissingForItem).Where(Function(dr) SysClass(NullOK(dr("Class ID")))).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
-                    If SysClass(NullOK(dr_find("Class ID"))) Then
-                        msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number: ", .ReceiptTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
-                        MsgBox(String.Concat(msg), 48, AppMsg)
-                        EndProcess()
-                        Exit Sub
-                    End If
+                    msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number: ", .ReceiptTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
+                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    EndProcess()
+                    Exit Sub
                 End If
                 dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .IsNewPurchaseItem).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then

@@ -116,11 +116,9 @@ Partial Public Class SYS_IE
             End If
             dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(10).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 AndAlso SysClass(NullOK(y.Item("Class ID"))) Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then
-                If SysClass(NullOK(dr_bk.Item("Class ID"))) = True Then
-                    MsgBox("The class id: '" & NullOK(dr_bk.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
-                               "- Column Number: " & SourceRows.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
-                               "- Record Number: " & SourceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
-                End If
+                MsgBox("The class id: '" & NullOK(dr_bk.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
+                           "- Column Number: " & SourceRows.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
+                           "- Record Number: " & SourceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
             dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(11).Select("idno = '" & NullOK(y.Item("Account ID")).Trim & "'").Length = 0 Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then

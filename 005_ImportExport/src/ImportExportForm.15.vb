@@ -103,11 +103,9 @@ Partial Public Class SYS_IE
 
             _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")}) AndAlso SysClass(NullOK(c("Class ID")))).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
-                If SysClass(NullOK(_Entry("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet1." & vbNewLine & "- Column Number: " & DtSheet1.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet1.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet1." & vbNewLine & "- Column Number: " & DtSheet1.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet1.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
             'Term
             _Entry = DtSheet1.Rows.Cast(Of DataRow).Where(Function(c) c("Term") IsNot DBNull.Value AndAlso c("Term").ToString IsNot Nothing AndAlso Not c("Term").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_pmt_term", {"var_id"}, {c("Term")})).Select(Function(c) c).FirstOrDefault
@@ -127,11 +125,9 @@ Partial Public Class SYS_IE
 
             _Entry = DtSheet2.Rows.Cast(Of DataRow).Where(Function(c) c("Class ID") IsNot DBNull.Value AndAlso c("Class ID").ToString IsNot Nothing AndAlso Not c("Class ID").ToString = "" AndAlso Not ExistRecord("dorvolio_mt_cla", {"var_id"}, {c("Class ID")}) AndAlso SysClass(NullOK(c("Class ID")))).Select(Function(c) c).FirstOrDefault
             If Not IsNothing(_Entry) Then
-                If SysClass(NullOK(_Entry("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet2." & vbNewLine & "- Column Number: " & DtSheet2.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet2.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                MsgBox("The class id: '" & NullOK(_Entry("Class ID")) & "' is not found in Sheet2." & vbNewLine & "- Column Number: " & DtSheet2.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: " & DtSheet2.Rows.IndexOf(_Entry) + 2, MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
 
             ' An empty Account ID passes. Only a filled one must exist with int_status 1 and

@@ -119,15 +119,12 @@ Partial Public Class SYS_IE
             '----------------- Excel Sheet 1 --------------------------
             dr = ThreadFunction.LineTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsClassMissing(p) AndAlso SysClass(NullOK(p("Class ID")))).Select(Function(p) p).FirstOrDefault
             If Not IsNothing(dr) Then
-                ' A missing class is reported only when SysClass returns True for the value;
-                ' otherwise the import goes on to the term check.
-                If SysClass(NullOK(dr("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet1." & vbNewLine & _
-                              "- Column Number: " & ThreadFunction.LineTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
-                              "- Record Number: " & ThreadFunction.LineTable.Rows.IndexOf(dr) + 2, vbExclamation, AppMsg)
-                    EndProcess()
-                    Return
-                End If
+                ' The query above takes only rows for which SysClass returns True.
+                MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet1." & vbNewLine & _
+                          "- Column Number: " & ThreadFunction.LineTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
+                          "- Record Number: " & ThreadFunction.LineTable.Rows.IndexOf(dr) + 2, vbExclamation, AppMsg)
+                EndProcess()
+                Return
             End If
 
             dr = ThreadFunction.LineTable.Rows.Cast(Of DataRow).Where(AddressOf ThreadFunction.IsTermMissing).Select(Function(p) p).FirstOrDefault
@@ -152,13 +149,11 @@ Partial Public Class SYS_IE
 
             dr = ThreadFunction.EntriesTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsLineClassMissing(p) AndAlso SysClass(NullOK(p("Class ID")))).Select(Function(p) p).FirstOrDefault
             If Not IsNothing(dr) Then
-                If SysClass(NullOK(dr("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
-                              "- Column Number: " & ThreadFunction.EntriesTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
-                              "- Record Number: " & ThreadFunction.EntriesTable.Rows.IndexOf(dr) + 2, vbExclamation, AppMsg)
-                    EndProcess()
-                    Return
-                End If
+                MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
+                          "- Column Number: " & ThreadFunction.EntriesTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
+                          "- Record Number: " & ThreadFunction.EntriesTable.Rows.IndexOf(dr) + 2, vbExclamation, AppMsg)
+                EndProcess()
+                Return
             End If
 
             dr = ThreadFunction.EntriesTable.Rows.Cast(Of DataRow).Where(AddressOf ThreadFunction.IsAccountMissing).Select(Function(p) p).FirstOrDefault

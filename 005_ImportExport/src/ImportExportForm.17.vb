@@ -139,16 +139,13 @@ Partial Public Class SYS_IE
               Where(Function(x) obj.IsClassMissing(x) AndAlso SysClass(NullOK(x.Item("Class ID")))).Select(Function(x) x).FirstOrDefault()
 
             If Not IsNothing(DxExitOrder) Then
-                ' A row flagged by IsClassMissing fails only when SysClass returns True for its
-                ' class id; every flagged row is tested. The same applies to the Sheet2 class
-                ' check.
-                If SysClass(NullOK(DxExitOrder.Item("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine &
-                           "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
-                           "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                ' The query above takes only rows for which SysClass returns True. The Sheet2 class
+                ' check does the same.
+                MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine &
+                       "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
 
             ' Check Term
@@ -180,13 +177,11 @@ Partial Public Class SYS_IE
              Where(Function(x) obj.IsClassMissing2(x) AndAlso SysClass(NullOK(x.Item("Class ID")))).Select(Function(x) x).FirstOrDefault()
 
             If Not IsNothing(DxExitOrder) Then
-                If SysClass(NullOK(DxExitOrder.Item("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine &
-                           "- Column Number: " & CStr(obj.LineSourceTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
-                           "- Record Number: " & CStr(obj.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine &
+                       "- Column Number: " & CStr(obj.LineSourceTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
+                       "- Record Number: " & CStr(obj.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
 
             ' Check Account

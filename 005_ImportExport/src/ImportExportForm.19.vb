@@ -62,15 +62,12 @@ Partial Public Class SYS_IE
             'ClassID
             ir = f.LookupTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassUnknown(x) AndAlso SysClass(NullOK(x("Class ID")))).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(ir) Then
-                ' An unknown class is rejected only when SysClass returns True for it. Otherwise
-                ' the row is let through.
-                If SysClass(NullOK(ir("Class ID"))) Then
-                    MsgBox("The class id: '" + NullOK(ir("Class ID")) + "' is not found in Sheet1." + vbNewLine +
-                           "- Column Number: " + (f.LookupTable.Columns.IndexOf("Class ID") + 1).ToString + vbNewLine +
-                           "- Record Number: " + (f.LookupTable.Rows.IndexOf(ir) + 2).ToString, MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                ' The query above takes only rows for which SysClass returns True.
+                MsgBox("The class id: '" + NullOK(ir("Class ID")) + "' is not found in Sheet1." + vbNewLine +
+                       "- Column Number: " + (f.LookupTable.Columns.IndexOf("Class ID") + 1).ToString + vbNewLine +
+                       "- Record Number: " + (f.LookupTable.Rows.IndexOf(ir) + 2).ToString, MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
 
             'IC Transfer Location From Loc ID
@@ -94,13 +91,11 @@ Partial Public Class SYS_IE
             End If
             ir = f.SourceTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassNotFound(x) AndAlso SysClass(NullOK(x("Class ID")))).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(ir) Then
-                If SysClass(NullOK(ir("Class ID"))) Then
-                    MsgBox("The class id: '" + NullOK(ir("Class ID")) + "' is not found in Sheet2." + vbNewLine +
-                           "- Column Number: " + (f.SourceTable.Columns.IndexOf("Class ID") + 1).ToString + vbNewLine +
-                           "- Record Number: " + (f.SourceTable.Rows.IndexOf(ir) + 2).ToString, MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                MsgBox("The class id: '" + NullOK(ir("Class ID")) + "' is not found in Sheet2." + vbNewLine +
+                       "- Column Number: " + (f.SourceTable.Columns.IndexOf("Class ID") + 1).ToString + vbNewLine +
+                       "- Record Number: " + (f.SourceTable.Rows.IndexOf(ir) + 2).ToString, MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
             'Item ID
             ir = f.SourceTable.Rows.Cast(Of DataRow).Where(AddressOf f.IsMissingItemRecord).Select(Function(x) x).FirstOrDefault

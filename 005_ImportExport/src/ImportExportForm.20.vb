@@ -118,15 +118,12 @@ Partial Public Class SYS_IE
             ' - Validate Class ID                 
             dr = (From x As DataRow In ItemLines.Rows Where ValidateClsID(x) AndAlso SysClass(NullOK(x("Class ID"))) Select x).FirstOrDefault
             If Not IsNothing(dr) Then
-                ' A row that fails ValidateClsID is only rejected when SysClass is true for its
-                ' class id. Otherwise it passes.
-                If SysClass(NullOK(dr("Class ID"))) Then
-                    MsgBox("The class id: '" & CStr(NullOK(dr("Class ID"))) & "' is not found in Sheet2." & vbCrLf &
-                           "- Column Number: " & ItemLines.Columns.IndexOf("Class ID") + 1 & vbCrLf &
-                           "- Record Number: " & ItemLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                ' The query above takes only rows for which SysClass returns True.
+                MsgBox("The class id: '" & CStr(NullOK(dr("Class ID"))) & "' is not found in Sheet2." & vbCrLf &
+                       "- Column Number: " & ItemLines.Columns.IndexOf("Class ID") + 1 & vbCrLf &
+                       "- Record Number: " & ItemLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
             ' - Debit And Credit Can Not Be Zero At Same Time
             ' - Debit or Credit Can Not Be Less Then Zero

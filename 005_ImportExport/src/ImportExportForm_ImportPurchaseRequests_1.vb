@@ -88,13 +88,10 @@ Partial Public Class SYS_IE
 
             DrFind = (From D As DataRow In Dt_Sheet1.Rows Where D("Is Exist") = "Company Mas" AndAlso SysClass(NullOK(D("Class ID"))) Select D).FirstOrDefault
             If Not IsNothing(DrFind) Then
-                ' The row is reported only when SysClass is True for its class id. Otherwise the
-                ' row passes.
-                If SysClass(NullOK(DrFind("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(DrFind("Class ID")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & (Dt_Sheet1.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & (Dt_Sheet1.Rows.IndexOf(DrFind) + 2), MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                ' The query above takes only rows for which SysClass returns True.
+                MsgBox("The class id: '" & NullOK(DrFind("Class ID")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & (Dt_Sheet1.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & (Dt_Sheet1.Rows.IndexOf(DrFind) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
 
             DrFind = (From D As DataRow In Dt_Sheet2.Rows Where D("Is Exist") = "Merchandise" Select D).FirstOrDefault
@@ -106,11 +103,9 @@ Partial Public Class SYS_IE
 
             DrFind = (From D As DataRow In Dt_Sheet2.Rows Where D("Is Exist") = "Class ID" AndAlso SysClass(NullOK(D("Class ID"))) Select D).FirstOrDefault
             If Not IsNothing(DrFind) Then
-                If SysClass(NullOK(DrFind("Class ID"))) Then
-                    MsgBox("The class id: '" & NullOK(DrFind("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & (Dt_Sheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & (Dt_Sheet2.Rows.IndexOf(DrFind) + 2), MsgBoxStyle.Exclamation, AppMsg)
-                    EndProcess()
-                    Exit Sub
-                End If
+                MsgBox("The class id: '" & NullOK(DrFind("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & (Dt_Sheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & (Dt_Sheet2.Rows.IndexOf(DrFind) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                EndProcess()
+                Exit Sub
             End If
 
             DrFind = (From D As DataRow In Dt_Sheet2.Rows Where D("Is Exist") = "Vendor ID" Select D).FirstOrDefault

@@ -113,14 +113,12 @@ Partial Public Class AP_DN
     CustomClass.CustomModule.SysClass(CustomClass.CustomModule.NullOK(r.Cells(COL_CLASS).Value)) = True AndAlso _
     dtTable.Rows.Find(IIf(r.Cells(COL_CLASS).Value Is Nothing, "", r.Cells(COL_CLASS).Value)) Is Nothing _
     Select r.Cells(COL_CLASS)).FirstOrDefault()
-    ' A class missing from the active list is reported only when SysClass returns True for that
-    ' cell's value.
+    ' The query keeps only rows whose class SysClass returns True for, so a class missing from the
+    ' active list is reported only for those.
     If IsNothing(rowError) = False Then
-     If CustomClass.CustomModule.SysClass(CustomClass.CustomModule.NullOK(rowError.Value)) = True Then
-      Loading_Message(MSG_TYPE.INVALID, MSG_KEY.DATABASE, "Class")
-      DGV.CurrentCell = rowError
-      Return True
-     End If
+     Loading_Message(MSG_TYPE.INVALID, MSG_KEY.DATABASE, "Class")
+     DGV.CurrentCell = rowError
+     Return True
     End If
 
     dtTable = CustomClass.CustomModule.GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid")
@@ -227,11 +225,9 @@ Partial Public Class AP_DN
     dtTable.Rows.Find(IIf(r.Cells(COL_CLASS).Value Is Nothing, "", r.Cells(COL_CLASS).Value)) Is Nothing _
     Select r.Cells(COL_CLASS)).FirstOrDefault()
     If IsNothing(rowError) = False Then
-     If CustomClass.CustomModule.SysClass(CustomClass.CustomModule.NullOK(rowError.Value)) = True Then
-      Loading_Message(MSG_TYPE.INVALID, MSG_KEY.DATABASE, "Class")
-      DGV.CurrentCell = rowError
-      Return True
-     End If
+     Loading_Message(MSG_TYPE.INVALID, MSG_KEY.DATABASE, "Class")
+     DGV.CurrentCell = rowError
+     Return True
     End If
 
     ' Collects the COL_BUYER value of each row that has an account and a non-zero amount. Each

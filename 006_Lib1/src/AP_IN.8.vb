@@ -80,7 +80,7 @@ Partial Public Class AP_IN
                 ' Blank rows are included; an unknown class fails only when SysClass returns True
                 ' for it.
                 CCheck = (From row In DGV.Rows.Cast(Of DataGridViewRow)() Where SysClass(NullOK(row.Cells(4).Value)) AndAlso DT.Rows.Find(NullOK(row.Cells(4).Value)) Is Nothing Select row.Cells(4)).FirstOrDefault
-                If Not IsNothing(CCheck) Then If SysClass(NullOK(CCheck.Value)) Then Loading_Message(MSG_TYPE.Critical, MSG_KEY.Input_Invalid, "Class") : DGV.CurrentCell = CCheck : Return True
+                If Not IsNothing(CCheck) Then Loading_Message(MSG_TYPE.Critical, MSG_KEY.Input_Invalid, "Class") : DGV.CurrentCell = CCheck : Return True
 
                 DT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing, Nothing, Nothing)
                 DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
@@ -209,7 +209,7 @@ Partial Public Class AP_IN
                 DT.PrimaryKey = {DT.Columns(0)}
 
                 CCheck = (From row In DGV.Rows.Cast(Of DataGridViewRow)() Where Not row.IsNewRow AndAlso SysClass(NullOK(row.Cells(3).Value)) AndAlso DT.Rows.Find(NullOK(row.Cells(3).Value)) Is Nothing Select row.Cells(3)).FirstOrDefault
-                If Not IsNothing(CCheck) Then If SysClass(NullOK(CCheck.Value)) Then Loading_Message(MSG_TYPE.Critical, MSG_KEY.Input_Invalid, "Class") : DGV.CurrentCell = CCheck : Return True
+                If Not IsNothing(CCheck) Then Loading_Message(MSG_TYPE.Critical, MSG_KEY.Input_Invalid, "Class") : DGV.CurrentCell = CCheck : Return True
 
                 Dim ItemList As List(Of String) = (From row In DGV.Rows.Cast(Of DataGridViewRow)() Where NullOK(row.Cells(0).Value) <> "" Select CStr(row.Cells(0).Value)).ToList
                 If MyDisallowMultiCurrency(Enum_People.Vendor, T_CUR.Text.Trim, ToQuotedSqlList(ItemList)) Then Return True

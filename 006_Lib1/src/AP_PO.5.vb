@@ -64,14 +64,12 @@ Partial Public Class AP_PO
                 D_Result = (From My_Line In DGV.Rows.Cast(Of DataGridViewRow)()
                             Where Not My_Line.IsNewRow AndAlso SysClass(NullOK(My_Line.Cells(4).Value)) AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(4).Value))
                             Select My_Line.Cells(4)).FirstOrDefault
+                ' Only rows that SysClass returns True for are selected, so only those rows'
+                ' classes block the save when not found among active classes.
                 If Not IsNothing(D_Result) Then
-                    ' A class not found among active classes blocks the save only when SysClass
-                    ' returns True for that value.
-                    If SysClass(NullOK(D_Result.Value)) Then
-                        Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Class"})
-                        DGV.CurrentCell = D_Result
-                        Return True
-                    End If
+                    Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Class"})
+                    DGV.CurrentCell = D_Result
+                    Return True
                 End If
 
                 MyDT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid")
@@ -170,11 +168,9 @@ Partial Public Class AP_PO
                             Where Not My_Line.IsNewRow AndAlso SysClass(NullOK(My_Line.Cells(3).Value)) AndAlso Not MyDT.Rows.Contains(NullOK(My_Line.Cells(3).Value))
                             Select My_Line.Cells(3)).FirstOrDefault
                 If Not IsNothing(D_Result) Then
-                    If SysClass(NullOK(D_Result.Value)) Then
-                        Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Class"})
-                        DGV.CurrentCell = D_Result
-                        Return True
-                    End If
+                    Loading_Message(MSG_TYPE.W_Error, MSG_KEY.M_Invalid, {"Class"})
+                    DGV.CurrentCell = D_Result
+                    Return True
                 End If
 
                 Dim My_List As List(Of String)

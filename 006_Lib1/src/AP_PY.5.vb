@@ -132,11 +132,9 @@ Partial Public Class AP_PY
                         Select R.Cells(2)).FirstOrDefault
 
                 If IsNothing(ER1) = False Then
-                    If SysClass(NullOK(ER1.Value)) = True Then
-                        Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text11, "Class")
-                        DGV.CurrentCell = ER1
-                        Return True
-                    End If
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text11, "Class")
+                    DGV.CurrentCell = ER1
+                    Return True
                 End If
 
                 'Check Acount in Cur
