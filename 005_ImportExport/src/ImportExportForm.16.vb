@@ -38,7 +38,6 @@ Partial Public Class SYS_IE
             ThreadFunction.CurrentRow = Nothing
             ' These defaults stay in effect when table 8 has no rows.
             ThreadFunction.ErrorCount = 5
-            Dim intPrice = 6
             ThreadFunction.RateDecimals = 2
             ThreadFunction.DefaultPrice = 6
             ThreadFunction.AmountDecimals = 2

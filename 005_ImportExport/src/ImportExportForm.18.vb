@@ -45,10 +45,8 @@ Partial Public Class SYS_IE
 
 
                 '--------------read between lines---------------
-                Dim objReader As StreamReader = Nothing
                 For Each FileName In FilePaths
-                    objReader = New StreamReader(FileName)
-                    Try
+                    Using objReader As New StreamReader(FileName)
                     Dim ctr As Boolean = True
                     While ctr = True
                         Dim sLine As String
@@ -90,14 +88,8 @@ Partial Public Class SYS_IE
                             End If
                         End If
                     End While
-                    Finally
-                        objReader.Close()
-                    End Try
+                    End Using
                 Next
-                If objReader IsNot Nothing Then
-                    objReader.Close()
-                    objReader.Dispose()
-                End If
 
                 ' SaveEntry runs on every header before any check and can set IsAborted.
                 .DetailTable.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .SaveEntry)

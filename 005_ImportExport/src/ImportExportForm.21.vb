@@ -44,12 +44,10 @@ Partial Public Class SYS_IE
             ' layout.
             dt = _dataSet.Tables(0).Clone
 
-            Dim srFile As StreamReader = Nothing
             Dim lineRefs As New Dictionary(Of DataRow, String)
 
             For Each FilePath In FilePaths
-                srFile = New StreamReader(FilePath)
-                Using srFile
+                Using srFile As New StreamReader(FilePath)
                 Dim lineNo As Integer = 0
                 Dim sLine As String
                 Dim str_array() As String
@@ -84,11 +82,6 @@ Partial Public Class SYS_IE
                 Loop
                 End Using
             Next
-
-            If srFile IsNot Nothing Then
-                srFile.Close()
-                srFile.Dispose()
-            End If
 
             'Check duplicate
             Dim row As DataRow = Nothing

@@ -71,10 +71,8 @@ Partial Public Class SYS_IE
             End If
 
             '--- Read Text File ---
-            Dim IP_FILE As StreamReader = Nothing
             For Each path_string In FilePaths
-                IP_FILE = New StreamReader(path_string)
-                Try
+                Using IP_FILE As New StreamReader(path_string)
                 Dim sLine As String
                 Dim blnCont As Boolean = True
 
@@ -189,16 +187,9 @@ Partial Public Class SYS_IE
                     End If
 
                 End While
-                Finally
-                    IP_FILE.Dispose()
-                End Try
+                End Using
 
             Next
-
-            If IP_FILE IsNot Nothing Then
-                IP_FILE.Close()
-                IP_FILE.Dispose()
-            End If
 
             ' The parsed lines move to LineTable and DetailTable is emptied, so the detail checks
             ' and the save below see only rows put back into DetailTable after this point.

@@ -243,15 +243,12 @@ Partial Public Class SYS_IE
         ' Save the Excel book
         Dim t1 As New IO.FileInfo(FilePath)
         xlBook.SaveAs(t1)
-        Catch
+        Finally
+            ' The workbook is closed and Excel quits, also when filling or saving fails, before
+            ' the file is opened again, so the saved file is not still held by this Excel instance.
             If xlBook IsNot Nothing Then xlBook.Close()
             xlApp.Quit()
-            Throw
         End Try
-        ' The workbook is closed and Excel quits before the file is opened again, so the saved
-        ' file is not still held by this Excel instance.
-        xlBook.Close()
-        xlApp.Quit()
         Call CloseForm("export")
         ' This opens the saved file with whatever program Windows associates with its extension.
         System.Diagnostics.Process.Start(FilePath)
