@@ -216,8 +216,7 @@ Partial Public Class AR_RET
 #Region "Load Purchase Order"
     Sub Click_PO()
         Try
-            Dim OBJ_FORM_FINDER As New CustomClass.SYS_GEN
-            Using OBJ_FORM_FINDER
+            Using OBJ_FORM_FINDER As New CustomClass.SYS_GEN
             With OBJ_FORM_FINDER
                 .Text = "Finder - Sale Invoice"
                 .ModuleId = "AR-RET"
@@ -267,8 +266,6 @@ Partial Public Class AR_RET
                     End If
 
                 End If
-
-                OBJ_FORM_FINDER = Nothing
             End With
             End Using
         Catch ex As Exception

@@ -5,9 +5,8 @@ Partial Public Class AR_SO
     Inherits System.Windows.Forms.Form
 
     Public Sub Click_PO()
-        Dim alw As CustomClass.SYS_GEN = Nothing
         Try
-            alw = New CustomClass.SYS_GEN
+            Using alw As New CustomClass.SYS_GEN
             With alw
                 .Text = "Finder - Sale Order"
                 .ModuleId = "AR-SO"
@@ -68,15 +67,12 @@ Partial Public Class AR_SO
                     End If
 
                 End If
-                alw.Dispose()
-                alw = Nothing
             End With
+            End Using
         Catch ex As Exception
             ' Any failure shows only the generic error message. Fields that were already filled
             ' keep their new values.
             Loading_Message(MSG_TYPE.MsgError, MSG_KEY.Err)
-        Finally
-            If alw IsNot Nothing Then alw.Dispose()
         End Try
     End Sub
     Public Sub MyGenerateFromQuotation(P1 As String)
