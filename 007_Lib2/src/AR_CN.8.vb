@@ -219,8 +219,8 @@ Partial Public Class AR_CN
         ' Total = subtotal - discount + VAT + ST. For example, 1000.00 - 50.00 + 66.50 + 0 =
         ' 1016.50. The balance is this total less the paid amount.
         Dim M_Total As Double = ToDouble(M_Sub - M_Disc + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-        ' Unlike Insert_Detail, the rate is used here as entered, with no fallback to 1.
-        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(M_Total * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
+        ' A rate of zero or less is treated as 1, as Insert_Detail does.
+        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(M_Total * If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)), P_DEC_AMT_FUN)
         T_TOTAL.T_1.Text = ToDoubleFormat(M_Total, P_DEC_AMT_FOR)
         T_PAID.T_1.Text = ToDoubleFormat(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR)
         T_BAL.T_1.Text = ToDoubleFormat(M_Total - ToDouble(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)

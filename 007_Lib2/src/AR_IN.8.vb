@@ -260,8 +260,9 @@ Partial Public Class AR_IN
         T_WHT.T_1.Text = ToDoubleFormat(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR)
         ' Example: subtotal 1000, discount 0, VAT 100, ST 20 gives 1120.
         Tot = ToDouble(Sub_Amt - Dis_Amt + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-        ' The rate is used as entered, with no fallback to 1, e.g. 1120 at 4100 gives 4592000.
-        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(Tot * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
+        ' A rate of zero or less is treated as 1, as when the invoice is saved; e.g. 1120 at 4100
+        ' gives 4592000.
+        T_TOTAL_FUN.T_1.Text = ToDoubleFormat(Tot * If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim)), P_DEC_AMT_FUN)
         T_TOTAL.T_1.Text = ToDoubleFormat(Tot, P_DEC_AMT_FOR)
         T_PAID.T_1.Text = ToDoubleFormat(T_PAID.T_1.Text.Trim, P_DEC_AMT_FOR)
         ' Balance goes negative when payments exceed the total.
