@@ -304,8 +304,12 @@ Partial Public Class MT_EMP
                         ' Clearing every flag before the new row is added keeps at most one
                         ' default address.
                         If .K_SHIP.Checked Then DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(nRow) nRow.Item("tin_default") = False)
-                        ' The new id is the row count plus one, for example 3 rows give 4.
+                        ' The new id starts at the row count plus one, for example 3 rows give 4,
+                        ' and is raised past any id already in use.
                         Dim nNewRow As Integer = DT_SHIP.Rows.Count + 1
+                        Do While DT_SHIP.Select("var_id = '" & nNewRow & "'").Length > 0
+                            nNewRow += 1
+                        Loop
                         DT_SHIP.Rows.Add(nNewRow, .T_ADDR_NAME.Text.Trim, .T_ADDR.Text.Trim, .T_ADDR_1.Text.Trim, .T_ADDR_2.Text.Trim, .T_ADDR_3.Text.Trim, .T_ADDR_4.Text.Trim, .T_ADDR_5.Text.Trim, _
                                          .T_ADDR_6.Text.Trim, .T_ADDR_7.Text.Trim, .K_SHIP.Checked)
 

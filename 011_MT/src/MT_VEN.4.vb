@@ -301,10 +301,12 @@ Partial Public Class MT_VEN
                             ' cleared before the new row is added with its own flag.
                             DT_SHIP.Rows.Cast(Of DataRow).ToList().ForEach(Sub(ROW) ROW("tin_default") = False)
                         End If
-                        ' The new id is the table's row count plus one: with 3 rows the new
-                        ' address gets 4. Rows.Count includes rows still in the table in Deleted
-                        ' state.
+                        ' The new id starts at the table's row count plus one (with 3 rows the new
+                        ' address gets 4) and is raised past any id already in use.
                         Dim _ID As Integer = DT_SHIP.Rows.Count + 1
+                        Do While DT_SHIP.Select("var_id = '" & _ID & "'").Length > 0
+                            _ID += 1
+                        Loop
                         ' The values must follow DT_SHIP's column order: id, name, address, the
                         ' seven address lines, then the default flag.
                         DT_SHIP.Rows.Add(New Object() {_ID, .T_ADDR_NAME.Text.Trim, .T_ADDR.Text.Trim, .T_ADDR_1.Text.Trim, .T_ADDR_2.Text.Trim, .T_ADDR_3.Text.Trim, .T_ADDR_4.Text.Trim, .T_ADDR_5.Text.Trim, .T_ADDR_6.Text.Trim, .T_ADDR_7.Text.Trim, .K_SHIP.Checked})
