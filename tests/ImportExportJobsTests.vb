@@ -11,7 +11,7 @@ Imports ImportExport
 ''' </summary>
 Public Class ImportExportJobsTests
 
-    Friend Shared Sub Run(Dialog As Form, FilePath As String, Work As String, ParamArray Range() As String)
+    Private Shared Sub Run(Dialog As Form, FilePath As String, Work As String, ParamArray Range() As String)
         Using F As Form = Dialog
             F.Show()
             F.GetType().GetField("FilePath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(F, FilePath)
@@ -768,6 +768,41 @@ Public Class ImportExportJobsTests
             CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV13"})
             CustomModule.DeleteTable("dorvolio_sys_decimal", {"var_id", "=", "IEK"})
             CustomModule.DeleteTable("dorvolio_mt_cur", {"var_id", "=", "IEK"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
+    ' Purchase orders and debit notes (their Export and Import): a line that bears withholding tax
+    ' but no VAT takes the document's withholding tax, so the lines add up to the header.
+    <Fact>
+    Public Sub Purchase_Order_And_Debit_Note_Import_Put_The_Withholding_Tax_On_Their_Line()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_ven", "var_id", "IEV41", "var_name", "IE Vendor 41", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI41", "var_name", "IE Item 41", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI41", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        ' Form, table, import.
+        Dim Docs As Object()() = {New Object() {SYS_IE.FORM_NAME.AP_PO, "dorvolio_ap_po", "ImportPurchaseOrders"},
+                                  New Object() {SYS_IE.FORM_NAME.AP_DN, "dorvolio_ap_dn", "ImportApDebitNotes"}}
+        Try
+            For Each D As Object() In Docs
+                CustomModule.InsertTable(D(1), "var_id", "IEWHT1", "var_type", "Purchase Inventory", "var_venid", "IEV41", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_taxper1", 10)
+                CustomModule.InsertTable(D(1) & "_det", "var_id", "IEWHT1", "var_type", "Purchase Inventory", "int_line", 1, "var_itemid", "IEI41", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_cost", 10, "dou_amt", 20, "dou_net", 20, "tin_wht", 1)
+                Run(New SYS_IE(SYS_IE.IMP_EXP.Export, D(0), "document"), FilePath, "EXP_GENERAL", "IEWHT1", "IEWHT1")
+                CustomModule.DeleteTable(D(1) & "_det", {"var_id", "=", "IEWHT1"})
+                CustomModule.DeleteTable(D(1), {"var_id", "=", "IEWHT1"})
+                Run(New SYS_IE(SYS_IE.IMP_EXP.Import, D(0), "document"), FilePath, D(2))
+                Assert.Equal({2.0, 2.0}, CustomModule.GetTable(D(1), "dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEWHT1"}, Nothing, Nothing).Rows(0).ItemArray)
+                Assert.Equal({10.0, 2.0, 2.0}, CustomModule.GetTable(D(1) & "_det", "dou_taxper1, dou_taxdol1, dou_funtaxdol1", Nothing, {"var_id", "=", "IEWHT1"}, Nothing, Nothing).Rows(0).ItemArray)
+            Next
+        Finally
+            For Each D As Object() In Docs
+                CustomModule.DeleteTable(D(1) & "_det", {"var_id", "=", "IEWHT1"})
+                CustomModule.DeleteTable(D(1), {"var_id", "=", "IEWHT1"})
+            Next
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI41"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI41"})
+            CustomModule.DeleteTable("dorvolio_mt_ven", {"var_id", "=", "IEV41"})
             File.Delete(FilePath)
         End Try
     End Sub
