@@ -94,6 +94,12 @@ Public Class ICJobsTests
         Next
     End Sub
 
+    ''' <summary>Adds IC_IP's product line: 5 PCS of ICT-2 into ICT-B.</summary>
+    Private Shared Sub AddProduct(Frm As Form)
+        Dim Products As DataGridView = Ctl(Frm, "DGV2")
+        Products.Rows(Products.Rows.Add()).SetValues("Item", "ICT-2", "ICT-B", "PCS", 0, "Test product", Nothing, Nothing, 5, Nothing, Nothing, 100)
+    End Sub
+
     ''' <summary>Types Text into the cell Column of the first line of Grid and presses F12 there, answering what it asks.</summary>
     Private Shared Sub PressF12(Frm As Object, Grid As DataGridView, Column As String, Text As String)
         Grid.CurrentCell = Grid.Rows(0).Cells(Column) : Grid.BeginEdit(True)
@@ -245,10 +251,9 @@ Public Class ICJobsTests
     Public Sub IC_IP_Gives_The_Components_Cost_To_The_Product()
         WithStock(Sub()
                       Using Frm As New Lib3.IC_IP
-                          Dim Products As DataGridView = Frm.Controls.Find("DGV2", True)(0)
-                          NewDocument(Frm, Frm.Controls.Find("DGV1", True)(0), {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A", "Uom Id", "PCS", "Quantity", 4},
+                          NewDocument(Frm, Ctl(Frm, "DGV1"), {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A", "Uom Id", "PCS", "Quantity", 4},
                                       {"Type", "Account", "Account Id", "5200", "Amount", 8})
-                          Products.Rows(Products.Rows.Add()).SetValues("Item", "ICT-2", "ICT-B", "PCS", 0, "Test product", Nothing, Nothing, 5, Nothing, Nothing, 100)
+                          AddProduct(Frm)
                           Click(Frm, "M_SAVE")
                           Click(Frm, "M_ACTION_1")
                           Dim ID As String = Ctl(Frm, "T_ID").Text
@@ -266,9 +271,8 @@ Public Class ICJobsTests
                       System_EnableLotNumber = True
                       Try
                           Using Frm As New Lib3.IC_IP
-                              Dim Products As DataGridView = Frm.Controls.Find("DGV2", True)(0)
-                              NewDocument(Frm, Frm.Controls.Find("DGV1", True)(0), {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A", "Uom Id", "PCS", "Quantity", 4, "Lot", 77, "Lot Number", "L77"})
-                              Products.Rows(Products.Rows.Add()).SetValues("Item", "ICT-2", "ICT-B", "PCS", 0, "Test product", Nothing, Nothing, 5, Nothing, Nothing, 100)
+                              NewDocument(Frm, Ctl(Frm, "DGV1"), {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A", "Uom Id", "PCS", "Quantity", 4, "Lot", 77, "Lot Number", "L77"})
+                              AddProduct(Frm)
                               Click(Frm, "M_SAVE")
                               Assert.Equal("Open", Ctl(Frm, "L_STATUS").Text)
                           End Using
@@ -328,8 +332,7 @@ Public Class ICJobsTests
                               Assert.Equal("ZZ-ICT", Ctl(Frm, "T_ID").Text)
                               NewDocument(Frm, Ctl(Frm, If(Doc(0) = "ic_ip", "DGV1", "DGV")), Doc(2))
                               If Doc(0) = "ic_ip" Then
-                                  Dim Products As DataGridView = Ctl(Frm, "DGV2")
-                                  Products.Rows(Products.Rows.Add()).SetValues("Item", "ICT-2", "ICT-B", "PCS", 0, "Test product", Nothing, Nothing, 5, Nothing, Nothing, 100)
+                                  AddProduct(Frm)
                               End If
                               Click(Frm, "M_SAVE")
                               Saved(Doc(0)) = CStr(Scalar("SELECT COALESCE(MAX(var_cur), '') FROM dorvolio_" & Doc(0) & " WHERE var_id = '" & Ctl(Frm, "T_ID").Text & "' AND var_id <> 'ZZ-ICT'"))
