@@ -54,10 +54,10 @@ Public Class MT_DATE_SET
     End Sub
     Public Sub Form_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Edited Then
-            ' Yes saves through the OK button handler, Cancel keeps the form open, and No closes
-            ' without saving.
+            ' Yes saves through the OK button handler (the form stays open when that save fails),
+            ' Cancel keeps the form open, and No closes without saving.
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AppMsg)
-                Case MsgBoxResult.Yes : Me.B_OK.PerformClick()
+                Case MsgBoxResult.Yes : Me.B_OK.PerformClick() : If Edited Then e.Cancel = True
                 Case MsgBoxResult.Cancel : e.Cancel = True
             End Select
         End If

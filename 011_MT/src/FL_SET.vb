@@ -117,7 +117,7 @@ Public Class FL_SET
         If Edited = True Then
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AppMsg)
                 ' Yes saves through the OK button, the same path as clicking it.
-                Case Is = MsgBoxResult.Yes : B_OK.PerformClick()
+                Case Is = MsgBoxResult.Yes : B_OK.PerformClick() : If Edited Then e.Cancel = True
                 Case Is = MsgBoxResult.Cancel : e.Cancel = True : Exit Sub
             End Select
         End If
