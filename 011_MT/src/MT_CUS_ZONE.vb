@@ -6,6 +6,7 @@ Public Class MT_CUS_ZONE
     Dim Da() As MySql.Data.MySqlClient.MySqlDataAdapter
     Dim Ds As DataSet
     Dim Ls As List(Of DataGridViewRow)
+    Dim SearchText As String = ""
 #End Region
 #Region "Constructor"
     Sub New()
@@ -19,7 +20,8 @@ Public Class MT_CUS_ZONE
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUS_ZONE"
-        Pro_Param.Add(T_ID.Text.Trim)
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText)
         Pro_Param.Add("FALSE")
         Call Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -130,7 +132,8 @@ Public Class MT_CUS_ZONE
                         End If
                     End If
                 End If
-                Call ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True) : Ls.Clear() : Edited = False
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
+                Call ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True) : Edited = Ls.Count > 0
                 ' Setting DialogResult closes a modal form and tells the caller that a save
                 ' happened.
                 If Me.Modal = True Then Me.DialogResult = Windows.Forms.DialogResult.Yes
@@ -208,7 +211,7 @@ Public Class MT_CUS_ZONE
         End If
     End Sub
     Sub GridView_Pagination_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_F.Click, B_L.Click, B_N.Click, B_P.Click
-        Param(0) = T_ID.Text.Trim
+        Param(0) = SearchText
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1
