@@ -69,12 +69,12 @@ Public Class MT_DEC
         If e.ColumnIndex <> -1 And e.RowIndex <> -1 Then If e.ColumnIndex > 0 Then Edited = True
     End Sub
     Public Sub Form_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        DGV1.EndEdit()
+        DGV1.EndEdit() : DGV2.EndEdit()
         If Edited = True Then
             ' The button flags add up to 3 (2 + 1), which is Yes/No/Cancel, so only Yes and Cancel
             ' need handling; No closes without saving.
             Select Case MsgBox("Do you want to save your changes?", vbQuestion + vbAbortRetryIgnore + vbOKCancel, AppMsg)
-                Case MsgBoxResult.Yes : M_SAVE.PerformClick()
+                Case MsgBoxResult.Yes : M_SAVE.PerformClick() : If Edited = True Then e.Cancel = True
                 Case MsgBoxResult.Cancel : e.Cancel = True
             End Select
         End If
