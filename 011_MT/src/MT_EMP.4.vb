@@ -396,6 +396,7 @@ Partial Public Class MT_EMP
                     ARR_INDEX(0) = INDEX_NUM("dorvolio_mt_emp", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
+                MyFrm.Dispose()
                 MyFrm = Nothing
             Else
                 ' This mirrors the credit branch for MT_TEM_ODD, without the MyCurrency call.
@@ -420,6 +421,7 @@ Partial Public Class MT_EMP
                     ARR_INDEX(0) = INDEX_NUM("dorvolio_mt_emp", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
+                MyFrm.Dispose()
                 MyFrm = Nothing
             End If
         Catch ex As Exception
