@@ -7,14 +7,15 @@ Imports IE
 ''' </summary>
 Public Class MT_EMP_GRO
     ''' <summary>
-    ''' Set only by user actions. Save, delete and the "No" answer on New reset it.
+    ''' Set only by user actions. Save (unless grid edits remain unsaved), delete and the "No" answer
+    ''' on New reset it.
     ''' </summary>
     Dim Edited As Boolean
     Dim Da As MySql.Data.MySqlClient.MySqlDataAdapter()
     Dim Ds As DataSet
     ''' <summary>
-    ''' Grid rows edited in place, found by their code in column 0. Cleared after every save, delete
-    ''' or New.
+    ''' Grid rows edited in place, found by their code in column 0. Cleared after every save of the
+    ''' grid edits, delete or New.
     ''' </summary>
     Dim Ls As List(Of DataGridViewRow)
     Public Sub New()
@@ -151,9 +152,9 @@ Public Class MT_EMP_GRO
                 End If
                 ' Reached only when the save succeeds. A validation exit or an exception leaves
                 ' Edited True, which FormClosing relies on.
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
                 Call ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Error_Message, {ex.Message})
             End Try
