@@ -11,7 +11,7 @@ Public Class MT_EXC_RAT_LIS
                 Dim r As DataGridViewRow = DGV.SelectedRows(0) : If IsNothing(r) Then Exit Sub
                 ' A True result from MyPermission stops here, before the edit form opens.
                 If MyPermission(FrmRep.MT, Permission.Add, UCase(Name)) Then Exit Sub
-                Dim F1 As New MT_EXC_RAT
+                Using F1 As New MT_EXC_RAT
                 ' The first cell holds the currency code that the edit form receives as Param(0).
                 F1.Param.Add(r.Cells(0).Value)
                 If F1.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -22,16 +22,19 @@ Public Class MT_EXC_RAT_LIS
                     Dim s1 As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r1) NullOK(r1.Cells(0).Value).ToUpper = F1.Param(0).ToUpper).Select(Function(r1) r1.Cells(0)).FirstOrDefault
                     If Not IsNothing(s1) Then DGV.CurrentCell = s1
                 End If
+                End Using
             End If
         ElseIf sender Is M_HIS Then
             If DGV.SelectedRows.Count > 0 Then
                 Dim r1 As DataGridViewRow = DGV.SelectedRows(0) : If IsNothing(r1) Then Exit Sub
-                With New MT_EXC_RAT_HIS
+                Using h As New MT_EXC_RAT_HIS
+                With h
                     ' This must be added before ShowDialog, because the history form's Load reads
                     ' Param(0).
                     .Param.Add(r1.Cells(0).Value)
                     .ShowDialog()
                 End With
+                End Using
             End If
         ElseIf sender Is M_CLOSE Then
             Me.Close()
