@@ -134,7 +134,6 @@ Public Class MT_GEN_SET
             ' the constructor disables K_CUR, so the home currency is fixed from then on.
             If K_CUR.Checked = True And K_CUR.Enabled = True Then
                 UpdateTable("dorvolio_mt_cur", New Object() {"var_id", "=", T_CUR.Text.Trim}, "tin_default", 1)
-                For Each frm As Form In F.MdiChildren : frm.Close() : Next
             End If
 
             ' Every hierarchy level is blanked and made inactive first. Only the rows still in
@@ -151,6 +150,10 @@ Public Class MT_GEN_SET
                 Da(2).Update(Ds.Tables(2))
             End If
 
+            If K_CUR.Checked = True And K_CUR.Enabled = True Then
+                For Each frm As Form In F.MdiChildren : frm.Close() : Next
+            End If
+
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Error, MSG_KEY.Custom, {ex.Message})
         End Try
@@ -161,7 +164,7 @@ Public Class MT_GEN_SET
             Dim x As New FolderBrowserDialog
             x.Description = "Select the directory where your future image store."
             If DirectoryExists(T_PATH.Text.Trim) Then x.SelectedPath = T_PATH.Text.Trim
-            If x.ShowDialog = Windows.Forms.DialogResult.OK Then T_PATH.Text = x.SelectedPath
+            If x.ShowDialog = Windows.Forms.DialogResult.OK Then T_PATH.Text = x.SelectedPath : Edited = True
         ElseIf sender Is B_PH Then
             Dim child As New MT_HOL
             With child : .StartPosition = FormStartPosition.CenterScreen : .ShowInTaskbar = False : .M_NEW.PerformClick() : .ShowDialog() : End With
@@ -239,7 +242,8 @@ Public Class MT_GEN_SET
         Edited = True
     End Sub
 
-    Public Sub C_ACTUAL_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_ACTUAL_1.SelectedIndexChanged
+    Public Sub C_ACTUAL_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_ACTUAL_1.SelectedIndexChanged, C_ACTUAL_2.TextChanged
+        If sender.Focused Then Edited = True
         ' Actual accrual ignores the day count, so the day-count box is disabled.
         If C_ACTUAL_1.SelectedIndex = 0 Then C_ACTUAL_2.Enabled = False Else C_ACTUAL_2.Enabled = True
     End Sub
@@ -438,7 +442,7 @@ Public Class MT_GEN_SET
         DGV1.EndEdit() : DGV2.EndEdit() : DGV3.EndEdit()
         If Edited Then
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, AppMsg)
-                Case MsgBoxResult.Yes : M_SAVE.PerformClick()
+                Case MsgBoxResult.Yes : M_SAVE.PerformClick() : e.Cancel = Edited
                 Case MsgBoxResult.Cancel : e.Cancel = True
             End Select
         End If
