@@ -38,7 +38,8 @@ Public Class MT_INT_ACC_SET
             Loading_Message(MSG_TYPE.Err, MSG_KEY.Other_Error, ex.Message)
         End Try
     End Sub
-    Public Sub C_ACTUAL_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_ACTUAL_1.SelectedIndexChanged
+    Public Sub C_ACTUAL_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_ACTUAL_1.SelectedIndexChanged, C_ACTUAL_2.TextChanged
+        Edited = True
 
         ' Index 0 is "Actual", which needs no day count. Any other index, including -1, enables
         ' it.
@@ -47,7 +48,7 @@ Public Class MT_INT_ACC_SET
     Public Sub Form_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If Edited = True Then
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AppMsg)
-                Case MsgBoxResult.Yes : B_OK.PerformClick()
+                Case MsgBoxResult.Yes : B_OK.PerformClick() : e.Cancel = Edited
                 Case MsgBoxResult.Cancel : e.Cancel = True
             End Select
         End If
@@ -62,5 +63,6 @@ Public Class MT_INT_ACC_SET
     End Sub
     Public Sub MT_GEN_SET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
+        Edited = False
     End Sub
 End Class
