@@ -136,7 +136,7 @@ Partial Public Class MT_ITE
                         ' From here the form is in edit mode for this id.
                         M_SAVE.Tag = "SAVE"
                         T_ID.Text = Obj.Log_Number
-                        EnableCtrl(True, M_DELETE, M_ATTACH, M_COPY_1, M_COPY_2)
+                        EnableCtrl(True, M_DELETE, M_ATTACH, M_COPY_1, M_COPY_2, M_KEY)
                         MyLog(ModuleType.MT_ITE, ActionType.SAVE, Obj.Log_Number)
                         Loading_Message(MSG_TYPE.OK, MSG_KEY.SaveSuccess, "item", Obj.Log_Number)
                         DGV3.AllowUserToAddRows = True
