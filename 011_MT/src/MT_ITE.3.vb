@@ -157,6 +157,7 @@ Partial Public Class MT_ITE
         Ds.Tables(2).Rows.Clear()
         Ds.Tables(3).Rows.Clear()
         Ds.Tables(4).Rows.Clear()
+        Ds.Tables(5).Rows.Clear()
         '1
         If T_IC.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("IC", Num, "NA", T_IC.Text.Trim)
         If T_REV.Text.Trim <> "" Then Ds.Tables(0).Rows.Add("REVENUE", Num, "NA", T_REV.Text.Trim)
