@@ -49,6 +49,7 @@ Partial Public Class MT_ITE
                 ' copy.
                 Call EnableCtrl(False, M_DELETE, M_ATTACH, M_COPY_1, M_KEY)
             End If
+            _Dialog_Info.Dispose()
             _Dialog_Info = Nothing
         Catch ex As Exception
             Call Loading_Message(MSG_TYPE.Error, MSG_KEY.Show, ex.Message)
@@ -132,6 +133,7 @@ Partial Public Class MT_ITE
                             _R.Cells("Currency Code").Value = _RO.Cells("Currency Code").Value
                         End If
                     End If
+                    _Dialog_Info.Dispose()
                     _Dialog_Info = Nothing
                 Case "Item ID"
                     Dim _Dialog_Info As New DIALOG
@@ -154,6 +156,7 @@ Partial Public Class MT_ITE
                             _R.Cells("Assembly UOM Code").Value = _RO.Cells("Assembly UOM Code").Value
                         End If
                     End If
+                    _Dialog_Info.Dispose()
                     _Dialog_Info = Nothing
                 Case "Assembly UOM Code"
                     Dim _Dialog_Info As New DIALOG
@@ -166,6 +169,7 @@ Partial Public Class MT_ITE
                         Dim _ROW As DataGridViewRow = _Dialog_Info.dgv.SelectedRows(0)
                         _R.Cells("Assembly UOM Code").Value = _ROW.Cells(0).Value
                     End If
+                    _Dialog_Info.Dispose()
                     _Dialog_Info = Nothing
                 Case "UOM Code"
                     Dim _Dialog_Info As New DIALOG
@@ -189,6 +193,7 @@ Partial Public Class MT_ITE
                         Dim _ROW As DataGridViewRow = _Dialog_Info.dgv.SelectedRows(0)
                         _R.Cells("UOM Code").Value = _ROW.Cells(0).Value
                     End If
+                    _Dialog_Info.Dispose()
                     _Dialog_Info = Nothing
                 Case "Currency Code"
                     Dim _Dialog_Info As New DIALOG
@@ -202,6 +207,7 @@ Partial Public Class MT_ITE
                         Dim _ROW As DataGridViewRow = _Dialog_Info.dgv.SelectedRows(0)
                         _R.Cells("Currency Code").Value = _ROW.Cells(0).Value
                     End If
+                    _Dialog_Info.Dispose()
                     _Dialog_Info = Nothing
                 Case "Add On Group Id"
                     Dim _Dialog_Info As New DIALOG
@@ -221,6 +227,7 @@ Partial Public Class MT_ITE
                         _R.Cells("Add On Group Id").Value = _ROW.Cells(0).Value
                         _R.Cells("Add On Group Name").Value = _ROW.Cells(1).Value
                     End If
+                    _Dialog_Info.Dispose()
                     _Dialog_Info = Nothing
             End Select
             ' Return focus to the grid so the user can keep entering rows after the dialog closes.
