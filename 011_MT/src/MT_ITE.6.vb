@@ -14,7 +14,7 @@ Partial Public Class MT_ITE
     Sub Button_Click(sender As Object, e As EventArgs) Handles B_SEARCH.Click, B_DD.Click, B_AD.Click, B_DE.Click, B_UR.Click, B_IU.Click, B_IA.Click, B_REV_RET.Click, B_REV.Click, B_IC.Click, B_COGS.Click, B_AC5.Click, B_AC4.Click, B_AC3.Click, B_AC2.Click, B_AC1.Click, B_VEN.Click, B_UOM.Click, B_LOC.Click, B_ITE_OTL.Click, B_ITE_GRO.Click, B_ID.Click, B_SEARCH1.Click
         Try
             If sender Is B_ID Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
                     .Pro_Param.Add(T_ID.Text.Trim)
@@ -31,8 +31,9 @@ Partial Public Class MT_ITE
                         Call B_N.PerformClick()
                     End If
                 End With
+                End Using
             ElseIf sender Is B_ITE_GRO Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_GRO"
                     .Pro_Param.Add(T_ITE_GRO.Text.Trim)
@@ -100,8 +101,9 @@ Partial Public Class MT_ITE
                         Next
                     End If
                 End With
+                End Using
             ElseIf sender Is B_UOM Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_UOM"
                     .Pro_Param.Add(T_UOM.Text.Trim)
@@ -111,8 +113,9 @@ Partial Public Class MT_ITE
                         T_UOM.Text = row.Cells(0).Value
                     End If
                 End With
+                End Using
             ElseIf sender Is B_VEN Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_VEN"
                     .Pro_Param.Add(T_VEN.Text.Trim)
@@ -122,8 +125,9 @@ Partial Public Class MT_ITE
                         T_VEN.Text = row.Cells(0).Value
                     End If
                 End With
+                End Using
             ElseIf sender Is B_IC Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     ' All ledger account lookups use this same procedure. Cell 0 holds the account
                     ' id and cell 1 its name, and NullOK guards the name.
@@ -136,8 +140,9 @@ Partial Public Class MT_ITE
                         T_IC_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_REV Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_REV.Text.Trim)
@@ -148,8 +153,9 @@ Partial Public Class MT_ITE
                         T_REV_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_REV_RET Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_REV_RET.Text.Trim)
@@ -160,8 +166,9 @@ Partial Public Class MT_ITE
                         T_REV_RET_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_COGS Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_COGS.Text.Trim)
@@ -172,8 +179,9 @@ Partial Public Class MT_ITE
                         T_COGS_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_AC1 Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_AC1.Text.Trim)
@@ -184,8 +192,9 @@ Partial Public Class MT_ITE
                         T_AC1_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_AC2 Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_AC2.Text.Trim)
@@ -196,8 +205,9 @@ Partial Public Class MT_ITE
                         T_AC2_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_AC3 Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_AC3.Text.Trim)
@@ -208,8 +218,9 @@ Partial Public Class MT_ITE
                         T_AC3_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_AC4 Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_AC4.Text.Trim)
@@ -220,8 +231,9 @@ Partial Public Class MT_ITE
                         T_AC4_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_AC5 Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_AC5.Text.Trim)
@@ -232,8 +244,9 @@ Partial Public Class MT_ITE
                         T_AC5_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_IA Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_IA.Text.Trim)
@@ -244,8 +257,9 @@ Partial Public Class MT_ITE
                         T_IA_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_IU Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_IU.Text.Trim)
@@ -256,8 +270,9 @@ Partial Public Class MT_ITE
                         T_IU_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_UR Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_UR.Text.Trim)
@@ -268,8 +283,9 @@ Partial Public Class MT_ITE
                         T_UR_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_DD Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_DD.Text.Trim)
@@ -280,8 +296,9 @@ Partial Public Class MT_ITE
                         T_DD_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_AD Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_AD.Text.Trim)
@@ -292,8 +309,9 @@ Partial Public Class MT_ITE
                         T_AD_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_DE Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_DE.Text.Trim)
@@ -304,8 +322,9 @@ Partial Public Class MT_ITE
                         T_DE_NAME.Text = NullOK(row.Cells(1).Value)
                     End If
                 End With
+                End Using
             ElseIf sender Is B_LOC Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
                     .Pro_Param.Add(T_LOC.Text.Trim)
@@ -315,6 +334,7 @@ Partial Public Class MT_ITE
                         T_LOC.Text = row.Cells(0).Value
                     End If
                 End With
+                End Using
             ElseIf sender Is B_SEARCH Then
                 With DGV4
                     ' C_LIST1 item 0 is not passed. Items 1 to 14 map in order to P6 to P19, so
@@ -363,7 +383,7 @@ Partial Public Class MT_ITE
                     .AutoResizeColumns()
                 End With
             ElseIf sender Is B_ITE_OTL Then
-                Dim _showDIALOG As New DIALOG
+                Using _showDIALOG As New DIALOG
                 With _showDIALOG
                     .Pro_ProcedureName = "POS_PRO_DIALOG_MT_ITE_OTL"
                     .Pro_Param.Add(T_ITE_OTL.Text.Trim)
@@ -373,6 +393,7 @@ Partial Public Class MT_ITE
                         T_ITE_OTL.Text = row.Cells(0).Value
                     End If
                 End With
+                End Using
             End If
         Catch ex As Exception
             ' The method exits after the warning, so anything already written before the failure
