@@ -17,9 +17,11 @@ Partial Public Class MT_ITE
     Public Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles T_UOM.KeyPress, T_VEN.KeyPress, T_ID.KeyPress, T_LOC.KeyPress, T_ITE_GRO.KeyPress, T_ITE_OTL.KeyPress, T_IC.KeyPress, T_REV.KeyPress, T_REV_RET.KeyPress, T_COGS.KeyPress, T_AC1.KeyPress, T_AC2.KeyPress, T_AC3.KeyPress, T_AC4.KeyPress, T_AC5.KeyPress, T_IA.KeyPress, T_IU.KeyPress, T_UR.KeyPress, T_DD.KeyPress, T_AD.KeyPress, T_DE.KeyPress
         Try
             If e.KeyChar = Chr(Keys.Enter) Then
-                ' Setting this makes the next Leave of an account field skip its lookup, since
-                ' focus moves into the popup grid. Only T_IC_Leave clears the flag.
-                IsEnter = True
+                ' For an account field, setting this makes its next Leave skip the lookup, since
+                ' focus moves into the popup grid. T_IC_Leave, or a lookup with no rows, clears the flag.
+                If sender Is T_IC Or sender Is T_REV Or sender Is T_REV_RET Or sender Is T_COGS Or sender Is T_AC1 Or sender Is T_AC2 Or sender Is T_AC3 Or sender Is T_AC4 Or sender Is T_AC5 Or sender Is T_IA Or sender Is T_IU Or sender Is T_UR Or sender Is T_DD Or sender Is T_AD Or sender Is T_DE Then
+                    IsEnter = True
+                End If
                 ' The popup is added to the form, so fields other than T_ID, T_UOM and T_ITE_GRO
                 ' get the tab control and page offsets added to line it up under the field.
                 Dim MR As Integer = TC.Top + TP8.Top
@@ -214,6 +216,7 @@ Partial Public Class MT_ITE
                         ' With no rows, the popup is closed at once and a not-found message
                         ' replaces it.
                         Case 0
+                            IsEnter = False
                             .Close()
                             Call Loading_Message(MSG_TYPE.Err, MSG_KEY.Data_Not_Found)
                         Case 1
