@@ -237,7 +237,7 @@ Partial Public Class MT_ITE
                         .MdiParent = F
                         .Show()
                         .WindowState = FormWindowState.Normal
-                        ARR_INDEX(Index.IC_IU) = INDEX_NUM("dorvolio_ic_tf", Row.Cells("Entry No").Value, "")
+                        ARR_INDEX(Index.IC_IU) = INDEX_NUM("dorvolio_ic_iu", Row.Cells("Entry No").Value, "")
                         .B_N.PerformClick()
                         Dim CC = (From r As DataGridViewRow In .DGV.Rows.Cast(Of DataGridViewRow) Where r.Cells("Line No").Value = Row.Cells("Line No").Value Select r.Cells(0)).FirstOrDefault
                         If Not IsNothing(CC) Then
@@ -255,7 +255,7 @@ Partial Public Class MT_ITE
                         .MdiParent = F
                         .Show()
                         .WindowState = FormWindowState.Normal
-                        ARR_INDEX(Index.IC_ICUOM) = INDEX_NUM("dorvolio_ic_iu", Row.Cells("Entry No").Value, "")
+                        ARR_INDEX(Index.IC_ICUOM) = INDEX_NUM("dorvolio_ic_icuom", Row.Cells("Entry No").Value, "")
                         .B_N.PerformClick()
                         Dim CC = (From r As DataGridViewRow In .DGV.Rows.Cast(Of DataGridViewRow) Where r.Cells("Line No").Value = Row.Cells("Line No").Value Select r.Cells(0)).FirstOrDefault
                         If Not IsNothing(CC) Then
