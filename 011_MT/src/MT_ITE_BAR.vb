@@ -104,6 +104,7 @@ Public Class MT_ITE_BAR
 
                     'Get Parameter Value
                     Dim MyValue As ArrayList = MyParamValue("M003D009")
+                    If MyValue Is Nothing Then Exit Sub
                     For Each crr As Object In MyValue
                         .Value.Add(crr)
                     Next
@@ -124,7 +125,7 @@ Public Class MT_ITE_BAR
     ''' order. The prefix before the first "_" in var_name sets what is added: D adds three blanks;
     ''' C adds the Generate By text for "C_Generate By", otherwise a blank; T adds one blank, or two
     ''' when tin_to is set; K adds the Show Price state. Other prefixes add nothing. Any error
-    ''' returns Nothing.
+    ''' is reported and returns Nothing.
     ''' </summary>
     Public Function MyParamValue(ByVal P1 As String) As ArrayList
         Try
@@ -163,6 +164,7 @@ Public Class MT_ITE_BAR
             Next
             Return ar
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.MsgError, MSG_KEY.LoadingMSG, ex.Message)
             Return Nothing
         End Try
     End Function
@@ -786,7 +788,7 @@ Public Class MT_ITE_BAR
                         ' it; otherwise it opens below it.
                         If _rec.Y > _Grid.Height / 2 Then
                             _Show.Size = New Size(_Grid.Width - _rec.Left, _rec.Y)
-                            _Show.Location = New Point(_rec.X + _Grid.Left + Me.Left, _Grid.Top + Me.Top + Me.Top)
+                            _Show.Location = New Point(_rec.X + _Grid.Left, _Grid.Top)
                         Else
                             _Show.Size = New Size(_Grid.Width - _rec.Left, _Grid.Height - _rec.Bottom + 1)
                             _Show.Location = New Point(_rec.X + DGV.Left, _rec.Y + _rec.Height - 1 + DGV.Top)
@@ -843,6 +845,7 @@ Public Class MT_ITE_BAR
                             ' It is looked up again whenever one of them changes.
                             _Row.Cells("Price").Value = Me.GET_ITEM_PRICE(_Row.Cells("Item ID").Value, _Row.Cells("Uom Id").Value, _Row.Cells("Price Code").Value, _Row.Cells("Currency").Value)
                         End If
+                        .Dispose()
                     End With
                 Case "Price Code"
                     Dim frm As New CustomClass.DIALOG
@@ -855,6 +858,7 @@ Public Class MT_ITE_BAR
                             _Row.Cells("Price Code").Value = _SelectRows.Cells(0).Value
                             _Row.Cells("Price").Value = Me.GET_ITEM_PRICE(_Row.Cells("Item ID").Value, _Row.Cells("Uom Id").Value, _Row.Cells("Price Code").Value, _Row.Cells("Currency").Value)
                         End If
+                        .Dispose()
                     End With
                 Case "Item ID"
                     Dim frm As New CustomClass.DIALOG
@@ -888,6 +892,7 @@ Public Class MT_ITE_BAR
                             _Row.Cells("Price").Value = _dt(0)("price")
                             _Row.Cells("Stock").Value = _dt(0)("stock")
                         End If
+                        .Dispose()
                     End With
                 Case "Uom ID"
                     Dim frm As New CustomClass.DIALOG
@@ -900,6 +905,7 @@ Public Class MT_ITE_BAR
                             _Row.Cells("Uom Id").Value = _SelectRows.Cells(0).Value
                             _Row.Cells("Price").Value = Me.GET_ITEM_PRICE(_Row.Cells("Item ID").Value, _Row.Cells("Uom Id").Value, _Row.Cells("Price Code").Value, _Row.Cells("Currency").Value)
                         End If
+                        .Dispose()
                     End With
             End Select
             _Grid.Focus()
