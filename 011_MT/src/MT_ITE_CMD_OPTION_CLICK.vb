@@ -63,7 +63,7 @@ Partial Public Class MT_ITE
 
             ' Wiping the working folder first means it only ever holds the latest attached
             ' picture.
-            If DirectoryExists(_path) Then
+            If DirectoryExists(_path) AndAlso Path.GetDirectoryName(OFD.FileName) <> _path Then
                 My.Computer.FileSystem.DeleteDirectory(_path, FileIO.DeleteDirectoryOption.DeleteAllContents)
             End If
 
