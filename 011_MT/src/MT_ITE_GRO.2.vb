@@ -75,9 +75,9 @@ Partial Public Class MT_ITE_GRO
                     "JPEG |*.jpg;*.jpeg;*.jpe|PNG |*.png|BMP |*.bmp|GIF |*.gif|ICO |*.ico"
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     Path = Application.StartupPath & "\File\IMG\MT_ITE_GRO"
-                    ' The folder is emptied before every attach, so it only ever holds the latest
+                    ' The folder is emptied before every attach from outside it, so it only ever holds the latest
                     ' picture, always named "1" plus the source extension.
-                    If DirectoryExists(Path) Then My.Computer.FileSystem.DeleteDirectory(Path, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                    If DirectoryExists(Path) AndAlso IO.Path.GetDirectoryName(.FileName) <> Path Then My.Computer.FileSystem.DeleteDirectory(Path, FileIO.DeleteDirectoryOption.DeleteAllContents)
                     My.Computer.FileSystem.CreateDirectory(Path)
                     If IO.Path.GetDirectoryName(.FileName) <> Path Then
                         Path = Path & "\1" & IO.Path.GetExtension(.FileName)
