@@ -33,6 +33,8 @@ Partial Public Class MT_ITE_GRO
                 Me.T_AC2.Focus()
             Case CTRL_KEYPRESS.T_AC3
                 Me.T_AC3.Focus()
+            Case CTRL_KEYPRESS.T_AC4
+                Me.T_AC4.Focus()
           
             Case CTRL_KEYPRESS.T_AC5
                 Me.T_AC5.Focus()
