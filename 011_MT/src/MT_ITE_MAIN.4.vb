@@ -149,6 +149,8 @@ Partial Public Class MT_ITE_MAIN
                     ' ImageLocation points to the copy in the local folder, so only copies are
                     ' deleted and the source images stay.
                     My.Computer.FileSystem.DeleteFile(s.ImageLocation)
+                    FLP.Controls.Remove(s)
+                    s.Dispose()
                 End Sub)
                 Pic_Control.Clear()
                 If FLP.Controls.Count > 0 Then
@@ -160,6 +162,7 @@ Partial Public Class MT_ITE_MAIN
                 ' selection.
                 objGraphics = FLP.CreateGraphics
                 objGraphics.Clear(SystemColors.ButtonShadow)
+                objGraphics.Dispose()
                 B_REMOVE.Enabled = False
             ElseIf sender Is B_REMOVE_ALL Then
                 If DirectoryExists(STR) Then
@@ -172,6 +175,7 @@ Partial Public Class MT_ITE_MAIN
                 B_REMOVE_ALL.Enabled = False
                 objGraphics = FLP.CreateGraphics
                 objGraphics.Clear(SystemColors.ButtonShadow)
+                objGraphics.Dispose()
                 B_REMOVE.Enabled = False
             Else
                 If sender Is CTMS_REMOVE Then ' DGV AREA
@@ -211,6 +215,7 @@ Partial Public Class MT_ITE_MAIN
                     If F.ShowDialog = Windows.Forms.DialogResult.OK Then
                         DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Selected).ToList.ForEach(Sub(s) Apply_Price(s, F))
                     End If
+                    F.Dispose()
                     F = Nothing
                 ElseIf sender Is CTMS_RANGE Then
                     Dim F As New MT_ITE_MAIN_RANGE
@@ -219,6 +224,7 @@ Partial Public Class MT_ITE_MAIN
                     If F.ShowDialog = Windows.Forms.DialogResult.OK Then
                         DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Selected).ToList.ForEach(Sub(s) Apply_Range(s, F))
                     End If
+                    F.Dispose()
                     F = Nothing
                 End If
             End If
@@ -238,12 +244,14 @@ Partial Public Class MT_ITE_MAIN
             ' The highlight is drawn on the panel surface, not on the picture, so any panel
             ' repaint or Clear removes it.
             objGraphics.DrawRectangle(objPen, PIC.Left - 1, PIC.Top - 1, PIC.Width + 1, PIC.Height + 1)
+            objPen.Dispose()
         Else
             Pic_Control.Clear()
             objGraphics = FLP.CreateGraphics
             Dim SOP As Pen = New Pen(SystemColors.Highlight, 5)
             objGraphics.Clear(SystemColors.ButtonShadow)
             objGraphics.DrawRectangle(SOP, PIC.Left - 1, PIC.Top - 1, PIC.Width + 1, PIC.Height + 1)
+            SOP.Dispose()
         End If
         objGraphics.Dispose()
         B_REMOVE.Enabled = True
@@ -316,6 +324,7 @@ Partial Public Class MT_ITE_MAIN
         ' match.
         objGraphics = FLP.CreateGraphics
         objGraphics.Clear(SystemColors.ButtonShadow)
+        objGraphics.Dispose()
         B_REMOVE.Enabled = False
         If FLP.Controls.Count > 0 Then
             B_REMOVE_ALL.Enabled = True
