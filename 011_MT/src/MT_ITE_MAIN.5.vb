@@ -109,8 +109,9 @@ Partial Public Class MT_ITE_MAIN
             End Select
         End Sub
         Public Function IsMainItemFile(ByVal f As String) As Boolean
-            ' Matching is by substring of the file name without its extension.
-            Return IO.Path.GetFileNameWithoutExtension(f).Contains("MAIN_ITEM_" & MainItemID)
+            ' Matching is by the start of the file name without its extension, up to the separator
+            ' that follows the main item ID.
+            Return IO.Path.GetFileNameWithoutExtension(f).StartsWith("MAIN_ITEM_" & MainItemID & "_")
         End Function
 
         ''' <summary>
@@ -141,7 +142,7 @@ Partial Public Class MT_ITE_MAIN
                 p = r.Cells(MainForm.DGV1.ColumnCount - 1).Value
 
                 If Not IsNothing(p) Then
-                    Dim mg As New System.Drawing.Bitmap(p)
+                    Using mg As New System.Drawing.Bitmap(p)
                     ' The extension is the matching encoder's lowercased format description, e.g.
                     ' "main_item_5_it0007" gets ".jpeg" for a JPEG. If no encoder matches, this
                     ' line throws and FileName stays empty.
@@ -153,6 +154,7 @@ Partial Public Class MT_ITE_MAIN
                     End If
                     mg.Save(ImagePath & "\MT_ITE\" & FileName, p.RawFormat)
                     ResizeImage(mg, ImagePath & "\MT_ITE\thumb\" & FileName)
+                    End Using
                 End If
             Catch ex As Exception
             End Try
