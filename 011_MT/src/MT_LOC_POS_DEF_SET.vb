@@ -77,6 +77,7 @@ Public Class MT_LOC_POS_DEF_SET
                         T_CLA_ID.Text = i.Cells(0).Value
                         T_CLA_NAME.Text = i.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
 
             ElseIf sender Is B_CASH Then
@@ -90,6 +91,7 @@ Public Class MT_LOC_POS_DEF_SET
                         T_CASH_ID.Text = i.Cells(0).Value
                         T_CASH_NAME.Text = i.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
 
             ElseIf sender Is B_SC Then
@@ -101,6 +103,7 @@ Public Class MT_LOC_POS_DEF_SET
                         T_SC_ID.Text = i.Cells(0).Value
                         T_SC_NAME.Text = i.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
 
             ElseIf sender Is B_TIPS Then
@@ -112,6 +115,7 @@ Public Class MT_LOC_POS_DEF_SET
                         T_TIPS_ID.Text = i.Cells(0).Value
                         T_TIPS_NAME.Text = i.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
 
             ElseIf sender Is B_REV Then
@@ -123,6 +127,7 @@ Public Class MT_LOC_POS_DEF_SET
                         T_REV_ID.Text = i.Cells(0).Value
                         T_REV_NAME.Text = i.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
 
             ElseIf sender Is B_COGS Then
@@ -134,6 +139,7 @@ Public Class MT_LOC_POS_DEF_SET
                         T_COGS_ID.Text = i.Cells(0).Value
                         T_COGS_NAME.Text = i.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
 
             ElseIf sender Is B_DIS Then
@@ -145,6 +151,7 @@ Public Class MT_LOC_POS_DEF_SET
                         T_DIS_ID.Text = i.Cells(0).Value
                         T_DIS_NAME.Text = i.Cells(1).Value
                     End If
+                    .Dispose()
                 End With
             End If
 
