@@ -4,8 +4,8 @@ Public Class MT_PENALTY
     Private Edited As Boolean
     Private Da() As MySql.Data.MySqlClient.MySqlDataAdapter, Ds As DataSet
     ''' <summary>
-    ''' Ls holds the grid rows edited since the last save, clear or delete. At save time they are
-    ''' copied into Ds and written back.
+    ''' Ls holds the grid rows edited since the last grid save, clear or delete. At save time they
+    ''' are copied into Ds and written back.
     ''' </summary>
     Private Ls As List(Of DataGridViewRow)
     Public Sub New()
@@ -142,9 +142,9 @@ Public Class MT_PENALTY
                     End If
                 End If
 
+                If T_NAME.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
                 ClearCtrl({T_NAME, T_RATE.T_1, T_DAY.T_1, C_TYPE}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.Error_, MSG_KEY.Error_Format, ex.Message)
             End Try
@@ -170,6 +170,7 @@ Public Class MT_PENALTY
                         ' After the upload dialog closes, the attachment state for this record is
                         ' refreshed.
                         MyAttachFile("MT_PENALTY\" & NullOK(Cr.Cells(0).Value), "", M_ATTACH)
+                        .Dispose()
                     End With
                 End If
             End If
