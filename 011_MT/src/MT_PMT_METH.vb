@@ -10,6 +10,7 @@ Partial Public Class MT_PMT_METH
     Private Da() As MySqlDataAdapter
     Private Ds As DataSet
     Private Ls As List(Of DataGridViewRow)
+    Private SearchText As String = ""
     Sub New()
         MyBase.New()
         ' This call is required by the designer.
@@ -32,7 +33,8 @@ Partial Public Class MT_PMT_METH
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PMT_METH"
-        Pro_Param.Add(T_ID.Text.Trim())
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
         ' The grid has just been reloaded, so pending edits held in Ls no longer apply and are
@@ -134,9 +136,9 @@ Partial Public Class MT_PMT_METH
                         Loading_Message(MSG_TYPE.Msg, MSG_KEY.U, "payment method", String.Join(", ", id))
                     End If
                 End If
+                If T_ID.Text.Trim = String.Empty Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
                 ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
                 ' Setting DialogResult closes a modal form and tells the caller that a save took
                 ' place.
                 If Me.Modal Then Me.DialogResult = Windows.Forms.DialogResult.Yes
@@ -166,6 +168,7 @@ Partial Public Class MT_PMT_METH
                         .Param.Add("MT_PMT_METH")
                         .Param.Add(CRow.Cells(0).Value)
                         .ShowDialog()
+                        .Dispose()
                         ' Refresh the attachment indicator after the upload dialog closes.
                         MyAttachFile("MT_PMT_METH\" & NullOK(CRow.Cells(0).Value), "", M_ATTACH)
                     End With
@@ -230,7 +233,7 @@ Partial Public Class MT_PMT_METH
     End Sub
 
     Sub GridView_Pagination_Click(sender As Object, e As System.EventArgs) Handles B_F.Click, B_L.Click, B_N.Click, B_P.Click
-        Param(0) = T_ID.Text.Trim
+        Param(0) = SearchText
         If sender Is B_F Then
             ' T_Page is read-only; Val gives 0 for empty text, so Next does nothing until a page
             ' number is shown.
