@@ -206,7 +206,8 @@ Public Class MT_PMT_TERM_SD
                                                                          ' var_id, int_id, var_period, var_period_type,
                                                                          ' var_method, var_type, var_desc, dou_type_per,
                                                                          ' dou_rate_per, int_term, int_period_num,
-                                                                         ' var_amt_per, var_cal_type, tin_cal_basic.
+                                                                         ' var_amt_per, var_cal_type, tin_cal_basic,
+                                                                         ' var_term_type.
                                                                          Ds.Tables(0).Rows.Add(Param(0),
                                                                                                r.Cells("Line").Value,
                                                                                                NullOK(r.Cells("Installment Period").Value),
@@ -220,7 +221,8 @@ Public Class MT_PMT_TERM_SD
                                                                                                If(PERIOD.Length > 0, ToDouble(PERIOD(0), 0), 0),
                                                                                                If(PAYMENT.Length > 1, PAYMENT(1), CObj(0)),
                                                                                                NullOK(r.Cells("Payment Calculation Type").Value),
-                                                                                               0)
+                                                                                               0,
+                                                                                               NullOK(r.Cells("Type").Value))
                                                                      End Sub)
                     ' Rows.Add leaves rows in the Added state, and Update would insert them again.
                     ' AcceptChanges turns them into Unchanged so they can be remarked as Modified
@@ -283,10 +285,10 @@ Public Class MT_PMT_TERM_SD
                             DialogResult = DialogResult.None
                             Exit Sub
                         End If
-                        ' Zero passes here. A stored count of 0 then shows as a blank next payment
-                        ' date after reload.
-                        If PERIOD < 0 Then
-                            MsgBox("The next payment date cannot be negative.", vbExclamation + vbOKOnly, AppMsg)
+                        ' Zero is refused here. A stored count of 0 would show as a blank next
+                        ' payment date after reload.
+                        If PERIOD <= 0 Then
+                            MsgBox("The next payment date cannot be zero or negative.", vbExclamation + vbOKOnly, AppMsg)
                             T_PMT_START.Focus()
                             DialogResult = DialogResult.None
                             Exit Sub
