@@ -5,9 +5,10 @@ Public Class MT_POS
     Dim Da() As MySql.Data.MySqlClient.MySqlDataAdapter
     Dim Ds As DataSet
     ''' <summary>
-    ''' Grid rows edited since the last save, one per code.
+    ''' Grid rows edited since the last grid save, one per code.
     ''' </summary>
     Dim Ls As List(Of DataGridViewRow)
+    Dim SearchText As String = ""
     Sub New()
 
         ' This call is required by the designer.
@@ -34,7 +35,8 @@ Public Class MT_POS
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_POS"
-        Pro_Param.Add(T_ID.Text.Trim)
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -142,9 +144,9 @@ Public Class MT_POS
                 End If
                 ' These resets run only when the save reached the end. Earlier exits keep the
                 ' inputs, Ls and Edited for another try.
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
                 ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(0, 9, ex.Message)
             End Try
@@ -236,7 +238,7 @@ Public Class MT_POS
         End If
     End Sub
     Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_P.Click, B_L.Click, B_N.Click
-        Param(0) = T_ID.Text.Trim
+        Param(0) = SearchText
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then T_Page.Text = 1 : Pagination_GridView(DGV, T_Page, L_Page, 3, 0)
         ElseIf sender Is B_P Then
