@@ -69,7 +69,7 @@ Public Class MT_TEM_TC
         ' currency matches it, the rate is fixed at 1 and locked. Otherwise the rate becomes
         ' editable and the foreign decimal places are loaded.
         If T_CUR.Text.Trim.ToUpper = T_RATE.T_2.Text.Trim.ToUpper Then
-            T_RATE.T_1.ReadOnly = True
+            T_RATE.T_1.ReadOnly = True : P_DEC_AMT_FOR = P_DEC_AMT_FUN
             T_RATE.T_1.Text = 1
         Else
             T_RATE.T_1.ReadOnly = False
@@ -138,10 +138,10 @@ Public Class MT_TEM_TC
         ' each currency's decimal places.
         If Exist("dorvolio_mt_tem_tc", "var_id", New Object() {"var_id", "=", Num}, {}, False) = True Then
             M_SAVE.Tag = "SAVE" : Enable(True)
+            MyCurrency(Pagination:=True)
             T_RF.T_1.Text = ToDoubleFormat(T_RF.T_1.Text.Trim, P_DEC_AMT_FOR)
             T_RF_FUN.T_1.Text = ToDoubleFormat(T_RF_FUN.T_1.Text.Trim, P_DEC_AMT_FUN)
 
-            MyCurrency(Pagination:=True)
         End If
         ' The attachment key is "AR_IN_TC\" plus the id. It must stay identical to the folder and
         ' id passed to MT_UPLOAD in Menu_Click.
@@ -175,12 +175,12 @@ Public Class MT_TEM_TC
         ' for a new entry.
         ARR_INDEX(15) = -1
         ' T_RATE.T_2 holds the functional currency, so a new entry starts at rate 1 and locked.
+        T_CUR.Text = T_RATE.T_2.Text.Trim : T_RF.T_2.Text = T_CUR.Text.Trim
         L_RATE.Text = "Exchange Rate 1 " & T_RATE.T_2.Text.Trim & " =" : T_RATE.T_1.Text = 1 : T_RATE.T_1.ReadOnly = True
     End Sub
     Sub Click_Save()
-        ' The permission check keys on T_ID.Tag, while the choice between insert and update keys
-        ' on M_SAVE.Tag.
-        If T_ID.Tag = "" Then
+        ' The permission check and the choice between insert and update both key on M_SAVE.Tag.
+        If M_SAVE.Tag = "" Then
             If MyPermission(0, Permission.Add, UCase(Me.Name)) = True Then Exit Sub
 
         Else
@@ -230,7 +230,7 @@ Public Class MT_TEM_TC
         End If
         ' The rate used here is written back as the current rate for T_CUR, so the next party
         ' lookup in that currency proposes it.
-        ExecuteProcedue("DORVOLIO_PRO_UPDATE_CUR_RATE", "P1", T_CUR.Text.Trim, "P2", ToDouble(T_RATE.T_1.Text.Trim, P_DEC_RATE_FOR))
+        ExecuteProcedue("DORVOLIO_PRO_UPDATE_CUR_RATE", "P1", T_CUR.Text.Trim, "P2", _RATE)
 
         MyStatus() : DR = DialogResult.OK
     End Sub
@@ -268,12 +268,14 @@ Public Class MT_TEM_TC
             ElseIf sender Is M_DELETE Then
                 Click_Delete()
             ElseIf sender Is M_ATTACH Then
-                With New MT_UPLOAD
-                    .Param.Add("AR_IN_TC")
-                    .Param.Add(T_ID.Text.Trim)
-                    .ShowDialog()
-                    MyAttachFile("AR_IN_TC\" & T_ID.Text.Trim, "", M_ATTACH)
-                End With
+                Using F_UPLOAD As New MT_UPLOAD
+                    With F_UPLOAD
+                        .Param.Add("AR_IN_TC")
+                        .Param.Add(T_ID.Text.Trim)
+                        .ShowDialog()
+                        MyAttachFile("AR_IN_TC\" & T_ID.Text.Trim, "", M_ATTACH)
+                    End With
+                End Using
             Else
                 DialogResult = Windows.Forms.DialogResult.Cancel : Me.Close()
             End If
@@ -284,7 +286,8 @@ Public Class MT_TEM_TC
     End Sub
     Sub Button_Click(sender As Object, e As EventArgs) Handles B_ID.Click, B_CUS.Click
         If sender Is B_ID Then
-            With New DIALOG()
+            Using F_DIALOG As New DIALOG()
+            With F_DIALOG
                 .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_TEM_TC"
                 .Pro_Param.Add(T_ID.Text.Trim)
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -295,9 +298,11 @@ Public Class MT_TEM_TC
                     B_N.PerformClick()
                 End If
             End With
+            End Using
 
         ElseIf sender Is B_CUS Then
-            With New DIALOG()
+            Using F_DIALOG As New DIALOG()
+            With F_DIALOG
                 If C_TYPE.SelectedIndex = 0 Then
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_VEN"
                 ElseIf C_TYPE.SelectedIndex = 1 Then
@@ -320,6 +325,7 @@ Public Class MT_TEM_TC
 
                 End If
             End With
+            End Using
         End If
     End Sub
     Sub TextBox_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles T_ID.KeyPress, T_CUS.KeyPress
