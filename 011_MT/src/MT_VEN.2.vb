@@ -124,7 +124,7 @@ Partial Public Class MT_VEN
         ' inserted again from DT_SHIP, which replaces the list instead of merging it.
         DeleteTable("dorvolio_mt_ship_addr", {"var_num", "=", P1, "AND", "var_type", "=", "MT-VEN"})
         Ds.Tables(0).Rows.Clear()
-        DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(Sub(X)
+        DT_SHIP.Rows.Cast(Of DataRow).Where(Function(R) R.RowState <> DataRowState.Deleted).ToList.ForEach(Sub(X)
                                                          Ds.Tables(0).Rows.Add()
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("int_num") = X.Item("int_num")
                                                          Ds.Tables(0)(Ds.Tables(0).Rows.Count - 1).Item("tin_default") = X.Item("tin_default")
