@@ -323,9 +323,9 @@ Partial Public Class MT_VEN
                       & "ICO |*.ico"
             If [OF].ShowDialog() = DialogResult.OK Then
                 _PATH = Application.StartupPath & "\File\IMG\MT_VEN"
-                If DirectoryExists(_PATH) = True Then
-                    ' The folder is emptied on every attach, so it holds at most one picture,
-                    ' named 1 plus the source extension, for example 1.png.
+                If DirectoryExists(_PATH) = True AndAlso System.IO.Path.GetDirectoryName([OF].FileName) <> _PATH Then
+                    ' The folder is emptied on every attach of a picture from outside it, so it
+                    ' holds at most one picture, named 1 plus the source extension, for example 1.png.
                     My.Computer.FileSystem.DeleteDirectory(_PATH, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
                 End If
                 My.Computer.FileSystem.CreateDirectory(_PATH)
