@@ -130,7 +130,7 @@ Partial Public Class MT_VEN
                         ' From now on the form is in edit mode, so the next save updates this row.
                         M_SAVE.Tag = "SAVE"
                         T_ID.Text = ID
-                        EnableCtrl(True, M_DELETE, M_ATTACH, M_COPY_1, M_COPY_2)
+                        EnableCtrl(True, M_DELETE, M_ATTACH, M_COPY_1, M_COPY_2, M_KEY)
                         MyLog(ModuleType.MT_VEN, ActionType.NewRec, ID)
                         Loading_Message(MSG_TYPE.Infor, MSG_KEY.Saved, "vendor", ID)
                     Else
@@ -200,10 +200,12 @@ Partial Public Class MT_VEN
                             ' Each copied image also gets a 75x75 thumbnail under "thumb", with
                             ' the same file name and its original format.
                             My.Computer.FileSystem.GetFiles(P1).ToList.ForEach(Sub(z)
-                                                                                   Dim bm As New Bitmap(z)
-                                                                                   Dim Conversion As System.Drawing.Imaging.ImageFormat = bm.RawFormat
-                                                                                   bm = CType(bm.GetThumbnailImage(75, 75, Nothing, 0), Bitmap)
-                                                                                   bm.Save(IMG_PATH & "\thumb" & "\" & IO.Path.GetFileName(z), Conversion)
+                                                                                   Using bm As New Bitmap(z)
+                                                                                       Dim Conversion As System.Drawing.Imaging.ImageFormat = bm.RawFormat
+                                                                                       Using th As Bitmap = CType(bm.GetThumbnailImage(75, 75, Nothing, 0), Bitmap)
+                                                                                           th.Save(IMG_PATH & "\thumb" & "\" & IO.Path.GetFileName(z), Conversion)
+                                                                                       End Using
+                                                                                   End Using
                                                                                End Sub)
                         End If
                     End If
