@@ -166,13 +166,14 @@ Public Class MT_VEN_GRO
             ' code.
             EnableCtrl(False, M_DUP, M_DELETE, M_ATTACH)
         ElseIf sender Is M_ATTACH Then
-            Dim ATTACH As New MT_UPLOAD
+            Using ATTACH As New MT_UPLOAD
             With ATTACH
                 .Param.Add("MT_VEN_GRO")
                 .Param.Add(T_ID.Text.Trim)
                 .ShowDialog()
                 Call MyAttachFile("MT_VEN_GRO\" & T_ID.Text.Trim, "", M_ATTACH)
             End With
+            End Using
         ElseIf sender Is M_DELETE Then
             Try
                 If MyPermission(FrmRep.None, Permission.DEL, UCase(Me.Name)) = True Then Exit Sub
@@ -193,18 +194,20 @@ Public Class MT_VEN_GRO
             End Try
         ElseIf sender Is M_IMPORT Then
             If MyPermission(FrmRep.None, Permission.IMPORT, UCase(Me.Name)) = True Then Exit Sub
-            Dim IMP_EXP As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.IMP, IE.SYS_IE.FORM_NAME.VEN_GRO, "vendor group")
+            Using IMP_EXP As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.IMP, IE.SYS_IE.FORM_NAME.VEN_GRO, "vendor group")
             With IMP_EXP
                 .Text = "Vendor Group"
                 .ShowDialog()
             End With
+            End Using
         ElseIf sender Is M_EXPORT Then
             If MyPermission(FrmRep.None, Permission.EXPORT, UCase(Me.Name)) = True Then Exit Sub
-            Dim IMP_EXP As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.EXP, IE.SYS_IE.FORM_NAME.VEN_GRO, "vendor group")
+            Using IMP_EXP As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.EXP, IE.SYS_IE.FORM_NAME.VEN_GRO, "vendor group")
             With IMP_EXP
                 .Text = "Vendor Group"
                 .ShowDialog()
             End With
+            End Using
         ElseIf sender Is M_CLOSE Then
             Me.Close()
         End If
@@ -216,7 +219,7 @@ Public Class MT_VEN_GRO
     Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_ID.Click, B_ACC.Click
         Try
             If sender Is B_ID Then
-                Dim _Dialog As New DIALOG
+                Using _Dialog As New DIALOG
                 With _Dialog
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_VEN_GRO"
                     .Pro_Param.Add(T_ID.Text.Trim)
@@ -228,8 +231,9 @@ Public Class MT_VEN_GRO
                         B_N.PerformClick()
                     End If
                 End With
+                End Using
             Else
-                Dim _Dialog As New DIALOG
+                Using _Dialog As New DIALOG
                 With _Dialog
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_ACC.Text.Trim)
@@ -240,6 +244,7 @@ Public Class MT_VEN_GRO
                         T_ACC_NAME.Text = NullOK(_Row.Cells(1).Value)
                     End If
                 End With
+                End Using
             End If
         Catch ex As Exception
             Call Loading_Message(MSG_TYPE.System, MSG_KEY.UNKNOWN_EX, ex.Message)
@@ -259,7 +264,7 @@ Public Class MT_VEN_GRO
                     ' x=180, y=146+45-1=190.
                     .Location = New Point(((If(sender Is T_ID, 0, GB1.Left) + sender.Left)), (If(sender Is T_ID, 0, GB1.Top) + sender.Bottom) - 1)
                     ' The width reaches GB1's right edge. For T_ACC this is 832-168-12=652.
-                    .Width = GB1.Right - sender.Left - GB1.Left
+                    .Width = GB1.Right - sender.Left - If(sender Is T_ID, 0, GB1.Left)
                     Dim _TEMP_GRID As CustomDataGridView = TryCast(_TEMP_FORM.Controls("dgv"), CustomDataGridView)
                     AddHandler _TEMP_FORM.FormClosing, AddressOf Temp_Form_Closing
                     AddHandler _TEMP_GRID.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
