@@ -75,7 +75,9 @@ Public Class FL_IMG_PATH
 
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AppMsg)
                 ' Yes saves through the same path as the OK button.
-                Case MsgBoxResult.Yes : Me.B_OK.PerformClick()
+                Case MsgBoxResult.Yes
+                    Me.B_OK.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.No
                 Case MsgBoxResult.Cancel : e.Cancel = True
             End Select
@@ -96,8 +98,10 @@ Public Class FL_IMG_PATH
                 If DirectoryExists(Me.T_PATH.Text.Trim) Then _
                     .SelectedPath = Me.T_PATH.Text.Trim
 
-                If .ShowDialog() = Windows.Forms.DialogResult.OK Then _
+                If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    If Me.T_PATH.Text <> .SelectedPath Then Edited = True
                     Me.T_PATH.Text = .SelectedPath
+                End If
             End With
 
         End If
