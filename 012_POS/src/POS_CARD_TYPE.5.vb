@@ -11,7 +11,7 @@ Partial Public Class POS_CARD_TYPE
     Sub Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ID.Click, B_ACC_PAY.Click, B_ACC_POINT.Click, B_ACC_SVC.Click, B_ACC_DIS.Click
         Try
             If sender Is B_ID Then
-                Dim _DIALOG As New DIALOG
+                Using _DIALOG As New DIALOG
                 With _DIALOG
                     .Pro_ProcedureName = "POS_PRO_DIALOG_CARD_TYPE"
                     .Pro_Param.Add(T_ID.Text.Trim)
@@ -23,8 +23,9 @@ Partial Public Class POS_CARD_TYPE
                         End With
                     End If
                 End With
+                End Using
             ElseIf sender Is B_ACC_PAY Then
-                Dim _DIALOG As New DIALOG
+                Using _DIALOG As New DIALOG
                 With _DIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_ACC_PAY.Text.Trim)
@@ -36,8 +37,9 @@ Partial Public Class POS_CARD_TYPE
                         End With
                     End If
                 End With
+                End Using
             ElseIf sender Is B_ACC_POINT Then
-                Dim _DIALOG As New DIALOG
+                Using _DIALOG As New DIALOG
                 With _DIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_ACC_POINT.Text.Trim)
@@ -49,8 +51,9 @@ Partial Public Class POS_CARD_TYPE
                         End With
                     End If
                 End With
+                End Using
             ElseIf sender Is B_ACC_DIS Then
-                Dim _DIALOG As New DIALOG
+                Using _DIALOG As New DIALOG
                 With _DIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_ACC_DIS.Text.Trim)
@@ -62,8 +65,9 @@ Partial Public Class POS_CARD_TYPE
                         End With
                     End If
                 End With
+                End Using
             ElseIf sender Is B_ACC_SVC Then
-                Dim _DIALOG As New DIALOG
+                Using _DIALOG As New DIALOG
                 With _DIALOG
                     .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                     .Pro_Param.Add(T_ACC_SVC.Text.Trim)
@@ -75,6 +79,7 @@ Partial Public Class POS_CARD_TYPE
                         End With
                     End If
                 End With
+                End Using
             End If
         Catch ex As Exception
             Loading_Message(MSG_TYPE.ERROR_MSG, MSG_KEY.SYSTEM_ERROR, ex.Message)
@@ -83,7 +88,7 @@ Partial Public Class POS_CARD_TYPE
     Public Sub TextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_ID.KeyPress, T_ACC_POINT.KeyPress, T_ACC_PAY.KeyPress, T_ACC_DIS.KeyPress, T_ACC_SVC.KeyPress
         Try
             If e.KeyChar = ChrW(Keys.Enter) Then
-                IsEnter = True
+                IsEnter = (sender IsNot T_ID)
                 Dim Temp_SHOW As New SHOW
                 With Temp_SHOW
                     .TopLevel = False
