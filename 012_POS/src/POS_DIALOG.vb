@@ -8,6 +8,14 @@ Public Class POS_DIALOG
     Public ACTION As MY_ACTION
     Public BOOL_DATE As Boolean = False
     Public TEMP_DT As DataTable = Nothing
+    Private KH_FONT As Font = Nothing
+    Private Function KhmerFont() As Font
+        If IsNothing(KH_FONT) Then KH_FONT = New Font("Khmer OS System", POS_FONT.Size)
+        Return KH_FONT
+    End Function
+    Private Sub POS_DIALOG_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        If Not IsNothing(KH_FONT) Then KH_FONT.Dispose() : KH_FONT = Nothing
+    End Sub
     ''' <summary>
     ''' Serves both the header close image and B_CANCEL. DialogResult is not set here, so a modal
     ''' caller sees Cancel.
@@ -101,7 +109,7 @@ Public Class POS_DIALOG
                             M = "Employee ID" : If Not IsNothing(dr) Then If dr("var_id") <> "" Then M = dr("var_id")
                             ct.HeaderText = M
                         Case "var_name"
-                            ct.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill : ct.DefaultCellStyle.Font = New Font("Khmer OS System", POS_FONT.Size)
+                            ct.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill : ct.DefaultCellStyle.Font = KhmerFont()
                             ct.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft : ct.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             M = "Employee Name" : If Not IsNothing(dr) Then If dr("var_id") <> "" Then M = dr("var_id")
                             ct.HeaderText = M
@@ -125,6 +133,7 @@ Public Class POS_DIALOG
             Case MY_ACTION.CUSTOMER
                 For Each ct As DataGridViewColumn In DGV.Columns
                     ct.SortMode = DataGridViewColumnSortMode.NotSortable
+                    dr = Nothing : dr = DS_LANG.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Item("Keyword") = ct.Name).FirstOrDefault()
                     Select Case ct.Name
                         Case "var_id"
                             ct.Width = 100
@@ -132,7 +141,7 @@ Public Class POS_DIALOG
                             M = "Customer ID" : If Not IsNothing(dr) Then If dr("var_id") <> "" Then M = dr("var_id")
                             ct.HeaderText = M
                         Case "var_name"
-                            ct.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill : ct.DefaultCellStyle.Font = New Font("Khmer OS System", POS_FONT.Size)
+                            ct.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill : ct.DefaultCellStyle.Font = KhmerFont()
                             ct.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft : ct.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             M = "Customer Name" : If Not IsNothing(dr) Then If dr("var_id") <> "" Then M = dr("var_id")
                             ct.HeaderText = M
@@ -153,7 +162,7 @@ Public Class POS_DIALOG
                             ct.HeaderText = M
                         Case "var_addr"
                             ct.Width = 150
-                            ct.DefaultCellStyle.Font = New Font("Khmer OS System", POS_FONT.Size)
+                            ct.DefaultCellStyle.Font = KhmerFont()
                             ct.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft : ct.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             M = "Address" : If Not IsNothing(dr) Then If dr("var_id") <> "" Then M = dr("var_id")
                             ct.HeaderText = M
@@ -165,6 +174,7 @@ Public Class POS_DIALOG
                 Me.WindowState = FormWindowState.Maximized
                 For Each ct As DataGridViewColumn In DGV.Columns
                     ct.SortMode = DataGridViewColumnSortMode.NotSortable
+                    dr = Nothing : dr = DS_LANG.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Item("Keyword") = ct.Name).FirstOrDefault()
                     Select Case ct.Name
                         Case "var_id"
                             ct.Width = 100
@@ -172,7 +182,7 @@ Public Class POS_DIALOG
                             M = "Item ID" : If Not IsNothing(dr) Then If dr("var_id") <> "" Then M = dr("var_id")
                             ct.HeaderText = M
                         Case "var_name"
-                            ct.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill : ct.DefaultCellStyle.Font = New Font("Khmer OS System", POS_FONT.Size)
+                            ct.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill : ct.DefaultCellStyle.Font = KhmerFont()
                             ct.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft : ct.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             M = "Item Name" : If Not IsNothing(dr) Then If dr("var_id") <> "" Then M = dr("var_id")
                             ct.HeaderText = M
