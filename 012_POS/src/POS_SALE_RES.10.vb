@@ -79,8 +79,8 @@ Partial Public Class POS_SALE_RES
                                                                                 p("int_free_order") = 1).ToList().ForEach(Sub(x)
                                                                                                                               x("int_line") = NEWROW("int_line")
                                                                                                                               x("int_line_main") = NEWROW("int_line_main")
-                                                                                                                              x("var_itemid") = NEWROW("var_itemid")
-                                                                                                                              x("var_uomid") = NEWROW("var_uomid")
+                                                                                                                              x("var_itemid") = ITEM_ID
+                                                                                                                              x("var_uomid") = ITEM_UOMID
                                                                                                                               x("dou_price") = ITEM_PRICE
 
                                                                                                                               x("dou_qty") = 1
@@ -113,8 +113,8 @@ Partial Public Class POS_SALE_RES
                                                                                 p("int_free_order") = 1).ToList().ForEach(Sub(x)
                                                                                                                               x("int_line") = NEWROW("int_line")
                                                                                                                               x("int_line_main") = NEWROW("int_line_main")
-                                                                                                                              x("var_itemid") = NEWROW("var_itemid")
-                                                                                                                              x("var_uomid") = NEWROW("var_uomid")
+                                                                                                                              x("var_itemid") = ITEM_ID
+                                                                                                                              x("var_uomid") = ITEM_UOMID
                                                                                                                               x("dou_price") = ITEM_PRICE
 
                                                                                                                               x("dou_qty") = 1
@@ -193,9 +193,9 @@ Partial Public Class POS_SALE_RES
                 DS_BILL.Tables(1).Rows(0).SetAdded()
                 ' The command builder is never read again. Creating it on DA_BILL(1) is what
                 ' supplies the INSERT command that Update needs.
-                Dim CHANGE_TO_PAID As MySqlCommandBuilder
-                CHANGE_TO_PAID = New MySqlCommandBuilder(DA_BILL(1))
-                DA_BILL(1).Update(DS_BILL.Tables(1))
+                Using CHANGE_TO_PAID As New MySqlCommandBuilder(DA_BILL(1))
+                    DA_BILL(1).Update(DS_BILL.Tables(1))
+                End Using
 
                 CalculateTotal()
                 If IsChangeItem = True Then
@@ -328,7 +328,6 @@ Partial Public Class POS_SALE_RES
         ' An item group is clicked only when at least one group is enabled.
         Dim ITE_GRO_PERFORM As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup)().FirstOrDefault(Function(p) p.Enabled = True)
         If IsNothing(ITE_GRO_PERFORM) = False Then
-            ITE_GRO_PERFORM = ITE_GRO.TBL.Controls(0)
             ITE_GRO_PERFORM.Performclick()
         End If
     End Sub
@@ -362,7 +361,6 @@ Partial Public Class POS_SALE_RES
 
         Dim ITE_GRO_PERFORM As MyGroup = ITE_GRO.TBL.Controls.Cast(Of MyGroup)().FirstOrDefault(Function(p) p.Enabled = True)
         If IsNothing(ITE_GRO_PERFORM) = False Then
-            ITE_GRO_PERFORM = ITE_GRO.TBL.Controls(0)
             ITE_GRO_PERFORM.Performclick()
         End If
     End Sub
