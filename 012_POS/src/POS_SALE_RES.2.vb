@@ -84,35 +84,34 @@ Partial Public Class POS_SALE_RES
             End If
 
         Next
-        If dt.Rows.Count > 0 Then
-            API = dt(0)(0)
-        End If
 
     End Sub
     Private Sub MY_PAINT(sender As Object, e As PaintEventArgs) Handles TBL_MID.Paint, TBL_MENU_TOTAL.Paint
+        Using BORDER_PEN As New Pen(COLOR_BORDER)
         If sender Is TBL_MID Then
             ' P_DGV is taken to sit in the right-hand column, so X is one pixel left of its outer
             ' margin. For example, a width of 800, a P_DGV of 500 and margins of 3 and 3 give 293.
             Dim X As Integer = TBL_MID.Width - P_DGV.Width - P_DGV.Margin.Left - P_DGV.Margin.Right - 1
             Dim Y As Integer = TBL_MID.Height - P_TOTAL.Height - P_TOTAL.Margin.Top - P_TOTAL.Margin.Bottom
 
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), X, 0, X, TBL_MID.Height)
+            e.Graphics.DrawLine(BORDER_PEN, X, 0, X, TBL_MID.Height)
 
             ' The horizontal rule runs only from the divider to the right edge, just above P_TOTAL
             ' and its margins.
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), X, Y, TBL_MID.Width, Y)
+            e.Graphics.DrawLine(BORDER_PEN, X, Y, TBL_MID.Width, Y)
 
         ElseIf sender Is TBL_ITE Then
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), 0, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1, TBL_ITE.Width, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1)
+            e.Graphics.DrawLine(BORDER_PEN, 0, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1, TBL_ITE.Width, TBL_ITE.Height - P_TOTAL.Height - P_TOTAL.Margin.Bottom - 1)
 
         ElseIf sender Is TBL_MENU_TOTAL Then
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), 0, 0, 0, TBL_MENU_TOTAL.Height)
+            e.Graphics.DrawLine(BORDER_PEN, 0, 0, 0, TBL_MENU_TOTAL.Height)
             ' Both coordinates are B_DIS width plus its left margin, giving a vertical line on the
             ' right edge of the discount button.
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), B_DIS.Width + B_DIS.Margin.Left, 0, B_DIS.Width + B_DIS.Margin.Left, TBL_MENU_TOTAL.Height)
-            e.Graphics.DrawLine(New Pen(COLOR_BORDER), 0, B_DIS.Height, TBL_MENU_TOTAL.Width, B_DIS.Height)
+            e.Graphics.DrawLine(BORDER_PEN, B_DIS.Width + B_DIS.Margin.Left, 0, B_DIS.Width + B_DIS.Margin.Left, TBL_MENU_TOTAL.Height)
+            e.Graphics.DrawLine(BORDER_PEN, 0, B_DIS.Height, TBL_MENU_TOTAL.Width, B_DIS.Height)
 
         End If
+        End Using
     End Sub
 
     Public Sub Initialize_DGV()
