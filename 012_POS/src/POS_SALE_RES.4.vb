@@ -67,7 +67,7 @@ Partial Public Class POS_SALE_RES
             sr.Close()
             str.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "WARNING")
         End Try
     End Sub
     '---------------- ITE_GRO_CLICK
@@ -225,7 +225,7 @@ Partial Public Class POS_SALE_RES
                                                                                                    And x("var_itemid") = ITEMID _
                                                                                                     And x("var_uomid") = UOMID _
                                                                                                     And x("dou_disdol") = 0 _
-                                                                                                    And x("dou_afterdis") = PRICE + douTAXdol + douTAXdol1 + douSVCdol).FirstOrDefault
+                                                                                                    And x("dou_afterdis") = PRICE).FirstOrDefault
             If Not IsNothing(DR_SAME) Then
                 Dim DGV_ROW As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Cells("int_line_main").Value = DR_SAME("int_line_main")).FirstOrDefault
                 If Not IsNothing(DGV_ROW) Then
@@ -289,8 +289,9 @@ Partial Public Class POS_SALE_RES
         ' DS_BILL holds only the new row, so Update inserts just this one line and leaves the
         ' other lines of the bill untouched.
         DS_BILL.Tables(1).Rows(0).SetAdded()
-        Dim DA As MySqlCommandBuilder = New MySqlCommandBuilder(DA_BILL(1))
-        DA_BILL(1).Update(DS_BILL.Tables(1))
+        Using DA As New MySqlCommandBuilder(DA_BILL(1))
+            DA_BILL(1).Update(DS_BILL.Tables(1))
+        End Using
             '------------------CALCULATE TOTAL
             CalculateTotal()
         '------------- neu la change thi cap nhat lai dgv
