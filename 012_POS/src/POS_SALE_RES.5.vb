@@ -63,8 +63,9 @@ Partial Public Class POS_SALE_RES
         End If
         If IsChangeItem = False And BOOL_SPL_ITE = True Then
             ' Lines added below store tin_addon as 0, not null. So this finds the first existing
-            ' line, and the pick then raises that line's quantity instead of adding a new one.
-            Dim ROW_BILL_DET_CON As DataRow = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) Not IsDBNull(n("tin_addon"))).FirstOrDefault
+            ' line of the same item and unit, and the pick then raises that line's quantity instead
+            ' of adding a new one.
+            Dim ROW_BILL_DET_CON As DataRow = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) Not IsDBNull(n("tin_addon")) AndAlso n("var_itemid").ToString = _ItemId AndAlso n("var_uomid").ToString = _UOM).FirstOrDefault
             If IsNothing(ROW_BILL_DET_CON) = False Then
                 Dim _ROW As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(n) n.Cells("int_line").Value = ROW_BILL_DET_CON("int_line")).FirstOrDefault
                 If IsNothing(_ROW) = False Then
@@ -84,10 +85,10 @@ Partial Public Class POS_SALE_RES
         If IsChangeItem = True Then
             DR_BILL_DET("int_line") = DGV.SelectedRows(0).Cells("int_line_main").Value
             DR_BILL_DET("int_line_main") = DGV.SelectedRows(0).Cells("int_line_main").Value
-            ' Every bill line whose int_line equals the selected row's int_line_main is marked
-            ' deleted. The replacement then takes over that line number.
+            ' Every bill line whose int_line equals the selected row's int_line_main is removed
+            ' from the table. The replacement then takes over that line number.
             Dim _SELECTED_ROW As List(Of DataRow) = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) n("int_line") = DGV.SelectedRows(0).Cells("int_line_main").Value).ToList
-            _SELECTED_ROW.ForEach(Sub(x) x.Delete())
+            _SELECTED_ROW.ForEach(Sub(x) TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Remove(x))
         Else
             DR_BILL_DET("int_line") = TAKE_AWAY.OTL_SELECTED.NEW_LINE
             DR_BILL_DET("int_line_main") = DR_BILL_DET("int_line")
@@ -130,8 +131,9 @@ Partial Public Class POS_SALE_RES
         ' ImportRow copies the row state and AcceptChanges clears it. SetAdded then marks the row
         ' as new, so Update always issues an INSERT for this one row.
         DS_BILL.Tables(1).Rows(0).SetAdded()
-        Dim builder As New MySqlCommandBuilder(DA_BILL(1))
-        DA_BILL(1).Update(DS_BILL.Tables(1))
+        Using builder As New MySqlCommandBuilder(DA_BILL(1))
+            DA_BILL(1).Update(DS_BILL.Tables(1))
+        End Using
         CalculateTotal()
         If IsChangeItem = True Then
             Dim _NewRowDGV As DataGridViewRow = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Cells("int_line").Value = DR_BILL_DET("int_line")).FirstOrDefault
@@ -242,17 +244,17 @@ Partial Public Class POS_SALE_RES
             DR_BILL("var_cur") = If(TEMP_CUR = "", POS_DEF_CUR, TEMP_CUR)
             DR_BILL("var_cardid") = POS_DEF_CARD_ID
             DR_BILL("dou_sub") = ToDouble(_SUBTOTAL, POS_DEC_AMT)
-            DR_BILL("dou_disper") = ToDouble(_DISPER / _SUBTOTAL * 100, POS_DEC_PER)
+            DR_BILL("dou_disper") = If(_SUBTOTAL = 0, ToDouble(0, POS_DEC_PER), ToDouble(_DISPER / _SUBTOTAL * 100, POS_DEC_PER))
             DR_BILL("dou_disdol") = ToDouble(_DISPER, POS_DEC_AMT)
             DR_BILL("dou_afterdis") = ToDouble(_SUBTOTAL - _DISPER, POS_DEC_AMT)
             ' The VAT percent is recovered from the amounts using the same base of price plus
             ' special tax. Example: sub 10, no discount, special tax 1, VAT 1.10 gives 1.10 / 11 *
             ' 100 = 10.
-            DR_BILL("dou_taxper") = ToDouble((_VATAMT / (_SUBTOTAL - _DISPER + _SCTAMT)) * 100, POS_DEC_PER)
+            DR_BILL("dou_taxper") = If((_SUBTOTAL - _DISPER + _SCTAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_VATAMT / (_SUBTOTAL - _DISPER + _SCTAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol") = ToDouble(_VATAMT, POS_DEC_AMT)
-            DR_BILL("dou_taxper1") = ToDouble((_SCTAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER)
+            DR_BILL("dou_taxper1") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SCTAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol1") = ToDouble(_SCTAMT, POS_DEC_AMT)
-            DR_BILL("dou_svcper") = ToDouble((_SVCAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER)
+            DR_BILL("dou_svcper") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SVCAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
             DR_BILL("dou_svcdol") = ToDouble(_SVCAMT, POS_DEC_AMT)
             DR_BILL("dou_net") = ToDouble(_NET, POS_DEC_AMT)
             DR_BILL("dou_tip") = ToDouble(0, POS_DEC_AMT)
@@ -279,14 +281,14 @@ Partial Public Class POS_SALE_RES
             DR_BILL("var_cur") = If(TEMP_CUR = "", POS_DEF_CUR, TEMP_CUR)
             DR_BILL("var_cardid") = POS_DEF_CARD_ID
             DR_BILL("dou_sub") = ToDouble(_SUBTOTAL, POS_DEC_AMT)
-            DR_BILL("dou_disper") = ToDouble(_DISPER / _SUBTOTAL * 100, POS_DEC_PER)
-            DR_BILL("dou_disdol") = ToDouble(_DISPER, POS_DEC_PER)
+            DR_BILL("dou_disper") = If(_SUBTOTAL = 0, ToDouble(0, POS_DEC_PER), ToDouble(_DISPER / _SUBTOTAL * 100, POS_DEC_PER))
+            DR_BILL("dou_disdol") = ToDouble(_DISPER, POS_DEC_AMT)
             DR_BILL("dou_afterdis") = ToDouble(_SUBTOTAL - _DISPER, POS_DEC_AMT)
-            DR_BILL("dou_taxper") = ToDouble((_VATAMT / (_SUBTOTAL - _DISPER + _SCTAMT)) * 100, POS_DEC_PER)
+            DR_BILL("dou_taxper") = If((_SUBTOTAL - _DISPER + _SCTAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_VATAMT / (_SUBTOTAL - _DISPER + _SCTAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol") = ToDouble(_VATAMT, POS_DEC_AMT)
-            DR_BILL("dou_taxper1") = ToDouble((_SCTAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER)
+            DR_BILL("dou_taxper1") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SCTAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol1") = ToDouble(_SCTAMT, POS_DEC_AMT)
-            DR_BILL("dou_svcper") = ToDouble((_SVCAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER)
+            DR_BILL("dou_svcper") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SVCAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
             DR_BILL("dou_svcdol") = ToDouble(_SVCAMT, POS_DEC_AMT)
             DR_BILL("dou_net") = ToDouble(_NET, POS_DEC_AMT)
             DR_BILL("dou_tip") = ToDouble(0, POS_DEC_AMT)
@@ -299,8 +301,9 @@ Partial Public Class POS_SALE_RES
         DS_BILL.Tables(0).ImportRow(DR_BILL)
         DS_BILL.Tables(0).AcceptChanges()
         DS_BILL.Tables(0).Rows(0).SetAdded()
-        Dim builder As New MySqlCommandBuilder(DA_BILL(0))
-        DA_BILL(0).Update(DS_BILL.Tables(0))
+        Using builder As New MySqlCommandBuilder(DA_BILL(0))
+            DA_BILL(0).Update(DS_BILL.Tables(0))
+        End Using
     End Sub
 #End Region
 
