@@ -45,8 +45,8 @@ Public Class RPT_CB_CAR
         Return String.Concat(MainTabs.SelectedIndex, "|", C_PAPER.SelectedIndex, "|", C_HEADER.SelectedIndex, "|", If(K_FUN_CUR.Checked, 1, 0), "|", If(K_SYMBOL.Checked, 1, 0), "|", If(K_STATUS.Checked, 1, 0), "|", If(K_LOGO.Checked, 1, 0), "|", T_LOGO.Text.Trim, "|", ReportCombo.SelectedIndex)
     End Function
     ''' <summary>
-    ''' Any exception ends the method silently, so a failure before the grid refresh leaves the
-    ''' signature grid unchanged.
+    ''' Any exception ends the method with an error message, so a failure before the grid
+    ''' refresh leaves the signature grid unchanged.
     ''' </summary>
     Public Sub MyRefreshProfilePrinting(SelectedValueChanged As Boolean)
         Try
@@ -119,6 +119,7 @@ Public Class RPT_CB_CAR
                 Call (From R1 As DataRow In DTS.Tables(1).Rows Where ToDouble(R1("int_line"), 0) = 0).ToList.ForEach(Sub(R1) SignatureGrid.Rows.Add(R1.ItemArray))
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.ErrorMessage, MSG_KEY.Exception, ex.Message)
         End Try
     End Sub
     Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -231,7 +232,7 @@ Public Class RPT_CB_CAR
             Dim Row As DataGridViewRow = SignatureGrid.Rows(SignatureGrid.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim DIALOG As New DIALOG
+                    Using DIALOG As New DIALOG
                     With DIALOG
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -242,6 +243,7 @@ Public Class RPT_CB_CAR
                             Row.Cells("Employee ID").Value = R.Cells(0).Value
                         End If
                     End With
+                    End Using
             End Select
             SignatureGrid.EndEdit()
             SignatureGrid.Select()
@@ -323,6 +325,7 @@ Public Class RPT_CB_CAR
             Dim V As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
             If V.Cursor <> Cursors.WaitCursor Then
                 Me.MyResetSignature()
+                EditMode = False
             End If
         End If
     End Sub
