@@ -147,6 +147,7 @@ Public Class RPT_PY_SD
                       Where ToDouble(r1("int_line"), 0) = 0).ToList.ForEach(Sub(r1) SignatureGrid.Rows.Add(r1.ItemArray))
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.EXCEPTION, ex.Message)
         End Try
     End Sub
 
@@ -285,7 +286,7 @@ ToBoolean(r.Cells(6).Value))
             Dim DR As DataGridViewRow = SignatureGrid.Rows(SignatureGrid.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim FRM As New DIALOG
+                    Using FRM As New DIALOG
                     With FRM
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -297,6 +298,7 @@ ToBoolean(r.Cells(6).Value))
                             End With
                         End If
                     End With
+                    End Using
             End Select
 
             SignatureGrid.EndEdit()
@@ -376,7 +378,7 @@ ToBoolean(r.Cells(6).Value))
             Dim CRV As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
             ' The viewer leaves the wait cursor once the report has loaded, so the signatures are
             ' restored only after the report has read the edited ones.
-            If CRV.Cursor <> Cursors.WaitCursor Then MyResetSignature()
+            If CRV.Cursor <> Cursors.WaitCursor Then MyResetSignature() : EditMode = False
         End If
     End Sub
 
