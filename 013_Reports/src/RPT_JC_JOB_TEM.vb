@@ -134,7 +134,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
                   Where ToDouble(r1.Item("int_line"), 0) = 0).ToList.ForEach(Sub(r1) SignatureGrid.Rows.Add(r1.ItemArray))
 
         Catch ex As Exception
-
+            Loading_Message(MSG_TYPE.Dialog, MSG_KEY.DIALOG_ERROR, ex.Message)
         End Try
     End Sub
 
@@ -297,7 +297,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
             ' The button's Tag names the current column. Only "Employee ID" opens a lookup.
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim DIALOG As New CustomClass.DIALOG
+                    Using DIALOG As New CustomClass.DIALOG
                     With DIALOG
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -308,6 +308,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
                             Row.Cells("Employee ID").Value = DGVSELECT.Cells(0).Value
                         End If
                     End With
+                    End Using
 
             End Select
             SignatureGrid.EndEdit()
@@ -390,7 +391,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
     Sub Delegate_MyResetSignature(ByVal sender As Object, ByVal e As System.EventArgs)
         If EditMode And PrintMode Then
             Dim Viewer As CrystalReportViewer = TryCast(sender, CrystalReportViewer)
-            If Viewer.Cursor <> Cursors.WaitCursor Then MyResetSignature()
+            If Viewer.Cursor <> Cursors.WaitCursor Then MyResetSignature() : EditMode = False
         End If
 
     End Sub
@@ -410,7 +411,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
                  Sub(r1)
                      _rowCounter += 1
                      With Ds.Tables(0).Rows
-                         .Add(NullOK(Param(3)), ToDouble(CurrentCell.Value, 0), _rowCounter, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
+                         .Add(NullOK(Param(1)), ToDouble(CurrentCell.Value, 0), _rowCounter, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
                      End With
 
 
