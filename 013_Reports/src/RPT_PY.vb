@@ -52,7 +52,7 @@ Public Class RPT_PY
                     C_PRO_PRINT.SelectedValue = C_PRO_PRINT.Tag
                     Dim ProfileRow As DataRow = (From r1 In DTS.Tables(0).Rows.Cast(Of DataRow)() Where NullOK(r1.Item("int_line")) = NullOK(C_PRO_PRINT.SelectedValue) Select r1).FirstOrDefault
 
-                    ' If no row matches, the exception is swallowed and the signature reload below
+                    ' If no row matches, the exception is reported and the signature reload below
                     ' is skipped as well.
                     Dim S() As String = NullOK(ProfileRow.Item("var_desc")).Split("|")
                     For i As Integer = 0 To S.Length - 1
@@ -111,6 +111,7 @@ Public Class RPT_PY
                 DTS.Tables(1).Rows.Cast(Of DataRow)().Where(Function(r1) ToDouble(r1.Item("int_line"), 0) = 0).ToList.ForEach(Sub(r1) SignatureGrid.Rows.Add(r1.ItemArray))
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.Err, MSG_KEY.Desc, ex.Message)
         End Try
     End Sub
     Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -257,7 +258,7 @@ Public Class RPT_PY
             ' Tag holds the name of the grid column whose button was pressed.
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim Frm As New DIALOG : With Frm
+                    Using Frm As New DIALOG : With Frm
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
                         .Pro_Param.Add(R.Cells("Employee ID").Value)
@@ -267,8 +268,9 @@ Public Class RPT_PY
                             R.Cells("Employee ID").Value = Row.Cells(0).Value
                         End If
                     End With
+                    End Using
                 Case "Position Id"
-                    Dim Frm As New DIALOG : With Frm
+                    Using Frm As New DIALOG : With Frm
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_POS"
                         .Pro_Param.Add(R.Cells("Position Id").Value)
                         .Pro_Param.Add("TRUE")
@@ -277,6 +279,7 @@ Public Class RPT_PY
                             R.Cells("Position Id").Value = Row.Cells(0).Value
                         End If
                     End With
+                    End Using
             End Select
             SignatureGrid.EndEdit() : SignatureGrid.Select()
         Catch ex As Exception
@@ -360,6 +363,7 @@ Public Class RPT_PY
             ' has already read the edited signatures.
             If C.Cursor <> Cursors.WaitCursor Then
                 MyResetSignature()
+                EditMode = False
             End If
         End If
     End Sub
