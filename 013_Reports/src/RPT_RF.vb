@@ -152,7 +152,7 @@ Public Class RPT_RF
             End If
 
         Catch ex As Exception
-
+            Call Loading_Message(MSG_TYPE.Warning, MSG_KEY.ErrorOccur, ex.Message)
         End Try
     End Sub
 
@@ -293,7 +293,7 @@ Public Class RPT_RF
             ' The grid button's Tag holds the name of the column it serves.
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim S As New CustomClass.DIALOG
+                    Using S As New CustomClass.DIALOG
                     With S
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -304,6 +304,7 @@ Public Class RPT_RF
                             CurRow.Cells("Employee ID").Value = R.Cells(0).Value
                         End If
                     End With
+                    End Using
 
 
             End Select
@@ -391,7 +392,10 @@ Public Class RPT_RF
             Dim sender2 As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
             ' The wait cursor ends once the report has been read, so the edited signatures were
             ' already used.
-            If sender2.Cursor <> Cursors.WaitCursor Then MyResetSignature()
+            If sender2.Cursor <> Cursors.WaitCursor Then
+                RemoveHandler sender2.CursorChanged, AddressOf Delegate_MyResetSignature
+                MyResetSignature()
+            End If
         End If
     End Sub
 
