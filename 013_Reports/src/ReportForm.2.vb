@@ -255,11 +255,11 @@ Partial Public Class RPT_CTRL
                         If IsNothing(OMyTable(P2)) = True Then
                             OMyTable(P2) = New MyTable
                             ' Value and F2 hold the From code and name, T1 and T2 the To code and
-                            ' name. Both codes default to "All" whatever tin_all says.
-                            OMyTable(P2).Data.Add(New MyField With {.Value = "All", .F2 = "", .T1 = "All", .T2 = ""})
+                            ' name. Both codes default to "All" only when tin_all is set.
+                            OMyTable(P2).Data.Add(New MyField With {.Value = If(B_ALL = True, "All", ""), .F2 = "", .T1 = If(B_ALL = True, "All", ""), .T2 = ""})
                         Else
                             If Me.ControlPanel.GetRow(OLABEL) > OMyTable(P2).Data.Count - 1 Then
-                                OMyTable(P2).Data.Add(New MyField With {.Value = "All", .F2 = "", .T1 = "All", .T2 = ""})
+                                OMyTable(P2).Data.Add(New MyField With {.Value = If(B_ALL = True, "All", ""), .F2 = "", .T1 = If(B_ALL = True, "All", ""), .T2 = ""})
                             Else
                                 Dim OMyField As MyField = OMyTable(P2).Data(Me.ControlPanel.GetRow(OLABEL))
                                 OTXTBOX_ITEM_CODE.Text = OMyField.Value
@@ -303,8 +303,8 @@ Partial Public Class RPT_CTRL
 
                             ' There is no count check here because the block above has just
                             ' created or found the entry for this same row. On a first build that
-                            ' entry holds T1 = "All", so the To box shows All even when tin_all is
-                            ' off. This replaces the text set from B_ALL.
+                            ' entry holds the T1 default taken from tin_all. This replaces the
+                            ' text set from B_ALL.
                             Dim OMyField As MyField = OMyTable(P2).Data(Me.ControlPanel.GetRow(OLABEL))
                             OTXTBOX_ITEM_CODE.Text = OMyField.T1
                             OTXTBOX_ITEM_NAME.Text = OMyField.T2
@@ -450,13 +450,12 @@ Partial Public Class RPT_CTRL
                             End If
                         End If
 
-                        ' Rows 1 to 5 get empty labels whatever IROW_IDX is, while the five
-                        ' placeholder entries are counted from the combo's own row. The two match
-                        ' only when the month picker sits on row 0. The placeholders keep the
-                        ' entries of criteria below the reserved rows in step with their row
-                        ' numbers.
+                        ' The five rows below the combo get empty labels, and the five
+                        ' placeholder entries are counted from the combo's own row as well. The
+                        ' placeholders keep the entries of criteria below the reserved rows in
+                        ' step with their row numbers.
                         For X As Integer = 1 To 5
-                            Me.ControlPanel.Controls.Add(New Label, 0, X)
+                            Me.ControlPanel.Controls.Add(New Label, 0, IROW_IDX + X)
                             If IsNothing(OMyTable(P2)) = True Then
                                 OMyTable(P2) = New MyTable
                                 OMyTable(P2).Data.Add(New MyField)
