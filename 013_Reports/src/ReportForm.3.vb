@@ -74,15 +74,15 @@ Partial Public Class RPT_CTRL
                         For Each OptRw As DataRow In OptTbl.Rows
                             Select Case OptRw("var_type")
                                 Case "LIST", "PARENT LIST", "TEXT", "NUMBER"
+                                    ' ";" goes before every handled row except the first.
+                                    If S <> "" Then
+                                        S += ";"
+                                    End If
                                     S &= OptRw("var_name") & ":" & TryCast(ControlPanel.Controls.Item("T_" & OptRw("int_id")), TextBox).Text.Trim
                                     ' Where comes from the outer dialog row, so it applies to
                                     ' every option row alike.
                                     If Where Then
                                         S += ":" & TryCast(ControlPanel.Controls.Item("TO_T_" & OptRw("int_id")), TextBox).Text.Trim
-                                    End If
-                                    ' No ";" after the last row of the table.
-                                    If OptTbl.Rows.IndexOf(OptRw) < OptTbl.Rows.Count - 1 Then
-                                        S += ";"
                                     End If
                             End Select
                         Next OptRw
@@ -200,7 +200,7 @@ Partial Public Class RPT_CTRL
         With OMyTable(MySelectedIndex).Data(ControlPanel.GetRow(aCombo))
             .Value = aCombo.SelectedIndex
             .F2 = aFrom_Date.Value
-            .F3 = aTo_Date.Value
+            .F3 = If(IsNothing(aTo_Date), aFrom_Date.Value, aTo_Date.Value)
         End With
     End Sub
     Public Sub MyComboBoxSelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
