@@ -66,13 +66,13 @@ Partial Public Class RPT_CTRL
                 ' The loop prints a lone row when there is one and then exits, so a count of 1 is
                 ' excluded here to avoid printing it twice. For an odd count of 3 or more, the
                 ' loop stops at i = Count - 1 before printing that row, and this block places it
-                ' on the next label row (x 450).
+                ' on the next label row (x 25).
                 If Not tbl.Rows.Count Mod 2 = 0 And Not tbl.Rows.Count = 1 Then
                     strBarcode = GetBarcode(GType, tbl.Rows(tbl.Rows.Count - 1).Item("generatebarcodeby"), tbl.Rows(tbl.Rows.Count - 1).Item("ItemID"), tbl.Rows(tbl.Rows.Count - 1).Item("Barcode"), tbl.Rows(tbl.Rows.Count - 1).Item("ItemCode"))
-                    TSP.barcode_("450", (lOk + 50), "128", "50", "1", "0", "2", "2", strBarcode)
-                    TSP.windowsfont_(450, lOk + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName")))
+                    TSP.barcode_("25", (lOk + 50), "128", "50", "1", "0", "2", "2", strBarcode)
+                    TSP.windowsfont_(25, lOk + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName")))
                     If IsShowPrice = True Then
-                        TSP.windowsfont_(450, lOk + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("Price"), 2))
+                        TSP.windowsfont_(25, lOk + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("Price"), 2))
                     End If
                 End If
                 TSP.printlabel_("1", "1")
