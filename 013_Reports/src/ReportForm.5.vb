@@ -241,7 +241,7 @@ Partial Public Class RPT_CTRL
                             _Field.T1 = _myTO_TextBox.Text.Trim
                         End If
                         If Not IsNothing(_myTO_TextBoxN) Then
-                            _myTO_TextBoxN.Text = CustomClass.CustomModule.NullOK(_Row.Cells(1).Value)
+                            _myTO_TextBoxN.Text = CustomClass.CustomModule.NullOK(_Row.Cells(If(.dgv.ColumnCount > 1, 1, 0)).Value)
                             _Field.T2 = _myTO_TextBoxN.Text.Trim
                         End If
                     Else
