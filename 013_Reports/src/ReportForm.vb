@@ -151,7 +151,7 @@ Partial Public Class RPT_CTRL
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, AppMsg)
         End Try
 
     End Sub
