@@ -230,6 +230,7 @@ Partial Public Class MT_EMP
                         K_SHIP.Checked = nROW.Cells.Item(3).Value
                         EnableCtrl(True, T_SHIP, B_SHIP_EDIT, B_SHIP_DEL, K_SHIP)
                     End If
+                    .Dispose()
                 End With
             ElseIf sender Is B_SEARCH Then
                 '* Select Procedure
