@@ -231,6 +231,7 @@ Partial Public Class MT_VEN
                             EnableCtrl(True, T_SHIP, B_SHIP_EDIT, B_SHIP_DEL, K_SHIP)
                         End With
                     End If
+                    .Dispose()
                 End With
             ElseIf sender Is B_SEARCH Then
                 With DGV
