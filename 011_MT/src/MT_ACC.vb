@@ -9,7 +9,8 @@ Imports IE
 Public Class MT_ACC
     ''' <summary>
     ''' Set by edits in focused controls or grid cells. New and Close read it to ask about saving,
-    ''' and it is reset only when a save, delete or reload completes.
+    ''' and it is reset only when a save (unless grid edits remain unsaved), delete or reload
+    ''' completes.
     ''' </summary>
     Dim Edited As Boolean
     ''' <summary>
@@ -19,9 +20,11 @@ Public Class MT_ACC
     Dim Ds As DataSet
 
     ''' <summary>
-    ''' Grid rows edited since the last load or save, at most one entry per account code (column 0).
+    ''' Grid rows edited since the last load or grid save, at most one entry per account code
+    ''' (column 0).
     ''' </summary>
     Dim Ls As New List(Of DataGridViewRow)
+    Dim SearchText As String = ""
     ''' <summary>
     ''' Tells DoubleClick_KeyPress and Temp_Form_Closing which target the embedded lookup fills.
     ''' </summary>
@@ -72,7 +75,8 @@ Public Class MT_ACC
     Public Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
-        Pro_Param.Add(T_ID.Text.Trim)
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText)
         Pro_Param.Add("FALSE")
         Call Pagination_GridView(DGV, T_Page, L_Page, 2)
         ' Cleared after the reload, so rows tracked while the grid was refilled are discarded.
@@ -543,9 +547,9 @@ Public Class MT_ACC
                 End If
                 ' Reached only when the save finishes. Every early Exit Sub leaves Edited True,
                 ' which keeps a closing form open.
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
                 Call ClearCtrl(New Control() {T_ID, T_NAME, T_ACC_TYPE, T_ACC_TYPE_NAME, T_CUR, T_DESC, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
                 ' When opened modally, the caller gets Yes after a save.
                 If Modal Then Me.DialogResult = Windows.Forms.DialogResult.Yes
             Catch ex As Exception
@@ -646,8 +650,8 @@ Public Class MT_ACC
     End Sub
 
     Public Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_L.Click, B_P.Click, B_N.Click, B_F.Click
-        ' Keeps the paging filter in step with the current T_ID text.
-        Param(0) = T_ID.Text.Trim
+        ' Keeps the paging filter of the last search, which T_ID no longer shows.
+        Param(0) = SearchText
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1
