@@ -2,13 +2,14 @@ Imports CustomClass.CustomModule
 Imports MySql.Data.MySqlClient
 ''' <summary>
 ''' Maintains item classes. Edited tracks unsaved changes, and Ls holds the grid rows changed since
-''' the last save.
+''' the grid edits were last saved.
 ''' </summary>
 Public Class MT_CLA
     Private Edited As Boolean
     Private Da() As MySqlDataAdapter
     Private Ds As DataSet
     Private Ls As List(Of DataGridViewRow)
+    Private SearchText As String = ""
 
     Public Sub New()
 
@@ -31,7 +32,8 @@ Public Class MT_CLA
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
-        Pro_Param.Add(T_ID.Text.Trim)
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -138,7 +140,8 @@ Public Class MT_CLA
                         Loading_Message(CustomClass.CustomModule.MSG_TYPE.YES, CustomClass.CustomModule.MSG_KEY.IS_UPDATED, New String() {"class", String.Join(", ", List)})
                     End If
                 End If
-                ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Ls.Clear() : Edited = False
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
+                ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Edited = Ls.Count > 0
                 ' When shown modally, a successful save closes the dialog with Yes.
                 If Me.Modal Then : Me.DialogResult = Windows.Forms.DialogResult.Yes : End If
             Catch ex As Exception
@@ -218,9 +221,9 @@ Public Class MT_CLA
     End Sub
 
     Public Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
-        ' The code box text is the filter for every page move, so typed text narrows the paging
+        ' The text of the last search is the filter for every page move, so it narrows the paging
         ' results.
-        Param(0) = T_ID.Text.Trim
+        Param(0) = SearchText
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1
