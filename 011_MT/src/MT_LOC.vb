@@ -1,13 +1,15 @@
 Imports CustomClass.CustomModule
 ''' <summary>
 ''' Maintains locations (dorvolio_mt_loc). A code typed in T_ID saves one new location from the
-''' boxes; an empty T_ID saves the grid rows edited since the last save (Ls). Shown modally as the
-''' "add new" of a location lookup, a save closes it with Yes and the new code in the current row.
+''' boxes; an empty T_ID saves the grid rows edited since the last grid save (Ls). Shown modally as
+''' the "add new" of a location lookup, a save closes it with Yes and the new code in the current
+''' row.
 ''' One location is the default of the POS sale window: marking one clears the mark of the others.
 ''' </summary>
 Public Class MT_LOC
     Private Edited As Boolean
     Private Ls As New List(Of DataGridViewRow)
+    Private SearchText As String = ""
 
     Public Sub New()
         ' This call is required by the designer.
@@ -21,7 +23,8 @@ Public Class MT_LOC
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-        Pro_Param.Add(T_ID.Text.Trim)
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -71,6 +74,8 @@ Public Class MT_LOC
                 If MyPermission(FrmRep.SYSTEM, If(T_ID.Text.Trim <> "", Permission.INSERT_PERMIT, Permission.UPDATE_PERMIT), UCase(Me.Name)) Then Exit Sub
                 DGV.EndEdit()
                 If Permission_Save() Then Exit Sub
+                ' Grid edits kept when a new code is saved; MyDefault and Rows.Add add others to Ls.
+                Dim Pending As New List(Of DataGridViewRow)(Ls)
                 If T_ID.Text.Trim <> "" Then
                     InsertTable("dorvolio_mt_loc", "var_id", T_ID.Text.Trim, "var_name", T_NAME.Text.Trim, "var_desc", T_DESC.Text.Trim, "tin_default", If(K_DEF.Checked, 1, 0), "tin_inactive", If(K_INA.Checked, 1, 0))
                     If K_DEF.Checked Then MyDefault(T_ID.Text.Trim)
@@ -84,7 +89,8 @@ Public Class MT_LOC
                     If Def IsNot Nothing Then MyDefault(NullOK(Def.Cells(0).Value))
                     Loading_Message(MSG_TYPE.YES, MSG_KEY.IS_UPDATED, "location", String.Join(", ", Ls.Select(Function(r) NullOK(r.Cells(0).Value))))
                 End If
-                ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_DEF, K_INA}, True) : Ls.Clear() : Edited = False
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls = Pending
+                ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_DEF, K_INA}, True) : Edited = Ls.Count > 0
                 ' When shown modally, a successful save closes the dialog with Yes.
                 If Me.Modal Then Me.DialogResult = DialogResult.Yes
             Catch ex As Exception
@@ -171,7 +177,7 @@ Public Class MT_LOC
     End Sub
 
     Public Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
-        Param(0) = T_ID.Text.Trim
+        Param(0) = SearchText
         If sender Is B_F Then
             Pagination_GridView(DGV, T_Page, L_Page, 3, 1)
         ElseIf sender Is B_P Then
