@@ -1,13 +1,14 @@
 Imports CustomClass.CustomModule
 ''' <summary>
 ''' Maintains price codes (dorvolio_mt_pri_cod). A code typed in T_ID saves one new price code from
-''' the boxes; an empty T_ID saves the grid rows edited since the last save (Ls). Shown modally as
-''' the "add new" of a price code lookup, a save closes it with Yes and the new code in the current
-''' row.
+''' the boxes; an empty T_ID saves the grid rows edited since the last grid save (Ls). Shown modally
+''' as the "add new" of a price code lookup, a save closes it with Yes and the new code in the
+''' current row.
 ''' </summary>
 Public Class MT_PRI_COD
     Private Edited As Boolean
     Private Ls As New List(Of DataGridViewRow)
+    Private SearchText As String = ""
 
     Public Sub New()
         ' This call is required by the designer.
@@ -21,7 +22,8 @@ Public Class MT_PRI_COD
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PRI_COD"
-        Pro_Param.Add(T_ID.Text.Trim)
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -81,7 +83,8 @@ Public Class MT_PRI_COD
                     Ls.ForEach(Sub(r) UpdateTable("dorvolio_mt_pri_cod", {"var_id", "=", r.Cells(0).Value}, "var_name", NullOK(r.Cells(1).Value).Trim, "var_desc", NullOK(r.Cells(2).Value).Trim, "tin_inactive", If(ToBoolean(r.Cells(3).Value), 1, 0)))
                     Loading_Message(MSG_TYPE.YES, MSG_KEY.IS_UPDATED, "price code", String.Join(", ", Ls.Select(Function(r) NullOK(r.Cells(0).Value))))
                 End If
-                ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Ls.Clear() : Edited = False
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
+                ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Edited = Ls.Count > 0
                 ' When shown modally, a successful save closes the dialog with Yes.
                 If Me.Modal Then Me.DialogResult = DialogResult.Yes
             Catch ex As Exception
@@ -147,7 +150,7 @@ Public Class MT_PRI_COD
     End Sub
 
     Public Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
-        Param(0) = T_ID.Text.Trim
+        Param(0) = SearchText
         If sender Is B_F Then
             Pagination_GridView(DGV, T_Page, L_Page, 3, 1)
         ElseIf sender Is B_P Then
