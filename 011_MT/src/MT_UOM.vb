@@ -8,6 +8,7 @@ Public Class MT_UOM
     ''' </summary>
     Dim Da() As MySql.Data.MySqlClient.MySqlDataAdapter, Ds As DataSet
     Dim Ls As List(Of DataGridViewRow)
+    Dim SearchText As String = ""
     Sub New()
         ' This call is required by the designer.
         InitializeComponent()
@@ -24,14 +25,15 @@ Public Class MT_UOM
         Da = MySqlDataAdapter({"dorvolio_mt_uom"}, "MT_UOM", {"var_id = @var_id"}, Ds)
         '------------------------------------------------------------------------------------------------------------------------------
         Call Loading()
-        ' Ls collects references to grid rows edited since the last save or clear.
+        ' Ls collects references to grid rows edited since the last grid save or clear.
         Ls = New List(Of DataGridViewRow)
     End Sub
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_UOM"
         '------------------------------------------------------------------------------------------------------------------------------
-        Pro_Param.Add(T_ID.Text.Trim()) 'id
+        SearchText = T_ID.Text.Trim
+        Pro_Param.Add(SearchText) 'id
         Pro_Param.Add("FALSE") 'all
         '------------------------------------------------------------------------------------------------------------------------------
         Call Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
@@ -167,11 +169,11 @@ Public Class MT_UOM
                     End If
                 End If
                 '-------------------------------------------------------------
+                If T_ID.Text.Trim() = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
                 ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True)
                 ' This reset is reached only when the save completes. A failure goes to the Catch
                 ' below and leaves Edited True, which FormClosing relies on.
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
                 '----------------------------------------------------------------------------------------------------------------------------------------------
             Catch ex As Exception
                 Call Loading_Message(MSG_TYPE._EXCEPTION, MSG_KEY._ER0100009, {ex.Message}) 'An Exception occurred.
@@ -289,7 +291,7 @@ Public Class MT_UOM
     End Sub
     Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_L.Click, B_N.Click, B_P.Click, B_F.Click
         '-----------------------------------------------------------------------
-        Param(0) = T_ID.Text.Trim()
+        Param(0) = SearchText
         '-----------------------------------------------------------------------
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
