@@ -214,6 +214,26 @@ Public Class SettingsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Grid_Masters_Keep_A_Grid_Edit_Made_Before_A_New_Code_Is_Saved()
+        Dim Masters As (Make As Func(Of Form), Table As String)() = {(Function() New MT.MT_EMP_GRO, "dorvolio_mt_emp_gro"), (Function() New MT.MT_CUS_ZONE, "dorvolio_mt_cus_zone")}
+        For Each Pair In Masters
+            InsertTable(Pair.Table, "var_id", "TGE", "var_name", "Grid group", "tin_inactive", 0)
+            Dim Frm As Form = Pair.Make()
+            Try
+                Frm.Show()
+                Row(Frm, "TGE").Cells(1).Value = "Renamed"
+                M(Frm, "T_ID").Text = "TGF" : M(Frm, "T_NAME").Text = "New group"
+                Click(Frm, "M_SAVE")
+                Click(Frm, "M_CLOSE")
+                Assert.Equal({"Renamed", "New group"}, {Value(Pair.Table, "var_name", "var_id", "=", "TGE"), Value(Pair.Table, "var_name", "var_id", "=", "TGF")})
+            Finally
+                Frm.Dispose()
+                DeleteTable(Pair.Table, {"var_id", "IN", New String() {"TGE", "TGF"}})
+            End Try
+        Next
+    End Sub
+
+    <Fact>
     Public Sub MT_LOC_POS_DEF_SET_Sets_A_Location_Class_That_Then_Cannot_Be_Deleted()
         InsertTable("dorvolio_mt_cla", "var_id", "TCU", "var_name", "Test class", "tin_inactive", 0)
         InsertTable("dorvolio_mt_loc", "var_id", "TLU", "var_name", "Test location", "tin_default", 0)
