@@ -269,7 +269,7 @@ Public Class MT_CUS_GRO
                     ' coordinates, while T_ID is placed on the form directly. For T_ACC the popup
                     ' goes at (12+168, 146+45-1) = (180, 190) with width 832-168-12 = 652.
                     .Location = New Point(If(sender Is T_ID, 0, GB1.Left) + sender.Left, If(sender Is T_ID, 0, GB1.Top) + sender.Bottom - 1)
-                    .Width = GB1.Right - sender.Left - GB1.Left
+                    .Width = GB1.Right - sender.Left - If(sender Is T_ID, 0, GB1.Left)
 
                     Dim GRID As CustomDataGridView = TryCast(.Controls("dgv"), CustomDataGridView)
                     AddHandler .FormClosing, AddressOf Temp_Form_Closing
