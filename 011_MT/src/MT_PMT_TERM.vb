@@ -18,7 +18,7 @@ Public Class MT_PMT_TERM
     Dim Da() As MySqlDataAdapter
     Dim Ds As DataSet
     ''' <summary>
-    ''' Grid rows changed since the last load or save, waiting to be written back.
+    ''' Grid rows changed since the last load or grid save, waiting to be written back.
     ''' </summary>
     Dim Ls As List(Of DataGridViewRow)
     ''' <summary>
@@ -307,9 +307,9 @@ Public Class MT_PMT_TERM
                         Loading_Message(MSG_TYPE.Information, MSG_KEY.Edit, {"payment term", String.Join(", ", IDS)})
                     End If
                 End If
+                If T_ID.Text.Trim = "" Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
                 Call ClearCtrl({T_ID, T_NAME, T_DAY_DISC1, T_DAY_DUE1, T_DISC1, T_DAY_DISC2, T_DAY_DUE2, T_DISC2, T_MIN_PAY, T_DAY_DUE1, K_INA, C_TYPE}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
                 ' A modal caller gets Yes back after a successful save.
                 If Modal Then
                     DialogResult = Windows.Forms.DialogResult.Yes
