@@ -312,6 +312,24 @@ Public Class SettingsJobsTests
     End Sub
 
     <Fact>
+    Public Sub MT_PMT_TERM_SD_Saves_The_Type_Changed_In_The_Grid()
+        DeleteTable("dorvolio_mt_pmt_term_sd", {"var_id", "=", "TLS"})
+        Try
+            InsertTable("dorvolio_mt_pmt_term_sd", {"var_id", "TLS", "int_id", 1, "var_period", "Monthly", "var_period_type", "Month", "var_method", "Accrue Daily", "var_type", "Absolute",
+                                                    "var_desc", "Rent", "dou_type_per", 500, "int_term", 12, "int_period_num", 1, "var_amt_per", "", "var_cal_type", "Flat", "var_term_type", "Recurring", "tin_cal_basic", 0})
+            Using S As New MT.MT_PMT_TERM_SD
+                S.Param.Add("TLS")
+                S.Show()
+                Row(S, "1").Cells("Type").Value = "One-time"
+                Click(S, "M_SAVE")
+            End Using
+            Assert.Equal("One-time", Value("dorvolio_mt_pmt_term_sd", "var_term_type", "var_id", "=", "TLS"))
+        Finally
+            DeleteTable("dorvolio_mt_pmt_term_sd", {"var_id", "=", "TLS"})
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MT_COM_Saves_The_Company_With_Its_Two_Logos_Under_IMG_PATH()
         Dim Com As DataTable = GetTable("dorvolio_mt_com", "*", Nothing, Nothing, Nothing, Nothing)
         Dim Img As Object = Value("dorvolio_sys_config", "var_name", "var_id", "=", "IMG_PATH")
