@@ -75,6 +75,19 @@ Public Class SettingsJobsTests
     End Sub
 
     <Fact>
+    Public Sub MT_GEN_SET_Stays_Open_When_Saving_On_Close_Fails()
+        Using S As New MT.MT_GEN_SET
+            S.Show()
+            M(S, "T_PATH").Text = IO.Path.Combine(IO.Path.GetTempPath(), "no_such_dir")
+            CType(M(S, "DGV1"), DataGridView).Rows(0).Cells(1).Value = "T-NONE"
+            Click(S, "M_CLOSE")
+            Assert.Contains("Directory not found.", Said)
+            Assert.False(S.IsDisposed)
+            Assert.True(S.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MT_CUR_Adds_A_Currency_With_Decimals_And_MT_EXC_RAT_Sets_Its_Rates()
         Dim Tables As String() = {"dorvolio_mt_cur", "dorvolio_mt_cur_rate", "dorvolio_sys_decimal"}
         Dim Clean = Sub() Tables.ToList.ForEach(Sub(T) DeleteTable(T, {"var_id", "=", "TSC"}))
