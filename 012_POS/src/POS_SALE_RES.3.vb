@@ -219,7 +219,6 @@ Partial Public Class POS_SALE_RES
         Dim Focus_Group As CustomClass.MyGroup
         Focus_Group = ITE_GRO.TBL.Controls.Cast(Of CustomClass.MyGroup).Where(Function(p) p.Enabled).FirstOrDefault
         If Not IsNothing(Focus_Group) Then
-            Focus_Group = ITE_GRO.TBL.Controls(0)
             Focus_Group.Performclick()
         End If
 
