@@ -209,6 +209,30 @@ Public Class POSJobsTests
     End Sub
 
     <Fact>
+    Public Sub Bill_Of_A_Free_Item_Saves_Its_Header_With_Nil_Percents()
+        Seed()
+        CustomModule.InsertTable("dorvolio_mt_ite", {"var_id", "T-PZ", "var_name", "T-PZ", "var_groupid", "T-PIG", "var_uomid", "EA", "tin_vat", 1, "tin_no_disc", 0})
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", {"var_id", "T-PZ", "var_uomid", "EA", "tin_sal", 1, "tin_def", 1})
+        CustomModule.InsertTable("dorvolio_mt_ite_pri", {"var_id", "T-PZ", "var_pricecode", "RETAIL", "var_uomid", "EA", "var_cur", "USD", "dou_price", 0})
+        Try
+            Using P As New POS.POS_SALE_RES
+                P.Show()
+                CType(Tile(P.OTL_GRO, "T-PG"), MyOtlGroup).Performclick()
+                Click(Tile(P.OTL, "T-P1"))
+                CType(Tile(P.ITE_GRO, "T-PIG"), MyGroup).Performclick()
+                Click(Tile(P.ITE, "T-PZ"))
+            End Using
+            Dim Head As DataTable = CustomModule.GetTable("pos_bill", "dou_sub, dou_disper, dou_taxper", Nothing, {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
+            Assert.Equal({0.0, 0.0, 0.0}, {Head(0)(0), Head(0)(1), Head(0)(2)}.Select(Function(x) CDbl(x)))
+        Finally
+            For Each T As String In {"dorvolio_mt_ite_pri", "dorvolio_mt_ite_uom", "dorvolio_mt_ite"}
+                CustomModule.DeleteTable(T, "var_id", "=", "T-PZ")
+            Next
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Card_Type_Saves_Its_Point_Conversion_And_Shows_It_Again()
         TestDb.Connect()
         Try
