@@ -233,6 +233,23 @@ Public Class POSJobsTests
     End Sub
 
     <Fact>
+    Public Sub Take_Away_Special_Item_Mode_Adds_Another_Item_As_Its_Own_Line()
+        Seed()
+        Try
+            Using P As New POS.POS_SALE_RES
+                P.Show() : P.BOOL_SPL_ITE = True
+                Click(Member(P, "B_TAKE_AWAY"))
+                P.GetType.GetMethod("CLICK_NEW_TAKE_AWAY", Any).Invoke(P, {Nothing, EventArgs.Empty})
+                CType(Tile(P.ITE_GRO, "T-PIG"), MyGroup).Performclick()
+                Click(Tile(P.ITE, "T-PA")) : Click(Tile(P.ITE, "T-PB")) : Click(Tile(P.ITE, "T-PB"))
+                Assert.Equal({"T-PA 1", "T-PB 2"}, P.TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Select(Function(r) r("var_itemid") & " " & CDbl(r("dou_qty"))))
+            End Using
+        Finally
+            CleanUp("NEW")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Card_Type_Saves_Its_Point_Conversion_And_Shows_It_Again()
         TestDb.Connect()
         Try
