@@ -141,6 +141,7 @@ Public Class RPT_IA_LIS
                 Call (From DRx As DataRow In DTS.Tables(1).Rows Where ToDouble(DRx.Item("int_line"), 0) = 0).ToList.ForEach(Sub(DR) DGV.Rows.Add(DR.ItemArray))
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.ERROR, MSG_KEY.LOADING_FAILURE, ex.Message)
         End Try
     End Sub
 
@@ -284,7 +285,8 @@ Public Class RPT_IA_LIS
 
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    With New DIALOG
+                    Using Dlg As New DIALOG
+                    With Dlg
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
                         .Pro_Param.Add(DRow.Cells("Employee ID").Value)
@@ -295,6 +297,7 @@ Public Class RPT_IA_LIS
                             End With
                         End If
                     End With
+                    End Using
             End Select
 
             DGV.EndEdit()
@@ -369,6 +372,7 @@ Public Class RPT_IA_LIS
             ' rows before they are reset.
             If F.Cursor <> Cursors.WaitCursor Then
                 MyResetSignature()
+                EditMode = False
             End If
         End If
     End Sub
