@@ -132,7 +132,8 @@ Public Class RPT_TF
                 DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r1 As DataRow) ToDouble(r1.Item("int_line"), 0) = 0).ToList.ForEach(Sub(r1) SignatureGrid.Rows.Add(r1.ItemArray))
             End If
 
-        Catch
+        Catch ex As Exception
+            Call Loading_Message(0, 9, ex.Message)
         End Try
     End Sub
 
@@ -268,7 +269,7 @@ Public Class RPT_TF
             Dim DR As DataGridViewRow = SignatureGrid.Rows.Item(SignatureGrid.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim MyDialog As New DIALOG
+                    Using MyDialog As New DIALOG
                     With MyDialog
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -280,6 +281,7 @@ Public Class RPT_TF
                             End With
                         End If
                     End With
+                    End Using
             End Select
             SignatureGrid.EndEdit()
             SignatureGrid.Select()
@@ -360,6 +362,7 @@ Public Class RPT_TF
             Dim CRV As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
             If CRV.Cursor <> Cursors.WaitCursor Then
                 MyResetSignature()
+                EditMode = False
             End If
         End If
     End Sub
