@@ -133,13 +133,14 @@ Public Class RPT_JE
             ' int_line 0 are used as defaults. Grid columns take ItemArray by position, and column
             ' 7 carries int_line.
             DGV.Rows.Clear()
-            ' An empty catch swallows any failure while loading. Controls keep whatever values
-            ' were set before the error.
+            ' Any failure while loading is reported. Controls keep whatever values were set
+            ' before the error.
             Call (From r1 As DataRow In DTS.Tables(1).Rows Where ToDouble(r1!int_line, 0) = ToDouble(C_PRO_PRINT.SelectedValue, 0)).ToList.ForEach(Sub(r1) DGV.Rows.Add(r1.ItemArray))
             If DGV.RowCount = 0 Then
                 Call (From r1 As DataRow In DTS.Tables(1).Rows Where ToDouble(r1!int_line, 0) = 0).ToList.ForEach(Sub(r1) DGV.Rows.Add(r1.ItemArray))
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 
@@ -257,7 +258,7 @@ Public Class RPT_JE
             Dim R As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim Dia As New DIALOG
+                    Using Dia As New DIALOG
                     With Dia
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -268,6 +269,7 @@ Public Class RPT_JE
                             R.Cells("Employee ID").Value = RR.Cells(0).Value
                         End If
                     End With
+                    End Using
             End Select
             DGV.EndEdit()
             DGV.Select()
@@ -343,6 +345,7 @@ Public Class RPT_JE
             ' the restored lines instead of the edited ones.
             If CRV.Cursor <> Cursors.WaitCursor Then
                 MyResetSignature()
+                EditMode = False
             End If
         End If
     End Sub
