@@ -125,6 +125,7 @@ Public Class RPT_CS
             Call (From r As DataRow In DTS.Tables(1).Rows Where CustomClass.CustomModule.ToDouble(r("int_line"), 0) = CustomClass.CustomModule.ToDouble(Me.C_PRO_PRINT.SelectedValue, 0)).ToList.ForEach(Sub(r1 As DataRow) DGV.Rows.Add(r1.ItemArray))
             If DGV.RowCount = 0 Then Call (From r As DataRow In DTS.Tables(1).Rows Where CustomClass.CustomModule.ToDouble(r("int_line"), 0) = 0).ToList.ForEach(Sub(r1 As DataRow) DGV.Rows.Add(r1.ItemArray))
         Catch ex As Exception
+            CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Custom, CustomClass.CustomModule.MSG_KEY.Custom, ex.Message)
         End Try
     End Sub
     Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -260,7 +261,7 @@ Public Class RPT_CS
             Dim Dr As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim DIALOG As New CustomClass.DIALOG
+                    Using DIALOG As New CustomClass.DIALOG
                     With DIALOG
                         .UserLinkEmployee = True : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
                         .Pro_Param.Add(Dr.Cells("Employee ID").Value) : .Pro_Param.Add("TRUE")
@@ -270,6 +271,7 @@ Public Class RPT_CS
                             Dr.Cells("Employee ID").Value = Dr1.Cells(0).Value 'Set dialog selection to the grid
                         End If
                     End With
+                    End Using
             End Select
             DGV.EndEdit() : DGV.Select()
         Catch ex As Exception
@@ -333,7 +335,7 @@ Public Class RPT_CS
     Sub Delegate_MyResetSignature(sender As Object, e As EventArgs)
         If Me.EditMode = True And Me.PrintMode = True Then
             Dim CRV As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
-            If CRV.Cursor <> Cursors.WaitCursor Then MyResetSignature()
+            If CRV.Cursor <> Cursors.WaitCursor Then MyResetSignature() : Me.EditMode = False
         End If
     End Sub
     Sub MyResetSignature()
