@@ -114,6 +114,7 @@ Public Class RPT_IN
                       Where ToDouble(r1.Item("int_line"), 0) = 0).ToList.ForEach(Sub(r1) DGV.Rows.Add(r1.ItemArray))
             End If
         Catch ex As Exception
+            Call Loading_Message(MSG_TYPE.Warning, MSG_KEY.ErrorOccur, ex.Message)
         End Try
     End Sub
 
@@ -233,7 +234,8 @@ Public Class RPT_IN
             ' The grid button's Tag holds the name of the column it serves.
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    With New DIALOG
+                    Using Dlg As New DIALOG
+                    With Dlg
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
                         .Pro_Param.Add(CurRow.Cells("Employee ID").Value)
@@ -242,6 +244,7 @@ Public Class RPT_IN
                             CurRow.Cells("Employee ID").Value = .dgv.SelectedRows(0).Cells(0).Value
                         End If
                     End With
+                    End Using
             End Select
             DGV.EndEdit()
             DGV.Select()
@@ -300,7 +303,7 @@ Public Class RPT_IN
 
     Public Sub Delegate_MyResetSignature(sender As Object, e As System.EventArgs)
         ' The wait cursor ends once the report has been read, so the edited signatures were used.
-        If EditMode And PrintMode AndAlso TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer).Cursor <> Cursors.WaitCursor Then MyResetSignature()
+        If EditMode And PrintMode AndAlso TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer).Cursor <> Cursors.WaitCursor Then MyResetSignature() : EditMode = False
     End Sub
 
     ''' <summary>Writes the signature rows loaded at start back over the edited ones.</summary>
