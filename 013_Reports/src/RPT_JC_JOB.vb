@@ -91,6 +91,7 @@ Partial Public Class RPT_JC_JOB
             DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) ToDouble(r.Item("int_line"), 0) = ToDouble(C_PRO_PRINT.SelectedValue, 0)).ToList.ForEach(Sub(r1) SignatureGrid.Rows.Add(r1.ItemArray))
             If SignatureGrid.RowCount = 0 Then DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) ToDouble(r.Item("int_line"), 0) = 0).ToList.ForEach(Sub(r1) SignatureGrid.Rows.Add(r1.ItemArray))
         Catch ex As Exception
+            Loading_Message(, MSG_KEY.DATABASE_MESSAGE, New String() {ex.Message})
         End Try
     End Sub
     Public Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -210,7 +211,7 @@ Partial Public Class RPT_JC_JOB
             Dim r As DataGridViewRow = SignatureGrid.Rows(SignatureGrid.CurrentCell.RowIndex)
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim F As New CustomClass.DIALOG
+                    Using F As New CustomClass.DIALOG
                     With F
                         ' The employee dialog is opened with the row's current employee ID.
                         .UserLinkEmployee = True : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP" : .Pro_Param.Add(r.Cells("Employee ID").Value) : .Pro_Param.Add("TRUE")
@@ -221,6 +222,7 @@ Partial Public Class RPT_JC_JOB
                             End With
                         End If
                     End With
+                    End Using
             End Select
             SignatureGrid.EndEdit()
             SignatureGrid.Select()
@@ -298,6 +300,7 @@ Partial Public Class RPT_JC_JOB
             With TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
                 If .Cursor <> Cursors.WaitCursor Then
                     MyResetSignature()
+                    EditMode = False
                 End If
             End With
         End If
