@@ -136,7 +136,7 @@ Public Class RPT_SM
             End If
 
         Catch ex As Exception
-
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.REPORT, ex.Message)
         End Try
     End Sub
     Public Sub Form_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
@@ -283,7 +283,7 @@ Public Class RPT_SM
 
             Select Case BTN_GRID.Tag
                 Case "Employee ID"
-                    Dim dlg As New DIALOG
+                    Using dlg As New DIALOG
                     With dlg
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
@@ -294,6 +294,7 @@ Public Class RPT_SM
                             row.Cells("Employee ID").Value = r.Cells(0).Value
                         End If
                     End With
+                    End Using
             End Select
             DGV.EndEdit()
             DGV.Select()
@@ -367,6 +368,7 @@ Public Class RPT_SM
             ' already read the edited values.
             If CRV.Cursor <> Cursors.WaitCursor Then
                 MyResetSignature()
+                EditMode = False
             End If
         End If
     End Sub
