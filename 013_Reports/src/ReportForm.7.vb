@@ -67,7 +67,7 @@ Partial Public Class RPT_CTRL
                 ' In a one-line If, the statement after the colon is also skipped when the box is
                 ' missing.
                 If Not IsNothing(T_Temp) Then T_Temp.Text = DR.Cells(0).Value : FFF.T1 = T_Temp.Text.Trim
-                If Not IsNothing(T_Temp2) Then T_Temp2.Text = NullOK(DR.Cells(1).Value) : FFF.T2 = T_Temp2.Text.Trim
+                If Not IsNothing(T_Temp2) Then T_Temp2.Text = NullOK(DR.Cells(If(gg.Columns.Count > 1, 1, 0)).Value) : FFF.T2 = T_Temp2.Text.Trim
             Else
                 RR.Text = DR.Cells(0).Value
                 ' A one-column grid has no name column, so the code doubles as the name.
