@@ -217,6 +217,25 @@ Public Class ReportsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Report_Selector_Leaves_A_Range_Empty_When_The_Criterion_Offers_No_All()
+        TestDb.Connect()
+        CustomModule.DeleteTable("dorvolio_sys_dialog_con", {"var_id", "=", "TRPD001"})
+        CustomModule.InsertTable("dorvolio_sys_dialog_con", "var_id", "TRPD001", "int_line", 0, "var_name", "T_TRP Code", "tin_to", 1, "tin_all", 0)
+        Try
+            Using F As New Reports.RPT_CTRL
+                F.Show()
+                F.MyInitializeCriteria("TRPD001", 0)
+                Assert.Equal(New Object() {"", ""}, F.MyParamValue("TRPD001").ToArray)
+                ' A rebuild, as going back to the report does, puts back what was kept.
+                F.MyInitializeCriteria("TRPD001", 0)
+                Assert.Equal(New Object() {"", ""}, F.MyParamValue("TRPD001").ToArray)
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_sys_dialog_con", {"var_id", "=", "TRPD001"})
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Report_Selector_Range_Lets_The_User_Set_The_Dates()
         TestDb.Connect()
         Using F As New Reports.RPT_CTRL
