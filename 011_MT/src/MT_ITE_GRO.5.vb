@@ -22,6 +22,7 @@ Partial Public Class MT_ITE_GRO
                     T_IC.Text = GRID_ROW.Cells(0).Value
                     T_IC_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_REV Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_REV.Text.Trim)
@@ -31,6 +32,7 @@ Partial Public Class MT_ITE_GRO
                     T_REV.Text = GRID_ROW.Cells(0).Value
                     T_REV_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_REV_RET Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_REV_RET.Text.Trim)
@@ -40,6 +42,7 @@ Partial Public Class MT_ITE_GRO
                     T_REV_RET.Text = GRID_ROW.Cells(0).Value
                     T_REV_RET_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_COGS Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_COGS.Text.Trim)
@@ -49,6 +52,7 @@ Partial Public Class MT_ITE_GRO
                     T_COGS.Text = GRID_ROW.Cells(0).Value
                     T_COGS_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_AC1 Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_AC1.Text.Trim)
@@ -58,6 +62,7 @@ Partial Public Class MT_ITE_GRO
                     T_AC1.Text = GRID_ROW.Cells(0).Value
                     T_AC1_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_AC2 Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_AC2.Text.Trim)
@@ -67,6 +72,7 @@ Partial Public Class MT_ITE_GRO
                     T_AC2.Text = GRID_ROW.Cells(0).Value
                     T_AC2_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_AC3 Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_AC3.Text.Trim)
@@ -76,6 +82,7 @@ Partial Public Class MT_ITE_GRO
                     T_AC3.Text = GRID_ROW.Cells(0).Value
                     T_AC3_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_AC4 Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_AC4.Text.Trim)
@@ -85,6 +92,7 @@ Partial Public Class MT_ITE_GRO
                     T_AC4.Text = GRID_ROW.Cells(0).Value
                     T_AC4_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_AC5 Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_AC5.Text.Trim)
@@ -94,6 +102,7 @@ Partial Public Class MT_ITE_GRO
                     T_AC5.Text = GRID_ROW.Cells(0).Value
                     T_AC5_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_IA Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_IA.Text.Trim)
@@ -103,6 +112,7 @@ Partial Public Class MT_ITE_GRO
                     T_IA.Text = GRID_ROW.Cells(0).Value
                     T_IA_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_IU Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_IU.Text.Trim)
@@ -112,6 +122,7 @@ Partial Public Class MT_ITE_GRO
                     T_IU.Text = GRID_ROW.Cells(0).Value
                     T_IU_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_UR Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_UR.Text.Trim)
@@ -121,6 +132,7 @@ Partial Public Class MT_ITE_GRO
                     T_UR.Text = GRID_ROW.Cells(0).Value
                     T_UR_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_DD Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_DD.Text.Trim)
@@ -130,6 +142,7 @@ Partial Public Class MT_ITE_GRO
                     T_DD.Text = GRID_ROW.Cells(0).Value
                     T_DD_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_AD Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_AD.Text.Trim)
@@ -139,6 +152,7 @@ Partial Public Class MT_ITE_GRO
                     T_AD.Text = GRID_ROW.Cells(0).Value
                     T_AD_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_DE Then
                 Dim DIALOG As New CustomClass.DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"}
                 DIALOG.Pro_Param.Add(T_DE.Text.Trim)
@@ -148,6 +162,7 @@ Partial Public Class MT_ITE_GRO
                     T_DE.Text = GRID_ROW.Cells(0).Value
                     T_DE_NAME.Text = GRID_ROW.Cells(1).Value
                 End If
+                DIALOG.Dispose()
             ElseIf sender Is B_ID Then
                 ' Unlike the account branches, this one does not write back to T_ID. It turns the
                 ' chosen key into an index and reopens the screen through B_N.
@@ -162,6 +177,7 @@ Partial Public Class MT_ITE_GRO
                     ARR_INDEX(34) = INDEX_NUM("dorvolio_mt_ite_gro", GRID_ROW.Cells(0).Value, "")
                     B_N.PerformClick()
                 End If
+                DIALOG.Dispose()
             End If
         Catch ex As Exception
             ' Any failure in a branch, including a missing selected row, is shown as a message
@@ -177,7 +193,7 @@ Partial Public Class MT_ITE_GRO
     Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_ID.KeyPress, T_IC.KeyPress, T_REV.KeyPress, T_REV_RET.KeyPress, T_AC1.KeyPress, T_AC2.KeyPress, T_AC3.KeyPress, T_AC4.KeyPress, T_AC5.KeyPress, T_IA.KeyPress, T_IU.KeyPress, T_UR.KeyPress, T_DD.KeyPress, T_AD.KeyPress, T_DE.KeyPress, T_COGS.KeyPress
         Try
             If e.KeyChar = Chr(13) Then
-                IsEnter = True
+                If sender IsNot T_ID Then IsEnter = True
                 ' The list is a child form placed under the field. TopLevel must be False, or
                 ' Windows Forms refuses to add a form to Controls. T_ID sits on the form itself,
                 ' so it uses no offset. The other fields sit inside GB, so GB's Left and Top are
@@ -288,6 +304,7 @@ Partial Public Class MT_ITE_GRO
                     ' waiting for the user. Two or more rows leave the list open for a choice.
                     Select Case .DGV.RowCount
                         Case 0
+                            IsEnter = False
                             .Close()
                             Loading_Message(MSG_TYPE.Warning, MSG_KEY.NoData)
                         Case 1
