@@ -203,6 +203,72 @@ Public Class MastersJobsTests
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Fills a new main item as above and runs Action(F, its coming id, Dir) with IMG_PATH set to an
+    ''' empty temporary folder Dir; then removes the item and Dir.
+    ''' </summary>
+    Private Sub WithMainItem(Action As Action(Of MT.MT_ITE_MAIN, String, String))
+        Dim Id As String = CStr(TestDb.Scalar("SELECT COALESCE(MAX(CAST(var_id AS UNSIGNED)), 0) + 1 FROM sm_ite"))
+        Dim LastId As Object = TestDb.Scalar("SELECT int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE'")
+        Dim Img As Object = TestDb.Scalar("SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'IMG_PATH'")
+        Dim Dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "masters_main" & Guid.NewGuid.ToString("N"), "MT_ITE")).Parent.FullName
+        CustomModule.UpdateTable("dorvolio_sys_config", {"var_id", "=", "IMG_PATH"}, "var_name", Dir)
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TMU", "var_name", "Main unit", "tin_inactive", 0)
+        TestDb.WithRights("MT_ITE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New MT.MT_ITE_MAIN
+                        F.Show()
+                        F.M_NEW.PerformClick()
+                        F.T_NAME_EN.Text = "Test Main I54" : F.T_UOM.Text = "TMU" : CType(C(F, "C_PREFIX"), ComboBox).SelectedValue = "MT-ITE"
+                        CType(C(F, "R_1"), RadioButton).Checked = True
+                        CType(C(F, "TV_1"), TreeView).Nodes.Cast(Of TreeNode).ToList.ForEach(Sub(N) N.Checked = True)
+                        Action(F, Id, Dir)
+                    End Using
+                Finally
+                    Dim Items As Object() = CustomModule.GetTable("sm_ite_det", "var_dorvolio_id", Nothing, {"var_web_id", "=", Id}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray
+                    For Each T As String In {"dorvolio_mt_ite", "dorvolio_mt_ite_uom", "dorvolio_mt_ite_pri"}
+                        If Items.Length > 0 Then CustomModule.DeleteTable(T, {"var_id", "IN", Items})
+                    Next
+                    For Each T As String In {"sm_ite_det", "sm_ite_attr", "sm_ite_thumb"}
+                        CustomModule.DeleteTable(T, {"var_web_id", "=", Id})
+                    Next
+                    CustomModule.DeleteTable("sm_ite", {"var_id", "=", Id})
+                    CustomModule.UpdateTable("dorvolio_sys_prefix", {"var_modid", "=", "MT-ITE"}, "int_lastid", LastId)
+                    CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "=", "TMU"})
+                    CustomModule.UpdateTable("dorvolio_sys_config", {"var_id", "=", "IMG_PATH"}, "var_name", Img)
+                    IO.Directory.Delete(Dir, True)
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MT_ITE_MAIN_Save_Keeps_The_Pictures_Of_Another_Main_Item_Whose_Id_Begins_With_Its_Own()
+        WithMainItem(Sub(F, Id, Dir)
+                         Dim Other As String = IO.Path.Combine(Dir, "MT_ITE", "MAIN_ITEM_" & Id & "0_IT0001.png")
+                         IO.File.WriteAllText(Other, "")
+                         TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                         Assert.Equal(Id, F.T_ID.Text)
+                         Assert.True(IO.File.Exists(Other))
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MT_ITE_MAIN_Save_After_Removing_A_Picture_Keeps_The_Products_Of_The_Main_Item()
+        WithMainItem(Sub(F, Id, Dir)
+                         TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                         IO.Directory.CreateDirectory(IO.Path.Combine(Dir, "product", Id))
+                         Using Bm As New Bitmap(20, 20) : Bm.Save(IO.Path.Combine(Dir, "product", Id, "a.png"), Imaging.ImageFormat.Png) : End Using
+                         CustomModule.ARR_INDEX(41) = CustomModule.INDEX_NUM("sm_ite", Id, "")
+                         F.B_N.PerformClick()
+                         F.Pic_Click(C(F, "FLP").Controls(0), EventArgs.Empty)
+                         F.Event_ButtonRemoveClick(C(F, "B_REMOVE"), EventArgs.Empty)
+                         TestDb.CloseMessages(Sub() F.M_SAVE.PerformClick())
+                         Assert.NotEqual(0L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM sm_ite_det WHERE var_web_id = '" & Id & "'")))
+                         Assert.Empty(IO.Directory.GetFiles(IO.Path.Combine(Dir, "product", Id)))
+                     End Sub)
+    End Sub
+
     ''' <summary>Runs Action and answers each message box it shows with its Yes (or OK) button.</summary>
     Private Sub AnswerYes(Action As Action)
         Using Tm As New Timer With {.Interval = 300}
