@@ -139,7 +139,7 @@ Partial Public Class MT_CUS
                             M_SAVE.Tag = "SAVE" : T_ID.Text = Info.ProID
                             ' These buttons stay disabled on a new record until its first
                             ' successful insert.
-                            CustomClass.CustomModule.EnableCtrl(True, M_DELETE, M_ATTACH, M_COPY_1, M_COPY_2)
+                            CustomClass.CustomModule.EnableCtrl(True, M_DELETE, M_ATTACH, M_COPY_1, M_COPY_2, M_KEY)
                             MyLog(35, 0, Info.ProID)
                             Loading_Message(1, 0, "customer", Info.ProID)
                         Else
