@@ -172,6 +172,7 @@ Partial Public Class MT_ITE_MAIN
                     CustomClass.CustomModule.ARR_INDEX(OFFSET.ITEM_MAIN) = CustomClass.CustomModule.INDEX_NUM("sm_ite", ROW.Cells(0).Value, "")
                     B_N.PerformClick()
                 End If
+                .Dispose()
             End With
         ElseIf sender Is B_GRO Then
             Dim F As New CustomClass.DIALOG
@@ -186,6 +187,7 @@ Partial Public Class MT_ITE_MAIN
                     ' database value.
                     C_PREFIX.SelectedValue = CustomClass.CustomModule.NullOK(ROW.Cells("Prefix Number").Value)
                 End If
+                .Dispose()
             End With
         ElseIf sender Is B_UOM Then
             Dim F As New CustomClass.DIALOG
@@ -197,6 +199,7 @@ Partial Public Class MT_ITE_MAIN
                     Dim ROW As DataGridViewRow = .dgv.SelectedRows(0)
                     T_UOM.Text = ROW.Cells(0).Value
                 End If
+                .Dispose()
             End With
         ElseIf sender Is Var_Button Then
 
@@ -223,6 +226,7 @@ Partial Public Class MT_ITE_MAIN
                     Dim ROW As DataGridViewRow = .dgv.SelectedRows(0)
                     SELECTEDROW.Cells("Item ID").Value = ROW.Cells(0).Value
                 End If
+                .Dispose()
             End With
 
         End If
