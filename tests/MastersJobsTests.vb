@@ -166,6 +166,28 @@ Public Class MastersJobsTests
     End Sub
 
     <Fact>
+    Public Sub MT_ITE_Clears_A_Wrong_Account_Code_Typed_After_Enter_In_The_UOM_Box()
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TU1", "var_name", "Unit", "tin_inactive", 0)
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TU2", "var_name", "Box", "tin_inactive", 0)
+        TestDb.WithRights("MT_ITE", {"tin_view", 1, "tin_add", 1, "tin_edit", 1, "tin_delete", 1},
+            Sub()
+                Try
+                    Using F As New MT.MT_ITE
+                        F.Show()
+                        F.M_NEW.PerformClick()
+                        F.TextBox_KeyPress(F.T_UOM, New KeyPressEventArgs(ChrW(Keys.Enter)))
+                        Dim IC As Control = C(F, "T_IC")
+                        IC.Text = "NO-SUCH-ACC"
+                        F.T_IC_Leave(IC, EventArgs.Empty)
+                        Assert.Equal("", IC.Text)
+                    End Using
+                Finally
+                    CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "LIKE", "TU_"})
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MT_ITE_MAIN_Saves_A_Main_Item_With_Category_Products_Price_And_Range_And_Reopens_It()
         Dim Id As String = "", LastId As Object = TestDb.Scalar("SELECT int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE'")
         CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TMU", "var_name", "Main unit", "tin_inactive", 0)
