@@ -24,7 +24,6 @@ Public Class MT_ACC
     ''' (column 0).
     ''' </summary>
     Dim Ls As New List(Of DataGridViewRow)
-    Dim SearchText As String = ""
     ''' <summary>
     ''' Tells DoubleClick_KeyPress and Temp_Form_Closing which target the embedded lookup fills.
     ''' </summary>
@@ -75,8 +74,7 @@ Public Class MT_ACC
     Public Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
-        SearchText = T_ID.Text.Trim
-        Pro_Param.Add(SearchText)
+        Pro_Param.Add(T_ID.Text.Trim)
         Pro_Param.Add("FALSE")
         Call Pagination_GridView(DGV, T_Page, L_Page, 2)
         ' Cleared after the reload, so rows tracked while the grid was refilled are discarded.
@@ -650,8 +648,7 @@ Public Class MT_ACC
     End Sub
 
     Public Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_L.Click, B_P.Click, B_N.Click, B_F.Click
-        ' Keeps the paging filter of the last search, which T_ID no longer shows.
-        Param(0) = SearchText
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1

@@ -9,7 +9,6 @@ Public Class MT_CLA
     Private Da() As MySqlDataAdapter
     Private Ds As DataSet
     Private Ls As List(Of DataGridViewRow)
-    Private SearchText As String = ""
 
     Public Sub New()
 
@@ -32,8 +31,7 @@ Public Class MT_CLA
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
-        SearchText = T_ID.Text.Trim
-        Pro_Param.Add(SearchText)
+        Pro_Param.Add(T_ID.Text.Trim)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -221,9 +219,7 @@ Public Class MT_CLA
     End Sub
 
     Public Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
-        ' The text of the last search is the filter for every page move, so it narrows the paging
-        ' results.
-        Param(0) = SearchText
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1

@@ -4,9 +4,6 @@ Public Class MT_CUR
 
     Dim Edited As Boolean
 
-    ' Code used by the last load, reused by page moves.
-    Dim Filter_ID As String = ""
-
     Dim Da() As MySqlDataAdapter
     Dim Ds As DataSet
 
@@ -46,9 +43,8 @@ Public Class MT_CUR
         Param = New List(Of Object)
 
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUR"
-        Filter_ID = T_ID.Text.Trim
         With Pro_Param
-            .Add(Filter_ID) : .Add("FALSE")
+            .Add(T_ID.Text.Trim) : .Add("FALSE")
         End With
 
         Pagination_GridView(Me.DGV, Me.T_Page, Me.L_Page, 2, 0)
@@ -290,8 +286,7 @@ Public Class MT_CUR
     End Sub
 
     Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
-        ' Param(0) is refreshed from the code of the last load before every page move.
-        Param(0) = Filter_ID
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1

@@ -6,7 +6,6 @@ Public Class MT_CUS_ZONE
     Dim Da() As MySql.Data.MySqlClient.MySqlDataAdapter
     Dim Ds As DataSet
     Dim Ls As List(Of DataGridViewRow)
-    Dim SearchText As String = ""
 #End Region
 #Region "Constructor"
     Sub New()
@@ -20,8 +19,7 @@ Public Class MT_CUS_ZONE
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUS_ZONE"
-        SearchText = T_ID.Text.Trim
-        Pro_Param.Add(SearchText)
+        Pro_Param.Add(T_ID.Text.Trim)
         Pro_Param.Add("FALSE")
         Call Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -211,7 +209,7 @@ Public Class MT_CUS_ZONE
         End If
     End Sub
     Sub GridView_Pagination_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_F.Click, B_L.Click, B_N.Click, B_P.Click
-        Param(0) = SearchText
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1

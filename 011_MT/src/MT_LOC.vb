@@ -9,7 +9,6 @@ Imports CustomClass.CustomModule
 Public Class MT_LOC
     Private Edited As Boolean
     Private Ls As New List(Of DataGridViewRow)
-    Private SearchText As String = ""
 
     Public Sub New()
         ' This call is required by the designer.
@@ -23,8 +22,7 @@ Public Class MT_LOC
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
-        SearchText = T_ID.Text.Trim
-        Pro_Param.Add(SearchText)
+        Pro_Param.Add(T_ID.Text.Trim)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -177,7 +175,7 @@ Public Class MT_LOC
     End Sub
 
     Public Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
-        Param(0) = SearchText
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         If sender Is B_F Then
             Pagination_GridView(DGV, T_Page, L_Page, 3, 1)
         ElseIf sender Is B_P Then

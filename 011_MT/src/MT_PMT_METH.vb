@@ -10,7 +10,6 @@ Partial Public Class MT_PMT_METH
     Private Da() As MySqlDataAdapter
     Private Ds As DataSet
     Private Ls As List(Of DataGridViewRow)
-    Private SearchText As String = ""
     Sub New()
         MyBase.New()
         ' This call is required by the designer.
@@ -33,8 +32,7 @@ Partial Public Class MT_PMT_METH
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_PMT_METH"
-        SearchText = T_ID.Text.Trim
-        Pro_Param.Add(SearchText)
+        Pro_Param.Add(T_ID.Text.Trim())
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
         ' The grid has just been reloaded, so pending edits held in Ls no longer apply and are
@@ -233,7 +231,7 @@ Partial Public Class MT_PMT_METH
     End Sub
 
     Sub GridView_Pagination_Click(sender As Object, e As System.EventArgs) Handles B_F.Click, B_L.Click, B_N.Click, B_P.Click
-        Param(0) = SearchText
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         If sender Is B_F Then
             ' T_Page is read-only; Val gives 0 for empty text, so Next does nothing until a page
             ' number is shown.

@@ -8,7 +8,6 @@ Public Class MT_POS
     ''' Grid rows edited since the last grid save, one per code.
     ''' </summary>
     Dim Ls As List(Of DataGridViewRow)
-    Dim SearchText As String = ""
     Sub New()
 
         ' This call is required by the designer.
@@ -35,8 +34,7 @@ Public Class MT_POS
     Sub Loading()
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_POS"
-        SearchText = T_ID.Text.Trim
-        Pro_Param.Add(SearchText)
+        Pro_Param.Add(T_ID.Text.Trim)
         Pro_Param.Add("FALSE")
         Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
     End Sub
@@ -238,7 +236,7 @@ Public Class MT_POS
         End If
     End Sub
     Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_P.Click, B_L.Click, B_N.Click
-        Param(0) = SearchText
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then T_Page.Text = 1 : Pagination_GridView(DGV, T_Page, L_Page, 3, 0)
         ElseIf sender Is B_P Then

@@ -8,7 +8,6 @@ Public Class MT_UOM
     ''' </summary>
     Dim Da() As MySql.Data.MySqlClient.MySqlDataAdapter, Ds As DataSet
     Dim Ls As List(Of DataGridViewRow)
-    Dim SearchText As String = ""
     Sub New()
         ' This call is required by the designer.
         InitializeComponent()
@@ -32,8 +31,7 @@ Public Class MT_UOM
         Param = New List(Of Object)
         Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_UOM"
         '------------------------------------------------------------------------------------------------------------------------------
-        SearchText = T_ID.Text.Trim
-        Pro_Param.Add(SearchText) 'id
+        Pro_Param.Add(T_ID.Text.Trim()) 'id
         Pro_Param.Add("FALSE") 'all
         '------------------------------------------------------------------------------------------------------------------------------
         Call Pagination_GridView(DGV, T_Page, L_Page, 2, 0)
@@ -291,7 +289,7 @@ Public Class MT_UOM
     End Sub
     Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_L.Click, B_N.Click, B_P.Click, B_F.Click
         '-----------------------------------------------------------------------
-        Param(0) = SearchText
+        ' Param(0) still holds the code of the last Loading, so page moves keep that search.
         '-----------------------------------------------------------------------
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
