@@ -10,7 +10,6 @@ Partial Public Class SYS_IE
     ''' </summary>
     Public Sub ImportPurchaseOrders()
         Try
-            Dim IntCost As Integer
             Dim context As New ImportContext7()
             With context
                 .Owner = Me
@@ -38,13 +37,13 @@ Partial Public Class SYS_IE
                 .DtSheet2 = ExcelToDatatable(FilePath, "SHEET2")
 
                 .OneDecimal = Nothing
-                .IntQty = 5 : IntCost = 6 : .IntAmt = 2.0 : .IntUnitCost = 6 : .IntTotalAmt = 2.0 : .IntUnitPrice = 6
+                .IntQty = 5 : .IntAmt = 2.0 : .IntUnitCost = 6 : .IntTotalAmt = 2.0 : .IntUnitPrice = 6
 
                 ' The first row of table 8, if any, overrides the default qty, cost and amount
                 ' settings from the line above. With no row, the defaults stand.
                 If .Ds.Tables(8).Rows.Count > 0 Then
                     .IntQty = .Ds.Tables(8)(0)("int_qty")
-                    IntCost = .Ds.Tables(8)(0)("int_cost") : .IntUnitCost = IntCost
+                    .IntUnitCost = .Ds.Tables(8)(0)("int_cost")
                     .IntAmt = .Ds.Tables(8)(0)("int_amt")
                 End If
 

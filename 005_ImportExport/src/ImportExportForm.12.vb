@@ -50,7 +50,6 @@ Partial Public Class SYS_IE
                 ' These defaults stay in force when Tables(8) has no rows. Only its first row is
                 ' ever read.
                 .ErrorCount = 5
-                Dim IP_COST As Integer = 6
                 .FundPrecision = 2.0#
                 .CostPrecision = 6
                 .AmountPrecision = 2.0#
@@ -59,8 +58,7 @@ Partial Public Class SYS_IE
 
                 If .ImportDataSet.Tables(8).Rows.Count > 0 Then
                     .ErrorCount = .ImportDataSet.Tables(8)(0)("int_qty")
-                    IP_COST = .ImportDataSet.Tables(8)(0)("int_cost")
-                    .CostPrecision = IP_COST
+                    .CostPrecision = .ImportDataSet.Tables(8)(0)("int_cost")
                     .FundPrecision = .ImportDataSet.Tables(8)(0)("int_amt")
                 End If
 

@@ -41,7 +41,6 @@ Partial Public Class SYS_IE
 
             obj.CurrencyRow = Nothing
             obj.QuantityDecimals = 5
-            Dim Price As Integer = 6
             obj.BaseAmountDecimals = 2.0
             obj.PriceDecimals = 6
             obj.LocalAmountDecimals = 2.0
@@ -51,8 +50,7 @@ Partial Public Class SYS_IE
             ' amount decimals. Only the first row is read.
             If obj.Database.Tables(8).Rows.Count > 0 Then
                 obj.QuantityDecimals = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_qty")
-                Price = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_price")
-                obj.PriceDecimals = Price
+                obj.PriceDecimals = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_price")
                 obj.BaseAmountDecimals = obj.Database.Tables(8).AsEnumerable().ElementAtOrDefault(0)("int_amt")
             End If
 

@@ -87,7 +87,7 @@ Partial Public Class SYS_IE
             Dim row As DataRow = Nothing
 
             row = (From r In dt.AsEnumerable
-                   Where IsDBNull(r("var_slnm")) OrElse r("var_slnm").ToString = "").FirstOrDefault
+                   Where NullOK(r("var_slnm")) = "").FirstOrDefault
             If Not IsNothing(row) Then
                 MsgBox("The name cannot be blank. Please specify a name in line number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()

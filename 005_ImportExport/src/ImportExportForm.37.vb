@@ -192,7 +192,7 @@ Partial Public Class SYS_IE
     Private Shared Function PairKeyOfFirstTwoColumns(row As DataRow) As CodePair(Of Object, Object)
         ' The pair of the first two columns, upper-cased, is the duplicate key, so ("a1","b2")
         ' matches ("A1","B2").
-        Return New CodePair(Of Object, Object)(UCase(If(IsDBNull(row(0)), "", row(0))), UCase(If(IsDBNull(row(1)), "", row(1))))
+        Return New CodePair(Of Object, Object)(UCase(NullOK(row(0))), UCase(NullOK(row(1))))
     End Function
 
     Private Shared Function SelectPairRow(row As DataRow) As DataRow
