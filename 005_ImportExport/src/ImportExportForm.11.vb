@@ -79,16 +79,18 @@ Partial Public Class SYS_IE
                 dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .Validate7).Select(AddressOf SelectTermRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The term: '" & CustomModule.NullOK(dr("Term")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Term") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(Function(r) .Validate8(r) AndAlso CustomModule.SysClass(CustomModule.NullOK(r("Class ID")))).Select(AddressOf SelectClassRow).FirstOrDefault
+                ' SysClass("") is the CLASS setting, read once for the class checks below.
+                Dim ClassRequired As Boolean = CustomModule.SysClass("")
+                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(Function(r) .Validate8(r) AndAlso (ClassRequired OrElse CustomModule.NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
-                    ' The query above takes only rows for which SysClass returns True.
+                    ' The query above takes only rows with a class id, or all when ClassRequired.
                     MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
                 End If
 
                 dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate9).Select(AddressOf SelectLocationRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The location id: '" & CustomModule.NullOK(dr("Location ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number : " & CStr(.DtSheet2.Columns.IndexOf("Location ID") + 1) & vbCrLf & "- Record Number : " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(Function(r) .Validate10(r) AndAlso CustomModule.SysClass(CustomModule.NullOK(r("Class ID")))).Select(AddressOf SelectDetailClassRow).FirstOrDefault
+                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(Function(r) .Validate10(r) AndAlso (ClassRequired OrElse CustomModule.NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectDetailClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
                     MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & CStr(.DtSheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
                 End If

@@ -125,10 +125,12 @@ Partial Public Class SYS_IE
                     Exit Sub
                 End If
 
-                DR = .ReceiptRows.Rows.Cast(Of DataRow).Where(Function(r) .IsUnknownClass(r) AndAlso SysClass(NullOK(r("Class ID")))).Select(AddressOf SelectClassRow).FirstOrDefault
+                ' SysClass("") is the CLASS setting, read once for the class checks below.
+                Dim ClassRequired As Boolean = SysClass("")
+                DR = .ReceiptRows.Rows.Cast(Of DataRow).Where(Function(r) .IsUnknownClass(r) AndAlso (ClassRequired OrElse NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectClassRow).FirstOrDefault
 
                 If Not IsNothing(DR) Then
-                    ' The query above takes only rows for which SysClass returns True.
+                    ' The query above takes only rows with a class id, or all when ClassRequired.
                     MsgBox("The class id: '" & NullOK(DR("Class ID")) & "' is not found in Sheet1." & _
                            vbNewLine & "- Column Number: " & .ReceiptRows.Columns.IndexOf("Class ID") + 1 & _
                            vbNewLine & "- Record Number: " & .ReceiptRows.Rows.IndexOf(DR) + 2, MsgBoxStyle.Exclamation, AppMsg)
@@ -146,7 +148,7 @@ Partial Public Class SYS_IE
                     Exit Sub
                 End If
 
-                DR = .LocationTable.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissing(r) AndAlso SysClass(NullOK(r("Class ID")))).Select(AddressOf SelectDetailClassRow).FirstOrDefault
+                DR = .LocationTable.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissing(r) AndAlso (ClassRequired OrElse NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectDetailClassRow).FirstOrDefault
 
                 If Not IsNothing(DR) Then
                     MsgBox("The class id: '" & NullOK(DR("Class ID")) & "' is not found in Sheet2." & _

@@ -86,9 +86,11 @@ Partial Public Class SYS_IE
                     EndProcess()
                     Exit Sub
                 End If
-                dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissing).Where(Function(dr) SysClass(NullOK(dr("Class ID")))).Select(Function(dr) dr).FirstOrDefault
+                ' SysClass("") is the CLASS setting, read once for the class checks below.
+                Dim ClassRequired As Boolean = SysClass("")
+                dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissing).Where(Function(dr) ClassRequired OrElse NullOK(dr("Class ID")).Trim <> "").Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
-                    ' The query above takes only rows for which SysClass returns True.
+                    ' The query above takes only rows with a class id, or all when ClassRequired.
                     msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet1." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
                     MsgBox(String.Concat(msg), 48, AppMsg)
                     EndProcess()
@@ -101,7 +103,7 @@ Partial Public Class SYS_IE
                     EndProcess()
                     Exit Sub
                 End If
-                dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissingForItem).Where(Function(dr) SysClass(NullOK(dr("Class ID")))).Select(Function(dr) dr).FirstOrDefault
+                dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissingForItem).Where(Function(dr) ClassRequired OrElse NullOK(dr("Class ID")).Trim <> "").Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number: ", .ReceiptTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
                     MsgBox(String.Concat(msg), 48, AppMsg)

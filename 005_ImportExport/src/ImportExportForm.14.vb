@@ -114,7 +114,9 @@ Partial Public Class SYS_IE
                        "- Column Number : " & SourceRows.Columns.IndexOf("Location ID") + 1 & vbNewLine & _
                        "- Record Number : " & SourceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
-            dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(10).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 AndAlso SysClass(NullOK(y.Item("Class ID"))) Select y).FirstOrDefault
+            ' SysClass("") is the CLASS setting, read once for the class checks below.
+            Dim ClassRequired As Boolean = SysClass("")
+            dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(10).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 AndAlso (ClassRequired OrElse NullOK(y.Item("Class ID")).Trim <> "") Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then
                 MsgBox("The class id: '" & NullOK(dr_bk.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
                            "- Column Number: " & SourceRows.Columns.IndexOf("Class ID") + 1 & vbNewLine & _

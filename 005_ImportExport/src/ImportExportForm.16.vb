@@ -116,9 +116,11 @@ Partial Public Class SYS_IE
             '----------------- Database ------------------------
 
             '----------------- Excel Sheet 1 --------------------------
-            dr = ThreadFunction.LineTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsClassMissing(p) AndAlso SysClass(NullOK(p("Class ID")))).Select(Function(p) p).FirstOrDefault
+            ' SysClass("") is the CLASS setting, read once for the class checks below.
+            Dim ClassRequired As Boolean = SysClass("")
+            dr = ThreadFunction.LineTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsClassMissing(p) AndAlso (ClassRequired OrElse NullOK(p("Class ID")).Trim <> "")).Select(Function(p) p).FirstOrDefault
             If Not IsNothing(dr) Then
-                ' The query above takes only rows for which SysClass returns True.
+                ' The query above takes only rows with a class id, or all when ClassRequired.
                 MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet1." & vbNewLine & _
                           "- Column Number: " & ThreadFunction.LineTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
                           "- Record Number: " & ThreadFunction.LineTable.Rows.IndexOf(dr) + 2, vbExclamation, AppMsg)
@@ -146,7 +148,7 @@ Partial Public Class SYS_IE
                 Return
             End If
 
-            dr = ThreadFunction.EntriesTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsLineClassMissing(p) AndAlso SysClass(NullOK(p("Class ID")))).Select(Function(p) p).FirstOrDefault
+            dr = ThreadFunction.EntriesTable.Rows.Cast(Of DataRow).Where(Function(p) ThreadFunction.IsLineClassMissing(p) AndAlso (ClassRequired OrElse NullOK(p("Class ID")).Trim <> "")).Select(Function(p) p).FirstOrDefault
             If Not IsNothing(dr) Then
                 MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbNewLine & _
                           "- Column Number: " & ThreadFunction.EntriesTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & _

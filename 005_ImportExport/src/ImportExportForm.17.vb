@@ -133,11 +133,13 @@ Partial Public Class SYS_IE
             End If
 
             ' Check Class
+            ' SysClass("") is the CLASS setting, read once for the class checks below.
+            Dim ClassRequired As Boolean = SysClass("")
             DxExitOrder = obj.AuxiliaryTable.Rows.Cast(Of DataRow)().
-              Where(Function(x) obj.IsClassMissing(x) AndAlso SysClass(NullOK(x.Item("Class ID")))).Select(Function(x) x).FirstOrDefault()
+              Where(Function(x) obj.IsClassMissing(x) AndAlso (ClassRequired OrElse NullOK(x.Item("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault()
 
             If Not IsNothing(DxExitOrder) Then
-                ' The query above takes only rows for which SysClass returns True. The Sheet2 class
+                ' The query above takes only rows with a class id, or all when ClassRequired. The Sheet2 class
                 ' check does the same.
                 MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine &
                        "- Column Number: " & CStr(obj.AuxiliaryTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
@@ -172,7 +174,7 @@ Partial Public Class SYS_IE
 
             ' Check Class
             DxExitOrder = obj.LineSourceTable.Rows.Cast(Of DataRow)().
-             Where(Function(x) obj.IsClassMissing2(x) AndAlso SysClass(NullOK(x.Item("Class ID")))).Select(Function(x) x).FirstOrDefault()
+             Where(Function(x) obj.IsClassMissing2(x) AndAlso (ClassRequired OrElse NullOK(x.Item("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault()
 
             If Not IsNothing(DxExitOrder) Then
                 MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine &

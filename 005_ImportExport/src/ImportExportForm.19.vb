@@ -60,9 +60,11 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
             'ClassID
-            ir = f.LookupTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassUnknown(x) AndAlso SysClass(NullOK(x("Class ID")))).Select(Function(x) x).FirstOrDefault
+            ' SysClass("") is the CLASS setting, read once for the class checks below.
+            Dim ClassRequired As Boolean = SysClass("")
+            ir = f.LookupTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassUnknown(x) AndAlso (ClassRequired OrElse NullOK(x("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(ir) Then
-                ' The query above takes only rows for which SysClass returns True.
+                ' The query above takes only rows with a class id, or all when ClassRequired.
                 MsgBox("The class id: '" + NullOK(ir("Class ID")) + "' is not found in Sheet1." + vbNewLine +
                        "- Column Number: " + (f.LookupTable.Columns.IndexOf("Class ID") + 1).ToString + vbNewLine +
                        "- Record Number: " + (f.LookupTable.Rows.IndexOf(ir) + 2).ToString, MsgBoxStyle.Exclamation, AppMsg)
@@ -89,7 +91,7 @@ Partial Public Class SYS_IE
                 EndProcess()
                 Exit Sub
             End If
-            ir = f.SourceTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassNotFound(x) AndAlso SysClass(NullOK(x("Class ID")))).Select(Function(x) x).FirstOrDefault
+            ir = f.SourceTable.Rows.Cast(Of DataRow).Where(Function(x) f.IsClassNotFound(x) AndAlso (ClassRequired OrElse NullOK(x("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(ir) Then
                 MsgBox("The class id: '" + NullOK(ir("Class ID")) + "' is not found in Sheet2." + vbNewLine +
                        "- Column Number: " + (f.SourceTable.Columns.IndexOf("Class ID") + 1).ToString + vbNewLine +

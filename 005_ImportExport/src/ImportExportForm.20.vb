@@ -116,9 +116,11 @@ Partial Public Class SYS_IE
             End If
 
             ' - Validate Class ID                 
-            dr = (From x As DataRow In ItemLines.Rows Where ValidateClsID(x) AndAlso SysClass(NullOK(x("Class ID"))) Select x).FirstOrDefault
+            ' SysClass("") is the CLASS setting, read once for the class checks below.
+            Dim ClassRequired As Boolean = SysClass("")
+            dr = (From x As DataRow In ItemLines.Rows Where ValidateClsID(x) AndAlso (ClassRequired OrElse NullOK(x("Class ID")).Trim <> "") Select x).FirstOrDefault
             If Not IsNothing(dr) Then
-                ' The query above takes only rows for which SysClass returns True.
+                ' The query above takes only rows with a class id, or all when ClassRequired.
                 MsgBox("The class id: '" & CStr(NullOK(dr("Class ID"))) & "' is not found in Sheet2." & vbCrLf &
                        "- Column Number: " & ItemLines.Columns.IndexOf("Class ID") + 1 & vbCrLf &
                        "- Record Number: " & ItemLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)

@@ -86,9 +86,11 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            DrFind = (From D As DataRow In Dt_Sheet1.Rows Where D("Is Exist") = "Company Mas" AndAlso SysClass(NullOK(D("Class ID"))) Select D).FirstOrDefault
+            ' SysClass("") is the CLASS setting, read once for the class checks below.
+            Dim ClassRequired As Boolean = SysClass("")
+            DrFind = (From D As DataRow In Dt_Sheet1.Rows Where D("Is Exist") = "Company Mas" AndAlso (ClassRequired OrElse NullOK(D("Class ID")).Trim <> "") Select D).FirstOrDefault
             If Not IsNothing(DrFind) Then
-                ' The query above takes only rows for which SysClass returns True.
+                ' The query above takes only rows with a class id, or all when ClassRequired.
                 MsgBox("The class id: '" & NullOK(DrFind("Class ID")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & (Dt_Sheet1.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & (Dt_Sheet1.Rows.IndexOf(DrFind) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
@@ -101,7 +103,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            DrFind = (From D As DataRow In Dt_Sheet2.Rows Where D("Is Exist") = "Class ID" AndAlso SysClass(NullOK(D("Class ID"))) Select D).FirstOrDefault
+            DrFind = (From D As DataRow In Dt_Sheet2.Rows Where D("Is Exist") = "Class ID" AndAlso (ClassRequired OrElse NullOK(D("Class ID")).Trim <> "") Select D).FirstOrDefault
             If Not IsNothing(DrFind) Then
                 MsgBox("The class id: '" & NullOK(DrFind("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & (Dt_Sheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & (Dt_Sheet2.Rows.IndexOf(DrFind) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
