@@ -90,15 +90,14 @@ Partial Public Class SYS_IE
                        "- Column Number: " & ReferenceRows.Columns.IndexOf("Price Code") + 1 & vbNewLine & _
                        "- Record Number: " & ReferenceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
-            dr_bk = (From y As DataRow In ReferenceRows.Rows Where ReferenceData.Tables(5).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 Select y).FirstOrDefault
+            ' SysClass("") is the CLASS setting, read once for the class checks below.
+            Dim ClassRequired As Boolean = SysClass("")
+            dr_bk = (From y As DataRow In ReferenceRows.Rows Where ReferenceData.Tables(5).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 AndAlso (ClassRequired OrElse NullOK(y.Item("Class ID")).Trim <> "") Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then
-                ' An unknown class id stops the import only when SysClass returns True for it.
-                ' Otherwise the row passes this check.
-                If SysClass(NullOK(dr_bk.Item("Class ID"))) = True Then
-                    MsgBox("The class id: '" & NullOK(dr_bk.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine & _
-                           "- Column Number: " & ReferenceRows.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
-                           "- Record Number: " & ReferenceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
-                End If
+                ' The query above takes only rows with a class id, or all when ClassRequired.
+                MsgBox("The class id: '" & NullOK(dr_bk.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine & _
+                       "- Column Number: " & ReferenceRows.Columns.IndexOf("Class ID") + 1 & vbNewLine & _
+                       "- Record Number: " & ReferenceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
             dr_bk = (From y As DataRow In ReferenceRows.Rows Where ReferenceData.Tables(6).Select("idno = '" & NullOK(y.Item("Term")).Trim & "'").Length = 0 Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then
@@ -114,8 +113,6 @@ Partial Public Class SYS_IE
                        "- Column Number : " & SourceRows.Columns.IndexOf("Location ID") + 1 & vbNewLine & _
                        "- Record Number : " & SourceRows.Rows.IndexOf(dr_bk) + 2, MsgBoxStyle.Exclamation, AppMsg) : EndProcess() : Exit Sub
             End If
-            ' SysClass("") is the CLASS setting, read once for the class checks below.
-            Dim ClassRequired As Boolean = SysClass("")
             dr_bk = (From y As DataRow In SourceRows.Rows Where ReferenceData.Tables(10).Select("idno = '" & NullOK(y.Item("Class ID")).Trim & "'").Length = 0 AndAlso (ClassRequired OrElse NullOK(y.Item("Class ID")).Trim <> "") Select y).FirstOrDefault
             If Not IsNothing(dr_bk) Then
                 MsgBox("The class id: '" & NullOK(dr_bk.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine & _

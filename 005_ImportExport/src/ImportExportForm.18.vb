@@ -121,16 +121,15 @@ Partial Public Class SYS_IE
                     EndProcess() : Exit Sub
                 End If
 
-                dr = .DetailTable.Rows.Cast(Of DataRow).Where(AddressOf .IsClassMissing).Select(AddressOf SetClass).FirstOrDefault
+                ' SysClass("") is the CLASS setting, read once for the class checks below.
+                Dim ClassRequired As Boolean = SysClass("")
+                dr = .DetailTable.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissing(r) AndAlso (ClassRequired OrElse NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SetClass).FirstOrDefault
                 If Not IsNothing(dr) Then
-                    ' A missing class only stops the import when SysClass returns True for that
-                    ' ID.
-                    If SysClass(NullOK(dr("Class ID"))) Then
-                        MsgBox(String.Concat("The class id: '", NullOK(dr("Class ID")), "' is not found in Sheet1.", vbNewLine, _
-                       "- Column Number: ", .DetailTable.Columns.IndexOf("Class ID") + 1, vbNewLine, _
-                       "- Record Number: ", .DetailTable.Rows.IndexOf(dr) + 2), MsgBoxStyle.Exclamation, AppMsg)
-                        EndProcess() : Exit Sub
-                    End If
+                    ' The query above takes only rows with a class id, or all when ClassRequired.
+                    MsgBox(String.Concat("The class id: '", NullOK(dr("Class ID")), "' is not found in Sheet1.", vbNewLine, _
+                   "- Column Number: ", .DetailTable.Columns.IndexOf("Class ID") + 1, vbNewLine, _
+                   "- Record Number: ", .DetailTable.Rows.IndexOf(dr) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                    EndProcess() : Exit Sub
                 End If
 
                 dr = .SourceTable.Rows.Cast(Of DataRow).Where(AddressOf .IsMissingFromLocation).Select(AddressOf SetFromLocMasterData).FirstOrDefault
@@ -149,14 +148,12 @@ Partial Public Class SYS_IE
                     EndProcess() : Exit Sub
                 End If
 
-                dr = .SourceTable.Rows.Cast(Of DataRow).Where(AddressOf .IsClassMissingFromItems).Select(AddressOf SetClassDetail).FirstOrDefault
+                dr = .SourceTable.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissingFromItems(r) AndAlso (ClassRequired OrElse NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SetClassDetail).FirstOrDefault
                 If Not IsNothing(dr) Then
-                    If SysClass(NullOK(dr("Class ID"))) Then
-                        MsgBox(String.Concat("The class id: '", NullOK(dr("Class ID")), "' is not found in Sheet2.", vbNewLine, _
-                       "- Column Number: ", .SourceTable.Columns.IndexOf("Class ID") + 1, vbNewLine, _
-                       "- Record Number: ", .SourceTable.Rows.IndexOf(dr) + 2), MsgBoxStyle.Exclamation, AppMsg)
-                        EndProcess() : Exit Sub
-                    End If
+                    MsgBox(String.Concat("The class id: '", NullOK(dr("Class ID")), "' is not found in Sheet2.", vbNewLine, _
+                   "- Column Number: ", .SourceTable.Columns.IndexOf("Class ID") + 1, vbNewLine, _
+                   "- Record Number: ", .SourceTable.Rows.IndexOf(dr) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                    EndProcess() : Exit Sub
                 End If
 
                 dr = .SourceTable.Rows.Cast(Of DataRow).Where(AddressOf .IsMissingItem).Select(AddressOf SetItemMasterData).FirstOrDefault
