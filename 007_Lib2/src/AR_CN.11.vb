@@ -285,7 +285,7 @@ Partial Public Class AR_CN
                 End Select
             ' After Delete the current line is recalculated. Tax is not recalculated here.
             Case Keys.Delete
-                Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
+                If DGV.CurrentCell IsNot Nothing Then Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
         End Select
     End Sub
 

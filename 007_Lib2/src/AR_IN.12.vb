@@ -208,7 +208,7 @@ Partial Public Class AR_IN
                 End If
             Case Is = Keys.Delete
                 ' Delete recalculates as if the current cell had been edited.
-                Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
+                If DGV.CurrentCell IsNot Nothing Then Calculate_Detail(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex)
         End Select
     End Sub
 
