@@ -395,6 +395,7 @@ Public Class RPT_RF
             If sender2.Cursor <> Cursors.WaitCursor Then
                 RemoveHandler sender2.CursorChanged, AddressOf Delegate_MyResetSignature
                 MyResetSignature()
+                EditMode = False
             End If
         End If
     End Sub
