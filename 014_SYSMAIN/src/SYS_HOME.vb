@@ -4,13 +4,6 @@ Public Class SYS_HOME
 
     Private IS_LOAD As Boolean = False
 
-    Public Sub SYS_HOME_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        For i As Integer = Controls.Count - 1 To 0 Step -1
-            Controls(i).Dispose()
-        Next
-        Controls.Clear()
-    End Sub
-
     Public Sub SYS_HOME_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.ControlBox = False
         MyIcon(Me)
