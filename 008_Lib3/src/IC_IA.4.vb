@@ -128,9 +128,9 @@ Partial Public Class IC_IA
         End If
         DT = GetTable("dorvolio_mt_cla", "var_id", Nothing, {"tin_inactive", "=", 0}, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0)}
-        E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find(R1.Cells(4).Value) Is Nothing Select R1.Cells(4)).FirstOrDefault
         ' An unknown class is rejected only when SysClass requires a class for that value.
-        If IsNothing(E) = False Then If SysClass(NullOK(E.Value)) = True Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Class") : DGV.CurrentCell = E : Return True
+        E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find(R1.Cells(4).Value) Is Nothing AndAlso SysClass(NullOK(R1.Cells(4).Value)) Select R1.Cells(4)).FirstOrDefault
+        If IsNothing(E) = False Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Class") : DGV.CurrentCell = E : Return True
         DT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing, Nothing, Nothing)
         DT.PrimaryKey = {DT.Columns(0), DT.Columns(1)}
         E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find({R1.Cells(0).Value, R1.Cells(5).Value}) Is Nothing Select R1.Cells(5)).FirstOrDefault

@@ -73,16 +73,14 @@ Partial Public Class IC_ICUOM
         DT.PrimaryKey = {DT.Columns(0)}
         ' FormattedValue.ToString turns an empty class cell into an empty string, so Find gets no
         ' DBNull.
-        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(r.Cells(3).FormattedValue.ToString) Is Nothing Select r.Cells(3)).FirstOrDefault
+        ' A class that is not in the active list only blocks the save when SysClass returns True
+        ' for it.
+        C = (From r As DataGridViewRow In DGV.Rows Where Not r.IsNewRow AndAlso DT.Rows.Find(r.Cells(3).FormattedValue.ToString) Is Nothing AndAlso SysClass(NullOK(r.Cells(3).Value)) Select r.Cells(3)).FirstOrDefault
 
         If IsNothing(C) = False Then
-            ' A class that is not in the active list only blocks the save when SysClass returns
-            ' True for it.
-            If SysClass(NullOK(C.Value)) Then
-                Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "Class")
-                DGV.CurrentCell = C
-                Return True
-            End If
+            Loading_Message(MSG_TYPE.Exist, MSG_KEY.Custom, "Class")
+            DGV.CurrentCell = C
+            Return True
         End If
         'ITEM UOM
         DT = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing, Nothing, Nothing)

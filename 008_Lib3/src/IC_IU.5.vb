@@ -109,18 +109,16 @@ Partial Public Class IC_IU
         Row = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
                AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Class Id").Value)) _
+               AndAlso SysClass(NullOK(DRow.Cells("Class Id").Value)) _
                Select DRow.Cells("Class Id")) _
               .FirstOrDefault
 
+        ' An unmatched class only blocks the save when SysClass returns True for the cell value.
         If Not IsNothing(Row) Then
-            ' An unmatched class only blocks the save when SysClass returns True for the cell
-            ' value.
-            If SysClass(NullOK(Row.Value)) Then
-                Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Class")
+            Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Class")
 
-                DGV.CurrentCell = Row
-                Return True
-            End If
+            DGV.CurrentCell = Row
+            Return True
         End If
 
         Dt = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid")

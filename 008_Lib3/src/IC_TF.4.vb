@@ -173,15 +173,13 @@ Partial Public Class IC_TF
         Dim DT_CLASS As DataTable
         DT_CLASS = GetTable("dorvolio_mt_cla", "var_id", Nothing, New Object() {"tin_inactive", "=", 0}, Nothing, Nothing)
         DT_CLASS.PrimaryKey = New DataColumn() {DT_CLASS.Columns(0)}
-        objCell = (From row As DataGridViewRow In DGV.Rows Where DT_CLASS.Rows.Find(CType(row.Cells(9).Value, String)) Is Nothing AndAlso row.Cells(9).Value IsNot Nothing Select row.Cells(9)).FirstOrDefault
+        ' A class that is unknown or inactive is reported only when SysClass requires it, and
+        ' otherwise it is allowed.
+        objCell = (From row As DataGridViewRow In DGV.Rows Where DT_CLASS.Rows.Find(CType(row.Cells(9).Value, String)) Is Nothing AndAlso row.Cells(9).Value IsNot Nothing AndAlso SysClass(NullOK(row.Cells(9).Value)) Select row.Cells(9)).FirstOrDefault
         If IsNothing(objCell) = False Then
-            ' A class that is unknown or inactive is reported only when SysClass requires it, and
-            ' otherwise it is allowed.
-            If SysClass(NullOK(objCell.Value)) Then
-                Loading_Message(MSG_TYPE.Warning, MSG_KEY.Alert_Not_Have, "Class")
-                DGV.CurrentCell = objCell
-                Return True
-            End If
+            Loading_Message(MSG_TYPE.Warning, MSG_KEY.Alert_Not_Have, "Class")
+            DGV.CurrentCell = objCell
+            Return True
         End If
         '################# 5 ##################
         Dim DT_ITEM_UOM As DataTable
