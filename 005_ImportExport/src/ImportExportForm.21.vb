@@ -103,7 +103,7 @@ Partial Public Class SYS_IE
                 ' The last row with that name gives the line number shown.
                 row = (From r In dt.AsEnumerable
                        Where f1.IsMatchingItemCode(r)).LastOrDefault
-                If ((MsgBox("The customer name: '" & f1.Source.Name.ItemCode & "' is already existed in line number: " & dt.Rows.IndexOf(row) + 2 & vbCrLf & _
+                If ((MsgBox("The customer name: '" & f1.Source.Name.ItemCode & "' is already existed in line number: " & lineRefs(row) & vbCrLf & _
                             "Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, AppMsg)) = vbNo) Then
                     Me.EndProcess()
                     Exit Sub
