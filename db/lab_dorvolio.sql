@@ -7368,7 +7368,7 @@ DELIMITER ;
 -- ---------------------------------------------------------------------------------------------
 
 
--- ===== AR jobs helper (issue 13), block 4: sales return lines, refunds, instalment schedules, shared dispatchers =====
+-- ===== AR: sales return lines, refunds, instalment schedules, shared dispatchers =====
 
 -- Lines of sales returns, in the order AR_RET adds them (AR_RET_F bz.AddReturnRow): the unit cost
 -- of the invoice line before the line number, the invoice line (int_poline) and invoice
@@ -7684,7 +7684,7 @@ END$$
 
 DELIMITER ;
 
--- ===== AR jobs helper (issue 13), block 5: credit notes (lines, grids, loading, posting), stock checks of notes and returns =====
+-- ===== AR: credit notes (lines, grids, loading, posting), stock checks of notes and returns =====
 
 -- Lines of credit notes. The first 27 columns are in the order AR_CN writes an "Apply to GL
 -- Account" line (AR_CN.14 z.sub32, by position: account, description, class, one unit at the
@@ -7743,7 +7743,7 @@ CREATE TABLE IF NOT EXISTS `dorvolio_sys_tem_ar_cn` (
   PRIMARY KEY (`int_id`)
 );
 
--- Prefix of credit notes (AR_CN numbers them CN00001 ...) is in block 1; their grids are the
+-- Prefix of credit notes (AR_CN numbers them CN00001 ...) is set above; their grids are the
 -- invoice's, without the source columns, the job line after the lot.
 INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`)
 SELECT 'AR-CN', G.var_type, G.int_order, G.var_name, G.var_header, G.int_width, G.tin_visible, G.tin_readonly, G.var_coltype, G.var_format, G.tin_button
@@ -9210,7 +9210,7 @@ BEGIN
 END$$
 DELIMITER ;
 
--- ===== AR jobs helper (issue 13), block 6: receipts settle each line's cash, discount and credit applied =====
+-- ===== AR: receipts settle each line's cash, discount and credit applied =====
 
 DELIMITER $$
 
@@ -9253,7 +9253,7 @@ END$$
 
 DELIMITER ;
 
--- ===== AR jobs helper (issue 13), block 7: pay refund (AR_RF) lines, loading and posting; refunds in payment status =====
+-- ===== AR: pay refund (AR_RF) lines, loading and posting; refunds in payment status =====
 
 -- Pay refund (AR_RF): the customer is paid back a posted sales return, credit note or
 -- prepayment, or its credit is applied to GL accounts. AR_RF uses the grid of AP_RF
@@ -9449,7 +9449,7 @@ END$$
 
 DELIMITER ;
 
--- ===== AR jobs helper (issue 13), block 8: shipments (AR_SM, AR_SM_LIS): documents to ship, their lines; LOAD_ORDER sends every AR-% to _LOAD_ORDER_AR_ALL =====
+-- ===== AR: shipments (AR_SM, AR_SM_LIS): documents to ship, their lines; LOAD_ORDER sends every AR-% to _LOAD_ORDER_AR_ALL =====
 
 DELIMITER $$
 
@@ -9530,7 +9530,7 @@ END$$
 DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
--- Settings jobs (issue 10). General Setting's default-account grid: the account column is named
+-- Settings. General Setting's default-account grid: the account column is named
 -- `Account Id`, the name its lookup button and F12 list answer to (MT_GEN_SET, FL_ACC_SET_DEF).
 DELIMITER $$
 -- General settings: T0 default accounts (caption, account, name, mapping type, module, group,
@@ -9571,7 +9571,7 @@ SELECT M.var_modid, C.table_name, C.column_name
  WHERE C.table_name <> M.own AND C.table_name NOT LIKE 'dorvolio\_sys\_tem%' AND C.table_name NOT LIKE 'dorvolio\_tmp%'
    AND NOT (M.var_modid = 'MT_CUS' AND C.table_name IN ('dorvolio_mt_tem_odd', 'dorvolio_mt_tem_tc'));
 
--- Issue 11: change key of a vendor or employee also moves its odd-term and T&C templates (kept in var_cusid with their type).
+-- Change key of a vendor or employee also moves its odd-term and T&C templates (kept in var_cusid with their type).
 DELIMITER $$
 -- Renames code P4 to P3 everywhere in schema P1: the master's var_id and every column named P2.
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_UPDATE_KEY`$$
@@ -9619,7 +9619,7 @@ END$$
 DELIMITER ;
 
 
--- AR sales return (AR_RET): grid, lines from the sale, posting (appended by the AR helper).
+-- AR sales return (AR_RET): grid, lines from the sale, posting.
 INSERT IGNORE INTO `dorvolio_sys_grid` (`var_modid`, `var_type`, `int_order`, `var_name`, `var_header`, `int_width`, `tin_visible`, `tin_readonly`, `var_coltype`, `var_format`, `tin_button`) VALUES
   ('AR-RET', 'General Item Sale', 0, 'Item Id', 'Item Id', 90, 1, 1, 'TEXT', NULL, 0),
   ('AR-RET', 'General Item Sale', 1, 'Item Name', 'Item Name', 160, 1, 1, 'TEXT', NULL, 0),
@@ -9719,7 +9719,7 @@ END$$
 
 DELIMITER ;
 
--- AR: lines taken from a quotation or order keep their VAT and ST ticks (appended by the AR helper).
+-- AR: lines taken from a quotation or order keep their VAT and ST ticks.
 DELIMITER $$
 -- What is still open on quotation or order lines, that is their quantity less what the invoices
 -- (or the orders made from a quotation) took of them, other than document P3.
@@ -9761,7 +9761,7 @@ BEGIN
 END$$
 DELIMITER ;
 
--- AR: the return and shipment statuses the sales documents show (appended by the AR helper).
+-- AR: the return and shipment statuses the sales documents show.
 DELIMITER $$
 DROP PROCEDURE IF EXISTS `DORVOLIO_PRO_AR_RET_STATUS`$$
 CREATE PROCEDURE `DORVOLIO_PRO_AR_RET_STATUS`(IN P1 VARCHAR(50))
@@ -9880,7 +9880,7 @@ BEGIN
 END$$
 DELIMITER ;
 
--- Issue 14 (session 2): usage lines generated from templates are new lines, numbered after the
+-- Usage lines generated from templates are new lines, numbered after the
 -- lines already in the document (int_line 0, which IC_IU.Insert_Detail counts from).
 DELIMITER $$
 -- Usage lines generated from templates P6 (a quoted list 'T1','T2') with class P2, location P3,
@@ -9900,7 +9900,7 @@ BEGIN
 END$$
 DELIMITER ;
 
--- Issue 14 (session 2): a UOM conversion always keeps its journal (the To item's inventory debited, the
+-- A UOM conversion always keeps its journal (the To item's inventory debited, the
 -- From item's credited, at the cost moved), so View Journal on it opens that journal.
 DELIMITER $$
 -- Posts the Open UOM conversion P1: each line takes its quantity of the From item out of the From
@@ -9949,14 +9949,14 @@ END$$
 DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
--- Reports (issue 15): the default signature lines of every printed document (int_line 0), which
+-- Reports: the default signature lines of every printed document (int_line 0), which
 -- the print forms list for a new template and print when a template has none of its own.
 INSERT IGNORE INTO dorvolio_sys_sign (var_id, int_line, int_sortor, var_desc1, var_desc2, var_empid, tin_display, tin_per1, tin_per2, tin_per3)
 SELECT M.var_modid, 0, S.n, S.d, '', '', 1, 1, 0, 1
   FROM dorvolio_sys_pro_pri_mod M
  CROSS JOIN (SELECT 1 AS n, 'Prepared by' AS d UNION ALL SELECT 2, 'Checked by' UNION ALL SELECT 3, 'Approved by') S;
 
--- Reports (issue 15): the print forms' templates. ADMIN, whose roles and templates the user list
+-- Reports: the print forms' templates. ADMIN, whose roles and templates the user list
 -- does not let anyone assign, gets every template of the module and may switch between them.
 DELIMITER $$
 -- The templates of module P1 a print form offers user P3 (T0: int_line, var_name, var_desc, tin_per1
@@ -9992,7 +9992,7 @@ BEGIN
 END$$
 DELIMITER ;
 
--- Reports (issue 15): a statement's running balance also counts the refunds (the partner's credit
+-- Reports: a statement's running balance also counts the refunds (the partner's credit
 -- paid back in cash or applied to an account: amount + applied).
 
 -- ---------------------------------------------------------------------------------------------
@@ -10222,7 +10222,7 @@ INSERT IGNORE INTO dorvolio_sys_imp_exp_col VALUES
   ('AP_IN', 'SHEET2', 19, 'WHT', 'tin_wht'), ('AP_IN', 'SHEET2', 20, 'PO Number', 'var_poid'), ('AP_IN', 'SHEET2', 21, 'PO Line No', 'int_poline'),
   ('AP_IN', 'SHEET2', 22, 'Received', '');
 
--- POS (issue 17): an open shift of the seeded user ADMIN (the sale screen shows it; no window
+-- POS: an open shift of the seeded user ADMIN (the sale screen shows it; no window
 -- opens or closes shifts), and the titles of the bill charge dialog when it edits VAT, specific
 -- tax or service charge (POS_CHANGE_DIS_INV renames itself so; Load_Language reads these rows).
 INSERT IGNORE INTO `pos_shift` (`var_id`, `var_uid_in`, `dat_in`, `var_status`) VALUES ('1', 'ADMIN', NOW(), 'Open');
@@ -11368,7 +11368,7 @@ BEGIN
 END$$
 DELIMITER ;
 
--- Reports (issue 15): in a vendor statement a posted purchase paid from a cash advance (var_carid,
+-- Reports: in a vendor statement a posted purchase paid from a cash advance (var_carid,
 -- settled against the advance when posted) is followed by a 'Cash Advance' line that settles it
 -- (reference: the advance), and leaves nothing outstanding; on a date and document the purchase
 -- comes before its settling line.

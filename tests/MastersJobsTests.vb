@@ -1,5 +1,5 @@
 ''' <summary>
-''' The masters jobs of issue 11 run through the forms' own save paths against the test company
+''' The masters jobs run through the forms' own save paths against the test company
 ''' database, then read back by a fresh form as the user would reopen the record.
 ''' </summary>
 Public Class MastersJobsTests

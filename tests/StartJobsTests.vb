@@ -1,5 +1,5 @@
 ''' <summary>
-''' The File menu jobs behind the start (issue 9), through their forms: the rights a role is given
+''' The File menu jobs behind the start, through their forms: the rights a role is given
 ''' in FL_USER_PER, then enforced; the user list's copy, delete and protected Administrator; a new company (LOGIN's List).
 ''' </summary>
 Public Class StartJobsTests
