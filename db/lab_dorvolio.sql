@@ -485,7 +485,7 @@ CREATE TABLE IF NOT EXISTS `dorvolio_jc_job` (
 
 
 -- ---------------------------------------------------------------------------------------------
--- Read by CustomModule (002_CustomClass/src/CustomModule.5.vb): option fields of the masters,
+-- Read by CustomModule (002_CustomClass/src/CustomModule.OptionFields.vb): option fields of the masters,
 -- the employee linked to a user, stock on hand, and the captions of the POS forms
 -- ---------------------------------------------------------------------------------------------
 
