@@ -57,7 +57,7 @@ Public Class APP_DOC
             Next
             Load_Invoices()
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
         Calculate()
     End Sub
@@ -124,7 +124,7 @@ Public Class APP_DOC
         Calculate()
         Dim Lines As List(Of DataGridViewRow) = (From R As DataGridViewRow In DGV.Rows Where ToDouble(R.Cells("COL_APP").Value, DecAmt) <> 0).ToList
         If Lines.Count = 0 Then
-            Loading_Message(3, 16, "The amount to apply")
+            Loading_Message(MSG_TYPE.WARN, MSG_KEY.Required, "The amount to apply")
             Exit Sub
         End If
         For Each R As DataGridViewRow In Lines
@@ -145,7 +145,7 @@ Public Class APP_DOC
         Try
             If Save(Lines) Then DialogResult = DialogResult.OK
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 

@@ -54,14 +54,14 @@ Public Class DIALOG
         Try
             Load_Data()
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
             DialogResult = DialogResult.Cancel
             Exit Sub
         End Try
         ' Nothing found closes the list with a notice; a single row is picked without asking.
         Select Case dgv.RowCount
             Case 0
-                Loading_Message(3, 12)
+                Loading_Message(MSG_TYPE.WARN, MSG_KEY.NO_DATA)
                 DialogResult = DialogResult.Cancel
             Case 1
                 Pick()
@@ -101,7 +101,7 @@ Public Class DIALOG
         Try
             Load_Data()
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 

@@ -41,7 +41,7 @@ Public Class SHOW
                 Load_Data(Pro_Param)
             End If
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
         Loaded = True
     End Sub
@@ -60,7 +60,7 @@ Public Class SHOW
         Try
             Load_Data(Values)
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 

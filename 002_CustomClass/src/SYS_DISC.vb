@@ -63,13 +63,13 @@ Public Class SYS_DISC
         Dim Per As Double = ToDouble(T_PER.Text, DecPer)
         ' Neither a negative figure nor more than the whole base can be taken.
         If Per < 0 OrElse Per > 100 Then
-            Loading_Message(3, 11, L_PER.Text)
+            Loading_Message(MSG_TYPE.WARN, MSG_KEY.Invalid, L_PER.Text)
             T_PER.Focus()
             Exit Sub
         End If
         Dim Dol As Double = ToDouble(T_DOL.Text, DecAmt)
         If Dol < 0 OrElse Math.Abs(Dol) > Math.Abs(ToDouble(Base, DecAmt)) Then
-            Loading_Message(3, 11, L_DOL.Text)
+            Loading_Message(MSG_TYPE.WARN, MSG_KEY.Invalid, L_DOL.Text)
             T_DOL.Focus()
             Exit Sub
         End If

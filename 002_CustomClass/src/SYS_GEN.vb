@@ -67,7 +67,7 @@ Public Class SYS_GEN
             L_VEN.Text = If(Vendor, "Vendor", "Customer")
             Load_Data()
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 
@@ -117,7 +117,7 @@ Public Class SYS_GEN
             T_VEN_NAME.Text = If(DT.Rows.Count > 0, NullOK(DT(0)(0)), "")
             Load_Data()
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 
@@ -143,7 +143,7 @@ Public Class SYS_GEN
                 Try
                     Load_Data()
                 Catch ex As Exception
-                    Loading_Message(0, 9, ex.Message)
+                    Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
                 End Try
             End If
         End With
