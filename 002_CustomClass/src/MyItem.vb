@@ -67,10 +67,10 @@ Public Class MyItem
         If Not IsNothing(DT_PRICE) Then
             ' DT_PRICE needs at least one row with a "dou_price" column, because Min and Max throw
             ' on an empty sequence.
-            Dim PriceMin_TMP = (From DATA As DataRow In DT_PRICE.Rows Select ToDouble(DATA.Item("dou_price"), POS_DEC_PRICE)).Min
-            Dim PriceMax_TMP = (From DATA As DataRow In DT_PRICE.Rows Select ToDouble(DATA.Item("dou_price"), POS_DEC_PRICE)).Max
+            Dim MinPrice = (From DATA As DataRow In DT_PRICE.Rows Select ToDouble(DATA.Item("dou_price"), POS_DEC_PRICE)).Min
+            Dim MaxPrice = (From DATA As DataRow In DT_PRICE.Rows Select ToDouble(DATA.Item("dou_price"), POS_DEC_PRICE)).Max
             ' Shows one price when all rows are equal, otherwise "SYM min -> SYM max".
-            Dim PRICE_STR As String = If(PriceMin_TMP <> PriceMax_TMP, POS_CUR_SYM & " " & ToDoubleFormat(PriceMin_TMP, POS_DEC_PRICE) & " -> " & POS_CUR_SYM & " " & ToDoubleFormat(PriceMax_TMP, POS_DEC_PRICE), POS_CUR_SYM & " " & ToDoubleFormat(PriceMin_TMP, POS_DEC_PRICE))
+            Dim PRICE_STR As String = If(MinPrice <> MaxPrice, POS_CUR_SYM & " " & ToDoubleFormat(MinPrice, POS_DEC_PRICE) & " -> " & POS_CUR_SYM & " " & ToDoubleFormat(MaxPrice, POS_DEC_PRICE), POS_CUR_SYM & " " & ToDoubleFormat(MinPrice, POS_DEC_PRICE))
             textSize = TextRenderer.MeasureText(PRICE_STR, Font)
             ' The badge is sized to the price text and sits 1px in from the top-right corner.
             Dim R_P As New Rectangle(Width - textSize.Width - 1, 1, textSize.Width, textSize.Height + 2)
@@ -144,10 +144,10 @@ Public Class MyItem
     ''' </summary>
     Private Sub Clear_Selected()
         Try
-            Dim MyLIST As Object = Parent.Controls.Cast(Of Object).Where(Function(r) If(TypeOf r Is MyItem, r.IsSelected, False) And Not r Is Me And TypeOf r Is MyItem).FirstOrDefault()
-            If Not IsNothing(MyLIST) Then
-                TryCast(MyLIST, MyItem).IsEnter = False
-                TryCast(MyLIST, MyItem).Refresh()
+            Dim SelectedItem As Object = Parent.Controls.Cast(Of Object).Where(Function(r) If(TypeOf r Is MyItem, r.IsSelected, False) And Not r Is Me And TypeOf r Is MyItem).FirstOrDefault()
+            If Not IsNothing(SelectedItem) Then
+                TryCast(SelectedItem, MyItem).IsEnter = False
+                TryCast(SelectedItem, MyItem).Refresh()
             End If
 
         Catch ex As Exception

@@ -11,8 +11,8 @@ Public Class MyTakeAway
     Public DS As DataSet = Nothing
     Public DAT_START As Date
     Private REC_LOC As Rectangle = New Rectangle
-    Private popup1 As ToolStripDropDown
-    Private host1 As ToolStripControlHost
+    Private AddressPopup As ToolStripDropDown
+    Private AddressHost As ToolStripControlHost
     Sub New()
         Me.DoubleBuffered = True
         Me.AutoSize = False
@@ -31,9 +31,9 @@ Public Class MyTakeAway
         Dim P As Point = Me.PointToClient(MousePosition)
         ' A click inside REC_LOC shows the address popup and does not select the order.
         If REC_LOC.Contains(P) Then
-            If popup1 IsNot Nothing Then popup1.Dispose()
-            popup1 = New ToolStripDropDown
-            popup1.Items.Clear()
+            If AddressPopup IsNot Nothing Then AddressPopup.Dispose()
+            AddressPopup = New ToolStripDropDown
+            AddressPopup.Items.Clear()
             Dim TBL As New MyTableLayoutPanel
             TBL.Dock = DockStyle.Fill
             TBL.Size = New Size(Me.Width * 2, Me.Height)
@@ -58,29 +58,29 @@ Public Class MyTakeAway
             LB.TextAlign = ContentAlignment.TopLeft
             LB.Font = New Font("Khmer OS System", 10)
             TBL.Controls.Add(LB, 0, 1)
-            host1 = New ToolStripControlHost(TBL)
-            host1.Margin = Padding.Empty
-            host1.Padding = Padding.Empty
-            host1.AutoSize = False
-            host1.Size = TBL.Size
-            popup1.Size = TBL.Size
-            popup1.Items.Add(host1)
-            popup1.Show(Me, 0, Me.Height)
+            AddressHost = New ToolStripControlHost(TBL)
+            AddressHost.Margin = Padding.Empty
+            AddressHost.Padding = Padding.Empty
+            AddressHost.AutoSize = False
+            AddressHost.Size = TBL.Size
+            AddressPopup.Size = TBL.Size
+            AddressPopup.Items.Add(AddressHost)
+            AddressPopup.Show(Me, 0, Me.Height)
         Else
             ' This assumes the tile's grandparent is a CTR_TAKE_AWAY.
-            Dim P1 As CTR_TAKE_AWAY = Me.Parent.Parent
+            Dim TakeAway As CTR_TAKE_AWAY = Me.Parent.Parent
             ' DS is reloaded before Clone so the copy handed to the parent carries fresh bills and
             ' items. The copy shares this DataSet object.
             DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", Me.Name)
-            P1.OTL_SELECTED = Clone()
+            TakeAway.OTL_SELECTED = Clone()
             Clear_Selected()
             MyBase.OnClick(e)
         End If
     End Sub
     Public Sub Performclick()
-        Dim P1 As CTR_TAKE_AWAY = Me.Parent.Parent
+        Dim TakeAway As CTR_TAKE_AWAY = Me.Parent.Parent
         DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", "P1", Me.Name)
-        P1.OTL_SELECTED = Clone()
+        TakeAway.OTL_SELECTED = Clone()
         Clear_Selected()
         ' Click handlers receive Nothing as their event arguments.
         MyBase.OnClick(Nothing)
@@ -148,7 +148,7 @@ Public Class MyTakeAway
         DS.Tables(1).Rows.Clear()
     End Sub
     Private Sub CLOSE_CLICK(sender As Object, e As EventArgs)
-        popup1.Hide()
+        AddressPopup.Hide()
     End Sub
     ''' <summary>
     ''' Drops a bill header row of an emptied bill from DS; the caller deletes it from pos_bill.

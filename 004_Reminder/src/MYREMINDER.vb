@@ -26,17 +26,17 @@ Public Class MYREMINDER
                                     x.Text = DR(1)
                                     x.Tag = DR(1)
                                 End Sub)
-        Dim CNT As Integer
+        Dim NextTop As Integer
         ' Visible buttons are stacked in the order of CTRL_ARR, closing the gaps left by hidden
         ' ones. The first goes at 12 and each next one 5 pixels below the last. With 30-pixel
         ' buttons the tops are 12, 47, 82.
         CTRL_ARR.Where(Function(x) x.Visible).ToList.ForEach(Sub(x)
-                                                                 If CNT = 0 Then
+                                                                 If NextTop = 0 Then
                                                                      x.Top = 12
-                                                                     CNT += x.Height + x.Top + 5
+                                                                     NextTop += x.Height + x.Top + 5
                                                                  Else
-                                                                     x.Top = CNT
-                                                                     CNT += x.Height + 5
+                                                                     x.Top = NextTop
+                                                                     NextTop += x.Height + 5
                                                                  End If
                                                              End Sub)
     End Sub
@@ -55,14 +55,14 @@ Public Class MYREMINDER
                                     x.Text = DR(1)
                                     x.Tag = DR(1)
                                 End Sub)
-        Dim CNT As Integer
+        Dim NextTop As Integer
         CTRL_ARR.Where(Function(x) x.Visible).ToList.ForEach(Sub(x)
-                                                                 If CNT = 0 Then
+                                                                 If NextTop = 0 Then
                                                                      x.Top = 12
-                                                                     CNT += x.Height + x.Top + 5
+                                                                     NextTop += x.Height + x.Top + 5
                                                                  Else
-                                                                     x.Top = CNT
-                                                                     CNT += x.Height + 5
+                                                                     x.Top = NextTop
+                                                                     NextTop += x.Height + 5
                                                                  End If
                                                              End Sub)
     End Sub
@@ -78,23 +78,23 @@ Public Class MYREMINDER
             DGV.DataSource = GetProcedure("DORVOLIO_PRO_LOAD_REMINDER", New Object() {"P1", UID, "P2", 3, "P3", RP_ID}).Tables(0)
             ' The first column is hidden only. Its value is not read here.
             DGV.Columns(0).Visible = False
-            Dim LST As New List(Of String)
-            Dim IvNum As New List(Of Integer)
+            Dim DoubleFormats As New List(Of String)
+            Dim DoubleColumns As New List(Of Integer)
             Dim AlignRight As New DataGridViewCellStyle
             AlignRight.Alignment = DataGridViewContentAlignment.MiddleRight
-            ' Double and Decimal columns are formatted as two decimals. IvNum and LST are filled
+            ' Double and Decimal columns are formatted as two decimals. DoubleColumns and DoubleFormats are filled
             ' together, so position i of the format array belongs to column index i of the index
             ' array.
             DGV.Columns.Cast(Of DataGridViewColumn).ToList.ForEach(Sub(x)
                                                                        Select Case x.ValueType
                                                                            Case GetType(Date), GetType(Date) : x.DefaultCellStyle.Format = "dd-MMM-yyyy"
                                                                            Case GetType(Double), GetType(Decimal)
-                                                                               IvNum.Add(x.Index)
-                                                                               LST.Add("N" & 2)
+                                                                               DoubleColumns.Add(x.Index)
+                                                                               DoubleFormats.Add("N" & 2)
                                                                        End Select
                                                                    End Sub)
-            DGV.IsNumberDoubleIndex = IvNum.ToArray
-            DGV.IsNumberDoubleFormatIndex = LST.ToArray
+            DGV.IsNumberDoubleIndex = DoubleColumns.ToArray
+            DGV.IsNumberDoubleFormatIndex = DoubleFormats.ToArray
             DGV.AutoResizeColumns()
             ' This is skipped if any step above fails, so the title keeps the previous category.
             Me.Text = "Reminder - " & TryCast(sender, Button).Text.Trim

@@ -81,20 +81,20 @@ namespace Lib5
                 if ((__ENCList.Count == __ENCList.Capacity))
                 {
                     int i = 0;
-                    int number = default;
+                    int index = default;
                     int loopTo = __ENCList.Count - 1;
-                    number = 0;
-                    while ((number <= loopTo))
+                    index = 0;
+                    while ((index <= loopTo))
                     {
-                        var obj = __ENCList[number];
-                        if (obj.IsAlive)
+                        var reference = __ENCList[index];
+                        if (reference.IsAlive)
                         {
-                            if ((number != i))
-                                __ENCList[i] = obj;
+                            if ((index != i))
+                                __ENCList[i] = reference;
                             i += 1;
                         }
 
-                        number += 1;
+                        index += 1;
                     }
 
                     __ENCList.RemoveRange(i, __ENCList.Count - i);
@@ -179,13 +179,13 @@ namespace Lib5
                                     // An existing child form is reused if GetChild finds one.
                                     // Otherwise a new one is created. In either case it is
                                     // parented to F and shown.
-                                    var frmp = CustomClass.CustomModule.GetChild("AP_IN", "AP_IN");
+                                    var child = CustomClass.CustomModule.GetChild("AP_IN", "AP_IN");
                                     Lib1.AP_IN f = null;
-                                    if (Information.IsNothing(frmp))
+                                    if (Information.IsNothing(child))
                                         f = new Lib1.AP_IN();
                                     else
                                     {
-                                        f = (Lib1.AP_IN)frmp;
+                                        f = (Lib1.AP_IN)child;
                                     }
 
                                     f.BringToFront();
@@ -210,13 +210,13 @@ namespace Lib5
                                 {
                                     if (CustomClass.CustomModule.MyPermission(CustomClass.CustomModule.FrmRep.Frm, CustomClass.CustomModule.Permission.View, "AP_RET"))
                                         return;
-                                    var frmp = CustomClass.CustomModule.GetChild("AP_RET", "AP_RET");
+                                    var child = CustomClass.CustomModule.GetChild("AP_RET", "AP_RET");
                                     Lib1.AP_RET f = null;
-                                    if (Information.IsNothing(frmp))
+                                    if (Information.IsNothing(child))
                                         f = new Lib1.AP_RET();
                                     else
                                     {
-                                        f = (Lib1.AP_RET)frmp;
+                                        f = (Lib1.AP_RET)child;
                                     }
 
                                     f.BringToFront();
@@ -235,13 +235,13 @@ namespace Lib5
                                 {
                                     if (CustomClass.CustomModule.MyPermission(CustomClass.CustomModule.FrmRep.Frm, CustomClass.CustomModule.Permission.View, "AP_DN"))
                                         return;
-                                    var frmp = CustomClass.CustomModule.GetChild("AP_DN", "AP_DN");
+                                    var child = CustomClass.CustomModule.GetChild("AP_DN", "AP_DN");
                                     Lib1.AP_DN f = null;
-                                    if (Information.IsNothing(frmp))
+                                    if (Information.IsNothing(child))
                                         f = new Lib1.AP_DN();
                                     else
                                     {
-                                        f = (Lib1.AP_DN)frmp;
+                                        f = (Lib1.AP_DN)child;
                                     }
 
                                     f.BringToFront();
@@ -260,13 +260,13 @@ namespace Lib5
                                 {
                                     if (CustomClass.CustomModule.MyPermission(CustomClass.CustomModule.FrmRep.Frm, CustomClass.CustomModule.Permission.View, "AR_IN"))
                                         return;
-                                    var frmp = CustomClass.CustomModule.GetChild("AR_IN", "AR_IN");
+                                    var child = CustomClass.CustomModule.GetChild("AR_IN", "AR_IN");
                                     Lib2.AR_IN f = null;
-                                    if (Information.IsNothing(frmp))
+                                    if (Information.IsNothing(child))
                                         f = new Lib2.AR_IN();
                                     else
                                     {
-                                        f = (Lib2.AR_IN)frmp;
+                                        f = (Lib2.AR_IN)child;
                                     }
 
                                     f.BringToFront();
@@ -285,13 +285,13 @@ namespace Lib5
                                 {
                                     if (CustomClass.CustomModule.MyPermission(CustomClass.CustomModule.FrmRep.Frm, CustomClass.CustomModule.Permission.View, "AR_RET"))
                                         return;
-                                    var frmp = CustomClass.CustomModule.GetChild("AR_RET", "AR_RET");
+                                    var child = CustomClass.CustomModule.GetChild("AR_RET", "AR_RET");
                                     Lib2.AR_RET f = null;
-                                    if (Information.IsNothing(frmp))
+                                    if (Information.IsNothing(child))
                                         f = new Lib2.AR_RET();
                                     else
                                     {
-                                        f = (Lib2.AR_RET)frmp;
+                                        f = (Lib2.AR_RET)child;
                                     }
 
                                     f.BringToFront();
@@ -310,13 +310,13 @@ namespace Lib5
                                 {
                                     if (CustomClass.CustomModule.MyPermission(CustomClass.CustomModule.FrmRep.Frm, CustomClass.CustomModule.Permission.View, "AR_CN"))
                                         return;
-                                    var frmp = CustomClass.CustomModule.GetChild("AR_CN", "AR_CN");
+                                    var child = CustomClass.CustomModule.GetChild("AR_CN", "AR_CN");
                                     Lib2.AR_CN f = null;
-                                    if (Information.IsNothing(frmp))
+                                    if (Information.IsNothing(child))
                                         f = new Lib2.AR_CN();
                                     else
                                     {
-                                        f = (Lib2.AR_CN)frmp;
+                                        f = (Lib2.AR_CN)child;
                                     }
 
                                     f.BringToFront();
@@ -335,13 +335,13 @@ namespace Lib5
                                 {
                                     if (CustomClass.CustomModule.MyPermission(CustomClass.CustomModule.FrmRep.Frm, CustomClass.CustomModule.Permission.View, "IC_IU"))
                                         return;
-                                    var frmp = CustomClass.CustomModule.GetChild("IC_IU", "IC_IU");
+                                    var child = CustomClass.CustomModule.GetChild("IC_IU", "IC_IU");
                                     Lib3.IC_IU f = null;
-                                    if (Information.IsNothing(frmp))
+                                    if (Information.IsNothing(child))
                                         f = new Lib3.IC_IU();
                                     else
                                     {
-                                        f = (Lib3.IC_IU)frmp;
+                                        f = (Lib3.IC_IU)child;
                                     }
 
                                     f.BringToFront();
