@@ -85,8 +85,7 @@ Public Class MyOtl
         MyBase.OnClick(e)
     End Sub
     Public Function Clone() As MyOtl
-        Dim OTL = New MyOtl With {.Name = Name, .Text = Text, .DAT_START = DAT_START, .CUS_COUNT = CUS_COUNT, .DS = DS, .BILL_SELECTED = BILL_SELECTED}
-        Return OTL
+        Return New MyOtl With {.Name = Name, .Text = Text, .DAT_START = DAT_START, .CUS_COUNT = CUS_COUNT, .DS = DS, .BILL_SELECTED = BILL_SELECTED}
     End Function
 
     Private Sub Clear_Selected()

@@ -144,8 +144,7 @@ namespace Lib5
                 // Any failure is reported with the SQL error message key, including a Param list
                 // that is too short. The form still opens, with an empty grid.
                 ProjectData.SetProjectError(ex);
-                var ex1 = ex;
-                CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Critical, CustomClass.CustomModule.MSG_KEY.SQL_ERROR, ex1.Message);
+                CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.Critical, CustomClass.CustomModule.MSG_KEY.SQL_ERROR, ex.Message);
                 ProjectData.ClearProjectError();
             }
         }
