@@ -12,12 +12,11 @@ Partial Public Class AP_DN
     Sub MyCurrency(ByVal P_ACTION As Integer)
         Dim dsCur As DataSet
         Dim drCur As DataRow
-        Dim SP_Name As String = "DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW"
         Dim ArrPro(5) As Object
         ArrPro(0) = "P1" : ArrPro(1) = T_CUR.Text.Trim
         ArrPro(2) = "P2" : ArrPro(3) = "AP"
         ArrPro(4) = "P3" : ArrPro(5) = D_DATE.Value.Date.ToString("yyyy-MM-dd")
-        dsCur = GetProcedure(SP_Name, ArrPro)
+        dsCur = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", ArrPro)
         ' When the procedure returns no row, nothing on the form changes.
         If dsCur.Tables(0).Rows.Count > 0 Then
             drCur = dsCur.Tables(0).Rows(0)

@@ -141,10 +141,9 @@ Partial Public Class AP_IN
         End With
     End Sub
     Sub MyCurrency(ByVal P_ACTION As Integer)
-        Dim _Proc As String = "DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW"
         ' The rate is looked up for the invoice date in yyyy-MM-dd form. If no row is returned,
         ' every setting and caption keeps its previous value.
-        Dim PJ As DataSet = GetProcedure(_Proc, New Object() {"P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd")})
+        Dim PJ As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", New Object() {"P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd")})
 
 
         If PJ.Tables(0).Rows.Count > 0 Then
@@ -208,9 +207,8 @@ Partial Public Class AP_IN
     ''' a count check, so the procedure must return at least one row.
     ''' </summary>
     Function BatchLoc(ByVal P1 As String) As String()
-        Dim _Proc As String = "DORVOLIO_PRO_LOAD_BATCH"
         Dim TblItem As DataTable
-        TblItem = GetProcedure(_Proc, New Object() {"P1", P1}).Tables(0)
+        TblItem = GetProcedure("DORVOLIO_PRO_LOAD_BATCH", New Object() {"P1", P1}).Tables(0)
         Dim ARR As String()
         ReDim ARR(1)
         ARR(0) = TblItem(0)(0)

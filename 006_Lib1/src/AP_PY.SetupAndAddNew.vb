@@ -153,9 +153,8 @@ Partial Public Class AP_PY
     End Sub
 
     Sub MyCurrency(ByVal P_ACTION As Integer)
-        Dim P_NAME As String = "DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW"
         Dim V_DATA() As Object = {"P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd")}
-        Dim DS As DataSet = GetProcedure(P_NAME, V_DATA)
+        Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", V_DATA)
         ' With no row returned, nothing changes: rates, decimals, label and B_RATE all keep their
         ' values.
         If DS.Tables(0).Rows.Count > 0 Then

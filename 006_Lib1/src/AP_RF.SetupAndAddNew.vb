@@ -140,9 +140,8 @@ Partial Public Class AP_RF
     ''' label and the currency captions.
     ''' </summary>
     Sub MyCurrency(ByVal P_ACTION As Integer)
-        Dim PRO As String = "DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW"
         ' The rate is looked up for D_DATE, sent as yyyy-MM-dd.
-        Dim ds As DataSet = GetProcedure(PRO, "P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd"))
+        Dim ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", "P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd"))
         If ds.Tables(0).Rows.Count > 0 Then
             Dim DW As DataRow = ds.Tables(0).Rows(0)
             Select Case P_ACTION
