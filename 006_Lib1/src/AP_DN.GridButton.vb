@@ -235,7 +235,7 @@ Partial Public Class AP_DN
             DGV.EndEdit()
             DGV.Select()
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 

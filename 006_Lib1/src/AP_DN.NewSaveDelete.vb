@@ -142,7 +142,7 @@ Partial Public Class AP_DN
                 sID = T_ID.Text.Trim
                 ' Only a note whose status is still Open can be updated. Any other status shows a
                 ' message and stops the save.
-                If Not Exist("dorvolio_ap_dn", "var_id", New Object() {"var_id", "=", sID, "AND", "var_status", "=", "Open"}, New String() {}, False) Then Loading_Message(3, 11, "Debit Note") : Exit Sub
+                If Not Exist("dorvolio_ap_dn", "var_id", New Object() {"var_id", "=", sID, "AND", "var_status", "=", "Open"}, New String() {}, False) Then Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.Invalid, "Debit Note") : Exit Sub
             End If
             '---------------------------------------------------------------------------------------
             Calculate_Tax()
@@ -178,7 +178,7 @@ Partial Public Class AP_DN
                 T_ID.Text = sID
                 '----------------------------------------------------------------------------------------------------------------------------------
                 MyLog(ModuleType.AP, ActionType.Add, sID)
-                Loading_Message(1, 0, "debit note", sID)
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Saved, "debit note", sID)
             Else
                 Insert_Detail(sID)
                 '----------------------------------------------------------------------------------------------------------------------------------
@@ -192,7 +192,7 @@ Partial Public Class AP_DN
          , "var_po", T_PO.Text.Trim)
                 '----------------------------------------------------------------------------------------------------------------------------------
                 MyLog(ModuleType.AP, ActionType.Edit, sID)
-                Loading_Message(1, 2, "debit note", sID)
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.UPDATE_SUCCESS, "debit note", sID)
                 '----------------------------------------------------------------------------------------------------------------------------------
             End If
             ' The stored position replaces the -1 set by Click_New before B_N is clicked.
@@ -200,7 +200,7 @@ Partial Public Class AP_DN
             B_N.PerformClick()
         Catch ex As Exception
             ' Errors are only shown as a message and are not rethrown.
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
     Sub Click_Delete()
@@ -214,7 +214,7 @@ Partial Public Class AP_DN
             '-------------------------------------------------------------------------------------------------------
             If Exist("dorvolio_ap_dn", "var_status", New Object() {"var_status", "=", "Open", "AND", "var_id", "=", T_ID.Text.Trim}, New String() {}, False) Then
                 ' Deletion goes ahead only when this returns True.
-                If Loading_Message(2, 5, "debit note", T_ID.Text.Trim) Then
+                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.CONFIRM_DELETE, "debit note", T_ID.Text.Trim) Then
                     ' This looks for an Open payment with tin_paid 3 that is applied to this debit
                     ' note. Only the payment in the first row found is marked Deleted.
                     dt = GetTable("dorvolio_ap_py_app T1 LEFT JOIN dorvolio_ap_py T2 ON T1.var_id = T2.var_id", "T1.var_id", Nothing, New Object() {"T2.var_status", "=", "Open", "AND", "T1.var_doctype", "=", "Debit Note", "AND", "T1.var_docid", "=", T_ID.Text.Trim, "AND", "T2.tin_paid", "=", 3}, Nothing, Nothing)
@@ -226,13 +226,13 @@ Partial Public Class AP_DN
                     UpdateTable("dorvolio_ap_dn", New Object() {"var_id", "=", T_ID.Text.Trim}, "var_status", "Deleted")
                     MyLog(ModuleType.AP, ActionType.Delete, T_ID.Text.Trim)
 
-                    Loading_Message(1, 1, "debit note", T_ID.Text.Trim)
+                    Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.DELETE_SUCCESS, "debit note", T_ID.Text.Trim)
                     ARR_INDEX(9) = INDEX_NUM("dorvolio_ap_dn", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
             End If
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 End Class

@@ -253,7 +253,7 @@ Partial Public Class AP_IN
             End If
             Pagination(T_ID.Text.Trim, C_TYPE.Text.Trim)
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 
@@ -342,7 +342,7 @@ Partial Public Class AP_IN
                 End If
             End With
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 
@@ -389,7 +389,7 @@ Partial Public Class AP_IN
                 End Select
             End With
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 

@@ -171,13 +171,13 @@ Partial Public Class AP_IN
                 ' nothing and shows no message.
                 If Exist("dorvolio_ap_in", "var_status", {"var_status", "=", "Open", "AND", "var_id", "=", T_ID.Text.Trim}, New String() {}, False) Then
                     If SysLockPeriod("purchase", T_ID.Text.Trim, D_DATE.Value.Date) Then Exit Sub
-                    If Loading_Message(2, 6, {"purchase", T_ID.Text.Trim}) Then
+                    If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.Confirm_Post, {"purchase", T_ID.Text.Trim}) Then
 
                         ExecuteProcedue("DORVOLIO_PRO_POST_AP_IN_1", {"P1", T_ID.Text.Trim, "P2", CustomClass.CustomModule.UID, "P3", -1, "P4", -1, "P5", -1, "P6", -1, "P7", -1})
 
                         MyLog(ModuleType.POST, ActionType.POST, T_ID.Text.Trim)
 
-                        Loading_Message(1, 3, {"Post"})
+                        Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Complete, {"Post"})
 
                         ARR_INDEX(7) = INDEX_NUM("dorvolio_ap_in", T_ID.Text.Trim, "")
                         B_N.PerformClick()
@@ -192,7 +192,7 @@ Partial Public Class AP_IN
                     If Permission_Save(C_TYPE.Text.Trim, "REPOST") Then Exit Sub
                     If Permission_Post(T_ID.Text.Trim) Then Exit Sub
 
-                    If Loading_Message(2, 7, {"purchase", T_ID.Text.Trim}) Then
+                    If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.REPOST, {"purchase", T_ID.Text.Trim}) Then
 
                         ' Tax is recalculated before the amounts are read, so the stored totals
                         ' and home amounts are the values it leaves in the boxes.
@@ -250,7 +250,7 @@ Partial Public Class AP_IN
 
                         MyLog(ModuleType.POST, ActionType.REPOST, T_ID.Text.Trim)
 
-                        Loading_Message(1, 3, {"Repost"})
+                        Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Complete, {"Repost"})
                         ARR_INDEX(7) = INDEX_NUM("dorvolio_ap_in", T_ID.Text.Trim, "")
 
                         B_N.PerformClick()
@@ -258,7 +258,7 @@ Partial Public Class AP_IN
                 End If
             End If
         Catch ex As Exception
-            Loading_Message(0, 9, {ex.Message})
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, {ex.Message})
         End Try
     End Sub
 #End Region

@@ -30,7 +30,7 @@ Partial Public Class AP_IN
 
                 ' The unpost runs only when this returns true. The payment status is recalculated
                 ' after the unpost, so it reflects the invoice once it is no longer posted.
-                If (Loading_Message(2, 8, "purchase", T_ID.Text.Trim())) Then
+                If (Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.Delete_Posted_Transaction, "purchase", T_ID.Text.Trim())) Then
                     ExecuteProcedue("DORVOLIO_PRO_POST_AP_IN_2", "P1", T_ID.Text.Trim(), _
                                     "P2", UID, "P3", 0)
 
@@ -39,7 +39,7 @@ Partial Public Class AP_IN
                                     "P2", T_ID.Text.Trim(), "P3", T_CUR.Text.Trim())
 
                     MyLog(2, 5, T_ID.Text.Trim())
-                    Loading_Message(1, 3, "Delete Posted Transaction")
+                    Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Complete, "Delete Posted Transaction")
 
                     ' ARR_INDEX(7) is set before B_N is clicked, so the click runs with this
                     ' invoice's index.
@@ -49,7 +49,7 @@ Partial Public Class AP_IN
             End If
             Exit Sub
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
     Public Sub Click_View()
@@ -98,7 +98,7 @@ Partial Public Class AP_IN
                     End If
                 End With
             Else
-                Loading_Message(3, 11, "Type")
+                Loading_Message(MSG_TYPE.WarningMessage, MSG_KEY.Invalid, "Type")
             End If
 
         Catch ex As Exception
@@ -232,7 +232,7 @@ Partial Public Class AP_IN
             End If
             Exit Sub
         Catch ex As Exception
-            Loading_Message(0, 9)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION)
         End Try
 
     End Sub

@@ -271,7 +271,7 @@ Partial Public Class AP_PR
             End If
             Pagination(T_ID.Text.Trim, C_TYPE.Text.Trim)
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 
@@ -339,7 +339,7 @@ Partial Public Class AP_PR
                 End If
             End With
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 
@@ -382,7 +382,7 @@ Partial Public Class AP_PR
                 End Select
             End With
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 

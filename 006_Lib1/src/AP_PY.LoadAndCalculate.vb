@@ -156,7 +156,7 @@ Partial Public Class AP_PY
             ' Runs for every payment type, not only invoice payments.
             DirectCast(DGV, Control).Controls.Cast(Of Control).Where(Function(X) TypeOf X Is CheckBox).ToList.ForEach(AddressOf Load_Checkbox)
         Catch ex As Exception
-            Loading_Message(0, 9, {ex.Message})
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, {ex.Message})
         End Try
     End Sub
 
@@ -277,7 +277,7 @@ Partial Public Class AP_PY
             ' The record is reloaded after every move, so the grid and menus follow the new id.
             Pagination(T_ID.Text.Trim, C_TYPE.Text.Trim)
         Catch ex As Exception
-            Loading_Message(0, 9, {ex.Message})
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, {ex.Message})
         End Try
     End Sub
 

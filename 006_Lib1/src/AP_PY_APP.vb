@@ -33,7 +33,7 @@ Public Class AP_PY_APP
         Try
             Load_Lines()
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
         Calculate()
     End Sub

@@ -47,7 +47,7 @@ Public Class AP_PY_HIS_2
                 L_11.ForeColor = Color.Red
             End If
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
     End Sub
 

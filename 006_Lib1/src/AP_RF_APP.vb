@@ -30,7 +30,7 @@ Public Class AP_RF_APP
                 DGV1.Rows.Add(R("var_accid"), AccountName(R("var_accid")), R("var_desc"), ToDouble(R("dou_amt"), DecAmt))
             Next
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_ERROR, MSG_KEY.MSG_EXCEPTION, ex.Message)
         End Try
         Calculate()
     End Sub
