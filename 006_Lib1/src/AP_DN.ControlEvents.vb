@@ -179,7 +179,7 @@ Partial Public Class AP_DN
 #Region "KEY PRESS"
     Public Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_ID.KeyPress, T_VEN.KeyPress, T_CLA.KeyPress, T_TERM.KeyPress
         Try
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 ' sender is read late-bound as Object here, which only compiles while Option
                 ' Strict is Off.
                 Dim LEFT = CInt(sender.Left)

@@ -348,7 +348,7 @@ Partial Public Class AP_IN
 
     ''' <summary>Enter in a header box opens the list of its values under it (DoubleClick_KeyPress takes the pick).</summary>
     Public Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles T_ID.KeyPress, T_VEN.KeyPress, T_CLA.KeyPress, T_TERM.KeyPress, T_CAR.KeyPress
-        If e.KeyChar <> Chr(13) Then Exit Sub
+        If e.KeyChar <> Chr(Keys.Enter) Then Exit Sub
         Try
             Dim Box As TextBox = sender
             Dim Frm As New SHOW

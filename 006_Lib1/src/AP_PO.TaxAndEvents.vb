@@ -211,7 +211,7 @@ Partial Public Class AP_PO
     ''' </summary>
     Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_ID.KeyPress, T_VEN.KeyPress, T_TERM.KeyPress, T_CLA.KeyPress, T_SA.KeyPress
         Try
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 ' The popup opens under the box that received Enter. For T_TERM it is aligned to
                 ' T_VEN's left edge instead. Its width stretches to the grid's right edge.
                 Dim Mid As Integer = CInt(sender.Left)

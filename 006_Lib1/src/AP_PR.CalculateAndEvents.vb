@@ -345,7 +345,7 @@ Partial Public Class AP_PR
 
     ''' <summary>Enter in a header box opens the list of its values under it (DoubleClick_KeyPress takes the pick).</summary>
     Public Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles T_ID.KeyPress, T_EMP.KeyPress, T_CLA.KeyPress
-        If e.KeyChar <> Chr(13) Then Exit Sub
+        If e.KeyChar <> Chr(Keys.Enter) Then Exit Sub
         Try
             Dim Box As TextBox = sender
             Dim Frm As New SHOW

@@ -216,7 +216,7 @@ Partial Public Class AP_PY
     End Sub
     Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles T_ID.KeyPress, T_ACC.KeyPress, T_CLA.KeyPress, T_VEN.KeyPress, T_METH.KeyPress
         Try
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 Dim pLeft As Integer = sender.Left
                 ' The method popup lines up with T_ACC's left edge rather than its own.
                 If sender Is T_METH Then pLeft = T_ACC.Left
