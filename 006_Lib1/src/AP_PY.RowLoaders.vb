@@ -13,9 +13,9 @@ Partial Public Class AP_PY
     ''' totals, and its application rows (dorvolio_ap_py_app) into DT_TEMP.
     ''' </summary>
     Sub Load_Master(ByVal R As DataRow)
-        T_CASH.T_1.Text = ToDoubleFormat(R("dou_amt"), CInt(P_DEC_AMT_FOR))
-        T_DISC.T_1.Text = ToDoubleFormat(R("dou_disc"), CInt(P_DEC_AMT_FOR))
-        T_APP.T_1.Text = ToDoubleFormat(R("dou_app"), CInt(P_DEC_AMT_FOR))
+        T_CASH.T_1.Text = ToDoubleFormat(R("dou_amt"), P_DEC_AMT_FOR)
+        T_DISC.T_1.Text = ToDoubleFormat(R("dou_disc"), P_DEC_AMT_FOR)
+        T_APP.T_1.Text = ToDoubleFormat(R("dou_app"), P_DEC_AMT_FOR)
         DT_TEMP.Rows.Clear()
         Da(1).SelectCommand.Parameters("@var_id").Value = T_ID.Text.Trim
         Da(1).Fill(DT_TEMP)
