@@ -56,9 +56,9 @@ Partial Public Class AP_DN
     Public Sub Pagination(ByVal Num As String, ByVal Type As String)
         If Exist("dorvolio_ap_dn", "var_id", New Object() {"var_id", "=", Num}, New String() {}, False) = True Then
             ' P3 passes the note id and UID joined by ";".
-            Dim se As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", "P1", "AP-DN", "P2", Type, "P3", Num & ";" & UID)
+            Dim detail As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", "P1", "AP-DN", "P2", Type, "P3", Num & ";" & UID)
             DGV.Rows.Clear()
-            se.Tables(0).Rows.Cast(Of DataRow)().ToList.ForEach(Sub(row)
+            detail.Tables(0).Rows.Cast(Of DataRow)().ToList.ForEach(Sub(row)
                                                                     ei(row)
                                                                 End Sub)
             M_SAVE.Tag = "SAVE"
@@ -71,8 +71,8 @@ Partial Public Class AP_DN
             L_WHT.Text = "WHT (" & ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER) & "%)"
             ' The paid amount must be set before Calculate_Master, because the balance there is
             ' taken from T_PAID.
-            Dim op As Double = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-DN", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-            T_PAID.T_1.Text = ToDoubleFormat(op, P_DEC_AMT_FOR)
+            Dim paid As Double = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-DN", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+            T_PAID.T_1.Text = ToDoubleFormat(paid, P_DEC_AMT_FOR)
             MyCurrency(3)
             MyStatus()
             Calculate_Master()
@@ -118,9 +118,9 @@ Partial Public Class AP_DN
     ''' </summary>
     Public Function MyDefUomAndPrice(ByVal P3 As String, ByVal P4 As String) As List(Of Object)
         Dim ls As New List(Of Object)
-        Dim kq As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DEF_UOM", "P1", "AP-IN", "P2", T_VEN.Text.Trim, "P3", P3, "P4", P4, "P5", "", "P6", T_CUR.Text.Trim)
-        If kq.Tables(0).Rows.Count > 0 Then ls.Add(kq.Tables(0).AsEnumerable(0))
-        If kq.Tables(1).Rows.Count > 0 Then ls.Add(kq.Tables(1).AsEnumerable(0).Item(0)) Else ls.Add(0)
+        Dim defaults As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DEF_UOM", "P1", "AP-IN", "P2", T_VEN.Text.Trim, "P3", P3, "P4", P4, "P5", "", "P6", T_CUR.Text.Trim)
+        If defaults.Tables(0).Rows.Count > 0 Then ls.Add(defaults.Tables(0).AsEnumerable(0))
+        If defaults.Tables(1).Rows.Count > 0 Then ls.Add(defaults.Tables(1).AsEnumerable(0).Item(0)) Else ls.Add(0)
         Return ls
     End Function
     ''' <summary>

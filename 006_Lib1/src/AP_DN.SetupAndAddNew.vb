@@ -108,14 +108,14 @@ Partial Public Class AP_DN
                 If P1 = True Then
                     Dim Dt As DataTable = GetTable("dorvolio_mt_ite T1", "T1.var_id, COALESCE(T1.var_name, '') AS `var_name`", Nothing, {"T1.var_id", "=", .T_ID.Text.Trim}, Nothing, Nothing)
                     If Dt.Rows.Count > 0 Then
-                        rr.Cells("Item Id").Value = Dt(0)(0) : rr.Cells("Item Name").Value = Dt(0)(1) : Dim ll As List(Of Object)
+                        rr.Cells("Item Id").Value = Dt(0)(0) : rr.Cells("Item Name").Value = Dt(0)(1) : Dim defaults As List(Of Object)
                         If C_TYPE.Text.Trim = "Purchase Inventory" Then
-                            Dim rx As DataRow
-                            ll = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
-                            ' ll(0) holds the item's default description, UOM, VAT and WHT, and
-                            ' ll(1) holds the price. Calculate_Detail(7, ...) recomputes the line
+                            Dim defaultRow As DataRow
+                            defaults = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
+                            ' defaults(0) holds the item's default description, UOM, VAT and WHT, and
+                            ' defaults(1) holds the price. Calculate_Detail(7, ...) recomputes the line
                             ' after the price lands in column 7.
-                            rx = TryCast(ll(0), DataRow) : rr.Cells("Description").Value = rx("DEF_DESC") : rr.Cells("Uom Id").Value = rx("DEF_UOM") : rr.Cells("VAT").Value = rx("DEF_VAT") : rr.Cells("WHT").Value = rx("DEF_WHT") : rr.Cells(7).Value = ll(1) : Calculate_Detail(7, rr.Index)
+                            defaultRow = TryCast(defaults(0), DataRow) : rr.Cells("Description").Value = defaultRow("DEF_DESC") : rr.Cells("Uom Id").Value = defaultRow("DEF_UOM") : rr.Cells("VAT").Value = defaultRow("DEF_VAT") : rr.Cells("WHT").Value = defaultRow("DEF_WHT") : rr.Cells(7).Value = defaults(1) : Calculate_Detail(7, rr.Index)
                         End If
 
                         ' The first detail row takes its class from the header. Later rows copy it
@@ -123,21 +123,21 @@ Partial Public Class AP_DN
                         If rr.Index = 0 Then
                             rr.Cells("Class Id").Value = T_CLA.Text.Trim
                         Else
-                            Dim rt As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = rt.Cells("Class Id").Value
+                            Dim prevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = prevRow.Cells("Class Id").Value
                             ' The two AC assignments run only for Additional Costing. Other types
                             ' copy the location from the row above instead.
-                            If C_TYPE.Text.Trim = "Additional Costing" Then rr.Cells("AC Id").Value = rt.Cells("AC Id").Value : rr.Cells("AC Name").Value = rt.Cells("AC Name").Value Else rr.Cells("Location Id").Value = rt.Cells("Location Id").Value
+                            If C_TYPE.Text.Trim = "Additional Costing" Then rr.Cells("AC Id").Value = prevRow.Cells("AC Id").Value : rr.Cells("AC Name").Value = prevRow.Cells("AC Name").Value Else rr.Cells("Location Id").Value = prevRow.Cells("Location Id").Value
                         End If
                         ' In this single-line If, every statement after Then is conditional. Only
                         ' Additional Costing rows get batch and location from BatchLoc.
-                        If C_TYPE.Text.Trim = "Additional Costing" Then Dim rt() As String = BatchLoc(Dt(0)(0)) : rr.Cells("Batch No").Value = rt(0) : rr.Cells("Location Id").Value = rt(1)
+                        If C_TYPE.Text.Trim = "Additional Costing" Then Dim batchLocation() As String = BatchLoc(Dt(0)(0)) : rr.Cells("Batch No").Value = batchLocation(0) : rr.Cells("Location Id").Value = batchLocation(1)
                     End If
                 Else
                     If Not IsNothing(.DGV1.CurrentCell) Then
                         Dim r As DataGridViewRow = .DGV1.Rows(.DGV1.CurrentCell.RowIndex)
                         rr.Cells("Uom Id").Value = r.Cells(0).Value
                         ' Picking a UOM changes the price only for Purchase Inventory notes.
-                        If C_TYPE.Text.Trim = "Purchase Inventory" Then Dim Ll As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value) : rr.Cells(7).Value = Ll(1) : Calculate_Detail(7, rr.Index)
+                        If C_TYPE.Text.Trim = "Purchase Inventory" Then Dim defaults As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value) : rr.Cells(7).Value = defaults(1) : Calculate_Detail(7, rr.Index)
                     End If
                 End If
             End If
@@ -155,7 +155,7 @@ Partial Public Class AP_DN
                     rr.Cells("Account Id").Value = r.Cells(0).Value : rr.Cells("Account Name").Value = r.Cells(1).Value
                     ' In this single-line If/Else, the Dim and the assignment after Else both run
                     ' only for rows other than the first.
-                    If rr.Index = 0 Then rr.Cells("Class Id").Value = T_CLA.Text.Trim Else Dim rt As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = rt.Cells("Class Id").Value
+                    If rr.Index = 0 Then rr.Cells("Class Id").Value = T_CLA.Text.Trim Else Dim prevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = prevRow.Cells("Class Id").Value
                 End If
             End If
         End With

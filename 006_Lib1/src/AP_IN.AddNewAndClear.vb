@@ -42,9 +42,9 @@ Partial Public Class AP_IN
                         rr.Cells("Item Name").Value = TblItem(0)(1)
 
                         If C_TYPE.Text.Trim = "Purchase Inventory" Then
-                            Dim vv As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
+                            Dim defaults As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
                             Dim R As DataRow
-                            R = TryCast(vv(0), DataRow)
+                            R = TryCast(defaults(0), DataRow)
 
                             rr.Cells("Description").Value = R("DEF_DESC")
                             rr.Cells("Uom Id").Value = R("DEF_UOM")
@@ -54,7 +54,7 @@ Partial Public Class AP_IN
                             ' The price is written by column position 7, and the same index is
                             ' passed to Calculate_Detail to recalculate the line. Moving that grid
                             ' column breaks both.
-                            rr.Cells(7).Value = vv(1)
+                            rr.Cells(7).Value = defaults(1)
                             Call Calculate_Detail(7, rr.Index)
                         End If
 
@@ -143,46 +143,46 @@ Partial Public Class AP_IN
     Sub MyCurrency(ByVal P_ACTION As Integer)
         ' The rate is looked up for the invoice date in yyyy-MM-dd form. If no row is returned,
         ' every setting and caption keeps its previous value.
-        Dim PJ As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", New Object() {"P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd")})
+        Dim dsCur As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", New Object() {"P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd")})
 
 
-        If PJ.Tables(0).Rows.Count > 0 Then
-            Dim RO As DataRow
-            RO = PJ.Tables(0).Rows(0)
+        If dsCur.Tables(0).Rows.Count > 0 Then
+            Dim drCur As DataRow
+            drCur = dsCur.Tables(0).Rows(0)
             Select Case P_ACTION
                 Case 1
-                    P_DEC_QTY_FUN = RO("C_DEC_QTY")
-                    P_DEC_COST_FUN = RO("C_DEC_UC")
-                    P_DEC_AMT_FUN = RO("C_DEC_AMT")
-                    P_DEC_PER = RO("C_DEC_PER")
+                    P_DEC_QTY_FUN = drCur("C_DEC_QTY")
+                    P_DEC_COST_FUN = drCur("C_DEC_UC")
+                    P_DEC_AMT_FUN = drCur("C_DEC_AMT")
+                    P_DEC_PER = drCur("C_DEC_PER")
                     P_DEC_COST_FOR = P_DEC_COST_FUN
                     P_DEC_AMT_FOR = P_DEC_AMT_FUN
 
-                    T_CUR.Text = RO("C_CUR")
+                    T_CUR.Text = drCur("C_CUR")
                     T_RATE1.Text = 1
                     T_RATE2.Text = 1
 
-                    L_RATE.Text = "Exchange Rate : 1 " & RO("C_CUR") & " = 1 " & RO("C_CUR")
+                    L_RATE.Text = "Exchange Rate : 1 " & drCur("C_CUR") & " = 1 " & drCur("C_CUR")
 
-                    T_TOTAL_FUN.T_2.Text = RO("C_CUR")
+                    T_TOTAL_FUN.T_2.Text = drCur("C_CUR")
 
                 Case 2
-                    T_RATE1.Text = RO("C_RATE")
-                    T_RATE2.Text = RO("C_VALUE")
+                    T_RATE1.Text = drCur("C_RATE")
+                    T_RATE2.Text = drCur("C_VALUE")
             End Select
             ' Any action other than 1 reloads the foreign decimals, the rate label and the
             ' currency captions. Only action 2 also replaces the rates, so other actions keep the
             ' rates already shown.
             If P_ACTION <> 1 Then
-                P_DEC_COST_FOR = RO("C_DEC_UC")
-                P_DEC_AMT_FOR = RO("C_DEC_AMT")
-                P_DEC_RATE_FOR = RO("C_DEC_RATE")
+                P_DEC_COST_FOR = drCur("C_DEC_UC")
+                P_DEC_AMT_FOR = drCur("C_DEC_AMT")
+                P_DEC_RATE_FOR = drCur("C_DEC_RATE")
 
                 ' The label direction follows C_TYPE. With T_RATE2 = 3.5, "Home To Foreign" reads
                 ' "1 <home> = 3.5 <foreign>" and any other type reads "1 <foreign> = 3.5 <home>".
                 ' The home code comes from T_TOTAL_FUN.T_2, which only case 1 sets, so action 1
                 ' must have run before this.
-                If RO("C_TYPE") = "Home To Foreign" Then
+                If drCur("C_TYPE") = "Home To Foreign" Then
                     L_RATE.Text = "Exchange Rate : 1 " & T_TOTAL_FUN.T_2.Text.Trim & " = " & T_RATE2.Text.Trim & " " & T_CUR.Text.Trim
                 Else
                     L_RATE.Text = "Exchange Rate : 1 " & T_CUR.Text.Trim & " = " & T_RATE2.Text.Trim & " " & T_TOTAL_FUN.T_2.Text.Trim
@@ -199,7 +199,7 @@ Partial Public Class AP_IN
 
             End If
 
-            B_RATE.Enabled = Not RO("C_DEF")
+            B_RATE.Enabled = Not drCur("C_DEF")
         End If
     End Sub
     ''' <summary>

@@ -9,15 +9,15 @@ Partial Public Class AP_PO
                 ' A True result ends the handler without opening the invoice screen.
                 If MyPermission(FrmRep.AP_IN, Permission.View, "AP_IN") = True Then Exit Sub
                 Dim FRM As Form = GetChild("AP_IN", "AP_IN")
-                Dim TX As AP_IN = Nothing
+                Dim invoiceForm As AP_IN = Nothing
                 If IsNothing(FRM) = True Then
-                    TX = New AP_IN
+                    invoiceForm = New AP_IN
                 Else
                     ' Implicit narrowing from Form. An open child under this key that is not an
                     ' AP_IN throws InvalidCastException.
-                    TX = FRM
+                    invoiceForm = FRM
                 End If
-                With TX
+                With invoiceForm
                     .BringToFront()
                     .MdiParent = F
                     .Show()

@@ -17,26 +17,26 @@ Partial Public Class AP_PO
         ' If no rate row comes back, currency, rates, decimals and labels stay as they were.
         Dim DT As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", "P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd"))
         If DT.Tables(0).Rows.Count > 0 Then
-            Dim My As DataRow = DT.Tables(0).Rows(0)
+            Dim drCur As DataRow = DT.Tables(0).Rows(0)
             Select Case P_ACTION
                 ' Case 1 resets to the home currency: both rates become 1, foreign decimals copy
                 ' the home ones, and T_CUR takes the returned code.
                 Case 1
-                    P_DEC_QTY_FUN = My("C_DEC_QTY") : P_DEC_COST_FUN = My("C_DEC_UC") : P_DEC_AMT_FUN = My("C_DEC_AMT") : P_DEC_PER = My("C_DEC_PER")
+                    P_DEC_QTY_FUN = drCur("C_DEC_QTY") : P_DEC_COST_FUN = drCur("C_DEC_UC") : P_DEC_AMT_FUN = drCur("C_DEC_AMT") : P_DEC_PER = drCur("C_DEC_PER")
                     P_DEC_COST_FOR = P_DEC_COST_FUN : P_DEC_AMT_FOR = P_DEC_AMT_FUN
-                    T_CUR.Text = My("C_CUR") : T_RATE1.Text = 1 : T_RATE2.Text = 1
-                    L_RATE.Text = "Exchange Rate : 1 " & My("C_CUR") & " = 1 " & My("C_CUR")
+                    T_CUR.Text = drCur("C_CUR") : T_RATE1.Text = 1 : T_RATE2.Text = 1
+                    L_RATE.Text = "Exchange Rate : 1 " & drCur("C_CUR") & " = 1 " & drCur("C_CUR")
                     ' The home code kept here is what later rate labels read, so case 1 must run
                     ' before the other cases.
-                    T_TOTAL_FUN.T_2.Text = My("C_CUR")
+                    T_TOTAL_FUN.T_2.Text = drCur("C_CUR")
                 Case Else
                     ' Only action 2 loads rates from the table. Other actions keep the typed rates
                     ' and refresh decimals and labels.
                     If P_ACTION = 2 Then
-                        T_RATE1.Text = My("C_RATE") : T_RATE2.Text = My("C_VALUE")
+                        T_RATE1.Text = drCur("C_RATE") : T_RATE2.Text = drCur("C_VALUE")
                     End If
-                    P_DEC_COST_FOR = My("C_DEC_UC") : P_DEC_AMT_FOR = My("C_DEC_AMT") : P_DEC_RATE_FOR = My("C_DEC_RATE")
-                    If My("C_TYPE") = "Home To Foreign" Then
+                    P_DEC_COST_FOR = drCur("C_DEC_UC") : P_DEC_AMT_FOR = drCur("C_DEC_AMT") : P_DEC_RATE_FOR = drCur("C_DEC_RATE")
+                    If drCur("C_TYPE") = "Home To Foreign" Then
                         L_RATE.Text = "Exchange Rate : 1 " & T_TOTAL_FUN.T_2.Text.Trim & " = " & T_RATE2.Text.Trim & " " & T_CUR.Text.Trim
                     Else
                         L_RATE.Text = "Exchange Rate : 1 " & T_CUR.Text.Trim & " = " & T_RATE2.Text.Trim & " " & T_TOTAL_FUN.T_2.Text.Trim
@@ -47,7 +47,7 @@ Partial Public Class AP_PO
                     T_BAL.T_2.Text = T_CUR.Text.Trim
             End Select
             ' The rate button is off when the row's C_DEF is true.
-            B_RATE.Enabled = Not My("C_DEF")
+            B_RATE.Enabled = Not drCur("C_DEF")
         End If
     End Sub
     Public Function BatchLoc(ByVal P1 As String) As String()

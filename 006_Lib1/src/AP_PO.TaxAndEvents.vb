@@ -214,13 +214,13 @@ Partial Public Class AP_PO
             If e.KeyChar = Chr(Keys.Enter) Then
                 ' The popup opens under the box that received Enter. For T_TERM it is aligned to
                 ' T_VEN's left edge instead. Its width stretches to the grid's right edge.
-                Dim Mid As Integer = CInt(sender.Left)
-                If sender Is T_TERM Then Mid = T_VEN.Left
+                Dim popupLeft As Integer = CInt(sender.Left)
+                If sender Is T_TERM Then popupLeft = T_VEN.Left
                 ' TopLevel must be False so that the popup can be added to this form's Controls
                 ' collection.
                 Dim Temp_Form As New SHOW : Temp_Form.TopLevel = False
                 Temp_Form.Pro_TextBox = DirectCast(sender, TextBox) : Temp_Form.Anchor = (AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Top Or AnchorStyles.Bottom)
-                Temp_Form.Location = New Point(Mid, CInt(sender.Bottom - 1)) : Temp_Form.Width = DGV.Right - Mid
+                Temp_Form.Location = New Point(popupLeft, CInt(sender.Bottom - 1)) : Temp_Form.Width = DGV.Right - popupLeft
                 Dim Temp_GridView As CustomDataGridView = TryCast((CType(Temp_Form, Control)).Controls("dgv"), CustomDataGridView)
                 ' The handlers are attached before the popup is shown. This is needed because a
                 ' single match is picked straight away in the Select Case below.

@@ -63,7 +63,7 @@ Partial Public Class AP_PR
     Public T_RATE2 As New TextBox
     Public Sub MyAddNewEmployee()
         Using frm As New MT.MT_EMP
-        Dim xrd As DataTable
+        Dim record As DataTable
         With frm
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -74,10 +74,10 @@ Partial Public Class AP_PR
             If .ShowDialog = Windows.Forms.DialogResult.Yes Then
                 ' The record is re-read by its id so the name comes from the database. COALESCE
                 ' keeps CStr from failing on a NULL name.
-                xrd = GetTable("dorvolio_mt_emp", "var_id, COALESCE(var_name, '') AS `var_name`", Nothing, New Object() {"var_id", "=", .T_ID.Text.Trim}, Nothing, Nothing)
-                If xrd.Rows.Count > 0 Then
-                    T_EMP.Text = CStr(xrd(0)("var_id"))
-                    T_EMP_NAME.Text = CStr(xrd(0)("var_name"))
+                record = GetTable("dorvolio_mt_emp", "var_id, COALESCE(var_name, '') AS `var_name`", Nothing, New Object() {"var_id", "=", .T_ID.Text.Trim}, Nothing, Nothing)
+                If record.Rows.Count > 0 Then
+                    T_EMP.Text = CStr(record(0)("var_id"))
+                    T_EMP_NAME.Text = CStr(record(0)("var_name"))
                 End If
             End If
         End With
@@ -92,12 +92,12 @@ Partial Public Class AP_PR
             If .ShowDialog = Windows.Forms.DialogResult.Yes Then
                 ' The dialog's grid must have a current cell when it returns Yes. A Nothing rr
                 ' sets the header class, and any other row gets only its Class Id.
-                Dim rcl As DataGridViewRow = .DGV.Rows(.DGV.CurrentCell.RowIndex)
+                Dim picked As DataGridViewRow = .DGV.Rows(.DGV.CurrentCell.RowIndex)
                 If IsNothing(rr) Then
-                    T_CLA.Text = CStr(rcl.Cells(0).Value)
-                    T_CLA_NAME.Text = NullOK(rcl.Cells(1).Value)
+                    T_CLA.Text = CStr(picked.Cells(0).Value)
+                    T_CLA_NAME.Text = NullOK(picked.Cells(1).Value)
                 Else
-                    rr.Cells("Class Id").Value = rcl.Cells(0).Value
+                    rr.Cells("Class Id").Value = picked.Cells(0).Value
                 End If
             End If
         End With
@@ -110,30 +110,30 @@ Partial Public Class AP_PR
             .ShowInTaskbar = False
             .M_NEW.PerformClick()
             If .ShowDialog = Windows.Forms.DialogResult.Yes Then
-                Dim rcl As DataGridViewRow = .DGV.Rows(.DGV.CurrentCell.RowIndex)
+                Dim picked As DataGridViewRow = .DGV.Rows(.DGV.CurrentCell.RowIndex)
                 ' rr must not be Nothing here.
-                rr.Cells("Location Id").Value = rcl.Cells(0).Value
+                rr.Cells("Location Id").Value = picked.Cells(0).Value
             End If
         End With
         End Using
     End Sub
     Public Sub MyAddNewVendor(ByVal rr As DataGridViewRow)
         Using frm As New MT.MT_VEN
-        Dim xrd As DataTable
+        Dim record As DataTable
         With frm
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
             .M_NEW.PerformClick()
             SendKeys.Send("{TAB}")
             If .ShowDialog = Windows.Forms.DialogResult.Yes Then
-                xrd = GetTable("dorvolio_mt_ven", "var_id, COALESCE(var_name, '') AS `var_name`, COALESCE(var_cur, '') AS `var_cur`", Nothing, New Object() {"var_id", "=", .T_ID.Text.Trim}, Nothing, Nothing)
-                If xrd.Rows.Count > 0 Then
-                    rr.Cells("Vendor Id").Value = xrd(0)("var_id")
-                    rr.Cells("Vendor Name").Value = xrd(0)("var_name")
+                record = GetTable("dorvolio_mt_ven", "var_id, COALESCE(var_name, '') AS `var_name`, COALESCE(var_cur, '') AS `var_cur`", Nothing, New Object() {"var_id", "=", .T_ID.Text.Trim}, Nothing, Nothing)
+                If record.Rows.Count > 0 Then
+                    rr.Cells("Vendor Id").Value = record(0)("var_id")
+                    rr.Cells("Vendor Name").Value = record(0)("var_name")
 
                     ' T_CUR must be set before MyCurrency, because the lookup reads it. Totals are
                     ' recalculated afterwards so they use the new rate and decimals.
-                    T_CUR.Text = CStr(xrd(0)("var_cur"))
+                    T_CUR.Text = CStr(record(0)("var_cur"))
                     MyCurrency(2)
                     Call Calculate_Master()
                 End If
@@ -143,7 +143,7 @@ Partial Public Class AP_PR
     End Sub
     Public Sub MyAddNewItem(ByVal P1 As Boolean, ByVal rr As DataGridViewRow)
         Using frm As New MT.MT_ITE
-        Dim xrd As DataTable
+        Dim record As DataTable
         With frm
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
@@ -161,20 +161,20 @@ Partial Public Class AP_PR
             End If
             If .ShowDialog = Windows.Forms.DialogResult.Yes Then
                 If P1 Then
-                    xrd = GetTable("dorvolio_mt_ite T1", "T1.var_id, COALESCE(T1.var_name, '') AS `var_name`", Nothing, New Object() {"T1.var_id", "=", .T_ID.Text.Trim}, Nothing, Nothing)
-                    If xrd.Rows.Count > 0 Then
-                        rr.Cells("Item Id").Value = xrd(0).Item(0)
-                        rr.Cells("Item Name").Value = xrd(0).Item(1)
+                    record = GetTable("dorvolio_mt_ite T1", "T1.var_id, COALESCE(T1.var_name, '') AS `var_name`", Nothing, New Object() {"T1.var_id", "=", .T_ID.Text.Trim}, Nothing, Nothing)
+                    If record.Rows.Count > 0 Then
+                        rr.Cells("Item Id").Value = record(0).Item(0)
+                        rr.Cells("Item Name").Value = record(0).Item(1)
                         If C_TYPE.Text.Trim = "Purchase Inventory" Then
-                            Dim rt As List(Of Object) = MyDefUomAndPrice(CStr(rr.Cells("Item Id").Value), "")
-                            Dim DR As DataRow = TryCast(rt(0), DataRow)
+                            Dim defaults As List(Of Object) = MyDefUomAndPrice(CStr(rr.Cells("Item Id").Value), "")
+                            Dim DR As DataRow = TryCast(defaults(0), DataRow)
                             rr.Cells("Description").Value = DR("DEF_DESC")
                             rr.Cells("Uom Id").Value = DR("DEF_UOM")
                             rr.Cells("VAT").Value = DR("DEF_VAT")
                             rr.Cells("WHT").Value = DR("DEF_WHT")
                             ' Column 7 is addressed by index in both places, so reordering grid
                             ' columns breaks the price default and the recalculation.
-                            rr.Cells(7).Value = rt(1)
+                            rr.Cells(7).Value = defaults(1)
                             Calculate_Detail(7, rr.Index)
                         End If
                         If rr.Index = 0 Then
@@ -182,21 +182,21 @@ Partial Public Class AP_PR
                         Else
                             ' This reads the row above the current cell, not above rr, so rr is
                             ' expected to be the current row.
-                            Dim rcl As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                            rr.Cells("Class Id").Value = rcl.Cells("Class Id").Value
+                            Dim prevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                            rr.Cells("Class Id").Value = prevRow.Cells("Class Id").Value
                             If C_TYPE.Text.Trim = "Additional Costing" Then
-                                rr.Cells("AC Id").Value = rcl.Cells("AC Id").Value
-                                rr.Cells("AC Name").Value = rcl.Cells("AC Name").Value
+                                rr.Cells("AC Id").Value = prevRow.Cells("AC Id").Value
+                                rr.Cells("AC Name").Value = prevRow.Cells("AC Name").Value
                             Else
-                                rr.Cells("Location Id").Value = rcl.Cells("Location Id").Value
+                                rr.Cells("Location Id").Value = prevRow.Cells("Location Id").Value
                             End If
                         End If
                         ' This runs after the copy from the previous row, so for Additional
                         ' Costing the item's own batch location replaces the copied Location Id.
                         If C_TYPE.Text.Trim = "Additional Costing" Then
-                            Dim xs() As String = BatchLoc(CStr(xrd(0)(0)))
-                            rr.Cells("Batch No").Value = xs(0)
-                            rr.Cells("Location Id").Value = xs(1)
+                            Dim batchLocation() As String = BatchLoc(CStr(record(0)(0)))
+                            rr.Cells("Batch No").Value = batchLocation(0)
+                            rr.Cells("Location Id").Value = batchLocation(1)
                         End If
                     End If
                 Else
@@ -207,8 +207,8 @@ Partial Public Class AP_PR
                         If C_TYPE.Text.Trim = "Purchase Inventory" Then
                             ' This looks up the price for the chosen unit, whereas the default
                             ' lookup passes an empty unit.
-                            Dim rt As List(Of Object) = MyDefUomAndPrice(CStr(rr.Cells("Item Id").Value), CStr(rr.Cells("Uom Id").Value))
-                            rr.Cells(7).Value = rt(1)
+                            Dim defaults As List(Of Object) = MyDefUomAndPrice(CStr(rr.Cells("Item Id").Value), CStr(rr.Cells("Uom Id").Value))
+                            rr.Cells(7).Value = defaults(1)
                             Calculate_Detail(7, rr.Index)
                         End If
                     End If

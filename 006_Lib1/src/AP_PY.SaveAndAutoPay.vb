@@ -207,20 +207,20 @@ Partial Public Class AP_PY
         Dim D_dis As Double
         Dim D_App As Double
 
-        DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(bkn)
+        DGV.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(row)
                                                              ' Column 6 is the bill balance (remaining), column 9
                                                              ' the payment and column 8 the discount. Their sum is
                                                              ' the amount open before this payment. Example:
                                                              ' balance 40 + discount 10 + payment 50 = 100.
-                                                             D_Bill_bal += bkn.Cells(6).Value
-                                                             D_dis += bkn.Cells(9).Value
-                                                             D_pay += bkn.Cells(8).Value
+                                                             D_Bill_bal += row.Cells(6).Value
+                                                             D_dis += row.Cells(9).Value
+                                                             D_pay += row.Cells(8).Value
                                                          End Sub)
 
-        Dim opn As New Lib2.AUTOPAY(New Double() {ToDouble(D_Bill_bal + D_dis + D_pay, P_DEC_AMT_FOR), T_APP.T_1.Text.Trim, P_DEC_AMT_FOR})
-        If opn.ShowDialog = Windows.Forms.DialogResult.OK Then
+        Dim autoPay As New Lib2.AUTOPAY(New Double() {ToDouble(D_Bill_bal + D_dis + D_pay, P_DEC_AMT_FOR), T_APP.T_1.Text.Trim, P_DEC_AMT_FOR})
+        If autoPay.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' Master totals are recalculated only after the rows have been filled.
-            Calculate_AutoPay(opn.Balance)
+            Calculate_AutoPay(autoPay.Balance)
             Calculate_Master()
         End If
     End Sub
@@ -239,8 +239,8 @@ Partial Public Class AP_PY
 
                         Dim DRV = DGV.Rows(DGV.CurrentCell.RowIndex)
 
-                        Dim KBN As New AP_PY_APP
-                        With KBN
+                        Dim applyForm As New AP_PY_APP
+                        With applyForm
                             ' Both cases add these parameters in the same order. In the prepayment
                             ' case the payment id fills the invoice slot.
                             .Params.Add(T_VEN.Text.Trim)
@@ -302,8 +302,8 @@ Partial Public Class AP_PY
                     ' Amount already paid on this payment, rounded to foreign decimals.
                     Dim Amount_PrePayment As Double = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-PY", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
 
-                    Dim KBN As New AP_PY_APP
-                    With KBN
+                    Dim applyForm As New AP_PY_APP
+                    With applyForm
                         ' Tab T_1 is removed for a prepayment.
                         TabPage_Remove(.T, New TabPage() {.T_1})
                         .Params.Add(T_VEN.Text.Trim)

@@ -161,16 +161,16 @@ Partial Public Class AP_PY
                 If Type = "Prepayment" Then
 
                     '<check Total Payment is bigger than Amount>
-                    Dim AmountDue As Double = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-PY", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+                    Dim TotalPayment As Double = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-PY", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
                     ' Discount, applied and cash are each rounded to P_DEC_AMT_FOR, then the sum
                     ' is rounded again.
-                    Dim TotalPayment As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_APP.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+                    Dim AmountDue As Double = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_APP.T_1.Text.Trim, P_DEC_AMT_FOR) + ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
 
                     ' The save is blocked only when the stored amount is positive and larger than
                     ' the three totals combined.
-                    If AmountDue > 0 And AmountDue > TotalPayment Then
-                        MsgBox("- Total Payment : " & ToDoubleFormat(AmountDue, 2) & " is bigger than" & vbNewLine & _
-                                        "- Amount Due : " & ToDoubleFormat(TotalPayment, 2) & vbNewLine & _
+                    If TotalPayment > 0 And TotalPayment > AmountDue Then
+                        MsgBox("- Total Payment : " & ToDoubleFormat(TotalPayment, 2) & " is bigger than" & vbNewLine & _
+                                        "- Amount Due : " & ToDoubleFormat(AmountDue, 2) & vbNewLine & _
                                         "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
                         Return True
                     End If

@@ -144,8 +144,8 @@ Partial Public Class AP_PY
                     If rr.Index = 0 Then
                         rr.Cells("Class Id").Value = T_CLA.Text.Trim
                     Else
-                        Dim rrr As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                        rr.Cells("Class Id").Value = rrr.Cells("Class Id").Value
+                        Dim prevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                        rr.Cells("Class Id").Value = prevRow.Cells("Class Id").Value
                     End If
                 End If
             End If

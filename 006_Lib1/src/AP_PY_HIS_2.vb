@@ -16,7 +16,7 @@ Public Class AP_PY_HIS_2
             Dim IntList As List(Of Integer) = New List(Of Integer)
             Dim StrList As List(Of String) = New List(Of String)
             Dim addNum As Double
-            Dim U As Double
+            Dim balance As Double
 
             DGV1.Columns.Cast(Of DataGridViewColumn).ToList.ForEach(Sub(c As DataGridViewColumn)
                                                                         Select Case c.ValueType
@@ -42,8 +42,8 @@ Public Class AP_PY_HIS_2
             L_7.Text = ToDoubleFormat(addNum, Params(2))
             ' L_6 must already hold the original amount. Example: 1,000.00 - 400.00 gives 600.00,
             ' shown in red.
-            U = ToDouble(ToDouble(L_6.Text.Trim, Params(2)) - addNum, Params(2)) : L_11.Text = ToDoubleFormat(U, Params(2))
-            If U > 0 Then
+            balance = ToDouble(ToDouble(L_6.Text.Trim, Params(2)) - addNum, Params(2)) : L_11.Text = ToDoubleFormat(balance, Params(2))
+            If balance > 0 Then
                 L_11.ForeColor = Color.Red
             End If
         Catch ex As Exception
@@ -61,27 +61,27 @@ Public Class AP_PY_HIS_2
 
     Sub CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV1.CellDoubleClick
         If Not e.RowIndex = -1 Then
-            Dim _r_ As DataGridViewRow = DGV1.Rows(e.RowIndex)
-            Select Case _r_.Cells(0).Value
+            Dim row As DataGridViewRow = DGV1.Rows(e.RowIndex)
+            Select Case row.Cells(0).Value
                 Case "AP-PY"
                     ' A True result exits before DialogResult is set, so this window stays open.
                     If MyPermission(0, 0, "AP_PY") = True Then Exit Sub
                     Dim _frmTemp As Form = GetChild("AP_PY", "AP_PY")
                     ' An open child form is reused rather than duplicated.
-                    Dim _f_ As AP_PY = Nothing : If IsNothing(_frmTemp) Then _f_ = New AP_PY Else _f_ = _frmTemp
-                    With _f_
+                    Dim paymentForm As AP_PY = Nothing : If IsNothing(_frmTemp) Then paymentForm = New AP_PY Else paymentForm = _frmTemp
+                    With paymentForm
                         .BringToFront() : .MdiParent = F : .Show()
                         ' The index is stored before B_N is clicked.
-                        ARR_INDEX(10) = INDEX_NUM("dorvolio_ap_py", _r_.Cells("Entry No").Value, "")
+                        ARR_INDEX(10) = INDEX_NUM("dorvolio_ap_py", row.Cells("Entry No").Value, "")
                         .Pagination_Click(.B_N, EventArgs.Empty)
                     End With
                 Case "AP-RF"
                     If MyPermission(0, 0, "AP_RF") = True Then Exit Sub
                     Dim _frmTemp As Form = GetChild("AP_RF", "AP_RF")
-                    Dim _f_ As AP_RF = Nothing : If IsNothing(_frmTemp) Then _f_ = New AP_RF Else _f_ = _frmTemp
-                    With _f_
+                    Dim refundForm As AP_RF = Nothing : If IsNothing(_frmTemp) Then refundForm = New AP_RF Else refundForm = _frmTemp
+                    With refundForm
                         .StartPosition = FormStartPosition.Manual : .BringToFront() : .MdiParent = F : .Show()
-                        ARR_INDEX(11) = INDEX_NUM("dorvolio_ap_rf", _r_.Cells("Entry No").Value, "")
+                        ARR_INDEX(11) = INDEX_NUM("dorvolio_ap_rf", row.Cells("Entry No").Value, "")
                         .Pagination_Click(.B_N, EventArgs.Empty)
                     End With
             End Select

@@ -143,14 +143,14 @@ Partial Public Class AP_RET
                     If SysNegativeMsg("AP-RET", T_ID.Text.Trim, Action) Then Return True
                 End If
         End Select
-        Dim R7, R6 As Double
-        ' R7 is the payment already applied to this return and R6 is the return total, both in the
-        ' document currency. For example, a total of 100 with 120 applied is refused, and nothing
-        ' applied never blocks.
-        R7 = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-RET", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
-        R6 = ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR)
-        If R7 > 0 And R7 > R6 Then
-            MsgBox("- Applied Payment : " & ToDoubleFormat(R7, 2) & " is bigger than" & vbNewLine & "- Original Amount : " & ToDoubleFormat(R6, 2) _
+        Dim applied, returnTotal As Double
+        ' applied is the payment already applied to this return and returnTotal is the return
+        ' total, both in the document currency. For example, a total of 100 with 120 applied is
+        ' refused, and nothing applied never blocks.
+        applied = ToDouble(GetFunction("DORVOLIO_FUN_AP_PY_PAID", "P1", "AP-RET", "P2", T_ID.Text.Trim, "P3", P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+        returnTotal = ToDouble(T_TOTAL.T_1.Text.Trim, P_DEC_AMT_FOR)
+        If applied > 0 And applied > returnTotal Then
+            MsgBox("- Applied Payment : " & ToDoubleFormat(applied, 2) & " is bigger than" & vbNewLine & "- Original Amount : " & ToDoubleFormat(returnTotal, 2) _
                        & vbNewLine & "Operation not allowed!", MsgBoxStyle.Exclamation, AppMsg)
             Return True
         End If
