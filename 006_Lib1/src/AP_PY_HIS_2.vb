@@ -36,8 +36,7 @@ Public Class AP_PY_HIS_2
             ' Only rows whose Status is not "Deleted" are summed, and the last column is read as
             ' the amount, so column order matters.
             DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow And r.Cells("Status").Value <> "Deleted").ToList.ForEach(Sub(r As DataGridViewRow)
-                                                                                                                                             Dim l_ As Integer = DGV1.ColumnCount
-                                                                                                                                             addNum += ToDouble(r.Cells(l_ - 1).Value, Params(2))
+                                                                                                                                             addNum += ToDouble(r.Cells(DGV1.ColumnCount - 1).Value, Params(2))
                                                                                                                                          End Sub)
             L_7.Text = ToDoubleFormat(addNum, Params(2))
             ' L_6 must already hold the original amount. Example: 1,000.00 - 400.00 gives 600.00,
