@@ -59,7 +59,7 @@ Partial Public Class AP_DN
             Dim detail As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL", "P1", "AP-DN", "P2", Type, "P3", Num & ";" & UID)
             DGV.Rows.Clear()
             detail.Tables(0).Rows.Cast(Of DataRow)().ToList.ForEach(Sub(row)
-                                                                    ei(row)
+                                                                    AddDetailRow(row)
                                                                 End Sub)
             M_SAVE.Tag = "SAVE"
             BTN_GRID.Visible = False

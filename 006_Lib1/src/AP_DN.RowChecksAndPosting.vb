@@ -3,7 +3,7 @@ Imports CustomClass.CustomModule
 Partial Public Class AP_DN
     Inherits Form
 
-    Private Sub ei(ByVal r As DataRow)
+    Private Sub AddDetailRow(ByVal r As DataRow)
         DGV.Rows.Add(r.ItemArray)
     End Sub
 
