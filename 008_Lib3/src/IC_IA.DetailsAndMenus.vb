@@ -171,7 +171,7 @@ Partial Public Class IC_IA
                         With .dgv.SelectedRows(0)
                             ' Stores the chosen document's index and then reuses the B_N handler,
                             ' so loading takes the normal navigation path.
-                            ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", .Cells(0).Value, "")
+                            ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", .Cells(0).Value, "")
                             B_N.PerformClick()
                         End With
                     End If

@@ -15,9 +15,9 @@ Partial Public Class IC_IA
             ROWS = D.SelectedRows(0)
             Select Case CTRL
                 Case Is = CTRL_KEYPRESS.TXT_S
-                    ' ARR_INDEX(27) must be set before B_N is clicked, because B_N runs
+                    ' ARR_INDEX(OFFSET.IC_IA) must be set before B_N is clicked, because B_N runs
                     ' immediately.
-                    ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", ROWS.Cells(0).Value, "")
+                    ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", ROWS.Cells(0).Value, "")
                     B_N.PerformClick()
                     SHOW.Close()
                 Case Is = CTRL_KEYPRESS.DGV

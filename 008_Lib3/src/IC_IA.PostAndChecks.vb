@@ -29,7 +29,7 @@ Partial Public Class IC_IA
                         Loading_Message(MSG_TYPE.INFO, MSG_KEY.SUCCESS_ACTION, "Post")
                         ' The index is refreshed before the B_N click so that the click uses the
                         ' new value.
-                        ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
+                        ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
                         B_N.PerformClick()
                     End If
                 End If
@@ -50,7 +50,7 @@ Partial Public Class IC_IA
                         ExecuteProcedue("DORVOLIO_PRO_POST_IC_IA_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 1)
                         MyLog(ModuleType.IC, ActionType.REPOST, T_ID.Text.Trim)
                         Loading_Message(MSG_TYPE.INFO, MSG_KEY.SUCCESS_ACTION, "Repost")
-                        ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
+                        ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
                         B_N.PerformClick()
                     End If
                 End If
@@ -70,7 +70,7 @@ Partial Public Class IC_IA
                     ExecuteProcedue("DORVOLIO_PRO_POST_IC_IA_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 0)
                     MyLog(ModuleType.IC, ActionType.DELETEPOST, T_ID.Text.Trim)
                     Loading_Message(MSG_TYPE.INFO, MSG_KEY.SUCCESS_ACTION, "Delete Posted Transaction")
-                    ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
+                    ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
             End If
@@ -91,7 +91,7 @@ Partial Public Class IC_IA
                 .BringToFront()
                 .MdiParent = CustomClass.CustomModule.F
                 .Show()
-                ARR_INDEX(31) = INDEX_NUM("dorvolio_gl_je", T.AsEnumerable(0)(0), "")
+                ARR_INDEX(FrmRep.GL_JE) = INDEX_NUM("dorvolio_gl_je", T.AsEnumerable(0)(0), "")
                 .B_N.PerformClick()
             End With
         End If

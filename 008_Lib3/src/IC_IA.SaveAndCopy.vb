@@ -129,7 +129,7 @@ Partial Public Class IC_IA
         BTN_GRID.Visible = False
         ' -1 is set whenever the form holds a document not yet saved: new, copied from or copied
         ' to.
-        ARR_INDEX(27) = -1
+        ARR_INDEX(OFFSET.IC_IA) = -1
         ' Enable(True) above turns every menu on; these stay off until the document has been
         ' saved.
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_ACTION_1, M_ACTION_2, M_ATTACH, M_VIEW)
@@ -217,8 +217,8 @@ Partial Public Class IC_IA
                 Loading_Message(MSG_TYPE.SUCCESS, MSG_KEY.UPDATE, "inventory adjustment", MyVarId)
             End If
 
-            ' ARR_INDEX(27) must hold the saved document's index before B_N is clicked.
-            ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", MyVarId, "")
+            ' ARR_INDEX(OFFSET.IC_IA) must hold the saved document's index before B_N is clicked.
+            ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", MyVarId, "")
 
             B_N.PerformClick()
         Catch ex As Exception
@@ -244,7 +244,7 @@ Partial Public Class IC_IA
                     MyLog(ModuleType.STK_I, ActionType.DELETE, T_ID.Text.Trim)
                     'success delete
                     Loading_Message(MSG_TYPE.SUCCESS, MSG_KEY.DELETE, "inventory adjustment", T_ID.Text.Trim)
-                    ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
+                    ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
             End If
@@ -284,7 +284,7 @@ Partial Public Class IC_IA
                 ' set only after B_N has run.
                 Dim Row As DataGridViewRow = .dgv.SelectedRows(0)
 
-                ARR_INDEX(27) = INDEX_NUM("dorvolio_ic_ia", CStr(Row.Cells(0).Value), "")
+                ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", CStr(Row.Cells(0).Value), "")
                 B_N.PerformClick()
                 'check
                 If Exist("dorvolio_ic_ia", "var_id", New Object() {"var_id", "=", MyTemp}, New String() {"inventory adjustment", MyTemp}, False) Then
@@ -295,7 +295,7 @@ Partial Public Class IC_IA
                     M_SAVE.Tag = ""
                 End If
                 ClearCtrl(New Control() {L_STATUS}, True)
-                ARR_INDEX(27) = -1
+                ARR_INDEX(OFFSET.IC_IA) = -1
                 Enable(True)
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
             End If
@@ -311,7 +311,7 @@ Partial Public Class IC_IA
         T_ID.Text = "***NEW***"
         M_SAVE.Tag = ""
         ClearCtrl(New Control() {L_STATUS}, True)
-        ARR_INDEX(27) = -1
+        ARR_INDEX(OFFSET.IC_IA) = -1
         Enable(True)
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
     End Sub

@@ -102,7 +102,7 @@ Partial Public Class IC_ICUOM
                 .BringToFront()
                 .MdiParent = F
                 .Show()
-                ARR_INDEX(31) = INDEX_NUM("dorvolio_gl_je", DACTION(0).Item(0), "")
+                ARR_INDEX(FrmRep.GL_JE) = INDEX_NUM("dorvolio_gl_je", DACTION(0).Item(0), "")
                 .B_N.PerformClick()
             End With
         End If

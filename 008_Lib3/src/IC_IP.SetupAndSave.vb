@@ -213,7 +213,7 @@ Partial Public Class IC_IP
         BTN_GRID.Visible = False
         BTN_GRID_1.Visible = False
         ' -1 marks that no stored entry is selected.
-        ARR_INDEX(26) = -1
+        ARR_INDEX(FrmRep.IC_IP) = -1
         ' This runs after Enable(True) so that actions which need a saved entry stay off for the
         ' unsaved one.
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_ATTACH, M_VIEW)
@@ -275,7 +275,7 @@ Partial Public Class IC_IP
                 Loading_Message(MSG_TYPE.MI, MSG_KEY.MS_EDIT, "inventory production", NEW_MAIN_ID)
             End If
             ' The saved entry's position is stored before B_N is clicked.
-            ARR_INDEX(26) = INDEX_NUM("dorvolio_ic_ip", NEW_MAIN_ID, "")
+            ARR_INDEX(FrmRep.IC_IP) = INDEX_NUM("dorvolio_ic_ip", NEW_MAIN_ID, "")
             B_N.PerformClick()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.ER, MSG_KEY.ER_LOADING, ex.Message)

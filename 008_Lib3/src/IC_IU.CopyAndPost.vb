@@ -17,9 +17,9 @@ Partial Public Class IC_IU
             .Pro_Param.Add("")
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim DR As DataGridViewRow = .dgv.SelectedRows(0)
-                ' ARR_INDEX(24) must be set before B_N is clicked, so the click loads the chosen
+                ' ARR_INDEX(OFFSET.IC_IU) must be set before B_N is clicked, so the click loads the chosen
                 ' row.
-                ARR_INDEX(24) = INDEX_NUM("dorvolio_ic_iu", DR.Cells(0).Value, "")
+                ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", DR.Cells(0).Value, "")
                 B_N.PerformClick()
                 ' If the form held an existing document, the copied lines go into that document in
                 ' save mode. Otherwise they start a new one.
@@ -31,7 +31,7 @@ Partial Public Class IC_IU
                     M_SAVE.Tag = ""
                 End If
                 ClearCtrl({L_STATUS}, True)
-                ARR_INDEX(24) = -1
+                ARR_INDEX(OFFSET.IC_IU) = -1
                 Enable(True)
                 ' Actions that need a saved document stay disabled until the copy is saved.
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
@@ -43,7 +43,7 @@ Partial Public Class IC_IU
         T_ID.Text = "***NEW***"
         M_SAVE.Tag = ""
         ClearCtrl({L_STATUS}, True)
-        ARR_INDEX(24) = -1
+        ARR_INDEX(OFFSET.IC_IU) = -1
         Enable(True)
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
     End Sub
@@ -62,7 +62,7 @@ Partial Public Class IC_IU
                 ExecuteProcedue("DORVOLIO_PRO_POST_IC_IU_1", "P1", T_ID.Text.Trim, "P2", UID, "P3", -1, "P4", -1, "P5", -1)
                 MyLog(ModuleType.I, ActionType.C, T_ID.Text.Trim)
                 Loading_Message(MSG_TYPE.DONE, MSG_KEY.DONE, "Post")
-                ARR_INDEX(24) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim, "")
+                ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim, "")
                 B_N.PerformClick()
             Else
                 ''check permission
@@ -81,7 +81,7 @@ Partial Public Class IC_IU
                 ExecuteProcedue("DORVOLIO_PRO_POST_IC_IU_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 1)
                 MyLog(ModuleType.I, ActionType.I, T_ID.Text.Trim)
                 Loading_Message(MSG_TYPE.DONE, MSG_KEY.DONE, "Repost")
-                ARR_INDEX(24) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim, "")
+                ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim, "")
                 B_N.PerformClick()
             End If
         Catch ex As Exception
@@ -98,7 +98,7 @@ Partial Public Class IC_IU
             ExecuteProcedue("DORVOLIO_PRO_POST_IC_IU_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 0)
             MyLog(ModuleType.I, ActionType.U, T_ID.Text.Trim)
             Loading_Message(MSG_TYPE.DONE, MSG_KEY.DONE, "Delete Posted Transaction")
-            ARR_INDEX(24) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim, "")
+            ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim, "")
             B_N.PerformClick()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, ex.Message)
@@ -121,7 +121,7 @@ Partial Public Class IC_IU
                 .BringToFront()
                 .MdiParent = CustomModule.F
                 .Show()
-                ARR_INDEX(31) = INDEX_NUM("dorvolio_gl_je", dtb(0)(0), "")
+                ARR_INDEX(FrmRep.GL_JE) = INDEX_NUM("dorvolio_gl_je", dtb(0)(0), "")
                 .B_N.PerformClick()
             End With
         End If

@@ -212,9 +212,9 @@ Partial Public Class IC_IU
             Dim MyRow As DataGridViewRow = MyGRID.SelectedRows(0)
             Select Case CTRL
                 Case CTRL_KEYPRESS.T_ID
-                    ' ARR_INDEX(24) is set before B_N is clicked, so that click sees the new
+                    ' ARR_INDEX(OFFSET.IC_IU) is set before B_N is clicked, so that click sees the new
                     ' value.
-                    ARR_INDEX(24) = INDEX_NUM("dorvolio_ic_iu", MyRow.Cells(0).Value, "")
+                    ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", MyRow.Cells(0).Value, "")
                     B_N.PerformClick()
                     MyFrom.Close()
                 Case CTRL_KEYPRESS.T_ITE

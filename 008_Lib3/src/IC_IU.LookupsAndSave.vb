@@ -153,7 +153,7 @@ Partial Public Class IC_IU
         M_ATTACH.Image = Nothing
         BTN_GRID.Visible = False
         ' -1 clears the saved position, so a new document has no index until it is saved.
-        ARR_INDEX(24) = -1
+        ARR_INDEX(OFFSET.IC_IU) = -1
 
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_ATTACH, M_VIEW)
     End Sub
@@ -233,8 +233,8 @@ Partial Public Class IC_IU
                 MyLog(ModuleType.IC_IU, ActionType.Edit, T_ID.Text.Trim())
                 Loading_Message(MSG_TYPE.S, MSG_KEY.Edit, {"internal usage", str})
             End If
-            ' ARR_INDEX(24) is set to the saved document's index before B_N is clicked.
-            ARR_INDEX(24) = INDEX_NUM("dorvolio_ic_iu", str, "")
+            ' ARR_INDEX(OFFSET.IC_IU) is set to the saved document's index before B_N is clicked.
+            ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", str, "")
             B_N.PerformClick()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.E, MSG_KEY.ErrProgram, {ex.Message})
@@ -252,7 +252,7 @@ Partial Public Class IC_IU
                     UpdateTable("dorvolio_ic_iu", {"var_id", "=", T_ID.Text.Trim()}, {"var_status", "Deleted"})
                     MyLog(ModuleType.IC_IU, ActionType.Delete, T_ID.Text.Trim())
                     Loading_Message(MSG_TYPE.S, MSG_KEY.Delete, {"internal usage", T_ID.Text.Trim})
-                    ARR_INDEX(24) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim(), "")
+                    ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim(), "")
                     B_N.PerformClick()
                 End If
             End If

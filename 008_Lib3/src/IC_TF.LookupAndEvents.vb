@@ -178,8 +178,8 @@ Partial Public Class IC_TF
             Dim ROW As DataGridViewRow = DGV.SelectedRows(0)
             Select Case CTRL
                 Case CTRL_KEYPRESS.T_ID
-                    ' ARR_INDEX(23) is set before B_N is clicked so the click sees the chosen id.
-                    ARR_INDEX(23) = INDEX_NUM("dorvolio_ic_tf", ROW.Cells(0).Value, "")
+                    ' ARR_INDEX(OFFSET.IC_TF) is set before B_N is clicked so the click sees the chosen id.
+                    ARR_INDEX(OFFSET.IC_TF) = INDEX_NUM("dorvolio_ic_tf", ROW.Cells(0).Value, "")
                     B_N.PerformClick()
                     SHOW.Close()
                 Case CTRL_KEYPRESS.T_ITE

@@ -21,7 +21,7 @@ Partial Public Class IC_TF
                         ExecuteProcedue("DORVOLIO_PRO_POST_IC_TF_1", "P1", T_ID.Text.Trim, "P2", UID, "P3", -1, "P4", -1, "P5", -1)
                         MyLog(ModuleType.InventoryTransfer, ActionType.Post, T_ID.Text.Trim)
                         Loading_Message(MSG_TYPE.Done, MSG_KEY.Done_Post, "Post")
-                        ARR_INDEX(23) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim, "")
+                        ARR_INDEX(OFFSET.IC_TF) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim, "")
                         B_N.PerformClick()
                     End If
                 End If
@@ -51,7 +51,7 @@ Partial Public Class IC_TF
                         MyLog(ModuleType.InventoryTransfer, ActionType.RePost, T_ID.Text.Trim)
                         Loading_Message(MSG_TYPE.Done, MSG_KEY.Done_Post, "Repost")
                         ' Stores this transfer's index in slot 23 before B_N is clicked.
-                        ARR_INDEX(23) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim, "")
+                        ARR_INDEX(OFFSET.IC_TF) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim, "")
                         B_N.PerformClick()
                     End If
                 End If
@@ -71,7 +71,7 @@ Partial Public Class IC_TF
                     ExecuteProcedue("DORVOLIO_PRO_POST_IC_TF_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 0)
                     MyLog(ModuleType.InventoryTransfer, ActionType.PostDelete, T_ID.Text.Trim)
                     Loading_Message(MSG_TYPE.Done, MSG_KEY.Done_Post, "Delete Posted Transaction")
-                    ARR_INDEX(23) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim, "")
+                    ARR_INDEX(OFFSET.IC_TF) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
             End If

@@ -111,7 +111,7 @@ Partial Public Class IC_TF
         M_SAVE.Tag = ""
         M_ATTACH.Image = Nothing
         BTN_GRID.Visible = False
-        ARR_INDEX(23) = -1
+        ARR_INDEX(OFFSET.IC_TF) = -1
         ' Delete, print, attach and some copy and action items stay disabled while the transfer is
         ' unsaved.
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_ATTACH)
@@ -198,7 +198,7 @@ Partial Public Class IC_TF
             End If
 
             ' Stores the position of the saved transfer before B_N is clicked.
-            ARR_INDEX(23) = INDEX_NUM("dorvolio_ic_tf", ID)
+            ARR_INDEX(OFFSET.IC_TF) = INDEX_NUM("dorvolio_ic_tf", ID)
             B_N.PerformClick()
 
         Catch ex As Exception
@@ -217,7 +217,7 @@ Partial Public Class IC_TF
                     UpdateTable(TBL:="dorvolio_ic_tf", WHERE:={"var_id", "=", T_ID.Text.Trim()}, ARR:={"var_status", "Deleted"})
                     MyLog(ModuleType.INV_TRANS, ActionType.DELETE, T_ID.Text.Trim())
                     Loading_Message(MSG_TYPE.MSG, MSG_KEY.DeleteSuccess, {"transfer", T_ID.Text.Trim()})
-                    ARR_INDEX(23) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim())
+                    ARR_INDEX(OFFSET.IC_TF) = INDEX_NUM("dorvolio_ic_tf", T_ID.Text.Trim())
                     B_N.PerformClick()
                 End If
             End If
@@ -248,7 +248,7 @@ Partial Public Class IC_TF
             If .ShowDialog() = DialogResult.OK Then
                 ' Assumes the dialog returns OK only with a row selected.
                 Dim nRow As DataGridViewRow = .dgv.SelectedRows(0)
-                ARR_INDEX(23) = INDEX_NUM("dorvolio_ic_tf", nRow.Cells(0).Value)
+                ARR_INDEX(OFFSET.IC_TF) = INDEX_NUM("dorvolio_ic_tf", nRow.Cells(0).Value)
                 B_N.PerformClick()
                 ' If the transfer that was on screen before the copy exists, it keeps its ID and
                 ' saving updates it with the copied content. Otherwise the copy becomes a new
@@ -261,7 +261,7 @@ Partial Public Class IC_TF
                     M_SAVE.Tag = ""
                 End If
                 ClearCtrl({L_STATUS}, True)
-                ARR_INDEX(23) = -1
+                ARR_INDEX(OFFSET.IC_TF) = -1
                 Enable(True)
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
             End If
@@ -273,7 +273,7 @@ Partial Public Class IC_TF
         T_ID.Text = "***NEW***"
         M_SAVE.Tag = ""
         ClearCtrl({L_STATUS}, True)
-        ARR_INDEX(23) = -1
+        ARR_INDEX(OFFSET.IC_TF) = -1
         Enable(True)
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2)
     End Sub

@@ -32,9 +32,9 @@ Partial Public Class CB_CAC
                     .BringToFront()
                     .MdiParent = CustomClass.CustomModule.F
                     .Show()
-                    ' ARR_INDEX(31) is set before B_N is clicked, so the click works from the
+                    ' ARR_INDEX(FrmRep.GL_JE) is set before B_N is clicked, so the click works from the
                     ' journal entry found above.
-                    ARR_INDEX(31) = INDEX_NUM("dorvolio_gl_je", DT(0)(0))
+                    ARR_INDEX(FrmRep.GL_JE) = INDEX_NUM("dorvolio_gl_je", DT(0)(0))
                     .B_N.PerformClick()
                 End With
             End If

@@ -129,7 +129,7 @@ Partial Public Class CB_CAC
                         Dim _ROW As DataGridViewRow = .dgv.SelectedRows(0)
                         ' Stores the picked record's position in slot 30, then runs the Next
                         ' button's handler.
-                        ARR_INDEX(30) = INDEX_NUM("dorvolio_cb_cac", _ROW.Cells(0).Value, "")
+                        ARR_INDEX(FrmRep.FrmCBCAC) = INDEX_NUM("dorvolio_cb_cac", _ROW.Cells(0).Value, "")
                         B_N.PerformClick()
                     End If
                 End With

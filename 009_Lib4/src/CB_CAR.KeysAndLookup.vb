@@ -183,8 +183,8 @@ Partial Public Class CB_CAR
             Dim I As DataGridViewRow = DGV.SelectedRows(0)
             Select Case CTRL
                 Case CTRL_KEYPRESS.T_ID
-                    ' ARR_INDEX(29) is set before B_N is clicked, and the list is closed last.
-                    ARR_INDEX(29) = INDEX_NUM("dorvolio_cb_car", I.Cells(0).Value, 1)
+                    ' ARR_INDEX(OFFSET.CB_CAR) is set before B_N is clicked, and the list is closed last.
+                    ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", I.Cells(0).Value, 1)
                     B_N.PerformClick()
                     _Form.Close()
                 Case CTRL_KEYPRESS.T_PER_ID

@@ -24,7 +24,7 @@ Partial Public Class CB_CAR
                         Loading_Message(MSG_TYPE.PRO_MSG, MSG_KEY.PRO_MSG_SUCCESSFUL_MESSAGE, New String() {"Posting"})
                         ' Slot 29 is set to this request before B_N is clicked, so the screen
                         ' reloads the same record. Keep the two lines in this order.
-                        ARR_INDEX(29) = INDEX_NUM("dorvolio_cb_car", T_ID.Text.Trim, 1)
+                        ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", T_ID.Text.Trim, 1)
                         B_N.PerformClick()
                         ' This records success in the form-level DR field; the form's own
                         ' DialogResult is not changed.
@@ -77,7 +77,7 @@ Partial Public Class CB_CAR
                         ExecuteProcedue("DORVOLIO_PRO_POST_CB_CAR_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 1)
                         MyLog(ModuleType.CB_CAR, ActionType.RePosting, T_ID.Text.Trim)
                         Loading_Message(MSG_TYPE.PRO_MSG, MSG_KEY.PRO_MSG_SUCCESSFUL_MESSAGE, New String() {"Repost"})
-                        ARR_INDEX(29) = INDEX_NUM("dorvolio_cb_car", T_ID.Text.Trim, 1)
+                        ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", T_ID.Text.Trim, 1)
                         B_N.PerformClick()
                         DR = DialogResult.OK
                     End If
@@ -101,7 +101,7 @@ Partial Public Class CB_CAR
                     ExecuteProcedue("DORVOLIO_PRO_POST_CB_CAR_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 0)
                     MyLog(ModuleType.CB_CAR, ActionType.Delete_Posting, T_ID.Text.Trim)
                     Loading_Message(MSG_TYPE.PRO_MSG, MSG_KEY.PRO_MSG_SUCCESSFUL_MESSAGE, New String() {"Delete Posted Transaction"})
-                    ARR_INDEX(29) = INDEX_NUM("dorvolio_cb_car", T_ID.Text.Trim, 1)
+                    ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", T_ID.Text.Trim, 1)
                     B_N.PerformClick()
                     DR = DialogResult.OK
                 End If
@@ -127,7 +127,7 @@ Partial Public Class CB_CAR
                 .Show()
                 ' Slot 31 is the journal screen's position. It must be set before its B_N click so
                 ' that screen loads this journal.
-                ARR_INDEX(31) = INDEX_NUM("dorvolio_gl_je", DT(0)(0), "")
+                ARR_INDEX(FrmRep.GL_JE) = INDEX_NUM("dorvolio_gl_je", DT(0)(0), "")
                 .B_N.PerformClick()
             End With
 
@@ -241,7 +241,7 @@ Partial Public Class CB_CAR
                     ' The OK branch assumes the dialog has a selected row. SelectedRows(0) throws
                     ' when none is selected.
                     Dim DR As DataGridViewRow = .dgv.SelectedRows(0)
-                    ARR_INDEX(29) = INDEX_NUM("dorvolio_cb_car", DR.Cells(0).Value, 1)
+                    ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", DR.Cells(0).Value, 1)
                     B_N.PerformClick()
                 End If
             End With

@@ -78,7 +78,7 @@ Partial Public Class CB_CAR
         Clear()
         T_ID.Text = "***NEW***"
         M_SAVE.Tag = "" : M_ATTACH.Image = Nothing
-        ARR_INDEX(29) = -1
+        ARR_INDEX(OFFSET.CB_CAR) = -1
         C_TYPE.SelectedIndex = 0
         Me.MyCurrency(2)
     End Sub
@@ -197,7 +197,7 @@ Partial Public Class CB_CAR
             .Pro_Param.Add("")
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim ROW As DataGridViewRow = .dgv.SelectedRows(0)
-                ARR_INDEX(29) = INDEX_NUM("dorvolio_cb_car", ROW.Cells(0).Value, "")
+                ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", ROW.Cells(0).Value, "")
                 B_N.PerformClick()
                 If Exist("dorvolio_cb_car", "var_id", {"var_id", "=", SRC}, {"cash advance request", SRC}, False) Then
                     M_SAVE.Tag = "Save" : T_ID.Text = SRC
@@ -205,7 +205,7 @@ Partial Public Class CB_CAR
                     T_ID.Text = "***NEW***" : M_SAVE.Tag = ""
                 End If
                 ClearCtrl({L_STATUS, L_STATUS_PMT}, True)
-                ARR_INDEX(29) = -1
+                ARR_INDEX(OFFSET.CB_CAR) = -1
                 Enable(True)
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW)
             End If
@@ -216,7 +216,7 @@ Partial Public Class CB_CAR
     Public Sub Click_Copy_To()
         T_ID.Text = "***NEW***" : M_SAVE.Tag = ""
         ClearCtrl({L_STATUS, L_STATUS_PMT}, True)
-        ARR_INDEX(29) = -1
+        ARR_INDEX(OFFSET.CB_CAR) = -1
         Enable(True)
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW)
     End Sub
