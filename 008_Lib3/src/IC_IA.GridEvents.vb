@@ -7,23 +7,23 @@ Partial Public Class IC_IA
         ' The lookup list is the child form named SHOW. Each branch closes it once its pick is
         ' applied.
         Dim SHOW As Form = TryCast(Controls("SHOW"), Form)
-        Dim D As CustomDataGridView = TryCast(sender, CustomDataGridView)
-        Dim ROWS As DataGridViewRow
+        Dim LookupGrid As CustomDataGridView = TryCast(sender, CustomDataGridView)
+        Dim Picked As DataGridViewRow
         ' Nothing happens unless a row is selected in the lookup list, and only the first selected
         ' row is used.
-        If D.SelectedRows.Count > 0 Then
-            ROWS = D.SelectedRows(0)
+        If LookupGrid.SelectedRows.Count > 0 Then
+            Picked = LookupGrid.SelectedRows(0)
             Select Case CTRL
                 Case Is = CTRL_KEYPRESS.TXT_S
                     ' ARR_INDEX(OFFSET.IC_IA) must be set before B_N is clicked, because B_N runs
                     ' immediately.
-                    ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", ROWS.Cells(0).Value, "")
+                    ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", Picked.Cells(0).Value, "")
                     B_N.PerformClick()
                     SHOW.Close()
                 Case Is = CTRL_KEYPRESS.DGV
                     With DGV.Rows(DGV.CurrentCell.RowIndex)
-                        .Cells("Item Id").Value = ROWS.Cells(0).Value
-                        .Cells("Item Name").Value = ROWS.Cells(1).Value
+                        .Cells("Item Id").Value = Picked.Cells(0).Value
+                        .Cells("Item Name").Value = Picked.Cells(1).Value
                         ' The unit is taken from the first entry of the item's default unit and
                         ' price list.
                         Dim ITEM As List(Of Object) = MyDefUomAndPrice(.Cells("Item Id").Value, "")
@@ -51,31 +51,31 @@ Partial Public Class IC_IA
                         SHOW.Close()
                     End With
                 Case Is = CTRL_KEYPRESS.T_TYPE
-                    DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Adjustment Type").Value = ROWS.Cells(0).Value
+                    DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Adjustment Type").Value = Picked.Cells(0).Value
                     SHOW.Close()
                 Case Is = CTRL_KEYPRESS.T_CLA
-                    T_CLA.Text = ROWS.Cells(0).Value
-                    T_CLA_NAME.Text = ROWS.Cells(1).Value
+                    T_CLA.Text = Picked.Cells(0).Value
+                    T_CLA_NAME.Text = Picked.Cells(1).Value
                     SHOW.Close()
                 Case Is = CTRL_KEYPRESS.LOCID
                     With DGV.Rows(DGV.CurrentCell.RowIndex)
-                        .Cells("Location Id").Value = ROWS.Cells(0).Value
+                        .Cells("Location Id").Value = Picked.Cells(0).Value
                         SHOW.Close()
                     End With
                 Case Is = CTRL_KEYPRESS.CLAID
                     With DGV.Rows(DGV.CurrentCell.RowIndex)
-                        .Cells("Class Id").Value = ROWS.Cells(0).Value
+                        .Cells("Class Id").Value = Picked.Cells(0).Value
                         SHOW.Close()
                     End With
                 Case Is = CTRL_KEYPRESS.UOMID
                     With DGV.Rows(DGV.CurrentCell.RowIndex)
-                        .Cells("Uom Id").Value = ROWS.Cells(0).Value
+                        .Cells("Uom Id").Value = Picked.Cells(0).Value
                         SHOW.Close()
                     End With
                 Case Is = CTRL_KEYPRESS.LOTID
                     With DGV.Rows(DGV.CurrentCell.RowIndex)
-                        .Cells("Lot").Value = ROWS.Cells(0).Value
-                        .Cells("Lot Number").Value = ROWS.Cells(1).Value
+                        .Cells("Lot").Value = Picked.Cells(0).Value
+                        .Cells("Lot Number").Value = Picked.Cells(1).Value
                         SHOW.Close()
                     End With
             End Select
@@ -90,8 +90,8 @@ Partial Public Class IC_IA
                     Case Is = "inventory adjustment"
                         ' In inventory adjustment mode, Enter on column 7 or 8 moves to the first
                         ' cell of the last row.
-                        Dim c() As Integer = {7, 8}
-                        If c.Contains(DGV.CurrentCell.ColumnIndex) Then
+                        Dim QtyCostColumns() As Integer = {7, 8}
+                        If QtyCostColumns.Contains(DGV.CurrentCell.ColumnIndex) Then
                             If DGV.RowCount > 0 Then
                                 DGV.CurrentCell = DGV.Rows(DGV.RowCount - 1).Cells(0)
                             Else

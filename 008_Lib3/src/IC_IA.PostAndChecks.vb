@@ -84,10 +84,10 @@ Partial Public Class IC_IA
         Dim T As DataTable = GetTable("dorvolio_ic_ia T", "COALESCE(T.int_jid, 0)", Nothing, {"T.var_id", "=", T_ID.Text.Trim, "AND", "T.var_status", "=", "Posted"}, Nothing, Nothing)
         If T.Rows.Count > 0 Then
             Dim FRM = GetChild("GL_JE", "GL_JE")
-            Dim O As CustomClass.GL_JE = Nothing
+            Dim Journal As CustomClass.GL_JE = Nothing
             ' An open GL_JE child is reused instead of opening a second one.
-            If IsNothing(FRM) = True Then O = New CustomClass.GL_JE Else O = FRM
-            With O
+            If IsNothing(FRM) = True Then Journal = New CustomClass.GL_JE Else Journal = FRM
+            With Journal
                 .BringToFront()
                 .MdiParent = CustomClass.CustomModule.F
                 .Show()
@@ -112,8 +112,8 @@ Partial Public Class IC_IA
         DGV.EndEdit() : DGV.Select()
         Dim DT As DataTable, E As DataGridViewCell
         ' Only item cells that are not empty are sent in the IN list.
-        Dim A As String() = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso Not IsNothing(R1.Cells(0).Value) Select CStr(R1.Cells(0).Value)).ToArray
-        DT = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", Nothing, {"tin_inactive", "=", 0, "AND", "var_id", "IN", A}, Nothing, Nothing)
+        Dim ItemIds As String() = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso Not IsNothing(R1.Cells(0).Value) Select CStr(R1.Cells(0).Value)).ToArray
+        DT = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", Nothing, {"tin_inactive", "=", 0, "AND", "var_id", "IN", ItemIds}, Nothing, Nothing)
         ' A primary key is needed for Rows.Find.
         DT.PrimaryKey = {DT.Columns(0)}
         E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find(R1.Cells(0).Value) Is Nothing Select R1.Cells(0)).FirstOrDefault
@@ -121,7 +121,7 @@ Partial Public Class IC_IA
         If System_EnableLotNumber Then
             ' Only batches with a non-zero lot are loaded. The key order is item, location, lot,
             ' and the Find below must follow the same order.
-            DT = GetTable("dorvolio_sl_ic_batch", "var_itemid, var_locid, COALESCE(int_lotid, 0) AS `int_lotid`", Nothing, {"COALESCE(int_lotid, 0)", "<>", "0", "AND", "var_itemid", "IN", A}, Nothing, "var_itemid, var_locid, COALESCE(int_lotid, 0)")
+            DT = GetTable("dorvolio_sl_ic_batch", "var_itemid, var_locid, COALESCE(int_lotid, 0) AS `int_lotid`", Nothing, {"COALESCE(int_lotid, 0)", "<>", "0", "AND", "var_itemid", "IN", ItemIds}, Nothing, "var_itemid, var_locid, COALESCE(int_lotid, 0)")
             DT.PrimaryKey = {DT.Columns(0), DT.Columns(1), DT.Columns(2)}
             E = (From R1 As DataGridViewRow In DGV.Rows Where Not R1.IsNewRow AndAlso DT.Rows.Find({R1.Cells(0).Value, R1.Cells(6).Value, R1.Cells(10).Value}) Is Nothing Select R1.Cells(11)).FirstOrDefault
             If IsNothing(E) = False Then Loading_Message(MSG_TYPE.WARNING, MSG_KEY.VALID, "Lot Number") : DGV.CurrentCell = E : Return True

@@ -274,7 +274,7 @@ Partial Public Class IC_IA
 #Region "Copy Dialog"
 
     Public Sub Click_Copy_From()
-        Dim MyTemp As String = T_ID.Text.Trim
+        Dim CurrentId As String = T_ID.Text.Trim
         Using T As New DIALOG
         With T
             .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_IC_IA"
@@ -287,9 +287,9 @@ Partial Public Class IC_IA
                 ARR_INDEX(OFFSET.IC_IA) = INDEX_NUM("dorvolio_ic_ia", CStr(Row.Cells(0).Value), "")
                 B_N.PerformClick()
                 'check
-                If Exist("dorvolio_ic_ia", "var_id", New Object() {"var_id", "=", MyTemp}, New String() {"inventory adjustment", MyTemp}, False) Then
+                If Exist("dorvolio_ic_ia", "var_id", New Object() {"var_id", "=", CurrentId}, New String() {"inventory adjustment", CurrentId}, False) Then
                     M_SAVE.Tag = "Save"
-                    T_ID.Text = MyTemp
+                    T_ID.Text = CurrentId
                 Else
                     T_ID.Text = "***NEW***"
                     M_SAVE.Tag = ""

@@ -73,11 +73,11 @@ Partial Public Class IC_IA
             ' Only a Yes result counts as accepted; any other close leaves the fields unchanged.
             If .ShowDialog() = System.Windows.Forms.DialogResult.Yes Then
                 With .DGV
-                    Dim role As DataGridViewRow = .Rows(.CurrentCell.RowIndex)
+                    Dim ClassRow As DataGridViewRow = .Rows(.CurrentCell.RowIndex)
 
                     ' Reloads the chosen id and requires tin_inactive to be 0 or null, so an
                     ' inactive class fills nothing.
-                    Dim dt As DataTable = GetTable("dorvolio_mt_cla", "var_id, COALESCE(var_name, '')", Nothing, New Object() {"var_id", "=", role.Cells(0).Value, "AND", "COALESCE(tin_inactive, 0)", "=", 0}, Nothing, Nothing)
+                    Dim dt As DataTable = GetTable("dorvolio_mt_cla", "var_id, COALESCE(var_name, '')", Nothing, New Object() {"var_id", "=", ClassRow.Cells(0).Value, "AND", "COALESCE(tin_inactive, 0)", "=", 0}, Nothing, Nothing)
 
                     If dt.Rows.Count > 0 Then
                         If IsNothing(rr) Then

@@ -257,13 +257,13 @@ Partial Public Class IC_ICUOM
         End If
     End Sub
     Public Sub DGV_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellContentDoubleClick, DGV.CellContentClick
-        Dim flag As Boolean
+        Dim CommitEdit As Boolean
         Select Case e.ColumnIndex
-            Case 11 : flag = True
+            Case 11 : CommitEdit = True
         End Select
         ' Column 11's edit is committed on click instead of when the cell is left, so
         ' CellValueChanged fires right away.
-        If flag = True Then DGV.EndEdit()
+        If CommitEdit = True Then DGV.EndEdit()
     End Sub
     Public Sub IC_ICUOM_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MyIcon(Me)
@@ -273,12 +273,12 @@ Partial Public Class IC_ICUOM
             Dim R As DataGridViewRow = DGV.Rows(e.RowIndex)
             ' The To columns show on-hand quantity for the target location, item and unit. Every
             ' other column, including shared ones, shows it for the source side.
-            Dim A As String = DGV.Columns(e.ColumnIndex).Name : Dim IsBool As Boolean
+            Dim A As String = DGV.Columns(e.ColumnIndex).Name : Dim IsToColumn As Boolean
             Select Case A
-                Case "To Location Id", "To Item Id", "To Uom Id" : IsBool = True
-                Case "To Item Name" : IsBool = True
+                Case "To Location Id", "To Item Id", "To Uom Id" : IsToColumn = True
+                Case "To Item Name" : IsToColumn = True
             End Select
-            If IsBool = True Then
+            If IsToColumn = True Then
                 Dim _loc_id As String = NullOK(R.Cells("To Location Id").Value)
                 Dim _item_id As String = NullOK(R.Cells("To Item Id").Value)
                 Dim _uom_id As String = NullOK(R.Cells("To Uom Id").Value)

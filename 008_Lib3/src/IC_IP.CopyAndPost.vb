@@ -251,11 +251,11 @@ Partial Public Class IC_IP
 
         If dtb.Rows.Count > 0 Then
             Dim F As Form = GetChild("GL_JE", "GL_JE")
-            Dim _Ob1 As GL_JE = Nothing
+            Dim Journal As GL_JE = Nothing
             ' An open journal entry window is reused rather than opening a second one.
-            If IsNothing(F) Then _Ob1 = New GL_JE Else _Ob1 = F
+            If IsNothing(F) Then Journal = New GL_JE Else Journal = F
 
-            With _Ob1
+            With Journal
                 .BringToFront()
                 ' The form is made a child of the main window before it is shown.
                 .MdiParent = CustomModule.F

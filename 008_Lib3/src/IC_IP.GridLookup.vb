@@ -18,8 +18,8 @@ Partial Public Class IC_IP
             ' through to EndEdit and Select.
             Select Case If(sender Is BTN_GRID, BTN_GRID.Tag, BTN_GRID_1.Tag)
                 Case "Lot Number"
-                    Dim w = New CustomClass.DIALOG
-                    With w
+                    Dim Dia = New CustomClass.DIALOG
+                    With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_LOT"
                         ' Lot lookup is filtered by the current lot number, location and item of
                         ' the row.
@@ -36,11 +36,11 @@ Partial Public Class IC_IP
                             row.Cells("Lot Number").Value = r.Cells(1).Value
                         End If
                     End With
-                    w.Dispose()
+                    Dia.Dispose()
 
                 Case "Item Id"
-                    Dim w = New CustomClass.DIALOG
-                    With w
+                    Dim Dia = New CustomClass.DIALOG
+                    With Dia
                         ' With Pro_AddNew set, a Yes result means the user chose to add a new
                         ' record.
                         .Pro_AddNew = True
@@ -56,8 +56,8 @@ Partial Public Class IC_IP
                                 row.Cells("Item Name").Value = r.Cells(1).Value
                                 ' Only element 0 of the returned list is used here, as the unit of
                                 ' measure.
-                                Dim array As List(Of Object) = MyDefUomAndPrice(row.Cells("Item Id").Value, "")
-                                row.Cells("Uom Id").Value = array(0)
+                                Dim DefUom As List(Of Object) = MyDefUomAndPrice(row.Cells("Item Id").Value, "")
+                                row.Cells("Uom Id").Value = DefUom(0)
                                 ' The first row takes its class from T_CLA. Later rows copy
                                 ' location and class from the row above. In both cases, a value
                                 ' already in the cell is kept.
@@ -66,9 +66,9 @@ Partial Public Class IC_IP
                                 Else
                                     ' row is the current row, so this is the row directly above
                                     ' it.
-                                    Dim rowOLd = dgv.Rows(dgv.CurrentCell.RowIndex - 1)
-                                    If NullOK(row.Cells("Location Id").Value) = "" Then row.Cells("Location Id").Value = rowOLd.Cells("Location Id").Value
-                                    If NullOK(row.Cells("Class Id").Value) = "" Then row.Cells("Class Id").Value = rowOLd.Cells("Class Id").Value
+                                    Dim PrevRow = dgv.Rows(dgv.CurrentCell.RowIndex - 1)
+                                    If NullOK(row.Cells("Location Id").Value) = "" Then row.Cells("Location Id").Value = PrevRow.Cells("Location Id").Value
+                                    If NullOK(row.Cells("Class Id").Value) = "" Then row.Cells("Class Id").Value = PrevRow.Cells("Class Id").Value
                                 End If
                             Case DialogResult.Yes
                                 ' True here and False in the Uom case are the only difference
@@ -76,11 +76,11 @@ Partial Public Class IC_IP
                                 MyAddNewItem(True, row)
                         End Select
                     End With
-                    w.Dispose()
+                    Dia.Dispose()
 
                 Case "Account Id"
-                    Dim w = New CustomClass.DIALOG
-                    With w
+                    Dim Dia = New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                         .Pro_Param.Add(row.Cells("Account Id").Value)
@@ -95,7 +95,7 @@ Partial Public Class IC_IP
                                 MyAddNewAccount(row)
                         End Select
                     End With
-                    w.Dispose()
+                    Dia.Dispose()
 
                 Case "Description"
                     ' Trailing spaces are trimmed going in and coming out. Cancelling leaves the
@@ -106,8 +106,8 @@ Partial Public Class IC_IP
                     f.Dispose()
 
                 Case "Location Id"
-                    Dim w = New CustomClass.DIALOG
-                    With w
+                    Dim Dia = New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
                         .Pro_Param.Add(row.Cells("Location Id").Value)
@@ -121,11 +121,11 @@ Partial Public Class IC_IP
                                 MyAddNewLocation(row)
                         End Select
                     End With
-                    w.Dispose()
+                    Dia.Dispose()
 
                 Case "Class Id"
-                    Dim w = New CustomClass.DIALOG
-                    With w
+                    Dim Dia = New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
                         .Pro_Param.Add(row.Cells("Class Id").Value)
@@ -139,12 +139,12 @@ Partial Public Class IC_IP
                                 MyAddNewClass(row)
                         End Select
                     End With
-                    w.Dispose()
+                    Dia.Dispose()
 
 
                 Case "Uom Id"
-                    Dim w = New CustomClass.DIALOG
-                    With w
+                    Dim Dia = New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
 
@@ -159,7 +159,7 @@ Partial Public Class IC_IP
                                 MyAddNewItem(False, row)
                         End Select
                     End With
-                    w.Dispose()
+                    Dia.Dispose()
 
                 ' The Type list is shown as an embedded SHOW form rather than a modal dialog. Exit
                 ' Sub below skips EndEdit and Select, so focus stays in the popup until a choice

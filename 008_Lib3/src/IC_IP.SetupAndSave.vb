@@ -153,8 +153,8 @@ Partial Public Class IC_IP
                     If dt.Rows.Count > 0 Then
                         rr.Cells("Item Id").Value = dt(0)(0)
                         rr.Cells("Item Name").Value = dt(0)(1)
-                        Dim ds1 As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
-                        rr.Cells("Uom Id").Value = ds1(0)
+                        Dim DefUom As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
+                        rr.Cells("Uom Id").Value = DefUom(0)
 
                         ' The first line defaults its class from the header class. Later lines
                         ' copy location and class from the line above, but only into empty cells.
@@ -165,13 +165,13 @@ Partial Public Class IC_IP
                         Else
                             ' The row above is found from the current cell of the grid on the
                             ' selected tab, so rr is expected to be the current row of that grid.
-                            Dim dgv_0 As DataGridView = If(TC.SelectedIndex = 0, DGV1, DGV2)
-                            Dim rr_0 As DataGridViewRow = dgv_0.Rows(dgv_0.CurrentCell.RowIndex - 1)
+                            Dim Grid As DataGridView = If(TC.SelectedIndex = 0, DGV1, DGV2)
+                            Dim PrevRow As DataGridViewRow = Grid.Rows(Grid.CurrentCell.RowIndex - 1)
                             If NullOK(rr.Cells("Location Id").Value) = "" Then
-                                rr.Cells("Location Id").Value = rr_0.Cells("Location Id").Value
+                                rr.Cells("Location Id").Value = PrevRow.Cells("Location Id").Value
                             End If
                             If NullOK(rr.Cells("Class Id").Value) = "" Then
-                                rr.Cells("Class Id").Value = rr_0.Cells("Class Id").Value
+                                rr.Cells("Class Id").Value = PrevRow.Cells("Class Id").Value
                             End If
                         End If
                     End If

@@ -42,17 +42,17 @@ Partial Public Class IC_IU
         Dt = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", , {"tin_inactive", "=", 0, "AND", "var_id", "IN", ItemID})
         Dt.PrimaryKey = {Dt.Columns(0)}
 
-        Dim Row As DataGridViewCell
+        Dim Cell As DataGridViewCell
         ' The first line with no lot whose item has a nonzero lot flag.
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
                AndAlso IsNothing(DRow.Cells("Lot").Value) _
                AndAlso CBool(Dt.Rows.Find(DRow.Cells("Item Id").Value)(1)) = True _
                Select DRow.Cells("Lot")).FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Item")
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
             Return True
         End If
 
@@ -62,51 +62,51 @@ Partial Public Class IC_IU
             DtLot.PrimaryKey = {DtLot.Columns(0), DtLot.Columns(1), DtLot.Columns(2)}
 
             ' With lot numbers enabled, every line needs a lot, whatever its item's flag.
-            Row = (From DRow As DataGridViewRow In DGV.Rows _
+            Cell = (From DRow As DataGridViewRow In DGV.Rows _
                    Where Not DRow.IsNewRow _
                    AndAlso IsNothing(DRow.Cells("Lot").Value) _
                    Select DRow.Cells("Lot")) _
                   .FirstOrDefault
 
-            If Not IsNothing(Row) Then
+            If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Lot Number")
-                DGV.CurrentCell = Row
+                DGV.CurrentCell = Cell
                 Return True
             End If
         End If
 
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
                AndAlso IsNothing(DRow.Cells("Usage Type").Value) _
                Select DRow.Cells("Usage Type")) _
               .FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Usage Type")
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
             Return True
         End If
 
         Dt = GetTable("dorvolio_mt_loc", "var_id", , {"tin_inactive", "=", 0})
         Dt.PrimaryKey = {Dt.Columns(0)}
 
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
                AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Location Id").Value)) _
                Select DRow.Cells("Location Id")) _
               .FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Location")
 
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
             Return True
         End If
 
         Dt = GetTable("dorvolio_mt_cla", "var_id", , {"tin_inactive", "=", 0})
         Dt.PrimaryKey = {Dt.Columns(0)}
 
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
                AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Class Id").Value)) _
                AndAlso SysClass(NullOK(DRow.Cells("Class Id").Value)) _
@@ -114,10 +114,10 @@ Partial Public Class IC_IU
               .FirstOrDefault
 
         ' An unmatched class only blocks the save when SysClass returns True for the cell value.
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Class")
 
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
             Return True
         End If
 
@@ -125,29 +125,29 @@ Partial Public Class IC_IU
         Dt.PrimaryKey = {Dt.Columns(0), Dt.Columns(1)}
 
         ' The unit must be defined for that same item, so the key is the pair (item, unit).
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
                AndAlso IsNothing(Dt.Rows.Find({DRow.Cells("Item Id").Value, DRow.Cells("Uom Id").Value})) _
                Select DRow.Cells("Uom Id")) _
               .FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Unit of Measure")
 
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
             Return True
         End If
 
         ' Only values below zero are rejected, so zero passes. CInt of an empty cell gives 0, so a
         ' blank quantity also passes.
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
                            Where Not DRow.IsNewRow _
                            AndAlso CInt(DRow.Cells("Quantity").Value) < 0 _
                            Select DRow.Cells("Quantity")).FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             MsgBox("You cannot input negative quantity.", MsgBoxStyle.Exclamation, AppMsg)
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
 
             Return True
         End If
@@ -155,19 +155,19 @@ Partial Public Class IC_IU
         Dt = GetTable("dorvolio_mt_acc", "var_id", , {"tin_inactive", "=", 0})
         Dt.PrimaryKey = {Dt.Columns(0)}
 
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
                Where Not DRow.IsNewRow _
                AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Usage Acc. Id").Value)) _
                Select DRow.Cells("Usage Acc. Id")) _
               .FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             ' As with class, an unmatched account only blocks the save when SysClass returns True
             ' for it.
-            If SysClass(NullOK(Row.Value)) Then
+            If SysClass(NullOK(Cell.Value)) Then
                 Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Account")
 
-                DGV.CurrentCell = Row
+                DGV.CurrentCell = Cell
                 Return True
             End If
         End If
@@ -183,30 +183,30 @@ Partial Public Class IC_IU
             Dt = GetTable("dorvolio_mt_ite", "var_id", , {"tin_inactive", "=", 0})
             Dt.PrimaryKey = {Dt.Columns(0)}
 
-            Row = (From DRow As DataGridViewRow In DR _
+            Cell = (From DRow As DataGridViewRow In DR _
                     Where IsNothing(Dt.Rows.Find(DRow.Cells("Apply to Item Id").Value)) _
                     Select DRow.Cells("Apply to Item Id")) _
                   .FirstOrDefault
 
-            If Not IsNothing(Row) Then
+            If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Apply to Item")
 
-                DGV.CurrentCell = Row
+                DGV.CurrentCell = Cell
                 Return True
             End If
 
             Dt = GetTable("dorvolio_sys_add_cost", "var_id", , {"tin_inactive", "=", 0})
             Dt.PrimaryKey = {Dt.Columns(0)}
 
-            Row = (From DRow As DataGridViewRow In DR _
+            Cell = (From DRow As DataGridViewRow In DR _
                     Where IsNothing(Dt.Rows.Find(DRow.Cells("Apply to AC Id").Value)) _
                     Select DRow.Cells("Apply to AC Id")) _
                   .FirstOrDefault
 
-            If Not IsNothing(Row) Then
+            If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Apply to Additional Costing")
 
-                DGV.CurrentCell = Row
+                DGV.CurrentCell = Cell
                 Return True
             End If
 
@@ -219,15 +219,15 @@ Partial Public Class IC_IU
             Dt = GetTable("dorvolio_sl_ic_batch", "var_locid, var_itemid, COALESCE(int_batchno, '')", , {"dou_qty", ">", 0, "AND", "var_itemid", "IN", ItemIDinBatch})
             Dt.PrimaryKey = {Dt.Columns(0), Dt.Columns(1), Dt.Columns(2)}
 
-            Row = (From DRow As DataGridViewRow In DR _
+            Cell = (From DRow As DataGridViewRow In DR _
                     Where IsNothing(Dt.Rows.Find({DRow.Cells("Apply to Location Id").Value, DRow.Cells("Apply to Item Id").Value, DRow.Cells("Apply to Batch No").Value})) _
                     Select DRow.Cells("Apply to Batch No")) _
                   .FirstOrDefault
 
-            If Not IsNothing(Row) Then
+            If Not IsNothing(Cell) Then
                 Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Batch No")
 
-                DGV.CurrentCell = Row
+                DGV.CurrentCell = Cell
                 Return True
             End If
         End If
@@ -253,16 +253,16 @@ Partial Public Class IC_IU
         Dt = GetTable("dorvolio_jc_job T1", "T1.var_id", , {"T1.var_status", "<>", "Deleted"})
         Dt.PrimaryKey = {Dt.Columns(0)}
 
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
             Where Not DRow.IsNewRow AndAlso NullOK(DRow.Cells("Job No.").Value) <> "" _
             AndAlso IsNothing(Dt.Rows.Find(DRow.Cells("Job No.").Value)) _
             Select DRow.Cells("Job No.")) _
               .FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Job")
 
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
             Return True
         End If
 
@@ -270,16 +270,16 @@ Partial Public Class IC_IU
         Dt = GetTable("dorvolio_jc_job_2 T1", "T1.var_jobid, COALESCE(T1.int_taskid, ''), COALESCE(T1.int_planline, ''), COALESCE(T1.var_type, ''), COALESCE(T1.var_itemid, '')", , {"T1.var_type", "IN", {"Item", "Text"}.ToArray})
         Dt.PrimaryKey = {Dt.Columns(0), Dt.Columns(1), Dt.Columns(2)}
 
-        Row = (From DRow As DataGridViewRow In DGV.Rows _
+        Cell = (From DRow As DataGridViewRow In DGV.Rows _
             Where Not DRow.IsNewRow AndAlso NullOK(DRow.Cells("Job Planning Line No.").Value) <> "" _
             AndAlso IsNothing(Dt.Rows.Find({DRow.Cells("Job No.").Value, DRow.Cells("Job Task No.").Value, DRow.Cells("Job Planning Line No.").Value})) _
             Select DRow.Cells("Job Planning Line No.")) _
               .FirstOrDefault
 
-        If Not IsNothing(Row) Then
+        If Not IsNothing(Cell) Then
             Loading_Message(MSG_TYPE.Invalid, MSG_KEY.Blank, "Job Planning Line")
 
-            DGV.CurrentCell = Row
+            DGV.CurrentCell = Cell
             Return True
         End If
 

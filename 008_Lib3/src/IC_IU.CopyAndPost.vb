@@ -56,9 +56,9 @@ Partial Public Class IC_IU
                 ''check permission
                 If MyPermission(FrmRep.MyFrm, Permission.C_POST, UCase(Me.Name)) = True Then Exit Sub
                 If Exist("dorvolio_ic_iu", "var_status", {"var_status", "=", "Open", "AND", "var_id", "=", T_ID.Text.Trim}) = False Then Exit Sub
-                If SysLockPeriod(mlock_date, T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
+                If SysLockPeriod(DocName, T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
                 If SysNegativeMsg("IC-IU", T_ID.Text.Trim, "POST") = True Then Exit Sub
-                If Loading_Message(MSG_TYPE.CONFIRM, MSG_KEY.POST, mlock_date, T_ID.Text.Trim) = False Then Exit Sub
+                If Loading_Message(MSG_TYPE.CONFIRM, MSG_KEY.POST, DocName, T_ID.Text.Trim) = False Then Exit Sub
                 ExecuteProcedue("DORVOLIO_PRO_POST_IC_IU_1", "P1", T_ID.Text.Trim, "P2", UID, "P3", -1, "P4", -1, "P5", -1)
                 MyLog(ModuleType.I, ActionType.C, T_ID.Text.Trim)
                 Loading_Message(MSG_TYPE.DONE, MSG_KEY.DONE, "Post")
@@ -68,9 +68,9 @@ Partial Public Class IC_IU
                 ''check permission
                 If MyPermission(FrmRep.MyFrm, Permission.C_REPOST, UCase(Me.Name)) = True Then Exit Sub
                 If Exist("dorvolio_ic_iu", "var_status", {"var_status", "=", "Posted", "AND", "var_id", "=", T_ID.Text.Trim}) = False Then Exit Sub
-                If SysLockPeriod(mlock_date, T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
+                If SysLockPeriod(DocName, T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
                 If Permission_Save(C_TYPE.Text.Trim, "REPOST") = True Then Exit Sub
-                If Loading_Message(MSG_TYPE.CONFIRM, MSG_KEY.REPOST, mlock_date, T_ID.Text.Trim) = False Then Exit Sub
+                If Loading_Message(MSG_TYPE.CONFIRM, MSG_KEY.REPOST, DocName, T_ID.Text.Trim) = False Then Exit Sub
                 ' On repost, the detail lines and then the header are written before the procedure
                 ' runs, so it works from the current grid values.
                 Insert_Detail(T_ID.Text.Trim)
@@ -93,8 +93,8 @@ Partial Public Class IC_IU
             ''check permission
             If MyPermission(FrmRep.MyFrm, Permission.C_UNDO_POST, UCase(Me.Name)) = True Then Exit Sub
             If Exist("dorvolio_ic_iu", "var_status", {"var_status", "=", "Posted", "AND", "var_id", "=", T_ID.Text.Trim}) = False Then Exit Sub
-            If SysLockPeriod(mlock_date, T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
-            If Loading_Message(MSG_TYPE.CONFIRM, MSG_KEY.UNDO_POST, mlock_date, T_ID.Text.Trim) = False Then Exit Sub
+            If SysLockPeriod(DocName, T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
+            If Loading_Message(MSG_TYPE.CONFIRM, MSG_KEY.UNDO_POST, DocName, T_ID.Text.Trim) = False Then Exit Sub
             ExecuteProcedue("DORVOLIO_PRO_POST_IC_IU_2", "P1", T_ID.Text.Trim, "P2", UID, "P3", 0)
             MyLog(ModuleType.I, ActionType.U, T_ID.Text.Trim)
             Loading_Message(MSG_TYPE.DONE, MSG_KEY.DONE, "Delete Posted Transaction")
@@ -110,12 +110,12 @@ Partial Public Class IC_IU
         Dim dtb As DataTable = GetTable("dorvolio_ic_iu T", "COALESCE(T.int_jid, 0)", Nothing, {"T.var_id", "=", T_ID.Text.Trim, "AND", "T.var_status", "=", "Posted"})
         If dtb.Rows.Count > 0 Then
             ' Reuses an open GL_JE window instead of opening a second one.
-            Dim _Value As Form = GetChild("GL_JE", "GL_JE")
+            Dim Child As Form = GetChild("GL_JE", "GL_JE")
             Dim F As GL_JE = Nothing
-            If IsNothing(_Value) = True Then
+            If IsNothing(Child) = True Then
                 F = New GL_JE
             Else
-                F = _Value
+                F = Child
             End If
             With F
                 .BringToFront()

@@ -4,7 +4,7 @@ Partial Public Class IC_IU
     Inherits System.Windows.Forms.Form
 
     ''' <summary>The name of this document in the period-lock check and its messages.</summary>
-    Dim mlock_date As String = "internal usage"
+    Dim DocName As String = "internal usage"
 
     ''' <summary>
     ''' Shows one loaded detail line: its values fill the grid's columns in order, and the row keeps

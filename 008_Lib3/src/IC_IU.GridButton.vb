@@ -14,8 +14,8 @@ Partial Public Class IC_IU
             ' no change but still ends the edit below.
             Select Case BTN_GRID.Tag
                 Case "Job No."
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_JOB"
                         .Pro_Param.Add(SEL.Cells("Job No.").Value)
                         .ShowDialog()
@@ -38,8 +38,8 @@ Partial Public Class IC_IU
 
 
                 Case "Job Task No."
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_TASK"
                         .Pro_Param.Add(NullOK(SEL.Cells("Job Task No.").Value))
                         .Pro_Param.Add((NullOK(SEL.Cells("Job No.").Value)))
@@ -61,8 +61,8 @@ Partial Public Class IC_IU
 
 
                 Case "Job Planning Line No."
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_JC_JPL"
                         .Pro_Param.Add(NullOK(SEL.Cells("Job Planning Line No.").Value))
                         .Pro_Param.Add(NullOK(SEL.Cells("Job No.").Value))
@@ -79,8 +79,8 @@ Partial Public Class IC_IU
 
 
                 Case "Lot Number"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_LOT"
                         .Pro_Param.Add(NullOK(SEL.Cells("Lot Number").Value))
                         .Pro_Param.Add(NullOK(SEL.Cells("Location Id").Value))
@@ -100,8 +100,8 @@ Partial Public Class IC_IU
                     End Using
 
                 Case "Item Id"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
                         .Pro_Param.Add(SEL.Cells("Item Id").Value)
@@ -134,10 +134,10 @@ Partial Public Class IC_IU
                                         If NullOK(SEL.Cells("Class Id").Value) = "" Then SEL.Cells("Class Id").Value = T_CLA.Text.Trim
                                         If NullOK(SEL.Cells("Usage Type").Value) = "" Then SEL.Cells("Usage Type").Value = "Apply to GL Account"
                                     Else
-                                        Dim Osel As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                                        If NullOK(SEL.Cells("Usage Type").Value) = "" Then SEL.Cells("Usage Type").Value = Osel.Cells("Usage Type").Value
-                                        If NullOK(SEL.Cells("Location Id").Value) = "" Then SEL.Cells("Location Id").Value = Osel.Cells("Location Id").Value
-                                        If NullOK(SEL.Cells("Class Id").Value) = "" Then SEL.Cells("Class Id").Value = Osel.Cells("Class Id").Value
+                                        Dim PrevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                                        If NullOK(SEL.Cells("Usage Type").Value) = "" Then SEL.Cells("Usage Type").Value = PrevRow.Cells("Usage Type").Value
+                                        If NullOK(SEL.Cells("Location Id").Value) = "" Then SEL.Cells("Location Id").Value = PrevRow.Cells("Location Id").Value
+                                        If NullOK(SEL.Cells("Class Id").Value) = "" Then SEL.Cells("Class Id").Value = PrevRow.Cells("Class Id").Value
                                     End If
 
                                 End With
@@ -148,8 +148,8 @@ Partial Public Class IC_IU
                     End Using
 
                 Case "Usage Acc. Id"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ACC"
                         .Pro_Param.Add(SEL.Cells("Usage Acc. Id").Value)
@@ -167,8 +167,8 @@ Partial Public Class IC_IU
                     End Using
 
                 Case "Apply to Item Id"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE"
                         .Pro_Param.Add(SEL.Cells("Apply to Item Id").Value)
@@ -185,9 +185,9 @@ Partial Public Class IC_IU
                                     ' The additional cost is copied from the row above only when
                                     ' empty; the first row gets no default.
                                     If SEL.Index > 0 Then
-                                        Dim Osel As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                                        If NullOK(SEL.Cells("Apply to AC Id").Value) = "" Then SEL.Cells("Apply to AC Id").Value = Osel.Cells("Apply to AC Id").Value
-                                        If NullOK(SEL.Cells("Apply to AC Name").Value) = "" Then SEL.Cells("Apply to AC Name").Value = Osel.Cells("Apply to AC Name").Value
+                                        Dim PrevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                                        If NullOK(SEL.Cells("Apply to AC Id").Value) = "" Then SEL.Cells("Apply to AC Id").Value = PrevRow.Cells("Apply to AC Id").Value
+                                        If NullOK(SEL.Cells("Apply to AC Name").Value) = "" Then SEL.Cells("Apply to AC Name").Value = PrevRow.Cells("Apply to AC Name").Value
                                     End If
 
                                 End With
@@ -198,8 +198,8 @@ Partial Public Class IC_IU
                     End Using
 
                 Case "Apply to AC Id"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SYS_ADD_COST"
                         .Pro_Param.Add(SEL.Cells("Apply to AC Id").Value)
                         .Pro_Param.Add("TRUE")
@@ -214,8 +214,8 @@ Partial Public Class IC_IU
 
                     'ค้นหาและวางตำแหน่งของ หมายเลขชุดกระทบยอด Apply To
                 Case "Apply to Batch No"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SL_IC_BATCH"
                         .Pro_Param.Add(SEL.Cells("Apply to Batch No").Value)
                         .Pro_Param.Add(NullOK(SEL.Cells("Apply to Item Id").Value))
@@ -232,12 +232,12 @@ Partial Public Class IC_IU
                     ' Trailing spaces are trimmed both when loading and when saving, so they are
                     ' never stored in the cell.
                     Dim DescCell As DataGridViewCell = DGV.Rows(DGV.CurrentCell.RowIndex).Cells("Description")
-                    Using _OBJ As New CustomClass.DESC(NullOK(DescCell.Value).TrimEnd)
-                    If _OBJ.ShowDialog = DialogResult.OK Then DescCell.Value = _OBJ.T_DESC.Text.TrimEnd
+                    Using Dia As New CustomClass.DESC(NullOK(DescCell.Value).TrimEnd)
+                    If Dia.ShowDialog = DialogResult.OK Then DescCell.Value = Dia.T_DESC.Text.TrimEnd
                     End Using
                 Case "Location Id"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_LOC"
                         .Pro_Param.Add(SEL.Cells("Location Id").Value)
@@ -254,8 +254,8 @@ Partial Public Class IC_IU
                     End Using
 
                 Case "Class Id"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
                         .Pro_Param.Add(SEL.Cells("Class Id").Value)
@@ -272,8 +272,8 @@ Partial Public Class IC_IU
                     End Using
 
                 Case "Uom Id"
-                    Using _OBJ As New CustomClass.DIALOG
-                    With _OBJ
+                    Using Dia As New CustomClass.DIALOG
+                    With Dia
                         .Pro_AddNew = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE_UOM"
                         .Pro_Param.Add(NullOK(SEL.Cells("Uom Id").Value))
@@ -300,13 +300,13 @@ Partial Public Class IC_IU
                         .Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right Or AnchorStyles.Bottom
                     End With
 
-                    Dim dgc As CustomClass.CustomDataGridView
-                    dgc = TryCast(MySHOW.Controls("dgv"), CustomClass.CustomDataGridView)
+                    Dim LookupGrid As CustomClass.CustomDataGridView
+                    LookupGrid = TryCast(MySHOW.Controls("dgv"), CustomClass.CustomDataGridView)
 
                     ' The handlers are attached to this new popup instance each time it opens.
                     AddHandler MySHOW.FormClosing, AddressOf Temp_Form_Closing
-                    AddHandler dgc.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
-                    AddHandler dgc.KeyDown, AddressOf Temp_GridView_KeyDown
+                    AddHandler LookupGrid.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
+                    AddHandler LookupGrid.KeyDown, AddressOf Temp_GridView_KeyDown
 
                     Dim dt As New DataTable
                     dt.Columns.Add("Usage Type", GetType(String))
@@ -351,7 +351,7 @@ Partial Public Class IC_IU
                                 .Close()
                                 Loading_Message(MSG_TYPE.Warning, MSG_KEY.NoDataSelected)
                             Case 1
-                                DoubleClick_KeyPress(dgc)
+                                DoubleClick_KeyPress(LookupGrid)
                         End Select
                     End With
                     ' The popup is still open when this method returns, so the shared EndEdit and

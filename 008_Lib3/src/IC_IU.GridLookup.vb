@@ -23,13 +23,13 @@ Partial Public Class IC_IU
             ' F5 is handled here too.
             If e.KeyCode = Keys.F5 Then BTN_GRID.PerformClick()
             If e.KeyCode = Keys.F12 Then
-                Dim MyFrom As New SHOW
+                Dim MyForm As New SHOW
                 ' A Form must have TopLevel set to False before it can be added to Me.Controls;
                 ' otherwise Windows Forms throws.
-                MyFrom.TopLevel = False
-                MyFrom.Pro_TextBox = TXT_GRID
-                MyFrom.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
-                With MyFrom
+                MyForm.TopLevel = False
+                MyForm.Pro_TextBox = TXT_GRID
+                MyForm.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+                With MyForm
                     Dim MyGRID As CustomDataGridView = TryCast(.Controls.Item("dgv"), CustomDataGridView)
                     AddHandler .FormClosing, New FormClosingEventHandler(AddressOf Temp_Form_Closing)
                     AddHandler MyGRID.CellDoubleClick, New System.Windows.Forms.DataGridViewCellEventHandler(AddressOf Temp_GridView_CellDoubleClick)
@@ -119,10 +119,10 @@ Partial Public Class IC_IU
                                 Exit Sub
                             End If
                     End Select
-                    With MyFrom
+                    With MyForm
                         ' Temp_AddNew and DoubleClick_KeyPress find this lookup again by the key
                         ' "SHOW" in Me.Controls.
-                        Me.Controls.Add(MyFrom)
+                        Me.Controls.Add(MyForm)
                         Dim MyRec As Rectangle = (DGV.GetCellDisplayRectangle(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex, False))
                         ' If the cell is in the lower half, the lookup opens above it. For
                         ' example, with a grid height of 400 and a cell at Y 300, it is 300 high
@@ -158,8 +158,8 @@ Partial Public Class IC_IU
     End Sub
     Public Sub Temp_AddNew(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The lookup is closed before the add dialog opens, so the two never show together.
-        Dim MyFrom As Form = TryCast(Me.Controls.Item("SHOW"), Form)
-        MyFrom.Close()
+        Dim MyForm As Form = TryCast(Me.Controls.Item("SHOW"), Form)
+        MyForm.Close()
         Me.Refresh()
         Dim CTRL_ As CTRL_KEYPRESS = CTRL
         Select Case CTRL_
@@ -205,7 +205,7 @@ Partial Public Class IC_IU
         End Select
     End Sub
     Public Sub DoubleClick_KeyPress(ByVal sender As Object)
-        Dim MyFrom As System.Windows.Forms.Form = TryCast(Me.Controls.Item("SHOW"), System.Windows.Forms.Form)
+        Dim MyForm As System.Windows.Forms.Form = TryCast(Me.Controls.Item("SHOW"), System.Windows.Forms.Form)
         Dim MyGRID As CustomDataGridView = TryCast(sender, CustomDataGridView)
         ' Nothing is copied unless the lookup grid has a selected row.
         If MyGRID.SelectedRows.Count > 0 Then
@@ -216,7 +216,7 @@ Partial Public Class IC_IU
                     ' value.
                     ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", MyRow.Cells(0).Value, "")
                     B_N.PerformClick()
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_ITE
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Item Id").Value = MyRow.Cells(0).Value
@@ -240,16 +240,16 @@ Partial Public Class IC_IU
                         If NullOK(MyCurrentRow.Cells("Class Id").Value) = "" Then MyCurrentRow.Cells("Class Id").Value = T_CLA.Text.Trim
                         If NullOK(MyCurrentRow.Cells("Usage Type").Value) = "" Then MyCurrentRow.Cells("Usage Type").Value = "Apply to GL Account"
                     Else
-                        Dim MyBefForRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                        If NullOK(MyCurrentRow.Cells("Usage Type").Value) = "" Then MyCurrentRow.Cells("Usage Type").Value = MyBefForRow.Cells("Usage Type").Value
-                        If NullOK(MyCurrentRow.Cells("Location Id").Value) = "" Then MyCurrentRow.Cells("Location Id").Value = MyBefForRow.Cells("Location Id").Value
-                        If NullOK(MyCurrentRow.Cells("Class Id").Value) = "" Then MyCurrentRow.Cells("Class Id").Value = MyBefForRow.Cells("Class Id").Value
+                        Dim MyPrevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                        If NullOK(MyCurrentRow.Cells("Usage Type").Value) = "" Then MyCurrentRow.Cells("Usage Type").Value = MyPrevRow.Cells("Usage Type").Value
+                        If NullOK(MyCurrentRow.Cells("Location Id").Value) = "" Then MyCurrentRow.Cells("Location Id").Value = MyPrevRow.Cells("Location Id").Value
+                        If NullOK(MyCurrentRow.Cells("Class Id").Value) = "" Then MyCurrentRow.Cells("Class Id").Value = MyPrevRow.Cells("Class Id").Value
                     End If
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_TYPE
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Usage Type").Value = MyRow.Cells(0).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_APP_ITE
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Apply to Item Id").Value = MyRow.Cells(0).Value
@@ -263,48 +263,48 @@ Partial Public Class IC_IU
                     ' The apply-to account is carried down from the row above only when blank. The
                     ' first row has no row above and keeps what it has.
                     If MyCurrentRow.Index > 0 Then
-                        Dim MyBefForRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                        If NullOK(MyCurrentRow.Cells("Apply to AC Id").Value) = "" Then MyCurrentRow.Cells("Apply to AC Id").Value = MyBefForRow.Cells("Apply to AC Id").Value
-                        If NullOK(MyCurrentRow.Cells("Apply to AC Name").Value) = "" Then MyCurrentRow.Cells("Apply to AC Name").Value = MyBefForRow.Cells("Apply to AC Name").Value
+                        Dim MyPrevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                        If NullOK(MyCurrentRow.Cells("Apply to AC Id").Value) = "" Then MyCurrentRow.Cells("Apply to AC Id").Value = MyPrevRow.Cells("Apply to AC Id").Value
+                        If NullOK(MyCurrentRow.Cells("Apply to AC Name").Value) = "" Then MyCurrentRow.Cells("Apply to AC Name").Value = MyPrevRow.Cells("Apply to AC Name").Value
                     End If
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_APP_AC
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Usage Acc. Id").Value = MyRow.Cells(0).Value
                     MyCurrentRow.Cells("Usage Acc. Name").Value = MyRow.Cells(1).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_ACC
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Apply to AC Id").Value = MyRow.Cells(0).Value
                     MyCurrentRow.Cells("Apply to AC Name").Value = MyRow.Cells(1).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_APP_BAT
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Apply to Batch No").Value = MyRow.Cells(0).Value
                     MyCurrentRow.Cells("Apply to Location Id").Value = MyRow.Cells(1).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_LOC
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Location Id").Value = MyRow.Cells(0).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_CLA
                     T_CLA.Text = MyRow.Cells(0).Value
                     T_CLA_NAME.Text = MyRow.Cells(1).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_CLA_D
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Class Id").Value = MyRow.Cells(0).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_ITE_UOM
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     MyCurrentRow.Cells("Uom Id").Value = MyRow.Cells(0).Value
-                    MyFrom.Close()
+                    MyForm.Close()
                 Case CTRL_KEYPRESS.T_LOT_NUM
                     Dim MyCurrentRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                     ' The first lookup column goes to "Lot" and the second to "Lot Number".
                     MyCurrentRow.Cells("Lot").Value = MyRow.Cells(0).Value
                     MyCurrentRow.Cells("Lot Number").Value = MyRow.Cells(1).Value
-                    MyFrom.Close()
+                    MyForm.Close()
             End Select
 
         End If

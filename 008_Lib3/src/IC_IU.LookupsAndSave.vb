@@ -84,8 +84,8 @@ Partial Public Class IC_IU
                             Case "Item Id"
                                 rr.Cells("Item Id").Value = TB(0)(0)
                                 rr.Cells("Item Name").Value = TB(0)(1)
-                                Dim Rrr As List(Of Object) = MyDefUomAndPrice(CStr(rr.Cells("Item Id").Value), "")
-                                rr.Cells("Uom Id").Value = Rrr(0)
+                                Dim DefUom As List(Of Object) = MyDefUomAndPrice(CStr(rr.Cells("Item Id").Value), "")
+                                rr.Cells("Uom Id").Value = DefUom(0)
                                 ' Only empty cells are filled, so values the user already entered
                                 ' are kept.
                                 If NullOK(rr.Cells("Usage Acc. Id").Value) = "" Then
@@ -99,21 +99,21 @@ Partial Public Class IC_IU
                                     If NullOK(rr.Cells("Class Id").Value) = "" Then rr.Cells("Class Id").Value = T_CLA.Text.Trim()
                                     If NullOK(rr.Cells("Usage Type").Value) = "" Then rr.Cells("Usage Type").Value = "Apply to GL Account"
                                 Else
-                                    Dim Rw2 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                                    If NullOK(rr.Cells("Usage Type").Value) = "" Then rr.Cells("Usage Type").Value = Rw2.Cells("Usage Type").Value
-                                    If NullOK(rr.Cells("Location Id").Value) = "" Then rr.Cells("Location Id").Value = Rw2.Cells("Location Id").Value
-                                    If NullOK(rr.Cells("Class Id").Value) = "" Then rr.Cells("Class Id").Value = Rw2.Cells("Class Id").Value
+                                    Dim PrevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                                    If NullOK(rr.Cells("Usage Type").Value) = "" Then rr.Cells("Usage Type").Value = PrevRow.Cells("Usage Type").Value
+                                    If NullOK(rr.Cells("Location Id").Value) = "" Then rr.Cells("Location Id").Value = PrevRow.Cells("Location Id").Value
+                                    If NullOK(rr.Cells("Class Id").Value) = "" Then rr.Cells("Class Id").Value = PrevRow.Cells("Class Id").Value
                                 End If
                             Case Else
                                 rr.Cells("Apply to Item Id").Value = TB(0)(0)
                                 rr.Cells("Apply to Item Name").Value = TB(0)(1)
-                                Dim S() As String = BatchLoc(CStr(rr.Cells("Apply to Item Id").Value))
-                                rr.Cells("Apply to Batch No").Value = S(0)
-                                rr.Cells("Apply to Location Id").Value = S(1)
+                                Dim MyBatchLoc() As String = BatchLoc(CStr(rr.Cells("Apply to Item Id").Value))
+                                rr.Cells("Apply to Batch No").Value = MyBatchLoc(0)
+                                rr.Cells("Apply to Location Id").Value = MyBatchLoc(1)
                                 If rr.Index > 0 Then
-                                    Dim Rw2 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
-                                    If NullOK(rr.Cells("Apply to AC Id").Value) = "" Then rr.Cells("Apply to AC Id").Value = Rw2.Cells("Apply to AC Id").Value
-                                    If NullOK(rr.Cells("Apply to AC Name").Value) = "" Then rr.Cells("Apply to AC Name").Value = Rw2.Cells("Apply to AC Name").Value
+                                    Dim PrevRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1)
+                                    If NullOK(rr.Cells("Apply to AC Id").Value) = "" Then rr.Cells("Apply to AC Id").Value = PrevRow.Cells("Apply to AC Id").Value
+                                    If NullOK(rr.Cells("Apply to AC Name").Value) = "" Then rr.Cells("Apply to AC Name").Value = PrevRow.Cells("Apply to AC Name").Value
                                 End If
                         End Select
                     End If
@@ -173,32 +173,32 @@ Partial Public Class IC_IU
             If Permission_Save(C_TYPE.Text.Trim(), "SAVE") Then
                 Exit Sub
             End If
-            Dim str As String = Nothing
+            Dim DocId As String = Nothing
             If M_SAVE.Tag = "" Then
                 ' "***NEW***" is the marker set by Click_New; any other text is taken as a
                 ' manually typed id and only checked for a clash.
                 If UCase(T_ID.Text.Trim()) = "***NEW***" Then
                     ' The id from the call with P2 = 0 is only checked for a clash; the id
                     ' actually saved comes from the second call with P2 = 1.
-                    str = GetFunction("DORVOLIO_FUN_PREFIX", "P1", "IC-IU", "P2", 0)
-                    If Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", str}, {"internal usage", str}, True) Then Exit Sub
-                    str = GetFunction("DORVOLIO_FUN_PREFIX", "P1", "IC-IU", "P2", 1)
+                    DocId = GetFunction("DORVOLIO_FUN_PREFIX", "P1", "IC-IU", "P2", 0)
+                    If Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", DocId}, {"internal usage", DocId}, True) Then Exit Sub
+                    DocId = GetFunction("DORVOLIO_FUN_PREFIX", "P1", "IC-IU", "P2", 1)
                 Else
-                    str = T_ID.Text.Trim()
-                    If Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", str}, {"internal usage", str}, True) Then Exit Sub
+                    DocId = T_ID.Text.Trim()
+                    If Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", DocId}, {"internal usage", DocId}, True) Then Exit Sub
                 End If
             Else
-                str = T_ID.Text.Trim()
+                DocId = T_ID.Text.Trim()
                 ' Only documents still Open in the database can be edited; any other status stops
                 ' the save with a warning.
-                If Not Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", str, "AND", "var_status", "=", "Open"}, {}) Then
+                If Not Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", DocId, "AND", "var_status", "=", "Open"}, {}) Then
                     Loading_Message(MSG_TYPE.W, MSG_KEY.NotExist, {"Internal Usage"})
                     Exit Sub
                 End If
             End If
             ' dat_date keeps the picked day but takes the current time of day: a picked day saved
             ' at 14:30:05 is stored as that day at 14:30:05.
-            Dim Insert() As Object = {"var_id", str,
+            Dim Insert() As Object = {"var_id", DocId,
                                       "var_type", C_TYPE.Text.Trim(),
                                       "var_ref", T_REF.Text.Trim(),
                                       "var_desc", T_REM.Text.Trim(),
@@ -220,21 +220,21 @@ Partial Public Class IC_IU
             If M_SAVE.Tag = "" Then
                 ' Detail lines are written before the header row, so if Insert_Detail throws, the
                 ' header is not written and the catch shows the error.
-                Insert_Detail(str)
+                Insert_Detail(DocId)
                 InsertTable("dorvolio_ic_iu", Insert)
                 L_STATUS.Text = "Open"
                 M_SAVE.Tag = "SAVE"
-                T_ID.Text = str
+                T_ID.Text = DocId
                 MyLog(ModuleType.IC_IU, ActionType.Add, T_ID.Text.Trim())
-                Loading_Message(MSG_TYPE.S, MSG_KEY.Add, {"internal usage", str})
+                Loading_Message(MSG_TYPE.S, MSG_KEY.Add, {"internal usage", DocId})
             Else
-                Insert_Detail(str)
-                UpdateTable("dorvolio_ic_iu", {"var_id", "=", str}, Update)
+                Insert_Detail(DocId)
+                UpdateTable("dorvolio_ic_iu", {"var_id", "=", DocId}, Update)
                 MyLog(ModuleType.IC_IU, ActionType.Edit, T_ID.Text.Trim())
-                Loading_Message(MSG_TYPE.S, MSG_KEY.Edit, {"internal usage", str})
+                Loading_Message(MSG_TYPE.S, MSG_KEY.Edit, {"internal usage", DocId})
             End If
             ' ARR_INDEX(OFFSET.IC_IU) is set to the saved document's index before B_N is clicked.
-            ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", str, "")
+            ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", DocId, "")
             B_N.PerformClick()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.E, MSG_KEY.ErrProgram, {ex.Message})

@@ -219,8 +219,8 @@ Partial Public Class IC_IU
 
             ' Only Enter (character 13) opens the lookup popup.
             If e.KeyChar = Chr(13) Then
-                Dim ShowF2 As New SHOW
-                With ShowF2
+                Dim LookupForm As New SHOW
+                With LookupForm
                     ' TopLevel must be False before the form can be added to Me.Controls as a
                     ' child.
                     .TopLevel = False
@@ -232,31 +232,31 @@ Partial Public Class IC_IU
                     .Width = Me.DGV.Right - sender.Left
                 End With
 
-                Dim TEMP_DGV As CustomDataGridView = TryCast(ShowF2.Controls("dgv"), CustomDataGridView)
+                Dim TEMP_DGV As CustomDataGridView = TryCast(LookupForm.Controls("dgv"), CustomDataGridView)
 
-                AddHandler ShowF2.FormClosing, AddressOf Temp_Form_Closing
+                AddHandler LookupForm.FormClosing, AddressOf Temp_Form_Closing
                 AddHandler TEMP_DGV.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
                 AddHandler TEMP_DGV.KeyDown, AddressOf Temp_GridView_KeyDown
-                AddHandler ShowF2.B_ADD.Click, AddressOf Temp_AddNew
+                AddHandler LookupForm.B_ADD.Click, AddressOf Temp_AddNew
 
                 If sender Is T_ID Then
                     ' CTRL records which text box opened the popup, so the shared Temp_ handlers
                     ' know which field to fill.
                     CTRL = CTRL_KEYPRESS.T_ID
-                    ShowF2.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_IC_IU"
-                    ShowF2.Pro_Param.Add(T_ID.Text.Trim)
+                    LookupForm.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_IC_IU"
+                    LookupForm.Pro_Param.Add(T_ID.Text.Trim)
 
                 ElseIf sender Is T_CLA Then
                     CTRL = CTRL_KEYPRESS.T_CLA
-                    ShowF2.Pro_AddNew = True
-                    ShowF2.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
-                    ShowF2.Pro_Param.Add(T_CLA.Text.Trim)
-                    ShowF2.Pro_Param.Add("TRUE")
+                    LookupForm.Pro_AddNew = True
+                    LookupForm.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CLA"
+                    LookupForm.Pro_Param.Add(T_CLA.Text.Trim)
+                    LookupForm.Pro_Param.Add("TRUE")
 
                 End If
 
-                With ShowF2
-                    Me.Controls.Add(ShowF2)
+                With LookupForm
+                    Me.Controls.Add(LookupForm)
                     .BringToFront()
                     .Show()
                     .DGV.Focus()

@@ -101,8 +101,8 @@ Public Class IC_IU_TEM
                             Case "Item Id"
                                 rr.Cells("Item Id").Value = dt(0).Item(0)
                                 rr.Cells("Item Name").Value = dt(0).Item(1)
-                                Dim aaa As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
-                                rr.Cells("Uom Id").Value = aaa(0)
+                                Dim DefUom As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
+                                rr.Cells("Uom Id").Value = DefUom(0)
                         End Select
                     End If
                 Else
@@ -307,12 +307,12 @@ Public Class IC_IU_TEM
         ' A primary key is needed for Rows.Find. Column 0 of the grid is the item id.
         dt.PrimaryKey = {dt.Columns(0)}
 
-        Dim rExist = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow) _
+        Dim BadCell = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow) _
            Where Not r.IsNewRow And IsNothing(dt.Rows.Find(r.Cells(0).Value)) Select r.Cells(0)).FirstOrDefault
 
-        If Not IsNothing(rExist) Then
+        If Not IsNothing(BadCell) Then
             Loading_Message(MSG_TYPE.WARNING_MESSAGE, MSG_KEY.WARNING_INVALID_SELECT, "Item")
-            DGV.CurrentCell = rExist
+            DGV.CurrentCell = BadCell
             Return True
         End If
 
@@ -321,21 +321,21 @@ Public Class IC_IU_TEM
         dt = GetTable("dorvolio_mt_ite_uom", "var_id, var_uomid", Nothing, Nothing)
         dt.PrimaryKey = {dt.Columns(0), dt.Columns(1)}
 
-        rExist = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow) _
+        BadCell = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow) _
             Where Not r.IsNewRow And IsNothing(dt.Rows.Find({r.Cells(0).Value, r.Cells(3).Value})) Select r.Cells(3)).FirstOrDefault
 
-        If Not IsNothing(rExist) Then
+        If Not IsNothing(BadCell) Then
             Loading_Message(MSG_TYPE.WARNING_MESSAGE, MSG_KEY.WARNING_INVALID_SELECT, "Unit of Measure")
-            DGV.CurrentCell = rExist
+            DGV.CurrentCell = BadCell
             Return True
         End If
 
         ''Check Negative Value
-        rExist = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow) _
+        BadCell = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow) _
             Where Not r.IsNewRow And ToDouble(r.Cells(4).Value, P_DEC_QTY_FUN) < 0 Select r.Cells(4)).FirstOrDefault
-        If Not IsNothing(rExist) Then
+        If Not IsNothing(BadCell) Then
             MsgBox("You cannot input negative quantity.", MsgBoxStyle.Exclamation, AppMsg)
-            DGV.CurrentCell = rExist
+            DGV.CurrentCell = BadCell
             Return True
         End If
         Return False
@@ -558,8 +558,8 @@ Public Class IC_IU_TEM
                                 Dim R As DataGridViewRow = .dgv.SelectedRows(0)
                                 rr.Cells("Item Id").Value = R.Cells(0).Value
                                 rr.Cells("Item Name").Value = R.Cells(1).Value
-                                Dim aaa As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
-                                rr.Cells("Uom Id").Value = aaa(0)
+                                Dim DefUom As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
+                                rr.Cells("Uom Id").Value = DefUom(0)
                             Case Windows.Forms.DialogResult.Yes
                                 MyAddNewItem(True, rr)
                         End Select
@@ -746,8 +746,8 @@ Public Class IC_IU_TEM
                     rr.Cells("Item Id").Value = r.Cells(0).Value
                     rr.Cells("Item Name").Value = r.Cells(1).Value
                     ' After a new item is picked, its default unit replaces the row's unit.
-                    Dim aaa As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
-                    rr.Cells("Uom Id").Value = aaa(0)
+                    Dim DefUom As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, "")
+                    rr.Cells("Uom Id").Value = DefUom(0)
                     Frm.Close()
                 Case CTRL_KEYPRESS.T_ITE_UOM
                     Dim rr As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)

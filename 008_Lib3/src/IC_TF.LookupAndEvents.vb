@@ -269,11 +269,11 @@ Partial Public Class IC_TF
         ' A content click in column 11 ends the edit, so the value is committed at once rather
         ' than when the cell is left.
         Dim iColumns2() As Integer = {11}
-        Dim hoat_dong As Boolean
+        Dim CommitEdit As Boolean
         If iColumns2.Contains(e.ColumnIndex) Then
-            hoat_dong = True
+            CommitEdit = True
         End If
-        If hoat_dong Then
+        If CommitEdit Then
             DGV.EndEdit()
         End If
     End Sub

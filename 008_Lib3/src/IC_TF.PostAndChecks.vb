@@ -112,11 +112,11 @@ Partial Public Class IC_TF
         If SysClass(T_CLA.Text.Trim) Then If InvalidTextBoxDatabase(T_CLA, New String() {"Class"}, "dorvolio_mt_cla", "var_id", New Object() {"var_id", "=", T_CLA.Text.Trim, "AND", "tin_inactive", "=", 0}) Then Return True
         ' The grid is committed and its item codes collected before any lookup uses them.
         If InvalidLineNumber(DGV, MyOperator.Equal) Then Return True
-        Dim ArrayLine() As String
+        Dim ItemIds() As String
         DGV.EndEdit() : DGV.Select()
-        ArrayLine = (From ROWS As DataGridViewRow In DGV.Rows Where ROWS.Cells(0).Value IsNot Nothing Select CStr(ROWS.Cells(0).Value)).ToArray
+        ItemIds = (From ROWS As DataGridViewRow In DGV.Rows Where ROWS.Cells(0).Value IsNot Nothing Select CStr(ROWS.Cells(0).Value)).ToArray
         Dim DT_ITEM As DataTable
-        DT_ITEM = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", Nothing, New Object() {"tin_inactive", "=", 0, "AND", "var_id", "IN", ArrayLine}, Nothing, Nothing)
+        DT_ITEM = GetTable("dorvolio_mt_ite", "var_id, COALESCE(tin_lot, 0) AS `tin_lot`", Nothing, New Object() {"tin_inactive", "=", 0, "AND", "var_id", "IN", ItemIds}, Nothing, Nothing)
         DT_ITEM.PrimaryKey = New DataColumn() {DT_ITEM.Columns(0)}
         '################# 1 ##################
         Dim objCell As DataGridViewCell = (From row As DataGridViewRow In DGV.Rows Where DT_ITEM.Rows.Find(CType(row.Cells(0).Value, String)) Is Nothing AndAlso row.Cells(0).Value IsNot Nothing Select row.Cells(0)).FirstOrDefault
@@ -132,7 +132,7 @@ Partial Public Class IC_TF
             ' duplicates are grouped away.
             DT_LOT = GetTable("dorvolio_sl_ic_batch", "var_itemid, var_locid, COALESCE(int_lotid, 0) AS `int_lotid`", _
                                                            Nothing, New Object() {"COALESCE(int_lotid, 0)", "<>", "0", _
-                                                           "AND", "var_itemid", "IN", ArrayLine}, Nothing, "var_itemid, var_locid, COALESCE(int_lotid, 0)")
+                                                           "AND", "var_itemid", "IN", ItemIds}, Nothing, "var_itemid, var_locid, COALESCE(int_lotid, 0)")
             DT_LOT.PrimaryKey = New DataColumn() {DT_LOT.Columns(0), DT_LOT.Columns(1), DT_LOT.Columns(2)}
             ' Checked only on rows where SysLot is True, and matched by item, cell 1 location and
             ' cell 4 lot.

@@ -161,7 +161,7 @@ Partial Public Class IC_TF
 
             ' Only the insert array sets the ID and the creator fields. The update array leaves
             ' them out so an edit keeps the original creation data.
-            Dim Arr() As Object = {"var_id", ID,
+            Dim InsertValues() As Object = {"var_id", ID,
                                    "var_type", C_TYPE.Text.Trim(),
                                    "var_ref", T_REF.Text.Trim(),
                                    "var_desc", T_REM.Text.Trim(),
@@ -170,7 +170,7 @@ Partial Public Class IC_TF
                                    "var_create", UID,
                                    "dat_create", Now,
                                    "dat_date", D_DATE.Value.Date.Add(Now.TimeOfDay)}
-            Dim arr_1() As Object = {"var_type", C_TYPE.Text.Trim(),
+            Dim UpdateValues() As Object = {"var_type", C_TYPE.Text.Trim(),
                                    "var_ref", T_REF.Text.Trim(),
                                    "var_desc", T_REM.Text.Trim(),
                                    "var_claid", T_CLA.Text.Trim(),
@@ -183,7 +183,7 @@ Partial Public Class IC_TF
                 ' Details are written before the header. An exception from Insert_Detail goes to
                 ' the Catch, so the header insert or update is skipped.
                 Insert_Detail(ID)
-                InsertTable(TBL:="dorvolio_ic_tf", ARR:=Arr)
+                InsertTable(TBL:="dorvolio_ic_tf", ARR:=InsertValues)
                 L_STATUS.Text = "Open"
                 ' From now on, a second save updates this ID instead of inserting again.
                 M_SAVE.Tag = "SAVE"
@@ -192,7 +192,7 @@ Partial Public Class IC_TF
                 Loading_Message(MSG_TYPE.MSG, MSG_KEY.AddSuccess, {"transfer", ID})
             Else
                 Insert_Detail(ID)
-                UpdateTable(TBL:="dorvolio_ic_tf", WHERE:={"var_id", "=", ID}, ARR:=arr_1)
+                UpdateTable(TBL:="dorvolio_ic_tf", WHERE:={"var_id", "=", ID}, ARR:=UpdateValues)
                 MyLog(ModuleType.INV_TRANS, ActionType.EDIT, T_ID.Text.Trim())
                 Loading_Message(MSG_TYPE.MSG, MSG_KEY.EditSuccess, {"transfer", ID})
             End If

@@ -56,8 +56,8 @@ Partial Public Class IC_TF
     Public Sub MyAddNewClass(ByVal rr As DataGridViewRow)
         If MyPermission(0, 0, "MT_CLA") = True Then : Exit Sub : End If
 
-        Dim c As MT.MT_CLA = New MT.MT_CLA
-        With c
+        Dim Frm As MT.MT_CLA = New MT.MT_CLA
+        With Frm
             .StartPosition = FormStartPosition.CenterScreen
             .ShowInTaskbar = False
             ' Starts the dialog on a new record before it is shown.
@@ -66,16 +66,16 @@ Partial Public Class IC_TF
                 With .DGV.Rows(.DGV.CurrentCell.RowIndex)
                     ' Reads the saved class back by the id in the dialog's current row; an
                     ' inactive class fills nothing.
-                    Dim dr As DataTable = GetTable("dorvolio_mt_cla", "var_id, COALESCE(var_name, '')", Nothing, {"var_id", "=", .Cells(0).Value, "AND", "COALESCE(tin_inactive, 0)", "=", 0}, Nothing, Nothing)
+                    Dim dt As DataTable = GetTable("dorvolio_mt_cla", "var_id, COALESCE(var_name, '')", Nothing, {"var_id", "=", .Cells(0).Value, "AND", "COALESCE(tin_inactive, 0)", "=", 0}, Nothing, Nothing)
 
-                    If dr.Rows.Count > 0 Then
+                    If dt.Rows.Count > 0 Then
                         ' With no row, the class fills the header; otherwise only the line's id is
                         ' set, not its name.
                         If IsNothing(rr) Then
-                            T_CLA.Text = dr(0)(0)
-                            T_CLA_NAME.Text = dr(0)(1)
+                            T_CLA.Text = dt(0)(0)
+                            T_CLA_NAME.Text = dt(0)(1)
                         Else
-                            rr.Cells("Class Id").Value = dr(0)(0)
+                            rr.Cells("Class Id").Value = dt(0)(0)
                         End If
                     End If
                 End With

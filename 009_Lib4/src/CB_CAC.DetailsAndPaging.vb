@@ -24,11 +24,11 @@ Partial Public Class CB_CAC
                "T.var_status", "=", "Posted")
             If DT.Rows.Count > 0 Then
                 Dim frm As Form = CustomClass.CustomModule.GetChild("GL_JE", "GL_JE")
-                Dim jid As GL_JE = Nothing
+                Dim Journal As GL_JE = Nothing
                 ' An already open GL_JE child is reused rather than opening a second copy.
-                If IsNothing(frm) Then jid = New GL_JE Else jid = CType(frm, GL_JE)
+                If IsNothing(frm) Then Journal = New GL_JE Else Journal = CType(frm, GL_JE)
 
-                With jid
+                With Journal
                     .BringToFront()
                     .MdiParent = CustomClass.CustomModule.F
                     .Show()
@@ -72,10 +72,10 @@ Partial Public Class CB_CAC
                 Load_Press(T_EMP.Text.Trim, "***NEW***")
                 ' This is Nothing when P1 is not among the loaded rows, and then nothing is
                 ' ticked.
-                Dim i As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) row.Cells("COL_TRANS_NO").Value = P1).Select(Function(row) row.Cells("COL_INDICATOR")).FirstOrDefault
-                If Not IsNothing(i) Then
-                    DGV.CurrentCell = i
-                    i.Value = True
+                Dim Indicator As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row) row.Cells("COL_TRANS_NO").Value = P1).Select(Function(row) row.Cells("COL_INDICATOR")).FirstOrDefault
+                If Not IsNothing(Indicator) Then
+                    DGV.CurrentCell = Indicator
+                    Indicator.Value = True
                 End If
                 ' Totals are recomputed after the tick so they include the selected advance.
                 Calculate_Master()
@@ -120,54 +120,54 @@ Partial Public Class CB_CAC
                                                  Where p.Cells("COL_INDICATOR").Value
                                                  Select p.Cells("COL_NUMA").Value).ToArray
 
-                    Dim dtX As DataTable = GetTable("dorvolio_cb_car T1", "T1.var_id, T1.var_empid",
+                    Dim dtAdvance As DataTable = GetTable("dorvolio_cb_car T1", "T1.var_id, T1.var_empid",
                                                      Nothing,
                                                      "T1.var_id", "IN", list_cust)
                     ' The key is the pair (id, employee), so Contains below matches both values
                     ' together.
-                    dtX.PrimaryKey = {dtX.Columns(0), dtX.Columns(1)}
+                    dtAdvance.PrimaryKey = {dtAdvance.Columns(0), dtAdvance.Columns(1)}
 
                     ' A grid row whose number and employee pair is not among the fetched advances
                     ' blocks the save and gets focus.
-                    Dim row As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) ToBoolean(row_val.Cells("COL_INDICATOR").Value) AndAlso Not dtX.Rows.Contains({row_val.Cells("COL_NUMA").Value, row_val.Cells("COL_EMP").Value})).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
-                    If Not IsNothing(row) Then
+                    Dim BadCell As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) ToBoolean(row_val.Cells("COL_INDICATOR").Value) AndAlso Not dtAdvance.Rows.Contains({row_val.Cells("COL_NUMA").Value, row_val.Cells("COL_EMP").Value})).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
+                    If Not IsNothing(BadCell) Then
 
-                        MsgBox("The employee you chosen is not exist cash advance: '" & row.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
+                        MsgBox("The employee you chosen is not exist cash advance: '" & BadCell.Value & "'. Operation not allowed!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
 
-                        DGV.CurrentCell = row
+                        DGV.CurrentCell = BadCell
                         Return True
                     End If
 
                     ' This reloads the employee's open advances with the same arguments as
                     ' Load_Press, so each grid row must still be listed there.
-                    Dim dtX1 As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_PY_PRESS", "P1", T_EMP.Text.Trim, "P2", T_ID.Text.Trim, "P3", "CB-CAC", "P4", P_DEC_AMT_FOR).Tables(0)
-                    dtX1.PrimaryKey = {dtX1.Columns(0)}
+                    Dim dtOpen As DataTable = GetProcedure("DORVOLIO_PRO_LOAD_PY_PRESS", "P1", T_EMP.Text.Trim, "P2", T_ID.Text.Trim, "P3", "CB-CAC", "P4", P_DEC_AMT_FOR).Tables(0)
+                    dtOpen.PrimaryKey = {dtOpen.Columns(0)}
 
-                    Dim row_eq As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) Not dtX1.Rows.Contains({row_val.Cells("COL_NUMA").Value})).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
-                    If Not IsNothing(row_eq) Then
+                    Dim MissingCell As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) Not dtOpen.Rows.Contains({row_val.Cells("COL_NUMA").Value})).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
+                    If Not IsNothing(MissingCell) Then
                         Loading_Message(MSG_TYPE.Warning_, MSG_KEY.Error_Transaction_Not_Exist)
 
-                        DGV.CurrentCell = row_eq
+                        DGV.CurrentCell = MissingCell
                         Return True
                     End If
 
                     ' The applied amount may not exceed the balance. For example, balance 100 with
                     ' amount 120 blocks the save, while 100 with 100 passes.
-                    row = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) CDbl(row_val.Cells("COL_BAL").Value) < CDbl(row_val.Cells("COL_AMOUNT").Value)).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
-                    If Not IsNothing(row) Then
+                    BadCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(row_val) CDbl(row_val.Cells("COL_BAL").Value) < CDbl(row_val.Cells("COL_AMOUNT").Value)).Select(Function(row_val) row_val.Cells("COL_NUMA")).FirstOrDefault
+                    If Not IsNothing(BadCell) Then
                         Loading_Message(MSG_TYPE.Warning_, MSG_KEY.Warning_Greater, "cash advance clearance", "cash advance")
 
-                        DGV.CurrentCell = row
+                        DGV.CurrentCell = BadCell
                         Return True
                     End If
                     Dim list_ca As Object() = (From p In DGV.Rows.Cast(Of DataGridViewRow)()
                                                Where p.Cells("COL_INDICATOR").Value
                                                Select CType(p.Cells("COL_NUMA").Value, String)).ToArray
 
-                    Dim dtX2 As DataTable = GetTable("dorvolio_cb_car T1", "COALESCE(T1.var_accid, '') AS `var_accid`",
+                    Dim dtAccount As DataTable = GetTable("dorvolio_cb_car T1", "COALESCE(T1.var_accid, '') AS `var_accid`",
                                                      Nothing,
                                                      "T1.var_id", "IN", list_ca)
-                    Dim list_acc As Object() = (From p As DataRow In dtX2.Rows
+                    Dim list_acc As Object() = (From p As DataRow In dtAccount.Rows
                                                 Select p(0)).ToArray
 
                     ' Account ids are joined into one quoted list, e.g. 'A1','A2', for the

@@ -226,27 +226,27 @@ Partial Public Class CB_CAC
         Dim _Form As Form = TryCast(Controls("SHOW"), Form)
         Dim LIST As CustomDataGridView = TryCast(sender, CustomDataGridView)
         If LIST.SelectedRows.Count = 0 Then Exit Sub
-        Dim I As DataGridViewRow = LIST.SelectedRows(0)
+        Dim Picked As DataGridViewRow = LIST.SelectedRows(0)
         Select Case CTRL
             Case CTRL_KEYPRESS.T_ID
-                ARR_INDEX(FrmRep.FrmCBCAC) = INDEX_NUM("dorvolio_cb_cac", I.Cells(0).Value, "")
+                ARR_INDEX(FrmRep.FrmCBCAC) = INDEX_NUM("dorvolio_cb_cac", Picked.Cells(0).Value, "")
                 B_N.PerformClick()
             Case CTRL_KEYPRESS.T_ACC
-                T_ACC.Text = I.Cells(0).Value
-                T_ACC_NAME.Text = I.Cells(1).Value
-                T_CUR.Text = I.Cells("Currency").Value
+                T_ACC.Text = Picked.Cells(0).Value
+                T_ACC_NAME.Text = Picked.Cells(1).Value
+                T_CUR.Text = Picked.Cells("Currency").Value
                 MyCurrency(2)
                 Calculate_Master()
             Case CTRL_KEYPRESS.T_CUS
-                T_EMP.Text = I.Cells(0).Value
-                T_EMP_NAME.Text = I.Cells(1).Value
+                T_EMP.Text = Picked.Cells(0).Value
+                T_EMP_NAME.Text = Picked.Cells(1).Value
                 Load_Press(T_EMP.Text.Trim, T_ID.Text.Trim)
                 Calculate_Master()
             Case CTRL_KEYPRESS.T_METH
-                T_METH.Text = I.Cells(0).Value
+                T_METH.Text = Picked.Cells(0).Value
             Case CTRL_KEYPRESS.T_CLA
-                T_CLA.Text = I.Cells(0).Value
-                T_CLA_NAME.Text = I.Cells(1).Value
+                T_CLA.Text = Picked.Cells(0).Value
+                T_CLA_NAME.Text = Picked.Cells(1).Value
         End Select
         _Form.Close()
     End Sub

@@ -297,15 +297,15 @@ Partial Public Class CB_CAC
             If e.KeyChar = ChrW(Keys.Enter) Then
                 ' The lookup opens just below the textbox. For T_METH it lines up with T_ACC, and
                 ' it always stretches to the grid's right edge.
-                Dim TOP As Integer = sender.Left
-                If sender Is T_METH Then TOP = T_ACC.Left
+                Dim ListLeft As Integer = sender.Left
+                If sender Is T_METH Then ListLeft = T_ACC.Left
                 Dim FORM As New SHOW
                 ' Hosted inside this form as a child control, not as a separate window.
                 FORM.TopLevel = False
                 FORM.Pro_TextBox = sender
                 FORM.Anchor = AnchorStyles.Left + AnchorStyles.Top + AnchorStyles.Right + AnchorStyles.Bottom
-                FORM.Location = New Point(TOP, sender.Bottom - 1)
-                FORM.Width = DGV.Right - TOP
+                FORM.Location = New Point(ListLeft, sender.Bottom - 1)
+                FORM.Width = DGV.Right - ListLeft
                 Dim DGVSHOW As CustomDataGridView
                 DGVSHOW = TryCast(FORM.Controls.Item("dgv"), CustomDataGridView)
                 ' The shared handlers read CTRL, set below, to learn which textbox the lookup

@@ -13,12 +13,12 @@ Partial Public Class CB_CAR
     ''' </summary>
     Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_ID.KeyPress, T_CLA.KeyPress, T_ACC_PRE.KeyPress, T_ACC.KeyPress, T_EMP.KeyPress, T_METH.KeyPress
         Try
-            Dim loc As Integer
+            Dim ListLeft As Integer
             If e.KeyChar = Chr(Keys.Enter) Then
-                loc = sender.Left
+                ListLeft = sender.Left
                 If sender Is T_METH Then '- SEARCH METHOD TIEN MAT - CHUYEN KHOAN
                     ' The method list starts at the account field's left edge instead of its own.
-                    loc = T_ACC.Left
+                    ListLeft = T_ACC.Left
                 End If
 
 
@@ -29,8 +29,8 @@ Partial Public Class CB_CAR
                 SHOW.TopLevel = False
                 SHOW.Pro_TextBox = sender
                 SHOW.Anchor = AnchorStyles.Left + AnchorStyles.Right + AnchorStyles.Top + AnchorStyles.Bottom
-                SHOW.Location = New Point(loc, sender.Bottom - 1)
-                SHOW.Width = T_DESC.Right - loc
+                SHOW.Location = New Point(ListLeft, sender.Bottom - 1)
+                SHOW.Width = T_DESC.Right - ListLeft
 
                 ' SHOW must contain a grid named "dgv"; if it is missing, AddHandler fails and the
                 ' Catch below reports the error.
@@ -180,36 +180,36 @@ Partial Public Class CB_CAR
         Dim DGV As CustomDataGridView = TryCast(sender, CustomDataGridView)
         ' If no row is selected, nothing is filled and the list stays open.
         If DGV.SelectedRows.Count > 0 Then
-            Dim I As DataGridViewRow = DGV.SelectedRows(0)
+            Dim Picked As DataGridViewRow = DGV.SelectedRows(0)
             Select Case CTRL
                 Case CTRL_KEYPRESS.T_ID
                     ' ARR_INDEX(OFFSET.CB_CAR) is set before B_N is clicked, and the list is closed last.
-                    ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", I.Cells(0).Value, 1)
+                    ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", Picked.Cells(0).Value, 1)
                     B_N.PerformClick()
                     _Form.Close()
                 Case CTRL_KEYPRESS.T_PER_ID
-                    T_EMP.Text = I.Cells(0).Value
-                    T_EMP_NAME.Text = I.Cells(1).Value
+                    T_EMP.Text = Picked.Cells(0).Value
+                    T_EMP_NAME.Text = Picked.Cells(1).Value
                     _Form.Close()
                 Case CTRL_KEYPRESS.T_METH
-                    T_METH.Text = I.Cells(0).Value
+                    T_METH.Text = Picked.Cells(0).Value
                     _Form.Close()
                 Case CTRL_KEYPRESS.T_ACC
                     ' Only an account pick also sets the currency and recalculates, so the account
                     ' list must have a "Currency" column.
-                    T_ACC.Text = I.Cells(0).Value
-                    T_ACC_NAME.Text = I.Cells(1).Value
-                    T_CUR.Text = I.Cells("Currency").Value
+                    T_ACC.Text = Picked.Cells(0).Value
+                    T_ACC_NAME.Text = Picked.Cells(1).Value
+                    T_CUR.Text = Picked.Cells("Currency").Value
                     Calculate_Master()
                     MyCurrency(2)
                     _Form.Close()
                 Case CTRL_KEYPRESS.T_ACC_PRE
-                    T_ACC_PRE.Text = I.Cells(0).Value
-                    T_ACC_PRE_NAME.Text = I.Cells(1).Value
+                    T_ACC_PRE.Text = Picked.Cells(0).Value
+                    T_ACC_PRE_NAME.Text = Picked.Cells(1).Value
                     _Form.Close()
                 Case CTRL_KEYPRESS.T_CLA
-                    T_CLA.Text = I.Cells(0).Value
-                    T_CLA_NAME.Text = I.Cells(1).Value
+                    T_CLA.Text = Picked.Cells(0).Value
+                    T_CLA_NAME.Text = Picked.Cells(1).Value
                     _Form.Close()
             End Select
         End If

@@ -42,11 +42,11 @@ Partial Public Class CB_CAR
 
                         ' A rate of zero or below is replaced by 1, so the functional amount never
                         ' collapses to zero.
-                        Dim EQU1 As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
+                        Dim Rate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
                         Dim AMT As Double = ToDouble(T_RF.T_1.Text.Trim, P_DEC_AMT_FOR)
                         ' Foreign amount times rate, rounded to the functional decimals. For
                         ' example, 100.00 at rate 1.25 with 2 decimals gives 125.00.
-                        Dim FUNAMT As Double = ToDouble(AMT * EQU1, P_DEC_AMT_FUN)
+                        Dim FUNAMT As Double = ToDouble(AMT * Rate, P_DEC_AMT_FUN)
 
                         ' The row is rewritten from the current form values before the repost
                         ' procedure runs, so the procedure works on the edited data.
@@ -68,7 +68,7 @@ Partial Public Class CB_CAR
                            "dat_due", D_DUE.Value.Date.Add(Now.TimeOfDay),
                            "dou_amt", AMT,
                            "var_cur", T_CUR.Text.Trim,
-                           "dou_rate", EQU1,
+                           "dou_rate", Rate,
                            "dou_rate1", ToDouble(T_RATE2.Text.Trim, P_DEC_RATE_FOR),
                            "dou_funamt", FUNAMT
                            })
@@ -117,11 +117,11 @@ Partial Public Class CB_CAR
         Dim DT As DataTable = GetTable("dorvolio_cb_car T", "COALESCE(T.int_jid, 0)", Nothing, New Object() {"T.var_id", "=", T_ID.Text.Trim, "AND", "T.var_status", "=", "Posted"}, Nothing, Nothing)
         If DT.Rows.Count > 0 Then
             Dim FRM_GL As Form = GetChild("GL_JE", "GL_JE")
-            Dim DB01 As GL_JE = Nothing
+            Dim Journal As GL_JE = Nothing
             ' An already open GL_JE child is reused; otherwise a new one is created.
-            If IsNothing(FRM_GL) Then DB01 = New GL_JE Else DB01 = FRM_GL
+            If IsNothing(FRM_GL) Then Journal = New GL_JE Else Journal = FRM_GL
 
-            With DB01
+            With Journal
                 .BringToFront()
                 .MdiParent = F
                 .Show()
@@ -162,10 +162,10 @@ Partial Public Class CB_CAR
     Public Sub Click_Transaction(ByVal sender As ToolStripMenuItem)
         If sender Is M_T1 Then
             If MyPermission(FrmRep.GL_JE, Permission.View, "CB_CAC") Then Exit Sub
-            Dim SO As Form = GetChild("CB_CAC", "CB_CAC")
-            Dim DB01 As CB_CAC = Nothing
-            If IsNothing(SO) Then DB01 = New CB_CAC Else DB01 = SO
-            With DB01
+            Dim Child As Form = GetChild("CB_CAC", "CB_CAC")
+            Dim Clearance As CB_CAC = Nothing
+            If IsNothing(Child) Then Clearance = New CB_CAC Else Clearance = Child
+            With Clearance
                 .BringToFront()
                 .MdiParent = F
                 .Show()

@@ -190,7 +190,7 @@ Partial Public Class CB_CAR
     End Sub
 
     Public Sub Click_Copy_From()
-        Dim SRC As String = T_ID.Text.Trim
+        Dim CurrentId As String = T_ID.Text.Trim
         Dim CP As New CustomClass.DIALOG
         With CP
             .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_CB_CAR"
@@ -199,8 +199,8 @@ Partial Public Class CB_CAR
                 Dim ROW As DataGridViewRow = .dgv.SelectedRows(0)
                 ARR_INDEX(OFFSET.CB_CAR) = INDEX_NUM("dorvolio_cb_car", ROW.Cells(0).Value, "")
                 B_N.PerformClick()
-                If Exist("dorvolio_cb_car", "var_id", {"var_id", "=", SRC}, {"cash advance request", SRC}, False) Then
-                    M_SAVE.Tag = "Save" : T_ID.Text = SRC
+                If Exist("dorvolio_cb_car", "var_id", {"var_id", "=", CurrentId}, {"cash advance request", CurrentId}, False) Then
+                    M_SAVE.Tag = "Save" : T_ID.Text = CurrentId
                 Else
                     T_ID.Text = "***NEW***" : M_SAVE.Tag = ""
                 End If

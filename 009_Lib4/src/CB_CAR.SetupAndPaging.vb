@@ -285,15 +285,15 @@ Partial Public Class CB_CAR
     End Sub
 
     Public Sub MyStatus()
-        Dim Stat_1 As Boolean = False, Stat_2 As String
+        Dim Stat_1 As Boolean = False, Status As String
 
         ' Everything is disabled first. A status other than OPEN or POSTED leaves every menu item
         ' off.
         EnableCtrl(Stat_1, M_SAVE, M_DELETE, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW, M_ATTACH, M_HISTORY, M_TST, M_T1)
 
-        Stat_2 = L_STATUS.Text.ToUpper
+        Status = L_STATUS.Text.ToUpper
 
-        If Stat_2 = "OPEN" Then
+        If Status = "OPEN" Then
 
             EnableCtrl(True, M_SAVE, M_DELETE, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_ATTACH)
 
@@ -301,7 +301,7 @@ Partial Public Class CB_CAR
             ' Tag carries a fixed key alongside the caption shown to the user.
             M_ACTION_1.Tag = "POST"
 
-        ElseIf Stat_2 = "POSTED" Then
+        ElseIf Status = "POSTED" Then
 
             ' A posted request cannot be saved or deleted. Only the posted state gets M_ACTION_2,
             ' view, history and the M_TST items.
