@@ -151,11 +151,9 @@ Partial Public Class IC_IA
                 Case Is = "Lot Number"
                     Dim NAME As String = NullOK(DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
                     If Not NAME = "" Then
-                        Dim DB = "dorvolio_sys_lot T1 INNER JOIN dorvolio_sl_ic_batch T2 ON T1.int_lotid = T2.int_lotid"
-                        Dim FL = "T1.int_lotid, T1.var_name"
                         ' A typed lot name is accepted only if it matches a lot already in a batch
                         ' for this row's Location Id and Item Id.
-                        Dim DT = GetTable(DB, FL, Nothing, {"T1.var_name", "=", NAME, "AND", "T2.var_locid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Location Id").Value), "AND", "T2.var_itemid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Item Id").Value)}, Nothing, Nothing)
+                        Dim DT = GetTable("dorvolio_sys_lot T1 INNER JOIN dorvolio_sl_ic_batch T2 ON T1.int_lotid = T2.int_lotid", "T1.int_lotid, T1.var_name", Nothing, {"T1.var_name", "=", NAME, "AND", "T2.var_locid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Location Id").Value), "AND", "T2.var_itemid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Item Id").Value)}, Nothing, Nothing)
                         If DT.Rows.Count > 0 Then
                             DGV.Rows(e.RowIndex).Cells("Lot").Value = DT(0)(0)
                             ' The stored name replaces what was typed, so the cell shows the

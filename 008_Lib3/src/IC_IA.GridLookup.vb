@@ -211,7 +211,6 @@ Partial Public Class IC_IA
                     ' the grid. Temp_AddNew does nothing for it.
                     CTRL = CTRL_KEYPRESS.T_TYPE
 
-                    Dim MyTHREE As SHOW = TEMP_SHOW
                     Me.Controls.Add(TEMP_SHOW)
                     Dim WIN_CELL_REC As Rectangle = DGV.GetCellDisplayRectangle(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex, False)
                     ' A cell in the lower half puts the list at the grid top. Otherwise the list
@@ -219,22 +218,22 @@ Partial Public Class IC_IA
                     ' with Y 300 and grid height 400, 300 > 200, so the list goes to the top. The
                     ' height is four cell heights either way.
                     If WIN_CELL_REC.Y > DGV.Height / 2 Then
-                        MyTHREE.Size = New Size(WIN_CELL_REC.Width, WIN_CELL_REC.Height * 4) 'Define Size as you want.
-                        MyTHREE.Location = New Point(WIN_CELL_REC.X + DGV.Left, 0 + DGV.Top)
+                        TEMP_SHOW.Size = New Size(WIN_CELL_REC.Width, WIN_CELL_REC.Height * 4) 'Define Size as you want.
+                        TEMP_SHOW.Location = New Point(WIN_CELL_REC.X + DGV.Left, 0 + DGV.Top)
                     Else
-                        MyTHREE.Size = New Size(WIN_CELL_REC.Width, WIN_CELL_REC.Height * 4) 'Define Size as you want.
-                        MyTHREE.Location = New Point(WIN_CELL_REC.X + DGV.Left, WIN_CELL_REC.Y + WIN_CELL_REC.Height - 1 + DGV.Top)
+                        TEMP_SHOW.Size = New Size(WIN_CELL_REC.Width, WIN_CELL_REC.Height * 4) 'Define Size as you want.
+                        TEMP_SHOW.Location = New Point(WIN_CELL_REC.X + DGV.Left, WIN_CELL_REC.Y + WIN_CELL_REC.Height - 1 + DGV.Top)
                     End If
 
-                    MyTHREE.BringToFront()
-                    MyTHREE.Show()
-                    MyTHREE.DGV.Focus()
+                    TEMP_SHOW.BringToFront()
+                    TEMP_SHOW.Show()
+                    TEMP_SHOW.DGV.Focus()
                     ' With no rows the list closes and a not-found message shows. With exactly one
                     ' row that row is chosen at once. Exit Sub skips AJA so the pop-up keeps
                     ' focus.
-                    Select Case MyTHREE.DGV.RowCount
+                    Select Case TEMP_SHOW.DGV.RowCount
                         Case 0
-                            MyTHREE.Close()
+                            TEMP_SHOW.Close()
                             Loading_Message(MSG_TYPE.EXC, MSG_KEY.NOT_FOUND)
                         Case 1
                             Call DoubleClick_KeyPress(SHOW_DGV)
@@ -350,7 +349,6 @@ AJA:
                 End Select
 
 
-                Dim MyTWO As SHOW = TEMP_SHOW
                 Me.Controls.Add(TEMP_SHOW)
                 Dim WIN_CELL_REC As Rectangle = DGV.GetCellDisplayRectangle(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex, False)
 
@@ -359,19 +357,19 @@ AJA:
                 ' below the cell to the grid bottom. For example, with a 600×400 grid and a cell
                 ' at X 100, Y 120, height 20, the size is 500×261.
                 If WIN_CELL_REC.Y > DGV.Height / 2 Then
-                    MyTWO.Size = New Size(DGV.Width - WIN_CELL_REC.Left, WIN_CELL_REC.Y)
-                    MyTWO.Location = New Point(WIN_CELL_REC.X + DGV.Left, 0 + DGV.Top)
+                    TEMP_SHOW.Size = New Size(DGV.Width - WIN_CELL_REC.Left, WIN_CELL_REC.Y)
+                    TEMP_SHOW.Location = New Point(WIN_CELL_REC.X + DGV.Left, 0 + DGV.Top)
                 Else
-                    MyTWO.Size = New Size(DGV.Width - WIN_CELL_REC.Left, DGV.Height - WIN_CELL_REC.Bottom + 1)
-                    MyTWO.Location = New Point(WIN_CELL_REC.X + DGV.Left, WIN_CELL_REC.Y + WIN_CELL_REC.Height - 1 + DGV.Top)
+                    TEMP_SHOW.Size = New Size(DGV.Width - WIN_CELL_REC.Left, DGV.Height - WIN_CELL_REC.Bottom + 1)
+                    TEMP_SHOW.Location = New Point(WIN_CELL_REC.X + DGV.Left, WIN_CELL_REC.Y + WIN_CELL_REC.Height - 1 + DGV.Top)
                 End If
 
-                MyTWO.BringToFront()
-                MyTWO.Show()
-                MyTWO.DGV.Focus()
-                Select Case MyTWO.DGV.RowCount
+                TEMP_SHOW.BringToFront()
+                TEMP_SHOW.Show()
+                TEMP_SHOW.DGV.Focus()
+                Select Case TEMP_SHOW.DGV.RowCount
                     Case 0
-                        MyTWO.Close()
+                        TEMP_SHOW.Close()
                         Loading_Message(MSG_TYPE.EXC, MSG_KEY.NOT_FOUND)
                     Case 1
                         Call DoubleClick_KeyPress(SHOW_DGV)

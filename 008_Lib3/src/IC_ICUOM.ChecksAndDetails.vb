@@ -281,7 +281,7 @@ Partial Public Class IC_ICUOM
                                          "P3", P3, _
                                          "P4", P4, _
                                          "P5", "", _
-                                         "P6", CStr(T_CUR.Text.Trim))
+                                         "P6", T_CUR.Text.Trim)
         If Dt.Tables(0).Rows.Count > 0 Then
             MyLst.Add(Dt.Tables(0)(0)(0))
         Else

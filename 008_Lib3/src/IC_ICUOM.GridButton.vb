@@ -243,7 +243,7 @@ Partial Public Class IC_ICUOM
                     Dim TEMP_DGV As CustomClass.CustomDataGridView = TryCast(F.Controls("dgv"), CustomClass.CustomDataGridView)
                     AddHandler F.FormClosing, AddressOf Temp_Form_Closing
                     AddHandler TEMP_DGV.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
-                    AddHandler CType(TEMP_DGV, Control).KeyDown, AddressOf Temp_GridView_KeyDown
+                    AddHandler TEMP_DGV.KeyDown, AddressOf Temp_GridView_KeyDown
 
                     Dim DT As New DataTable
                     With DT

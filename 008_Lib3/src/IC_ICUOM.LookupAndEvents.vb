@@ -75,30 +75,30 @@ Partial Public Class IC_ICUOM
                     ' DoubleClick_KeyPress and Temp_AddNew find this popup with
                     ' Me.Controls("SHOW"), so it has to be a child of this form under that name
                     ' before any row is picked.
-                    Dim F1 As CustomClass.SHOW = F : Me.Controls.Add(F)
+                    Me.Controls.Add(F)
                     Dim rec As Rectangle = DGV.GetCellDisplayRectangle(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex, False)
                     ' The popup is aligned with the cell's left edge and sized to the room above
                     ' or below the cell. For a 400-high grid with the cell at Y 300, height 20, it
                     ' opens above it: 300 high, starting at the grid top. With the cell at Y 100,
                     ' it opens below it: 400 - 120 + 1 = 281 high, starting at Y 119 in the grid.
                     If rec.Y > DGV.Height / 2 Then
-                        F1.Size = New Size(DGV.Width - rec.Left, rec.Y)
-                        F1.Location = New Point(rec.X + DGV.Left, 0 + DGV.Top)
+                        F.Size = New Size(DGV.Width - rec.Left, rec.Y)
+                        F.Location = New Point(rec.X + DGV.Left, 0 + DGV.Top)
                     Else
-                        F1.Size = New Size(DGV.Width - rec.Left, DGV.Height - rec.Bottom + 1)
-                        F1.Location = New Point(rec.X + DGV.Left, rec.Y + rec.Height - 1 + DGV.Top)
+                        F.Size = New Size(DGV.Width - rec.Left, DGV.Height - rec.Bottom + 1)
+                        F.Location = New Point(rec.X + DGV.Left, rec.Y + rec.Height - 1 + DGV.Top)
                     End If
-                    F1.BringToFront()
-                    F1.Show() : F1.DGV.Focus()
+                    F.BringToFront()
+                    F.Show() : F.DGV.Focus()
                     ' An empty list closes the popup and warns instead. A single row is taken at
                     ' once, which only works if that row is already selected, because
                     ' DoubleClick_KeyPress does nothing when no row is selected. This must stay
                     ' after Controls.Add and Show for the same lookup by name.
-                    Select Case F1.DGV.RowCount
-                        Case 0 : F1.Close() : Loading_Message(MSG_TYPE.Warning, MSG_KEY.Nodata, New String() {})
+                    Select Case F.DGV.RowCount
+                        Case 0 : F.Close() : Loading_Message(MSG_TYPE.Warning, MSG_KEY.Nodata, New String() {})
                         Case 1 : DoubleClick_KeyPress(DGVD)
                     End Select
-                    F1 = Nothing
+                    F = Nothing
             End Select
         Catch ex As Exception : Loading_Message(MSG_TYPE.Err, MSG_KEY.Err, {ex.Message})
         End Try
@@ -229,8 +229,7 @@ Partial Public Class IC_ICUOM
         Select Case e.KeyCode
             Case Keys.F5 : Me.BTN_GRID.PerformClick()
             Case Keys.Enter
-                Dim voucher_type As String = Me.C_TYPE.Text.Trim
-                Select Case voucher_type
+                Select Case Me.C_TYPE.Text.Trim
                     Case Is = "Inventory UOM Conversion"
                         Select Case DGV.CurrentCell.ColumnIndex
                             ' Enter in column 6 or 13 moves to the first cell of the last row, but
@@ -273,8 +272,8 @@ Partial Public Class IC_ICUOM
             Dim R As DataGridViewRow = DGV.Rows(e.RowIndex)
             ' The To columns show on-hand quantity for the target location, item and unit. Every
             ' other column, including shared ones, shows it for the source side.
-            Dim A As String = DGV.Columns(e.ColumnIndex).Name : Dim IsToColumn As Boolean
-            Select Case A
+            Dim IsToColumn As Boolean
+            Select Case DGV.Columns(e.ColumnIndex).Name
                 Case "To Location Id", "To Item Id", "To Uom Id" : IsToColumn = True
                 Case "To Item Name" : IsToColumn = True
             End Select

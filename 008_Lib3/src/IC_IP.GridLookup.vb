@@ -190,7 +190,7 @@ Partial Public Class IC_IP
                         ' CTRL records which lookup the popup serves. Temp_AddNew and
                         ' Temp_Form_Closing both read it later.
                         CTRL = CTRL_KEYPRESS.T_TYPE
-                        Me.Controls.Add(CType(f, Form))
+                        Me.Controls.Add(f)
                         Dim rect As Rectangle = dgv.GetCellDisplayRectangle(dgv.CurrentCell.ColumnIndex, dgv.CurrentCell.RowIndex, False)
                         ' If the cell is in the lower half of the grid, the popup goes at the top
                         ' of the grid; otherwise it goes just below the cell. It is always three
@@ -322,7 +322,7 @@ Partial Public Class IC_IP
                                     Exit Sub
                                 End If
                         End Select
-                        Me.Controls.Add(CType(f, Form))
+                        Me.Controls.Add(f)
                         Dim rect As Rectangle = DGV.GetCellDisplayRectangle(DGV.CurrentCell.ColumnIndex, DGV.CurrentCell.RowIndex, False)
                         ' The popup is a child of the form, so the tab control and tab page
                         ' offsets convert grid coordinates into form coordinates.

@@ -113,10 +113,7 @@ Partial Public Class IC_IU
                     ' The lot must exist as a batch held at this row's location for this item. A
                     ' match puts the lot id into the Lot column and rewrites the typed text as the
                     ' stored name. No match clears both.
-                    Dim S_TB As String = "dorvolio_sys_lot T1 INNER JOIN dorvolio_sl_ic_batch T2 ON T1.int_lotid = T2.int_lotid"
-                    Dim S_C As String = "T1.int_lotid, T1.var_name"
-                    Dim S_W As Object() = {"T1.var_name", "=", LotName, "AND", "T2.var_locid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Location Id").Value), "AND", "T2.var_itemid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Item Id").Value)}
-                    Dim T As DataTable = GetTable(S_TB, S_C, Nothing, S_W, Nothing, Nothing)
+                    Dim T As DataTable = GetTable("dorvolio_sys_lot T1 INNER JOIN dorvolio_sl_ic_batch T2 ON T1.int_lotid = T2.int_lotid", "T1.int_lotid, T1.var_name", Nothing, {"T1.var_name", "=", LotName, "AND", "T2.var_locid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Location Id").Value), "AND", "T2.var_itemid", "=", NullOK(DGV.Rows(e.RowIndex).Cells("Item Id").Value)}, Nothing, Nothing)
                     If T.Rows.Count > 0 Then
                         DGV.Rows(e.RowIndex).Cells("Lot").Value = T(0)(0)
                         DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = T(0)(1)

@@ -161,8 +161,7 @@ Partial Public Class IC_IU
         Dim MyForm As Form = TryCast(Me.Controls.Item("SHOW"), Form)
         MyForm.Close()
         Me.Refresh()
-        Dim CTRL_ As CTRL_KEYPRESS = CTRL
-        Select Case CTRL_
+        Select Case CTRL
             Case CTRL_KEYPRESS.T_CLA
                 MyAddNewClass(Nothing)
             Case CTRL_KEYPRESS.T_CLA_D
@@ -193,8 +192,7 @@ Partial Public Class IC_IU
     ''' Closing the lookup puts focus back on the control that opened it, so typing goes on there.
     ''' </summary>
     Public Sub Temp_Form_Closing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
-        Dim CTRL_ As CTRL_KEYPRESS = CTRL
-        Select Case CTRL_
+        Select Case CTRL
             Case CTRL_KEYPRESS.T_ID
                 T_ID.Focus()
             Case CTRL_KEYPRESS.T_CLA
@@ -314,8 +312,7 @@ Partial Public Class IC_IU
             Case Keys.F5
                 BTN_GRID.PerformClick()
             Case Keys.Enter
-                Dim E_TYPE As String = C_TYPE.Text.Trim
-                Select Case E_TYPE
+                Select Case C_TYPE.Text.Trim
                     Case "Internal Usage"
                         ' Only Enter in column index 7, and only for type "Internal Usage", jumps
                         ' to the first cell of the last row.

@@ -6,11 +6,8 @@ Partial Public Class IC_IU
     Private WithEvents BTN_GRID As System.Windows.Forms.Button
 
     Public Sub Pagination(ByVal Num As String, ByVal Type As String)
-        Dim P_NAME As String = "dorvolio_ic_iu"
-        Dim P_FIELD As String = "var_id"
-        Dim P_COND As Object() = {"var_id", "=", Num}
         ' Nothing is loaded or changed unless a record with this var_id exists.
-        If Exist(P_NAME, P_FIELD, P_COND, New String() {}, False) Then
+        If Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", Num}, New String() {}, False) Then
 
             Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_DETAIL",
                                              "P1", "IC-IU",

@@ -137,10 +137,8 @@ Partial Public Class IC_TF
     End Sub
 
     Public Sub Temp_GridView_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
-        Dim iColumn As Integer = e.ColumnIndex
-        Dim iRow As Integer = e.RowIndex
         ' Header clicks (index -1) are ignored.
-        If Not iRow = -1 And Not iColumn = -1 Then
+        If Not e.RowIndex = -1 And Not e.ColumnIndex = -1 Then
             DoubleClick_KeyPress(sender)
         End If
     End Sub
@@ -249,8 +247,7 @@ Partial Public Class IC_TF
             Case Keys.F5
                 BTN_GRID.PerformClick()
             Case Keys.Enter
-                Dim Code As String = C_TYPE.Text.Trim
-                Select Case Code
+                Select Case C_TYPE.Text.Trim
                     Case "Inventory Transfer"
                         ' Only in "Inventory Transfer" mode does Enter on column 7 jump to the
                         ' first cell of the last row.

@@ -36,8 +36,7 @@ Partial Public Class IC_TF
     Public Function MyDefUomAndPrice(P3 As String, P4 As String) As List(Of Object)
         Dim Ds As DataSet
         Dim My_List As New List(Of Object)
-        Dim Pro As String = "DORVOLIO_PRO_LOAD_DEF_UOM"
-        Ds = GetProcedure(Pro, "P1", "IC-TF", "P2", "", "P3", P3, "P4", P4, "P5", "", "P6", T_CUR.Text.Trim)
+        Ds = GetProcedure("DORVOLIO_PRO_LOAD_DEF_UOM", "P1", "IC-TF", "P2", "", "P3", P3, "P4", P4, "P5", "", "P6", T_CUR.Text.Trim)
         ' An empty first result set yields an empty unit, and an empty second one yields a price
         ' of 0. The list always has exactly two entries: unit, then price.
         If Ds.Tables(0).Rows.Count > 0 Then

@@ -7,10 +7,9 @@ Partial Public Class IC_TF
     Private WithEvents BTN_GRID As Button
 
     Sub MyAddNewLocation(rr As DataGridViewRow)
-        Dim P0 As String = "MT_LOC"
         ' Opens the location master in new mode. The result is written back only if the location
         ' exists and is active.
-        If MyPermission(FrmRep.REP, Permission.VIEW, P0) = True Then Exit Sub
+        If MyPermission(FrmRep.REP, Permission.VIEW, "MT_LOC") = True Then Exit Sub
         Dim FRM As New MT.MT_LOC
         With FRM
             .StartPosition = FormStartPosition.CenterScreen
@@ -21,15 +20,14 @@ Partial Public Class IC_TF
                 Dim dt As DataTable = GetTable(TBL:="dorvolio_mt_loc", FLD:="var_id", WHERE:={"var_id", "=", nRow.Cells(0).Value, "AND", "COALESCE(tin_inactive, 0)", "=", 0})
                 If dt.Rows.Count > 0 Then
                     ' The value goes into this grid's current column of the given row.
-                    rr.Cells(CType(Me.DGV, CustomDataGridView).CurrentCell.ColumnIndex).Value = dt(0)(0)
+                    rr.Cells(Me.DGV.CurrentCell.ColumnIndex).Value = dt(0)(0)
                 End If
             End If
         End With
     End Sub
 
     Sub MyAddNewItem(P1 As Boolean, rr As DataGridViewRow)
-        Dim P0 As String = "MT_ITE"
-        If MyPermission(FrmRep.REP, Permission.VIEW, P0) = True Then Exit Sub
+        If MyPermission(FrmRep.REP, Permission.VIEW, "MT_ITE") = True Then Exit Sub
         Dim FRM As New MT.MT_ITE
         With FRM
             .StartPosition = FormStartPosition.CenterScreen

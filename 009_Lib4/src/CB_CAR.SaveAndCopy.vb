@@ -122,7 +122,7 @@ Partial Public Class CB_CAR
                         "var_desc", T_DESC.Text.Trim, _
                         "var_pmttype", T_METH.Text.Trim, _
                         "var_pmtref", T_PMT_REF.Text.Trim, _
-                        "var_create", UID, "dat_create", Now, "dat_date", CDate(D_DATE.Value.Date).Add(Now.TimeOfDay), "dat_due", CDate(D_DUE.Value.Date).Add(Now.TimeOfDay), _
+                        "var_create", UID, "dat_create", Now, "dat_date", D_DATE.Value.Date.Add(Now.TimeOfDay), "dat_due", D_DUE.Value.Date.Add(Now.TimeOfDay), _
                         "dou_amt", DBL_AMT_FOR, _
                         "var_cur", T_CUR.Text.Trim, _
                         "dou_rate", DBL_RATE, _
@@ -144,7 +144,7 @@ Partial Public Class CB_CAR
                         "var_desc", T_DESC.Text.Trim, _
                         "var_pmttype", T_METH.Text.Trim, _
                         "var_pmtref", T_PMT_REF.Text.Trim, _
-                        "var_modify", UID, "dat_modify", Now, "dat_date", CDate(D_DATE.Value.Date).Add(Now.TimeOfDay), "dat_due", CDate(D_DUE.Value.Date).Add(Now.TimeOfDay), _
+                        "var_modify", UID, "dat_modify", Now, "dat_date", D_DATE.Value.Date.Add(Now.TimeOfDay), "dat_due", D_DUE.Value.Date.Add(Now.TimeOfDay), _
                         "dou_amt", DBL_AMT_FOR, _
                         "var_cur", T_CUR.Text.Trim, _
                         "dou_rate", DBL_RATE, _

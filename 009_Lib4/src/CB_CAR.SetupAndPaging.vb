@@ -243,8 +243,7 @@ Partial Public Class CB_CAR
     ''' only refreshes the decimals and the label.
     ''' </summary>
     Public Sub MyCurrency(ByVal P_ACTION As Integer)
-        Dim P_MES As String = "DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW"
-        Dim DS As DataSet = GetProcedure(P_MES, "P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd"))
+        Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_CUR_RATE_DEC_NEW", "P1", T_CUR.Text.Trim, "P2", "AP", "P3", D_DATE.Value.Date.ToString("yyyy-MM-dd"))
         ' When the procedure returns no rows, nothing changes here: decimals, rates, label and
         ' B_RATE keep their previous state.
         If DS.Tables(0).Rows.Count > 0 Then
@@ -285,11 +284,11 @@ Partial Public Class CB_CAR
     End Sub
 
     Public Sub MyStatus()
-        Dim Stat_1 As Boolean = False, Status As String
+        Dim Status As String
 
         ' Everything is disabled first. A status other than OPEN or POSTED leaves every menu item
         ' off.
-        EnableCtrl(Stat_1, M_SAVE, M_DELETE, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW, M_ATTACH, M_HISTORY, M_TST, M_T1)
+        EnableCtrl(False, M_SAVE, M_DELETE, M_PRINT, M_COPY, M_COPY_1, M_COPY_2, M_ACTION, M_ACTION_1, M_ACTION_2, M_VIEW, M_ATTACH, M_HISTORY, M_TST, M_T1)
 
         Status = L_STATUS.Text.ToUpper
 
