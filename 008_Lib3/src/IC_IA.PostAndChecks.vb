@@ -17,7 +17,7 @@ Partial Public Class IC_IA
             If M_ACTION_1.Tag = "POST" Then
                 ' The permission and check helpers return True to block the action, so True always
                 ' means stop here.
-                If MyPermission(0, Permission.LPPOST, UCase(Me.Name)) = True Then Exit Sub
+                If MyPermission(FrmRep.NONE, Permission.LPPOST, UCase(Me.Name)) = True Then Exit Sub
                 If Exist("dorvolio_ic_ia", "var_status", {"var_status", "=", "Open", "AND", "var_id", "=", T_ID.Text.Trim}, New String() {}, False) = True Then
                     If SysLockPeriod("inventory adjustment", T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
                     ' Negative stock is checked before the user is asked to confirm. A blocked
@@ -34,7 +34,7 @@ Partial Public Class IC_IA
                     End If
                 End If
             Else
-                If MyPermission(0, Permission.LPREPOST, UCase(Me.Name)) = True Then Exit Sub
+                If MyPermission(FrmRep.NONE, Permission.LPREPOST, UCase(Me.Name)) = True Then Exit Sub
                 If Exist("dorvolio_ic_ia", "var_status", {"var_status", "=", "Posted", "AND", "var_id", "=", T_ID.Text.Trim}, New String() {}, False) = True Then
                     If SysLockPeriod("inventory adjustment", T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
                     If Permission_Save(C_TYPE.Text.Trim, "REPOST") = True Then Exit Sub
@@ -62,7 +62,7 @@ Partial Public Class IC_IA
     End Sub
     Public Sub Click_Post_Delete()
         Try
-            If MyPermission(0, Permission.LPDHISTORY, UCase(Me.Name)) = True Then Exit Sub
+            If MyPermission(FrmRep.NONE, Permission.LPDHISTORY, UCase(Me.Name)) = True Then Exit Sub
             If Exist("dorvolio_ic_ia", "var_status", {"var_status", "=", "Posted", "AND", "var_id", "=", T_ID.Text.Trim}, New String() {}, False) = True Then
                 If SysLockPeriod("inventory adjustment", T_ID.Text.Trim, D_DATE.Value.Date) = True Then Exit Sub
                 If SysNegativeMsg("IC-IA", T_ID.Text.Trim, "DELETEPOST") = True Then Exit Sub
@@ -79,7 +79,7 @@ Partial Public Class IC_IA
         End Try
     End Sub
     Public Sub Click_View()
-        If MyPermission(0, Permission.SHOWGLTRANS, "GL_JE") = True Then Exit Sub
+        If MyPermission(FrmRep.NONE, Permission.SHOWGLTRANS, "GL_JE") = True Then Exit Sub
         ' The query returns a row only for a Posted record. A missing journal id comes back as 0.
         Dim T As DataTable = GetTable("dorvolio_ic_ia T", "COALESCE(T.int_jid, 0)", Nothing, {"T.var_id", "=", T_ID.Text.Trim, "AND", "T.var_status", "=", "Posted"}, Nothing, Nothing)
         If T.Rows.Count > 0 Then

@@ -215,7 +215,7 @@ Partial Public Class IC_IU
         Try
 
             ' Only Enter (character 13) opens the lookup popup.
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 Dim LookupForm As New SHOW
                 With LookupForm
                     ' TopLevel must be False before the form can be added to Me.Controls as a

@@ -86,7 +86,7 @@ Public Class IC_IU_TEM_GEN
             Load_Data()
 
         Catch Ex As Exception
-            Loading_Message(0, 9, Ex.Message)
+            Loading_Message(MSG_TYPE.Error, MSG_KEY.Loading_Error, Ex.Message)
         End Try
     End Sub
 
@@ -238,7 +238,7 @@ Public Class IC_IU_TEM_GEN
             End If
 
         Catch Ex As Exception
-            Loading_Message(0, 9, Ex.Message)
+            Loading_Message(MSG_TYPE.Error, MSG_KEY.Loading_Error, Ex.Message)
         End Try
     End Sub
 

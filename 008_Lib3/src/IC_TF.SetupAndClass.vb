@@ -49,12 +49,12 @@ Partial Public Class IC_TF
             Cond = Nothing
             Da = MySqlDataAdapter({"dorvolio_ic_tf_det", "dorvolio_sys_tem_ic"}, "IC_TF_IT", {"var_id = @var_id", "int_line = @int_line"}, Ds)
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.Error, MSG_KEY.Loading_Error, ex.Message)
         End Try
     End Sub
 
     Public Sub MyAddNewClass(ByVal rr As DataGridViewRow)
-        If MyPermission(0, 0, "MT_CLA") = True Then : Exit Sub : End If
+        If MyPermission(FrmRep.NONE, Permission.View, "MT_CLA") = True Then : Exit Sub : End If
 
         Dim Frm As MT.MT_CLA = New MT.MT_CLA
         With Frm
