@@ -45,7 +45,6 @@ Partial Public Class CB_CAC
             End If
             Dim Tmp_Rate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
             Dim Tmp_Fun_Amt_Proper As Double = ToDouble(ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR) * Tmp_Rate, P_DEC_AMT_FUN)
-            Dim Tmp_Fun_Amt_Reval As Double = ToDouble(ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR) * Tmp_Rate, P_DEC_AMT_FUN)
             If M_SAVE.Tag = "" Then
                 Insert_Detail(TMP_VAR_ID)
                 InsertTable("dorvolio_cb_cac", New Object() {"var_id", TMP_VAR_ID,
@@ -189,7 +188,6 @@ Partial Public Class CB_CAC
                         ExecuteProcedue("DORVOLIO_PRO_UPDATE_PMT_STATUS", New Object() {"P1", "CB-CAC", "P2", T_ID.Text.Trim, "P3", T_CUR.Text.Trim})
                         Dim Tmp_Rate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
                         Dim Tmp_Fun_Amt_Proper As Double = ToDouble(ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR) * Tmp_Rate, P_DEC_AMT_FUN)
-                        Dim Tmp_Fun_Amt_Reval As Double = ToDouble(ToDouble(T_CASH.T_1.Text.Trim, P_DEC_AMT_FOR) * Tmp_Rate, P_DEC_AMT_FUN)
                         Insert_Detail(T_ID.Text.Trim)
                         UpdateTable("dorvolio_cb_cac", New Object() {"var_id", "=", T_ID.Text.Trim},
                                                             New Object() {"var_type", C_TYPE.Text.Trim,
