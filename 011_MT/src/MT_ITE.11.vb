@@ -1,4 +1,0 @@
-Partial Public Class MT_ITE
-    Inherits System.Windows.Forms.Form
-
-End Class
