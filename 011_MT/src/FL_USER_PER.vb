@@ -229,9 +229,9 @@ Public Class FL_USER_PER
                         ' The name check excludes the role's own id, so saving under an unchanged
                         ' name passes.
                         Dim dt As DataTable = GetTable("dorvolio_sys_role", "var_name", Nothing, {"var_name", "=", T_NAME.Text.Trim, "AND", "int_id", "<>", T_NAME.Tag}, Nothing, Nothing)
-                        Dim g As String = ""
-                        If dt.Rows.Count > 0 Then g = NullOK(dt(0)(0))
-                        If g <> "" Then MsgBox("The role name: '" & T_NAME.Text.Trim & "' is already existed.", MsgBoxStyle.Exclamation, AppMsg) : T_NAME.Focus() : DialogResult = Windows.Forms.DialogResult.None : Exit Sub
+                        Dim ExistingName As String = ""
+                        If dt.Rows.Count > 0 Then ExistingName = NullOK(dt(0)(0))
+                        If ExistingName <> "" Then MsgBox("The role name: '" & T_NAME.Text.Trim & "' is already existed.", MsgBoxStyle.Exclamation, AppMsg) : T_NAME.Focus() : DialogResult = Windows.Forms.DialogResult.None : Exit Sub
                         UpdateTable("dorvolio_sys_role", {"int_id", "=", T_NAME.Tag}, "var_name", T_NAME.Text.Trim, "var_desc", T_DESC.Text.Trim, "tin_inactive", If(K_INA.Checked, 1, 0))
 
                         MyLog(ModuleType.UserPermission, ActionType.EDIT, T_NAME.Text.Trim)

@@ -573,8 +573,8 @@ Public Class MT_ACC
             If Not IsNothing(DGV.CurrentCell) Then
                 Dim Row As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                 If Not IsNothing(Row) Then
-                    Dim Dig As New MT_UPLOAD
-                    With Dig
+                    Dim FrmUpload As New MT_UPLOAD
+                    With FrmUpload
                         .Param.Add("MT_ACC")
                         .Param.Add(CStr(Row.Cells(0).Value))
                         .ShowDialog()

@@ -165,13 +165,13 @@ Public Class MT_CUS_ZONE
             If DGV.SelectedRows.Count > 0 Then
                 ' MultiSelect is off, so at most one row is selected and its code is the one
                 ' deleted.
-                Dim str As String = (From r As DataGridViewRow In DGV.SelectedRows Select r.Cells(0).Value).FirstOrDefault
+                Dim ZoneID As String = (From r As DataGridViewRow In DGV.SelectedRows Select r.Cells(0).Value).FirstOrDefault
                 ' Deletion is skipped when SysInUsed returns True for this code.
-                If SysInUsed("MT_CUS_ZONE", str) = True Then Exit Sub
-                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.CONFIRM_DELETE, {"customer zone", str}) Then
-                    Call DeleteTable("dorvolio_mt_cus_zone", {"var_id", "=", str})
-                    Call MyLog(ModuleType.MT_CUS_ZONE, ActionType.DELETE, str)
-                    Loading_Message(MSG_TYPE.INFO, MSG_KEY.DELETE, {"customer zone", str})
+                If SysInUsed("MT_CUS_ZONE", ZoneID) = True Then Exit Sub
+                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.CONFIRM_DELETE, {"customer zone", ZoneID}) Then
+                    Call DeleteTable("dorvolio_mt_cus_zone", {"var_id", "=", ZoneID})
+                    Call MyLog(ModuleType.MT_CUS_ZONE, ActionType.DELETE, ZoneID)
+                    Loading_Message(MSG_TYPE.INFO, MSG_KEY.DELETE, {"customer zone", ZoneID})
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
                     Call ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True) : Ls.Clear() : Edited = False
                 End If

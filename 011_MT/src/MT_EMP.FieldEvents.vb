@@ -278,13 +278,13 @@ Partial Public Class MT_EMP
     '============================== SHIP CHECK MOUSE UP
     'TRIGER WHEN SHIP CHECK MOUSE UP
     Public Sub MyMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles K_SHIP.MouseUp
-        ' MouseUp is used rather than CheckedChanged, so only a user click reruns this. ky runs on
-        ' every row first and kz then runs only on rows la accepts, so unchecking leaves just the
-        ' ky pass. ToList takes a snapshot, so the callbacks may change DT_SHIP.Rows while the
+        ' MouseUp is used rather than CheckedChanged, so only a user click reruns this. ClearDefault runs on
+        ' every row first and SetDefault then runs only on rows IsShownAddress accepts, so unchecking leaves just the
+        ' ClearDefault pass. ToList takes a snapshot, so the callbacks may change DT_SHIP.Rows while the
         ' loop runs.
-        DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ky)
+        DT_SHIP.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ClearDefault)
         If K_SHIP.Checked = True Then
-            DT_SHIP.Rows.Cast(Of DataRow).Where(AddressOf la).ToList.ForEach(AddressOf kz)
+            DT_SHIP.Rows.Cast(Of DataRow).Where(AddressOf IsShownAddress).ToList.ForEach(AddressOf SetDefault)
         End If
     End Sub
     '============================== DOUBLE LEAVE

@@ -20,22 +20,22 @@ Partial Public Class MT_EMP
     ''' with no row selected nothing is written and the lookup stays open.
     ''' </summary>
     Public Sub DoubleClick_KeyPress(ByVal sender As Object)
-        Dim sd As Form = TryCast(Me.Controls("SHOW"), Form)
-        Dim bb As CustomDataGridView = TryCast(sender, CustomDataGridView)
-        If bb.SelectedRows.Count > 0 Then
-            Dim row As DataGridViewRow = bb.SelectedRows(0)
+        Dim LookupForm As Form = TryCast(Me.Controls("SHOW"), Form)
+        Dim LookupGrid As CustomDataGridView = TryCast(sender, CustomDataGridView)
+        If LookupGrid.SelectedRows.Count > 0 Then
+            Dim row As DataGridViewRow = LookupGrid.SelectedRows(0)
             ' CTRL picks the target field; a value with no case here, such as T_ACC, writes
             ' nothing but the lookup still closes.
             Select Case CTRL
                 ' ARR_INDEX(0) is set before B_N is clicked, so the click sees the chosen record's
                 ' index.
-                Case CTRL_KEYPRESS.T_ID : ARR_INDEX(0) = INDEX_NUM("dorvolio_mt_emp", CStr(row.Cells(0).Value), "") : B_N.PerformClick() : sd.Close()
+                Case CTRL_KEYPRESS.T_ID : ARR_INDEX(0) = INDEX_NUM("dorvolio_mt_emp", CStr(row.Cells(0).Value), "") : B_N.PerformClick() : LookupForm.Close()
                 Case CTRL_KEYPRESS.T_PRI_COD : T_POS.Text = CStr(row.Cells(0).Value)
                 Case CTRL_KEYPRESS.T_CUS_GRO : T_CUS_GRO.Text = CStr(row.Cells(0).Value)
                 Case CTRL_KEYPRESS.T_TERM : T_TERM.Text = CStr(row.Cells(0).Value)
                 Case CTRL_KEYPRESS.T_METH : T_METH.Text = CStr(row.Cells(0).Value)
             End Select
-            sd.Close()
+            LookupForm.Close()
         End If
     End Sub
 

@@ -176,8 +176,8 @@ Public Class MT_EMP_GRO
             If Not IsNothing(DGV.CurrentCell) Then
                 Dim iRow As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)
                 If Not IsNothing(iRow) Then
-                    Dim MAED As New MT_UPLOAD
-                    With MAED
+                    Dim FrmUpload As New MT_UPLOAD
+                    With FrmUpload
                         .Param.Add("MT_EMP_GRO")
                         .Param.Add(CStr(iRow.Cells(0).Value))
                         .ShowDialog()

@@ -63,14 +63,14 @@ Public Class MT_EXC_RAT
     Public Sub MouseUpAndDown(sender As Object, e As MouseEventArgs) Handles C_LIST.MouseUp, C_LIST.MouseDown
         If C_LIST.SelectedIndex = 0 Then
             If C_LIST.GetItemChecked(0) = True Then
-                For I1 As Int32 = 1 To 4 : C_LIST.SetItemChecked(I1, True) : Next
+                For i As Int32 = 1 To 4 : C_LIST.SetItemChecked(i, True) : Next
             Else
-                For I2 As Int32 = 1 To 4 : C_LIST.SetItemChecked(I2, False) : Next
+                For i As Int32 = 1 To 4 : C_LIST.SetItemChecked(i, False) : Next
             End If
         Else
-            Dim I3 As Int32 = C_LIST.CheckedIndices.Count
-            If C_LIST.GetItemChecked(0) Then I3 = I3 - 1
-            If I3 = 4 Then C_LIST.SetItemChecked(0, True) Else C_LIST.SetItemChecked(0, False)
+            Dim CheckedCount As Int32 = C_LIST.CheckedIndices.Count
+            If C_LIST.GetItemChecked(0) Then CheckedCount = CheckedCount - 1
+            If CheckedCount = 4 Then C_LIST.SetItemChecked(0, True) Else C_LIST.SetItemChecked(0, False)
         End If
     End Sub
     Public Property Param As List(Of String)

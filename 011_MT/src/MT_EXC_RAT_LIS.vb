@@ -19,8 +19,8 @@ Public Class MT_EXC_RAT_LIS
                     ' Reloading rebinds the grid and loses the selection. This finds the row again
                     ' by comparing the first cell with the code sent to the edit form, ignoring
                     ' case.
-                    Dim s1 As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r1) NullOK(r1.Cells(0).Value).ToUpper = F1.Param(0).ToUpper).Select(Function(r1) r1.Cells(0)).FirstOrDefault
-                    If Not IsNothing(s1) Then DGV.CurrentCell = s1
+                    Dim EditedCell As DataGridViewCell = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r1) NullOK(r1.Cells(0).Value).ToUpper = F1.Param(0).ToUpper).Select(Function(r1) r1.Cells(0)).FirstOrDefault
+                    If Not IsNothing(EditedCell) Then DGV.CurrentCell = EditedCell
                 End If
                 End Using
             End If

@@ -161,10 +161,10 @@ Public Class MT_GEN_SET
 #Region "Button Browse"
     Public Sub B_PATH_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_PATH.Click, B_PH.Click, B_PENALTY.Click
         If sender Is B_PATH Then
-            Dim x As New FolderBrowserDialog
-            x.Description = "Select the directory where your future image store."
-            If DirectoryExists(T_PATH.Text.Trim) Then x.SelectedPath = T_PATH.Text.Trim
-            If x.ShowDialog = Windows.Forms.DialogResult.OK Then T_PATH.Text = x.SelectedPath : Edited = True
+            Dim FolderDialog As New FolderBrowserDialog
+            FolderDialog.Description = "Select the directory where your future image store."
+            If DirectoryExists(T_PATH.Text.Trim) Then FolderDialog.SelectedPath = T_PATH.Text.Trim
+            If FolderDialog.ShowDialog = Windows.Forms.DialogResult.OK Then T_PATH.Text = FolderDialog.SelectedPath : Edited = True
         ElseIf sender Is B_PH Then
             Dim child As New MT_HOL
             With child : .StartPosition = FormStartPosition.CenterScreen : .ShowInTaskbar = False : .M_NEW.PerformClick() : .ShowDialog() : End With
@@ -420,12 +420,12 @@ Public Class MT_GEN_SET
             End If
 
             'Product Hierarchy
-            Dim int As Integer = Dt.Tables(3).Rows.Cast(Of DataRow)().Where(Function(r) r(2) = False).Count
+            Dim ActiveLevels As Integer = Dt.Tables(3).Rows.Cast(Of DataRow)().Where(Function(r) r(2) = False).Count
             ' The list holds 0 through the row count, so a SelectedIndex equals a number of
             ' levels. With 4 rows the items are 0–4. With no active level the constructor stops
             ' here and DGV3 stays unbound.
-            For i As Integer = 0 To Dt.Tables(3).Rows.Count : C_LEVEL.Items.Add(i) : Next : If int > 0 Then C_LEVEL.SelectedIndex = int Else : Exit Sub
-            DGV3.DataSource = GetTable("dorvolio_sys_pro_hie", "int_id AS `Code`, var_name AS `Name`", "int_line", {"int_line", "<=", int}, Nothing, Nothing)
+            For i As Integer = 0 To Dt.Tables(3).Rows.Count : C_LEVEL.Items.Add(i) : Next : If ActiveLevels > 0 Then C_LEVEL.SelectedIndex = ActiveLevels Else : Exit Sub
+            DGV3.DataSource = GetTable("dorvolio_sys_pro_hie", "int_id AS `Code`, var_name AS `Name`", "int_line", {"int_line", "<=", ActiveLevels}, Nothing, Nothing)
             DGV3.Columns(0).ReadOnly = True : DGV3.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             DGV3.Columns.Cast(Of DataGridViewColumn).ToList.ForEach(AddressOf EditDGV3)
 

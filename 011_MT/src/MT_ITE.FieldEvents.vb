@@ -24,21 +24,21 @@ Partial Public Class MT_ITE
                 End If
                 ' The popup is added to the form, so fields other than T_ID, T_UOM and T_ITE_GRO
                 ' get the tab control and page offsets added to line it up under the field.
-                Dim MR As Integer = TC.Top + TP8.Top
-                Dim MC As Integer = TP1.Left
+                Dim TopOffset As Integer = TC.Top + TP8.Top
+                Dim LeftOffset As Integer = TP1.Left
                 If sender Is T_ID Or sender Is T_UOM Or sender Is T_ITE_GRO Then
-                    MR = 0
-                    MC = 0
+                    TopOffset = 0
+                    LeftOffset = 0
                 End If
                 ' TopLevel is False so the popup can sit inside this form as a child control. It
                 ' starts one pixel above the field's bottom edge and runs to the right edge of TC.
-                ' For example, Left 120, MC 10 and TC.Right 800 give a width of 670.
+                ' For example, Left 120, LeftOffset 10 and TC.Right 800 give a width of 670.
                 Dim temp As New SHOW With {
                     .TopLevel = False,
                     .Pro_TextBox = sender,
                     .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right,
-                    .Location = New Point(sender.Left + MC, MR + sender.Bottom - 1),
-                    .Width = TC.Right - sender.Left - MC
+                    .Location = New Point(sender.Left + LeftOffset, TopOffset + sender.Bottom - 1),
+                    .Width = TC.Right - sender.Left - LeftOffset
                 }
                 ' TryCast gives Nothing if no control is named "dgv". The AddHandler calls would
                 ' then throw, and the Catch below reports it.

@@ -105,8 +105,8 @@ Public Class MT_ITE_BAR
                     'Get Parameter Value
                     Dim MyValue As ArrayList = MyParamValue("M003D009")
                     If MyValue Is Nothing Then Exit Sub
-                    For Each crr As Object In MyValue
-                        .Value.Add(crr)
+                    For Each ParamValue As Object In MyValue
+                        .Value.Add(ParamValue)
                     Next
                     F.AddToOpenWindows(.Name, .Tag, .Text)
                     .BringToFront()
@@ -258,16 +258,16 @@ Public Class MT_ITE_BAR
     ''' (0,1)(0,2)(0,3)(0,4)(1,1)(1,2). An empty table comes back empty.
     ''' </summary>
     Private Function InitializeRowColumn(ByVal dt As DataTable, ByVal MaxCol As Integer) As DataTable
-        Dim tk As Integer = 0
-        Dim t As Integer = 1
+        Dim RowNo As Integer = 0
+        Dim ColNo As Integer = 1
         For Each row As DataRow In dt.Rows
-            row.Item("R") = tk
-            row.Item("C") = t
-            If t >= MaxCol Then
-                t = 1
-                tk += 1
+            row.Item("R") = RowNo
+            row.Item("C") = ColNo
+            If ColNo >= MaxCol Then
+                ColNo = 1
+                RowNo += 1
             Else
-                t += 1
+                ColNo += 1
             End If
         Next
         dt.AcceptChanges()
@@ -479,61 +479,61 @@ Public Class MT_ITE_BAR
     ''' "". Example: GType "Barcode" with barcode "" and item code "A1" gives "A1".
     ''' </summary>
     Private Function GetBarcode(ByVal GType As String, ByVal GenerateBarcodeBy As String, ByVal ItemID As String, ByVal itembarcode As String, ByVal itemcode As String) As String
-        Dim AA As String = ""
+        Dim Result As String = ""
         Select Case GType
             ' The GenerateBarcodeBy argument is used only in this branch. The other cases decide
             ' from GType alone.
             Case "By Default"
                 Select Case GenerateBarcodeBy
                     Case "Item ID"
-                        AA = If(ItemID = "", "12345", ItemID)
+                        Result = If(ItemID = "", "12345", ItemID)
                     Case "Barcode"
                         If itembarcode = "" Then
                             If itemcode = "" Then
-                                AA = If(ItemID = "", "12345", ItemID)
+                                Result = If(ItemID = "", "12345", ItemID)
                             Else
-                                AA = itemcode
+                                Result = itemcode
                             End If
                         Else
-                            AA = itembarcode
+                            Result = itembarcode
                         End If
                     Case "Item Code"
                         If itemcode = "" Then
                             If itembarcode = "" Then
-                                AA = If(ItemID = "", "12345", ItemID)
+                                Result = If(ItemID = "", "12345", ItemID)
                             Else
-                                AA = itembarcode
+                                Result = itembarcode
                             End If
                         Else
-                            AA = itemcode
+                            Result = itemcode
                         End If
                     Case Else
-                        AA = If(ItemID = "", "12345", ItemID)
+                        Result = If(ItemID = "", "12345", ItemID)
                 End Select
             Case "Item ID"
-                AA = If(ItemID = "", "12345", ItemID)
+                Result = If(ItemID = "", "12345", ItemID)
             Case "Barcode"
                 If itembarcode = "" Then
                     If itemcode = "" Then
-                        AA = If(ItemID = "", "12345", ItemID)
+                        Result = If(ItemID = "", "12345", ItemID)
                     Else
-                        AA = itemcode
+                        Result = itemcode
                     End If
                 Else
-                    AA = itembarcode
+                    Result = itembarcode
                 End If
             Case "Item Code"
                 If itemcode = "" Then
                     If itembarcode = "" Then
-                        AA = If(ItemID = "", "12345", ItemID)
+                        Result = If(ItemID = "", "12345", ItemID)
                     Else
-                        AA = itembarcode
+                        Result = itembarcode
                     End If
                 Else
-                    AA = itemcode
+                    Result = itemcode
                 End If
         End Select
-        Return AA
+        Return Result
     End Function
     ''' <summary>
     ''' Sends all labels to a TSC printer as one page, two per row. Each label gets the barcode, the
@@ -930,9 +930,9 @@ Public Class MT_ITE_BAR
         ' The popup is found by the name "SHOW" among this form's controls, since OnKeyDownCell
         ' adds it there as a child.
         Dim frm As Form = TryCast(Me.Controls("SHOW"), Form)
-        Dim ds As CustomClass.CustomDataGridView = TryCast(sender, CustomClass.CustomDataGridView)
-        If ds.SelectedRows.Count > 0 Then
-            Dim _Row As DataGridViewRow = ds.SelectedRows(0)
+        Dim Grid As CustomClass.CustomDataGridView = TryCast(sender, CustomClass.CustomDataGridView)
+        If Grid.SelectedRows.Count > 0 Then
+            Dim _Row As DataGridViewRow = Grid.SelectedRows(0)
             Select Case CTRL
                 Case CTRL_KEYPRESS.GRID_PRICE_CODE
                     Dim _row1 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex)

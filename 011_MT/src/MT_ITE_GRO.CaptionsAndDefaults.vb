@@ -4,16 +4,16 @@ Partial Public Class MT_ITE_GRO
 
     ''' <summary>
     ''' Gives the controls of one additional cost (T_, L_, K_, B_ plus its id) their captions:
-    ''' Txt(i) goes to Ctr(i) where both are given. A cost whose required controls (Mch) are not on
-    ''' the form has no place here and is left out. If1 tells that the optional K_ box is there; it
+    ''' Txt(i) goes to Ctr(i) where both are given. A cost whose required controls (IsRequired) are not on
+    ''' the form has no place here and is left out. HasCheckBox tells that the optional K_ box is there; it
     ''' takes the label's caption.
     ''' </summary>
-    Private Sub SetupControl(ByVal Ctr As Object(), ByVal Txt As Object(), ByVal Mch As Boolean(), ByVal If1 As Boolean)
-        If Enumerable.Range(0, Ctr.Length).Any(Function(i) Mch(i) AndAlso Ctr(i) Is Nothing) Then Exit Sub
+    Private Sub SetupControl(ByVal Ctr As Object(), ByVal Txt As Object(), ByVal IsRequired As Boolean(), ByVal HasCheckBox As Boolean)
+        If Enumerable.Range(0, Ctr.Length).Any(Function(i) IsRequired(i) AndAlso Ctr(i) Is Nothing) Then Exit Sub
         For i As Integer = 0 To Math.Min(Ctr.Length, Txt.Length) - 1
             If Ctr(i) IsNot Nothing AndAlso Txt(i) IsNot Nothing Then Ctr(i).Text = Txt(i)
         Next
-        If If1 Then Ctr(2).Text = Txt(1)
+        If HasCheckBox Then Ctr(2).Text = Txt(1)
     End Sub
 
     ''' <summary>

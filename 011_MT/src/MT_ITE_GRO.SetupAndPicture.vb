@@ -16,7 +16,7 @@ Partial Public Class MT_ITE_GRO
         Dim Tb As DataTable
         Tb = GetTable("dorvolio_sys_add_cost T1", "T1.var_id, COALESCE(T1.var_name, '')", "T1.int_line")
         ' Each var_id in dorvolio_sys_add_cost must match controls named T_, L_ and B_ plus that id;
-        ' the K_ checkbox is optional, which If1 reports.
+        ' the K_ checkbox is optional, which HasCheckBox reports.
         Tb.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetupAddCostControl)
         TableName = "dorvolio_mt_ite_gro T1"
         OrderBy = "T1.var_id"
@@ -34,8 +34,8 @@ Partial Public Class MT_ITE_GRO
         SetupControl(
                         Ctr:=New Object() {GB.Controls("T_" & Ro(0)), GB.Controls("L_" & Ro(0)), GB.Controls("K_" & Ro(0)), GB.Controls("B_" & Ro(0))},
         {Nothing, GrupText(Ro)},
-        Mch:={True, True, False, False},
-        If1:=Not IsNothing(GB.Controls("K_" & Ro(0))))
+        IsRequired:={True, True, False, False},
+        HasCheckBox:=Not IsNothing(GB.Controls("K_" & Ro(0))))
     End Sub
     Public Sub Prefix_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles C_PREFIX.MouseDown
         ' Reloads the prefix list on every mouse down, so prefixes added elsewhere show up without

@@ -259,25 +259,25 @@ Public Class MT_PMT_TERM
                 Else
                     DGV.EndEdit()
                     If Ls.Count > 0 Then
-                        Dim FIT = (From P In DGV.Rows.Cast(Of DataGridViewRow)() Where Not P.IsNewRow And NullOK(P.Cells(1).Value).Trim = "" Select P.Cells(1)).FirstOrDefault
-                        If Not IsNothing(FIT) Then
+                        Dim EmptyCell = (From P In DGV.Rows.Cast(Of DataGridViewRow)() Where Not P.IsNewRow And NullOK(P.Cells(1).Value).Trim = "" Select P.Cells(1)).FirstOrDefault
+                        If Not IsNothing(EmptyCell) Then
                             Loading_Message(MSG_TYPE.Exclamation, MSG_KEY.Invalid, {})
-                            DGV.CurrentCell = FIT
+                            DGV.CurrentCell = EmptyCell
                             DGV.Focus()
                             Exit Sub
                         Else
                             ' Descriptions are compared lower-cased, so "Net 30" and "net 30"
                             ' count as duplicates. Blank descriptions are caught before this by
-                            ' FIT.
-                            Dim GN = (From P In DGV.Rows.Cast(Of DataGridViewRow)().AsEnumerable
+                            ' EmptyCell.
+                            Dim DupGroup = (From P In DGV.Rows.Cast(Of DataGridViewRow)().AsEnumerable
                                       Where Not P.IsNewRow
                                       Group P By Name = New With {Key .ItemId = LCase(P.Cells(1).Value)} Into NameGroup = Group
                                       Where NameGroup.Count > 1 And Name.ItemId <> "").FirstOrDefault
-                            If Not IsNothing(GN) Then
-                                If MsgBox("The payment term description: '" & GN.Name.ItemId & "' is already existed." & vbNewLine & "Do you want to continue to save this description?", vbYesNo + vbQuestion + vbDefaultButton2, AppMsg) = vbNo Then
+                            If Not IsNothing(DupGroup) Then
+                                If MsgBox("The payment term description: '" & DupGroup.Name.ItemId & "' is already existed." & vbNewLine & "Do you want to continue to save this description?", vbYesNo + vbQuestion + vbDefaultButton2, AppMsg) = vbNo Then
                                     DGV.Focus()
                                     DGV.CurrentCell = (From P In DGV.Rows.Cast(Of DataGridViewRow)()
-                                                       Where LCase(P.Cells(1).Value) = GN.Name.ItemId
+                                                       Where LCase(P.Cells(1).Value) = DupGroup.Name.ItemId
                                                        Select P.Cells(1)).LastOrDefault
                                     Exit Sub
                                 End If

@@ -285,13 +285,13 @@ Partial Public Class MT_VEN
             ElseIf sender Is M_IMPORT Then
                 ' MyPermission returning True means the import is stopped.
                 If MyPermission(FrmRep.Form, Permission.Import, UCase(Me.Name)) Then Exit Sub
-                Dim v As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.Imp, IE.SYS_IE.FORM_NAME.M_VEN, "vendor") With {.Text = "Vendor"}
-                v.ShowDialog()
+                Dim IEForm As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.Imp, IE.SYS_IE.FORM_NAME.M_VEN, "vendor") With {.Text = "Vendor"}
+                IEForm.ShowDialog()
 
             ElseIf sender Is M_EXPORT Then
                 If MyPermission(FrmRep.Form, Permission.Export, UCase(Me.Name)) Then Exit Sub
-                Dim v As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.Exp, IE.SYS_IE.FORM_NAME.M_VEN, "vendor") With {.Text = "Vendor"}
-                v.ShowDialog()
+                Dim IEForm As New IE.SYS_IE(IE.SYS_IE.IMP_EXP.Exp, IE.SYS_IE.FORM_NAME.M_VEN, "vendor") With {.Text = "Vendor"}
+                IEForm.ShowDialog()
             ElseIf sender Is MS_CLOSE Then
                 Me.Close()
 
