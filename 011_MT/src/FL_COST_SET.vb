@@ -29,18 +29,18 @@ Public Class FL_COST_SET
             ' This pushes the pending cell edit into the DataTable before the checks read the
             ' grid.
             DGV2.BindingContext(TryCast(DGV2.DataSource, DataTable)).EndCurrentEdit()
-            Dim FC = (From r As DataGridViewRow In DGV2.Rows Where Not r.IsNewRow And NullOK(r.Cells(1).Value) = "" Select r.Cells(1)).FirstOrDefault
-            If Not IsNothing(FC) Then Loading_Message(MSG_TYPE.ITM, MSG_KEY.EMPTY, "Type of Additional COGS") : DGV2.CurrentCell = FC : Exit Sub
+            Dim EmptyCell = (From r As DataGridViewRow In DGV2.Rows Where Not r.IsNewRow And NullOK(r.Cells(1).Value) = "" Select r.Cells(1)).FirstOrDefault
+            If Not IsNothing(EmptyCell) Then Loading_Message(MSG_TYPE.ITM, MSG_KEY.EMPTY, "Type of Additional COGS") : DGV2.CurrentCell = EmptyCell : Exit Sub
             ' Names are grouped in lowercase, so "Freight" and "freight" count as duplicates.
             ' Blank names were already rejected above.
-            Dim x = (From r As DataGridViewRow In DGV2.Rows Where Not r.IsNewRow
+            Dim DupGroup = (From r As DataGridViewRow In DGV2.Rows Where Not r.IsNewRow
                      Group r By Name = New With {Key .ItemId = LCase(r.Cells(1).Value)} Into NameGroup = Group
                      Where NameGroup.Count > 1 And Name.ItemId <> "").FirstOrDefault()
-            If Not IsNothing(x) Then
-                MsgBox("Duplicate Type of Additional COGS : '" & x.Name.ItemId & "'", MsgBoxStyle.Exclamation, AppMsg)
+            If Not IsNothing(DupGroup) Then
+                MsgBox("Duplicate Type of Additional COGS : '" & DupGroup.Name.ItemId & "'", MsgBoxStyle.Exclamation, AppMsg)
                 DGV2.Focus()
                 ' The last matching row gets focus, which is usually the later copy.
-                DGV2.CurrentCell = (From r As DataGridViewRow In DGV2.Rows Where LCase(r.Cells(1).Value) = x.Name.ItemId Select r.Cells(1)).LastOrDefault
+                DGV2.CurrentCell = (From r As DataGridViewRow In DGV2.Rows Where LCase(r.Cells(1).Value) = DupGroup.Name.ItemId Select r.Cells(1)).LastOrDefault
                 Exit Sub
             End If
             '=============================================================================================================================

@@ -269,7 +269,7 @@ Partial Public Class MT_EMP
         Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(dtRow)
                                                               dtRow.SetAdded()
                                                           End Sub)
-        Dim SB = New MySqlCommandBuilder(Da(0))
+        Dim CmdBuilder = New MySqlCommandBuilder(Da(0))
         Da(0).Update(Ds.Tables(0))
     End Sub
     ''' <summary>

@@ -48,10 +48,10 @@ Partial Public Class MT_ITE
 
             'Define MySqlDataApdapter and DataSet:
             Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_mt_acc_set", "dorvolio_mt_ite_uom", "dorvolio_mt_ite_ass", "dorvolio_mt_ite_pri", "dorvolio_mt_ite_pri_his", "dorvolio_mt_ite_gro_addon"}, "MT_ITE", {}, Ds)
-            Dim R1 As DataTable = GetTable("dorvolio_sys_add_cost T1", "T1.var_id, COALESCE(T1.var_name, '')", "T1.int_line", , , )
+            Dim AddCosts As DataTable = GetTable("dorvolio_sys_add_cost T1", "T1.var_id, COALESCE(T1.var_name, '')", "T1.int_line", , , )
             ' Both lists receive the same entries in the same order, each as the id, two spaces,
             ' then the name, so a position means the same cost in either list.
-            R1.Rows.Cast(Of DataRow).ToList.ForEach(Sub(X)
+            AddCosts.Rows.Cast(Of DataRow).ToList.ForEach(Sub(X)
                                                         C_LIST1.Items.Add(X(0) & "  " & X(1))
                                                         C_LIST2.Items.Add(X(0) & "  " & X(1))
                                                     End Sub)

@@ -86,7 +86,7 @@ Public Class MT_LOCK
             ' then goes to the database as an insert.
             Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r As DataRow) r.SetAdded())
             ' Generates the insert command from Da(0)'s select, which Update needs for added rows.
-            Dim TRN As New MySqlCommandBuilder(Da(0))
+            Dim CmdBuilder As New MySqlCommandBuilder(Da(0))
             Da(0).Update(Ds.Tables(0))
 
             ' Message Inform

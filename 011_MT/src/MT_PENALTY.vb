@@ -133,7 +133,7 @@ Public Class MT_PENALTY
 
                         ' The builder is never read, but creating it attaches it to Da(0), which
                         ' then has the update command it needs before Update runs.
-                        Dim b As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
+                        Dim CmdBuilder As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
                         Da(0).Update(Ds.Tables(0))
 
                         Dim Dt() As Object = Ls.Select(Function(r) r.Cells(0).Value).ToArray

@@ -112,12 +112,12 @@ Public Class MT_POS
                         ' Names are grouped case-insensitively but untrimmed, so "Clerk" and
                         ' "clerk" match while "Clerk " does not. Only the first duplicate group is
                         ' reported, and focus goes to its last matching row.
-                        Dim l = (From r In DGV.Rows.Cast(Of DataGridViewRow)().AsEnumerable()
+                        Dim DupGroup = (From r In DGV.Rows.Cast(Of DataGridViewRow)().AsEnumerable()
                                  Where r.IsNewRow = False
                                  Group r By Name = New With {Key .ItemId = LCase(r.Cells(1).Value)} Into NameGroup = Group
                                  Where NameGroup.Count > 1 And Name.ItemId <> "").FirstOrDefault
-                        If Not IsNothing(l) Then
-                            If MsgBox("The position name: '" & l.Name.ItemId & "' is already existed." & vbNewLine & "Do you want to continue to save this name?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, AppMsg) = MsgBoxResult.No Then DGV.Focus() : DGV.CurrentCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) LCase(r.Cells(1).Value) = l.Name.ItemId).Select(Function(r) r.Cells(1)).LastOrDefault : Exit Sub
+                        If Not IsNothing(DupGroup) Then
+                            If MsgBox("The position name: '" & DupGroup.Name.ItemId & "' is already existed." & vbNewLine & "Do you want to continue to save this name?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, AppMsg) = MsgBoxResult.No Then DGV.Focus() : DGV.CurrentCell = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) LCase(r.Cells(1).Value) = DupGroup.Name.ItemId).Select(Function(r) r.Cells(1)).LastOrDefault : Exit Sub
                         End If
 
                         ' The grid save rebuilds the adapter's table from only the edited rows in
@@ -135,9 +135,9 @@ Public Class MT_POS
                         Dim cb = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
                         Da(0).Update(Ds.Tables(0))
                         ' The log lists every saved code, for example "A01, A02".
-                        Dim r2 = Ls.Select(Function(r) r.Cells(0).Value).ToArray
-                        MyLog(ModuleType.MT_POS, ActionType.UPDATE, String.Join(", ", r2))
-                        Loading_Message(1, 2, "position", String.Join(", ", r2))
+                        Dim Codes = Ls.Select(Function(r) r.Cells(0).Value).ToArray
+                        MyLog(ModuleType.MT_POS, ActionType.UPDATE, String.Join(", ", Codes))
+                        Loading_Message(1, 2, "position", String.Join(", ", Codes))
                     End If
                 End If
                 ' These resets run only when the save reached the end. Earlier exits keep the
