@@ -196,7 +196,7 @@ Public Class FL_ACC_SET_DEF
             ' F5 does the same as the grid's lookup button, and F12 opens the inline list.
             If e.KeyCode = Keys.F5 Then
                 Dim DGV As CustomDataGridView = DirectCast(TC.SelectedTab.Controls(0), CustomDataGridView)
-                DirectCast(DGV.att_Button, Button).PerformClick()
+                DGV.att_Button.PerformClick()
             ElseIf e.KeyCode = Keys.F12 Then
                 ' TopLevel False lets the popup be added to this form's controls and placed over
                 ' the grid.

@@ -34,14 +34,14 @@ Public Class MT_PMT_TERM_SD
         BTN_GRID = DGV.att_Button
 
         Param = New List(Of Object)
-        Call GridHeader(CType(DGV, Object), {"Line", "Description", "Type", "Installment Period", "No. of Period (Term)", "Payment Type", "Payment (Amount or %)", "Next Payment Date", "Interest Rate (p.a)", "Interest Accrual Method", "Payment Calculation Type"}, {1, 25, 10, 15, 12, 12, 15, 12, 12, 16, 16})
+        Call GridHeader(DGV, {"Line", "Description", "Type", "Installment Period", "No. of Period (Term)", "Payment Type", "Payment (Amount or %)", "Next Payment Date", "Interest Rate (p.a)", "Interest Accrual Method", "Payment Calculation Type"}, {1, 25, 10, 15, 12, 12, 15, 12, 12, 16, 16})
         ' Only the display position changes. The column keeps index 10, which ShowButtonIndex and
         ' ShowButtonIndex changes in DGV_CellEnter still refer to.
         DGV.Columns("Payment Calculation Type").DisplayIndex = 3
         DGV.Columns("Line").Visible = False
         ' These columns are filled only through the grid buttons and their popups or dialogs,
         ' never typed.
-        Call GridCellReadOnly(True, CType(DGV, Object), New String() {"Type", "Installment Period", "Next Payment Date", "Payment Type", "Payment (Amount or %)", "Interest Accrual Method", "Payment Calculation Type"})
+        Call GridCellReadOnly(True, DGV, New String() {"Type", "Installment Period", "Next Payment Date", "Payment Type", "Payment (Amount or %)", "Interest Accrual Method", "Payment Calculation Type"})
         DGV.Columns.Cast(Of DataGridViewColumn).ToList.ForEach(Sub(c) c.SortMode = DataGridViewColumnSortMode.NotSortable)
         DGV.ShowButton = True
         ' These are column indexes, not display positions: 2 Type, 3 Installment Period, 5 Payment
@@ -374,19 +374,19 @@ Public Class MT_PMT_TERM_SD
                             Else
                                 DGV.ShowButtonIndex = {2, 5, 6, 7}
                             End If
-                            Call GridCellReadOnly(True, CType(DGV, Object), {"No. of Period (Term)"})
+                            Call GridCellReadOnly(True, DGV, {"No. of Period (Term)"})
                         Case "RECURRING"
                             If NullOK(r.Cells("Payment Type").Value).ToUpper = "REMAINING BALANCE" Then
                                 DGV.ShowButtonIndex = {2, 3, 5, 9, 10}
                             Else
                                 DGV.ShowButtonIndex = {2, 3, 5, 6, 7, 9, 10}
                             End If
-                            Call GridCellReadOnly(False, CType(DGV, Object), {"No. of Period (Term)"})
+                            Call GridCellReadOnly(False, DGV, {"No. of Period (Term)"})
                     End Select
                 ' Any other column restores the full button set and an editable term.
                 Case Else
                     DGV.ShowButtonIndex = {2, 3, 5, 6, 7, 9, 10}
-                    Call GridCellReadOnly(False, CType(DGV, Object), {"No. of Period (Term)"})
+                    Call GridCellReadOnly(False, DGV, {"No. of Period (Term)"})
             End Select
         End If
     End Sub
