@@ -354,7 +354,6 @@ Public Class MT_GEN_SET
         Select Case e.KeyCode : Case Keys.Enter : DoubleClick_KeyPress(sender) : End Select
     End Sub
     Public Sub Temp_Form_Closing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
-        Dim temp As CTRL_KEYPRESS = CTRL
         Dim DGV As CustomDataGridView = TryCast(TC.SelectedTab.Controls(0), CustomDataGridView)
         DGV.Focus() : DGV.Select()
     End Sub

@@ -15,7 +15,6 @@ Public Class MT_IN_HIS
             ' Params must hold at least three entries: index 0 goes to P2, index 1 is the
             ' decimal-place count, and index 2 goes to P1 and selects supplier versus customer.
             DGV1.DataSource = GetProcedure("DORVOLIO_PRO_LOAD_PY_HIS", "P1", Params(2), "P2", Params(0)).Tables(0)
-            Dim p32 As New DataGridViewCellStyle With {.Alignment = DataGridViewContentAlignment.MiddleRight}
             Dim DB_FormatKey As List(Of Integer)
             Dim DB_Format As List(Of String)
             DB_FormatKey = New List(Of Integer)

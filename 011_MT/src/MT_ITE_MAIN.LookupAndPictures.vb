@@ -57,11 +57,10 @@ Partial Public Class MT_ITE_MAIN
         ' the clear pass.
         FLP.Controls.Cast(Of Control).Where(AddressOf CheckNullPicture_get_Controls_Count).ToList.ForEach(AddressOf ClearControlPictureBox)
         Dim LBL As New Label With {.BackColor = Color.Red, .ForeColor = Color.White, .Text = "Thumbnail", .Size = New Size(65, 16), .TextAlign = ContentAlignment.TopCenter, .Font = New System.Drawing.Font("Segoe UI", 8.25, FontStyle.Bold)}
-        Dim lbl1 As Label = TryCast(LBL, Label)
         ' Every picture in a batch shares one menu, so the clicked picture is found only through
         ' the menu's SourceControl; the casts throw for any other owner or source.
         Dim PIC As PictureBox = DirectCast(DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip).SourceControl, PictureBox)
-        PIC.Controls.Add(lbl1)
+        PIC.Controls.Add(LBL)
     End Sub
 
     Public Sub Event_ButtonAttachClick(sender As Object, e As EventArgs) Handles B_ATTACH.Click, CTMS_ATTACH.Click
@@ -112,8 +111,7 @@ Partial Public Class MT_ITE_MAIN
                             ' A picture added to an empty panel becomes the thumbnail
                             ' automatically.
                             Dim LBL As New Label With {.BackColor = Color.Red, .ForeColor = Color.White, .Text = "Thumbnail", .Size = New Size(65, 16), .TextAlign = ContentAlignment.TopCenter, .Font = New System.Drawing.Font("Segoe UI", 8.25, FontStyle.Bold)}
-                            Dim lbl1 As Label = TryCast(LBL, Label)
-                            PIC.Controls.Add(lbl1)
+                            PIC.Controls.Add(LBL)
                         End If
                         '**************** First Thumbnail Auto ****************
                     Next
@@ -311,8 +309,7 @@ Partial Public Class MT_ITE_MAIN
                 '**************** Thumbnail Auto ****************
                 If STR = IO.Path.GetFileName(s) Then
                     Dim LBL As New Label With {.BackColor = Color.Red, .ForeColor = Color.White, .Size = New Size(65, 16), .Text = "Thumbnail", .TextAlign = ContentAlignment.TopCenter, .Font = New System.Drawing.Font("Segoe UI", 8.25, FontStyle.Bold)}
-                    Dim lbl1 As Label = TryCast(LBL, Label)
-                    PIC.Controls.Add(lbl1)
+                    PIC.Controls.Add(LBL)
                     ' Clearing STR leaves at most one label per load.
                     STR = ""
                 End If
