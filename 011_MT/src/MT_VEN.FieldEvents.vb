@@ -344,7 +344,7 @@ Partial Public Class MT_VEN
                 UploadFile = True
             End If
         Else
-            MsgBox("Directory not found.", 48, AppMsg)
+            MsgBox("Directory not found.", MsgBoxStyle.Exclamation, AppMsg)
         End If
     End Sub
 
