@@ -169,10 +169,10 @@ Partial Public Class MT_ITE
             End If
         Else
             ' The "all" entry is not counted, so it is checked only when all CNT items are
-            ' checked. For example, C_LIST2 with 12 checked gives k=11, which equals CNT.
-            Dim k As Integer = sender.CheckedIndices.Count
-            If sender.GetItemChecked(0) Then k -= 1
-            If k = CNT Then
+            ' checked. For example, C_LIST2 with 12 checked gives CheckedCount=11, which equals CNT.
+            Dim CheckedCount As Integer = sender.CheckedIndices.Count
+            If sender.GetItemChecked(0) Then CheckedCount -= 1
+            If CheckedCount = CNT Then
                 sender.SetItemChecked(0, True)
             Else
                 sender.SetItemChecked(0, False)

@@ -615,7 +615,7 @@ Public Class MT_ITE_BAR
             If dt.Rows.Count > 0 Then
                 'open the port
                 Tscp.openport_(PrinterName)
-                Dim XIYIAMOUNT As Integer = 17 : Dim XIYIAMOUNT2 As Integer = 22 : Dim XIYIAMOUNT3 As Integer = 33
+                Dim MaxTextLength As Integer = 17 : Dim TextHeight As Integer = 22 : Dim PriceHeight As Integer = 33
                 Dim QBARCODE As Integer = 30
                 Dim Lefcut As Double = 158
                 Dim Tophigt As Double = 16.62599999
@@ -634,16 +634,16 @@ Public Class MT_ITE_BAR
                 Dim Barcode As String = ""
                 Dim row As Double = 0
                 While True
-                    Tscp.windowsfont_(90, row, XIYIAMOUNT2, 0, 0, 0, "ARIAL", If(dt.Rows(i)("ItemGroupID").ToString.Length > XIYIAMOUNT, dt.Rows(i)("ItemGroupID").ToString.Substring(0, XIYIAMOUNT), dt.Rows(i)("ItemGroupID")))
-                    Tscp.windowsfont_(90, row + 20, XIYIAMOUNT2, 0, 0, 0, "ARIAL", If(dt.Rows(i)("ItemName").ToString.Length > XIYIAMOUNT, dt.Rows(i)("ItemName").ToString.Substring(0, XIYIAMOUNT), dt.Rows(i)("ItemName")))
-                    If IsShowPrice Then Tscp.windowsfont_(290, row, XIYIAMOUNT3, 0, 2, Nothing, "ARIAL", "$" & ToDoubleFormat(dt.Rows(i)("Price"), 2))
+                    Tscp.windowsfont_(90, row, TextHeight, 0, 0, 0, "ARIAL", If(dt.Rows(i)("ItemGroupID").ToString.Length > MaxTextLength, dt.Rows(i)("ItemGroupID").ToString.Substring(0, MaxTextLength), dt.Rows(i)("ItemGroupID")))
+                    Tscp.windowsfont_(90, row + 20, TextHeight, 0, 0, 0, "ARIAL", If(dt.Rows(i)("ItemName").ToString.Length > MaxTextLength, dt.Rows(i)("ItemName").ToString.Substring(0, MaxTextLength), dt.Rows(i)("ItemName")))
+                    If IsShowPrice Then Tscp.windowsfont_(290, row, PriceHeight, 0, 2, Nothing, "ARIAL", "$" & ToDoubleFormat(dt.Rows(i)("Price"), 2))
                     Barcode = GetBarcode(GType, dt.Rows(i)("generatebarcodeby"), dt.Rows(i)("ItemID"), dt.Rows(i)("Barcode"), dt.Rows(i)("ItemCode"))
                     Tscp.sendcommand_("BARCODE 90," & row + 45 & ",""128""," & QBARCODE & ",2,0,2,2,""" & Barcode & """")
                     '===================================Column2
                     If i + 1 < dt.Rows.Count Then
-                        Tscp.windowsfont_(425, row, XIYIAMOUNT2, 0, 0, 0, "ARIAL", If(dt.Rows(i + 1)("ItemGroupID").ToString.Length > XIYIAMOUNT, dt.Rows(i + 1)("ItemGroupID").ToString.Substring(0, XIYIAMOUNT), dt.Rows(i + 1)("ItemGroupID")))
-                        Tscp.windowsfont_(425, row + 20, XIYIAMOUNT2, 0, 0, 0, "ARIAL", If(dt.Rows(i + 1)("ItemName").ToString.Length > XIYIAMOUNT, dt.Rows(i + 1)("ItemName").ToString.Substring(0, XIYIAMOUNT), dt.Rows(i + 1)("ItemName")))
-                        If IsShowPrice Then Tscp.windowsfont_(625, row, XIYIAMOUNT3, 0, 2, Nothing, "ARIAL", "$" & ToDoubleFormat(dt.Rows(i + 1)("Price"), 2))
+                        Tscp.windowsfont_(425, row, TextHeight, 0, 0, 0, "ARIAL", If(dt.Rows(i + 1)("ItemGroupID").ToString.Length > MaxTextLength, dt.Rows(i + 1)("ItemGroupID").ToString.Substring(0, MaxTextLength), dt.Rows(i + 1)("ItemGroupID")))
+                        Tscp.windowsfont_(425, row + 20, TextHeight, 0, 0, 0, "ARIAL", If(dt.Rows(i + 1)("ItemName").ToString.Length > MaxTextLength, dt.Rows(i + 1)("ItemName").ToString.Substring(0, MaxTextLength), dt.Rows(i + 1)("ItemName")))
+                        If IsShowPrice Then Tscp.windowsfont_(625, row, PriceHeight, 0, 2, Nothing, "ARIAL", "$" & ToDoubleFormat(dt.Rows(i + 1)("Price"), 2))
                         Barcode = GetBarcode(GType, dt.Rows(i + 1)("generatebarcodeby"), dt.Rows(i + 1)("ItemID"), dt.Rows(i + 1)("Barcode"), dt.Rows(i + 1)("ItemCode"))
                         Tscp.sendcommand_("BARCODE 425," & row + 45 & ",""128""," & QBARCODE & ",2,0,2,2,""" & Barcode & """")
                     End If
@@ -654,9 +654,9 @@ Public Class MT_ITE_BAR
                 ' Unlike FORMAT_02, the last label of an odd count here goes in the left-hand
                 ' column (x 90) of a new row.
                 If (dt.Rows.Count Mod 2 <> 0) And dt.Rows.Count <> 1 Then
-                    Tscp.windowsfont_(90, row, XIYIAMOUNT2, 0, 0, 0, "ARIAL", If(dt.Rows(dt.Rows.Count - 1)("ItemGroupID").ToString.Length > XIYIAMOUNT, dt.Rows(dt.Rows.Count - 1)("ItemGroupID").ToString.Substring(0, XIYIAMOUNT), dt.Rows(dt.Rows.Count - 1)("ItemGroupID")))
-                    Tscp.windowsfont_(90, row + 20, XIYIAMOUNT2, 0, 0, 0, "ARIAL", If(dt.Rows(dt.Rows.Count - 1)("ItemName").ToString.Length > XIYIAMOUNT, dt.Rows(dt.Rows.Count - 1)("ItemName").ToString.Substring(0, XIYIAMOUNT), dt.Rows(dt.Rows.Count - 1)("ItemName")))
-                    If IsShowPrice Then Tscp.windowsfont_(290, row, XIYIAMOUNT3, 0, 2, Nothing, "ARIAL", "$" & ToDoubleFormat(dt.Rows(dt.Rows.Count - 1)("Price"), 2))
+                    Tscp.windowsfont_(90, row, TextHeight, 0, 0, 0, "ARIAL", If(dt.Rows(dt.Rows.Count - 1)("ItemGroupID").ToString.Length > MaxTextLength, dt.Rows(dt.Rows.Count - 1)("ItemGroupID").ToString.Substring(0, MaxTextLength), dt.Rows(dt.Rows.Count - 1)("ItemGroupID")))
+                    Tscp.windowsfont_(90, row + 20, TextHeight, 0, 0, 0, "ARIAL", If(dt.Rows(dt.Rows.Count - 1)("ItemName").ToString.Length > MaxTextLength, dt.Rows(dt.Rows.Count - 1)("ItemName").ToString.Substring(0, MaxTextLength), dt.Rows(dt.Rows.Count - 1)("ItemName")))
+                    If IsShowPrice Then Tscp.windowsfont_(290, row, PriceHeight, 0, 2, Nothing, "ARIAL", "$" & ToDoubleFormat(dt.Rows(dt.Rows.Count - 1)("Price"), 2))
                     Barcode = GetBarcode(GType, dt.Rows(dt.Rows.Count - 1)("generatebarcodeby"), dt.Rows(dt.Rows.Count - 1)("ItemID"), dt.Rows(dt.Rows.Count - 1)("Barcode"), dt.Rows(dt.Rows.Count - 1)("ItemCode"))
                     Tscp.sendcommand_("BARCODE 90," & row + 45 & ",""128""," & QBARCODE & ",2,0,2,2,""" & Barcode & """")
                 End If
