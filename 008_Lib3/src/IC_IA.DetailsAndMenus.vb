@@ -11,11 +11,11 @@ Partial Public Class IC_IA
         With Ds.Tables(0)
             ' The table is emptied first so Update sends only the rows built below.
             .Rows.Clear()
-            ' New line numbers continue from the highest Line in the grid; f.hf adds each filled
+            ' New line numbers continue from the highest Line in the grid; DetailWriter.AddRow adds each filled
             ' line (the placeholder row is skipped) in the order of dorvolio_ic_ia_det.
             Dim MaxLine As Integer = CInt(DGV.Rows.Cast(Of DataGridViewRow).Max(Function(x) x.Cells("Line").Value))
-            Dim F As New f With {.hd = Num, .he = Me, .hc = MaxLine}
-            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso NullOK(x.Cells(0).Value) <> "").ToList.ForEach(AddressOf F.hf)
+            Dim F As New DetailWriter With {.Num = Num, .Owner = Me, .LastLine = MaxLine}
+            DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso NullOK(x.Cells(0).Value) <> "").ToList.ForEach(AddressOf F.AddRow)
             ' The stored lines for Num are deleted before Update, and every row in Ds.Tables(0) is
             ' newly added, so a save replaces the whole detail set rather than merging with it.
             DeleteTable("dorvolio_ic_ia_det", "var_id", "=", Num)

@@ -27,20 +27,20 @@ Partial Public Class IC_IA
         T_CLA_F = T_CLA
     End Enum
 
-    Partial Class f
-        Public hc As Integer
-        Public hd As String
-        Public he As IC_IA
+    Partial Class DetailWriter
+        Public LastLine As Integer
+        Public Num As String
+        Public Owner As IC_IA
 
-        Sub hf(r As Windows.Forms.DataGridViewRow)
-            ' A zero Line gets the next number, so hc holds the last number assigned.
+        Sub AddRow(r As Windows.Forms.DataGridViewRow)
+            ' A zero Line gets the next number, so LastLine holds the last number assigned.
             If ToDouble(r.Cells("Line").Value, 2) = 0 Then
-                hc += 1
-                r.Cells("Line").Value = Me.hc
+                LastLine += 1
+                r.Cells("Line").Value = Me.LastLine
             End If
             ' Lot is stored as 0 whenever "Lot Number" is blank. Values must follow the table's
             ' column order, and grid row index 0 is stored as 1.
-            he.Ds.Tables(0).Rows.Add(Me.hd, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, r.Cells(5).Value, r.Cells(6).Value, ToDouble(r.Cells(7).Value, he.P_DEC_QTY_FUN), ToDouble(r.Cells(8).Value, he.P_DEC_COST_FUN), r.Cells("Line").Value, If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), ToDouble(r.Cells("Temporary Batch No").Value, 0), r.Cells(1).Value, r.Cells(9).Value, r.Cells("Lot Number").Value)
+            Owner.Ds.Tables(0).Rows.Add(Me.Num, r.Index + 1, r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(4).Value, r.Cells(5).Value, r.Cells(6).Value, ToDouble(r.Cells(7).Value, Owner.P_DEC_QTY_FUN), ToDouble(r.Cells(8).Value, Owner.P_DEC_COST_FUN), r.Cells("Line").Value, If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), ToDouble(r.Cells("Temporary Batch No").Value, 0), r.Cells(1).Value, r.Cells(9).Value, r.Cells("Lot Number").Value)
 
         End Sub
 
