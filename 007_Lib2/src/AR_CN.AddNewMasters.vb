@@ -242,8 +242,8 @@ Partial Public Class AR_CN
                 Else
                     '____ Verify Which Uom Not Inactive
                     If Not IsNothing(.DGV1.CurrentCell) Then
-                        Dim DT As DataGridViewRow = .DGV1.Rows(.DGV1.CurrentCell.RowIndex)
-                        rr.Cells("Uom Id").Value = DT.Cells(0).Value
+                        Dim UomRow As DataGridViewRow = .DGV1.Rows(.DGV1.CurrentCell.RowIndex)
+                        rr.Cells("Uom Id").Value = UomRow.Cells(0).Value
                         If C_TYPE.Text.Trim = "General Item Sale" Then
                             ' The price is looked up for the chosen unit, not the default one.
                             Dim PRC As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value)

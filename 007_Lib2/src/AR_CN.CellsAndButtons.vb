@@ -8,19 +8,19 @@ Partial Public Class AR_CN
         ' Header cells report -1; only real cells of a General Item Sale load stock on hand.
         If (e.ColumnIndex <> -1 And e.RowIndex <> -1 And C_TYPE.Text.Trim = "General Item Sale") Then
             With DGV.Rows(e.RowIndex)
-                Dim Var_Id As String = CStr(NullOK(.Cells("Location Id").Value))
+                Dim Loc_Id As String = CStr(NullOK(.Cells("Location Id").Value))
                 Dim Item_Id As String = CStr(NullOK(.Cells("Item Id").Value))
                 Dim uom_Id As String = CStr(NullOK(.Cells("Uom Id").Value))
                 ' The labels are passed in this fixed order.
-                Dim TextBox() As Label = {T_LOC, T_LOC_ALL, T_QOH, T_QOH_ALL}
-                Call MyLoadQOH(Var_Id, Item_Id, uom_Id, TextBox)
+                Dim Labels() As Label = {T_LOC, T_LOC_ALL, T_QOH, T_QOH_ALL}
+                Call MyLoadQOH(Loc_Id, Item_Id, uom_Id, Labels)
             End With
             Dim Hd As String = DGV.Columns(e.ColumnIndex).Name
             If (Hd = "Disc %" OrElse Hd = "Disc") Then
                 ' An item flagged tin_no_disc = 1 locks the discount cells of its row; column 0
                 ' holds that item's var_id.
-                Dim Da As DataTable = GetTable("dorvolio_mt_ite", "var_id", Nothing, New Object() {"var_id", "=", DGV.Rows(e.RowIndex).Cells(0).Value, "AND", "tin_no_disc", "=", 1}, Nothing, Nothing)
-                If (Da.Rows.Count > 0) Then
+                Dim Dt As DataTable = GetTable("dorvolio_mt_ite", "var_id", Nothing, New Object() {"var_id", "=", DGV.Rows(e.RowIndex).Cells(0).Value, "AND", "tin_no_disc", "=", 1}, Nothing, Nothing)
+                If (Dt.Rows.Count > 0) Then
                     DGV.CurrentCell.ReadOnly = True
                 Else
                     DGV.CurrentCell.ReadOnly = False

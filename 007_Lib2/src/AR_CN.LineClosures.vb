@@ -22,8 +22,8 @@ Partial Public Class AR_CN
             Sub sub32(ByVal r As DataGridViewRow)
                 ' Summ is the tax base: the gross amount when tax is computed before discount,
                 ' otherwise gross less the line discount.
-                Dim Tax_Bfo_Dis As Double = CtrlGrd.ToDouble(r.Cells(4).Value, wn.wi.P_DEC_AMT_FOR)
-                Dim Summ As Double = If(wn.wi.Tax_Bf_Disc = True, Tax_Bfo_Dis, CtrlGrd.ToDouble(Tax_Bfo_Dis - CtrlGrd.ToDouble(r.Cells(6).Value, wn.wi.P_DEC_AMT_FOR), wn.wi.P_DEC_AMT_FOR))
+                Dim Amt As Double = CtrlGrd.ToDouble(r.Cells(4).Value, wn.wi.P_DEC_AMT_FOR)
+                Dim Summ As Double = If(wn.wi.Tax_Bf_Disc = True, Amt, CtrlGrd.ToDouble(Amt - CtrlGrd.ToDouble(r.Cells(6).Value, wn.wi.P_DEC_AMT_FOR), wn.wi.P_DEC_AMT_FOR))
 
                 Dim P_VAT_PER As Double, P_WHT_PER As Double, P_VAT_AMT As Double, P_WHT_AMT As Double
                 ' A zero base gets no tax, and the percent back-calculations below never divide by
@@ -85,16 +85,16 @@ Partial Public Class AR_CN
                 ' The same cell is rounded once to cost decimals and once to amount decimals.
                 ' After both are converted at rate we, their difference is stored as a rounding
                 ' difference.
-                Dim P_Qty_Rec As Double = CtrlGrd.ToDouble(CtrlGrd.ToDouble(r.Cells(4).Value, wn.wi.P_DEC_COST_FOR) * wn.we, wn.wi.P_DEC_AMT_FUN)
-                Dim P_Qty_Inv As Double = CtrlGrd.ToDouble(CtrlGrd.ToDouble(r.Cells(4).Value, wn.wi.P_DEC_AMT_FOR) * wn.we, wn.wi.P_DEC_AMT_FUN)
+                Dim P_COST_FUN As Double = CtrlGrd.ToDouble(CtrlGrd.ToDouble(r.Cells(4).Value, wn.wi.P_DEC_COST_FOR) * wn.we, wn.wi.P_DEC_AMT_FUN)
+                Dim P_AMT_FUN As Double = CtrlGrd.ToDouble(CtrlGrd.ToDouble(r.Cells(4).Value, wn.wi.P_DEC_AMT_FOR) * wn.we, wn.wi.P_DEC_AMT_FUN)
 
-                Dim P_Tax_Bfor_Disc As Double = CtrlGrd.ToDouble(CtrlGrd.ToDouble(r.Cells(6).Value, wn.wi.P_DEC_AMT_FOR) * wn.we, wn.wi.P_DEC_AMT_FUN)
+                Dim P_DISC_FUN As Double = CtrlGrd.ToDouble(CtrlGrd.ToDouble(r.Cells(6).Value, wn.wi.P_DEC_AMT_FOR) * wn.we, wn.wi.P_DEC_AMT_FUN)
                 Dim P_VAT_AMT_FUN As Double = CtrlGrd.ToDouble(P_VAT_AMT * wn.we, wn.wi.P_DEC_AMT_FUN)
                 Dim P_WHT_AMT_FUN As Double = CtrlGrd.ToDouble(P_WHT_AMT * wn.we, wn.wi.P_DEC_AMT_FUN)
 
                 ' wf, wg and wh count down the local-currency discount, VAT and WHT still
                 ' unassigned.
-                wn.wf = CtrlGrd.ToDouble(wn.wf - P_Tax_Bfor_Disc, wn.wi.P_DEC_AMT_FUN)
+                wn.wf = CtrlGrd.ToDouble(wn.wf - P_DISC_FUN, wn.wi.P_DEC_AMT_FUN)
                 wn.wg = CtrlGrd.ToDouble(wn.wg - P_VAT_AMT_FUN, wn.wi.P_DEC_AMT_FUN)
                 wn.wh = CtrlGrd.ToDouble(wn.wh - P_WHT_AMT_FUN, wn.wi.P_DEC_AMT_FUN)
 
@@ -108,8 +108,8 @@ Partial Public Class AR_CN
                                                                      r.Cells(2).Value, _
                                                                      r.Cells(3).Value, _
                                                                      1, _
-                                                                     Tax_Bfo_Dis, _
-                                                                     Tax_Bfo_Dis, _
+                                                                     Amt, _
+                                                                     Amt, _
                                                                      CtrlGrd.ToDouble(r.Cells(5).Value, CtrlGrd.P_DEC_PER_SYS), _
                                                                      CtrlGrd.ToDouble(r.Cells(6).Value, .P_DEC_AMT_FOR), _
                                                                      P_VAT_PER, _
@@ -119,12 +119,12 @@ Partial Public Class AR_CN
                     CtrlGrd.ToDouble(r.Cells(7).Value, CtrlGrd.P_DEC_PER_SYS), _
                                                                      CtrlGrd.ToBoolean(r.Cells(8).Value), _
                                                                      CtrlGrd.ToBoolean(r.Cells(9).Value), _
-                                                                     P_Qty_Rec, _
-                                                                     P_Qty_Inv, _
-                    P_Tax_Bfor_Disc, _
+                                                                     P_COST_FUN, _
+                                                                     P_AMT_FUN, _
+                    P_DISC_FUN, _
                     P_VAT_AMT_FUN, _
                     P_WHT_AMT_FUN, _
-                                                             CtrlGrd.ToDouble(P_Qty_Inv - P_Qty_Rec, .P_DEC_AMT_FUN), _
+                                                             CtrlGrd.ToDouble(P_AMT_FUN - P_COST_FUN, .P_DEC_AMT_FUN), _
                                                                      r.Cells("Line").Value, _
                                                                      CtrlGrd.NullOK(r.Cells(11).Value), _
                                                                      CtrlGrd.ToDouble(r.Cells(12).Value, 0), CtrlGrd.ToDouble(r.Cells(13).Value, 0))
@@ -208,16 +208,16 @@ Partial Public Class AR_CN
         ''' </summary>
         Sub sub33(ByVal r As DataGridViewRow)
 
-            Dim Qte As Double
-            ' For any other wu value Qte stays 0, so the row gets no discount and its net cell is
+            Dim Amt As Double
+            ' For any other wu value Amt stays 0, so the row gets no discount and its net cell is
             ' not written.
             Select Case wu
                 Case "General Item Sale"
-                    Qte = CtrlGrd.ToDouble(r.Cells(8).Value, wv.P_DEC_AMT_FOR)
+                    Amt = CtrlGrd.ToDouble(r.Cells(8).Value, wv.P_DEC_AMT_FOR)
                 Case "Apply to GL Account"
-                    Qte = CtrlGrd.ToDouble(r.Cells(4).Value, wv.P_DEC_AMT_FOR)
+                    Amt = CtrlGrd.ToDouble(r.Cells(4).Value, wv.P_DEC_AMT_FOR)
             End Select
-            If Qte = 0 Then
+            If Amt = 0 Then
                 r.Cells("Disc %").Value = 0R
                 r.Cells("Disc").Value = 0R
             Else
@@ -232,11 +232,11 @@ Partial Public Class AR_CN
                     If wr = ws.Count - 1 Then
                         ' Example: 10% on 33.33, 33.33 and 33.34 with wt = 10.00. The first two
                         ' rows take 3.33 each, and the last takes 3.34 and shows about 10.02%.
-                        r.Cells("Disc %").Value = CtrlGrd.ToDouble(wt * 100 / Qte, CtrlGrd.P_DEC_PER_SYS)
+                        r.Cells("Disc %").Value = CtrlGrd.ToDouble(wt * 100 / Amt, CtrlGrd.P_DEC_PER_SYS)
                         r.Cells("Disc").Value = wt
                     Else
                         r.Cells("Disc %").Value = wp
-                        r.Cells("Disc").Value = CtrlGrd.ToDouble(wp / 100 * Qte, wv.P_DEC_AMT_FOR)
+                        r.Cells("Disc").Value = CtrlGrd.ToDouble(wp / 100 * Amt, wv.P_DEC_AMT_FOR)
                         wt = CtrlGrd.ToDouble(wt - CtrlGrd.ToDouble(r.Cells("Disc").Value, wv.P_DEC_AMT_FOR), wv.P_DEC_AMT_FOR)
                     End If
                 End If
@@ -245,9 +245,9 @@ Partial Public Class AR_CN
                 Case "General Item Sale"
                     ' The net amount after discount is stored in a column that depends on the
                     ' layout.
-                    r.Cells(11).Value = CtrlGrd.ToDouble(Qte - r.Cells("Disc").Value, 2)
+                    r.Cells(11).Value = CtrlGrd.ToDouble(Amt - r.Cells("Disc").Value, 2)
                 Case "Apply to GL Account"
-                    r.Cells(7).Value = CtrlGrd.ToDouble(Qte - r.Cells("Disc").Value, 2)
+                    r.Cells(7).Value = CtrlGrd.ToDouble(Amt - r.Cells("Disc").Value, 2)
             End Select
             wr += 1
         End Sub

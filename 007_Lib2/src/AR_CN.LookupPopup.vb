@@ -291,7 +291,7 @@ Partial Public Class AR_CN
 
     Public Sub DGV_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV.CellEndEdit
         If e.ColumnIndex <> -1 And e.RowIndex <> -1 Then
-            Dim FLAG As Boolean
+            Dim Recalculate As Boolean
             Dim TEMP As String = C_TYPE.Text.Trim
             Select Case TEMP
                 Case "General Item Sale"
@@ -299,7 +299,7 @@ Partial Public Class AR_CN
                         ' Only these columns trigger a line and tax recalculation. They differ by
                         ' document type, and "Apply to Sale Invoice" never recalculates here.
                         Case 6, 7, 8, 9, 10, 13, 14
-                            FLAG = True
+                            Recalculate = True
                     End Select
 
                     ' Typed lot names are checked against lots batched for this row's location and
@@ -330,11 +330,11 @@ Partial Public Class AR_CN
                 Case "Apply to GL Account"
                     Select Case e.ColumnIndex
                         Case 4, 5, 6, 8, 9
-                            FLAG = True
+                            Recalculate = True
                     End Select
                 Case Else
             End Select
-            If FLAG = True Then
+            If Recalculate = True Then
                 ' Tax is recalculated after every line change that affects amounts.
                 Calculate_Detail(e.ColumnIndex, e.RowIndex) : Calculate_Tax()
             End If

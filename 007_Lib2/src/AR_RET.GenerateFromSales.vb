@@ -64,8 +64,8 @@ Partial Public Class AR_RET
             ' Must run after the header, because it passes the currency just loaded into T_CUR.
             ' Only P2 is wrapped in quotes.
             DS = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-RET", "P2", "'" & P1 & "'", "P3", T_ID.Text.Trim(), "P4", T_CUR.Text.Trim())
-            ' Only the second result table is used, and mr is called once per row.
-            DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf mr)
+            ' Only the second result table is used, and AddSalesDetail is called once per row.
+            DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddSalesDetail)
             Calculate_Master()
 
 

@@ -36,7 +36,7 @@ Partial Public Class AR_RET
     End Sub
 
     ''' <summary>As AddPODetail, for a return made from a sales invoice.</summary>
-    Private Sub mr(ByVal Row As DataRow)
+    Private Sub AddSalesDetail(ByVal Row As DataRow)
         AddPODetail(Row)
     End Sub
 

@@ -17,65 +17,64 @@ Partial Public Class AR_RET
             Public ahe As AR_RET.bx
 
             Public Sub AddReturnRow(ByVal r As DataGridViewRow)
-                Dim d1 As Double
-                Dim d2 As Double
-                Dim d3 As Double
-                Dim d4 As Double
-                Dim d5 As Double
-                Dim d6 As Double
+                Dim DiscFun As Double
+                Dim CostFun As Double
+                Dim VatFun As Double
+                Dim Cost2Fun As Double
+                Dim AmtFun As Double
+                Dim WhtFun As Double
 
                 ' The tax base is the gross amount in cell 8. When tax is not charged before
                 ' discount, the discount in cell 10 is taken off first.
-                Dim d11 As Double = If(ahe.ahc.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR), 2))
+                Dim Base As Double = If(ahe.ahc.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR), 2))
 
-                Dim Whta, Vata, WhtAmount, vatAmount As Double
+                Dim WhtAmt, VatPer, WhtPer, VatAmt As Double
 
                 ' A zero base clears all tax, which also keeps the rate back-calculations below
                 ' from dividing by zero.
-                If d11 = 0 Then
-                    Vata = 0
-                    vatAmount = 0
-                    WhtAmount = 0
-                    Whta = 0
+                If Base = 0 Then
+                    VatPer = 0
+                    VatAmt = 0
+                    WhtPer = 0
+                    WhtAmt = 0
                 Else
-                    ' Here WhtAmount receives a percentage and Whta the money amount.
                     If Not IsNothing(ahe.agx) And ToBoolean(r.Cells("WHT").Value) = True Then
                         If r.Index = ahe.agx.Index Then
                             ' Only this row takes what is left of the withholding total, and its
                             ' rate is worked back from that. With 19.99 left on a base of 1000 the
                             ' rate is 1.999. The remainder only balances when this row comes after
                             ' every other WHT row.
-                            WhtAmount = ToDouble(ahe.agv * 100 / d11, P_DEC_PER_SYS)
-                            Whta = ahe.agv
+                            WhtPer = ToDouble(ahe.agv * 100 / Base, P_DEC_PER_SYS)
+                            WhtAmt = ahe.agv
                         Else
-                            WhtAmount = ToDouble(ahe.ahc.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS)
-                            Whta = ToDouble((WhtAmount / 100) * d11, ahe.ahc.P_DEC_AMT_FOR)
+                            WhtPer = ToDouble(ahe.ahc.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS)
+                            WhtAmt = ToDouble((WhtPer / 100) * Base, ahe.ahc.P_DEC_AMT_FOR)
                             ' agv is reduced by each row's share so that the last row can absorb
                             ' the rounding difference.
-                            ahe.agv = ToDouble(ahe.agv - (Whta), ahe.ahc.P_DEC_AMT_FOR)
+                            ahe.agv = ToDouble(ahe.agv - (WhtAmt), ahe.ahc.P_DEC_AMT_FOR)
                         End If
                     Else
-                        WhtAmount = 0
-                        Whta = 0
+                        WhtPer = 0
+                        WhtAmt = 0
                     End If
 
-                    ' VAT is worked out after WHT because its base includes Whta. A base of 1000
+                    ' VAT is worked out after WHT because its base includes WhtAmt. A base of 1000
                     ' with 2% WHT gives 20, and 7% VAT is then charged on 1020, giving 71.4.
                     If Not IsNothing(ahe.agw) And ToBoolean(r.Cells("VAT").Value) = True Then
                         If r.Index = ahe.agw.Index Then
                             ' Like the WHT row above, this row takes the VAT still left in agu and
                             ' works its rate back from it.
-                            Vata = ToDouble(ahe.agu * 100 / (d11 + Whta), P_DEC_PER_SYS)
-                            vatAmount = ahe.agu
+                            VatPer = ToDouble(ahe.agu * 100 / (Base + WhtAmt), P_DEC_PER_SYS)
+                            VatAmt = ahe.agu
                         Else
-                            Vata = ToDouble(ahe.ahc.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS)
-                            vatAmount = ToDouble((Vata / 100) * (d11 + Whta), ahe.ahc.P_DEC_AMT_FOR)
-                            ahe.agu = ToDouble(ahe.agu - (vatAmount), ahe.ahc.P_DEC_AMT_FOR)
+                            VatPer = ToDouble(ahe.ahc.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS)
+                            VatAmt = ToDouble((VatPer / 100) * (Base + WhtAmt), ahe.ahc.P_DEC_AMT_FOR)
+                            ahe.agu = ToDouble(ahe.agu - (VatAmt), ahe.ahc.P_DEC_AMT_FOR)
                         End If
 
                     Else
-                        Vata = 0
-                        vatAmount = 0
+                        VatPer = 0
+                        VatAmt = 0
                     End If
                 End If
 
@@ -88,21 +87,21 @@ Partial Public Class AR_RET
 
                 ' Values are converted to the home currency at rate agy. Unit prices use cost
                 ' precision and amounts use amount precision.
-                d2 = ToDouble(ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
+                CostFun = ToDouble(ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
 
-                d4 = ToDouble(ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
-                d5 = ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
-                d1 = ToDouble(ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                Cost2Fun = ToDouble(ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
+                AmtFun = ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                DiscFun = ToDouble(ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
 
-                d3 = ToDouble(vatAmount * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                VatFun = ToDouble(VatAmt * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
 
-                d6 = ToDouble(Whta * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                WhtFun = ToDouble(WhtAmt * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
 
                 ' The running totals are reduced by this line's home-currency discount, VAT and
                 ' WHT.
-                ahe.agz = ToDouble(ahe.agz - d1, ahe.ahc.P_DEC_AMT_FUN)
-                ahe.aha = ToDouble(ahe.aha - d3, ahe.ahc.P_DEC_AMT_FUN)
-                ahe.ahb = ToDouble(ahe.ahb - d6, ahe.ahc.P_DEC_AMT_FUN)
+                ahe.agz = ToDouble(ahe.agz - DiscFun, ahe.ahc.P_DEC_AMT_FUN)
+                ahe.aha = ToDouble(ahe.aha - VatFun, ahe.ahc.P_DEC_AMT_FUN)
+                ahe.ahb = ToDouble(ahe.ahb - WhtFun, ahe.ahc.P_DEC_AMT_FUN)
 
                 ' The order of this array must match the column order of Ds.Tables(0).
                 ahe.ahc.Ds.Tables(0).Rows.Add(New Object() {ahe.agt, ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR), _
@@ -111,15 +110,15 @@ Partial Public Class AR_RET
                                                          r.Cells(5).Value, ToDouble(r.Cells(6).Value, ahe.ahc.P_DEC_QTY_FUN), _
                                                           ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR), ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR), _
                                                            ToDouble(r.Cells(9).Value, P_DEC_PER_SYS), ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR), _
-                                                            Vata, vatAmount, _
-                                                             WhtAmount, Whta, _
+                                                            VatPer, VatAmt, _
+                                                             WhtPer, WhtAmt, _
                                                               ToDouble(r.Cells(11).Value, ahe.ahc.P_DEC_AMT_FOR), _
                                                                ToDouble(r.Cells(12).Value, ahe.ahc.P_DEC_QTY_FUN), ToBoolean(r.Cells(13).Value), ToBoolean(r.Cells(14).Value), _
                                                                 r.Cells(19).Value, r.Cells("Line").Value, _
                                                                  r.Cells("Num").Value, _
-                                                                 d2, _
-                                                                 d4, d5, d1, d3, d6, _
-                                                                 ToDouble(d5 - d1, ahe.ahc.P_DEC_AMT_FUN), If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), _
+                                                                 CostFun, _
+                                                                 Cost2Fun, AmtFun, DiscFun, VatFun, WhtFun, _
+                                                                 ToDouble(AmtFun - DiscFun, ahe.ahc.P_DEC_AMT_FUN), If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), _
                                                                   NullOK(r.Cells(25).Value), ToDouble(r.Cells(26).Value, 0), _
                                                                   ToDouble(r.Cells(27).Value, 0)})
 
