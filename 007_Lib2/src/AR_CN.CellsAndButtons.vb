@@ -8,9 +8,9 @@ Partial Public Class AR_CN
         ' Header cells report -1; only real cells of a General Item Sale load stock on hand.
         If (e.ColumnIndex <> -1 And e.RowIndex <> -1 And C_TYPE.Text.Trim = "General Item Sale") Then
             With DGV.Rows(e.RowIndex)
-                Dim Loc_Id As String = CStr(NullOK(.Cells("Location Id").Value))
-                Dim Item_Id As String = CStr(NullOK(.Cells("Item Id").Value))
-                Dim uom_Id As String = CStr(NullOK(.Cells("Uom Id").Value))
+                Dim Loc_Id As String = NullOK(.Cells("Location Id").Value)
+                Dim Item_Id As String = NullOK(.Cells("Item Id").Value)
+                Dim uom_Id As String = NullOK(.Cells("Uom Id").Value)
                 ' The labels are passed in this fixed order.
                 Dim Labels() As Label = {T_LOC, T_LOC_ALL, T_QOH, T_QOH_ALL}
                 Call MyLoadQOH(Loc_Id, Item_Id, uom_Id, Labels)

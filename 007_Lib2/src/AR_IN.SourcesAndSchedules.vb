@@ -176,7 +176,7 @@ Partial Public Class AR_IN
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Needs a selected row when the dialog returns OK. Column 0 holds the schedule
                 ' line.
-                With CType(.DGV.SelectedRows(0), System.Windows.Forms.DataGridViewRow)
+                With .DGV.SelectedRows(0)
                     Click_Paid_Schedule(T_ID.Text.Trim, NullOK(.Cells(0).Value))
                 End With
             End If
