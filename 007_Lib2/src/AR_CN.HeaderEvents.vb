@@ -99,7 +99,7 @@ Partial Public Class AR_CN
                         Dim Row As DataGridViewRow = .dgv.SelectedRows(0)
                         ' ARR_INDEX(18) is set before B_N.PerformClick. Keep this order so the
                         ' click sees the newly chosen note.
-                        ARR_INDEX(18) = INDEX_NUM("dorvolio_ar_cn", CStr(Row.Cells(0).Value), "")
+                        ARR_INDEX(Type_Manu.AR_CN) = INDEX_NUM("dorvolio_ar_cn", CStr(Row.Cells(0).Value), "")
                         B_N.PerformClick()
                     End If
                 End With

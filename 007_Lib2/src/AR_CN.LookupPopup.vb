@@ -168,7 +168,7 @@ Partial Public Class AR_CN
                 Select Case CTRL
                     ' ARR_INDEX(18) is set before B_N is clicked, and the popup closes only after
                     ' that.
-                    Case CTRL_KEYPRESS.T_ID : ARR_INDEX(18) = INDEX_NUM("dorvolio_ar_cn", .Cells(0).Value, "") : B_N.PerformClick() : TEMP_FORM.Close()
+                    Case CTRL_KEYPRESS.T_ID : ARR_INDEX(Type_Manu.AR_CN) = INDEX_NUM("dorvolio_ar_cn", .Cells(0).Value, "") : B_N.PerformClick() : TEMP_FORM.Close()
                     Case CTRL_KEYPRESS.T_CUS
                         T_CUS.Text = .Cells(0).Value
                         T_CUS_NAME.Text = .Cells(1).Value

@@ -80,7 +80,7 @@ Partial Public Class AR_CN
         Enable(True) : Clear() : C_TYPE.SelectedIndex = 0
         T_ID.Text = "***NEW***" : L_DISC.Text = "Disc."
         L_VAT.Text = "VAT" : L_WHT.Text = "ST" : M_SAVE.Tag = ""
-        M_ATTACH.Image = Nothing : BTN_GRID.Visible = False : ARR_INDEX(18) = -1
+        M_ATTACH.Image = Nothing : BTN_GRID.Visible = False : ARR_INDEX(Type_Manu.AR_CN) = -1
         ' MyCurrency(1) runs after Clear has emptied T_CUR. The first row returned then sets the
         ' currency, the decimals and a 1:1 rate.
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ACTION, M_ATTACH, M_VIEW, M_T, M_PUR) : MyCurrency(1)
@@ -181,7 +181,7 @@ Partial Public Class AR_CN
                 Loading_Message(MSG_TYPE.Save, MSG_KEY.Update, "credit note", MyID)
             End If
             ' The stored ID's index is recorded before the B_N click is raised.
-            ARR_INDEX(18) = INDEX_NUM("dorvolio_ar_cn", MyID)
+            ARR_INDEX(Type_Manu.AR_CN) = INDEX_NUM("dorvolio_ar_cn", MyID)
             B_N.PerformClick()
         Catch ex As Exception
             ' Any failure during the save shows its message here instead of escaping the handler.

@@ -210,7 +210,7 @@ Partial Public Class AR_RET
         M_ATTACH.Image = Nothing
         BTN_GRID.Visible = False
 
-        ARR_INDEX(17) = -1
+        ARR_INDEX(FormType.FormAR_RET) = -1
         ' These menu items stay disabled until the record exists.
         EnableCtrl(False, M_DELETE, M_PRINT, M_ACTION, M_VIEW, M_T, M_PUR, M_ATTACH)
         ' Clear has emptied T_CUR, so the procedure is called with an empty currency and case 1

@@ -101,7 +101,7 @@ Partial Public Class AR_RET
             End If
             ' Payment status is recomputed after both adds and edits, in the return's currency.
             ExecuteProcedue("DORVOLIO_PRO_UPDATE_PMT_STATUS", New Object() {"P1", "AR-RET", "P2", T_ID.Text.Trim, "P3", T_CUR.Text.Trim})
-            ARR_INDEX(17) = INDEX_NUM("dorvolio_ar_ret", T_ID.Text.Trim, "")
+            ARR_INDEX(FormType.FormAR_RET) = INDEX_NUM("dorvolio_ar_ret", T_ID.Text.Trim, "")
             B_N.PerformClick()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Critical, MSG_KEY.SAVE_ERR, New String() {ex.Message})
@@ -127,7 +127,7 @@ Partial Public Class AR_RET
                     ExecuteProcedue("DORVOLIO_PRO_UPDATE_PMT_STATUS", New Object() {"P1", "AR-RET", "P2", T_ID.Text.Trim, "P3", T_CUR.Text.Trim})
                     MyLog(ModuleType.AR_RETURN, ActionType.Delete, T_ID.Text.Trim)
                     Loading_Message(MSG_TYPE.Information, MSG_KEY.DEL_SUC, New String() {"sale return", T_ID.Text.Trim})
-                    ARR_INDEX(17) = INDEX_NUM("dorvolio_ar_ret", T_ID.Text.Trim, "")
+                    ARR_INDEX(FormType.FormAR_RET) = INDEX_NUM("dorvolio_ar_ret", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
             End If
@@ -196,7 +196,7 @@ Partial Public Class AR_RET
                 End If
                 ' The form reloads only when the apply dialog closes with OK.
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ARR_INDEX(17) = INDEX_NUM("dorvolio_ar_ret", T_ID.Text.Trim, "")
+                    ARR_INDEX(FormType.FormAR_RET) = INDEX_NUM("dorvolio_ar_ret", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
             End With

@@ -26,7 +26,7 @@ Partial Public Class AR_RET
                 Case CTRL_KEYPRESS.H_AR_RET
                     ' ARR_INDEX(17) is set before B_N is clicked so that anything B_N's handler
                     ' reads from it already holds the chosen document.
-                    ARR_INDEX(17) = INDEX_NUM("dorvolio_ar_ret", DGV_ROW.Cells(0).Value, "")
+                    ARR_INDEX(FormType.FormAR_RET) = INDEX_NUM("dorvolio_ar_ret", DGV_ROW.Cells(0).Value, "")
                     B_N.PerformClick()
                     SHOW.Close()
                 Case CTRL_KEYPRESS.CUS_ID

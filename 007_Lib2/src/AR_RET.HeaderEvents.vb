@@ -19,7 +19,7 @@ Partial Public Class AR_RET
                         Dim dgvRow As DataGridViewRow = .dgv.SelectedRows(0)
                         ' ARR_INDEX(17) is set before B_N is clicked. Keep that order if B_N's
                         ' click reads this slot.
-                        ARR_INDEX(17) = INDEX_NUM("dorvolio_ar_ret", dgvRow.Cells(0).Value, "")
+                        ARR_INDEX(FormType.FormAR_RET) = INDEX_NUM("dorvolio_ar_ret", dgvRow.Cells(0).Value, "")
                         B_N.PerformClick()
                     End If
                 End With
