@@ -96,14 +96,14 @@ Partial Public Class AR_CN
         End If
 
         If (sender Is B_VAT) Then
-            Dim X As Double
+            Dim VatBase As Double
             ' The VAT base is what the VAT lines are taxed on plus the specific tax.
-            X = ToDouble(TaxBase("VAT") + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+            VatBase = ToDouble(TaxBase("VAT") + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
             Dim F2 As New SYS_DISC
             With F2
                 .Text = "Value Add Tax"
                 .Param.Add(DGV)
-                .Param.Add(X)
+                .Param.Add(VatBase)
                 .Param.Add(P_DEC_AMT_FOR)
                 .Param.Add(P_DEC_PER)
                 Dim Vat_Per As Double = ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER)
@@ -115,7 +115,7 @@ Partial Public Class AR_CN
                 If (Tax_Bf_Disc = False) Then .L_SUB.Text = "Total after Disc."
                 If .ShowDialog = DialogResult.OK Then
                     T_VAT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                    Dim New_Vat_Per As Double = If(X = 0, 0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / X, P_DEC_PER_SYS))
+                    Dim New_Vat_Per As Double = If(VatBase = 0, 0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / VatBase, P_DEC_PER_SYS))
                     ' As with discount, a zero derived VAT percent is replaced by the percent
                     ' typed in the dialog.
                     If (New_Vat_Per = 0) Then New_Vat_Per = ToDouble(.T_PER.Text.Trim, P_DEC_PER)

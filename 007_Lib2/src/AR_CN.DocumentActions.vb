@@ -120,22 +120,22 @@ Partial Public Class AR_CN
 #Region "Click_Copy_From"
     Sub Click_Copy_From()
         ' Keep the current ID, because loading the selected note overwrites T_ID.
-        Dim temp As String = T_ID.Text.Trim
+        Dim PreviousID As String = T_ID.Text.Trim
         Dim frm As New DIALOG With {.Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_AR_CN"}
         frm.Pro_Param.Add("")
 
 
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim X As DataGridViewRow
-            X = frm.dgv.SelectedRows(0)
-            ARR_INDEX(Type_Manu.AR_CN) = INDEX_NUM("dorvolio_ar_cn", X.Cells(0).Value)
+            Dim Picked As DataGridViewRow
+            Picked = frm.dgv.SelectedRows(0)
+            ARR_INDEX(Type_Manu.AR_CN) = INDEX_NUM("dorvolio_ar_cn", Picked.Cells(0).Value)
             B_N.PerformClick()
 
             ' If the current ID is already saved, the copied content goes onto it in Save mode.
             ' Otherwise the form becomes a new unsaved note.
-            If Exist("dorvolio_ar_cn", "var_id", {"var_id", "=", temp}, {"sales", temp}) Then
+            If Exist("dorvolio_ar_cn", "var_id", {"var_id", "=", PreviousID}, {"sales", PreviousID}) Then
                 M_SAVE.Tag = "Save"
-                T_ID.Text = temp
+                T_ID.Text = PreviousID
             Else
                 T_ID.Text = "***NEW***"
                 M_SAVE.Tag = ""

@@ -221,16 +221,16 @@ Partial Public Class AR_IN
                         ' Default description, UOM, taxes and price are filled only for General
                         ' Item Sale invoices.
                         If C_TYPE.Text.Trim = "General Item Sale" Then
-                            Dim lst As List(Of Object) = MyDefUomAndPrice(dt(0)(0), "")
-                            ' lst(0) is a row of defaults, and lst(1) is the value for column 7,
+                            Dim UomPrice As List(Of Object) = MyDefUomAndPrice(dt(0)(0), "")
+                            ' UomPrice(0) is a row of defaults, and UomPrice(1) is the value for column 7,
                             ' from which the line is recalculated.
-                            Dim dr As DataRow = TryCast(lst(0), DataRow)
+                            Dim dr As DataRow = TryCast(UomPrice(0), DataRow)
                             rr.Cells("Description").Value = dr("DEF_DESC")
                             rr.Cells("Uom Id").Value = dr("DEF_UOM")
                             rr.Cells("VAT").Value = dr("DEF_VAT")
                             rr.Cells("WHT").Value = dr("DEF_SCT")
                             rr.Cells("Comparative Price").Value = dr("DEF_COM_PRICE")
-                            rr.Cells(7).Value = lst(1)
+                            rr.Cells(7).Value = UomPrice(1)
                             Calculate_Detail(7, rr.Index)
                         End If
                         ' The first line takes the header class. Later lines copy class and
@@ -253,10 +253,10 @@ Partial Public Class AR_IN
                         rr.Cells("Uom Id").Value = RI1.Cells(0).Value
                         If C_TYPE.Text.Trim = "General Item Sale" Then
                             ' The price is looked up again for the chosen UOM.
-                            Dim lst As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value)
-                            Dim dr As DataRow = TryCast(lst(0), DataRow)
+                            Dim UomPrice As List(Of Object) = MyDefUomAndPrice(rr.Cells("Item Id").Value, rr.Cells("Uom Id").Value)
+                            Dim dr As DataRow = TryCast(UomPrice(0), DataRow)
                             rr.Cells("Comparative Price").Value = dr("DEF_COM_PRICE")
-                            rr.Cells(7).Value = lst(1)
+                            rr.Cells(7).Value = UomPrice(1)
                             Calculate_Detail(7, rr.Index)
                         End If
                     End If

@@ -266,8 +266,8 @@ Partial Public Class AR_IN
             MyLoadQOH(LocationId, ItemId, UomId, {T_LOC, T_LOC_ALL, T_QOH, T_QOH_ALL})
             ' A result of 1 locks the line. Cell deletion is turned off, fewer columns show
             ' buttons and columns 0, 3, 4, 5 and 22 become read-only.
-            Dim TMP As Integer = GetFunction("DORVOLIO_FUN_EDIT_ITE", New Object() {"P1", "AR-IN", "P2", T_ID.Text.Trim, "P3", ObjRow.Cells("Line").Value, "P4", ObjRow.Cells(0).Value, "P5", ObjRow.Cells(3).Value, "P6", ObjRow.Cells(5).Value})
-            If TMP = 1 Then
+            Dim LockState As Integer = GetFunction("DORVOLIO_FUN_EDIT_ITE", New Object() {"P1", "AR-IN", "P2", T_ID.Text.Trim, "P3", ObjRow.Cells("Line").Value, "P4", ObjRow.Cells(0).Value, "P5", ObjRow.Cells(3).Value, "P6", ObjRow.Cells(5).Value})
+            If LockState = 1 Then
                 DGV.IsAllowUserToDeleteCells = False
                 DGV.ShowButtonIndex = {2, 23, 24, 25, 26, 27, 28, 30, 33}
                 For Each Index As Integer In {0, 3, 4, 5, 22}

@@ -30,10 +30,10 @@ Partial Public Class AR_IN
                                 If C_TYPE.Text.Trim = "General Item Sale" Then
                                     ' The empty second argument is used while the item changes.
                                     ' The unit case below passes the chosen unit instead.
-                                    Dim v As List(Of Object) = MyDefUomAndPrice(r.Cells("Item Id").Value, "")
-                                    ' If v(0) is not a DataRow, drM is Nothing and the next line
+                                    Dim UomPrice As List(Of Object) = MyDefUomAndPrice(r.Cells("Item Id").Value, "")
+                                    ' If UomPrice(0) is not a DataRow, drM is Nothing and the next line
                                     ' throws into the Catch.
-                                    Dim drM As DataRow = TryCast(v(0), DataRow)
+                                    Dim drM As DataRow = TryCast(UomPrice(0), DataRow)
                                     r.Cells("Description").Value = drM("DEF_DESC")
                                     r.Cells("Uom Id").Value = drM("DEF_UOM")
                                     r.Cells("VAT").Value = drM("DEF_VAT")
@@ -42,7 +42,7 @@ Partial Public Class AR_IN
                                     ' Column 7 is addressed by position, and Calculate_Detail is
                                     ' told the same index. Both must move together if the grid
                                     ' columns are reordered.
-                                    r.Cells(7).Value = v(1)
+                                    r.Cells(7).Value = UomPrice(1)
                                     Calculate_Detail(7, r.Index)
                                 End If
                                 ' The first line takes its class from the header field T_CLA.
@@ -77,10 +77,10 @@ Partial Public Class AR_IN
                                     ' Only the comparative price and the column 7 value are
                                     ' refreshed. Description, VAT and WHT keep what the item
                                     ' lookup set.
-                                    Dim v As List(Of Object) = MyDefUomAndPrice(r.Cells("Item Id").Value, r.Cells("Uom Id").Value)
-                                    Dim drM As DataRow = TryCast(v(0), DataRow)
+                                    Dim UomPrice As List(Of Object) = MyDefUomAndPrice(r.Cells("Item Id").Value, r.Cells("Uom Id").Value)
+                                    Dim drM As DataRow = TryCast(UomPrice(0), DataRow)
                                     r.Cells("Comparative Price").Value = drM("DEF_COM_PRICE")
-                                    r.Cells(7).Value = v(1)
+                                    r.Cells(7).Value = UomPrice(1)
                                     Calculate_Detail(7, r.Index)
                                 End If
                             Case Windows.Forms.DialogResult.Yes

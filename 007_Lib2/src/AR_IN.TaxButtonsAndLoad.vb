@@ -10,8 +10,8 @@ Partial Public Class AR_IN
         If sender Is B_DISC Then
             Dim P_DISC As SYS_DISC
             Dim M_SUB1, M_DISC, M_SUB2 As Double
-            Dim _Row() As Object = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where Not r.IsNewRow Select r.Cells(0).Value).ToArray
-            Dim T_ITE As DataTable = GetTable("dorvolio_mt_ite", "var_id", Nothing, New Object() {"tin_no_disc", "=", 1, "AND", "var_id", "IN", _Row})
+            Dim _ItemIds() As Object = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow)() Where Not r.IsNewRow Select r.Cells(0).Value).ToArray
+            Dim T_ITE As DataTable = GetTable("dorvolio_mt_ite", "var_id", Nothing, New Object() {"tin_no_disc", "=", 1, "AND", "var_id", "IN", _ItemIds})
 
             With T_ITE
                 ' A primary key is required so that Rows.Contains can look up item ids below.

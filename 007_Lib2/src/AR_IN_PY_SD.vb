@@ -555,8 +555,8 @@ Public Class AR_IN_PY_SD : Inherits Form
     End Sub
 
     Public Sub MyLeave(sender As Object, e As EventArgs) Handles T_AMT_INTEREST.MyLeave, T_AMT_PRICIPAL.MyLeave, T_AMT_PENALTY.MyLeave, T_AMT_ROUNDING.MyLeave, T_AMT_WAVE.MyLeave
-        Dim tmp As TextBox = TryCast(sender, TextBox)
-        tmp.Text = ToDoubleFormat(tmp.Text, P_DEC_AMT_FOR)
+        Dim Box As TextBox = TryCast(sender, TextBox)
+        Box.Text = ToDoubleFormat(Box.Text, P_DEC_AMT_FOR)
     End Sub
 
 

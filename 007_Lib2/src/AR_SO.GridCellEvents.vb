@@ -263,11 +263,11 @@ Partial Public Class AR_SO
                 Dim T_ITE As New TMP_HEADER_FIRST_VARIABLE
                 ' Column 2 marks the line kind and column 3 holds the item id; only "Item" lines
                 ' are collected.
-                Dim arr As Object() = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(fil) fil.Cells(2).Value = "Item").Select(Function(row) row.Cells(3).Value).ToArray
+                Dim ItemIds As Object() = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(fil) fil.Cells(2).Value = "Item").Select(Function(row) row.Cells(3).Value).ToArray
 
                 ' Only items flagged tin_no_disc = 1 among the item rows are loaded. The primary
                 ' key on the first column allows lookup by item id.
-                T_ITE.BWAREHOUSE = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"tin_no_disc", "=", 1, "AND", "var_id", "IN", arr}, Nothing, Nothing)
+                T_ITE.BWAREHOUSE = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"tin_no_disc", "=", 1, "AND", "var_id", "IN", ItemIds}, Nothing, Nothing)
                 T_ITE.BWAREHOUSE.PrimaryKey = New DataColumn() {T_ITE.BWAREHOUSE.Columns(0)}
 
                 Dim ROW_DETAIL As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(AddressOf T_ITE.Delegate_DISC).ToList

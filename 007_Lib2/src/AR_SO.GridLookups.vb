@@ -37,8 +37,8 @@ Partial Public Class AR_SO
                                     ' defaults and the second the price for column 7. Here the
                                     ' unit is passed empty, while the unit lookup passes the
                                     ' chosen unit.
-                                    Dim Temp As List(Of Object) = MyDefUomAndPrice(ROW.Cells("Item Id").Value, "")
-                                    Dim DR As DataRow = TryCast(Temp(0), DataRow)
+                                    Dim UomPrice As List(Of Object) = MyDefUomAndPrice(ROW.Cells("Item Id").Value, "")
+                                    Dim DR As DataRow = TryCast(UomPrice(0), DataRow)
                                     ROW.Cells("Description").Value = DR("DEF_DESC")
                                     ROW.Cells("Uom Id").Value = DR("DEF_UOM")
                                     ROW.Cells("VAT").Value = DR("DEF_VAT")
@@ -47,7 +47,7 @@ Partial Public Class AR_SO
                                     ' Column 7 is addressed by index, and Calculate_Detail is told
                                     ' the same index. Both must change together if the columns
                                     ' move.
-                                    ROW.Cells(7).Value = Temp(1)
+                                    ROW.Cells(7).Value = UomPrice(1)
                                     Calculate_Detail(7, ROW.Index)
                                 End If
                                 ' The first line takes its class from the header field. Later
@@ -79,10 +79,10 @@ Partial Public Class AR_SO
                                 Dim row2 = .dgv.SelectedRows(0)
                                 ROW.Cells("Uom Id").Value = row2.Cells(0).Value
                                 If C_TYPE.Text.Trim = "General Item Sale" Then
-                                    Dim Temp As List(Of Object) = MyDefUomAndPrice(ROW.Cells("Item Id").Value, ROW.Cells("Uom Id").Value)
-                                    Dim DR As DataRow = TryCast(Temp(0), DataRow)
+                                    Dim UomPrice As List(Of Object) = MyDefUomAndPrice(ROW.Cells("Item Id").Value, ROW.Cells("Uom Id").Value)
+                                    Dim DR As DataRow = TryCast(UomPrice(0), DataRow)
                                     ROW.Cells("Comparative Price").Value = DR("DEF_COM_PRICE")
-                                    ROW.Cells(7).Value = Temp(1)
+                                    ROW.Cells(7).Value = UomPrice(1)
                                     Calculate_Detail(7, ROW.Index)
                                 End If
                             Case Windows.Forms.DialogResult.Yes
