@@ -268,8 +268,7 @@ Partial Public Class AR_CN
             Case Keys.Enter
                 ' For "General Item Sale", Enter in columns 6 to 13 jumps to the first cell of the
                 ' last row. The other types take no action on Enter.
-                Dim TEMP As String = C_TYPE.Text.Trim
-                Select Case TEMP
+                Select Case C_TYPE.Text.Trim
                     Case "General Item Sale"
                         Select Case DGV.CurrentCell.ColumnIndex
                             Case 6, 7, 8, 9, 10, 11, 12, 13
@@ -292,8 +291,7 @@ Partial Public Class AR_CN
     Public Sub DGV_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV.CellEndEdit
         If e.ColumnIndex <> -1 And e.RowIndex <> -1 Then
             Dim Recalculate As Boolean
-            Dim TEMP As String = C_TYPE.Text.Trim
-            Select Case TEMP
+            Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
                     Select Case e.ColumnIndex
                         ' Only these columns trigger a line and tax recalculation. They differ by

@@ -133,8 +133,7 @@ Partial Public Class AR_RET
         End If
     End Sub
     Sub DGV_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DGV.KeyDown
-        Dim E_KEY As Keys = e.KeyCode
-        Select Case E_KEY
+        Select Case e.KeyCode
             Case Keys.F5
                 BTN_GRID.PerformClick()
             Case Keys.Enter
