@@ -282,7 +282,7 @@ Partial Public Class AR_IN
         Try
             ' Only Enter opens the lookup. sender is used late-bound, so only the listed text
             ' boxes should reach here.
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 ' The popup sits one pixel under the box and stretches to the right edge of DGV.
                 Dim locx As Integer = sender.Left
                 ' The price code and term popups line up with T_CUS instead of their own box.

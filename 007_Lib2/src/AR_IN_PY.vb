@@ -435,7 +435,7 @@ Public Class AR_IN_PY
         Dim GridView As CustomDataGridView
         Try
 
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
 
                 SHOW = New SHOW With {.TopLevel = False,
                                       .Pro_TextBox = sender,

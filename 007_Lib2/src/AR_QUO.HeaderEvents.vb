@@ -263,7 +263,7 @@ Partial Public Class AR_QUO
     Handles T_ID.KeyPress, T_CUS.KeyPress, T_CLA.KeyPress, T_SA.KeyPress, T_EMP.KeyPress, T_TERM.KeyPress, T_PRI_COD.KeyPress
         Try
             ' Only the Enter key opens the lookup list. Other keys pass through unchanged.
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 Dim X As Integer = sender.Left
                 ' The price code and term lists open at the left edge of T_CUS instead of under
                 ' their own boxes. Every list reaches to the right edge of DGV.

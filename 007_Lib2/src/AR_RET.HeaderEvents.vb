@@ -173,7 +173,7 @@ Partial Public Class AR_RET
     ''' </summary>
     Public Sub TextBox_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles T_ID.KeyPress, T_CUS.KeyPress, T_CLA.KeyPress, T_EMP.KeyPress, T_SA.KeyPress, T_TERM.KeyPress, T_PRI_COD.KeyPress
         Try
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 ' sender is typed Object, so .Left and .Bottom are late bound and need Option
                 ' Strict off.
                 Dim myleft As Integer = sender.Left

@@ -261,7 +261,7 @@ Public Class AR_SM_LIS
     End Sub
     Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_VEN.KeyPress
         Try
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 ' Enter opens the lookup form as a child control just under the text box, as wide
                 ' as the space to the grid's right edge.
                 Dim FRM = New SHOW With {.TopLevel = False, _

@@ -261,7 +261,7 @@ Partial Public Class AR_SO
             T_PRI_COD.KeyPress, T_TERM.KeyPress, T_CLA.KeyPress, T_SA.KeyPress
         Try
             ' Only Enter opens the inline lookup; other keys pass through unchanged.
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 Dim LEFT_POS As Integer
                 ' sender is an Object, so this Left and the Bottom below are late-bound.
                 LEFT_POS = CInt(sender.Left)
