@@ -2836,7 +2836,7 @@ END$$
 
 DELIMITER ;
 
--- The AP and AR reports whose drill-downs 013_Reports/src/CrystalView.3.vb (DoubleClickPage) has:
+-- The AP and AR reports whose drill-downs 013_Reports/src/CrystalView.DoubleClickPage.vb (DoubleClickPage) has:
 -- their layouts (a summary _M1 whose rows open the detail _D1, whose rows open the document), the
 -- criteria at the parameter numbers the drill-downs set, and the routines below.
 INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
@@ -3472,7 +3472,7 @@ END$$
 DELIMITER ;
 
 -- The reports of inventory (M003), the financial statements (M005) and the membership cards
--- (M010) whose drill-down the viewer has (013_Reports/src/CrystalView.3.vb, DoubleClickPage):
+-- (M010) whose drill-down the viewer has (013_Reports/src/CrystalView.DoubleClickPage.vb, DoubleClickPage):
 -- their groups, the reports with their layouts, the administrator's right to preview them and
 -- their criteria (P1..Pn in int_line order, as ReportForm passes them).
 INSERT IGNORE INTO `dorvolio_sys_rep_mod` (`var_id`, `int_sortor`) VALUES
