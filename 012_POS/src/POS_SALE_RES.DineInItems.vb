@@ -33,9 +33,9 @@ Partial Public Class POS_SALE_RES
         DS_BILL.Tables(1).AcceptChanges()
         DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetDetailRowAdded)
         '--------------------
-        Dim DA As MySqlCommandBuilder = New MySqlCommandBuilder(DA_BILL(0))
+        Dim CmB As MySqlCommandBuilder = New MySqlCommandBuilder(DA_BILL(0))
         DA_BILL(0).Update(DS_BILL.Tables(0))
-        DA = New MySqlCommandBuilder(DA_BILL(1))
+        CmB = New MySqlCommandBuilder(DA_BILL(1))
         DA_BILL(1).Update(DS_BILL.Tables(1))
     End Sub
     '------------------- ADD INTO DELEVERY ---------------------
@@ -61,11 +61,11 @@ Partial Public Class POS_SALE_RES
             request.Headers.Add("x-profile", db)
             request.Headers.Add("Authorization", "Basic <YOUR_API_CREDENTIALS>")
             Dim response As HttpWebResponse = DirectCast(request.GetResponse, HttpWebResponse)
-            Dim str As Stream = response.GetResponseStream()
-            Dim sr As StreamReader = New StreamReader(str)
+            Dim ResponseStream As Stream = response.GetResponseStream()
+            Dim sr As StreamReader = New StreamReader(ResponseStream)
             Dim DATA As String = sr.ReadToEnd
             sr.Close()
-            str.Close()
+            ResponseStream.Close()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "WARNING")
         End Try
@@ -171,13 +171,13 @@ Partial Public Class POS_SALE_RES
             Dim BLUR As New POS_BLUR
             BLUR.Show()
             Try
-                Dim F111 As New POS_CHANGE_UOM
-                F111.ItemID = ITEMID
-                F111.ItemName = ITENAME
-                F111.DT_Price = sender.DT_PRICE.Copy()
-                If F111.ShowDialog() = DialogResult.OK Then
-                    UOMID = F111.UOM
-                    PRICE = F111.Price
+                Dim UomForm As New POS_CHANGE_UOM
+                UomForm.ItemID = ITEMID
+                UomForm.ItemName = ITENAME
+                UomForm.DT_Price = sender.DT_PRICE.Copy()
+                If UomForm.ShowDialog() = DialogResult.OK Then
+                    UOMID = UomForm.UOM
+                    PRICE = UomForm.Price
                 Else : Exit Sub
                 End If
             Catch ex As Exception
@@ -289,7 +289,7 @@ Partial Public Class POS_SALE_RES
         ' DS_BILL holds only the new row, so Update inserts just this one line and leaves the
         ' other lines of the bill untouched.
         DS_BILL.Tables(1).Rows(0).SetAdded()
-        Using DA As New MySqlCommandBuilder(DA_BILL(1))
+        Using CmB As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
         End Using
             '------------------CALCULATE TOTAL

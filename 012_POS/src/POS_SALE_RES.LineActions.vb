@@ -33,7 +33,7 @@ Partial Public Class POS_SALE_RES
 
             ' The builder attaches itself to the adapter and supplies the commands Update needs;
             ' the variable is never read, but the builder must be created before Update.
-            Dim _Change As New MySqlCommandBuilder(DA_BILL(0))
+            Dim BillBuilder As New MySqlCommandBuilder(DA_BILL(0))
             DA_BILL(0).Update(DS_BILL.Tables(0))
 
             DeleteTable("pos_bill_det", {"var_otlid", "=", OTL.OTL_SELECTED.Name})
@@ -43,7 +43,7 @@ Partial Public Class POS_SALE_RES
             DS_BILL.Tables(1).AcceptChanges()
             DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
-            Dim _Change2 As New MySqlCommandBuilder(DA_BILL(1))
+            Dim LineBuilder As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
 
             ' The outlet's data is reloaded from the database before GenerateBill, so the bill
@@ -85,7 +85,7 @@ Partial Public Class POS_SALE_RES
             DS_BILL.Tables(0).AcceptChanges()
             DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
-            Dim _Change As New MySqlCommandBuilder(DA_BILL(0))
+            Dim BillBuilder As New MySqlCommandBuilder(DA_BILL(0))
             DA_BILL(0).Update(DS_BILL.Tables(0))
 
             DS_BILL.Tables(1).Rows.Clear()
@@ -94,7 +94,7 @@ Partial Public Class POS_SALE_RES
             DS_BILL.Tables(1).AcceptChanges()
             DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
-            Dim _Change2 As New MySqlCommandBuilder(DA_BILL(1))
+            Dim LineBuilder As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
 
             'delete data from ds on bill  
@@ -108,7 +108,7 @@ Partial Public Class POS_SALE_RES
             DS_BILL.Tables(0).AcceptChanges()
             DS_BILL.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
-            Dim _Change1 As New MySqlCommandBuilder(DA_BILL(0))
+            Dim TargetBillBuilder As New MySqlCommandBuilder(DA_BILL(0))
             DA_BILL(0).Update(DS_BILL.Tables(0))
 
             DS_BILL.Tables(1).Rows.Clear()
@@ -117,18 +117,18 @@ Partial Public Class POS_SALE_RES
             DS_BILL.Tables(1).AcceptChanges()
             DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
-            Dim _Change3 As New MySqlCommandBuilder(DA_BILL(1))
+            Dim TargetLineBuilder As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
 
             ' The target outlet's tile is reloaded so its start time reflects the moved items; it
             ' is left unchanged when no tile has that code.
-            Dim yyO As MyOtl = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(p) p.OTL_INFO.CODE = form.CTR_OTL1.OTL_SELECTED.OTL_INFO.CODE).FirstOrDefault
-            If Not IsNothing(yyO) Then
-                yyO.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", {"P1", yyO.Name})
+            Dim OtlTile As MyOtl = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(p) p.OTL_INFO.CODE = form.CTR_OTL1.OTL_SELECTED.OTL_INFO.CODE).FirstOrDefault
+            If Not IsNothing(OtlTile) Then
+                OtlTile.DS = GetProcedure("POS_PRO_LOAD_MENU_OTL_DET_NEW", {"P1", OtlTile.Name})
                 ' The first row is read only when one exists; an empty result leaves DAT_START as
                 ' it was.
-                If yyO.DS.Tables(0).Rows.Count > 0 Then
-                    yyO.DAT_START = yyO.DS.Tables(0).AsEnumerable(0).Item("dat_date")
+                If OtlTile.DS.Tables(0).Rows.Count > 0 Then
+                    OtlTile.DAT_START = OtlTile.DS.Tables(0).AsEnumerable(0).Item("dat_date")
                 End If
             End If
 
@@ -145,9 +145,9 @@ Partial Public Class POS_SALE_RES
 
             ' With no detail lines left, the source outlet's tile also loses its start time.
             If OTL.OTL_SELECTED.DS.Tables(1).Rows.Count <= 0 Then
-                yyO = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(p) p.OTL_INFO.CODE = OTL.OTL_SELECTED.OTL_INFO.CODE).FirstOrDefault
-                If Not IsNothing(yyO) Then
-                    yyO.DAT_START = Nothing
+                OtlTile = OTL.TBL.Controls.Cast(Of MyOtl).Where(Function(p) p.OTL_INFO.CODE = OTL.OTL_SELECTED.OTL_INFO.CODE).FirstOrDefault
+                If Not IsNothing(OtlTile) Then
+                    OtlTile.DAT_START = Nothing
                 End If
             End If
 
@@ -197,80 +197,80 @@ Partial Public Class POS_SALE_RES
         End If
 
 
-        Dim orw As DataRow = Nothing
+        Dim LINE_ROW As DataRow = Nothing
         If SALE_STATUS = "Dine In" Then
-            orw = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+            LINE_ROW = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
         ElseIf SALE_STATUS = "Take Away" Then
-            orw = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+            LINE_ROW = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
         End If
 
 
-        ' Rates and price are read once, because the loop below overwrites orw for each copy.
-        Dim PRICE As Double = ToDouble(orw.Item("dou_price"), POS_DEC_PRICE)
-        Dim DIS_PER As Double = ToDouble(orw.Item("dou_disper"), POS_DEC_PER)
-        Dim TAX_PER As Double = ToDouble(orw.Item("dou_taxper1"), POS_DEC_PER)
-        Dim COM_PER As Double = ToDouble(orw.Item("dou_taxper"), POS_DEC_PER)
-        Dim SVC_PER As Double = ToDouble(orw.Item("dou_svcper"), POS_DEC_PER)
+        ' Rates and price are read once, because the loop below overwrites LINE_ROW for each copy.
+        Dim PRICE As Double = ToDouble(LINE_ROW.Item("dou_price"), POS_DEC_PRICE)
+        Dim DIS_PER As Double = ToDouble(LINE_ROW.Item("dou_disper"), POS_DEC_PER)
+        Dim TAX_PER As Double = ToDouble(LINE_ROW.Item("dou_taxper1"), POS_DEC_PER)
+        Dim COM_PER As Double = ToDouble(LINE_ROW.Item("dou_taxper"), POS_DEC_PER)
+        Dim SVC_PER As Double = ToDouble(LINE_ROW.Item("dou_svcper"), POS_DEC_PER)
 
         ' The template is rebuilt for one unit: every amount is recomputed from PRICE, and each
         ' step is rounded to POS_DEC_AMT.
-        orw.Item("dou_qty") = 1
-        orw.Item("dou_price") = PRICE
-        orw.Item("dou_sub") = PRICE
+        LINE_ROW.Item("dou_qty") = 1
+        LINE_ROW.Item("dou_price") = PRICE
+        LINE_ROW.Item("dou_sub") = PRICE
 
-        orw.Item("dou_disper") = DIS_PER
-        orw.Item("dou_disdol") = ToDouble(PRICE * DIS_PER / 100, POS_DEC_AMT)
-        orw.Item("dou_afterdis") = ToDouble(PRICE - orw.Item("dou_disdol"), POS_DEC_AMT)
+        LINE_ROW.Item("dou_disper") = DIS_PER
+        LINE_ROW.Item("dou_disdol") = ToDouble(PRICE * DIS_PER / 100, POS_DEC_AMT)
+        LINE_ROW.Item("dou_afterdis") = ToDouble(PRICE - LINE_ROW.Item("dou_disdol"), POS_DEC_AMT)
 
-        orw.Item("dou_taxper1") = TAX_PER
-        orw.Item("dou_taxdol1") = ToDouble(orw.Item("dou_afterdis") * TAX_PER / 100, POS_DEC_AMT)
+        LINE_ROW.Item("dou_taxper1") = TAX_PER
+        LINE_ROW.Item("dou_taxdol1") = ToDouble(LINE_ROW.Item("dou_afterdis") * TAX_PER / 100, POS_DEC_AMT)
 
-        orw.Item("dou_taxper") = COM_PER
+        LINE_ROW.Item("dou_taxper") = COM_PER
         ' This tax is charged on the discounted amount plus the first tax, so it compounds. With
         ' PRICE 10, DIS 10, TAX 10, COM 5 and SVC 10: disdol 1, afterdis 9, taxdol1 0.9, taxdol
         ' 0.495 before rounding, svcdol 0.9, net 11.295 before rounding to POS_DEC_AMT.
-        orw.Item("dou_taxdol") = ToDouble((orw.Item("dou_afterdis") + orw.Item("dou_taxdol1")) * COM_PER / 100, POS_DEC_AMT)
+        LINE_ROW.Item("dou_taxdol") = ToDouble((LINE_ROW.Item("dou_afterdis") + LINE_ROW.Item("dou_taxdol1")) * COM_PER / 100, POS_DEC_AMT)
 
-        orw.Item("dou_svcper") = SVC_PER
+        LINE_ROW.Item("dou_svcper") = SVC_PER
         ' The service charge is taken from the discounted amount only, not from the taxes.
-        orw.Item("dou_svcdol") = ToDouble(orw.Item("dou_afterdis") * SVC_PER / 100, POS_DEC_AMT)
+        LINE_ROW.Item("dou_svcdol") = ToDouble(LINE_ROW.Item("dou_afterdis") * SVC_PER / 100, POS_DEC_AMT)
 
-        orw.Item("dou_net") = ToDouble(orw.Item("dou_afterdis") + orw.Item("dou_taxdol1") + orw.Item("dou_taxdol") + orw.Item("dou_svcdol"), POS_DEC_AMT)
+        LINE_ROW.Item("dou_net") = ToDouble(LINE_ROW.Item("dou_afterdis") + LINE_ROW.Item("dou_taxdol1") + LINE_ROW.Item("dou_taxdol") + LINE_ROW.Item("dou_svcdol"), POS_DEC_AMT)
 
         ' Example: QTY 3 and PRINT 2 give three single-unit rows with dou_print 1, 1 and 0, and
         ' three new line numbers in LINE_LIST.
         Dim LINE_LIST As New List(Of Integer)
         For i = 1 To CInt(QTY)
             If SALE_STATUS = "Dine In" Then
-                orw.Item("int_line") = OTL.OTL_SELECTED.NEW_LINE()
+                LINE_ROW.Item("int_line") = OTL.OTL_SELECTED.NEW_LINE()
             ElseIf SALE_STATUS = "Take Away" Then
-                orw.Item("int_line") = TAKE_AWAY.OTL_SELECTED.NEW_LINE()
+                LINE_ROW.Item("int_line") = TAKE_AWAY.OTL_SELECTED.NEW_LINE()
             End If
 
-            orw.Item("int_line_main") = orw.Item("int_line")
-            LINE_LIST.Add(orw.Item("int_line"))
+            LINE_ROW.Item("int_line_main") = LINE_ROW.Item("int_line")
+            LINE_LIST.Add(LINE_ROW.Item("int_line"))
 
             If PRINT > 0 Then
-                orw.Item("dou_print") = 1
+                LINE_ROW.Item("dou_print") = 1
                 PRINT = PRINT - 1
             Else
-                orw.Item("dou_print") = 0
+                LINE_ROW.Item("dou_print") = 0
             End If
 
             If SALE_STATUS = "Dine In" Then
-                ' ImportRow copies orw as it stands, so each pass adds a row with its own new
-                ' int_line and dou_print while orw serves as the template; orw itself is removed
+                ' ImportRow copies LINE_ROW as it stands, so each pass adds a row with its own new
+                ' int_line and dou_print while LINE_ROW serves as the template; LINE_ROW itself is removed
                 ' after the loop.
-                OTL.OTL_SELECTED.DS.Tables(1).ImportRow(orw)
+                OTL.OTL_SELECTED.DS.Tables(1).ImportRow(LINE_ROW)
             ElseIf SALE_STATUS = "Take Away" Then
-                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).ImportRow(orw)
+                TAKE_AWAY.OTL_SELECTED.DS.Tables(1).ImportRow(LINE_ROW)
             End If
         Next
 
         If SALE_STATUS = "Dine In" Then
-            OTL.OTL_SELECTED.DS.Tables(1).Rows.Remove(orw)
+            OTL.OTL_SELECTED.DS.Tables(1).Rows.Remove(LINE_ROW)
         ElseIf SALE_STATUS = "Take Away" Then
-            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Remove(orw)
+            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Remove(LINE_ROW)
         End If
 
         Dim int_qty_print As Double = 0 ' TOTAL END POINT
@@ -326,7 +326,7 @@ Partial Public Class POS_SALE_RES
         DS_BILL.Tables(1).AcceptChanges()
         DS_BILL.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
-        Dim _Change As New MySqlCommandBuilder(DA_BILL(1))
+        Dim LineBuilder As New MySqlCommandBuilder(DA_BILL(1))
         DA_BILL(1).Update(DS_BILL.Tables(1))
 
         ' Totals are recalculated after the save, then the bill is reloaded from the database and

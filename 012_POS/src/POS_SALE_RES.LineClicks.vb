@@ -170,9 +170,9 @@ Partial Public Class POS_SALE_RES
                             QTY.DialogResult = Windows.Forms.DialogResult.OK
                         End If
                         If QTY.DialogResult = Windows.Forms.DialogResult.OK Then
-                            Dim OBJ1 As New CLS_QTY.UPDATE_MODIFER
-                            OBJ1.OBJ = OBJ
-                            OBJ1.LINE_SELECT = LINE_SELECT
+                            Dim MODIFIER As New CLS_QTY.UPDATE_MODIFER
+                            MODIFIER.OBJ = OBJ
+                            MODIFIER.LINE_SELECT = LINE_SELECT
 
                             Dim PRICE As Double = CustomClass.CustomModule.ToDouble(DR("dou_price"), POS_DEC_PRICE)
                             ' The new quantity is read back from the text box for every path,
@@ -190,7 +190,7 @@ Partial Public Class POS_SALE_RES
                             Dim SVC As Double = CustomClass.CustomModule.ToDouble(AFTER_NOT_TAX * SVC_PER / 100, POS_DEC_AMT)
                             Dim NET As Double = CustomClass.CustomModule.ToDouble(AFTER_NOT_TAX + TAX1 + TAX + SVC, POS_DEC_AMT)
                             ' Only DR is recalculated here. Every row sharing its int_line_main is
-                            ' then handed to OBJ1, which holds OBJ and LINE_SELECT.
+                            ' then handed to MODIFIER, which holds OBJ and LINE_SELECT.
                             DR("dou_qty") = OBJ.QTY_SOLD
                             DR("dou_sub") = [SUB]
                             DR("dou_disdol") = DIS_DOL
@@ -203,9 +203,9 @@ Partial Public Class POS_SALE_RES
                                 Case "Dine In"
                                     ' ToList copies the matches before ForEach runs, so the
                                     ' handler cannot disturb the enumeration of the table.
-                                    OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf OBJ1.UPDATE_BILL_DINEIN)
+                                    OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf MODIFIER.UPDATE_BILL_DINEIN)
                                 Case "Take Away"
-                                    TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf OBJ1.UPDATE_BILL_TAKEAWAY)
+                                    TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf MODIFIER.UPDATE_BILL_TAKEAWAY)
                             End Select
                             row.Cells("dou_qty").Value = OBJ.QTY_SOLD
                             row.Cells("dou_disdol").Value = DIS_DOL
@@ -227,11 +227,11 @@ Partial Public Class POS_SALE_RES
                                 Case "Dine In"
                                     'Delete pos_bill_det where int_line_main = LINE_SELECT_MAIN
                                     CustomClass.CustomModule.DeleteTable("pos_bill_det", New Object() {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED, "AND", "int_line_main", "=", LINE_SELECT_MAIN})
-                                    OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf OBJ1.INSERT_BILL_DINEIN)
+                                    OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf MODIFIER.INSERT_BILL_DINEIN)
                                 Case "Take Away"
                                     'Delete pos_bill_det where int_line_main = LINE_SELECT_MAIN
                                     CustomClass.CustomModule.DeleteTable("pos_bill_det", New Object() {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED, "AND", "int_line_main", "=", LINE_SELECT_MAIN})
-                                    TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf OBJ1.INSERT_BILL_TAKEAWAY)
+                                    TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) r.Field(Of Integer)("int_line_main") = LINE_SELECT_MAIN).ToList.ForEach(AddressOf MODIFIER.INSERT_BILL_TAKEAWAY)
 
                             End Select
 
@@ -440,11 +440,11 @@ Partial Public Class POS_SALE_RES
                     ' int_line_main go through Update1. Then line is reset to 1 and the same rows
                     ' go through Update2.
                     If TIN_ADDON = False Then
-                        Dim x As New CLS_LINE_DELETE.UPDATE_GROUP
-                        x.OBJ = OBJ
-                        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("int_line_main").Value = x.LINE_SELECT_MAIN).ToList.ForEach(AddressOf x.Update1)
-                        x.line = 1
-                        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("int_line_main").Value = x.LINE_SELECT_MAIN).ToList.ForEach(AddressOf x.Update2)
+                        Dim GroupUpdate As New CLS_LINE_DELETE.UPDATE_GROUP
+                        GroupUpdate.OBJ = OBJ
+                        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("int_line_main").Value = GroupUpdate.LINE_SELECT_MAIN).ToList.ForEach(AddressOf GroupUpdate.Update1)
+                        GroupUpdate.line = 1
+                        DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("int_line_main").Value = GroupUpdate.LINE_SELECT_MAIN).ToList.ForEach(AddressOf GroupUpdate.Update2)
                     End If
                     If SALE_STATUS = "Dine In" Then
                         ' When the bill has no lines left, its header is passed to DAT and deleted

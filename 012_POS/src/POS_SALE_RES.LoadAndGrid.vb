@@ -60,9 +60,9 @@ Partial Public Class POS_SALE_RES
 
         ' COALESCE makes a NULL tin_default count as not default. If several locations are
         ' flagged, only the first returned row is shown.
-        Dim var_loc_name As DataTable = GetTable("dorvolio_mt_loc T1", "T1.var_name", Nothing, {"COALESCE(T1.tin_default,0)", "=", 1}, Nothing, Nothing)
-        If var_loc_name.Rows.Count > 0 Then
-            L_LOC.Text = L_LOC.Tag & " : " & var_loc_name(0)(0)
+        Dim dtLoc As DataTable = GetTable("dorvolio_mt_loc T1", "T1.var_name", Nothing, {"COALESCE(T1.tin_default,0)", "=", 1}, Nothing, Nothing)
+        If dtLoc.Rows.Count > 0 Then
+            L_LOC.Text = L_LOC.Tag & " : " & dtLoc(0)(0)
         Else
             MsgBox("Please Set Default POS Location First.", MsgBoxStyle.Exclamation, "WARNING")
             ' Leaving here means the delivery and special-item settings below are never read, so
@@ -142,28 +142,28 @@ Partial Public Class POS_SALE_RES
             .Columns("int_line_main").Visible = False
             'IMAGE
 
-            Dim chk As DataGridViewImageColumn = New DataGridViewImageColumn
-            chk.ImageLayout = DataGridViewImageCellLayout.Zoom
+            Dim IMG_COL As DataGridViewImageColumn = New DataGridViewImageColumn
+            IMG_COL.ImageLayout = DataGridViewImageCellLayout.Zoom
             ' A Nothing NullValue stops empty image cells, including the new-row cell, from
             ' drawing the default broken-image placeholder.
-            chk.DefaultCellStyle.NullValue = Nothing
-            chk.Name = "IMG"
-            chk.HeaderText = ""
-            .Columns.Add(chk)
+            IMG_COL.DefaultCellStyle.NullValue = Nothing
+            IMG_COL.Name = "IMG"
+            IMG_COL.HeaderText = ""
+            .Columns.Add(IMG_COL)
 
-            chk = New DataGridViewImageColumn
-            chk.ImageLayout = DataGridViewImageCellLayout.Zoom
-            chk.DefaultCellStyle.NullValue = Nothing
-            chk.Name = "QTY_MIN"
-            chk.HeaderText = ""
-            .Columns.Add(chk)
+            IMG_COL = New DataGridViewImageColumn
+            IMG_COL.ImageLayout = DataGridViewImageCellLayout.Zoom
+            IMG_COL.DefaultCellStyle.NullValue = Nothing
+            IMG_COL.Name = "QTY_MIN"
+            IMG_COL.HeaderText = ""
+            .Columns.Add(IMG_COL)
 
-            chk = New DataGridViewImageColumn
-            chk.ImageLayout = DataGridViewImageCellLayout.Zoom
-            chk.DefaultCellStyle.NullValue = Nothing
-            chk.Name = "QTY_PLUS"
-            chk.HeaderText = ""
-            .Columns.Add(chk)
+            IMG_COL = New DataGridViewImageColumn
+            IMG_COL.ImageLayout = DataGridViewImageCellLayout.Zoom
+            IMG_COL.DefaultCellStyle.NullValue = Nothing
+            IMG_COL.Name = "QTY_PLUS"
+            IMG_COL.HeaderText = ""
+            .Columns.Add(IMG_COL)
             .Columns.Add("ISSEND", "")
 
             ' This keeps a bound DataSource from appending its own columns next to the ones

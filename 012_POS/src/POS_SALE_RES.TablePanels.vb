@@ -150,9 +150,9 @@ Partial Public Class POS_SALE_RES
         P_LEFT.Controls.Add(TBL_TAKE_AWAY)
         'LOAD FIRST ITTEM
         If OTL_GRO.TBL.Controls.Count > 0 Then
-            Dim ITE_GRO As CustomClass.MyOtlGroup = OTL_GRO.TBL.Controls(0)
-            If ITE_GRO.Visible Then
-                ITE_GRO.Performclick()
+            Dim FIRST_GROUP As CustomClass.MyOtlGroup = OTL_GRO.TBL.Controls(0)
+            If FIRST_GROUP.Visible Then
+                FIRST_GROUP.Performclick()
             End If
         End If
     End Sub
@@ -174,14 +174,14 @@ Partial Public Class POS_SALE_RES
             Dim DS As DataSet = CustomModule.GetProcedure("POS_PRO_LOAD_MENU_ITE_ADDON_NEW",
                                              "P1", If(IsChangeItem, "", ItemID))
             ' Every add-on row gets the same fixed height of 100.
-            Dim I As Integer = 100
+            Dim ROW_HEIGHT As Integer = 100
             TBL_ADD_ON.RowCount = 0
             TBL_ADD_ON.RowStyles.Clear()
             DS.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(NEW_ROW As DataRow)
                                                                   Dim ctr As New CTR_ITE_ADD_ON(NEW_ROW)
                                                                   AddHandler ctr.CLICK_ADD_ON, AddressOf CLICK_ADD_ON
                                                                   TBL_ADD_ON.Controls.Add(ctr, 0, 0)
-                                                                  TBL_ADD_ON.RowStyles.Add(New RowStyle(SizeType.Absolute, I)) 'height table 
+                                                                  TBL_ADD_ON.RowStyles.Add(New RowStyle(SizeType.Absolute, ROW_HEIGHT)) 'height table 
                                                               End Sub)
             If DS.Tables(0).Rows.Count > 0 Then
                 TBL_ADD_ON.BackColor = Color.FromArgb(229, 229, 229)

@@ -18,16 +18,16 @@ Partial Public Class POS_SALE_RES
         ' An item with more than one price needs the unit chosen in a dialog. Cancelling returns
         ' without adding anything.
         If sender.DT_PRICE.Rows.Count > 1 Then
-            Dim F As New POS_BLUR
-            F.Show()
+            Dim BLUR As New POS_BLUR
+            BLUR.Show()
             Try
-                Dim F1 As New POS_CHANGE_UOM
-                F1.ItemID = _ItemId
-                F1.ItemName = _ItemName
-                F1.DT_Price = sender.DT_PRICE.Copy
-                If F1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    _UOM = F1.UOM
-                    _Price = F1.Price
+                Dim UomForm As New POS_CHANGE_UOM
+                UomForm.ItemID = _ItemId
+                UomForm.ItemName = _ItemName
+                UomForm.DT_Price = sender.DT_PRICE.Copy
+                If UomForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    _UOM = UomForm.UOM
+                    _Price = UomForm.Price
                 Else
                     Exit Sub
                 End If
@@ -35,7 +35,7 @@ Partial Public Class POS_SALE_RES
             Finally
                 ' The overlay is closed in Finally, so it also closes on the Exit Sub above and on
                 ' errors.
-                F.Close()
+                BLUR.Close()
             End Try
         Else
             ' With one price, row 0 is used, so DT_PRICE needs at least one row.
@@ -101,8 +101,8 @@ Partial Public Class POS_SALE_RES
         ' the price.
         DR_BILL_DET("dou_qty") = 1
         DR_BILL_DET("dou_sub") = _Price
-        DR_BILL_DET("dou_disdol") = _Disper
-        DR_BILL_DET("dou_disper") = _DisAmt
+        DR_BILL_DET("dou_disdol") = _DisAmt
+        DR_BILL_DET("dou_disper") = _Disper
         DR_BILL_DET("dou_afterdis") = _Price
         DR_BILL_DET("dou_taxper") = _Vat
         DR_BILL_DET("dou_taxper1") = _SCT
@@ -213,9 +213,9 @@ Partial Public Class POS_SALE_RES
         End If
     End Sub
     Private Sub UpdateDT_BILL_TAKE_AWAY()
-        Dim _SUBTOTAL, _DISPER, _VATAMT, _SCTAMT, _SVCAMT, _NET As Double
+        Dim _SUBTOTAL, _DISAMT, _VATAMT, _SCTAMT, _SVCAMT, _NET As Double
         _SUBTOTAL = 0
-        _DISPER = 0
+        _DISAMT = 0
         _VATAMT = 0
         _SCTAMT = 0
         _SVCAMT = 0
@@ -224,7 +224,7 @@ Partial Public Class POS_SALE_RES
         Dim BILL_DETAIL As List(Of DataRow) = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(n) n("var_itemid") IsNot DBNull.Value).ToList
         BILL_DETAIL.ForEach(Sub(x)
                                 _SUBTOTAL += ToDouble(x("dou_sub"), POS_DEC_AMT)
-                                _DISPER += ToDouble(x("dou_disdol"), POS_DEC_AMT)
+                                _DISAMT += ToDouble(x("dou_disdol"), POS_DEC_AMT)
                                 _VATAMT += ToDouble(x("dou_taxdol"), POS_DEC_AMT)
                                 _SCTAMT += ToDouble(x("dou_taxdol1"), POS_DEC_AMT)
                                 _SVCAMT += ToDouble(x("dou_svcdol"), POS_DEC_AMT)
@@ -244,17 +244,17 @@ Partial Public Class POS_SALE_RES
             DR_BILL("var_cur") = If(TEMP_CUR = "", POS_DEF_CUR, TEMP_CUR)
             DR_BILL("var_cardid") = POS_DEF_CARD_ID
             DR_BILL("dou_sub") = ToDouble(_SUBTOTAL, POS_DEC_AMT)
-            DR_BILL("dou_disper") = If(_SUBTOTAL = 0, ToDouble(0, POS_DEC_PER), ToDouble(_DISPER / _SUBTOTAL * 100, POS_DEC_PER))
-            DR_BILL("dou_disdol") = ToDouble(_DISPER, POS_DEC_AMT)
-            DR_BILL("dou_afterdis") = ToDouble(_SUBTOTAL - _DISPER, POS_DEC_AMT)
+            DR_BILL("dou_disper") = If(_SUBTOTAL = 0, ToDouble(0, POS_DEC_PER), ToDouble(_DISAMT / _SUBTOTAL * 100, POS_DEC_PER))
+            DR_BILL("dou_disdol") = ToDouble(_DISAMT, POS_DEC_AMT)
+            DR_BILL("dou_afterdis") = ToDouble(_SUBTOTAL - _DISAMT, POS_DEC_AMT)
             ' The VAT percent is recovered from the amounts using the same base of price plus
             ' special tax. Example: sub 10, no discount, special tax 1, VAT 1.10 gives 1.10 / 11 *
             ' 100 = 10.
-            DR_BILL("dou_taxper") = If((_SUBTOTAL - _DISPER + _SCTAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_VATAMT / (_SUBTOTAL - _DISPER + _SCTAMT)) * 100, POS_DEC_PER))
+            DR_BILL("dou_taxper") = If((_SUBTOTAL - _DISAMT + _SCTAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_VATAMT / (_SUBTOTAL - _DISAMT + _SCTAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol") = ToDouble(_VATAMT, POS_DEC_AMT)
-            DR_BILL("dou_taxper1") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SCTAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
+            DR_BILL("dou_taxper1") = If((_SUBTOTAL - _DISAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SCTAMT / (_SUBTOTAL - _DISAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol1") = ToDouble(_SCTAMT, POS_DEC_AMT)
-            DR_BILL("dou_svcper") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SVCAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
+            DR_BILL("dou_svcper") = If((_SUBTOTAL - _DISAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SVCAMT / (_SUBTOTAL - _DISAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_svcdol") = ToDouble(_SVCAMT, POS_DEC_AMT)
             DR_BILL("dou_net") = ToDouble(_NET, POS_DEC_AMT)
             DR_BILL("dou_tip") = ToDouble(0, POS_DEC_AMT)
@@ -281,14 +281,14 @@ Partial Public Class POS_SALE_RES
             DR_BILL("var_cur") = If(TEMP_CUR = "", POS_DEF_CUR, TEMP_CUR)
             DR_BILL("var_cardid") = POS_DEF_CARD_ID
             DR_BILL("dou_sub") = ToDouble(_SUBTOTAL, POS_DEC_AMT)
-            DR_BILL("dou_disper") = If(_SUBTOTAL = 0, ToDouble(0, POS_DEC_PER), ToDouble(_DISPER / _SUBTOTAL * 100, POS_DEC_PER))
-            DR_BILL("dou_disdol") = ToDouble(_DISPER, POS_DEC_AMT)
-            DR_BILL("dou_afterdis") = ToDouble(_SUBTOTAL - _DISPER, POS_DEC_AMT)
-            DR_BILL("dou_taxper") = If((_SUBTOTAL - _DISPER + _SCTAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_VATAMT / (_SUBTOTAL - _DISPER + _SCTAMT)) * 100, POS_DEC_PER))
+            DR_BILL("dou_disper") = If(_SUBTOTAL = 0, ToDouble(0, POS_DEC_PER), ToDouble(_DISAMT / _SUBTOTAL * 100, POS_DEC_PER))
+            DR_BILL("dou_disdol") = ToDouble(_DISAMT, POS_DEC_AMT)
+            DR_BILL("dou_afterdis") = ToDouble(_SUBTOTAL - _DISAMT, POS_DEC_AMT)
+            DR_BILL("dou_taxper") = If((_SUBTOTAL - _DISAMT + _SCTAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_VATAMT / (_SUBTOTAL - _DISAMT + _SCTAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol") = ToDouble(_VATAMT, POS_DEC_AMT)
-            DR_BILL("dou_taxper1") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SCTAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
+            DR_BILL("dou_taxper1") = If((_SUBTOTAL - _DISAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SCTAMT / (_SUBTOTAL - _DISAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_taxdol1") = ToDouble(_SCTAMT, POS_DEC_AMT)
-            DR_BILL("dou_svcper") = If((_SUBTOTAL - _DISPER) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SVCAMT / (_SUBTOTAL - _DISPER)) * 100, POS_DEC_PER))
+            DR_BILL("dou_svcper") = If((_SUBTOTAL - _DISAMT) = 0, ToDouble(0, POS_DEC_PER), ToDouble((_SVCAMT / (_SUBTOTAL - _DISAMT)) * 100, POS_DEC_PER))
             DR_BILL("dou_svcdol") = ToDouble(_SVCAMT, POS_DEC_AMT)
             DR_BILL("dou_net") = ToDouble(_NET, POS_DEC_AMT)
             DR_BILL("dou_tip") = ToDouble(0, POS_DEC_AMT)

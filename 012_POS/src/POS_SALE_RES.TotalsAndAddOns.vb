@@ -8,9 +8,9 @@ Partial Public Class POS_SALE_RES
     ''' then writes that header to pos_bill. Uses OTL only, never TAKE_AWAY.
     ''' </summary>
     Private Sub UpdateDT_BILL_OTL()
-        Dim POS_SUB, POS_AFTERDIS, POS_TAX1, POS_TAX2, POS_SVC, POS_NET As Double
+        Dim POS_SUB, POS_DISDOL, POS_TAX1, POS_TAX2, POS_SVC, POS_NET As Double
         POS_SUB = 0
-        POS_AFTERDIS = 0
+        POS_DISDOL = 0
         POS_TAX2 = 0
         POS_TAX1 = 0
         POS_SVC = 0
@@ -22,7 +22,7 @@ Partial Public Class POS_SALE_RES
             .Cast(Of DataRow).Where(Function(row1) row1.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED) _
             .ToList.ForEach(Sub(ROW)
                                 POS_SUB += CDbl(ROW("dou_sub"))
-                                POS_AFTERDIS += CDbl(ROW("dou_disdol"))
+                                POS_DISDOL += CDbl(ROW("dou_disdol"))
                                 POS_TAX1 += CDbl(ROW("dou_taxdol1"))
                                 POS_TAX2 += CDbl(ROW("dou_taxdol"))
                                 POS_SVC += CDbl(ROW("dou_svcdol"))
@@ -48,16 +48,16 @@ Partial Public Class POS_SALE_RES
             ROW_BILL("var_cur") = If(TEMP_CUR = "", POS_DEF_CUR, TEMP_CUR)
             ROW_BILL("var_cardid") = POS_DEF_CARD_ID
             ROW_BILL("dou_sub") = ToDouble(POS_SUB, POS_DEC_AMT)
-            ROW_BILL("dou_disper") = ToDouble(If(POS_SUB = 0, 0, POS_AFTERDIS / POS_SUB * 100), POS_DEC_PER)
-            ROW_BILL("dou_disdol") = ToDouble(POS_AFTERDIS, POS_DEC_AMT)
-            ROW_BILL("dou_afterdis") = ToDouble(POS_SUB - POS_AFTERDIS, POS_DEC_AMT)
+            ROW_BILL("dou_disper") = ToDouble(If(POS_SUB = 0, 0, POS_DISDOL / POS_SUB * 100), POS_DEC_PER)
+            ROW_BILL("dou_disdol") = ToDouble(POS_DISDOL, POS_DEC_AMT)
+            ROW_BILL("dou_afterdis") = ToDouble(POS_SUB - POS_DISDOL, POS_DEC_AMT)
             ' The dou_taxdol base includes the dou_taxdol1 amount, as CLICK_ADD_ON computes VAT on
             ' price plus ST_AMT. With 100, 10 and 7.70 this gives 7.70 / 110 * 100 = 7%.
-            ROW_BILL("dou_taxper") = ToDouble(If(POS_SUB - POS_AFTERDIS + POS_TAX1 = 0, 0, POS_TAX2 / (POS_SUB - POS_AFTERDIS + POS_TAX1) * 100), POS_DEC_PER)
+            ROW_BILL("dou_taxper") = ToDouble(If(POS_SUB - POS_DISDOL + POS_TAX1 = 0, 0, POS_TAX2 / (POS_SUB - POS_DISDOL + POS_TAX1) * 100), POS_DEC_PER)
             ROW_BILL("dou_taxdol") = ToDouble(POS_TAX2, POS_DEC_AMT)
-            ROW_BILL("dou_taxper1") = ToDouble(If(POS_SUB - POS_AFTERDIS = 0, 0, POS_TAX1 / (POS_SUB - POS_AFTERDIS) * 100), POS_DEC_PER)
+            ROW_BILL("dou_taxper1") = ToDouble(If(POS_SUB - POS_DISDOL = 0, 0, POS_TAX1 / (POS_SUB - POS_DISDOL) * 100), POS_DEC_PER)
             ROW_BILL("dou_taxdol1") = ToDouble(POS_TAX1, POS_DEC_AMT)
-            ROW_BILL("dou_svcper") = ToDouble(If(POS_SUB - POS_AFTERDIS = 0, 0, POS_SVC / (POS_SUB - POS_AFTERDIS) * 100), POS_DEC_PER)
+            ROW_BILL("dou_svcper") = ToDouble(If(POS_SUB - POS_DISDOL = 0, 0, POS_SVC / (POS_SUB - POS_DISDOL) * 100), POS_DEC_PER)
             ROW_BILL("dou_svcdol") = ToDouble(POS_SVC, POS_DEC_AMT)
             ROW_BILL("dou_net") = ToDouble(POS_NET, POS_DEC_AMT)
             ROW_BILL("dou_tip") = ToDouble(0, POS_DEC_AMT)
@@ -83,14 +83,14 @@ Partial Public Class POS_SALE_RES
             ROW_BILL("var_cur") = If(TEMP_CUR = "", POS_DEF_CUR, TEMP_CUR)
             ROW_BILL("var_cardid") = POS_DEF_CARD_ID
             ROW_BILL("dou_sub") = ToDouble(POS_SUB, POS_DEC_AMT)
-            ROW_BILL("dou_disper") = ToDouble(If(POS_SUB = 0, 0, POS_AFTERDIS / POS_SUB * 100), POS_DEC_PER)
-            ROW_BILL("dou_disdol") = ToDouble(POS_AFTERDIS, POS_DEC_AMT)
-            ROW_BILL("dou_afterdis") = ToDouble(POS_SUB - POS_AFTERDIS, POS_DEC_AMT)
-            ROW_BILL("dou_taxper") = ToDouble(If(POS_SUB - POS_AFTERDIS + POS_TAX1 = 0, 0, POS_TAX2 / (POS_SUB - POS_AFTERDIS + POS_TAX1) * 100), POS_DEC_PER)
+            ROW_BILL("dou_disper") = ToDouble(If(POS_SUB = 0, 0, POS_DISDOL / POS_SUB * 100), POS_DEC_PER)
+            ROW_BILL("dou_disdol") = ToDouble(POS_DISDOL, POS_DEC_AMT)
+            ROW_BILL("dou_afterdis") = ToDouble(POS_SUB - POS_DISDOL, POS_DEC_AMT)
+            ROW_BILL("dou_taxper") = ToDouble(If(POS_SUB - POS_DISDOL + POS_TAX1 = 0, 0, POS_TAX2 / (POS_SUB - POS_DISDOL + POS_TAX1) * 100), POS_DEC_PER)
             ROW_BILL("dou_taxdol") = ToDouble(POS_TAX2, POS_DEC_AMT)
-            ROW_BILL("dou_taxper1") = ToDouble(If(POS_SUB - POS_AFTERDIS = 0, 0, POS_TAX1 / (POS_SUB - POS_AFTERDIS) * 100), POS_DEC_PER)
+            ROW_BILL("dou_taxper1") = ToDouble(If(POS_SUB - POS_DISDOL = 0, 0, POS_TAX1 / (POS_SUB - POS_DISDOL) * 100), POS_DEC_PER)
             ROW_BILL("dou_taxdol1") = ToDouble(POS_TAX1, POS_DEC_AMT)
-            ROW_BILL("dou_svcper") = ToDouble(If(POS_SUB - POS_AFTERDIS = 0, 0, POS_SVC / (POS_SUB - POS_AFTERDIS) * 100), POS_DEC_PER)
+            ROW_BILL("dou_svcper") = ToDouble(If(POS_SUB - POS_DISDOL = 0, 0, POS_SVC / (POS_SUB - POS_DISDOL) * 100), POS_DEC_PER)
             ROW_BILL("dou_svcdol") = ToDouble(POS_SVC, POS_DEC_AMT)
             ROW_BILL("dou_net") = ToDouble(POS_NET, POS_DEC_AMT)
             ROW_BILL("dou_tip") = ToDouble(0, POS_DEC_AMT)
@@ -278,7 +278,7 @@ Partial Public Class POS_SALE_RES
             DS_BILL.Tables(1).ImportRow(ROW_DTL)
             DS_BILL.Tables(1).AcceptChanges()
             DS_BILL.Tables(1).Rows(0).SetAdded()
-            Dim scd As New MySqlCommandBuilder(DA_BILL(1))
+            Dim Scb As New MySqlCommandBuilder(DA_BILL(1))
             DA_BILL(1).Update(DS_BILL.Tables(1))
 
             ' Runs last so the totals include the line just added.

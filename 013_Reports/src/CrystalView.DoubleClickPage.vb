@@ -14,17 +14,17 @@ Partial Public Class CrystalView
         Try
             ' The named fields read below, such as P_ID, P_MODULE or P_VEN, come from this
             ' collection. e.ObjectInfo is the single object that was clicked.
-            Dim myArray As ObjectInfo() = e.ObjectInfos
-            Dim arl As New List(Of String)
-            ' arl holds the object names in the same order as myArray, so arl.IndexOf(name) is
-            ' also the index into myArray. With duplicate names the first one wins. An absent name
-            ' gives -1, and myArray(-1) throws.
-            myArray.ToList().ForEach(Sub(Obj) arl.Add(Obj.Name))
+            Dim SectionObjects As ObjectInfo() = e.ObjectInfos
+            Dim ObjectNames As New List(Of String)
+            ' ObjectNames holds the object names in the same order as SectionObjects, so ObjectNames.IndexOf(name) is
+            ' also the index into SectionObjects. With duplicate names the first one wins. An absent name
+            ' gives -1, and SectionObjects(-1) throws.
+            SectionObjects.ToList().ForEach(Sub(Obj) ObjectNames.Add(Obj.Name))
             Select Case Me.Name
                 Case "M001D001" 'AP SUMMARY
                     ' The clicked row supplies both the module code and the id, so DoubleClick_AP
                     ' receives the document type together with its key.
-                    Call DoubleClick_AP(myArray(arl.IndexOf("P_MODULE")).Text.Trim, myArray(arl.IndexOf("P_ID")).Text.Trim)
+                    Call DoubleClick_AP(SectionObjects(ObjectNames.IndexOf("P_MODULE")).Text.Trim, SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                 Case "M001D002", "M001D004", "M001D005" 'AP BY VENDOR GROUP, AP DAYS, AP AGING BY DUE
                     ' Summary layouts carry "_M" in their path and their detail counterparts "_D".
                     ' Contains and Replace act on the whole path, so an "_M" in a folder name also
@@ -65,7 +65,7 @@ Partial Public Class CrystalView
                                                 ' clicked P_VEN_GRO value, so the detail is filtered
                                                 ' to that single group.
                                                 If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_VEN_GRO")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN_GRO")).Text.Trim)
                                                 End If
                                             Next
                                             ' Value is assigned after the loop so the new window
@@ -93,20 +93,20 @@ Partial Public Class CrystalView
                                             ' The P_TYPE text decides which pair carries the item.
                                             ' "Item" rows fill P19/P20 and every other type fills
                                             ' P21/P22. The vendor always goes to P11/P12.
-                                            If (myArray(arl.IndexOf("P_TYPE")).Text.Trim = "Item") Then
+                                            If (SectionObjects(ObjectNames.IndexOf("P_TYPE")).Text.Trim = "Item") Then
                                                 For I = 0 To Ar.Key.Count - 1
                                                     If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                     ElseIf Ar.Key(I) = "P19" Or Ar.Key(I) = "P20" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                     End If
                                                 Next
                                             Else
                                                 For I = 0 To Ar.Key.Count - 1
                                                     If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                     ElseIf Ar.Key(I) = "P21" Or Ar.Key(I) = "P22" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                     End If
                                                 Next
                                             End If
@@ -132,7 +132,7 @@ Partial Public Class CrystalView
                                         .RepParTemp = Ar.Key
                                         For I = 0 To Ar.Key.Count - 1
                                             If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                             End If
                                         Next
                                         .Value = Ar.Value
@@ -158,7 +158,7 @@ Partial Public Class CrystalView
                                     .RepParTemp = Ar.Key
                                     For I = 0 To Ar.Key.Count - 1
                                         If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                         End If
                                     Next
                                     .Value = Ar.Value
@@ -182,7 +182,7 @@ Partial Public Class CrystalView
                                     .RepParTemp = Ar.Key
                                     For I = 0 To Ar.Key.Count - 1
                                         If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                         End If
                                     Next
 
@@ -195,7 +195,7 @@ Partial Public Class CrystalView
                             Next
                         End If
                     Else
-                        Call DoubleClick_AP(myArray(arl.IndexOf("P_MODULE")).Text.Trim, myArray(arl.IndexOf("P_ID")).Text.Trim)
+                        Call DoubleClick_AP(SectionObjects(ObjectNames.IndexOf("P_MODULE")).Text.Trim, SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                     End If
 
                 Case "M001D003" 'AP PAYMENT DETAIL
@@ -213,16 +213,16 @@ Partial Public Class CrystalView
                                 .RepParTemp = Ar.Key
                                 ' Only the item pair is set here, so vendor and other parameters
                                 ' pass through as the summary had them.
-                                If (myArray(arl.IndexOf("P_TYPE")).Text.Trim = "Item") Then
+                                If (SectionObjects(ObjectNames.IndexOf("P_TYPE")).Text.Trim = "Item") Then
                                     For I = 0 To Ar.Key.Count - 1
                                         If Ar.Key(I) = "P19" Or Ar.Key(I) = "P20" Then
-                                            Ar.Value(I) = myArray(arl.IndexOf("P_ITE")).Text.Trim
+                                            Ar.Value(I) = SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim
                                         End If
                                     Next
                                 Else
                                     For I = 0 To Ar.Key.Count - 1
                                         If Ar.Key(I) = "P21" Or Ar.Key(I) = "P22" Then
-                                            Ar.Value(I) = myArray(arl.IndexOf("P_ITE")).Text.Trim
+                                            Ar.Value(I) = SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim
                                         End If
                                     Next
                                 End If
@@ -234,7 +234,7 @@ Partial Public Class CrystalView
                             End With
                         Next
                     Else
-                        Call DoubleClick_AP(myArray(arl.IndexOf("P_MODULE")).Text.Trim, myArray(arl.IndexOf("P_ID")).Text.Trim)
+                        Call DoubleClick_AP(SectionObjects(ObjectNames.IndexOf("P_MODULE")).Text.Trim, SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                     End If
                 Case "M001D006"
                     'AP INVOICE GROUP BY REFERENCE
@@ -252,7 +252,7 @@ Partial Public Class CrystalView
                                     ' This report keeps its vendor filter at P9/P10 rather than
                                     ' P11/P12.
                                     If Ar.Key(I) = "P9" Or Ar.Key(I) = "P10" Then
-                                        Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                     End If
 
                                 Next
@@ -267,21 +267,21 @@ Partial Public Class CrystalView
                         ' Some layouts name the field with a "_1" suffix. The plain name is used
                         ' when present and the "_1" name otherwise. If neither exists, IndexOf
                         ' gives -1 and the lookup throws.
-                        Call DoubleClick_AP(myArray(arl.IndexOf(If(arl.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                        Call DoubleClick_AP(SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
 
                     End If
 
                 Case "M001D007"
                     ' These cases pass a fixed module code, and only the id is read from the
                     ' click.
-                    Call DoubleClick_AP("AP-PY", myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                    Call DoubleClick_AP("AP-PY", SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
                     'AP PAID DOWN
                 Case "M001D008"
-                    Call DoubleClick_AP("MT-VEN", myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                    Call DoubleClick_AP("MT-VEN", SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
                 Case "M001D009"
-                    Call DoubleClick_AP("AP-RF", myArray(arl.IndexOf("P_ID")).Text.Trim)
+                    Call DoubleClick_AP("AP-RF", SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                 Case "M002D001" 'AR SUMMARY
-                    Call DoubleClick_AR(myArray(arl.IndexOf(If(arl.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                    Call DoubleClick_AR(SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
                 Case "M002D002", "M002D003", "M002D004", "M002D005", "M002D006", "M002D007"
                     ' The inner Select repeats the report check because each AR report keeps its
                     ' filters at different parameter numbers. The customer is at P11/P12 in
@@ -305,7 +305,7 @@ Partial Public Class CrystalView
                                                 .RepParTemp = Ar.Key
                                                 For I = 0 To Ar.Key.Count - 1
                                                     If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_VEN_GRO")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN_GRO")).Text.Trim)
                                                     End If
                                                 Next
                                                 .Value = Ar.Value
@@ -326,20 +326,20 @@ Partial Public Class CrystalView
                                                 .Tag = .Text & IncNum
                                                 .RepPath = RepPath.ToString.Replace("_M3", "_D5")
                                                 .RepParTemp = Ar.Key
-                                                If (myArray(arl.IndexOf("P_TYPE")).Text.Trim = "Item") Then
+                                                If (SectionObjects(ObjectNames.IndexOf("P_TYPE")).Text.Trim = "Item") Then
                                                     For I = 0 To Ar.Key.Count - 1
                                                         If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                         ElseIf Ar.Key(I) = "P23" Or Ar.Key(I) = "P24" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                         End If
                                                     Next
                                                 Else
                                                     For I = 0 To Ar.Key.Count - 1
                                                         If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                         ElseIf Ar.Key(I) = "P25" Or Ar.Key(I) = "P26" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                         End If
                                                     Next
                                                 End If
@@ -366,7 +366,7 @@ Partial Public Class CrystalView
                                             .RepParTemp = Ar.Key
                                             For I = 0 To Ar.Key.Count - 1
                                                 If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                 End If
                                             Next
                                             .Value = Ar.Value
@@ -396,7 +396,7 @@ Partial Public Class CrystalView
                                                     ' M002D003 puts the group filter at P15/P16, where
                                                     ' M002D002 uses P11/P12.
                                                     If Ar.Key(I) = "P15" Or Ar.Key(I) = "P16" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_VEN_GRO")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN_GRO")).Text.Trim)
                                                     End If
                                                 Next
                                                 .Value = Ar.Value
@@ -417,20 +417,20 @@ Partial Public Class CrystalView
                                                 .Tag = .Text & IncNum
                                                 .RepPath = RepPath.ToString.Replace("_M3", "_D5")
                                                 .RepParTemp = Ar.Key
-                                                If (myArray(arl.IndexOf("P_TYPE")).Text.Trim = "Item") Then
+                                                If (SectionObjects(ObjectNames.IndexOf("P_TYPE")).Text.Trim = "Item") Then
                                                     For I = 0 To Ar.Key.Count - 1
                                                         If Ar.Key(I) = "P15" Or Ar.Key(I) = "P16" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                         ElseIf Ar.Key(I) = "P23" Or Ar.Key(I) = "P24" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                         End If
                                                     Next
                                                 Else
                                                     For I = 0 To Ar.Key.Count - 1
                                                         If Ar.Key(I) = "P15" Or Ar.Key(I) = "P16" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                         ElseIf Ar.Key(I) = "P25" Or Ar.Key(I) = "P26" Then
-                                                            Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                         End If
                                                     Next
                                                 End If
@@ -457,7 +457,7 @@ Partial Public Class CrystalView
                                             .RepParTemp = Ar.Key
                                             For I = 0 To Ar.Key.Count - 1
                                                 If Ar.Key(I) = "P15" Or Ar.Key(I) = "P16" Then
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                                 End If
                                             Next
                                             .Value = Ar.Value
@@ -482,7 +482,7 @@ Partial Public Class CrystalView
                                             .RepParTemp = Ar.Key
                                             For I = 0 To Ar.Key.Count - 1
                                                 If Ar.Key(I) = "P19" Or Ar.Key(I) = "P20" Then
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_LOC")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC")).Text.Trim)
                                                 End If
                                                 If Ar.Key(I) = "P32" Then
                                                     ' P32 is reset to the number 0 on every drill from
@@ -499,7 +499,7 @@ Partial Public Class CrystalView
                                         End With
                                     Next
                                 Else
-                                    Call DoubleClick_AP(myArray(arl.IndexOf("P_MODULE")).Text.Trim, myArray(arl.IndexOf("P_ID")).Text.Trim)
+                                    Call DoubleClick_AP(SectionObjects(ObjectNames.IndexOf("P_MODULE")).Text.Trim, SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                                 End If
                             Case "M002D005"
                                 If RepPath.ToString.Contains("_M") Then
@@ -512,10 +512,10 @@ Partial Public Class CrystalView
                                             .Tag = .Text & IncNum
                                             .RepPath = RepPath.ToString.Replace("_M", "_D")
                                             .RepParTemp = Ar.Key
-                                            If (myArray(arl.IndexOf("P_TYPE")).Text.Trim = "Item") Then
+                                            If (SectionObjects(ObjectNames.IndexOf("P_TYPE")).Text.Trim = "Item") Then
                                                 For I = 0 To Ar.Key.Count - 1
                                                     If Ar.Key(I) = "P23" Or Ar.Key(I) = "P24" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                     End If
                                                     ' In M002D005, P32 is reset only for "Item" rows.
                                                     ' Other types keep the summary's P32.
@@ -527,7 +527,7 @@ Partial Public Class CrystalView
                                             Else
                                                 For I = 0 To Ar.Key.Count - 1
                                                     If Ar.Key(I) = "P25" Or Ar.Key(I) = "P26" Then
-                                                        Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                                     End If
                                                 Next
                                             End If
@@ -539,7 +539,7 @@ Partial Public Class CrystalView
                                         End With
                                     Next
                                 Else
-                                    Call DoubleClick_AP(myArray(arl.IndexOf("P_MODULE")).Text.Trim, myArray(arl.IndexOf("P_ID")).Text.Trim)
+                                    Call DoubleClick_AP(SectionObjects(ObjectNames.IndexOf("P_MODULE")).Text.Trim, SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                                 End If
                             Case "M002D006"
 
@@ -555,7 +555,7 @@ Partial Public Class CrystalView
                                         .RepParTemp = Ar.Key
                                         For I = 0 To Ar.Key.Count - 1
                                             If Ar.Key(I) = "P11" Or Ar.Key(I) = "P12" Then
-                                                Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                             End If
                                         Next
 
@@ -580,7 +580,7 @@ Partial Public Class CrystalView
                                         .RepParTemp = Ar.Key
                                         For I = 0 To Ar.Key.Count - 1
                                             If Ar.Key(I) = "P9" Or Ar.Key(I) = "P10" Then
-                                                Ar.Value(I) = (myArray(arl.IndexOf("P_VEN")).Text.Trim)
+                                                Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_VEN")).Text.Trim)
                                             End If
 
                                         Next
@@ -597,7 +597,7 @@ Partial Public Class CrystalView
                         End Select
 
                     Else
-                        Call DoubleClick_AR(myArray(arl.IndexOf("P_MODULE")).Text.Trim, myArray(arl.IndexOf("P_ID")).Text.Trim)
+                        Call DoubleClick_AR(SectionObjects(ObjectNames.IndexOf("P_MODULE")).Text.Trim, SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                     End If
                 Case "M002D008"
                     'AR PAID DOWN
@@ -620,7 +620,7 @@ Partial Public Class CrystalView
                         .WindowState = FormWindowState.Normal
                         ' The record index is stored before B_N.PerformClick, so anything the
                         ' click reads from ARR_INDEX(21) already refers to the clicked P_ID.
-                        ARR_INDEX(21) = INDEX_NUM("dorvolio_ar_py", myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim, "")
+                        ARR_INDEX(21) = INDEX_NUM("dorvolio_ar_py", SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim, "")
                         .B_N.PerformClick()
                     End With
                 Case "M002D009"
@@ -638,12 +638,12 @@ Partial Public Class CrystalView
                                 For I = 0 To Ar.Key.Count - 1
                                     ' P7/P8 both take the P_ID of the clicked row.
                                     If Ar.Key(I) = "P7" Or Ar.Key(I) = "P8" Then
-                                        Ar.Value(I) = (myArray(arl.IndexOf("P_ID")).Text.Trim)
+                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                                     End If
                                     ' Of P27, P28 and P29, the two not tied to the clicked module
                                     ' are set to "0". AR-IN keeps P27, AR-RET keeps P28 and AR-CN
                                     ' keeps P29. Any other module code zeroes none of them.
-                                    Dim Mod_T As String = (myArray(arl.IndexOf("P_MODULE")).Text.Trim)
+                                    Dim Mod_T As String = (SectionObjects(ObjectNames.IndexOf("P_MODULE")).Text.Trim)
                                     Select Case Mod_T
                                         Case "AR-IN"
                                             If Ar.Key(I) = "P28" Or Ar.Key(I) = "P29" Then
@@ -669,12 +669,12 @@ Partial Public Class CrystalView
                             End With
                         Next
                     Else
-                        Call DoubleClick_AR(myArray(arl.IndexOf(If(arl.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                        Call DoubleClick_AR(SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
                     End If
                 Case "M002D017"
-                    Call DoubleClick_AR("MT-CUS", myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                    Call DoubleClick_AR("MT-CUS", SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
                 Case "M002D018"
-                    Call DoubleClick_AR("AR-RF", myArray(arl.IndexOf("P_ID")).Text.Trim)
+                    Call DoubleClick_AR("AR-RF", SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
 
                 Case "M003D001", "M003D002" 'INVENTORY MOVEMENT LOT DETAIL, INVENTORY MOVEMENT DETAIL
                     If RepPath.ToString.Contains("_M") Then
@@ -699,7 +699,7 @@ Partial Public Class CrystalView
                                         Select Case Ar.Key(I)
                                             Case "P4", "P5"
 
-                                                Ar.Value(I) = (myArray(arl.IndexOf("P_LOC_1")).Text.Trim)
+                                                Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC_1")).Text.Trim)
                                         End Select
                                     Next
                                     .Value = Ar.Value
@@ -723,10 +723,10 @@ Partial Public Class CrystalView
                                         Select Case Ar.Key(I)
                                             Case "P4", "P5"
 
-                                                Ar.Value(I) = (myArray(arl.IndexOf("P_LOC")).Text.Trim)
+                                                Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC")).Text.Trim)
                                             Case "P8", "P9"
 
-                                                Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
 
                                         End Select
                                     Next
@@ -739,7 +739,7 @@ Partial Public Class CrystalView
                             Next
                         End If
                     Else
-                        Call DoubleClick_IC(myArray(arl.IndexOf(If(arl.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                        Call DoubleClick_IC(SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_MODULE") = -1, "P_MODULE_1", "P_MODULE"))).Text.Trim, SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
 
                     End If
                 Case "M003D003"
@@ -768,7 +768,7 @@ Partial Public Class CrystalView
                                             Ar.Value(I) = Now()
                                         Case "P4", "P5"
 
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_LOC_1")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC_1")).Text.Trim)
                                         Case "P6"
                                             Ar.Value(I) = "All"
 
@@ -829,7 +829,7 @@ Partial Public Class CrystalView
                                             Ar.Value(I) = Now()
                                         Case "P4", "P5"
 
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_LOC_1")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC_1")).Text.Trim)
                                         Case "P6"
                                             Ar.Value(I) = "All"
 
@@ -840,9 +840,9 @@ Partial Public Class CrystalView
                                 Ar.Key.Add("P8")
                                 ' P8 and P9 both carry the clicked item from P_ITE_1, so the
                                 ' detail is filtered to that single item.
-                                Ar.Value.Add((myArray(arl.IndexOf("P_ITE_1")).Text.Trim))
+                                Ar.Value.Add((SectionObjects(ObjectNames.IndexOf("P_ITE_1")).Text.Trim))
                                 Ar.Key.Add("P9")
-                                Ar.Value.Add((myArray(arl.IndexOf("P_ITE_1")).Text.Trim))
+                                Ar.Value.Add((SectionObjects(ObjectNames.IndexOf("P_ITE_1")).Text.Trim))
                                 Ar.Key.Add("P10")
                                 Ar.Value.Add("All")
                                 Ar.Key.Add("P11")
@@ -875,8 +875,8 @@ Partial Public Class CrystalView
                             Case "M003D003_M3.RPT", "M003D003_M4.RPT"
                                 'M003D001_D1_1
                                 For Each Ar In ViewerParam()
-                                    Dim F1 As New CrystalView
-                                    With F1
+                                    Dim F As New CrystalView
+                                    With F
                                         .MdiParent = CustomClass.F
                                         .Text = "Inventory Movement Detail by Location"
                                         .Name = "M003D001"
@@ -891,7 +891,7 @@ Partial Public Class CrystalView
                                                     Ar.Value(I) = Now()
                                                 Case "P4", "P5"
 
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_LOC")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC")).Text.Trim)
                                                 Case "P6"
                                                     Ar.Value(I) = "All"
 
@@ -900,9 +900,9 @@ Partial Public Class CrystalView
                                         Ar.Key.Add("P7")
                                         Ar.Value.Add("All")
                                         Ar.Key.Add("P8")
-                                        Ar.Value.Add(myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                        Ar.Value.Add(SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                         Ar.Key.Add("P9")
-                                        Ar.Value.Add(myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                        Ar.Value.Add(SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                         Ar.Key.Add("P10")
                                         Ar.Value.Add("All")
                                         Ar.Key.Add("P11")
@@ -923,10 +923,10 @@ Partial Public Class CrystalView
                                         ' The batch detail takes two more parameters. P18 and P19
                                         ' hold the clicked P_BATCH and P20 is "0", so this list
                                         ' runs to P20.
-                                        Ar.Value.Add((myArray(arl.IndexOf("P_BATCH")).Text.Trim))
+                                        Ar.Value.Add((SectionObjects(ObjectNames.IndexOf("P_BATCH")).Text.Trim))
 
                                         Ar.Key.Add("P19")
-                                        Ar.Value.Add((myArray(arl.IndexOf("P_BATCH")).Text.Trim))
+                                        Ar.Value.Add((SectionObjects(ObjectNames.IndexOf("P_BATCH")).Text.Trim))
                                         Ar.Key.Add("P20")
                                         Ar.Value.Add("0")
 
@@ -956,7 +956,7 @@ Partial Public Class CrystalView
                                                     Ar.Value(I) = Now()
                                                 Case "P4", "P5"
 
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_LOC")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC")).Text.Trim)
                                                 Case "P6"
                                                     Ar.Value(I) = "All"
 
@@ -965,9 +965,9 @@ Partial Public Class CrystalView
                                         Ar.Key.Add("P7")
                                         Ar.Value.Add("All")
                                         Ar.Key.Add("P8")
-                                        Ar.Value.Add(myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                        Ar.Value.Add(SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                         Ar.Key.Add("P9")
-                                        Ar.Value.Add(myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                        Ar.Value.Add(SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
                                         Ar.Key.Add("P10")
                                         Ar.Value.Add("All")
                                         Ar.Key.Add("P11")
@@ -1016,7 +1016,7 @@ Partial Public Class CrystalView
                                 For I = 0 To Ar.Key.Count - 1
                                     Select Case Ar.Key(I)
                                         Case "P4", "P5"
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_LOC_1")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC_1")).Text.Trim)
                                     End Select
                                 Next
                                 ' M003D004 keeps its own P1 to P9 and appends from P10, so its
@@ -1064,10 +1064,10 @@ Partial Public Class CrystalView
                                     Select Case Ar.Key(I)
                                         Case "P4", "P5"
 
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_LOC_1")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC_1")).Text.Trim)
                                         Case "P8", "P9"
 
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_ITE_1")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE_1")).Text.Trim)
 
                                     End Select
                                 Next
@@ -1116,10 +1116,10 @@ Partial Public Class CrystalView
                                             Select Case Ar.Key(I)
                                                 Case "P4", "P5"
 
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_LOC")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC")).Text.Trim)
                                                 Case "P8", "P9"
 
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
 
                                             End Select
                                         Next
@@ -1140,10 +1140,10 @@ Partial Public Class CrystalView
                                         Ar.Key.Add("P17")
                                         Ar.Value.Add("All")
                                         Ar.Key.Add("P18")
-                                        Ar.Value.Add((myArray(arl.IndexOf("P_BATCH")).Text.Trim))
+                                        Ar.Value.Add((SectionObjects(ObjectNames.IndexOf("P_BATCH")).Text.Trim))
 
                                         Ar.Key.Add("P19")
-                                        Ar.Value.Add((myArray(arl.IndexOf("P_BATCH")).Text.Trim))
+                                        Ar.Value.Add((SectionObjects(ObjectNames.IndexOf("P_BATCH")).Text.Trim))
                                         Ar.Key.Add("P20")
                                         Ar.Value.Add("0")
                                         .Value = Ar.Value
@@ -1167,10 +1167,10 @@ Partial Public Class CrystalView
                                             Select Case Ar.Key(I)
                                                 Case "P4", "P5"
 
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_LOC")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_LOC")).Text.Trim)
                                                 Case "P8", "P9"
 
-                                                    Ar.Value(I) = (myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
 
                                             End Select
                                         Next
@@ -1205,7 +1205,7 @@ Partial Public Class CrystalView
                     End If
                 Case "M003D005"
                     ' The item record is opened with module code "MT-ITE" and the clicked P_ITE.
-                    Call DoubleClick_IC("MT-ITE", myArray(arl.IndexOf("P_ITE")).Text.Trim)
+                    Call DoubleClick_IC("MT-ITE", SectionObjects(ObjectNames.IndexOf("P_ITE")).Text.Trim)
 
                 Case "M004D001"
                     'GL DETAIL
@@ -1221,7 +1221,7 @@ Partial Public Class CrystalView
                                 .RepParTemp = Ar.Key
                                 For I = 0 To Ar.Key.Count - 1
                                     If Ar.Key(I) = "P4" Or Ar.Key(I) = "P5" Then
-                                        Ar.Value(I) = (myArray(arl.IndexOf("P_ACC")).Text.Trim)
+                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ACC")).Text.Trim)
                                     End If
                                 Next
                                 .Value = Ar.Value
@@ -1250,7 +1250,7 @@ Partial Public Class CrystalView
                                     .RepParTemp = Ar.Key
                                     For I = 0 To Ar.Key.Count - 1
                                         If Ar.Key(I) = "P4" Or Ar.Key(I) = "P5" Then
-                                            Ar.Value(I) = (myArray(arl.IndexOf("P_ACC")).Text.Trim)
+                                            Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ACC")).Text.Trim)
                                         End If
                                     Next
                                     .Value = Ar.Value
@@ -1261,7 +1261,7 @@ Partial Public Class CrystalView
                                 End With
                             Next
                         Else
-                            Call DoubleClick_GL("", myArray(arl.IndexOf("P_ID")).Text.Trim)
+                            Call DoubleClick_GL("", SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                         End If
                     End If
                 Case "M005D001", "M005D007"
@@ -1293,7 +1293,7 @@ Partial Public Class CrystalView
 
                                 ElseIf Ar.Key(I) = "P4" Or Ar.Key(I) = "P5" Then
 
-                                    Ar.Value(I) = (myArray(arl.IndexOf("P_ACC")).Text.Trim)
+                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ACC")).Text.Trim)
                                 ElseIf Ar.Key(I) = "P8" Then
                                     Ar.Value(I) = "All"
                                 End If
@@ -1367,7 +1367,7 @@ Partial Public Class CrystalView
                                         Ar.Value(I - 1) = Ar.Value(I)
                                     End If
                                 ElseIf Ar.Key(I) = "P4" Or Ar.Key(I) = "P5" Then
-                                    Ar.Value(I) = (myArray(arl.IndexOf("P_ACC")).Text.Trim)
+                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ACC")).Text.Trim)
                                 ElseIf Ar.Key(I) = "P8" Then
                                     Ar.Value(I) = "All"
                                 End If
@@ -1439,7 +1439,7 @@ Partial Public Class CrystalView
                                             Ar.Value(I) = "AS OF RANGE"
                                         End If
                                     ElseIf Ar.Key(I) = "P4" Or Ar.Key(I) = "P5" Then
-                                        Ar.Value(I) = (myArray(arl.IndexOf("P_ACC")).Text.Trim)
+                                        Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ACC")).Text.Trim)
                                     ElseIf Ar.Key(I) = "P8" Then
                                         Ar.Value(I) = "All"
                                     End If
@@ -1527,7 +1527,7 @@ Partial Public Class CrystalView
                                     ' always send them down the ranged path.
                                     Ar.Value(I) = "AS OF RANGE"
                                 ElseIf Ar.Key(I) = "P4" Or Ar.Key(I) = "P5" Then
-                                    Ar.Value(I) = (myArray(arl.IndexOf("P_ACC")).Text.Trim)
+                                    Ar.Value(I) = (SectionObjects(ObjectNames.IndexOf("P_ACC")).Text.Trim)
                                 ElseIf Ar.Key(I) = "P8" Then
                                     Ar.Value(I) = "All"
                                 End If
@@ -1557,13 +1557,13 @@ Partial Public Class CrystalView
                     Next
                 Case "M008D001"
                     'CB-CAR
-                    Call DoubleClick_CB("CB-CAR", myArray(arl.IndexOf("P_ID")).Text.Trim)
+                    Call DoubleClick_CB("CB-CAR", SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                 Case "M008D002"
                     'CB-CAC
-                    Call DoubleClick_CB("CB-CAC", myArray(arl.IndexOf("P_ID")).Text.Trim)
+                    Call DoubleClick_CB("CB-CAC", SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim)
                 Case "M009D001"
                     'JC-JOB
-                    Call DoubleClick_JC("JC-JOB", myArray(arl.IndexOf(If(arl.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
+                    Call DoubleClick_JC("JC-JOB", SectionObjects(ObjectNames.IndexOf(If(ObjectNames.IndexOf("P_ID") = -1, "P_ID_1", "P_ID"))).Text.Trim)
                 Case "M010D001"
                     For Each Ar In ViewerParam()
                         ' The last two key/value pairs are dropped from both lists together, so
@@ -1591,8 +1591,8 @@ Partial Public Class CrystalView
                             ' removal. These writes ignore the key names and depend only on the
                             ' order in which the card report lists its parameters.
                             Ar.Value(5) = "All"
-                            Ar.Value(8) = myArray(arl.IndexOf("P_ID")).Text.Trim
-                            Ar.Value(9) = myArray(arl.IndexOf("P_ID")).Text.Trim
+                            Ar.Value(8) = SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim
+                            Ar.Value(9) = SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim
                             .Value = Ar.Value
                             CustomClass.F.AddToOpenWindows(.Name, .Tag, .Text)
                             .BringToFront()
@@ -1618,7 +1618,7 @@ Partial Public Class CrystalView
                         .WindowState = FormWindowState.Normal
                         ' As with the AR payment form, slot 40 is filled before the button click
                         ' so the click sees the clicked P_ID.
-                        ARR_INDEX(40) = INDEX_NUM("pos_card_tran", myArray(arl.IndexOf("P_ID")).Text.Trim, "")
+                        ARR_INDEX(40) = INDEX_NUM("pos_card_tran", SectionObjects(ObjectNames.IndexOf("P_ID")).Text.Trim, "")
                         .B_N.PerformClick()
                     End With
             End Select
