@@ -96,8 +96,7 @@ Partial Public Class POS_SALE_RES
             BTN.Margin = Nothing
             BTN.Tag = 1
             TBL_BILL.ColumnCount += 1
-            Dim w As Integer = BTN.Width
-            TBL_BILL.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, w))
+            TBL_BILL.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, BTN.Width))
             TBL_BILL.Controls.Add(BTN, TBL_BILL.ColumnCount - 1, 0)
             BTN.Visible = True
             BTN.Dock = DockStyle.Fill
@@ -232,8 +231,7 @@ Partial Public Class POS_SALE_RES
                     '--------- neu dang INSERT, thi set dgv.currentcell va su kien enter
                     DGV.CurrentCell = DGV_ROW.Cells("int_line_dgv")
                     IS_ENTER = False
-                    Dim E1 As New DataGridViewCellEventArgs(DGV.Columns("QTY_PLUS").Index, DGV.Rows.IndexOf(DGV_ROW))
-                    DGV_CellClick(DGV, E1)
+                    DGV_CellClick(DGV, New DataGridViewCellEventArgs(DGV.Columns("QTY_PLUS").Index, DGV.Rows.IndexOf(DGV_ROW)))
                     Exit Sub
                 End If
             End If

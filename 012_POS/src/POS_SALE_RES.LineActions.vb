@@ -176,8 +176,7 @@ Partial Public Class POS_SALE_RES
         ' RowEnter is raised by hand for the selected row so its handling runs again under the new
         ' mode without moving the selection.
         Dim r As DataGridViewRow = DGV.SelectedRows.Item(0)
-        Dim e2 As New DataGridViewCellEventArgs(DGV.Columns("int_line_dgv").Index, r.Index)
-        DGV_RowEnter(DGV, e2)
+        DGV_RowEnter(DGV, New DataGridViewCellEventArgs(DGV.Columns("int_line_dgv").Index, r.Index))
 
     End Sub
 

@@ -261,10 +261,8 @@ Partial Public Class POS_SALE_RES
             ' Selecting the first row does not reliably raise RowEnter, so DGV_RowEnter is called
             ' directly to load the first line's state.
             DGV.CurrentCell = DGV.Rows(0).Cells("int_line_dgv")
-            ' The local IS_ENTER hides the field of the same name, so Me. is needed to clear the
-            ' field after the manual row-enter call.
-            Dim IS_ENTER As New DataGridViewCellEventArgs(DGV.Columns("int_line_dgv").Index, 0)
-            DGV_RowEnter(DGV, IS_ENTER)
+            ' The manual row-enter call sets IS_ENTER, which is cleared again right after it.
+            DGV_RowEnter(DGV, New DataGridViewCellEventArgs(DGV.Columns("int_line_dgv").Index, 0))
             Me.IS_ENTER = False
         End If
     End Sub

@@ -73,8 +73,7 @@ Partial Public Class POS_SALE_RES
                     IS_ENTER = False
                     ' The click is replayed on the QTY_PLUS column of the matching grid row, so
                     ' the quantity logic stays in DGV_CellClick.
-                    Dim E As New DataGridViewCellEventArgs(DGV.Columns("QTY_PLUS").Index, DGV.Rows.IndexOf(_ROW))
-                    DGV_CellClick(DGV, E)
+                    DGV_CellClick(DGV, New DataGridViewCellEventArgs(DGV.Columns("QTY_PLUS").Index, DGV.Rows.IndexOf(_ROW)))
                     Exit Sub
                 End If
             End If
