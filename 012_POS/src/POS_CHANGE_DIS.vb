@@ -42,8 +42,8 @@ Public Class POS_CHANGE_DIS
     ''' Selecting all on click lets the next keypad entry replace the old value.
     ''' </summary>
     Private Sub T_DISPER_Enter(sender As Object, e As EventArgs) Handles T_DISPER.Click, T_DISDOL.Click
-        Dim index As TextBox = CType(sender, TextBox)
-        index.SelectAll()
+        Dim BOX As TextBox = CType(sender, TextBox)
+        BOX.SelectAll()
     End Sub
 
     Private Sub T_DISPER_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_DISPER.KeyPress, T_DISDOL.KeyPress

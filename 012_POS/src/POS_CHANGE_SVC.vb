@@ -38,8 +38,8 @@ Public Class POS_CHANGE_SVC
 
     End Sub
     Private Sub T_DISPER_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles T_DISPER.Click, T_DISDOL.Click
-        Dim DD As TextBox = sender
-        DD.SelectAll()
+        Dim BOX As TextBox = sender
+        BOX.SelectAll()
     End Sub
     Private Sub T_DISPER_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_DISPER.KeyPress, T_DISDOL.KeyPress
         DoubleInput(e, sender)

@@ -109,13 +109,13 @@ Partial Public Class RPT_CTRL
                         ' option id. Strip "TO_T_" before "T_": "TO_T_12" gives 12, while the
                         ' reverse order would leave "TO_12".
                         Case Else : If CurrentTextBox.Tag = "OPT" Then
-                                Dim temp_int As Integer = ToDouble(CurrentTextBox.Name.Replace("TO_T_", "").Replace("T_", ""), 0)
-                                Dim temp_sql As String = "" : Dim temp_tbl As DataTable
-                                temp_tbl = GetTable("dorvolio_mt_of T1", "COALESCE(T1.var_par_type,'')", Nothing, New Object() {"T1.var_type", "=", "PARENT LIST", "AND", "T1.int_id", "=", temp_int}, Nothing, Nothing)
-                                ' With no matching row temp_sql stays "", so the option-value list
+                                Dim OPTION_ID As Integer = ToDouble(CurrentTextBox.Name.Replace("TO_T_", "").Replace("T_", ""), 0)
+                                Dim PARENT_TYPE As String = "" : Dim temp_tbl As DataTable
+                                temp_tbl = GetTable("dorvolio_mt_of T1", "COALESCE(T1.var_par_type,'')", Nothing, New Object() {"T1.var_type", "=", "PARENT LIST", "AND", "T1.int_id", "=", OPTION_ID}, Nothing, Nothing)
+                                ' With no matching row PARENT_TYPE stays "", so the option-value list
                                 ' below is used.
-                                If temp_tbl.Rows.Count > 0 Then temp_sql = temp_tbl(0).Item(0)
-                                Select Case temp_sql
+                                If temp_tbl.Rows.Count > 0 Then PARENT_TYPE = temp_tbl(0).Item(0)
+                                Select Case PARENT_TYPE
                                     Case "ITEM" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_ITE" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
                                     Case "CUSTOMER" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_CUS" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
                                     Case "EMPLOYEE" : .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP" : .Pro_Param.Add(CurrentTextBox.Text.Trim) : .Pro_Param.Add("TRUE")
