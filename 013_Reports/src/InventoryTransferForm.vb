@@ -133,7 +133,7 @@ Public Class RPT_TF
             End If
 
         Catch ex As Exception
-            Call Loading_Message(0, 9, ex.Message)
+            Call Loading_Message(MSG_TYPE.ERROR_MSG, MSG_KEY.SYSTEM_ERROR, ex.Message)
         End Try
     End Sub
 
@@ -285,7 +285,7 @@ Public Class RPT_TF
             End Select
             SignatureGrid.EndEdit()
             SignatureGrid.Select()
-        Catch ex As Exception : Call Loading_Message(0, 9, ex.Message) 'UNABLE TO LOAD DATA FROM THE SERVER. PLEASE TRY AGAIN.
+        Catch ex As Exception : Call Loading_Message(MSG_TYPE.ERROR_MSG, MSG_KEY.SYSTEM_ERROR, ex.Message) 'UNABLE TO LOAD DATA FROM THE SERVER. PLEASE TRY AGAIN.
         End Try
     End Sub
 

@@ -271,7 +271,7 @@ Partial Public Class RPT_CTRL
         Catch ex As Exception
             ' Any failure in the lookup, such as a text box not found by name, is shown as an
             ' error message rather than passed to the caller.
-            Call CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.ERR, 9, ex.Message)
+            Call CustomClass.CustomModule.Loading_Message(CustomClass.CustomModule.MSG_TYPE.ERR, CustomClass.CustomModule.MSG_KEY.SYSTEM_ERROR, ex.Message)
         End Try
     End Sub
 

@@ -15,7 +15,7 @@ Partial Public Class RPT_CTRL
             ' Errors are shown to the user, not raised from the key handler.
             CustomClass.CustomModule.DoubleInput(e, CType(sender, TextBox))
         Catch ex As Exception
-            Loading_Message(0, 9, New String() {ex.Message})
+            Loading_Message(MSG_TYPE.ERROR_MSG, MSG_KEY.SYSTEM_ERROR, New String() {ex.Message})
             Exit Sub
         End Try
     End Sub
@@ -327,7 +327,7 @@ Partial Public Class RPT_CTRL
 
 
         Catch ex As Exception
-            Loading_Message(0, 9, New String() {ex.Message})
+            Loading_Message(MSG_TYPE.ERROR_MSG, MSG_KEY.SYSTEM_ERROR, New String() {ex.Message})
             Exit Sub
         End Try
     End Sub

@@ -19,7 +19,7 @@ Partial Public Class RPT_CTRL
             ElseIf sender.Tag = "DOU" Then
                 DoubleInput(e, sender)
             End If
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 Dim CurrentTextBox As TextBox = TryCast(sender, TextBox)
                 MyTextBox = CurrentTextBox
                 ' Adds up the offsets of the nested containers to turn box coordinates into form
