@@ -292,7 +292,7 @@ Public Class RPT_IA_LIS
                         .Pro_Param.Add(DRow.Cells("Employee ID").Value)
                         .Pro_Param.Add("TRUE")
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                            With CType(.dgv.SelectedRows(0), DataGridViewRow)
+                            With .dgv.SelectedRows(0)
                                 DRow.Cells("Employee ID").Value = .Cells(0).Value
                             End With
                         End If

@@ -273,8 +273,8 @@ Public Class RPT_TF
                     With MyDialog
                         .UserLinkEmployee = True
                         .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_MT_EMP"
-                        CType(.Pro_Param, List(Of Object)).Add(DR.Cells("Employee ID").Value)
-                        CType(.Pro_Param, List(Of Object)).Add("TRUE")
+                        .Pro_Param.Add(DR.Cells("Employee ID").Value)
+                        .Pro_Param.Add("TRUE")
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             With .dgv.SelectedRows(0)
                                 DR.Cells("Employee ID").Value = .Cells(0).Value
@@ -331,7 +331,7 @@ Public Class RPT_TF
             With Row
                 ' Each edit is written straight to the database, keyed by the row's int_line (cell
                 ' 7) and its position. EditMode records that the stored rows now differ from DTS.
-                UpdateTable("dorvolio_sys_sign", {"var_id", "=", Param(1), "AND", "int_line", "=", Row.Cells(7).Value, "AND", "int_sortor", "=", CInt(e.RowIndex + 1)},
+                UpdateTable("dorvolio_sys_sign", {"var_id", "=", Param(1), "AND", "int_line", "=", Row.Cells(7).Value, "AND", "int_sortor", "=", e.RowIndex + 1},
                             "var_desc1", NullOK(Row.Cells(1).Value), "var_desc2", NullOK(Row.Cells(2).Value), "var_empid", NullOK(Row.Cells(3).Value),
                             "tin_per1", ToBoolean(Row.Cells(4).Value), "tin_per2", ToBoolean(Row.Cells(5).Value), "tin_per3", ToBoolean(Row.Cells(6).Value),
                             "tin_display", ToBoolean(Row.Cells(0).Value))

@@ -356,7 +356,7 @@ Public Class RPT_JE
         Else
             DGV.EndEdit()
             ' The first grid row's int_line identifies which template's lines to restore.
-            Dim CellResetSign As DataGridViewCell = (From R As DataGridViewRow In DGV.Rows Select CType(R.Cells(7), DataGridViewCell)).FirstOrDefault
+            Dim CellResetSign As DataGridViewCell = (From R As DataGridViewRow In DGV.Rows Select R.Cells(7)).FirstOrDefault
             If Not IsNothing(CellResetSign) Then
                 Dim I As Integer = 0
                 Call (From r1 As DataRow In DTS.Tables(1).Rows Where ToDouble(r1(7), 0) = ToDouble(CellResetSign.Value, 0)).ToList.ForEach(Sub(r1)
