@@ -15,14 +15,14 @@ Partial Public Class CrystalView
             Case "AP-PO"
                 ' GetChild returns Nothing when no screen of this kind is open. Only then is a new
                 ' instance created, so repeated double-clicks keep one screen.
-                Dim ck As Form = CustomClass.GetChild("AP_PO", "AP_PO")
+                Dim opened As Form = CustomClass.GetChild("AP_PO", "AP_PO")
                 Dim child As Lib1.AP_PO = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib1.AP_PO
                 Else
                     ' Assigning the Form to the typed variable is a runtime cast. A form of
                     ' another type under this key would throw InvalidCastException here.
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -42,12 +42,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "AP-IN"
-                Dim ck As Form = CustomClass.GetChild("AP_IN", "AP_IN")
+                Dim opened As Form = CustomClass.GetChild("AP_IN", "AP_IN")
                 Dim child As Lib1.AP_IN = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib1.AP_IN
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -58,12 +58,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "AP-RET"
-                Dim ck As Form = CustomClass.GetChild("AP_RET", "AP_RET")
+                Dim opened As Form = CustomClass.GetChild("AP_RET", "AP_RET")
                 Dim child As Lib1.AP_RET = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib1.AP_RET
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -74,12 +74,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "AP-DN"
-                Dim ck As Form = CustomClass.GetChild("AP_DN", "AP_DN")
+                Dim opened As Form = CustomClass.GetChild("AP_DN", "AP_DN")
                 Dim child As Lib1.AP_DN = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib1.AP_DN
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -94,12 +94,12 @@ Partial Public Class CrystalView
             Case "AR-QUO"
                 ' The ARR_INDEX number is fixed per screen type and is not derived from the case.
                 ' Each case pairs its own slot with its own name passed to INDEX_NUM.
-                Dim ck As Form = CustomClass.GetChild("AR_QUO", "AR_QUO")
+                Dim opened As Form = CustomClass.GetChild("AR_QUO", "AR_QUO")
                 Dim child As Lib2.AR_QUO = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib2.AR_QUO
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -110,12 +110,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "AR-SO"
-                Dim ck As Form = CustomClass.GetChild("AR_SO", "AR_SO")
+                Dim opened As Form = CustomClass.GetChild("AR_SO", "AR_SO")
                 Dim child As Lib2.AR_SO = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib2.AR_SO
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -126,12 +126,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "AR-IN"
-                Dim ck As Form = CustomClass.GetChild("AR_IN", "AR_IN")
+                Dim opened As Form = CustomClass.GetChild("AR_IN", "AR_IN")
                 Dim child As Lib2.AR_IN = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib2.AR_IN
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -142,12 +142,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "AR-RET"
-                Dim ck As Form = CustomClass.GetChild("AR_RET", "AR_RET")
+                Dim opened As Form = CustomClass.GetChild("AR_RET", "AR_RET")
                 Dim child As Lib2.AR_RET = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib2.AR_RET
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -158,12 +158,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "AR-CN"
-                Dim ck As Form = CustomClass.GetChild("AR_CN", "AR_CN")
+                Dim opened As Form = CustomClass.GetChild("AR_CN", "AR_CN")
                 Dim child As Lib2.AR_CN = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib2.AR_CN
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -178,12 +178,12 @@ Partial Public Class CrystalView
             ' 27, IC-IP 26 and IC-ICUOM 25. Copy the number belonging to the screen, not the
             ' sequence of the case above.
             Case "IC-TF"
-                Dim ck As Form = CustomClass.GetChild("IC_TF", "IC_TF")
+                Dim opened As Form = CustomClass.GetChild("IC_TF", "IC_TF")
                 Dim child As Lib3.IC_TF = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib3.IC_TF
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -194,12 +194,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "IC-IU"
-                Dim ck As Form = CustomClass.GetChild("IC_IU", "IC_IU")
+                Dim opened As Form = CustomClass.GetChild("IC_IU", "IC_IU")
                 Dim child As Lib3.IC_IU = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib3.IC_IU
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -210,12 +210,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "IC-IA"
-                Dim ck As Form = CustomClass.GetChild("IC_IA", "IC_IA")
+                Dim opened As Form = CustomClass.GetChild("IC_IA", "IC_IA")
                 Dim child As Lib3.IC_IA = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib3.IC_IA
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -226,12 +226,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "IC-IP"
-                Dim ck As Form = CustomClass.GetChild("IC_IP", "IC_IP")
+                Dim opened As Form = CustomClass.GetChild("IC_IP", "IC_IP")
                 Dim child As Lib3.IC_IP = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib3.IC_IP
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -242,12 +242,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "IC-ICUOM"
-                Dim ck As Form = CustomClass.GetChild("IC_ICUOM", "IC_ICUOM")
+                Dim opened As Form = CustomClass.GetChild("IC_ICUOM", "IC_ICUOM")
                 Dim child As Lib3.IC_ICUOM = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib3.IC_ICUOM
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -260,12 +260,12 @@ Partial Public Class CrystalView
             ' MT-ITE writes the lowest slot, 3, so slot numbers are not grouped by the order of
             ' this Select.
             Case "MT-ITE"
-                Dim ck As Form = CustomClass.GetChild("MT_ITE", "MT_ITE")
+                Dim opened As Form = CustomClass.GetChild("MT_ITE", "MT_ITE")
                 Dim child As MT.MT_ITE = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New MT.MT_ITE
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -285,12 +285,12 @@ Partial Public Class CrystalView
     ''' P1 holds.
     ''' </summary>
     Sub DoubleClick_GL(ByVal P1 As String, ByVal P2 As String)
-        Dim ck As Form = CustomClass.GetChild("GL_JE", "GL_JE")
+        Dim opened As Form = CustomClass.GetChild("GL_JE", "GL_JE")
         Dim child As CustomClass.GL_JE = Nothing
-        If IsNothing(ck) Then
+        If IsNothing(opened) Then
             child = New CustomClass.GL_JE
         Else
-            child = ck
+            child = opened
         End If
         With child
             .BringToFront()
@@ -309,12 +309,12 @@ Partial Public Class CrystalView
         Select Case P1
             Case "CB-CAR"
 
-                Dim ck As Form = CustomClass.GetChild("CB_CAR", "CB_CAR")
+                Dim opened As Form = CustomClass.GetChild("CB_CAR", "CB_CAR")
                 Dim child As Lib4.CB_CAR = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib4.CB_CAR
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -325,12 +325,12 @@ Partial Public Class CrystalView
                     .B_N.PerformClick()
                 End With
             Case "CB-CAC"
-                Dim ck As Form = CustomClass.GetChild("CB_CAC", "CB_CAC")
+                Dim opened As Form = CustomClass.GetChild("CB_CAC", "CB_CAC")
                 Dim child As Lib4.CB_CAC = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib4.CB_CAC
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()
@@ -350,12 +350,12 @@ Partial Public Class CrystalView
 
         Select Case P1
             Case "JC-JOB"
-                Dim ck As Form = CustomClass.GetChild("JC_JOB", "JC_JOB")
+                Dim opened As Form = CustomClass.GetChild("JC_JOB", "JC_JOB")
                 Dim child As Lib5.JC_JOB = Nothing
-                If IsNothing(ck) Then
+                If IsNothing(opened) Then
                     child = New Lib5.JC_JOB
                 Else
-                    child = ck
+                    child = opened
                 End If
                 With child
                     .BringToFront()

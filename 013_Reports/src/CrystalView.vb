@@ -58,9 +58,9 @@ Partial Public Class CrystalView
             AddParameter(DirectCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer), RepDoc, RepPath, Value, RepParam.ToArray)
 
         Catch ex As Exception
-            Dim arrPesan(0) As String
-            arrPesan(0) = ex.Message
-            Loading_Message(MSG_TYPE.Err, MSG_KEY.ERR_CrystalView, arrPesan)
+            Dim MessageArgs(0) As String
+            MessageArgs(0) = ex.Message
+            Loading_Message(MSG_TYPE.Err, MSG_KEY.ERR_CrystalView, MessageArgs)
             ' Queued with BeginInvoke so it runs after this Load handler has returned, not inside
             ' it.
             Call BeginInvoke(New MethodInvoker(AddressOf onSelver))

@@ -383,16 +383,16 @@ Public Class RPT_IA_LIS
         Else
             DGV.EndEdit()
             ' The line is read from the first grid row. An empty grid restores nothing.
-            Dim r0 As DataGridViewCell = (From DRowX As DataGridViewRow In DGV.Rows Select DRowX.Cells(7)).FirstOrDefault
+            Dim CellResetSign As DataGridViewCell = (From DRowX As DataGridViewRow In DGV.Rows Select DRowX.Cells(7)).FirstOrDefault
 
-            If Not IsNothing(r0) Then
+            If Not IsNothing(CellResetSign) Then
                 Dim i As Integer
 
                 ' Rebuilds rows from the originals loaded in DTS.Tables(1), numbering them 1, 2,
                 ' 3… in table order.
-                Call (From DR As DataRow In DTS.Tables(1).Rows Where ToDouble(DR.Item(7), 0) = ToDouble(r0.Value, 0)).ToList.ForEach(Sub(r)
+                Call (From DR As DataRow In DTS.Tables(1).Rows Where ToDouble(DR.Item(7), 0) = ToDouble(CellResetSign.Value, 0)).ToList.ForEach(Sub(r)
                                                                                                                                     i = i + 1
-                                                                                                                                    Ds.Tables(0).Rows.Add("IC-IA-LIS", ToDouble(r0.Value, 0), i, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)), ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
+                                                                                                                                    Ds.Tables(0).Rows.Add("IC-IA-LIS", ToDouble(CellResetSign.Value, 0), i, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)), ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
                                                                                                                                 End Sub)
                 ' AcceptChanges followed by SetModified makes the adapter issue UPDATEs, not
                 ' INSERTs, for these keys.

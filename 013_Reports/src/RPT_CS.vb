@@ -67,16 +67,16 @@ Public Class RPT_CS
                     Dim Dr As DataRow = (From r1 As DataRow In DTS.Tables(0).Rows Where CustomClass.CustomModule.NullOK(r1("int_line")) = CustomClass.CustomModule.NullOK(Me.C_PRO_PRINT.SelectedValue) Select r1).FirstOrDefault
                     ' Fields map by position onto _Ctrl. Check boxes get "1" or "0", which VB
                     ' converts to True or False.
-                    Dim Kasi() As String = CustomClass.CustomModule.NullOK(Dr("var_desc")).Split("|")
-                    For i As Integer = 0 To Kasi.Length - 1
+                    Dim Fields() As String = CustomClass.CustomModule.NullOK(Dr("var_desc")).Split("|")
+                    For i As Integer = 0 To Fields.Length - 1
                         If TypeOf _Ctrl(i) Is TabControl Then
-                            TryCast(_Ctrl(i), TabControl).SelectedIndex = Kasi(i)
+                            TryCast(_Ctrl(i), TabControl).SelectedIndex = Fields(i)
                         ElseIf TypeOf _Ctrl(i) Is ComboBox Then
-                            TryCast(_Ctrl(i), ComboBox).SelectedIndex = Kasi(i)
+                            TryCast(_Ctrl(i), ComboBox).SelectedIndex = Fields(i)
                         ElseIf TypeOf _Ctrl(i) Is CheckBox Then
-                            TryCast(_Ctrl(i), CheckBox).Checked = Kasi(i)
+                            TryCast(_Ctrl(i), CheckBox).Checked = Fields(i)
                         ElseIf TypeOf _Ctrl(i) Is TextBox Then
-                            TryCast(_Ctrl(i), TextBox).Text = Kasi(i)
+                            TryCast(_Ctrl(i), TextBox).Text = Fields(i)
                         End If
                     Next
                     K_PRO_PRINT.Checked = CustomClass.CustomModule.ToBoolean(Dr("tin_per2"))
@@ -85,7 +85,7 @@ Public Class RPT_CS
                     ' The template list is selectable only when at least one row has tin_per1 = 1.
                     C_PRO_PRINT.Enabled = Not IsNothing((From r1 As DataRow In DTS.Tables(0).Rows Where r1("tin_per1") = 1).FirstOrDefault)
                     Dim Dr As DataRow = (From r1 As DataRow In DTS.Tables(0).Rows Where r1("tin_focus") = 1).FirstOrDefault
-                    Dim Kasi() As String = Nothing
+                    Dim Fields() As String = Nothing
                     ' On first load, with no tin_focus row, nothing is selected and the options
                     ' stay locked.
                     If IsNothing(Dr) And SelectedValueChanged = False Then
@@ -101,16 +101,16 @@ Public Class RPT_CS
                             ' tin_per2 decides whether the user may change the options of the
                             ' chosen template.
                             TC.Enabled = CustomClass.CustomModule.ToBoolean(Dr("tin_per2"))
-                            Kasi = CustomClass.CustomModule.NullOK(Dr("var_desc")).Split("|")
-                            For i As Integer = 0 To Kasi.Length - 1
+                            Fields = CustomClass.CustomModule.NullOK(Dr("var_desc")).Split("|")
+                            For i As Integer = 0 To Fields.Length - 1
                                 If TypeOf _Ctrl(i) Is TabControl Then
-                                    TryCast(_Ctrl(i), TabControl).SelectedIndex = Kasi(i)
+                                    TryCast(_Ctrl(i), TabControl).SelectedIndex = Fields(i)
                                 ElseIf TypeOf _Ctrl(i) Is ComboBox Then
-                                    TryCast(_Ctrl(i), ComboBox).SelectedIndex = Kasi(i)
+                                    TryCast(_Ctrl(i), ComboBox).SelectedIndex = Fields(i)
                                 ElseIf TypeOf _Ctrl(i) Is CheckBox Then
-                                    TryCast(_Ctrl(i), CheckBox).Checked = Kasi(i)
+                                    TryCast(_Ctrl(i), CheckBox).Checked = Fields(i)
                                 ElseIf TypeOf _Ctrl(i) Is TextBox Then
-                                    TryCast(_Ctrl(i), TextBox).Text = Kasi(i)
+                                    TryCast(_Ctrl(i), TextBox).Text = Fields(i)
                                 End If
                             Next
                             K_PRO_PRINT.Checked = CustomClass.CustomModule.ToBoolean(Dr("tin_per2"))

@@ -309,14 +309,14 @@ Partial Public Class RPT_JC_JOB
         ' In template-editing mode the signatures are written by Save, so nothing is restored.
         If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub
         SignatureGrid.EndEdit()
-        Dim ic As DataGridViewCell = (From r As DataGridViewRow In SignatureGrid.Rows Select r.Cells(7)).FirstOrDefault
-        If Not IsNothing(ic) Then
+        Dim CellResetSign As DataGridViewCell = (From r As DataGridViewRow In SignatureGrid.Rows Select r.Cells(7)).FirstOrDefault
+        If Not IsNothing(CellResetSign) Then
             Dim Count As Integer = 0
             ' The loaded signature rows whose template line matches the grid's first row are
             ' written back in order, numbered from 1.
-            DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) ToDouble(r.Item(7), 0) = ToDouble(ic.Value, 0)).ToList.ForEach(Sub(r As DataRow)
+            DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) ToDouble(r.Item(7), 0) = ToDouble(CellResetSign.Value, 0)).ToList.ForEach(Sub(r As DataRow)
                                                                                                                                Count += 1
-                                                                                                                               Ds.Tables(0).Rows.Add(NullOK(Param(1)), ToDouble(ic.Value, 0), Count, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)),
+                                                                                                                               Ds.Tables(0).Rows.Add(NullOK(Param(1)), ToDouble(CellResetSign.Value, 0), Count, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)),
                                                                                                                                                      ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
                                                                                                                            End Sub)
             ' AcceptChanges followed by SetModified makes the adapter issue UPDATEs for existing

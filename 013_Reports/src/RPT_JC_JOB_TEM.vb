@@ -173,14 +173,14 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
     Sub Menu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles M_PRINT.Click, M_SAVE.Click, M_CLOSE.Click
         If sender Is M_PRINT Then
             SignatureGrid.EndEdit()
-            Dim Valuta As String = "USD"
+            Dim Curr As String = "USD"
             If K_FUN_CUR.Checked Then
                 Dim DT As DataTable = GetTable("dorvolio_mt_cur", _
                                                "var_id", _
                                                Nothing, _
                                                {"tin_default", "=", 1}, _
                                                Nothing, Nothing)
-                If DT.Rows.Count > 0 Then Valuta = DT(0)(0)
+                If DT.Rows.Count > 0 Then Curr = DT(0)(0)
             End If
             Dim RP As New CrystalView
             With RP
@@ -205,7 +205,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
                 .Value.Add(Convert.ToInt16(JobPlanningLineCheck.Checked))
                 .Value.Add(Convert.ToInt16(K_SYMBOL.Checked))
                 .Value.Add(0) '' đã bỏ cột vỏ bìa
-                .Value.Add(Valuta)
+                .Value.Add(Curr)
                 .Value.Add(If(K_LOGO.Checked, T_LOGO.Text.Trim, ""))
                 .Value.Add(Convert.ToInt16(K_STATUS.Checked))
                 .Value.Add(NullOK(C_PRO_PRINT.SelectedValue))

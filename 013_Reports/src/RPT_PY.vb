@@ -197,14 +197,14 @@ Public Class RPT_PY
 
                 If MainTabs.SelectedTab Is CustomTab Then
                     Dim dt As DataTable = GetTable("dorvolio_ar_py_det T1 LEFT JOIN dorvolio_ar_in T2 ON T1.var_docid = T2.var_id", "COALESCE(T2.dou_net, 0), COALESCE(T1.dou_amt, 0)", , {"T1.var_id", "=", Param.Item(0)})
-                    Dim MDoc1, MDoc2 As Double
+                    Dim InvoiceNet, PaidAmount As Double
                     If dt.Rows.Count > 0 Then
                         ' Param(5) is the fallback value when a column cannot be converted.
-                        MDoc1 = ToDouble(dt.Rows(0).Item(0), Param.Item(5))
-                        MDoc2 = ToDouble(dt.Rows(0).Item(1), Param.Item(5))
+                        InvoiceNet = ToDouble(dt.Rows(0).Item(0), Param.Item(5))
+                        PaidAmount = ToDouble(dt.Rows(0).Item(1), Param.Item(5))
                     End If
-                    .Value.Add("(" & ToKhmerWord(MDoc1) & "ដុល្លារគត់)")
-                    .Value.Add("(" & ToKhmerWord(MDoc2) & "ដុល្លារគត់)")
+                    .Value.Add("(" & ToKhmerWord(InvoiceNet) & "ដុល្លារគត់)")
+                    .Value.Add("(" & ToKhmerWord(PaidAmount) & "ដុល្លារគត់)")
                 End If
                 .Value.Add(NullOK(C_PRO_PRINT.SelectedValue))
 

@@ -389,11 +389,11 @@ Public Class RPT_RF
 
     Public Sub Delegate_MyResetSignature(sender As Object, e As System.EventArgs)
         If EditMode And PrintMode = True Then
-            Dim sender2 As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
+            Dim Viewer As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
             ' The wait cursor ends once the report has been read, so the edited signatures were
             ' already used.
-            If sender2.Cursor <> Cursors.WaitCursor Then
-                RemoveHandler sender2.CursorChanged, AddressOf Delegate_MyResetSignature
+            If Viewer.Cursor <> Cursors.WaitCursor Then
+                RemoveHandler Viewer.CursorChanged, AddressOf Delegate_MyResetSignature
                 MyResetSignature()
                 EditMode = False
             End If

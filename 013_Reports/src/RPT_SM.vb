@@ -377,15 +377,15 @@ Public Class RPT_SM
         ' restored.
         If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub
         DGV.EndEdit()
-        Dim c As DataGridViewCell = (From r As DataGridViewRow In DGV.Rows Select r.Cells(7)).FirstOrDefault
-        If Not IsNothing(c) Then
+        Dim CellResetSign As DataGridViewCell = (From r As DataGridViewRow In DGV.Rows Select r.Cells(7)).FirstOrDefault
+        If Not IsNothing(CellResetSign) Then
             Dim Count As Integer
             ' DTS.Tables(1) still holds the signature lines as loaded, so their values are
             ' restored with sort orders 1, 2, 3 and so on.
             Call (From r As DataRow In DTS.Tables(1).Rows
-                  Where ToDouble(r.Item(7), 0) = ToDouble(c.Value, 0)).ToList.ForEach(Sub(r)
+                  Where ToDouble(r.Item(7), 0) = ToDouble(CellResetSign.Value, 0)).ToList.ForEach(Sub(r)
                                                                                       Count += 1
-                                                                                      Ds.Tables(0).Rows.Add("AR-SM", ToDouble(c.Value, 0), Count, NullOK(r.Item(1)), NullOK(r.Item(2)), NullOK(r.Item(3)), ToBoolean(r.Item(0)), ToBoolean(r.Item(4)), ToBoolean(r.Item(5)), ToBoolean(r.Item(6)))
+                                                                                      Ds.Tables(0).Rows.Add("AR-SM", ToDouble(CellResetSign.Value, 0), Count, NullOK(r.Item(1)), NullOK(r.Item(2)), NullOK(r.Item(3)), ToBoolean(r.Item(0)), ToBoolean(r.Item(4)), ToBoolean(r.Item(5)), ToBoolean(r.Item(6)))
                                                                                   End Sub)
             ' AcceptChanges followed by SetModified makes Update send UPDATE statements for these
             ' rows rather than INSERTs. Each row then overwrites the matching var_id, int_line and

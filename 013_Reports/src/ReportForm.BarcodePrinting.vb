@@ -14,7 +14,7 @@ Partial Public Class RPT_CTRL
             Dim tbl = GetTable("dorvolio_sys_tem_barcode T1", "COALESCE(T1.ItemID,'') AS 'ItemID',COALESCE(T1.ItemName,'') AS 'ItemName',COALESCE(T1.ItemNameKH,'') AS 'ItemNameKH',COALESCE(T1.UomID,'') AS 'UOMID',COALESCE(T1.Barcode,'') AS 'Barcode',COALESCE(T1.ItemCode,'') AS 'ItemCode',COALESCE(T1.Price,0) AS 'Price',COALESCE(T1.generatebarcodeby,0) AS 'generatebarcodeby'", "T1.ItemID")
 
             If tbl.Rows.Count > 0 Then
-                Dim jj As Double
+                Dim PageHeight As Double
                 TSP.openport_(PrinterName)
                 Dim mm As Double = 158
                 Dim WidthLabel As Double = 31.874999041
@@ -23,39 +23,39 @@ Partial Public Class RPT_CTRL
                 ' "/" is floating division, so Ceiling rounds an odd count up. For example, 5 rows
                 ' give 3 label rows, and 3 * 31.875 = 95.625 mm. Integer division would leave no
                 ' room for the last row.
-                jj = WidthLabel * Math.Ceiling((tbl.Rows.Count / 2))
+                PageHeight = WidthLabel * Math.Ceiling((tbl.Rows.Count / 2))
                 ' The buffer is cleared before SIZE and the other setup commands, so leftovers
                 ' from an earlier job are not printed with this one.
                 TSP.clearbuffer_()
-                TSP.sendcommand_("SIZE 102 mm, " & jj & " mm")
+                TSP.sendcommand_("SIZE 102 mm, " & PageHeight & " mm")
                 TSP.sendcommand_("DIRECTION 1")
                 TSP.sendcommand_("SET BACK ON")
                 TSP.sendcommand_("BACKFEED 158")
                 Dim i As Double = 0
                 Dim strBarcode As String = ""
-                Dim lOk As Double = 0
+                Dim RowTop As Double = 0
                 While True
                     strBarcode = GetBarcode(GType, tbl.Rows(i).Item("generatebarcodeby"), tbl.Rows(i).Item("ItemID"), tbl.Rows(i).Item("Barcode"), tbl.Rows(i).Item("ItemCode"))
-                    TSP.barcode_("25", (lOk + 50), "128", "50", "1", "0", "2", "2", strBarcode)
+                    TSP.barcode_("25", (RowTop + 50), "128", "50", "1", "0", "2", "2", strBarcode)
 
                     ' Names longer than 30 characters are cut to 30 so the text stays within one
                     ' label column.
-                    TSP.windowsfont_(25, lOk + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(i).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(i).Item("ItemName")))
+                    TSP.windowsfont_(25, RowTop + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(i).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(i).Item("ItemName")))
                     If IsShowPrice = True Then
-                        TSP.windowsfont_(25, lOk + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i).Item("Price"), 2))
+                        TSP.windowsfont_(25, RowTop + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i).Item("Price"), 2))
                     End If
 
                     If i + 1 < tbl.Rows.Count Then
                         strBarcode = GetBarcode(GType, tbl.Rows(i + 1).Item("generatebarcodeby"), tbl.Rows(i + 1).Item("ItemID"), tbl.Rows(i + 1).Item("Barcode"), tbl.Rows(i + 1).Item("ItemCode"))
-                        TSP.barcode_("450", (lOk + 50), "128", "50", "1", "0", "2", "2", strBarcode)
-                        TSP.windowsfont_(450, lOk + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(i + 1).Item("ItemName")))
+                        TSP.barcode_("450", (RowTop + 50), "128", "50", "1", "0", "2", "2", strBarcode)
+                        TSP.windowsfont_(450, RowTop + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(i + 1).Item("ItemName")))
                         If IsShowPrice = True Then
-                            TSP.windowsfont_(450, lOk + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i + 1).Item("Price"), 2))
+                            TSP.windowsfont_(450, RowTop + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i + 1).Item("Price"), 2))
                         End If
                     End If
                     ' Moves down one label row, 31.875 * 8 = 255 units. Every y coordinate in the
-                    ' row is offset from lOk.
-                    lOk += WidthLabel * 8
+                    ' row is offset from RowTop.
+                    RowTop += WidthLabel * 8
                     i = i + 2
                     ' Stops once fewer than two rows remain. For 4 rows the loop runs with i = 0
                     ' and i = 2. For 5 rows it stops at i = 4, and the block after the loop prints
@@ -69,10 +69,10 @@ Partial Public Class RPT_CTRL
                 ' on the next label row (x 25).
                 If Not tbl.Rows.Count Mod 2 = 0 And Not tbl.Rows.Count = 1 Then
                     strBarcode = GetBarcode(GType, tbl.Rows(tbl.Rows.Count - 1).Item("generatebarcodeby"), tbl.Rows(tbl.Rows.Count - 1).Item("ItemID"), tbl.Rows(tbl.Rows.Count - 1).Item("Barcode"), tbl.Rows(tbl.Rows.Count - 1).Item("ItemCode"))
-                    TSP.barcode_("25", (lOk + 50), "128", "50", "1", "0", "2", "2", strBarcode)
-                    TSP.windowsfont_(25, lOk + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName")))
+                    TSP.barcode_("25", (RowTop + 50), "128", "50", "1", "0", "2", "2", strBarcode)
+                    TSP.windowsfont_(25, RowTop + 145, 24, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Length > 30, tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Substring(0, 30), tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName")))
                     If IsShowPrice = True Then
-                        TSP.windowsfont_(25, lOk + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("Price"), 2))
+                        TSP.windowsfont_(25, RowTop + 190, 24, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("Price"), 2))
                     End If
                 End If
                 TSP.printlabel_("1", "1")
@@ -95,7 +95,7 @@ Partial Public Class RPT_CTRL
             Dim tbl = GetTable("temp_barcode T1", "COALESCE(T1.ItemID,'') AS 'ItemID',COALESCE(T1.ItemName,'') AS 'ItemName',COALESCE(T1.ItemNameKH,'') AS 'ItemNameKH',COALESCE(T1.UomID,'') AS 'UOMID',COALESCE(T1.Barcode,'') AS 'Barcode',COALESCE(T1.ItemCode,'') AS 'ItemCode',COALESCE(T1.Price,0) AS 'Price',COALESCE(T1.generatebarcodeby,0) AS 'generatebarcodeby'", "T1.ItemID")
 
             If tbl.Rows.Count > 0 Then
-                Dim jj As Double
+                Dim PageHeight As Double
                 TSP.openport_(PrinterName)
                 Dim ITEM_FONTS As Integer = 17
                 Dim ITEM_PRICE_FONTS As Integer = 24
@@ -104,37 +104,37 @@ Partial Public Class RPT_CTRL
                 Dim WidthLabel As Double = 16.62599999
 
                 mm += (WidthLabel * 8)
-                jj = WidthLabel * Math.Ceiling((tbl.Rows.Count / 2))
+                PageHeight = WidthLabel * Math.Ceiling((tbl.Rows.Count / 2))
                 TSP.clearbuffer_()
-                TSP.sendcommand_("SIZE 102 mm, " & jj & " mm")
+                TSP.sendcommand_("SIZE 102 mm, " & PageHeight & " mm")
                 TSP.sendcommand_("DIRECTION 1")
                 TSP.sendcommand_("SET BACK ON")
                 TSP.sendcommand_("BACKFEED 158")
                 Dim i As Double = 0
                 Dim strBarcode As String = ""
-                Dim lOk As Double = 0
+                Dim RowTop As Double = 0
                 While True
                     strBarcode = GetBarcode(GType, tbl.Rows(i).Item("generatebarcodeby"), tbl.Rows(i).Item("ItemID"), tbl.Rows(i).Item("Barcode"), tbl.Rows(i).Item("ItemCode"))
                     ' This layout allows only 20 characters because the price shares the same line
                     ' at x 290.
-                    TSP.windowsfont_(90, lOk + 10, ITEM_FONTS, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i).Item("ItemName").ToString.Length > 20, tbl.AsEnumerable()(i).Item("ItemName").ToString.Substring(0, 20), tbl.AsEnumerable()(i).Item("ItemName")))
+                    TSP.windowsfont_(90, RowTop + 10, ITEM_FONTS, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i).Item("ItemName").ToString.Length > 20, tbl.AsEnumerable()(i).Item("ItemName").ToString.Substring(0, 20), tbl.AsEnumerable()(i).Item("ItemName")))
                     If IsShowPrice = True Then
-                        TSP.windowsfont_(290, lOk + 10, ITEM_PRICE_FONTS, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i).Item("Price"), 2))
+                        TSP.windowsfont_(290, RowTop + 10, ITEM_PRICE_FONTS, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i).Item("Price"), 2))
                     End If
-                    TSP.barcode_("90", (lOk + 40), "128", BARCODE_FONTS, "1", "0", "2", "2", strBarcode)
+                    TSP.barcode_("90", (RowTop + 40), "128", BARCODE_FONTS, "1", "0", "2", "2", strBarcode)
 
                     If i + 1 < tbl.Rows.Count Then
                         strBarcode = GetBarcode(GType, tbl.Rows(i + 1).Item("generatebarcodeby"), tbl.Rows(i + 1).Item("ItemID"), tbl.Rows(i + 1).Item("Barcode"), tbl.Rows(i + 1).Item("ItemCode"))
-                        TSP.windowsfont_(425, lOk + 10, ITEM_FONTS, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Length > 20, tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Substring(0, 20), tbl.AsEnumerable()(i + 1).Item("ItemName")))
+                        TSP.windowsfont_(425, RowTop + 10, ITEM_FONTS, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Length > 20, tbl.AsEnumerable()(i + 1).Item("ItemName").ToString.Substring(0, 20), tbl.AsEnumerable()(i + 1).Item("ItemName")))
 
                         If IsShowPrice = True Then
-                            TSP.windowsfont_(630, lOk + 10, ITEM_PRICE_FONTS, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i + 1).Item("Price"), 2))
+                            TSP.windowsfont_(630, RowTop + 10, ITEM_PRICE_FONTS, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(i + 1).Item("Price"), 2))
                         End If
-                        TSP.barcode_("425", (lOk + 40), "128", BARCODE_FONTS, "1", "0", "2", "2", strBarcode)
+                        TSP.barcode_("425", (RowTop + 40), "128", BARCODE_FONTS, "1", "0", "2", "2", strBarcode)
                     End If
                     ' One label row here is 16.626 * 8 ≈ 133 units, so the name at +10 and the
                     ' barcode at +40 must fit within that.
-                    lOk += WidthLabel * 8
+                    RowTop += WidthLabel * 8
                     i = i + 2
                     If i > tbl.Rows.Count - 2 Then Exit While
                 End While
@@ -143,11 +143,11 @@ Partial Public Class RPT_CTRL
                 ' left column (x 90) on the next label row.
                 If Not tbl.Rows.Count Mod 2 = 0 And Not tbl.Rows.Count = 1 Then
                     strBarcode = GetBarcode(GType, tbl.Rows(tbl.Rows.Count - 1).Item("generatebarcodeby"), tbl.Rows(tbl.Rows.Count - 1).Item("ItemID"), tbl.Rows(tbl.Rows.Count - 1).Item("Barcode"), tbl.Rows(tbl.Rows.Count - 1).Item("ItemCode"))
-                    TSP.windowsfont_(90, lOk + 10, ITEM_FONTS, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Length > 20, tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Substring(0, 20), tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName")))
+                    TSP.windowsfont_(90, RowTop + 10, ITEM_FONTS, 0, 0, 0, "ARIAL", If(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Length > 20, tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName").ToString.Substring(0, 20), tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("ItemName")))
                     If IsShowPrice = True Then
-                        TSP.windowsfont_(290, lOk + 10, ITEM_PRICE_FONTS, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("Price"), 2))
+                        TSP.windowsfont_(290, RowTop + 10, ITEM_PRICE_FONTS, 0, 0, 0, "ARIAL", "$ " & ToDoubleFormat(tbl.AsEnumerable()(tbl.Rows.Count - 1).Item("Price"), 2))
                     End If
-                    TSP.barcode_("90", (lOk + 40), "128", BARCODE_FONTS, "1", "0", "2", "2", strBarcode)
+                    TSP.barcode_("90", (RowTop + 40), "128", BARCODE_FONTS, "1", "0", "2", "2", strBarcode)
                 End If
                 TSP.printlabel_("1", "1")
                 TSP.sendcommand_("FEED 158")

@@ -27,9 +27,9 @@ Partial Public Class RPT_CTRL
             Dim ObjRow As DataRow
             Dim ObjList As New ArrayList
             Dim P As String()
-            Dim TE As Boolean
-            Dim iTypeL As Integer
-            Dim Where As Boolean
+            Dim HasAll As Boolean
+            Dim LineNo As Integer
+            Dim HasTo As Boolean
 
             ObjTable = GetTable("dorvolio_sys_dialog_con", _
                                 "var_name, var_value, tin_to, tin_all, int_line", "int_line", _
@@ -38,9 +38,9 @@ Partial Public Class RPT_CTRL
             ' row are D 3, C 1, T 1 or 2, KL one per non-"All" item, K 1, MP 1, OPT 1.
             For Each ObjRow In ObjTable.Rows
                 P = ObjRow("var_name").ToString.Split("_")
-                iTypeL = ObjRow("int_line")
-                Where = ObjRow("tin_to")
-                TE = ObjRow("tin_all")
+                LineNo = ObjRow("int_line")
+                HasTo = ObjRow("tin_to")
+                HasAll = ObjRow("tin_all")
                 Select Case P(0)
                     Case "D"
                         ObjList.Add(TryCast(ControlPanel.Controls("C_" + P(1).Replace(" ", "")), ComboBox).Text.Trim)
@@ -50,7 +50,7 @@ Partial Public Class RPT_CTRL
                         ObjList.Add(TryCast(ControlPanel.Controls("C_" + P(1).Replace(" ", "")), ComboBox).Text.Trim)
                     Case "T"
                         ObjList.Add(TryCast(ControlPanel.Controls("T_" + P(1).Replace(" ", "")), TextBox).Text.Trim)
-                        If Where Then
+                        If HasTo Then
                             ObjList.Add(TryCast(ControlPanel.Controls("TO_T_" + P(1).Replace(" ", "")), TextBox).Text.Trim)
                         End If
                     Case "KL"
@@ -79,9 +79,9 @@ Partial Public Class RPT_CTRL
                                         S += ";"
                                     End If
                                     S &= OptRw("var_name") & ":" & TryCast(ControlPanel.Controls.Item("T_" & OptRw("int_id")), TextBox).Text.Trim
-                                    ' Where comes from the outer dialog row, so it applies to
+                                    ' HasTo comes from the outer dialog row, so it applies to
                                     ' every option row alike.
-                                    If Where Then
+                                    If HasTo Then
                                         S += ":" & TryCast(ControlPanel.Controls.Item("TO_T_" & OptRw("int_id")), TextBox).Text.Trim
                                     End If
                             End Select
@@ -166,14 +166,14 @@ Partial Public Class RPT_CTRL
             End If
         Else 'Checked By MouseDown Event 
             If ChkBxLst.Items(0) = "All" Then
-                Dim KeyHold As Integer
-                KeyHold = ChkBxLst.CheckedIndices.Count
+                Dim CheckedOthers As Integer
+                CheckedOthers = ChkBxLst.CheckedIndices.Count
                 If ChkBxLst.GetItemChecked(0) Then
-                    KeyHold -= 1
+                    CheckedOthers -= 1
                 End If
                 ' "All" is checked only when every other item is, e.g. 5 items with 4 others
-                ' checked gives KeyHold 4 = LS 4.
-                If KeyHold = LS Then
+                ' checked gives CheckedOthers 4 = LS 4.
+                If CheckedOthers = LS Then
                     ChkBxLst.SetItemChecked(0, True)
                 Else
                     ChkBxLst.SetItemChecked(0, False)

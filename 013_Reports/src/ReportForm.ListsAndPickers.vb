@@ -48,11 +48,11 @@ Partial Public Class RPT_CTRL
         MyTextBox.Focus()
     End Sub
     Sub DoubleClick_KeyPress(ByVal sender As Object)
-        Dim ff As Form = TryCast(Controls("SHOW"), Form)
+        Dim ShowForm As Form = TryCast(Controls("SHOW"), Form)
 
-        Dim gg As CustomClass.CustomDataGridView = TryCast(sender, CustomClass.CustomDataGridView)
-        If gg.SelectedRows.Count > 0 Then
-            Dim DR As DataGridViewRow = gg.SelectedRows.Item(0)
+        Dim Grid As CustomClass.CustomDataGridView = TryCast(sender, CustomClass.CustomDataGridView)
+        If Grid.SelectedRows.Count > 0 Then
+            Dim DR As DataGridViewRow = Grid.SelectedRows.Item(0)
             Dim RR As TextBox = TryCast(ControlPanel.Controls(MyTextBox.Name), TextBox)
             ' Stripping "TO_T_" first keeps a to-box name such as "TO_T_CUST" from becoming
             ' "TO_TO_T_CUST"; "T_CUST" and "TO_T_CUST" both map to "TO_T_CUST".
@@ -60,29 +60,29 @@ Partial Public Class RPT_CTRL
             Dim F_Temp As TextBox = TryCast(ControlPanel.Controls(MyTextBox.Name.Replace("T_", "T_N_")), TextBox) ' FIND CTRL NAME
             Dim T_Temp2 As TextBox = TryCast(ControlPanel.Controls(MyTextBox.Name.Replace("TO_T_", "T_").Replace("T_", "TO_T_N_")), TextBox) ' FIND CTRL NAME
             ' The field is picked by the layout-panel row that holds the box being filled.
-            Dim FFF As MyField = OMyTable(MySelectedIndex()).Data(ControlPanel.GetRow(RR))
+            Dim Field As MyField = OMyTable(MySelectedIndex()).Data(ControlPanel.GetRow(RR))
             ' A to-box fills only T1 and T2. A from-box fills Value and F2 and also copies into
             ' the to-boxes, which presets the range end.
             If MyTextBox.Name.ToUpper.Contains("TO_T_") Then
                 ' In a one-line If, the statement after the colon is also skipped when the box is
                 ' missing.
-                If Not IsNothing(T_Temp) Then T_Temp.Text = DR.Cells(0).Value : FFF.T1 = T_Temp.Text.Trim
-                If Not IsNothing(T_Temp2) Then T_Temp2.Text = NullOK(DR.Cells(If(gg.Columns.Count > 1, 1, 0)).Value) : FFF.T2 = T_Temp2.Text.Trim
+                If Not IsNothing(T_Temp) Then T_Temp.Text = DR.Cells(0).Value : Field.T1 = T_Temp.Text.Trim
+                If Not IsNothing(T_Temp2) Then T_Temp2.Text = NullOK(DR.Cells(If(Grid.Columns.Count > 1, 1, 0)).Value) : Field.T2 = T_Temp2.Text.Trim
             Else
                 RR.Text = DR.Cells(0).Value
                 ' A one-column grid has no name column, so the code doubles as the name.
-                If gg.Columns.Count > 1 Then
+                If Grid.Columns.Count > 1 Then
                     F_Temp.Text = NullOK(DR.Cells(1).Value)
                 Else
 
                     F_Temp.Text = NullOK(DR.Cells(0).Value)
                 End If
-                FFF.Value = RR.Text.Trim : FFF.F2 = F_Temp.Text.Trim
-                If Not IsNothing(T_Temp) Then T_Temp.Text = RR.Text.Trim : FFF.T1 = T_Temp.Text.Trim
-                If Not IsNothing(T_Temp2) Then T_Temp2.Text = F_Temp.Text.Trim : FFF.T2 = T_Temp2.Text.Trim
+                Field.Value = RR.Text.Trim : Field.F2 = F_Temp.Text.Trim
+                If Not IsNothing(T_Temp) Then T_Temp.Text = RR.Text.Trim : Field.T1 = T_Temp.Text.Trim
+                If Not IsNothing(T_Temp2) Then T_Temp2.Text = F_Temp.Text.Trim : Field.T2 = T_Temp2.Text.Trim
             End If
 
-            ff.Close()
+            ShowForm.Close()
         End If
     End Sub
     Sub RPT_CTRL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
