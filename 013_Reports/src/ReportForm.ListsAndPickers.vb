@@ -41,8 +41,7 @@ Partial Public Class RPT_CTRL
     End Sub
 
     Sub Temp_GridView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        Dim KEY_Press As Keys = e.KeyCode
-        If KEY_Press = Keys.Return Then DoubleClick_KeyPress(sender)
+        If e.KeyCode = Keys.Return Then DoubleClick_KeyPress(sender)
     End Sub
     Sub Temp_Form_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
         MyTextBox.Focus()
@@ -149,11 +148,10 @@ Partial Public Class RPT_CTRL
         MP.Dock = DockStyle.Fill
         MP.Width = 350
         MP.Height = 200
-        Dim eEE As MonthPicker = MP
 
-        ControlPanel.Controls.Add(eEE, 1, 1)
-        ControlPanel.Controls.SetChildIndex(eEE, 2)
-        AddHandler eEE.SelectedMonthChanged, AddressOf MP_SELECT
+        ControlPanel.Controls.Add(MP, 1, 1)
+        ControlPanel.Controls.SetChildIndex(MP, 2)
+        AddHandler MP.SelectedMonthChanged, AddressOf MP_SELECT
     End Sub
     Sub COMBO_DT_DROP_DOWN_CLOSED(sender As Object, e As EventArgs)
         Dim cb As ComboBox = TryCast(sender, ComboBox)
@@ -174,8 +172,7 @@ Partial Public Class RPT_CTRL
         ControlPanel.Controls(1).Text = MP_MONTH(MP) & "-" & (DirectCast(MP, MonthPicker)).SelectedYear.ToString
     End Sub
     Function MP_MONTH(MP As MonthPicker) As String
-        Dim MN As String = (DirectCast(MP, MonthPicker)).SelectedMonthName.ToString
-        Return MN
+        Return (DirectCast(MP, MonthPicker)).SelectedMonthName.ToString
     End Function
 
 End Class
