@@ -169,10 +169,10 @@ Partial Public Class RPT_CTRL
     Sub MP_SELECT(sender As Object, ByVal e As EventArgs)
         Dim MP As MonthPicker = TryCast(sender, MonthPicker)
         ' The text is the month name and the year joined by a hyphen.
-        ControlPanel.Controls(1).Text = MP_MONTH(MP) & "-" & (DirectCast(MP, MonthPicker)).SelectedYear.ToString
+        ControlPanel.Controls(1).Text = MP_MONTH(MP) & "-" & MP.SelectedYear.ToString
     End Sub
     Function MP_MONTH(MP As MonthPicker) As String
-        Return (DirectCast(MP, MonthPicker)).SelectedMonthName.ToString
+        Return MP.SelectedMonthName.ToString
     End Function
 
 End Class
