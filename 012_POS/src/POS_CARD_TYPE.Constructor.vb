@@ -5,7 +5,7 @@ Partial Public Class POS_CARD_TYPE
     Private Cond As Object()
     Private IsEnter As Boolean = False
     ' The grid columns the checks and the save read, as the GridHeader calls below make them.
-    Private ItemCol, ItemUomCol, PayItemCol, PayItemUomCol, CurCol, CurBaseCol, CurDeciCol, ImItemCol, ImItemUomCol, HIQty As DataGridViewColumn
+    Private ItemCol, ItemUomCol, PayItemCol, PayItemUomCol, CurCol, CurAmtCol, CurPointCol, ImItemCol, ImItemUomCol, ImPointCol As DataGridViewColumn
     ''' <summary>
     ''' Builds six adapters, one per table. The card type row is keyed by var_id, and the four item
     ''' tables are linked to it by var_typeid.
@@ -44,7 +44,7 @@ Partial Public Class POS_CARD_TYPE
         DGV_PC.IsNumberDoubleFormatIndex = {"N2", "N2"}
         DGV_PC.IsNumberDoubleIndex = {1, 2}
         DGV_PC.ShowButtonIndex = {0}
-        CurCol = DGV_PC.Columns("Currency Code") : CurBaseCol = DGV_PC.Columns("Amount") : CurDeciCol = DGV_PC.Columns("Point")
+        CurCol = DGV_PC.Columns("Currency Code") : CurAmtCol = DGV_PC.Columns("Amount") : CurPointCol = DGV_PC.Columns("Point")
 
         GridHeader(DGV_IPP, {"Item ID", "Item Name", "UOM Code", "Point"}, {15, 30, 15, 15})
         ' The single N2 format applies to column 3, Point, the only numeric column in this grid.
@@ -52,7 +52,7 @@ Partial Public Class POS_CARD_TYPE
         DGV_IPP.IsNumberDoubleIndex = {3}
         DGV_IPP.ShowButtonIndex = {0, 2}
         DGV_IPP.Columns("Item Name").ReadOnly = True
-        ImItemCol = DGV_IPP.Columns("Item ID") : ImItemUomCol = DGV_IPP.Columns("UOM Code") : HIQty = DGV_IPP.Columns("Point")
+        ImItemCol = DGV_IPP.Columns("Item ID") : ImItemUomCol = DGV_IPP.Columns("UOM Code") : ImPointCol = DGV_IPP.Columns("Point")
 
 
     End Sub

@@ -218,10 +218,10 @@ Partial Public Class POS_CARD_TYPE
 
             'CHECK NO CHIP VALUE
             mDgvCel = (From row As DataGridViewRow In DGV_PC.Rows _
-                                 Where Not row.IsNewRow AndAlso row.Cells(CurBaseCol.Name).Value <= 0 _
-                                 Select row.Cells(CurBaseCol.Name)).FirstOrDefault
+                                 Where Not row.IsNewRow AndAlso row.Cells(CurAmtCol.Name).Value <= 0 _
+                                 Select row.Cells(CurAmtCol.Name)).FirstOrDefault
 
-            ' A base value of zero or less is rejected. For example, 0 and -5 fail and 0.01
+            ' An amount of zero or less is rejected. For example, 0 and -5 fail and 0.01
             ' passes.
             If Not IsNothing(mDgvCel) Then
                 Loading_Message(MSG_TYPE.Warning_Msg, MSG_KEY.No_Chip_Value, {})
@@ -231,12 +231,12 @@ Partial Public Class POS_CARD_TYPE
                 Return True
             End If
 
-            ' Val turns a blank or non-numeric decimal cell into 0, so such a cell passes. Only
+            ' Val turns a blank or non-numeric point cell into 0, so such a cell passes. Only
             ' negative values are rejected. This reuses the No_Chip_Value message.
             mDgvCel = (From row As DataGridViewRow In DGV_PC.Rows _
                                 Where Not row.IsNewRow _
-                                 AndAlso Val(row.Cells(CurDeciCol.Name).Value) < 0 _
-                                 Select row.Cells(CurDeciCol.Name)).FirstOrDefault
+                                 AndAlso Val(row.Cells(CurPointCol.Name).Value) < 0 _
+                                 Select row.Cells(CurPointCol.Name)).FirstOrDefault
 
             If Not IsNothing(mDgvCel) Then
                 Loading_Message(MSG_TYPE.Warning_Msg, MSG_KEY.No_Chip_Value, {})
@@ -262,7 +262,7 @@ Partial Public Class POS_CARD_TYPE
         End If
 
         ' As in the discount and payment grids, every non-new row needs a known item, a known item/unit
-        ' pair and a quantity above zero.
+        ' pair and points above zero.
         If DGV_IPP.RowCount > 1 Then
             'HERE CHECK all item dgv
             Dim mTb As DataTable
@@ -309,10 +309,10 @@ Partial Public Class POS_CARD_TYPE
 
             'CHECK NO CHIP VALUE
             mDgvCel = (From row As DataGridViewRow In DGV_IPP.Rows _
-                                 Where Not row.IsNewRow AndAlso row.Cells(HIQty.Name).Value <= 0 _
-                                 Select row.Cells(HIQty.Name)).FirstOrDefault
+                                 Where Not row.IsNewRow AndAlso row.Cells(ImPointCol.Name).Value <= 0 _
+                                 Select row.Cells(ImPointCol.Name)).FirstOrDefault
 
-            ' A quantity of zero or less blocks the save, with the same message as a missing chip
+            ' Points of zero or less block the save, with the same message as a missing chip
             ' value.
             If Not IsNothing(mDgvCel) Then
                 Loading_Message(MSG_TYPE.Warning_Msg, MSG_KEY.No_Chip_Value, {})
