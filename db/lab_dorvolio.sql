@@ -5749,8 +5749,8 @@ DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
 -- Excel reports of the report selector that SYS_IE writes itself (005_ImportExport
--- ImportExportForm.3/.4): the profit and loss by class of a month (M005D012) and of a range of
--- months (M005D013), from the posted journal lines.
+-- ImportExportForm.ClassProfitLoss/.ClassProfitLossPeriod): the profit and loss by class of a
+-- month (M005D012) and of a range of months (M005D013), from the posted journal lines.
 -- ---------------------------------------------------------------------------------------------
 
 INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
@@ -10002,9 +10002,10 @@ DELIMITER ;
 
 
 -- ---------------------------------------------------------------------------------------------
--- Tax lists and returns of the report selector that SYS_IE writes (ImportExportForm.30-36): the
--- purchase and sale records (M007D001/M007D002) and the VAT return over its template (M007D006),
--- from the posted purchase and sales invoices of the month P1 (criterion MP_Month).
+-- Tax lists and returns of the report selector that SYS_IE writes (its tax report pieces in
+-- ImportExportForm): the purchase and sale records (M007D001/M007D002) and the VAT return over
+-- its template (M007D006), from the posted purchase and sales invoices of the month P1
+-- (criterion MP_Month).
 -- ---------------------------------------------------------------------------------------------
 
 INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
@@ -10421,11 +10422,11 @@ END$$
 DELIMITER ;
 
 -- ---------------------------------------------------------------------------------------------
--- Tax lists and returns of the report selector that SYS_IE writes (ImportExportForm.30-36), the
--- rest: the tax on salary list (M007D004) and return (M007D008), the prepayment on profit return
--- (M007D005) and the withholding tax return (M007D007). Criteria: P1 the month (MP_Month); the
--- returns' P2 (a check box, "0" or "1") asks the procedures for the return's F-columns, where the
--- lists (P2 not given) get their titled columns.
+-- Tax lists and returns of the report selector that SYS_IE writes (its tax report pieces in
+-- ImportExportForm), the rest: the tax on salary list (M007D004) and return (M007D008), the
+-- prepayment on profit return (M007D005) and the withholding tax return (M007D007). Criteria:
+-- P1 the month (MP_Month); the returns' P2 (a check box, "0" or "1") asks the procedures for the
+-- return's F-columns, where the lists (P2 not given) get their titled columns.
 -- ---------------------------------------------------------------------------------------------
 
 INSERT INTO `dorvolio_sys_per_rep` (`var_modid`, `var_group`, `var_name`, `var_desc`, `int_sortor`, `tin_exc`, `var_name_rep`, `var_sd1`, `var_sdso1`) VALUES
