@@ -60,7 +60,7 @@ Partial Public Class SYS_IE
                     ' IndexOf is zero-based, so the column gets +1 and the record gets +2. The
                     ' first data row is reported as record 2.
                     msg = {"The entry no: '", NullOK(dr_find("Entry No")), "' is already posted or deleted." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Entry No") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
@@ -68,21 +68,21 @@ Partial Public Class SYS_IE
                 dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .IsNotExcludedType).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The type: '", NullOK(dr_find("Type")), "' is not found." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Type") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
                 dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .VendorMissing).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The vendor id: '", NullOK(dr_find("Vendor ID")), "' is not found." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Vendor ID") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
                 dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .TermMissing).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The term: '", NullOK(dr_find("Term")), "' is not found in Sheet1." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Term") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
@@ -92,35 +92,35 @@ Partial Public Class SYS_IE
                 If Not IsNothing(dr_find) Then
                     ' The query above takes only rows with a class id, or all when ClassRequired.
                     msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet1." & vbNewLine & "- Column Number: ", .ExistingTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ExistingTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
                 dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .LocationMissing).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The location id: '", NullOK(dr_find("Location ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number : ", .ReceiptTable.Columns.IndexOf("Location ID") + 1 & vbNewLine & "- Record Number : ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
                 dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .ClassMissingForItem).Where(Function(dr) ClassRequired OrElse NullOK(dr("Class ID")).Trim <> "").Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The class id: '", NullOK(dr_find("Class ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number: ", .ReceiptTable.Columns.IndexOf("Class ID") + 1 & vbNewLine & "- Record Number: ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
                 dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .IsNewPurchaseItem).Select(Function(dr) dr).FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The item id: '", NullOK(dr_find("Item ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number : ", .ReceiptTable.Columns.IndexOf("Item ID") + 1 & vbNewLine & "- Record Number : ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
                 dr_find = .ReceiptTable.Rows.Cast(Of DataRow).Where(AddressOf .IsNewItemUom).Select(Function(dr) dr).Distinct.FirstOrDefault
                 If Not IsNothing(dr_find) Then
                     msg = {"The uom id: '", NullOK(dr_find("Uom ID")), "' is not found in Sheet2." & vbNewLine & "- Column Number : ", .ReceiptTable.Columns.IndexOf("Uom ID") + 1 & vbNewLine & "- Record Number : ", .ReceiptTable.Rows.IndexOf(dr_find) + 2}
-                    MsgBox(String.Concat(msg), 48, AppMsg)
+                    MsgBox(String.Concat(msg), MsgBoxStyle.Exclamation, AppMsg)
                     EndProcess()
                     Exit Sub
                 End If
@@ -192,7 +192,7 @@ Partial Public Class SYS_IE
             End With
         Catch ex As Exception
             EndProcess()
-            MsgBox("Error: " + ex.Message, 16, AppMsg)
+            MsgBox("Error: " + ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
     End Sub
 
