@@ -181,16 +181,16 @@ Partial Public Class SYS_IE
                                                                 y.SetAdded()
                                                             End Sub)
             IsUpdateDatabase = True
-            Dim chkd As MySqlCommandBuilder = Nothing
+            Dim builder As MySqlCommandBuilder = Nothing
             ' The command builder supplies the insert, update and delete commands that Update
             ' needs for this adapter, so it is created before each Update.
-            chkd = New MySqlCommandBuilder(_dataAdapters(0))
+            builder = New MySqlCommandBuilder(_dataAdapters(0))
             ' Headers are written first. The old detail lines of every collected entry number are
             ' then deleted, and only after that are the new lines saved, so the lines replace the
             ' old ones rather than adding to them.
             _dataAdapters(0).Update(ImportTable)
             DeleteTable("dorvolio_ar_quo_det", New Object() {"var_id", "IN", id.ToArray})
-            chkd = New MySqlCommandBuilder(_dataAdapters(1))
+            builder = New MySqlCommandBuilder(_dataAdapters(1))
             _dataAdapters(1).Update(FundsTable)
             Me.BeginInvoke(CType(Sub() System_Change(, "insert", FormName, True), UiCallback))
             CloseForm("import")

@@ -7,8 +7,8 @@ Partial Public Class SYS_IE
 
     Public Sub IMP_POS_CARD()
         Try
-            Dim s As New ImportContext17 With {.Owner = Me}
-            With s
+            Dim context As New ImportContext17 With {.Owner = Me}
+            With context
                 .Data = GetProcedure("GALLATIX_1", "P1", FormName.ToString)
                 ' Rows.Find needs a primary key, so each lookup table is keyed on its first
                 ' column. Table 3 is keyed on its first two columns.

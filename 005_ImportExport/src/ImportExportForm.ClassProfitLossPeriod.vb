@@ -8,8 +8,8 @@ Partial Public Class SYS_IE
     Sub EXP_RPT_M005D013_M1()
         Try
 
-            Dim thred As New ExportState
-            thred.obj = Me
+            Dim progress As New ExportState
+            progress.obj = Me
             ' + binds tighter than &, so 1 is added to RPT_NAME before it is joined into the
             ' procedure name.
             Dim _dsRPT As DataSet = CustomClass.CustomModule.GetProcedure("DORVOLIO_PRO_REP_RPT_" & RPT_ID & "_" & If(RPT_TYPE = 0, "M", "D") & "" & RPT_NAME + 1, RPT_PARAM)
@@ -281,15 +281,15 @@ Partial Public Class SYS_IE
             Next
             ' The loop below only drives the progress display, because the sheet is already
             ' complete. Value starts at 1 and is raised once per data row.
-            thred.RecordCount = _dsRPT.Tables(0).Rows.Count
-            thred.Value = 1
-            Me.BeginInvoke(New UiCallback(AddressOf thred.Excel))
+            progress.RecordCount = _dsRPT.Tables(0).Rows.Count
+            progress.Value = 1
+            Me.BeginInvoke(New UiCallback(AddressOf progress.Excel))
             For Each dr As DataRow In _dsRPT.Tables(0).Rows
 
                 ' BeginInvoke queues Display on the UI thread without waiting, so Display may see
                 ' a later Value than the one current here.
-                Me.BeginInvoke(New UiCallback(AddressOf thred.Display))
-                thred.Value += 1
+                Me.BeginInvoke(New UiCallback(AddressOf progress.Display))
+                progress.Value += 1
                 ' The short pause gives the UI thread time to process the queued updates.
                 Threading.Thread.Sleep(1)
             Next
@@ -300,7 +300,7 @@ Partial Public Class SYS_IE
             ' The file is saved before Compltet and CloseForm run. If the save fails, control goes
             ' to the Catch and CloseForm is skipped.
             pk.SaveAs(fi)
-            Me.BeginInvoke(New UiCallback(AddressOf thred.Compltet))
+            Me.BeginInvoke(New UiCallback(AddressOf progress.Compltet))
             CloseForm("export")
             End Using
         Catch ex As Exception

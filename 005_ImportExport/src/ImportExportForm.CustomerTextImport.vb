@@ -24,20 +24,20 @@ Partial Public Class SYS_IE
     ''' </summary>
     Sub IMP_MT_CUS_Text_File()
         Try
-            Dim f1 As New ImportBatch
-            f1.Form = Me
+            Dim batch As New ImportBatch
+            batch.Form = Me
 
-            f1.Data = GetProcedure("DORVOLIO_PRO_IMP_EXP_1", New Object() {"P1", FormName.ToString})
+            batch.Data = GetProcedure("DORVOLIO_PRO_IMP_EXP_1", New Object() {"P1", FormName.ToString})
             ' Rows.Find and keyed lookups need these primary keys. Table 1 is keyed on three
             ' columns and table 4 on two.
-            f1.Data.Tables(0).PrimaryKey = New DataColumn() {f1.Data.Tables(0).Columns(0)}
-            f1.Data.Tables(1).PrimaryKey = New DataColumn() {f1.Data.Tables(1).Columns(0), f1.Data.Tables(1).Columns(1), f1.Data.Tables(1).Columns(2)}
-            f1.Data.Tables(2).PrimaryKey = New DataColumn() {f1.Data.Tables(2).Columns(0)}
-            f1.Data.Tables(3).PrimaryKey = New DataColumn() {f1.Data.Tables(3).Columns(0)}
-            f1.Data.Tables(4).PrimaryKey = New DataColumn() {f1.Data.Tables(4).Columns(0), f1.Data.Tables(4).Columns(1)}
-            f1.Data.Tables(5).PrimaryKey = New DataColumn() {f1.Data.Tables(5).Columns(0)}
-            f1.Data.Tables(6).PrimaryKey = New DataColumn() {f1.Data.Tables(6).Columns(0)}
-            f1.Data.Tables(7).PrimaryKey = New DataColumn() {f1.Data.Tables(7).Columns(0)}
+            batch.Data.Tables(0).PrimaryKey = New DataColumn() {batch.Data.Tables(0).Columns(0)}
+            batch.Data.Tables(1).PrimaryKey = New DataColumn() {batch.Data.Tables(1).Columns(0), batch.Data.Tables(1).Columns(1), batch.Data.Tables(1).Columns(2)}
+            batch.Data.Tables(2).PrimaryKey = New DataColumn() {batch.Data.Tables(2).Columns(0)}
+            batch.Data.Tables(3).PrimaryKey = New DataColumn() {batch.Data.Tables(3).Columns(0)}
+            batch.Data.Tables(4).PrimaryKey = New DataColumn() {batch.Data.Tables(4).Columns(0), batch.Data.Tables(4).Columns(1)}
+            batch.Data.Tables(5).PrimaryKey = New DataColumn() {batch.Data.Tables(5).Columns(0)}
+            batch.Data.Tables(6).PrimaryKey = New DataColumn() {batch.Data.Tables(6).Columns(0)}
+            batch.Data.Tables(7).PrimaryKey = New DataColumn() {batch.Data.Tables(7).Columns(0)}
 
             Dim dt As DataTable
             ' Clone copies the schema without rows, so the new rows match the adapter's table
@@ -95,15 +95,15 @@ Partial Public Class SYS_IE
             End If
 
             ' Only the first duplicated name is reported.
-            f1.Source = (From r In dt.AsEnumerable
+            batch.Source = (From r In dt.AsEnumerable
                        Where Not IsDBNull(r("var_slnm"))
                        Group r By Name = New With {Key .ItemCode = r("var_slnm")} Into g = Group
                        Where g.Count > 1).FirstOrDefault
-            If Not IsNothing(f1.Source) Then
+            If Not IsNothing(batch.Source) Then
                 ' The last row with that name gives the line number shown.
                 row = (From r In dt.AsEnumerable
-                       Where f1.IsMatchingItemCode(r)).LastOrDefault
-                If ((MsgBox("The customer name: '" & f1.Source.Name.ItemCode & "' is already existed in line number: " & lineRefs(row) & vbCrLf & _
+                       Where batch.IsMatchingItemCode(r)).LastOrDefault
+                If ((MsgBox("The customer name: '" & batch.Source.Name.ItemCode & "' is already existed in line number: " & lineRefs(row) & vbCrLf & _
                             "Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, AppMsg)) = vbNo) Then
                     Me.EndProcess()
                     Exit Sub
@@ -111,7 +111,7 @@ Partial Public Class SYS_IE
             End If
 
             row = (From r In dt.AsEnumerable
-                   Where f1.IsCurrencyMissing(r)).FirstOrDefault
+                   Where batch.IsCurrencyMissing(r)).FirstOrDefault
             If Not IsNothing(row) Then
                 MsgBox("Invalid Currency Code: '" & row("var_cur") & "' in Line Number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()
@@ -119,7 +119,7 @@ Partial Public Class SYS_IE
             End If
 
             row = (From r In dt.AsEnumerable
-                   Where f1.IsPriceCodeMissing(r)).FirstOrDefault
+                   Where batch.IsPriceCodeMissing(r)).FirstOrDefault
             If Not IsNothing(row) Then
                 MsgBox("Invalid Price Code: '" & row("var_pricecode") & "' in Line Number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()
@@ -127,16 +127,16 @@ Partial Public Class SYS_IE
             End If
 
             row = (From r In dt.AsEnumerable
-                   Where f1.IsGroupIdMissing(r)).FirstOrDefault
+                   Where batch.IsGroupIdMissing(r)).FirstOrDefault
             If Not IsNothing(row) Then
                 MsgBox("Invalid Customer Group Code: '" & row("var_groupid") & "' in Line Number: " & lineRefs(row), MsgBoxStyle.Exclamation, AppMsg)
                 Me.EndProcess()
                 Exit Sub
             End If
 
-            f1.TotalCount = dt.Rows.Count
-            f1.CurrentIndex = 1
-            BeginInvoke(New UiCallback(AddressOf f1.ResetProgress))
+            batch.TotalCount = dt.Rows.Count
+            batch.CurrentIndex = 1
+            BeginInvoke(New UiCallback(AddressOf batch.ResetProgress))
 
             ' Rows must start Unchanged here, because SetAdded and SetModified only work on
             ' Unchanged rows. Any row left Unchanged is skipped by the adapter Update.
@@ -144,14 +144,14 @@ Partial Public Class SYS_IE
 
             For Each r As DataRow In dt.Rows
 
-                BeginInvoke(New UiCallback(AddressOf f1.UpdateProgress))
+                BeginInvoke(New UiCallback(AddressOf batch.UpdateProgress))
 
-                f1.CurrentIndex += 1
+                batch.CurrentIndex += 1
 
                 If UpdateModeRadio.Checked Then
                     ' The key in column 0 is looked up in the customer set that the procedure
                     ' returned, using the primary key set above.
-                    If Not IsNothing(f1.Data.Tables(0).Rows.Find(r(0))) Then
+                    If Not IsNothing(batch.Data.Tables(0).Rows.Find(r(0))) Then
                         r.SetModified()
                     Else
                         r.SetAdded()
@@ -159,7 +159,7 @@ Partial Public Class SYS_IE
                 Else
                     ' In add mode, rows whose key already exists stay Unchanged, so existing
                     ' customers are not overwritten.
-                    If IsNothing(f1.Data.Tables(0).Rows.Find(r(0))) Then r.SetAdded()
+                    If IsNothing(batch.Data.Tables(0).Rows.Find(r(0))) Then r.SetAdded()
                 End If
 
                 Threading.Thread.Sleep(1)
@@ -173,7 +173,7 @@ Partial Public Class SYS_IE
 
             _dataAdapters(0).Update(dt)
 
-            BeginInvoke(New UiCallback(AddressOf f1.MarkProgressComplete))
+            BeginInvoke(New UiCallback(AddressOf batch.MarkProgressComplete))
             CloseForm("import")
 
         Catch ex As Exception

@@ -30,11 +30,11 @@ Partial Public Class SYS_IE
             ' Selects the detail lines whose "Entry No" matches this header. With no matches,
             ' every sum is 0 and no detail rows are added.
             Dim lst As List(Of DataRow) = (From r1 As DataRow In ReceiptTable.Rows Where NullOK(r1("Entry No")) = NullOK(r("Entry No"))).ToList
-            ' lr2 picks the line that absorbs the VAT remainder and lr3 the WHT remainder.
-            ' When one is Nothing, every line gets zero of that tax, even though the header
-            ' totals are still computed.
-            Dim lr2 As DataRow = lst.Where(AddressOf pq).LastOrDefault
-            Dim lr3 As DataRow = lst.Where(AddressOf pr).LastOrDefault
+            ' vatRestLine picks the line that absorbs the VAT remainder and whtRestLine the WHT
+            ' remainder. When one is Nothing, every line gets zero of that tax, even though the
+            ' header totals are still computed.
+            Dim vatRestLine As DataRow = lst.Where(AddressOf pq).LastOrDefault
+            Dim whtRestLine As DataRow = lst.Where(AddressOf pr).LastOrDefault
             ' Home-currency values are entry-currency values multiplied by this rate. For
             ' example, a discount of 10 at a rate of 4000 becomes 40000.
             Dim exc_rat As Double = ToDoubleNoRound(r("Exchange Rate"))
@@ -111,13 +111,13 @@ Partial Public Class SYS_IE
                                 disc_per = ToDouble(r1("Discount %"), P_DEC_PER_SYS)
                                 discount = ToDouble(r1("Discount $"), InterestAmount)
 
-                                If Not IsNothing(lr2) And ToBoolean(r1("VAT (0 OR 1)")) Then
-                                    ' Lines other than lr2 take rate × grand_total and reduce
-                                    ' vat_tot. The lr2 line takes whatever is left, and its
-                                    ' rate is worked back from that. Example: vat_tot 21 and a
-                                    ' first line of 100 at 7% gives 7, leaving 14 for the lr2
-                                    ' line.
-                                    If lst.IndexOf(r1) = lst.IndexOf(lr2) Then
+                                If Not IsNothing(vatRestLine) And ToBoolean(r1("VAT (0 OR 1)")) Then
+                                    ' Lines other than vatRestLine take rate × grand_total and
+                                    ' reduce vat_tot. The vatRestLine line takes whatever is left,
+                                    ' and its rate is worked back from that. Example: vat_tot 21 and
+                                    ' a first line of 100 at 7% gives 7, leaving 14 for the
+                                    ' vatRestLine line.
+                                    If lst.IndexOf(r1) = lst.IndexOf(vatRestLine) Then
                                         vat_r = ToDouble(vat_tot * 100 / grand_total, P_DEC_PER_SYS)
                                         vat = vat_tot
                                     Else
@@ -130,8 +130,8 @@ Partial Public Class SYS_IE
                                     vat = 0
                                 End If
 
-                                If Not IsNothing(lr3) And ToBoolean(r1("WHT (0 OR 1)")) Then
-                                    If lst.IndexOf(r1) = lst.IndexOf(lr3) Then
+                                If Not IsNothing(whtRestLine) And ToBoolean(r1("WHT (0 OR 1)")) Then
+                                    If lst.IndexOf(r1) = lst.IndexOf(whtRestLine) Then
                                         wht_r = ToDouble(wht_tot * 100 / grand_total, P_DEC_PER_SYS)
                                         wht = wht_tot
                                     Else

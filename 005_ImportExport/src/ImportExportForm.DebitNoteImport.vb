@@ -132,8 +132,8 @@ Partial Public Class SYS_IE
                 ' SetAdded and SetModified throw unless a row is Unchanged, so every row is reset
                 ' first. Rows left unmarked stay Unchanged and the adapter skips them.
                 .EntryTable.AcceptChanges()
-                Dim tmp_1 As Integer = 0
-                Dim tmp_var_id As New List(Of Object)
+                Dim addedCount As Integer = 0
+                Dim replacedIds As New List(Of Object)
                 Dim rowState As ImportContext9.ProgressRowState = Nothing
                 For Each row As DataRow In .EntryTable.Rows
                     ' Each queued progress callback gets its own state object. A shared one could
@@ -150,16 +150,16 @@ Partial Public Class SYS_IE
                             rowState.Row.SetModified()
                         Else ' if record not exist in system, then insert
                             rowState.Row.SetAdded()
-                            tmp_1 += 1
+                            addedCount += 1
                         End If
-                        tmp_var_id.Add(rowState.Row("var_id"))
+                        replacedIds.Add(rowState.Row("var_id"))
                     Else
                         ' In insert mode, an entry already Open stays Unchanged and is not
                         ' written. Its sheet lines are passed to RemoveRow.
                         If IsNothing(.ImportDataSet.Tables(0).Rows.Find({rowState.Row("var_id"), "Open"})) Then ' if open status record not exist in system, then insert
                             rowState.Row.SetAdded()
-                            tmp_var_id.Add(rowState.Row("var_id"))
-                            tmp_1 += 1
+                            replacedIds.Add(rowState.Row("var_id"))
+                            addedCount += 1
                         Else
                             ' ToList takes the matches first, so the table can change while
                             ' RemoveRow runs.
@@ -183,7 +183,7 @@ Partial Public Class SYS_IE
                 _dataAdapters(0).Update(.EntryTable)
                 ' Old lines are deleted after the headers are written and before new lines are
                 ' written. Swapping the last two steps would delete the lines just inserted.
-                DeleteTable("dorvolio_ap_dn_det", "var_id", "IN", tmp_var_id.ToArray)
+                DeleteTable("dorvolio_ap_dn_det", "var_id", "IN", replacedIds.ToArray)
 
                 Cb = New MySqlCommandBuilder(_dataAdapters(1))
                 _dataAdapters(1).Update(.DetailTable)

@@ -91,15 +91,15 @@ Partial Public Class SYS_IE
             End If
 
             'GET DUPLICATED NAME
-            Dim obj = (From r As DataRow In Dt.Rows
+            Dim duplicateName = (From r As DataRow In Dt.Rows
                        Where r(0).ToString <> String.Empty
                        Group r By Name = New With {Key .ItemCode = r(0)} Into g = Group
                        Where g.Count > 1).FirstOrDefault
-            If Not IsNothing(obj) Then
+            If Not IsNothing(duplicateName) Then
                 ' Duplicate check only reports the first repeated name, at its last occurrence.
                 ' Answering Yes imports every copy.
-                dr = (From r As DataRow In Dt.Rows Where r(0) = obj.Name.ItemCode Select r).LastOrDefault
-                If MsgBox("The name: '" & obj.Name.ItemCode & "' is already existed in line number: " & Dt.Rows.IndexOf(dr) + 2 & vbCrLf &
+                dr = (From r As DataRow In Dt.Rows Where r(0) = duplicateName.Name.ItemCode Select r).LastOrDefault
+                If MsgBox("The name: '" & duplicateName.Name.ItemCode & "' is already existed in line number: " & Dt.Rows.IndexOf(dr) + 2 & vbCrLf &
                           "Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, AppMsg) = MsgBoxResult.No Then EndProcess() : Exit Sub
             End If
 
@@ -161,13 +161,13 @@ Partial Public Class SYS_IE
             End If
 
             'GET DUPLICATED NAME
-            Dim obj = (From r As DataRow In Dt.Rows
+            Dim duplicateName = (From r As DataRow In Dt.Rows
                        Where r(0).ToString <> String.Empty
                        Group r By Name = New With {Key .ItemCode = r(0)} Into g = Group
                        Where g.Count > 1).FirstOrDefault
-            If Not IsNothing(obj) Then
-                dr = (From r As DataRow In Dt.Rows Where r(0) = obj.Name.ItemCode Select r).LastOrDefault
-                If MsgBox("The vendor group name: '" & obj.Name.ItemCode & "' is already existed in line number: " & Dt.Rows.IndexOf(dr) + 2 & vbCrLf &
+            If Not IsNothing(duplicateName) Then
+                dr = (From r As DataRow In Dt.Rows Where r(0) = duplicateName.Name.ItemCode Select r).LastOrDefault
+                If MsgBox("The vendor group name: '" & duplicateName.Name.ItemCode & "' is already existed in line number: " & Dt.Rows.IndexOf(dr) + 2 & vbCrLf &
                           "Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, AppMsg) = MsgBoxResult.No Then EndProcess() : Exit Sub
             End If
 
@@ -232,13 +232,13 @@ Partial Public Class SYS_IE
             End If
 
             'GET DUPLICATED NAME
-            Dim obj = (From r As DataRow In Dt.Rows
+            Dim duplicateName = (From r As DataRow In Dt.Rows
                        Where r(0).ToString <> String.Empty
                        Group r By Name = New With {Key .ItemCode = r(0)} Into g = Group
                        Where g.Count > 1).FirstOrDefault
-            If Not IsNothing(obj) Then
-                dr = (From r As DataRow In Dt.Rows Where r(0) = obj.Name.ItemCode Select r).LastOrDefault
-                If MsgBox("The customer group name: '" & obj.Name.ItemCode & "' is already existed in line number: " & Dt.Rows.IndexOf(dr) + 2 & vbCrLf &
+            If Not IsNothing(duplicateName) Then
+                dr = (From r As DataRow In Dt.Rows Where r(0) = duplicateName.Name.ItemCode Select r).LastOrDefault
+                If MsgBox("The customer group name: '" & duplicateName.Name.ItemCode & "' is already existed in line number: " & Dt.Rows.IndexOf(dr) + 2 & vbCrLf &
                           "Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, AppMsg) = MsgBoxResult.No Then EndProcess() : Exit Sub
             End If
 

@@ -60,8 +60,8 @@ Partial Public Class SYS_IE
         End Function
 
         Public Function IsDuplicateByCodeAndId(ByVal r As DataRow) As Boolean
-            Dim c As New ItemCodeFilter
-            With c
+            Dim filter As New ItemCodeFilter
+            With filter
                 .ItemCode = NullOK(r("Item Code")).ToUpper()
                 .ItemId = NullOK(r("Item ID")).ToUpper()
                 ' When the ID is already known, a code only counts as a duplicate if another ID
@@ -84,8 +84,8 @@ Partial Public Class SYS_IE
         End Function
 
         Public Function IsDuplicateByBarcodeAndId(ByVal r As DataRow) As Boolean
-            Dim b As New BarcodeFilter
-            With b
+            Dim filter As New BarcodeFilter
+            With filter
                 .Barcode = NullOK(r("Barcode")).ToUpper()
                 .BarcodeItemId = NullOK(r("Item ID")).ToUpper()
 

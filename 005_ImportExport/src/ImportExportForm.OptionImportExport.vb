@@ -217,8 +217,8 @@ Partial Public Class SYS_IE
                 FilePath = ofd.FileName
                 If System.IO.File.Exists(FilePath) Then
                     If MsgBox("File name has already been exist." & vbNewLine & "Do you want to replace from the existing file?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, AppMsg) = vbYes Then
-                        Dim ls As New IO.FileStream(FilePath, IO.FileMode.Open)
-                        ls.Close()
+                        Dim stream As New IO.FileStream(FilePath, IO.FileMode.Open)
+                        stream.Close()
                         System.IO.File.Delete(FilePath)
                     Else
                         Exit Sub

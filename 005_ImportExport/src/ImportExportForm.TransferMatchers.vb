@@ -195,13 +195,13 @@ Partial Public Class SYS_IE
         Public Function HasCurrencyMismatch(r As DataRow) As Boolean
             Dim checker As New AccountCurrencyChecker()
             checker.Entry = r
-            Dim ra As DataRow = Me.TransactionLines.Rows.Cast(Of DataRow).Where(New Func(Of DataRow, Boolean)(AddressOf checker.IsSameEntryNo)).FirstOrDefault
-            If Not IsNothing(ra) Then
+            Dim entryLine As DataRow = Me.TransactionLines.Rows.Cast(Of DataRow).Where(New Func(Of DataRow, Boolean)(AddressOf checker.IsSameEntryNo)).FirstOrDefault
+            If Not IsNothing(entryLine) Then
                 Dim r1 As DataRow = LookupData.Tables(2).Rows.Find(checker.Entry.Item("Account ID"))
                 ' A mismatch needs the account currency to differ from both the line's currency
                 ' and the base currency. Only the two row values are upper-cased, so BaseCurrency
                 ' must already be upper case.
-                Return Not (CustomModule.NullOK(r1.Item("var_cur")).ToUpper = CustomModule.NullOK(ra.Item("Currency ID")).ToUpper) And
+                Return Not (CustomModule.NullOK(r1.Item("var_cur")).ToUpper = CustomModule.NullOK(entryLine.Item("Currency ID")).ToUpper) And
                                 Not (CustomModule.NullOK(r1.Item("var_cur")).ToUpper = BaseCurrency)
             Else
                 Return False

@@ -107,19 +107,19 @@ Partial Public Class SYS_IE_ITE
     ''' and it is checked only when all the others are.
     ''' </summary>
     Sub MyCheckedListBoxMouseUpAndDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles K_LIST.MouseUp, K_LIST.MouseDown
-        Dim ck As Boolean
-        Dim e1 As Integer
+        Dim isAllChecked As Boolean
+        Dim lastIndex As Integer
         Dim LB = TryCast(sender, CheckedListBox)
-        e1 = LB.Items.Count - 1
+        lastIndex = LB.Items.Count - 1
         If LB.SelectedIndex = 0 Then
             If LB.Items(0) = "All" Then
-                ck = LB.GetItemChecked(0)
-                If ck Then
-                    For i = 1 To e1
+                isAllChecked = LB.GetItemChecked(0)
+                If isAllChecked Then
+                    For i = 1 To lastIndex
                         LB.SetItemChecked(i, True)
                     Next
                 Else
-                    For i = 1 To e1
+                    For i = 1 To lastIndex
                         LB.SetItemChecked(i, False)
                     Next
                 End If
@@ -129,11 +129,11 @@ Partial Public Class SYS_IE_ITE
                 Dim Count As Integer = LB.CheckedIndices.Count
                 If LB.GetItemChecked(0) Then
                     ' Leaving out "All" itself means the count compares only real items. For
-                    ' example, with All plus 4 items checked, Count becomes 4, which equals e1 =
-                    ' 4.
+                    ' example, with All plus 4 items checked, Count becomes 4, which equals
+                    ' lastIndex = 4.
                     Count -= 1
                 End If
-                If Count = e1 Then
+                If Count = lastIndex Then
                     LB.SetItemChecked(0, True)
                 Else
                     LB.SetItemChecked(0, False)
