@@ -45,7 +45,7 @@ Partial Public Class SYS_IE
             If Not IsNothing(dr) Then
                 ' IndexOf is zero-based and the sheet has one header row. A row at index 2 is
                 ' reported as record 4, and columns as index + 1.
-                MsgBox("The entry no: '" & CStr(NullOK(dr("Entry No"))) & "' is already posted or deleted." & vbCrLf &
+                MsgBox("The entry no: '" & NullOK(dr("Entry No")) & "' is already posted or deleted." & vbCrLf &
                        "- Column Number: " & TransactionLines.Columns.IndexOf("Entry No") + 1 & vbCrLf &
                        "- Record Number: " & TransactionLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
                 EndProcess()
@@ -61,7 +61,7 @@ Partial Public Class SYS_IE
             ' - Validate The Source Column
             dr = (From x As DataRow In TransactionLines.Rows Where ValidateSource(x) = False Select x).FirstOrDefault
             If Not IsNothing(dr) Then
-                MsgBox("The source: '" & CStr(NullOK(dr("Source"))) & "' is not found." & vbCrLf &
+                MsgBox("The source: '" & NullOK(dr("Source")) & "' is not found." & vbCrLf &
                        "- Column Number: " & TransactionLines.Columns.IndexOf("Source") + 1 & vbCrLf &
                        "- Record Number: " & TransactionLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
                 EndProcess()
@@ -72,7 +72,7 @@ Partial Public Class SYS_IE
             '   In the Excel Sheet
             dr = (From x As DataRow In TransactionLines.Rows Where ValidateCurrency(x) = False Select x).FirstOrDefault
             If Not IsNothing(dr) Then
-                MsgBox("The currency id: '" & CStr(NullOK(dr("Currency ID"))) & "' is not found in Sheet1." & vbCrLf &
+                MsgBox("The currency id: '" & NullOK(dr("Currency ID")) & "' is not found in Sheet1." & vbCrLf &
                        "- Column Number : " & TransactionLines.Columns.IndexOf("Currency ID") + 1 & vbCrLf &
                        "- Record Number : " & TransactionLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
                 EndProcess()
@@ -83,7 +83,7 @@ Partial Public Class SYS_IE
             '   In the Account Sheet
             dr = (From x As DataRow In ItemLines.Rows Where ValidateCurrency(x) = False Select x).FirstOrDefault()
             If Not IsNothing(dr) Then
-                MsgBox("The account id: '" & CStr(NullOK(dr("Account ID"))) & "' is not found in Sheet2." & vbCrLf &
+                MsgBox("The account id: '" & NullOK(dr("Account ID")) & "' is not found in Sheet2." & vbCrLf &
                        "- Column Number : " & ItemLines.Columns.IndexOf("Account ID") + 1 & vbCrLf &
                        "- Record Number : " & ItemLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
                 EndProcess()
@@ -95,7 +95,7 @@ Partial Public Class SYS_IE
             Dim OneFrgCurrencyInSheet2 = Function(x As DataRow) ItemLines.Rows.Cast(Of DataRow).Where(Function(y) NullOK(y("Entry No")) = NullOK(x("Entry No"))).Select(Function(y) NullOK(If(LookupData.Tables(2).Rows.Find(y("Account ID")), LookupData.Tables(2).NewRow)("var_cur")).ToUpper).Where(Function(c) c <> "" AndAlso c <> BaseCurrency).Distinct.Count > 1
             dr = (From x As DataRow In LookupData.Tables(3).Rows Where ValidateVar(x)).FirstOrDefault
             If Not IsNothing(dr) Then
-                BaseCurrency = CStr(NullOK(dr("var_id"))).ToUpper
+                BaseCurrency = NullOK(dr("var_id")).ToUpper
                 Dim drRate = LookupData.Tables(4).Rows.Find(dr("var_id"))
                 ' The default of 2 is replaced by int_amt of the base currency's row in table 4,
                 ' when one is found.
@@ -108,7 +108,7 @@ Partial Public Class SYS_IE
             dr = (From x As DataRow In ItemLines.Rows Where OneFrgCurrencyInSheet2(x) Select x).FirstOrDefault
             If Not IsNothing(dr) Then
                 MsgBox("Only one foreign currency is allowed per journal entry." & vbCrLf &
-                       "The journal entry '" & CStr(NullOK(dr("Entry No"))) & "' have more than one currency in Sheet2." & vbCrLf &
+                       "The journal entry '" & NullOK(dr("Entry No")) & "' have more than one currency in Sheet2." & vbCrLf &
                        "- Column Number : " & ItemLines.Columns.IndexOf("Account ID") + 1 & vbCrLf &
                        "- Record Number : " & ItemLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
                 EndProcess()
@@ -121,7 +121,7 @@ Partial Public Class SYS_IE
             dr = (From x As DataRow In ItemLines.Rows Where ValidateClsID(x) AndAlso (ClassRequired OrElse NullOK(x("Class ID")).Trim <> "") Select x).FirstOrDefault
             If Not IsNothing(dr) Then
                 ' The query above takes only rows with a class id, or all when ClassRequired.
-                MsgBox("The class id: '" & CStr(NullOK(dr("Class ID"))) & "' is not found in Sheet2." & vbCrLf &
+                MsgBox("The class id: '" & NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbCrLf &
                        "- Column Number: " & ItemLines.Columns.IndexOf("Class ID") + 1 & vbCrLf &
                        "- Record Number: " & ItemLines.Rows.IndexOf(dr) + 2, vbExclamation + vbOKOnly, AppMsg)
                 EndProcess()

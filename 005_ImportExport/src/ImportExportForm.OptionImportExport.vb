@@ -142,7 +142,7 @@ Partial Public Class SYS_IE
             End If
             ExistingTable.Rows.Cast(Of DataRow).ToList.ForEach(Sub(s2)
                                                                    If (Not IsDBNull(s2.Item(0))) Then
-                                                                       If (_dataSet.Tables(1).Rows.Find(CInt(CInt(s2.Item(0)) * 1000 + CInt(s2.Item(1))))) Is Nothing Then
+                                                                       If (_dataSet.Tables(1).Rows.Find(CInt(s2.Item(0)) * 1000 + CInt(s2.Item(1)))) Is Nothing Then
                                                                        End If
                                                                    End If
                                                                End Sub)
