@@ -151,9 +151,7 @@ Partial Public Class SYS_IE
 
                 ' This is the same test as ItemFilter and ItemUomFilter: only "General Item Sale"
                 ' rows of this entry match.
-                Dim result As Boolean = NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "General Item Sale"
-
-                Return result
+                Return NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "General Item Sale"
             End Function
 
         End Class
@@ -172,9 +170,7 @@ Partial Public Class SYS_IE
             Public Function MatchesGlAccount(r1 As DataRow) As Boolean
 
                 ' Only "Apply to GL Account" rows of this entry match.
-                Dim result As Boolean = NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "Apply to GL Account"
-
-                Return result
+                Return NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "Apply to GL Account"
             End Function
 
         End Class
@@ -192,9 +188,7 @@ Partial Public Class SYS_IE
 
             Public Function MatchesSaleItemRow(r1 As DataRow) As Boolean
 
-                Dim result As Boolean = NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "General Item Sale"
-
-                Return result
+                Return NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "General Item Sale"
             End Function
 
         End Class
@@ -212,9 +206,7 @@ Partial Public Class SYS_IE
 
             Public Function MatchesSaleItemEntry(r1 As DataRow) As Boolean
 
-                Dim result As Boolean = NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "General Item Sale"
-
-                Return result
+                Return NullOK(r1("Entry No")) = NullOK(EntryRow("Entry No")) And NullOK(r1("Type")) = "General Item Sale"
             End Function
 
         End Class
@@ -419,39 +411,29 @@ Partial Public Class SYS_IE
         Public Function IsTypeAllowed(r As DataRow) As Boolean
 
             ' ExcludedTypes must be assigned before this runs.
-            Dim result = Not ExcludedTypes.Contains(NullOK(r("Type")))
-
-            Return result
+            Return Not ExcludedTypes.Contains(NullOK(r("Type")))
         End Function
 
         Public Function IsCustomerMissing(r As DataRow) As Boolean
 
             ' Find throws unless the looked-up table has a primary key; the same applies to the
             ' checks below.
-            Dim result = IsNothing(Database.Tables(1).Rows.Find(r("Customer ID")))
-
-            Return result
+            Return IsNothing(Database.Tables(1).Rows.Find(r("Customer ID")))
         End Function
 
         Public Function IsEmployeeMissing(r As DataRow) As Boolean
 
-            Dim result = IsNothing(Database.Tables(10).Rows.Find(r("Employee ID")))
-
-            Return result
+            Return IsNothing(Database.Tables(10).Rows.Find(r("Employee ID")))
         End Function
 
         Public Function IsPriceCodeMissing(r As DataRow) As Boolean
 
-            Dim result = IsNothing(Database.Tables(11).Rows.Find(r("Price Code")))
-
-            Return result
+            Return IsNothing(Database.Tables(11).Rows.Find(r("Price Code")))
         End Function
 
         Public Function IsClassMissing(r As DataRow) As Boolean
 
-            Dim result = IsNothing(Database.Tables(2).Rows.Find(r("Class ID")))
-
-            Return result
+            Return IsNothing(Database.Tables(2).Rows.Find(r("Class ID")))
         End Function
 
         Public Function IsTermMissing(r As DataRow) As Boolean

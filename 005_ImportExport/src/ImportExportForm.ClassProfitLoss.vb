@@ -353,8 +353,7 @@ Partial Public Class SYS_IE
             wsc2.Cells.AutoFitColumns()
 
             ' Save the new workbook.
-            Dim objFI As FileInfo = New FileInfo(FilePath)
-            NewPkg.SaveAs(objFI)
+            NewPkg.SaveAs(New FileInfo(FilePath))
             End Using
             ' The finish call is queued only after SaveAs returns. A failed save goes to the Catch
             ' block instead.

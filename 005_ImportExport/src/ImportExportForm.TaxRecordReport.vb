@@ -571,8 +571,7 @@ Partial Public Class SYS_IE
             End If
         Next
         ' The workbook is saved to FilePath only after every table has been written.
-        Dim newFile As New FileInfo(FilePath)
-        pk.SaveAs(newFile)
+        pk.SaveAs(New FileInfo(FilePath))
         End Using
         BeginInvoke(UpdMarq, "Report is completing...")
         ' The export form is closed before the saved file is opened.

@@ -185,17 +185,15 @@ Partial Public Class SYS_IE_ITE
                     '#End Region
                     '#Region "Check Account"
                     .FirstInvalidColumn = "" : .Account1Name = "AC1" : .Account2Name = "AC2" : .Account3Name = "AC3" : .Account4Name = "AC4" : .Account5Name = "AC5"
-                    Dim dr2 = .Data.Tables(7).Rows.Cast(Of DataRow).ToList
-                    dr2.ForEach(AddressOf ImportData.ReadAccountName)
+                    .Data.Tables(7).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportData.ReadAccountName)
                     .PendingRow = dt.Rows.Cast(Of DataRow).Where(AddressOf ImportData.FindMissingAccount).Select(Function(row) row).FirstOrDefault
                     If IsNothing(.PendingRow) = False Then
                         MsgBox("Invalid " & .FirstInvalidColumn & " Account ID: '" & .PendingRow(.FirstInvalidColumn) & "' in Line Number: " & dt.Rows.IndexOf(ImportData.PendingRow) + 2, vbExclamation, AppMsg) : EndProcess() : Exit Sub
                     End If
                     '#End Region
-                    Dim dr3 = dt.Rows.Cast(Of DataRow).ToList
                     ' Walks every sheet row, not only the new-item rows in dr, to fill the form's
                     ' tables.
-                    dr3.ForEach(AddressOf ImportData.ImportItemRow)
+                    dt.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportData.ImportItemRow)
 
                     ' Counting starts at 1 while the total is the number of rows in table 0.
                     .ProcessedCount = 1
@@ -210,14 +208,11 @@ Partial Public Class SYS_IE_ITE
                     Data.Tables(0).AcceptChanges()
                     ' The rows are copied to a list first, so the pass does not enumerate the live
                     ' collection while it changes row states.
-                    Dim dr4 = Data.Tables(0).Rows.Cast(Of DataRow).ToList
-                    dr4.ForEach(AddressOf ImportData.ImportItemRow2)
+                    Data.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportData.ImportItemRow2)
                     Data.Tables(1).AcceptChanges()
-                    Dim dr5 = Data.Tables(1).Rows.Cast(Of DataRow).ToList
-                    dr5.ForEach(AddressOf ImportData.ImportVariantRow)
+                    Data.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportData.ImportVariantRow)
                     Data.Tables(2).AcceptChanges()
-                    Dim dr6 = Data.Tables(2).Rows.Cast(Of DataRow).ToList
-                    dr6.ForEach(AddressOf ImportData.ImportPriceRow)
+                    Data.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportData.ImportPriceRow)
                     ' Set before the first Update, so it is already true if a write throws into
                     ' the Catch.
                     IsUpdateDatabase = True
@@ -287,7 +282,7 @@ Partial Public Class SYS_IE_ITE
                     Me.BeginInvoke(New UiCallback(AddressOf .ResetProgress))
                     ' Same pattern as the item section. Only rows that ImportConversionRow marks
                     ' after AcceptChanges are written.
-                    Data.Tables(1).AcceptChanges() : Dim Dr2 = Data.Tables(1).Rows.Cast(Of DataRow).ToList : Dr2.ForEach(AddressOf .ImportConversionRow)
+                    Data.Tables(1).AcceptChanges() : Data.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .ImportConversionRow)
                     IsUpdateDatabase = True
                     Dim Builder = New MySqlCommandBuilder(Adapters(3))
                     Adapters(3).Update(Data.Tables(1))
@@ -337,7 +332,7 @@ Partial Public Class SYS_IE_ITE
                     .TotalCount = Data.Tables(4).Rows.Count
                     .ProcessedCount = 1
                     Me.BeginInvoke(New UiCallback(AddressOf .ResetProgress))
-                    Data.Tables(4).AcceptChanges() : Dim Dr2 = Data.Tables(4).Rows.Cast(Of DataRow).ToList : Dr2.ForEach(AddressOf .ProcessVariantRow)
+                    Data.Tables(4).AcceptChanges() : Data.Tables(4).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .ProcessVariantRow)
                     IsUpdateDatabase = True
                     Dim Builder = New MySqlCommandBuilder(Adapters(4))
                     Adapters(4).Update(Data.Tables(4))
@@ -400,7 +395,7 @@ Partial Public Class SYS_IE_ITE
                     .TotalRecords = Data.Tables(5).Rows.Count
                     .ProcessedCount = 1
                     Me.BeginInvoke(New UiCallback(AddressOf .ResetProgress))
-                    Data.Tables(5).AcceptChanges() : Dim Dr3 = Data.Tables(5).Rows.Cast(Of DataRow).ToList : Dr3.ForEach(AddressOf .ProcessPriceRow)
+                    Data.Tables(5).AcceptChanges() : Data.Tables(5).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .ProcessPriceRow)
                     IsUpdateDatabase = True
                     Dim Builder = New MySqlCommandBuilder(Adapters(5))
                     Adapters(5).Update(Data.Tables(5))
@@ -435,7 +430,7 @@ Partial Public Class SYS_IE_ITE
                     .TotalRecords = Data.Tables(7).Rows.Count
                     .ProcessedCount = 1
                     Me.BeginInvoke(New UiCallback(AddressOf .ResetProgress))
-                    Data.Tables(7).AcceptChanges() : Dim Dr3 = Data.Tables(7).Rows.Cast(Of DataRow).ToList : Dr3.ForEach(AddressOf .ImportUomRow)
+                    Data.Tables(7).AcceptChanges() : Data.Tables(7).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .ImportUomRow)
                     IsUpdateDatabase = True
                     Dim Builder = New MySqlCommandBuilder(Adapters(7))
                     Adapters(7).Update(Data.Tables(7))

@@ -145,9 +145,8 @@ Partial Public Class SYS_IE_ITE
                 ws.Cells.AutoFitColumns()
             Next
 
-            Dim sFile As New FileInfo(FilePath)
             ' The workbook reaches disk only here, after every result set has been added.
-            pkg.SaveAs(sFile)
+            pkg.SaveAs(New FileInfo(FilePath))
             End Using
 
             Me.BeginInvoke(Sub()
