@@ -63,71 +63,71 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
 
-            Dim DxExitOrder As DataRow
+            Dim InvalidRow As DataRow
 
             '#################################### Check Data ####################################
 
             ' Check Entry No
-            DxExitOrder = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
                 Where(AddressOf context.IsEntryNew).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
+            If Not IsNothing(InvalidRow) Then
                 ' Each check stops the whole import at the first failing row, so one run reports
                 ' one error. The record number adds 2: one for the zero-based index and one for
                 ' the header row. For example, index 0 is shown as record 2. The column number
                 ' adds 1 for the same reason. A missing column shows as 0.
-                MsgBox("The entry no: '" & NullOK(DxExitOrder.Item("Entry No")) & "' is already posted or deleted." & vbNewLine &
+                MsgBox("The entry no: '" & NullOK(InvalidRow.Item("Entry No")) & "' is already posted or deleted." & vbNewLine &
                        "- Column Number: " & CStr(context.AuxiliaryTable.Columns.IndexOf("Entry No") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Item Type
             context.ExcludedTypes = {"General Item Sale", "Apply to GL Account"}
-            DxExitOrder = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
                Where(AddressOf context.IsTypeAllowed).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The type: '" & NullOK(DxExitOrder.Item("Type")) & "' is not found." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The type: '" & NullOK(InvalidRow.Item("Type")) & "' is not found." & vbNewLine &
                        "- Column Number: " & CStr(context.AuxiliaryTable.Columns.IndexOf("Type") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Customer
-            DxExitOrder = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
                 Where(AddressOf context.IsCustomerMissing).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The customer id: '" & NullOK(DxExitOrder.Item("Customer ID")) & "' is not found." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The customer id: '" & NullOK(InvalidRow.Item("Customer ID")) & "' is not found." & vbNewLine &
                        "- Column Number: " & CStr(context.AuxiliaryTable.Columns.IndexOf("Customer ID") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Employee
-            DxExitOrder = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
                Where(AddressOf context.IsEmployeeMissing).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The employee id: '" & NullOK(DxExitOrder.Item("Employee ID")) & "' is not found." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The employee id: '" & NullOK(InvalidRow.Item("Employee ID")) & "' is not found." & vbNewLine &
                        "- Column Number: " & CStr(context.AuxiliaryTable.Columns.IndexOf("Employee ID") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Price Code
-            DxExitOrder = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
                Where(AddressOf context.IsPriceCodeMissing).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The price code: '" & NullOK(DxExitOrder.Item("Price Code")) & "' is not found." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The price code: '" & NullOK(InvalidRow.Item("Price Code")) & "' is not found." & vbNewLine &
                        "- Column Number: " & CStr(context.AuxiliaryTable.Columns.IndexOf("Price Code") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
@@ -135,86 +135,86 @@ Partial Public Class SYS_IE
             ' Check Class
             ' SysClass("") is the CLASS setting, read once for the class checks below.
             Dim ClassRequired As Boolean = SysClass("")
-            DxExitOrder = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
               Where(Function(x) context.IsClassMissing(x) AndAlso (ClassRequired OrElse NullOK(x.Item("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
+            If Not IsNothing(InvalidRow) Then
                 ' The query above takes only rows with a class id, or all when ClassRequired. The Sheet2 class
                 ' check does the same.
-                MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine &
+                MsgBox("The class id: '" & NullOK(InvalidRow.Item("Class ID")) & "' is not found in Sheet1." & vbNewLine &
                        "- Column Number: " & CStr(context.AuxiliaryTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Term
-            DxExitOrder = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.AuxiliaryTable.Rows.Cast(Of DataRow)().
             Where(AddressOf context.IsTermMissing).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The term: '" & NullOK(DxExitOrder.Item("Term")) & "' is not found in Sheet1." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The term: '" & NullOK(InvalidRow.Item("Term")) & "' is not found in Sheet1." & vbNewLine &
                        "- Column Number: " & CStr(context.AuxiliaryTable.Columns.IndexOf("Term") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.AuxiliaryTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Location
-            DxExitOrder = context.LineSourceTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.LineSourceTable.Rows.Cast(Of DataRow)().
              Where(AddressOf context.IsLocationMissing).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The location id: '" & NullOK(DxExitOrder.Item("Location ID")) & "' is not found in Sheet2." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The location id: '" & NullOK(InvalidRow.Item("Location ID")) & "' is not found in Sheet2." & vbNewLine &
                        "- Column Number : " & CStr(context.LineSourceTable.Columns.IndexOf("Location ID") + 1) & vbNewLine &
-                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Class
-            DxExitOrder = context.LineSourceTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.LineSourceTable.Rows.Cast(Of DataRow)().
              Where(Function(x) context.IsClassMissing2(x) AndAlso (ClassRequired OrElse NullOK(x.Item("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The class id: '" & NullOK(DxExitOrder.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The class id: '" & NullOK(InvalidRow.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine &
                        "- Column Number: " & CStr(context.LineSourceTable.Columns.IndexOf("Class ID") + 1) & vbNewLine &
-                       "- Record Number: " & CStr(context.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number: " & CStr(context.LineSourceTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Account
-            DxExitOrder = context.LineSourceTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.LineSourceTable.Rows.Cast(Of DataRow)().
                 Where(AddressOf context.IsAccountMissing).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The account id: '" & NullOK(DxExitOrder.Item("Account ID")) & "' is not found in Sheet2." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The account id: '" & NullOK(InvalidRow.Item("Account ID")) & "' is not found in Sheet2." & vbNewLine &
                        "- Column Number : " & CStr(context.LineSourceTable.Columns.IndexOf("Account ID") + 1) & vbNewLine &
-                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
 
             ' Check Item
-            DxExitOrder = context.LineSourceTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.LineSourceTable.Rows.Cast(Of DataRow)().
                        Where(AddressOf context.IsItemMissing).Select(Function(x) x).FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The item id: '" & NullOK(DxExitOrder.Item("Item ID")) & "' is not found in Sheet2." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The item id: '" & NullOK(InvalidRow.Item("Item ID")) & "' is not found in Sheet2." & vbNewLine &
                        "- Column Number : " & CStr(context.LineSourceTable.Columns.IndexOf("Item ID") + 1) & vbNewLine &
-                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
             ' Check UOM
-            DxExitOrder = context.LineSourceTable.Rows.Cast(Of DataRow)().
+            InvalidRow = context.LineSourceTable.Rows.Cast(Of DataRow)().
                         Where(AddressOf context.IsItemUomMissing).Select(Function(x) x).Distinct().FirstOrDefault()
 
-            If Not IsNothing(DxExitOrder) Then
-                MsgBox("The uom id: '" & NullOK(DxExitOrder.Item("Uom ID")) & "' is not found in Sheet2." & vbNewLine &
+            If Not IsNothing(InvalidRow) Then
+                MsgBox("The uom id: '" & NullOK(InvalidRow.Item("Uom ID")) & "' is not found in Sheet2." & vbNewLine &
                        "- Column Number : " & CStr(context.LineSourceTable.Columns.IndexOf("Uom ID") + 1) & vbNewLine &
-                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(DxExitOrder) + 2), MsgBoxStyle.Exclamation, AppMsg)
+                       "- Record Number : " & CStr(context.LineSourceTable.Rows.IndexOf(InvalidRow) + 2), MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
