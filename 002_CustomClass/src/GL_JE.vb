@@ -209,7 +209,7 @@ Public Class GL_JE
     Public Sub Click_Delete()
         If MyPermission(FrmRep.Frm, Permission.Delete, "GL_JE") Then Exit Sub
         If Not Exist("dorvolio_gl_je", "var_id", {"var_id", "=", T_ID.Text.Trim, "AND", "var_status", "=", "Open", "AND", "var_modid", "=", "GL-JE"}, New String() {}, False) Then Exit Sub
-        If Loading_Message(MSG_TYPE.Question, MSG_KEY.F0, "journal entry", T_ID.Text.Trim) Then
+        If Loading_Message(MSG_TYPE.Question, MSG_KEY.CONFIRM_DELETE, "journal entry", T_ID.Text.Trim) Then
             UpdateTable("dorvolio_gl_je", {"var_id", "=", T_ID.Text.Trim}, "var_status", "Deleted", "var_modify", UID, "dat_modify", Now)
             Loading_Message(MSG_TYPE.Information, MSG_KEY.Deleted_Information, "journal entry", T_ID.Text.Trim)
             L_STATUS.Text = "Deleted"

@@ -152,7 +152,7 @@ Partial Public Class AP_PR
             ' with tin_inactive = 0, otherwise a warning shows and no dialog opens.
             If Not P1 Then
                 If Exist("dorvolio_mt_ite T1", "T1.var_id", New Object() {"T1.var_id", "=", NullOK(rr.Cells("Item Id").Value), "AND", "T1.tin_inactive", "=", 0}, New String() {"item"}, False) = False Then
-                    Loading_Message(MSG_TYPE.Warning, MSG_KEY.M006, New String() {"Item"})
+                    Loading_Message(MSG_TYPE.Warning, MSG_KEY.Invalid, New String() {"Item"})
                     Exit Sub
                 End If
 

@@ -67,7 +67,7 @@ Partial Public Class AP_PY
                           Select R.Cells(0)).FirstOrDefault
 
                 If IsNothing(ER2) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text13)
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid)
                     DGV.CurrentCell = ER2
                     Return True
                 End If
@@ -78,7 +78,7 @@ Partial Public Class AP_PY
                            Select R.Cells(9)).FirstOrDefault
 
                 If IsNothing(ER3) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text15, "payment", "purchase")
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.More_Than_Amount_Due, "payment", "purchase")
                     DGV.CurrentCell = ER3
                     Return True
                 End If
@@ -90,7 +90,7 @@ Partial Public Class AP_PY
                       Select R.Cells(9)).FirstOrDefault
 
                 If IsNothing(ER) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text14)
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid)
                     DGV.CurrentCell = ER
                     Return True
                 End If
@@ -102,7 +102,7 @@ Partial Public Class AP_PY
                             Where Paying(R)).Sum(Function(R As DataGridViewRow) ToDoubleNoRound(R.Cells(8).Value()) + ToDoubleNoRound(R.Cells(9).Value()) + ToDoubleNoRound(R.Cells(11).Value()))
 
                 If Cash = 0 Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text23) : Return True
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid) : Return True
                 End If
 
             Case Else
@@ -117,7 +117,7 @@ Partial Public Class AP_PY
                            Select R.Cells(0)).FirstOrDefault
 
                 If IsNothing(ER1) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text11, "Account")
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid, "Account")
                     DGV.CurrentCell = ER1
                     Return True
                 End If
@@ -132,7 +132,7 @@ Partial Public Class AP_PY
                         Select R.Cells(2)).FirstOrDefault
 
                 If IsNothing(ER1) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text11, "Class")
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid, "Class")
                     DGV.CurrentCell = ER1
                     Return True
                 End If
@@ -152,7 +152,7 @@ Partial Public Class AP_PY
                           Select R.Cells(4)).FirstOrDefault
 
                 If IsNothing(ER) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text23)
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid)
                     DGV.CurrentCell = ER
                     Return True
                 End If

@@ -542,7 +542,7 @@ Public Class AR_IN_PY_SD : Inherits Form
                     Select Case .DGV.RowCount
                         Case 0 'hide form if nodata
                             .Close()
-                            Loading_Message(MSG_TYPE.Info, MSG_KEY.N00) 'no matching records
+                            Loading_Message(MSG_TYPE.Info, MSG_KEY.NO_DATA) 'no matching records
                         Case 1 'if one data then autofill..
                             DoubleClick_KeyPress(DGV)
                     End Select

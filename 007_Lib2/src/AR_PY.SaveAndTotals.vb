@@ -46,13 +46,13 @@ Partial Public Class AR_PY
                       Where ToDouble(R.Cells(6).Value, P_DEC_AMT_FOR) < 0
                       Select R.Cells(9)).FirstOrDefault
                 If IsNothing(ER) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text14)
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid)
                     DGV.CurrentCell = ER
                     Return True
                 End If
                 Dim Cash = DGV.Rows.Cast(Of DataGridViewRow).Sum(Function(R) ToDouble(R.Cells(9).Value, P_DEC_AMT_FOR) + ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR) + ToDouble(R.Cells(11).Value, P_DEC_AMT_FOR))
                 If Cash = 0 Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text23) : Return True
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid) : Return True
                 End If
             Case Else
                 If InvalidLineNumber(DGV, 0) = True Then Return True
@@ -62,7 +62,7 @@ Partial Public Class AR_PY
                            Where Not R.IsNewRow AndAlso Dt_ACCOUNT.Rows.Contains(NullOK(R.Cells(2).Value)) = False
                            Select R.Cells(2)).FirstOrDefault
                 If IsNothing(ER1) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text11, "Account")
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid, "Account")
                     DGV.CurrentCell = ER1
                     Return True
                 End If
@@ -70,7 +70,7 @@ Partial Public Class AR_PY
                           Where Not R.IsNewRow AndAlso ToDouble(R.Cells(6).Value, P_DEC_AMT_FOR) <= 0
                           Select R.Cells(6)).FirstOrDefault
                 If IsNothing(ER) = False Then
-                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.text23)
+                    Loading_Message(MSG_TYPE.ExcS, MSG_KEY.Invalid)
                     DGV.CurrentCell = ER
                     Return True
                 End If

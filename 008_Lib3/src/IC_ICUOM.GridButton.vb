@@ -278,7 +278,7 @@ Partial Public Class IC_ICUOM
                     Select Case F.DGV.RowCount
                         Case 0
                             F.Close()
-                            Loading_Message(MSG_TYPE.Normal, MSG_KEY.Light_st25)
+                            Loading_Message(MSG_TYPE.Normal, MSG_KEY.NO_DATA)
                         Case 1
                             DoubleClick_KeyPress(TEMP_DGV)
                     End Select
@@ -292,7 +292,7 @@ Partial Public Class IC_ICUOM
             DGV.EndEdit()
             DGV.Select()
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.Critical, MSG_KEY.Light_st08, ex.Message)
+            Loading_Message(MSG_TYPE.Critical, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 

@@ -143,7 +143,7 @@ Partial Public Class IC_IP
                     MyLog(ModuleType.IC_IP, ActionType.Post, T_ID.Text.Trim)
 
                     '... Posted
-                    Loading_Message(MSG_TYPE.Infomation, MSG_KEY.MSG03, {"Post"})
+                    Loading_Message(MSG_TYPE.Infomation, MSG_KEY.Complete, {"Post"})
 
                     ARR_INDEX(FrmRep.IC_IP) = INDEX_NUM("dorvolio_ic_ip", T_ID.Text.Trim)
                     B_N.PerformClick()
@@ -185,7 +185,7 @@ Partial Public Class IC_IP
                     MyLog(ModuleType.IC_IP, ActionType.Repost, T_ID.Text.Trim)
 
                     '... Posted
-                    Loading_Message(MSG_TYPE.Infomation, MSG_KEY.MSG03, {"Repost"})
+                    Loading_Message(MSG_TYPE.Infomation, MSG_KEY.Complete, {"Repost"})
 
                     ARR_INDEX(FrmRep.IC_IP) = INDEX_NUM("dorvolio_ic_ip", T_ID.Text.Trim)
                     B_N.PerformClick()
@@ -227,7 +227,7 @@ Partial Public Class IC_IP
                 MyLog(ModuleType.IC_IP, ActionType.DeleteP, T_ID.Text.Trim)
 
                 '... Inform
-                Loading_Message(MSG_TYPE.Infomation, MSG_KEY.MSG03, {"Delete Posted Transaction"})
+                Loading_Message(MSG_TYPE.Infomation, MSG_KEY.Complete, {"Delete Posted Transaction"})
 
                 ARR_INDEX(FrmRep.IC_IP) = INDEX_NUM("dorvolio_ic_ip", T_ID.Text.Trim)
                 B_N.PerformClick()

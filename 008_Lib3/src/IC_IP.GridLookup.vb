@@ -205,12 +205,12 @@ Partial Public Class IC_IP
                         .BringToFront()
                         .Show()
                         .DGV.Focus()
-                        ' With no rows, the popup closes and msg12 is shown. With exactly one row,
+                        ' With no rows, the popup closes and NO_DATA is shown. With exactly one row,
                         ' that row is picked at once without waiting for the user.
                         Select Case .DGV.RowCount
                             Case 0
                                 .Close()
-                                Loading_Message(MSG_TYPE.Critical, MSG_KEY.msg12)
+                                Loading_Message(MSG_TYPE.Critical, MSG_KEY.NO_DATA)
                             Case 1
                                 DoubleClick_KeyPress(DGVTEMP, dgv)
                         End Select
@@ -346,7 +346,7 @@ Partial Public Class IC_IP
                         Select Case .DGV.RowCount
                             Case 0
                                 .Close()
-                                Loading_Message(MSG_TYPE.Critical, MSG_KEY.msg12)
+                                Loading_Message(MSG_TYPE.Critical, MSG_KEY.NO_DATA)
                             Case 1
                                 DoubleClick_KeyPress(DGVTEMP, DGV)
                         End Select

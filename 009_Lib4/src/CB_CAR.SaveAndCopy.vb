@@ -102,7 +102,7 @@ Partial Public Class CB_CAR
             End If
         Else
             KEY = T_ID.Text.Trim
-            If Not Exist("dorvolio_cb_car", "var_id", {"var_id", "=", KEY, "AND", "var_status", "=", "Open"}, New String() {}, False) Then Call Loading_Message(MSG_TYPE.Warning, MSG_KEY.D6, "Cash Advance Request") : Exit Sub
+            If Not Exist("dorvolio_cb_car", "var_id", {"var_id", "=", KEY, "AND", "var_status", "=", "Open"}, New String() {}, False) Then Call Loading_Message(MSG_TYPE.Warning, MSG_KEY.No_Longer_Exists, "Cash Advance Request") : Exit Sub
         End If
         Dim dblRate As Double = 1
         Dim DT As DataTable
@@ -132,7 +132,7 @@ Partial Public Class CB_CAR
             M_SAVE.Tag = "Save"
             L_STATUS.Text = "Open"
             MyLog(ModuleType.CB_CAR, ActionType.Addition, T_ID.Text.Trim)
-            Call Loading_Message(MSG_TYPE.Information, MSG_KEY.D0, "cash advance request", KEY)
+            Call Loading_Message(MSG_TYPE.Information, MSG_KEY.Saved, "cash advance request", KEY)
         Else
             UpdateTable("dorvolio_cb_car", {"var_id", "=", KEY}, _
                         "var_type", C_TYPE.Text.Trim, _
@@ -151,7 +151,7 @@ Partial Public Class CB_CAR
                         "dou_rate1", ToDouble(T_RATE2.Text.Trim, P_DEC_RATE_FOR), _
                         "dou_funamt", DBL_AMT_FUN)
             MyLog(ModuleType.CB_CAR, ActionType.Edit, T_ID.Text.Trim)
-            Call Loading_Message(MSG_TYPE.Information, MSG_KEY.D1, "cash advance request", KEY)
+            Call Loading_Message(MSG_TYPE.Information, MSG_KEY.UPDATE_SUCCESS, "cash advance request", KEY)
         End If
         MyStatus()
         DR = Windows.Forms.DialogResult.OK
@@ -161,10 +161,10 @@ Partial Public Class CB_CAR
         Try
             If MyPermission(FrmRep.CB, 0, UCase(Me.Name)) Then Exit Sub
             If Exist("dorvolio_cb_car", "var_status", {"var_status", "=", "Open", "AND", "var_id", "=", T_ID.Text.Trim}, New String() {}, False) Then
-                If Loading_Message(MSG_TYPE.Question, MSG_KEY.F0, "cash advance request", T_ID.Text.Trim) Then
+                If Loading_Message(MSG_TYPE.Question, MSG_KEY.CONFIRM_DELETE, "cash advance request", T_ID.Text.Trim) Then
                     UpdateTable("dorvolio_cb_car", {"var_id", "=", T_ID.Text.Trim}, "var_status", "Deleted")
                     MyLog(ModuleType.CB_CAR, ActionType.Deletion, T_ID.Text.Trim)
-                    Call Loading_Message(MSG_TYPE.Information, MSG_KEY.F1, "cash advance request", T_ID.Text.Trim)
+                    Call Loading_Message(MSG_TYPE.Information, MSG_KEY.DELETE_SUCCESS, "cash advance request", T_ID.Text.Trim)
                     L_STATUS.Text = "Deleted"
                     MyStatus()
                     DR = Windows.Forms.DialogResult.OK

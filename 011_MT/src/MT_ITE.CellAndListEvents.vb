@@ -99,13 +99,13 @@ Partial Public Class MT_ITE
                 Select Case SH.DGV.RowCount
                     Case 0
                         SH.Close()
-                        Call Loading_Message(MSG_TYPE.M_Err, MSG_KEY.M_Err_03)
+                        Call Loading_Message(MSG_TYPE.M_Err, MSG_KEY.NO_DATA)
                     Case 1
                         DoubleClick_KeyPress(GV)
                 End Select
             End If
         Catch ex As Exception
-            Call Loading_Message(MSG_TYPE.M_Err, MSG_KEY.M_Err_09, ex.Message)
+            Call Loading_Message(MSG_TYPE.M_Err, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
     Sub SelectedIndexChanged(sender As Object, e As EventArgs) Handles C_TYPE.SelectedIndexChanged, C_RANGE.SelectedIndexChanged, C_RANGE1.SelectedIndexChanged

@@ -90,7 +90,7 @@ Partial Public Class MT_PMT_METH
                 If T_ID.Text.Trim <> String.Empty Then
                     InsertTable("dorvolio_mt_pmt_meth", "var_id", T_ID.Text.Trim, "var_name", T_NAME.Text.Trim, "var_desc", T_DESC.Text.Trim, "tin_inactive", If(K_INA.Checked, 1, 0))
                     MyLog(ModuleType.LocalAdvancePayment, ActionType.Insert, T_ID.Text.Trim)
-                    Loading_Message(MSG_TYPE.Msg, MSG_KEY.S, "payment method", T_ID.Text.Trim)
+                    Loading_Message(MSG_TYPE.Msg, MSG_KEY.Saved, "payment method", T_ID.Text.Trim)
                     DGV.Rows.Add(T_ID.Text.Trim, T_NAME.Text.Trim, T_DESC.Text.Trim, K_INA.Checked)
                     DGV.CurrentCell = DGV.Rows(DGV.RowCount - 1).Cells(0)
                     DGV.FirstDisplayedScrollingRowIndex = DGV.RowCount() - 1
@@ -131,7 +131,7 @@ Partial Public Class MT_PMT_METH
                         ' C02".
                         Dim id = Ls.Select(Function(r) r.Cells(0).Value).ToArray
                         MyLog(ModuleType.LocalAdvancePayment, ActionType.Update, String.Join(", ", id))
-                        Loading_Message(MSG_TYPE.Msg, MSG_KEY.U, "payment method", String.Join(", ", id))
+                        Loading_Message(MSG_TYPE.Msg, MSG_KEY.UPDATE_SUCCESS, "payment method", String.Join(", ", id))
                     End If
                 End If
                 If T_ID.Text.Trim = String.Empty Then Ls.Clear() Else Ls.Remove(DGV.Rows(DGV.RowCount - 1))
@@ -183,7 +183,7 @@ Partial Public Class MT_PMT_METH
                 If Loading_Message(MSG_TYPE.Que, MSG_KEY.Del, "payment method", ItemId) Then
                     DeleteTable("dorvolio_mt_pmt_meth", "var_id", "=", ItemId)
                     MyLog(ModuleType.LocalAdvancePayment, ActionType.Delete, ItemId)
-                    Loading_Message(MSG_TYPE.Msg, MSG_KEY.D, "payment method", ItemId)
+                    Loading_Message(MSG_TYPE.Msg, MSG_KEY.DELETE_SUCCESS, "payment method", ItemId)
                     ' Grid rows are removed only after the database delete has been called.
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
                     ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True)

@@ -165,7 +165,7 @@ Public Class MT_TEM_TC
         ' Equal start and end dates are allowed. Only a start date after the end date is rejected.
         If D_DATE_F.Value.Date > D_DATE_T.Value.Date Then MsgBox("Invalid Date Range!", MsgBoxStyle.Exclamation, AppMsg) : D_DATE_T.Focus() : Return True
 
-        If ToDouble(T_RF.T_1.Text.Trim, P_DEC_AMT_FOR) <= 0 Then Loading_Message(MSG_TYPE.Inf, MSG_KEY.tmsg004) : T_RF.T_1.Focus() : T_RF.T_1.SelectAll() : Return True
+        If ToDouble(T_RF.T_1.Text.Trim, P_DEC_AMT_FOR) <= 0 Then Loading_Message(MSG_TYPE.Inf, MSG_KEY.Invalid) : T_RF.T_1.Focus() : T_RF.T_1.SelectAll() : Return True
         Return False
     End Function
     Sub Click_New()

@@ -54,7 +54,7 @@ Public Class MT_UOM
             End If
             '------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
             If T_NAME.Text.Trim() = "" Then
-                Call Loading_Message(MSG_TYPE._ERROR, MSG_KEY._ER0100017, {})
+                Call Loading_Message(MSG_TYPE._ERROR, MSG_KEY.Required, {})
                 T_NAME.Focus()
                 Return True
             End If
@@ -117,7 +117,7 @@ Public Class MT_UOM
                     '--------------------------------------------------------------------------------------------------------------------------------------
                     Call MyLog(ModuleType._UOM, ActionType._ADD, T_ID.Text.Trim())
                     '--------------------------------------------------------------------------------------------------------------------------------------
-                    Call Loading_Message(MSG_TYPE._INFORMATION, MSG_KEY._IN0100003, {"unit of measure", T_ID.Text.Trim()}) '  saved successfully.
+                    Call Loading_Message(MSG_TYPE._INFORMATION, MSG_KEY.Saved, {"unit of measure", T_ID.Text.Trim()}) '  saved successfully.
                     '--------------------------------------------------------------------------------------------------------------------------------------
                     DGV.Rows.Add({T_ID.Text.Trim(), T_NAME.Text.Trim(), T_DESC.Text.Trim(), K_INA.Checked})
                     ' The new record is appended to the rows on screen, then selected and scrolled
@@ -131,7 +131,7 @@ Public Class MT_UOM
                         '--------------------------------------------------------------------------------------------------------------------------------
                         Cell = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow And NullOK(r.Cells(1).Value).Trim() = "").Select(Function(r) r.Cells(1)).FirstOrDefault()
                         If Not IsNothing(Cell) Then
-                            Call Loading_Message(MSG_TYPE._ERROR, MSG_KEY._ER0100017, {}) 'Please insert uom name.
+                            Call Loading_Message(MSG_TYPE._ERROR, MSG_KEY.Required, {}) 'Please insert uom name.
                             DGV.CurrentCell = Cell
                             DGV.Focus()
                             Exit Sub
@@ -162,7 +162,7 @@ Public Class MT_UOM
                             Dim IdLog = Ls.Select(Function(r) r.Cells(0).Value).ToArray()
                             Call MyLog(ModuleType._UOM, ActionType._EDIT, String.Join(", ", IdLog))
                             '--------------------------------------------------------------------------------------------------------------------------------
-                            Call Loading_Message(MSG_TYPE._INFORMATION, MSG_KEY._IN0100002, {"unit of measure", String.Join(", ", IdLog)}) ' saved successfully.
+                            Call Loading_Message(MSG_TYPE._INFORMATION, MSG_KEY.UPDATE_SUCCESS, {"unit of measure", String.Join(", ", IdLog)}) ' saved successfully.
                         End If
                     End If
                 End If
@@ -174,7 +174,7 @@ Public Class MT_UOM
                 Edited = Ls.Count > 0
                 '----------------------------------------------------------------------------------------------------------------------------------------------
             Catch ex As Exception
-                Call Loading_Message(MSG_TYPE._EXCEPTION, MSG_KEY._ER0100009, {ex.Message}) 'An Exception occurred.
+                Call Loading_Message(MSG_TYPE._EXCEPTION, MSG_KEY.ERR, {ex.Message}) 'An Exception occurred.
             End Try
         ElseIf sender Is M_DUP Then
             '----------------------------------------------------------------------------------------------------------------------------------------------
@@ -226,11 +226,11 @@ Public Class MT_UOM
                 '--------------------------------------------------------------------------------------------------------------------------------
                 If SysInUsed("MT_UOM", Id) Then Exit Sub
                 '--------------------------------------------------------------------------------------------------------------------------------
-                If Loading_Message(MSG_TYPE._CONFIRM, MSG_KEY._CO0100005, {"unit of measure", Id}) Then 'Do you want to delete this record?
+                If Loading_Message(MSG_TYPE._CONFIRM, MSG_KEY.CONFIRM_DELETE, {"unit of measure", Id}) Then 'Do you want to delete this record?
                     '--------------------------------------------------------------------------------------------------------------------------------
                     Call DeleteTable("dorvolio_mt_uom", {"var_id", "=", Id})
                     Call MyLog(ModuleType._UOM, ActionType._DELETE, Id)
-                    Call Loading_Message(MSG_TYPE._INFORMATION, MSG_KEY._IN0100001, {"unit of measure", Id}) 'Data is deleted successfully.
+                    Call Loading_Message(MSG_TYPE._INFORMATION, MSG_KEY.DELETE_SUCCESS, {"unit of measure", Id}) 'Data is deleted successfully.
                     '--------------------------------------------------------------------------------------------------------------------------------
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList().ForEach(Sub(r) DGV.Rows.Remove(r))
                     ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True)

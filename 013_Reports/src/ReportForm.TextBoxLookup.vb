@@ -136,7 +136,7 @@ Partial Public Class RPT_CTRL
                             ' The list is closed before the notice so no empty list stays on
                             ' screen.
                             MShow.Close()
-                            Call Loading_Message(MSG_TYPE.MSG_NO_DATA, MSG_KEY.MSG_MSG_4)
+                            Call Loading_Message(MSG_TYPE.MSG_NO_DATA, MSG_KEY.NO_DATA)
                         Case 1
                             ' A single match is taken over at once, the same way as a
                             ' double-click.
@@ -147,7 +147,7 @@ Partial Public Class RPT_CTRL
         Catch ex As Exception
             ' Any failure while building or showing the list becomes a message instead of an
             ' unhandled error.
-            Loading_Message(MSG_TYPE.MSG_NORMAL, MSG_KEY.MSG_MSG_1, ex.Message)
+            Loading_Message(MSG_TYPE.MSG_NORMAL, MSG_KEY.ERR, ex.Message)
         End Try
     End Sub
 End Class
