@@ -5,7 +5,6 @@ Partial Public Module CustomModule
     Public Enum MSG_TYPE
         _ERROR = 0
         _EXCEPTION = 0
-        A = 0
         ALL_TYPE = 0
         AppMsg = 0
         COM_ERR = 0
@@ -17,8 +16,6 @@ Partial Public Module CustomModule
         CUSTOM_ERROR = 0
         CUSTOM_INFO = 0
         Dialog = 0
-        E = 0
-        ER = 0
         ERR = 0
         ERR2 = 0
         ERR_19 = 0
@@ -52,10 +49,8 @@ Partial Public Module CustomModule
         Complete = 1
         COMPLETE_MESSAGE = 1
         Data_Information = 1
-        DET = 1
         DONE = 1
         Exist = 1
-        I = 1
         INF = 1
         INFO = 1
         INFO_MSG = 1
@@ -67,8 +62,6 @@ Partial Public Module CustomModule
         Information_MSG = 1
         Loading = 1
         Message = 1
-        MI = 1
-        MS = 1
         MSG_INFO = 1
         MSG_INFORMATION = 1
         MsgBox_ = 1
@@ -90,9 +83,7 @@ Partial Public Module CustomModule
         _CONFIRM = 2
         _Question = 2
         Alert = 2
-        Asf = 2
         ASK = 2
-        C = 2
         CONFIRM = 2
         Confirmation = 2
         Confirmation_MSG = 2
@@ -104,9 +95,6 @@ Partial Public Module CustomModule
         MSG_YN = 2
         MsgBoxYesNo_ = 2
         Post = 2
-        Q = 2
-        QNT = 2
-        QTN = 2
         QUE = 2
         QUERY = 2
         QUES = 2
@@ -114,29 +102,23 @@ Partial Public Module CustomModule
         QUESTION = 2
         Question_ = 2
         QUESTION_MESSAGE = 2
-        QUS = 2
         WARNING = 2
         Yes_No = 2
         _Warning = 3
         AccessDenied = 3
-        CLO = 3
         COM_WAR = 3
-        CTRL = 3
         Empty_Message = 3
         ExclaimationMark = 3
         Exclamation = 3
         HINT = 3
         Insuf_Input = 3
         INVALID = 3
-        ITM = 3
         KEY_NOT_EXIST = 3
-        M = 3
         Messagebox = 3
         MSG_ALERT = 3
         MSG_NO_DATA = 3
         MsgRequire = 3
         MsgServer = 3
-        N = 3
         NO_DATA = 3
         NOTI = 3
         NOTICE_TYPE = 3
@@ -144,7 +126,6 @@ Partial Public Module CustomModule
         Red_Exclamation = 3
         Suc = 3
         Update = 3
-        W = 3
         WAR = 3
         WARN = 3
         Warning_ = 3
@@ -153,7 +134,6 @@ Partial Public Module CustomModule
         WarningMessage = 3
         WRN = 3
         WRN1 = 3
-        X = 3
         zWarning = 3
     End Enum
 

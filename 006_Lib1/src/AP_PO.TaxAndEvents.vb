@@ -46,7 +46,7 @@ Partial Public Class AP_PO
             ' move left in place.
             Pagination(T_ID.Text.Trim, C_TYPE.Text.Trim)
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.E, MSG_KEY.ERROR_15, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERROR_15, ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -203,7 +203,7 @@ Partial Public Class AP_PO
                 End With : End Using
             End If
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.E, MSG_KEY.ERROR_15, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERROR_15, ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -254,13 +254,13 @@ Partial Public Class AP_PO
                     ' exactly one row, that row is chosen as if it were double-clicked.
                     Select Case .DGV.RowCount
                         Case 0 : .Close()
-                            Loading_Message(MSG_TYPE.N, MSG_KEY.NO_FOUND)
+                            Loading_Message(MSG_TYPE.WARN, MSG_KEY.NO_FOUND)
                         Case 1 : DoubleClick_KeyPress(Temp_GridView)
                     End Select
                 End With
             End If
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.E, MSG_KEY.ERROR_15, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERROR_15, ex.Message)
         End Try
     End Sub
 End Class

@@ -133,7 +133,7 @@ Partial Public Class AP_PR
             If MyPermission(FrmRep.AP_PMT, Permission.DEL, UCase(Me.Name)) Then Return
             If Exist("dorvolio_ap_pr", "var_status", {"var_id", "=", T_ID.Text.Trim, "AND", "var_status", "IN", _
                                              New String() {"Open", "Cancelled", "Partially Received", "Fully Received"}}, New String() {}, False) Then
-                If Loading_Message(MSG_TYPE.QUS, MSG_KEY.IS_DELETE, {"purchase request", T_ID.Text.Trim}) Then
+                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.IS_DELETE, {"purchase request", T_ID.Text.Trim}) Then
                     ' Deleting only sets the status to Deleted. The row stays and drops out of the
                     ' status lists used by save and delete.
                     UpdateTable("dorvolio_ap_pr", {"var_id", "=", T_ID.Text.Trim}, {"var_status", "Deleted"})

@@ -108,12 +108,12 @@ Partial Public Class AP_PR
                     Select Case F.DGV.RowCount
                         Case 0
                             F.Close()
-                            Loading_Message(MSG_TYPE.M, MSG_KEY.N_EXIST)
+                            Loading_Message(MSG_TYPE.WARN, MSG_KEY.N_EXIST)
                         Case 1 : DoubleClick_KeyPress(DGV1)
                     End Select
             End Select
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.E, MSG_KEY.E_M, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.E_M, ex.Message)
         End Try
     End Sub
     ''' <summary>

@@ -271,7 +271,7 @@ Partial Public Class AP_PY
                     Select Case f.DGV.RowCount
                         Case 0
                             .Close()
-                            Loading_Message(MSG_TYPE.DET, MSG_KEY.NORMAL)
+                            Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.NORMAL)
                         Case 1
                             DoubleClick_KeyPress(dg)
                     End Select
@@ -351,7 +351,7 @@ Partial Public Class AP_PY
                 Select Case f.DGV.RowCount
                     Case 0
                         .Close()
-                        Loading_Message(MSG_TYPE.DET, MSG_KEY.NORMAL)
+                        Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.NORMAL)
                     Case 1
                         DoubleClick_KeyPress(dg)
                 End Select

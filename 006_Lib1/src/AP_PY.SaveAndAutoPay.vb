@@ -177,7 +177,7 @@ Partial Public Class AP_PY
                             "var_id", "=", T_ID.Text.Trim}, _
                             New String() {}, False) = True Then
 
-                If Loading_Message(MSG_TYPE.QTN, MSG_KEY.CONFIRM_DELETE, "payment", T_ID.Text.Trim) = True Then
+                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.CONFIRM_DELETE, "payment", T_ID.Text.Trim) = True Then
                     UpdateTable("dorvolio_ap_py", _
                           New Object() {"var_id", "=", T_ID.Text.Trim}, _
                           New Object() {"var_status", "Deleted"})

@@ -41,7 +41,7 @@ Partial Public Class AP_RET
                 ' Only a return still in Open status can be edited. Any other status shows a
                 ' warning and saves nothing.
                 If Exist("dorvolio_ap_ret", "var_id", New Object() {"var_id", "=", ID, "AND", "var_status", "=", "Open"}) = False Then
-                    Loading_Message(MSG_TYPE.W, MSG_KEY.No_Longer_Exists, "Purchase Return")
+                    Loading_Message(MSG_TYPE.WARN, MSG_KEY.No_Longer_Exists, "Purchase Return")
                     Exit Sub
                 End If
             End If
@@ -100,7 +100,7 @@ Partial Public Class AP_RET
                 M_SAVE.Tag = "SAVE"
                 T_ID.Text = ID
                 MyLog(ModuleType.AP, ActionType.Add, T_ID.Text.Trim)
-                Loading_Message(MSG_TYPE.I, MSG_KEY.Saved, "purchase return", ID)
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Saved, "purchase return", ID)
             Else
 
                 Insert_Detail(ID)
@@ -135,7 +135,7 @@ Partial Public Class AP_RET
                            "var_po", T_PO.Text.Trim})
 
                 MyLog(ModuleType.AP, ActionType.Edit, T_ID.Text.Trim)
-                Loading_Message(MSG_TYPE.I, MSG_KEY.UPDATE_SUCCESS, "purchase return", ID)
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.UPDATE_SUCCESS, "purchase return", ID)
             End If
             ' Payment status is recalculated after every insert or update. It reads T_ID, which by
             ' now holds the saved ID.
@@ -156,7 +156,7 @@ Partial Public Class AP_RET
             ' Only an Open return can be deleted. For any other status, nothing happens and no
             ' message is shown.
             If Exist("dorvolio_ap_ret", "var_status", New Object() {"var_status", "=", "Open", "AND", "var_id", "=", T_ID.Text.Trim}) = True Then
-                If Loading_Message(MSG_TYPE.Q, MSG_KEY.CONFIRM_DELETE, "purchase return", T_ID.Text.Trim) = True Then
+                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.CONFIRM_DELETE, "purchase return", T_ID.Text.Trim) = True Then
                     ' This looks for an open payment with tin_paid equal to 2 that is applied to
                     ' this return. Only the first row found is marked Deleted.
                     Dim TB As DataTable = GetTable("dorvolio_ap_py_app T1 LEFT JOIN dorvolio_ap_py T2 ON T1.var_id = T2.var_id", "T1.var_id", Nothing, _
@@ -168,7 +168,7 @@ Partial Public Class AP_RET
                     ' deleted payment and return.
                     ExecuteProcedue("DORVOLIO_PRO_UPDATE_PMT_STATUS", New Object() {"P1", "AP-RET", "P2", T_ID.Text.Trim, "P3", T_CUR.Text.Trim})
                     MyLog(ModuleType.AP, ActionType.Delete, T_ID.Text.Trim)
-                    Loading_Message(MSG_TYPE.I, MSG_KEY.DELETE_SUCCESS, "purchase return", T_ID.Text.Trim)
+                    Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.DELETE_SUCCESS, "purchase return", T_ID.Text.Trim)
                     ARR_INDEX(8) = INDEX_NUM("dorvolio_ap_ret", T_ID.Text.Trim)
                     B_N.PerformClick()
                 End If

@@ -315,6 +315,6 @@ Partial Public Class AR_SO
             ' The record is loaded again from whatever id is in T_ID after the move. Errors
             ' are shown as a message and not rethrown.
             Pagination(T_ID.Text.Trim, C_TYPE.Text.Trim)
-        Catch ex As Exception : Loading_Message(MSG_TYPE.A, MSG_KEY.ERR, {ex.Message}) : End Try
+        Catch ex As Exception : Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERR, {ex.Message}) : End Try
     End Sub
 End Class

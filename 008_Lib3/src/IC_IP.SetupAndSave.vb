@@ -52,7 +52,7 @@ Partial Public Class IC_IP
             ' Detail rows are keyed by var_id together with int_line.
             Da = CustomModule.MySqlDataAdapter(New String() {"dorvolio_ic_ip_det", "dorvolio_sys_tem_ic_ip"}, "IC_IP_IP", New String() {"var_id = @var_id", "int_line = @int_line"}, Ds)
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.ER, MSG_KEY.ER_LOADING, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ER_LOADING, ex.Message)
         End Try
     End Sub
     Sub MyAddNewAccount(ByVal rr As DataGridViewRow)
@@ -139,7 +139,7 @@ Partial Public Class IC_IP
             ' item must be active, or the method stops with a not-found message.
             If P1 = False Then
                 If Exist("dorvolio_mt_ite T1", "T1.var_id", New Object() {"T1.var_id", "=", NullOK(rr.Cells("Item Id").Value), "AND", "COALESCE(T1.tin_inactive, 0)", "=", 0}, New String() {"item"}, False) = False Then
-                    Loading_Message(MSG_TYPE.MS, MSG_KEY.MS_NOT_FIND, "Item") : Exit Sub
+                    Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.MS_NOT_FIND, "Item") : Exit Sub
                 Else
                     .TC.SelectedTab = .TP2
                     ARR_INDEX(3) = INDEX_NUM("dorvolio_mt_ite", NullOK(rr.Cells("Item Id").Value), "")
@@ -250,7 +250,7 @@ Partial Public Class IC_IP
                 ' An edit goes ahead only while the stored entry still exists with status Open;
                 ' otherwise the not-found message ends the save.
                 If Exist("dorvolio_ic_ip", "var_id", New Object() {"var_id", "=", NEW_MAIN_ID, "AND", "var_status", "=", "Open"}, New String() {}, False) = False Then
-                    Loading_Message(MSG_TYPE.MS, MSG_KEY.MS_NOT_FIND, "Inventory Production") : Exit Sub
+                    Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.MS_NOT_FIND, "Inventory Production") : Exit Sub
                 End If
             End If
 
@@ -265,20 +265,20 @@ Partial Public Class IC_IP
                 T_ID.Text = NEW_MAIN_ID
 
                 MyLog(CustomClass.CustomModule.ModuleType.IC_IP, ActionType.Add, T_ID.Text.Trim)
-                Loading_Message(MSG_TYPE.MI, MSG_KEY.MS_ADD, "inventory production", NEW_MAIN_ID)
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.MS_ADD, "inventory production", NEW_MAIN_ID)
             Else
                 Insert_Detail(NEW_MAIN_ID)
 
                 UpdateTable("dorvolio_ic_ip", New Object() {"var_id", "=", NEW_MAIN_ID}, New Object() {"var_type", C_TYPE.Text.Trim, "var_ref", T_REF.Text.Trim, "var_desc", T_REM.Text.Trim, "var_claid", T_CLA.Text.Trim, "var_cur", T_CUR.Text.Trim, "var_modify", UID, "dat_modify", Now, "dat_date", D_DATE.Value.Date.Add(Now.TimeOfDay)})
 
                 MyLog(CustomClass.CustomModule.ModuleType.IC_IP, ActionType.Edit, T_ID.Text.Trim)
-                Loading_Message(MSG_TYPE.MI, MSG_KEY.MS_EDIT, "inventory production", NEW_MAIN_ID)
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.MS_EDIT, "inventory production", NEW_MAIN_ID)
             End If
             ' The saved entry's position is stored before B_N is clicked.
             ARR_INDEX(FrmRep.IC_IP) = INDEX_NUM("dorvolio_ic_ip", NEW_MAIN_ID, "")
             B_N.PerformClick()
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.ER, MSG_KEY.ER_LOADING, ex.Message)
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ER_LOADING, ex.Message)
         End Try
     End Sub
 End Class

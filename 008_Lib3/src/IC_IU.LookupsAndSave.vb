@@ -68,7 +68,7 @@ Partial Public Class IC_IU
                 ' The row's item must exist and be active before the dialog opens; otherwise a
                 ' warning is shown and nothing changes.
                 If Not Exist("dorvolio_mt_ite T1", "T1.var_id", {"T1.var_id", "=", NullOK(rr.Cells("Item Id").Value), "AND", "COALESCE(T1.tin_inactive, 0)", "=", 0}, {"item"}) Then
-                    Loading_Message(MSG_TYPE.W, MSG_KEY.NotExist, {"Item"})
+                    Loading_Message(MSG_TYPE.WARN, MSG_KEY.NotExist, {"Item"})
                     Exit Sub
                 End If
                 .TC.SelectedTab = .TP2
@@ -192,7 +192,7 @@ Partial Public Class IC_IU
                 ' Only documents still Open in the database can be edited; any other status stops
                 ' the save with a warning.
                 If Not Exist("dorvolio_ic_iu", "var_id", {"var_id", "=", DocId, "AND", "var_status", "=", "Open"}, {}) Then
-                    Loading_Message(MSG_TYPE.W, MSG_KEY.NotExist, {"Internal Usage"})
+                    Loading_Message(MSG_TYPE.WARN, MSG_KEY.NotExist, {"Internal Usage"})
                     Exit Sub
                 End If
             End If
@@ -226,18 +226,18 @@ Partial Public Class IC_IU
                 M_SAVE.Tag = "SAVE"
                 T_ID.Text = DocId
                 MyLog(ModuleType.IC_IU, ActionType.Add, T_ID.Text.Trim())
-                Loading_Message(MSG_TYPE.S, MSG_KEY.Add, {"internal usage", DocId})
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Add, {"internal usage", DocId})
             Else
                 Insert_Detail(DocId)
                 UpdateTable("dorvolio_ic_iu", {"var_id", "=", DocId}, Update)
                 MyLog(ModuleType.IC_IU, ActionType.Edit, T_ID.Text.Trim())
-                Loading_Message(MSG_TYPE.S, MSG_KEY.Edit, {"internal usage", DocId})
+                Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Edit, {"internal usage", DocId})
             End If
             ' ARR_INDEX(OFFSET.IC_IU) is set to the saved document's index before B_N is clicked.
             ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", DocId, "")
             B_N.PerformClick()
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.E, MSG_KEY.ErrProgram, {ex.Message})
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ErrProgram, {ex.Message})
         End Try
     End Sub
     Public Sub Click_Delete()
@@ -248,16 +248,16 @@ Partial Public Class IC_IU
             ' Deletion only changes the status to Deleted and keeps the row; a document that is
             ' not Open is left unchanged without any message.
             If Exist("dorvolio_ic_iu", "var_status", {"var_status", "=", "Open", "AND", "var_id", "=", T_ID.Text.Trim()}, {}) Then
-                If Loading_Message(MSG_TYPE.C, MSG_KEY.DeleteConfirm, {"internal usage", T_ID.Text.Trim}) Then
+                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.DeleteConfirm, {"internal usage", T_ID.Text.Trim}) Then
                     UpdateTable("dorvolio_ic_iu", {"var_id", "=", T_ID.Text.Trim()}, {"var_status", "Deleted"})
                     MyLog(ModuleType.IC_IU, ActionType.Delete, T_ID.Text.Trim())
-                    Loading_Message(MSG_TYPE.S, MSG_KEY.Delete, {"internal usage", T_ID.Text.Trim})
+                    Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.Delete, {"internal usage", T_ID.Text.Trim})
                     ARR_INDEX(OFFSET.IC_IU) = INDEX_NUM("dorvolio_ic_iu", T_ID.Text.Trim(), "")
                     B_N.PerformClick()
                 End If
             End If
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.E, MSG_KEY.ErrProgram, {ex.Message})
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.ErrProgram, {ex.Message})
         End Try
     End Sub
     Public Sub Click_Preview()

@@ -354,7 +354,7 @@ Partial Public Class CB_CAC
                     Select Case .DGV.RowCount
                         Case 0
                             .Close()
-                            Call Loading_Message(MSG_TYPE.CLO, MSG_KEY.NOT_FOUND_RECORD)
+                            Call Loading_Message(MSG_TYPE.WARN, MSG_KEY.NOT_FOUND_RECORD)
                         Case 1
                             Call DoubleClick_KeyPress(DGVSHOW)
                         Case Else

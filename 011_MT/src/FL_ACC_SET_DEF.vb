@@ -11,7 +11,7 @@ Public Class FL_ACC_SET_DEF
 
             GENERATE_DGV()
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.W, MSG_KEY.ERROR_KEY, {ex.Message})
+            Loading_Message(MSG_TYPE.WARN, MSG_KEY.ERROR_KEY, {ex.Message})
         End Try
 
     End Sub
@@ -77,7 +77,7 @@ Public Class FL_ACC_SET_DEF
                     If Not IsNothing(cell) Then
                         Dim ir As Integer = cell.RowIndex
                         Dim ic As Integer = cell.ColumnIndex
-                        Loading_Message(MSG_TYPE.I, MSG_KEY.INVALID_DATA, {"Account"})
+                        Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.INVALID_DATA, {"Account"})
                         ' Validation stops at the first invalid cell on any tab and moves the
                         ' focus to it. Nothing is saved until every tab passes.
                         TC.SelectedTab = tbP
@@ -180,7 +180,7 @@ Public Class FL_ACC_SET_DEF
             End Select
             dgv.Focus()
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.W, MSG_KEY.ERROR_KEY, {ex.Message})
+            Loading_Message(MSG_TYPE.WARN, MSG_KEY.ERROR_KEY, {ex.Message})
         End Try
     End Sub
     Sub DGV_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs)
@@ -246,14 +246,14 @@ Public Class FL_ACC_SET_DEF
                     Select Case .DGV.RowCount
                         Case 0
                             .Close()
-                            Loading_Message(MSG_TYPE.I, MSG_KEY.RECORD_NOT_FOUND)
+                            Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.RECORD_NOT_FOUND)
                         Case 1
                             DoubleClick_KeyPress(DGV)
                     End Select
                 End With
             End If
         Catch ex As Exception
-            Loading_Message(MSG_TYPE.W, MSG_KEY.ERROR_KEY, {ex.Message})
+            Loading_Message(MSG_TYPE.WARN, MSG_KEY.ERROR_KEY, {ex.Message})
         End Try
     End Sub
 

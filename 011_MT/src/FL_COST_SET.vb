@@ -30,7 +30,7 @@ Public Class FL_COST_SET
             ' grid.
             DGV2.BindingContext(TryCast(DGV2.DataSource, DataTable)).EndCurrentEdit()
             Dim EmptyCell = (From r As DataGridViewRow In DGV2.Rows Where Not r.IsNewRow And NullOK(r.Cells(1).Value) = "" Select r.Cells(1)).FirstOrDefault
-            If Not IsNothing(EmptyCell) Then Loading_Message(MSG_TYPE.ITM, MSG_KEY.EMPTY, "Type of Additional COGS") : DGV2.CurrentCell = EmptyCell : Exit Sub
+            If Not IsNothing(EmptyCell) Then Loading_Message(MSG_TYPE.WARN, MSG_KEY.EMPTY, "Type of Additional COGS") : DGV2.CurrentCell = EmptyCell : Exit Sub
             ' Names are grouped in lowercase, so "Freight" and "freight" count as duplicates.
             ' Blank names were already rejected above.
             Dim DupGroup = (From r As DataGridViewRow In DGV2.Rows Where Not r.IsNewRow

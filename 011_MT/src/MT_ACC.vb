@@ -591,7 +591,7 @@ Public Class MT_ACC
                 Dim Mark As String = (From Row As DataGridViewRow In DGV.SelectedRows Select Row.Cells(0).Value).FirstOrDefault
                 If SysInUsed("MT_ACC", Mark) Then Exit Sub
 
-                If Loading_Message(MSG_TYPE.QNT, MSG_KEY.RCD_DELETE_CONFIRM, {"account", Mark}) Then
+                If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.RCD_DELETE_CONFIRM, {"account", Mark}) Then
                     Call DeleteTable("dorvolio_mt_acc", "var_id", "=", Mark)
 
                     Call MyLog(ModuleType.GL_01_MT_ACC, ActionType.DEL, Mark)

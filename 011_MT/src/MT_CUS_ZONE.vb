@@ -41,7 +41,7 @@ Public Class MT_CUS_ZONE
                 T_ID.Focus() : Return True
             End If
             If T_NAME.Text.Trim = "" Then
-                Loading_Message(MSG_TYPE.CTRL, MSG_KEY.TEXT_EMPTY)
+                Loading_Message(MSG_TYPE.WARN, MSG_KEY.TEXT_EMPTY)
                 T_NAME.Focus() : Return True
             End If
             ' Rows with the same code are excluded from the duplicate name check.
@@ -98,7 +98,7 @@ Public Class MT_CUS_ZONE
                         ' blocks the whole save.
                         EmptyCell = (From r As DataGridViewRow In DGV.Rows Where r.IsNewRow = False And NullOK(r.Cells(1).Value).Trim = "" Select r.Cells(1)).FirstOrDefault
                         If IsNothing(EmptyCell) = False Then
-                            Loading_Message(MSG_TYPE.CTRL, MSG_KEY.TEXT_EMPTY)
+                            Loading_Message(MSG_TYPE.WARN, MSG_KEY.TEXT_EMPTY)
                             DGV.CurrentCell = EmptyCell : DGV.Focus() : Exit Sub
                         Else
                             ' Names are compared case-insensitively across all grid rows, and

@@ -238,7 +238,7 @@ Public Class MT_TEM_TC
         Try
             If MyPermission(0, Permission.Delete, UCase(Me.Name)) = True Then Exit Sub
 
-            If Loading_Message(MSG_TYPE.Asf, MSG_KEY.Confirm_Delete, New String() {"temporary credit", T_ID.Text.Trim}) = True Then
+            If Loading_Message(MSG_TYPE.QUESTION, MSG_KEY.Confirm_Delete, New String() {"temporary credit", T_ID.Text.Trim}) = True Then
                 ' This is a soft delete: the row stays and only var_status changes. MyStatus then
                 ' locks the record.
                 UpdateTable("dorvolio_mt_tem_tc", {"var_id", "=", T_ID.Text.Trim}, "var_status", "Deleted")

@@ -81,7 +81,7 @@ Partial Public Class MT_VEN
                         ID = T_ID.Text.Trim
                         ' In edit mode the record must still exist. If it is gone, show a message,
                         ' put focus back on the code and stop.
-                        If Not Exist("dorvolio_mt_ven", "var_id", New Object() {"var_id", "=", ID}, New String() {"vendor", ID}, False) Then Loading_Message(MSG_TYPE.X, MSG_KEY.NotFound, "vendor", ID) : T_ID.Focus() : Exit Sub
+                        If Not Exist("dorvolio_mt_ven", "var_id", New Object() {"var_id", "=", ID}, New String() {"vendor", ID}, False) Then Loading_Message(MSG_TYPE.WARN, MSG_KEY.NotFound, "vendor", ID) : T_ID.Focus() : Exit Sub
                     End If
                     If M_SAVE.Tag = "" Then
                         ' var_img holds the vendor code plus the extension of the chosen picture,
