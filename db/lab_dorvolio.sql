@@ -7687,9 +7687,10 @@ DELIMITER ;
 -- ===== AR: credit notes (lines, grids, loading, posting), stock checks of notes and returns =====
 
 -- Lines of credit notes. The first 27 columns are in the order AR_CN writes an "Apply to GL
--- Account" line (AR_CN.LineClosures z.sub32, by position: account, description, class, one unit at the
--- amount, taxes, home amounts, the line number kept in the grid and the job line); an item line
--- ("General Item Sale") is written by name and also fills the item columns after them.
+-- Account" line (AR_CN.LineClosures DetailWriter.AddAccountLine, by position: account,
+-- description, class, one unit at the amount, taxes, home amounts, the line number kept in the
+-- grid and the job line); an item line ("General Item Sale") is written by name and also fills
+-- the item columns after them.
 CREATE TABLE IF NOT EXISTS `dorvolio_ar_cn_det` (
   `var_id` varchar(50) NOT NULL,
   `int_line` int NOT NULL,

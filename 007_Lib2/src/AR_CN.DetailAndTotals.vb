@@ -17,20 +17,20 @@ Partial Public Class AR_CN
         ' foreign amounts instead of collapsing to zero.
         Dim Var_Rate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
         Dim Lines As List(Of DataGridViewRow) = (From DR As DataGridViewRow In DGV.Rows Where Not DR.IsNewRow).ToList
-        Dim S As New x With {.wi = Me, .vz = Num, .we = Var_Rate,
-                             .wa = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .wb = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
-                             .wc = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("VAT").Value)),
-                             .wd = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("WHT").Value)),
-                             .wf = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Var_Rate, P_DEC_AMT_FUN),
-                             .wg = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Var_Rate, P_DEC_AMT_FUN),
-                             .wh = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Var_Rate, P_DEC_AMT_FUN)}
-        Dim Z As New x.z With {.wn = S, .wm = CInt(Lines.Select(Function(R) ToDouble(R.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
-        Lines.ForEach(If(C_TYPE.Text.Trim = DT_SUB.S_2, New Action(Of DataGridViewRow)(AddressOf Z.sub32), AddressOf Z.AddItemLine))
+        Dim S As New DetailState With {.Owner = Me, .Num = Num, .Rate = Var_Rate,
+                             .VatLeft = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .WhtLeft = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                             .LastVatRow = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("VAT").Value)),
+                             .LastWhtRow = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("WHT").Value)),
+                             .DiscFunLeft = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Var_Rate, P_DEC_AMT_FUN),
+                             .VatFunLeft = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Var_Rate, P_DEC_AMT_FUN),
+                             .WhtFunLeft = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Var_Rate, P_DEC_AMT_FUN)}
+        Dim Z As New DetailState.DetailWriter With {.State = S, .LastLine = CInt(Lines.Select(Function(R) ToDouble(R.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
+        Lines.ForEach(If(C_TYPE.Text.Trim = DT_SUB.S_2, New Action(Of DataGridViewRow)(AddressOf Z.AddAccountLine), AddressOf Z.AddItemLine))
         Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
         If Last IsNot Nothing Then
-            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.wf, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.wg, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.wh, P_DEC_AMT_FUN)
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.DiscFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.VatFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.WhtFunLeft, P_DEC_AMT_FUN)
         End If
         For Each R As DataRow In Ds.Tables(0).Rows
             R("dou_funnet") = ToDouble(ToDouble(R("dou_funsub")) - ToDouble(R("dou_fundisdol")), P_DEC_AMT_FUN)
@@ -196,9 +196,9 @@ Partial Public Class AR_CN
     ''' is left; items in DT (no discount) get none.
     ''' </summary>
     Public Sub Calculate_Detail_Again_Disc(ByVal Type As String, ByVal DisPer As Double, ByVal DisDol As Double, ByVal DT As DataTable)
-        Dim A As New aa With {.wp = DisPer, .wt = DisDol, .wq = DT, .wu = Type, .wv = Me,
-                              .ws = (From R As DataGridViewRow In DGV.Rows Where Not R.IsNewRow).ToList}
-        A.ws.ForEach(AddressOf A.sub33)
+        Dim A As New DiscountSpread With {.DiscPercent = DisPer, .DiscRemaining = DisDol, .ExcludedItems = DT, .SaleType = Type, .Owner = Me,
+                              .RowList = (From R As DataGridViewRow In DGV.Rows Where Not R.IsNewRow).ToList}
+        A.RowList.ForEach(AddressOf A.ApplyDiscount)
     End Sub
     ''' <summary>
     ''' The header totals are sums of the already rounded line values. VAT and ST are not recomputed
