@@ -4139,7 +4139,7 @@ CREATE TABLE IF NOT EXISTS `dorvolio_ar_quo_det` (
 );
 CREATE TABLE IF NOT EXISTS `dorvolio_ar_so_det` LIKE `dorvolio_ar_quo_det`;
 
--- Lines of sales invoices, in the order AR_IN (class i.j) adds them: as an order line, then the
+-- Lines of sales invoices, in the order AR_IN (class DetailState.DetailWriter) adds them: as an order line, then the
 -- source document (var_poid, of type var_potype AR-QUO or AR-SO) after int_poline, the
 -- home-currency amounts, the lot, the job line and the school-fee columns; the posting keeps the
 -- home cost of the stock taken out (dou_funcost).

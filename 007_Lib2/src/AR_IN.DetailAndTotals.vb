@@ -46,19 +46,19 @@ Partial Public Class AR_IN
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow).ToList
         ' Invoice amounts are converted to home currency and rounded to home decimals, e.g. a
         ' discount of 10.00 at rate 4100 gives 41000.
-        Dim S As New i With {.tp = Me, .tg = Num, .tl = Rate_1,
-                             .th = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .ti = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
-                             .tj = Lines.Where(Function(A) ToBoolean(A.Cells("VAT").Value)).LastOrDefault, .tk = Lines.Where(Function(A) ToBoolean(A.Cells("WHT").Value)).LastOrDefault,
-                             .tm = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN),
-                             .tn = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN),
-                             .[to] = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)}
-        Dim P As New i.j With {.ts = S, .tr = CInt(Lines.Select(Function(A) ToDouble(A.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
-        Lines.ForEach(If(C_TYPE.Text.Trim = "Apply to GL Account", New Action(Of DataGridViewRow)(AddressOf P.tu), AddressOf P.tt))
+        Dim S As New DetailState With {.Owner = Me, .Num = Num, .Rate = Rate_1,
+                             .VatLeft = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .WhtLeft = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                             .LastVatRow = Lines.Where(Function(A) ToBoolean(A.Cells("VAT").Value)).LastOrDefault, .LastWhtRow = Lines.Where(Function(A) ToBoolean(A.Cells("WHT").Value)).LastOrDefault,
+                             .DiscFunLeft = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN),
+                             .VatFunLeft = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN),
+                             .WhtFunLeft = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate_1, P_DEC_AMT_FUN)}
+        Dim P As New DetailState.DetailWriter With {.State = S, .LastLine = CInt(Lines.Select(Function(A) ToDouble(A.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
+        Lines.ForEach(If(C_TYPE.Text.Trim = "Apply to GL Account", New Action(Of DataGridViewRow)(AddressOf P.AddAccountLine), AddressOf P.AddItemLine))
         Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
         If Last IsNot Nothing Then
-            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.tm, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.tn, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.[to], P_DEC_AMT_FUN)
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.DiscFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.VatFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.WhtFunLeft, P_DEC_AMT_FUN)
             Last("dou_funnet") = ToDouble(ToDouble(Last("dou_funsub")) - ToDouble(Last("dou_fundisdol")), P_DEC_AMT_FUN)
         End If
 
@@ -235,9 +235,9 @@ Partial Public Class AR_IN
     Public Sub Calculate_Detail_Again_Disc(Type As String, DisPer As Double, DisDol As Double, DT As DataTable)
         ' Re calculate if had change discount: the header discount spread over the lines, the last
         ' line taking what is left
-        Dim K As New k With {.tu = DisPer, .ty = DisDol, .tv = DT, .tz = Type, .ua = Me,
-                             .tx = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow).ToList}
-        K.tx.ForEach(AddressOf K.ub)
+        Dim K As New DiscountSpread With {.DiscPercent = DisPer, .DiscRemaining = DisDol, .ExcludedItems = DT, .SaleType = Type, .Owner = Me,
+                             .RowList = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow).ToList}
+        K.RowList.ForEach(AddressOf K.ApplyDiscount)
     End Sub
 
     ''' <summary>
@@ -247,13 +247,13 @@ Partial Public Class AR_IN
     Public Sub Calculate_Master()
         Dim Sub_Amt As Double, Dis_Amt As Double
         Dim Tot As Double
-        Dim M As New l With {.ue = Me}
+        Dim M As New AmountAndDiscSums With {.Owner = Me}
         Dim Det As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(A) Not A.IsNewRow).ToList
         Select Case C_TYPE.Text.Trim
-            Case "General Item Sale" : Det.ForEach(AddressOf M.uf)
-            Case "Apply to GL Account" : Det.ForEach(AddressOf M.ug)
+            Case "General Item Sale" : Det.ForEach(AddressOf M.SumItemRow)
+            Case "Apply to GL Account" : Det.ForEach(AddressOf M.SumAccountRow)
         End Select
-        Sub_Amt = M.ud : Dis_Amt = M.uc
+        Sub_Amt = M.TotalAmount : Dis_Amt = M.TotalDisc
         T_SUB.T_1.Text = ToDoubleFormat(Sub_Amt, P_DEC_AMT_FOR)
         T_DISC.T_1.Text = ToDoubleFormat(Dis_Amt, P_DEC_AMT_FOR)
         T_VAT.T_1.Text = ToDoubleFormat(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR)

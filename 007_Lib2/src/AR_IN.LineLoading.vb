@@ -12,12 +12,12 @@ Partial Public Class AR_IN
     ''' returns the lines in the grid's column order, so the row goes in by position (the keys
     ''' after the grid's columns stay out).
     ''' </summary>
-    Sub fm(ByVal R As DataRow)
+    Sub AddQuotationLine(ByVal R As DataRow)
         AddLoaded(R.ItemArray.Take(DGV.ColumnCount).ToArray)
     End Sub
 
-    ''' <summary>A line of the sales order ("AR-IN-SO") into the grid, by position as fm.</summary>
-    Sub fn(ByVal R As DataRow)
+    ''' <summary>A line of the sales order ("AR-IN-SO") into the grid, by position as AddQuotationLine.</summary>
+    Sub AddOrderLine(ByVal R As DataRow)
         AddLoaded(R.ItemArray.Take(DGV.ColumnCount).ToArray)
     End Sub
 

@@ -86,7 +86,7 @@ Partial Public Class AR_IN
                                      End Sub)
 
                         ' The loaded lines come in the grid's column order.
-                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf fm)
+                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddQuotationLine)
 
                         Calculate_Master()
                     End If
@@ -136,7 +136,7 @@ Partial Public Class AR_IN
                                          DGV.Rows.Remove(oLine)
                                      End Sub)
 
-                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf fn)
+                        AM.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddOrderLine)
 
                         Calculate_Master()
                     End If

@@ -92,9 +92,9 @@ Partial Public Class AR_IN
             ' T_CUR is set above. If no header was found, it uses whatever T_CUR held before.
             Dim ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-IN-QUO", "P2", "'" & P1 & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim)
 
-            ' Lines come from the second result table (index 1). Each row is handed to fm in
+            ' Lines come from the second result table (index 1). Each row is handed to AddQuotationLine in
             ' order.
-            ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf fm)
+            ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddQuotationLine)
             ' Tax and then master totals are recalculated only after every line has been added to
             ' the grid.
             Calculate_Tax()
@@ -108,7 +108,7 @@ Partial Public Class AR_IN
 
     ''' <summary>
     ''' Same as MyGenerateFromQuotation, but reads a sales order. It also copies the PO number, uses
-    ''' the "AR-IN-SO" load key and passes each line to fn.
+    ''' the "AR-IN-SO" load key and passes each line to AddOrderLine.
     ''' </summary>
     Sub MyGenerateFromSalesOrder(P1 As String)
         Try
@@ -186,8 +186,8 @@ Partial Public Class AR_IN
             ' hold the order's currency.
             Dim ds As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AR-IN-SO", "P2", "'" & P1 & "'", "P3", T_ID.Text.Trim, "P4", T_CUR.Text.Trim)
 
-            ' Second result table again, handled by fn rather than fm.
-            ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf fn)
+            ' Second result table again, handled by AddOrderLine rather than AddQuotationLine.
+            ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddOrderLine)
             Calculate_Tax()
             Calculate_Master()
         Catch ex As Exception
