@@ -9,25 +9,25 @@ Partial Public Class AR_RET
         ' The table is cleared first so that only the rows built in this call are written back
         ' after the delete below.
         Ds.Tables(0).Rows.Clear()
-        ' Each line is written by bx.bz.AddReturnRow in the column order of the detail table; the
+        ' Each line is written by DetailState.DetailWriter.AddReturnRow in the column order of the detail table; the
         ' last VAT and ST lines take what is left of the header VAT and ST, and what the rounding
         ' of the lines leaves of the home discount, VAT and ST goes to the last line.
         Dim Lines As List(Of DataGridViewRow) = (From X As DataGridViewRow In DGV.Rows Where Not X.IsNewRow AndAlso NullOK(X.Cells("Item Id").Value) <> "").ToList
         Dim T_GEN_RAT As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
-        Dim S As New bx With {.ahc = Me, .agt = Num, .agy = T_GEN_RAT,
-                              .agu = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .agv = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
-                              .agw = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("VAT").Value)),
-                              .agx = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("WHT").Value)),
-                              .agz = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN),
-                              .aha = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN),
-                              .ahb = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN)}
-        Dim Z As New bx.bz With {.ahe = S, .ahd = CInt(Lines.Select(Function(R) ToDouble(R.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
+        Dim S As New DetailState With {.Owner = Me, .Num = Num, .Rate = T_GEN_RAT,
+                              .VatLeft = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .WhtLeft = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                              .LastVatRow = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("VAT").Value)),
+                              .LastWhtRow = Lines.LastOrDefault(Function(R) ToBoolean(R.Cells("WHT").Value)),
+                              .DiscFunLeft = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN),
+                              .VatFunLeft = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN),
+                              .WhtFunLeft = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * T_GEN_RAT, P_DEC_AMT_FUN)}
+        Dim Z As New DetailState.DetailWriter With {.State = S, .LastLine = CInt(Lines.Select(Function(R) ToDouble(R.Cells("Line").Value, 0)).DefaultIfEmpty(0).Max)}
         Lines.ForEach(AddressOf Z.AddReturnRow)
         Dim DR As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
         If Not IsNothing(DR) Then
-            DR.Item("dou_fundisdol") = ToDouble(DR.Item("dou_fundisdol") + S.agz, P_DEC_AMT_FUN)
-            DR.Item("dou_funtaxdol") = ToDouble(DR.Item("dou_funtaxdol") + S.aha, P_DEC_AMT_FUN)
-            DR.Item("dou_funtaxdol1") = ToDouble(DR.Item("dou_funtaxdol1") + S.ahb, P_DEC_AMT_FUN)
+            DR.Item("dou_fundisdol") = ToDouble(DR.Item("dou_fundisdol") + S.DiscFunLeft, P_DEC_AMT_FUN)
+            DR.Item("dou_funtaxdol") = ToDouble(DR.Item("dou_funtaxdol") + S.VatFunLeft, P_DEC_AMT_FUN)
+            DR.Item("dou_funtaxdol1") = ToDouble(DR.Item("dou_funtaxdol1") + S.WhtFunLeft, P_DEC_AMT_FUN)
             DR.Item("dou_funnet") = ToDouble(DR.Item("dou_funsub") - DR.Item("dou_fundisdol"), P_DEC_AMT_FUN)
         End If
 
@@ -165,11 +165,11 @@ Partial Public Class AR_RET
     End Sub
 
     ''' <summary>
-    ''' The header discount DisPer (DisDol in all) spread over the lines by ca.ApplyDiscount, the
+    ''' The header discount DisPer (DisDol in all) spread over the lines by DiscountSpread.ApplyDiscount, the
     ''' last line taking what is left; items in DT (no discount) get none.
     ''' </summary>
     Public Sub Calculate_Detail_Again_Disc(ByVal Type As String, ByVal DisPer As Double, ByVal DisDol As Double, ByVal DT As DataTable)
-        Dim A As New ca With {.DiscPercent = DisPer, .DiscRemaining = DisDol, .ExcludedItems = DT, .SaleType = Type, .Owner = Me,
+        Dim A As New DiscountSpread With {.DiscPercent = DisPer, .DiscRemaining = DisDol, .ExcludedItems = DT, .SaleType = Type, .Owner = Me,
                               .RowList = (From R As DataGridViewRow In DGV.Rows Where Not R.IsNewRow).ToList}
         A.RowList.ForEach(AddressOf A.ApplyDiscount)
     End Sub
@@ -179,7 +179,7 @@ Partial Public Class AR_RET
         Dim TT_SUB As Double
         Select Case C_TYPE.Text.Trim
             Case "General Item Sale"
-                Dim B As New cb With {.Owner = Me}
+                Dim B As New AmountAndDiscSums With {.Owner = Me}
                 DGV.Rows.Cast(Of DataGridViewRow).Where(Function(X) Not X.IsNewRow).ToList.ForEach(AddressOf B.SumRow)
                 TT_SUB = B.TotalAmount
                 TT_DISC = B.TotalDisc

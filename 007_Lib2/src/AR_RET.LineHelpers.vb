@@ -46,11 +46,11 @@ Partial Public Class AR_RET
     End Sub
 
     ''' <summary>
-    ''' What the lines ticked in column Flag ("VAT" or "WHT") are taxed on (cc's sums): their
+    ''' What the lines ticked in column Flag ("VAT" or "WHT") are taxed on (the sums of RoundedSums): their
     ''' amounts, less their discounts when tax comes after discount.
     ''' </summary>
     Private Function TaxBase(ByVal Flag As String) As Double
-        Dim C As New cc With {.Owner = Me}
+        Dim C As New RoundedSums With {.Owner = Me}
         DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow AndAlso ToBoolean(R.Cells(Flag).Value)).ToList.ForEach(If(Tax_Bf_Disc, New Action(Of DataGridViewRow)(AddressOf C.AddAmount), AddressOf C.AddNetAmount))
         Return C.Total
     End Function

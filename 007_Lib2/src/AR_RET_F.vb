@@ -3,18 +3,18 @@ Imports CustomClass.CustomModule
 Partial Public Class AR_RET
     Inherits System.Windows.Forms.Form
 
-    Partial Friend Class bx
+    Partial Friend Class DetailState
         ' The other half of this closure: the return id, the foreign VAT and WHT still to place
         ' with the rows that take the remainder, the rate, the functional amounts still to place,
         ' and the form.
-        Public agt As String
-        Public agu, agv As Double
-        Public agw, agx As DataGridViewRow
-        Public agy, agz, aha, ahb As Double
-        Public ahc As AR_RET
-        Partial Friend Class bz
-            Public ahd As Integer
-            Public ahe As AR_RET.bx
+        Public Num As String
+        Public VatLeft, WhtLeft As Double
+        Public LastVatRow, LastWhtRow As DataGridViewRow
+        Public Rate, DiscFunLeft, VatFunLeft, WhtFunLeft As Double
+        Public Owner As AR_RET
+        Partial Friend Class DetailWriter
+            Public LastLine As Integer
+            Public State As AR_RET.DetailState
 
             Public Sub AddReturnRow(ByVal r As DataGridViewRow)
                 Dim DiscFun As Double
@@ -26,7 +26,7 @@ Partial Public Class AR_RET
 
                 ' The tax base is the gross amount in cell 8. When tax is not charged before
                 ' discount, the discount in cell 10 is taken off first.
-                Dim Base As Double = If(ahe.ahc.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR), 2))
+                Dim Base As Double = If(State.Owner.Tax_Bf_Disc, ToDouble(r.Cells(8).Value, State.Owner.P_DEC_AMT_FOR), ToDouble(ToDouble(r.Cells(8).Value, State.Owner.P_DEC_AMT_FOR) - ToDouble(r.Cells(10).Value, State.Owner.P_DEC_AMT_FOR), 2))
 
                 Dim WhtAmt, VatPer, WhtPer, VatAmt As Double
 
@@ -38,20 +38,20 @@ Partial Public Class AR_RET
                     WhtPer = 0
                     WhtAmt = 0
                 Else
-                    If Not IsNothing(ahe.agx) And ToBoolean(r.Cells("WHT").Value) = True Then
-                        If r.Index = ahe.agx.Index Then
+                    If Not IsNothing(State.LastWhtRow) And ToBoolean(r.Cells("WHT").Value) = True Then
+                        If r.Index = State.LastWhtRow.Index Then
                             ' Only this row takes what is left of the withholding total, and its
                             ' rate is worked back from that. With 19.99 left on a base of 1000 the
                             ' rate is 1.999. The remainder only balances when this row comes after
                             ' every other WHT row.
-                            WhtPer = ToDouble(ahe.agv * 100 / Base, P_DEC_PER_SYS)
-                            WhtAmt = ahe.agv
+                            WhtPer = ToDouble(State.WhtLeft * 100 / Base, P_DEC_PER_SYS)
+                            WhtAmt = State.WhtLeft
                         Else
-                            WhtPer = ToDouble(ahe.ahc.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS)
-                            WhtAmt = ToDouble((WhtPer / 100) * Base, ahe.ahc.P_DEC_AMT_FOR)
-                            ' agv is reduced by each row's share so that the last row can absorb
+                            WhtPer = ToDouble(State.Owner.TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS)
+                            WhtAmt = ToDouble((WhtPer / 100) * Base, State.Owner.P_DEC_AMT_FOR)
+                            ' WhtLeft is reduced by each row's share so that the last row can absorb
                             ' the rounding difference.
-                            ahe.agv = ToDouble(ahe.agv - (WhtAmt), ahe.ahc.P_DEC_AMT_FOR)
+                            State.WhtLeft = ToDouble(State.WhtLeft - (WhtAmt), State.Owner.P_DEC_AMT_FOR)
                         End If
                     Else
                         WhtPer = 0
@@ -60,16 +60,16 @@ Partial Public Class AR_RET
 
                     ' VAT is worked out after WHT because its base includes WhtAmt. A base of 1000
                     ' with 2% WHT gives 20, and 7% VAT is then charged on 1020, giving 71.4.
-                    If Not IsNothing(ahe.agw) And ToBoolean(r.Cells("VAT").Value) = True Then
-                        If r.Index = ahe.agw.Index Then
-                            ' Like the WHT row above, this row takes the VAT still left in agu and
+                    If Not IsNothing(State.LastVatRow) And ToBoolean(r.Cells("VAT").Value) = True Then
+                        If r.Index = State.LastVatRow.Index Then
+                            ' Like the WHT row above, this row takes the VAT still left in VatLeft and
                             ' works its rate back from it.
-                            VatPer = ToDouble(ahe.agu * 100 / (Base + WhtAmt), P_DEC_PER_SYS)
-                            VatAmt = ahe.agu
+                            VatPer = ToDouble(State.VatLeft * 100 / (Base + WhtAmt), P_DEC_PER_SYS)
+                            VatAmt = State.VatLeft
                         Else
-                            VatPer = ToDouble(ahe.ahc.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS)
-                            VatAmt = ToDouble((VatPer / 100) * (Base + WhtAmt), ahe.ahc.P_DEC_AMT_FOR)
-                            ahe.agu = ToDouble(ahe.agu - (VatAmt), ahe.ahc.P_DEC_AMT_FOR)
+                            VatPer = ToDouble(State.Owner.TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS)
+                            VatAmt = ToDouble((VatPer / 100) * (Base + WhtAmt), State.Owner.P_DEC_AMT_FOR)
+                            State.VatLeft = ToDouble(State.VatLeft - (VatAmt), State.Owner.P_DEC_AMT_FOR)
                         End If
 
                     Else
@@ -78,47 +78,47 @@ Partial Public Class AR_RET
                     End If
                 End If
 
-                ' Only rows without a line number get the next value of the running counter ahd.
+                ' Only rows without a line number get the next value of the running counter LastLine.
                 ' Existing numbers are kept.
                 If ToDouble(r.Cells("Line").Value, 2) = 0 Then
-                    ahd += 1
-                    r.Cells("Line").Value = ahd
+                    LastLine += 1
+                    r.Cells("Line").Value = LastLine
                 End If
 
-                ' Values are converted to the home currency at rate agy. Unit prices use cost
+                ' Values are converted to the home currency at Rate. Unit prices use cost
                 ' precision and amounts use amount precision.
-                CostFun = ToDouble(ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
+                CostFun = ToDouble(ToDouble(r.Cells(7).Value, State.Owner.P_DEC_COST_FOR) * State.Rate, State.Owner.P_DEC_COST_FUN)
 
-                Cost2Fun = ToDouble(ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR) * ahe.agy, ahe.ahc.P_DEC_COST_FUN)
-                AmtFun = ToDouble(ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
-                DiscFun = ToDouble(ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR) * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                Cost2Fun = ToDouble(ToDouble(r.Cells(22).Value, State.Owner.P_DEC_COST_FOR) * State.Rate, State.Owner.P_DEC_COST_FUN)
+                AmtFun = ToDouble(ToDouble(r.Cells(8).Value, State.Owner.P_DEC_AMT_FOR) * State.Rate, State.Owner.P_DEC_AMT_FUN)
+                DiscFun = ToDouble(ToDouble(r.Cells(10).Value, State.Owner.P_DEC_AMT_FOR) * State.Rate, State.Owner.P_DEC_AMT_FUN)
 
-                VatFun = ToDouble(VatAmt * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                VatFun = ToDouble(VatAmt * State.Rate, State.Owner.P_DEC_AMT_FUN)
 
-                WhtFun = ToDouble(WhtAmt * ahe.agy, ahe.ahc.P_DEC_AMT_FUN)
+                WhtFun = ToDouble(WhtAmt * State.Rate, State.Owner.P_DEC_AMT_FUN)
 
                 ' The running totals are reduced by this line's home-currency discount, VAT and
                 ' WHT.
-                ahe.agz = ToDouble(ahe.agz - DiscFun, ahe.ahc.P_DEC_AMT_FUN)
-                ahe.aha = ToDouble(ahe.aha - VatFun, ahe.ahc.P_DEC_AMT_FUN)
-                ahe.ahb = ToDouble(ahe.ahb - WhtFun, ahe.ahc.P_DEC_AMT_FUN)
+                State.DiscFunLeft = ToDouble(State.DiscFunLeft - DiscFun, State.Owner.P_DEC_AMT_FUN)
+                State.VatFunLeft = ToDouble(State.VatFunLeft - VatFun, State.Owner.P_DEC_AMT_FUN)
+                State.WhtFunLeft = ToDouble(State.WhtFunLeft - WhtFun, State.Owner.P_DEC_AMT_FUN)
 
                 ' The order of this array must match the column order of Ds.Tables(0).
-                ahe.ahc.Ds.Tables(0).Rows.Add(New Object() {ahe.agt, ToDouble(r.Cells(22).Value, ahe.ahc.P_DEC_COST_FOR), _
+                State.Owner.Ds.Tables(0).Rows.Add(New Object() {State.Num, ToDouble(r.Cells(22).Value, State.Owner.P_DEC_COST_FOR), _
                                                   (r.Index + 1), r.Cells(0).Value, r.Cells(2).Value, _
                                                         r.Cells(3).Value, r.Cells(4).Value, _
-                                                         r.Cells(5).Value, ToDouble(r.Cells(6).Value, ahe.ahc.P_DEC_QTY_FUN), _
-                                                          ToDouble(r.Cells(7).Value, ahe.ahc.P_DEC_COST_FOR), ToDouble(r.Cells(8).Value, ahe.ahc.P_DEC_AMT_FOR), _
-                                                           ToDouble(r.Cells(9).Value, P_DEC_PER_SYS), ToDouble(r.Cells(10).Value, ahe.ahc.P_DEC_AMT_FOR), _
+                                                         r.Cells(5).Value, ToDouble(r.Cells(6).Value, State.Owner.P_DEC_QTY_FUN), _
+                                                          ToDouble(r.Cells(7).Value, State.Owner.P_DEC_COST_FOR), ToDouble(r.Cells(8).Value, State.Owner.P_DEC_AMT_FOR), _
+                                                           ToDouble(r.Cells(9).Value, P_DEC_PER_SYS), ToDouble(r.Cells(10).Value, State.Owner.P_DEC_AMT_FOR), _
                                                             VatPer, VatAmt, _
                                                              WhtPer, WhtAmt, _
-                                                              ToDouble(r.Cells(11).Value, ahe.ahc.P_DEC_AMT_FOR), _
-                                                               ToDouble(r.Cells(12).Value, ahe.ahc.P_DEC_QTY_FUN), ToBoolean(r.Cells(13).Value), ToBoolean(r.Cells(14).Value), _
+                                                              ToDouble(r.Cells(11).Value, State.Owner.P_DEC_AMT_FOR), _
+                                                               ToDouble(r.Cells(12).Value, State.Owner.P_DEC_QTY_FUN), ToBoolean(r.Cells(13).Value), ToBoolean(r.Cells(14).Value), _
                                                                 r.Cells(19).Value, r.Cells("Line").Value, _
                                                                  r.Cells("Num").Value, _
                                                                  CostFun, _
                                                                  Cost2Fun, AmtFun, DiscFun, VatFun, WhtFun, _
-                                                                 ToDouble(AmtFun - DiscFun, ahe.ahc.P_DEC_AMT_FUN), If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), _
+                                                                 ToDouble(AmtFun - DiscFun, State.Owner.P_DEC_AMT_FUN), If(NullOK(r.Cells("Lot Number").Value) = "", 0, ToDouble(r.Cells("Lot").Value, 0)), _
                                                                   NullOK(r.Cells(25).Value), ToDouble(r.Cells(26).Value, 0), _
                                                                   ToDouble(r.Cells(27).Value, 0)})
 
@@ -127,7 +127,7 @@ Partial Public Class AR_RET
         End Class
 
     End Class
-    Friend Class ca
+    Friend Class DiscountSpread
         Public DiscPercent As Double
         Public ExcludedItems As DataTable
         Public RowIndex As Integer
@@ -178,7 +178,7 @@ Partial Public Class AR_RET
 
 
     End Class
-    Friend Class cb
+    Friend Class AmountAndDiscSums
         Public TotalDisc As Double
         Public TotalAmount As Double
         Public Owner As AR_RET
@@ -193,7 +193,7 @@ Partial Public Class AR_RET
         End Sub
 
     End Class
-    Friend Class cc
+    Friend Class RoundedSums
         Public Total As Double
         Public OtherTotal As Double
         Public Owner As AR_RET
@@ -216,7 +216,7 @@ Partial Public Class AR_RET
         End Sub
 
     End Class
-    Friend Class cd
+    Friend Class IncludedSum
         Public ExcludedItems As DataTable
         Public Total As Double
         Public Owner As AR_RET
@@ -233,7 +233,7 @@ Partial Public Class AR_RET
             Total = ToDouble(Total + ToDouble(r1.Cells(4).Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR)
         End Sub
     End Class
-    Friend Class ce
+    Friend Class RoundedSum
         Public Total As Double
 
         Public Owner As AR_RET
@@ -255,7 +255,7 @@ Partial Public Class AR_RET
 
         End Sub
     End Class
-    Friend Class cf
+    Friend Class OtherRoundedSum
 
         Public Total As Double
 
