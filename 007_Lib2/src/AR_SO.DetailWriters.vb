@@ -89,10 +89,10 @@ Partial Public Class AR_SO
     ''' <summary>
     ''' The base the discount, VAT and ST dialogs of B_DISC_Click work on. The Delegate_ filters
     ''' pick the lines that take part; the other Delegate_ subs add a line to total. Items listed in
-    ''' BWAREHOUSE (tin_no_disc = 1, keyed by id) take no discount and are left out of its base.
+    ''' NoDiscItems (tin_no_disc = 1, keyed by id) take no discount and are left out of its base.
     ''' </summary>
     Friend Class TMP_HEADER_FIRST_VARIABLE
-        Public BWAREHOUSE As DataTable
+        Public NoDiscItems As DataTable
         Public total As Double
 
         Function Delegate_DISC(ByVal r As DataGridViewRow) As Boolean
@@ -109,7 +109,7 @@ Partial Public Class AR_SO
 
         ''' <summary>Item lines: the amount (column 8) of a discountable item; others lose their discount.</summary>
         Sub Delegate_DGV_DISC(ByVal r As DataGridViewRow)
-            If IsNothing(BWAREHOUSE.Rows.Find(r.Cells(0).Value)) Then
+            If IsNothing(NoDiscItems.Rows.Find(r.Cells(0).Value)) Then
                 total += ToDouble(r.Cells(8).Value)
             Else
                 r.Cells("Disc %").Value = 0.0

@@ -267,8 +267,8 @@ Partial Public Class AR_SO
 
                 ' Only items flagged tin_no_disc = 1 among the item rows are loaded. The primary
                 ' key on the first column allows lookup by item id.
-                T_ITE.BWAREHOUSE = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"tin_no_disc", "=", 1, "AND", "var_id", "IN", ItemIds}, Nothing, Nothing)
-                T_ITE.BWAREHOUSE.PrimaryKey = New DataColumn() {T_ITE.BWAREHOUSE.Columns(0)}
+                T_ITE.NoDiscItems = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"tin_no_disc", "=", 1, "AND", "var_id", "IN", ItemIds}, Nothing, Nothing)
+                T_ITE.NoDiscItems.PrimaryKey = New DataColumn() {T_ITE.NoDiscItems.Columns(0)}
 
                 Dim ROW_DETAIL As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(AddressOf T_ITE.Delegate_DISC).ToList
 
@@ -310,7 +310,7 @@ Partial Public Class AR_SO
                         TXT_HIDE(0).Text = PER_DISC
                         ' Lines are re-spread with the new discount before tax is recalculated,
                         ' because tax is taken from the line amounts.
-                        Calculate_Detail_Again_Disc(C_TYPE.Text.Trim, TXT_HIDE(0).Text, T_DISC.T_1.Text.Trim, T_ITE.BWAREHOUSE)
+                        Calculate_Detail_Again_Disc(C_TYPE.Text.Trim, TXT_HIDE(0).Text, T_DISC.T_1.Text.Trim, T_ITE.NoDiscItems)
                         Calculate_Tax()
                     End If
                 End With
