@@ -15,30 +15,30 @@ Partial Public Class AP_DN
         Dim rate As Double = ToDoubleNoRound(T_RATE1.Text.Trim) : If rate <= 0 Then rate = 1
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow AndAlso NullOK(r.Cells(0).Value) <> "").ToList
         ' Each line takes its share of the header VAT and WHT, the last taxed line what is left;
-        ' sx, sy and sz keep what the rounding of the lines leaves of the home discount, VAT and WHT.
-        Dim S As New s With {.ta = Me, .sr = Num, .sw = rate,
-                             .ss = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .st = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
-                             .su = Lines.Where(Function(r) ToBoolean(r.Cells("VAT").Value)).LastOrDefault,
-                             .sv = Lines.Where(Function(r) ToBoolean(r.Cells("WHT").Value)).LastOrDefault,
-                             .sx = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN),
-                             .sy = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN),
-                             .sz = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)}
+        ' DiscFunLeft, VatFunLeft and WhtFunLeft keep what the rounding of the lines leaves of the home discount, VAT and WHT.
+        Dim S As New DetailState With {.Owner = Me, .Num = Num, .Rate = rate,
+                             .VatLeft = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .WhtLeft = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                             .LastVatRow = Lines.Where(Function(r) ToBoolean(r.Cells("VAT").Value)).LastOrDefault,
+                             .LastWhtRow = Lines.Where(Function(r) ToBoolean(r.Cells("WHT").Value)).LastOrDefault,
+                             .DiscFunLeft = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN),
+                             .VatFunLeft = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN),
+                             .WhtFunLeft = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * rate, P_DEC_AMT_FUN)}
         Dim LastLine As Integer = Lines.Select(Function(r) ToInt(r.Cells("Line").Value)).DefaultIfEmpty(0).Max
         ' Only these two types add rows. For any other type the table stays empty, and the save
         ' below leaves no stored lines for Num.
         Select Case C_TYPE.Text.Trim
             Case "Purchase Inventory"
-                Dim P As New s.t With {.tc = S, .tb = LastLine}
-                Lines.ForEach(AddressOf P.td)
+                Dim P As New DetailState.ItemLineWriter With {.State = S, .LastLine = LastLine}
+                Lines.ForEach(AddressOf P.AddRow)
             Case "Apply to GL Account"
-                Dim G As New s.u With {.tf = S, .te = LastLine}
-                Lines.ForEach(AddressOf G.tg)
+                Dim G As New DetailState.AccountLineWriter With {.State = S, .LastLine = LastLine}
+                Lines.ForEach(AddressOf G.AddRow)
         End Select
         Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow)().LastOrDefault
         If Not IsNothing(Last) Then
-            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.sx, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.sy, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.sz, P_DEC_AMT_FUN)
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.DiscFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.VatFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.WhtFunLeft, P_DEC_AMT_FUN)
             Last("dou_funnet") = ToDouble(ToDouble(Last("dou_funsub")) - ToDouble(Last("dou_fundisdol")), P_DEC_AMT_FUN)
         End If
         ' The existing lines must be deleted before Update runs, because every row in the table is
