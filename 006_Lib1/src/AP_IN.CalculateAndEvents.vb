@@ -5,8 +5,8 @@ Imports MySql.Data.MySqlClient
 Partial Public Class AP_IN
     Inherits System.Windows.Forms.Form
 
-    Partial Friend Class ad
-        Public ux As AP_IN
+    Partial Friend Class StockRowsState
+        Public Owner As AP_IN
     End Class
 
 #Region "GRID COLUMNS"
@@ -69,8 +69,8 @@ Partial Public Class AP_IN
     ''' <summary>Spreads the header discount (DisDol, DisPer percent) over the lines, the last line taking what is left.</summary>
     Public Sub Calculate_Detail_Again_Disc(ByVal Type As String, ByVal DisPer As Double, Optional ByVal DisDol As Double = 0)
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso NullOK(r.Cells(0).Value) <> "").ToList
-        Dim D As New aj With {.wn = DisPer, .wo = 0, .wp = Lines, .wq = ToDouble(DisDol, P_DEC_AMT_FOR), .wr = Type, .ws = Me}
-        Lines.ForEach(AddressOf D.wt)
+        Dim D As New DiscountSpread With {.DiscPercent = DisPer, .Position = 0, .Rows = Lines, .DiscLeft = ToDouble(DisDol, P_DEC_AMT_FOR), .LineType = Type, .Owner = Me}
+        Lines.ForEach(AddressOf D.SpreadRow)
     End Sub
 
     ''' <summary>
@@ -78,17 +78,17 @@ Partial Public Class AP_IN
     ''' home amount at rate 1, and the balance the total less what is paid.
     ''' </summary>
     Public Sub Calculate_Master()
-        Dim M As New ak With {.ww = Me}
+        Dim M As New SubTotalAndDisc With {.Owner = Me}
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
         Select Case C_TYPE.Text.Trim
-            Case "Purchase Inventory", "Additional Costing" : Lines.ForEach(AddressOf M.wx)
-            Case "Apply to GL Account" : Lines.ForEach(AddressOf M.wy)
+            Case "Purchase Inventory", "Additional Costing" : Lines.ForEach(AddressOf M.AddItemRow)
+            Case "Apply to GL Account" : Lines.ForEach(AddressOf M.AddAccountRow)
         End Select
-        T_SUB.T_1.Text = ToDoubleFormat(M.wv, CInt(P_DEC_AMT_FOR))
-        T_DISC.T_1.Text = ToDoubleFormat(M.wu, CInt(P_DEC_AMT_FOR))
+        T_SUB.T_1.Text = ToDoubleFormat(M.SubTotal, CInt(P_DEC_AMT_FOR))
+        T_DISC.T_1.Text = ToDoubleFormat(M.Disc, CInt(P_DEC_AMT_FOR))
         T_VAT.T_1.Text = ToDoubleFormat(CObj(T_VAT.T_1.Text.Trim), CInt(P_DEC_AMT_FOR))
         T_WHT.T_1.Text = ToDoubleFormat(CObj(T_WHT.T_1.Text.Trim), CInt(P_DEC_AMT_FOR))
-        Dim Total As Double = ToDouble(M.wv - M.wu + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) - ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+        Dim Total As Double = ToDouble(M.SubTotal - M.Disc + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) - ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
         T_TOTAL_FUN.T_1.Text = ToDoubleFormat(Total * ToDoubleNoRound(T_RATE1.Text.Trim), CInt(P_DEC_AMT_FUN))
         T_TOTAL.T_1.Text = ToDoubleFormat(Total, CInt(P_DEC_AMT_FOR))
         T_PAID.T_1.Text = ToDoubleFormat(CObj(T_PAID.T_1.Text.Trim), CInt(P_DEC_AMT_FOR))
@@ -100,25 +100,25 @@ Partial Public Class AP_IN
     ''' gross amount when tax comes before discount, else on their net. Then the totals.
     ''' </summary>
     Public Sub Calculate_Tax()
-        Dim T As New al With {.xb = Me}
+        Dim T As New TaxBaseTotals With {.Owner = Me}
         Dim Vat As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso ToBoolean(r.Cells("VAT").Value)).ToList
         Dim Wht As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso ToBoolean(r.Cells("WHT").Value)).ToList
         Select Case C_TYPE.Text.Trim
             Case "Purchase Inventory", "Additional Costing"
                 If Tax_Bf_Disc Then
-                    Vat.ForEach(AddressOf T.xc) : Wht.ForEach(AddressOf T.xd)
+                    Vat.ForEach(AddressOf T.AddItemToVatBase) : Wht.ForEach(AddressOf T.AddItemToWhtBase)
                 Else
-                    Vat.ForEach(AddressOf T.xg) : Wht.ForEach(AddressOf T.xh)
+                    Vat.ForEach(AddressOf T.AddItemNetToVatBase) : Wht.ForEach(AddressOf T.AddItemNetToWhtBase)
                 End If
             Case "Apply to GL Account"
                 If Tax_Bf_Disc Then
-                    Vat.ForEach(AddressOf T.xe) : Wht.ForEach(AddressOf T.xf)
+                    Vat.ForEach(AddressOf T.AddAccountToVatBase) : Wht.ForEach(AddressOf T.AddAccountToWhtBase)
                 Else
-                    Vat.ForEach(AddressOf T.xi) : Wht.ForEach(AddressOf T.xj)
+                    Vat.ForEach(AddressOf T.AddAccountNetToVatBase) : Wht.ForEach(AddressOf T.AddAccountNetToWhtBase)
                 End If
         End Select
-        T_VAT.T_1.Text = ToDoubleFormat(ToDouble(T.wz * ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
-        T_WHT.T_1.Text = ToDoubleFormat(ToDouble(T.xa * ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
+        T_VAT.T_1.Text = ToDoubleFormat(ToDouble(T.VatBase * ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
+        T_WHT.T_1.Text = ToDoubleFormat(ToDouble(T.WhtBase * ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
         Calculate_Master()
     End Sub
 #End Region
@@ -133,29 +133,29 @@ Partial Public Class AP_IN
         Ds.Tables(0).Rows.Clear()
         Dim Rate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso NullOK(r.Cells(0).Value) <> "").ToList
-        Dim S As New ag With {.wf = Me, .vw = Num, .wb = Rate,
-                              .vx = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .vy = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
-                              .vz = Lines.Where(Function(r) ToBoolean(r.Cells("VAT").Value)).LastOrDefault,
-                              .wa = Lines.Where(Function(r) ToBoolean(r.Cells("WHT").Value)).LastOrDefault,
-                              .wc = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
-                              .wd = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
-                              .we = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)}
+        Dim S As New DetailState With {.Owner = Me, .Num = Num, .Rate = Rate,
+                              .VatLeft = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .WhtLeft = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                              .LastVatRow = Lines.Where(Function(r) ToBoolean(r.Cells("VAT").Value)).LastOrDefault,
+                              .LastWhtRow = Lines.Where(Function(r) ToBoolean(r.Cells("WHT").Value)).LastOrDefault,
+                              .DiscFunLeft = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
+                              .VatFunLeft = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
+                              .WhtFunLeft = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)}
         Dim LastLine As Integer = Lines.Select(Function(r) ToInt(r.Cells("Line").Value)).DefaultIfEmpty(0).Max
         Select Case C_TYPE.Text.Trim
             Case "Purchase Inventory"
-                Dim P As New ag.ah With {.wi = S, .wh = LastLine}
-                Lines.ForEach(AddressOf P.wj)
+                Dim P As New DetailState.ItemLineWriter With {.State = S, .LastLine = LastLine}
+                Lines.ForEach(AddressOf P.AddRow)
             Case "Additional Costing"
-                Lines.ForEach(AddressOf S.wg)
+                Lines.ForEach(AddressOf S.AddCostingRow)
             Case "Apply to GL Account"
-                Dim P As New ag.ai With {.wl = S, .wk = LastLine}
-                Lines.ForEach(AddressOf P.wm)
+                Dim P As New DetailState.AccountLineWriter With {.State = S, .LastLine = LastLine}
+                Lines.ForEach(AddressOf P.AddRow)
         End Select
         Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
         If Last IsNot Nothing Then
-            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.wc, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.wd, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.we, P_DEC_AMT_FUN)
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.DiscFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.VatFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.WhtFunLeft, P_DEC_AMT_FUN)
             Last("dou_funnet") = ToDouble(ToDouble(Last("dou_funsub")) - ToDouble(Last("dou_fundisdol")), P_DEC_AMT_FUN)
         End If
         ' The stored lines are replaced by the rows added here.
