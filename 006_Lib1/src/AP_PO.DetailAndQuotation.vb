@@ -21,30 +21,30 @@ Partial Public Class AP_PO
         Ds.Tables(0).Rows.Clear()
 
         ' Each line takes its share of the header VAT and WHT, the last taxed line what is left;
-        ' aao, aap and aaq keep what the rounding of the lines leaves of the home discount, VAT and WHT.
+        ' DiscFunLeft, VatFunLeft and WhtFunLeft keep what the rounding of the lines leaves of the home discount, VAT and WHT.
         Dim Rate As Double = If(ToDoubleNoRound(T_RATE1.Text.Trim) <= 0, 1, ToDoubleNoRound(T_RATE1.Text.Trim))
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(v) Not v.IsNewRow AndAlso NullOK(v.Cells(0).Value) <> "").ToList
-        Dim S As New az With {.aar = Me, .aai = Num, .aan = Rate,
-                              .aaj = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .aak = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
-                              .aal = Lines.Where(Function(v) ToBoolean(v.Cells("VAT").Value)).LastOrDefault,
-                              .aam = Lines.Where(Function(v) ToBoolean(v.Cells("WHT").Value)).LastOrDefault,
-                              .aao = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
-                              .aap = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
-                              .aaq = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)}
+        Dim S As New DetailState With {.Owner = Me, .Num = Num, .Rate = Rate,
+                              .VatLeft = ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR), .WhtLeft = ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR),
+                              .LastVatRow = Lines.Where(Function(v) ToBoolean(v.Cells("VAT").Value)).LastOrDefault,
+                              .LastWhtRow = Lines.Where(Function(v) ToBoolean(v.Cells("WHT").Value)).LastOrDefault,
+                              .DiscFunLeft = ToDouble(ToDouble(T_DISC.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
+                              .VatFunLeft = ToDouble(ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN),
+                              .WhtFunLeft = ToDouble(ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR) * Rate, P_DEC_AMT_FUN)}
         Dim LastLine As Integer = Lines.Select(Function(v) ToInt(v.Cells("Line").Value)).DefaultIfEmpty(0).Max
         Select Case C_TYPE.Text.Trim
             Case "Purchase Inventory"
-                Dim P As New az.ba With {.aat = S, .aas = LastLine}
-                Lines.ForEach(AddressOf P.aau)
+                Dim P As New DetailState.ItemLineWriter With {.State = S, .LastLine = LastLine}
+                Lines.ForEach(AddressOf P.AddRow)
             Case "Apply to GL Account"
-                Dim P As New az.bb With {.aaw = S, .aav = LastLine}
-                Lines.ForEach(AddressOf P.aax)
+                Dim P As New DetailState.AccountLineWriter With {.State = S, .LastLine = LastLine}
+                Lines.ForEach(AddressOf P.AddRow)
         End Select
         Dim Last As DataRow = Ds.Tables(0).Rows.Cast(Of DataRow).LastOrDefault
         If IsNothing(Last) = False Then
-            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.aao, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.aap, P_DEC_AMT_FUN)
-            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.aaq, P_DEC_AMT_FUN)
+            Last("dou_fundisdol") = ToDouble(ToDouble(Last("dou_fundisdol")) + S.DiscFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol") = ToDouble(ToDouble(Last("dou_funtaxdol")) + S.VatFunLeft, P_DEC_AMT_FUN)
+            Last("dou_funtaxdol1") = ToDouble(ToDouble(Last("dou_funtaxdol1")) + S.WhtFunLeft, P_DEC_AMT_FUN)
             Last("dou_funnet") = ToDouble(ToDouble(Last("dou_funsub")) - ToDouble(Last("dou_fundisdol")), P_DEC_AMT_FUN)
         End If
 

@@ -9,12 +9,12 @@ Partial Public Class AP_PO
     ''' a line, the lines that take what is left of them, the rate, the home discount, VAT and WHT
     ''' not yet given to a line, and the form.
     ''' </summary>
-    Partial Friend Class az
-        Public aai As String
-        Public aaj, aak As Double
-        Public aal, aam As DataGridViewRow
-        Public aan, aao, aap, aaq As Double
-        Public aar As AP_PO
+    Partial Friend Class DetailState
+        Public Num As String
+        Public VatLeft, WhtLeft As Double
+        Public LastVatRow, LastWhtRow As DataGridViewRow
+        Public Rate, DiscFunLeft, VatFunLeft, WhtFunLeft As Double
+        Public Owner As AP_PO
     End Class
 
     ''' <summary>Slot of the purchase order in ARR_INDEX (the record the navigation shows).</summary>
