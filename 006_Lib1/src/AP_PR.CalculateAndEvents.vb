@@ -34,15 +34,15 @@ Partial Public Class AP_PR
         Select Case Type
             Case "Purchase Inventory"
                 Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_ap_pr_det"}, "AP_PR_PI", {"var_id = @var_id"}, Ds)
-                Dim L As New a With {.pl = Me}
-                L.pk = Active("dorvolio_mt_ite") : If Bad(AddressOf L.Cell0NotFound, "Item") Then Return True
-                L.pk = Active("dorvolio_mt_loc") : If Bad(AddressOf L.Cell3NotFound, "Location") Then Return True
-                L.pk = Active("dorvolio_mt_cla") : If Bad(Function(r) SysClass(NullOK(r.Cells(4).Value)) AndAlso L.Cell4NotFound(r), "Class") Then Return True
-                L.pk = Active("dorvolio_mt_ven") : If Bad(AddressOf L.VendorNotFound, "Vendor") Then Return True
+                Dim L As New InventoryRowChecks With {.Owner = Me}
+                L.Table = Active("dorvolio_mt_ite") : If Bad(AddressOf L.Cell0NotFound, "Item") Then Return True
+                L.Table = Active("dorvolio_mt_loc") : If Bad(AddressOf L.Cell3NotFound, "Location") Then Return True
+                L.Table = Active("dorvolio_mt_cla") : If Bad(Function(r) SysClass(NullOK(r.Cells(4).Value)) AndAlso L.Cell4NotFound(r), "Class") Then Return True
+                L.Table = Active("dorvolio_mt_ven") : If Bad(AddressOf L.VendorNotFound, "Vendor") Then Return True
                 ' What the orders and invoices made from the request already received, by line.
-                L.pk = GetTable("dorvolio_ap_pr_det", "COALESCE(int_poline, 0) AS `int_poline`, COALESCE(var_itemid, '') AS `var_itemid`, COALESCE(var_locid, '') AS `var_locid`, COALESCE(var_uomid, '') AS `var_uomid`, COALESCE(dou_orderqty, 0) AS `dou_orderqty`, COALESCE(dou_orderfoc, 0) AS `dou_orderfoc`", Nothing, {"var_id", "=", T_ID.Text.Trim}, Nothing, Nothing)
-                L.pk.PrimaryKey = {L.pk.Columns(0), L.pk.Columns(1), L.pk.Columns(2), L.pk.Columns(3)}
-                For Each R As DataGridViewRow In Lines.Where(Function(x) Not IsNothing(L.pk.Rows.Find({ToInt(x.Cells("Line").Value), NullOK(x.Cells(0).Value), NullOK(x.Cells(3).Value), NullOK(x.Cells(5).Value)})))
+                L.Table = GetTable("dorvolio_ap_pr_det", "COALESCE(int_poline, 0) AS `int_poline`, COALESCE(var_itemid, '') AS `var_itemid`, COALESCE(var_locid, '') AS `var_locid`, COALESCE(var_uomid, '') AS `var_uomid`, COALESCE(dou_orderqty, 0) AS `dou_orderqty`, COALESCE(dou_orderfoc, 0) AS `dou_orderfoc`", Nothing, {"var_id", "=", T_ID.Text.Trim}, Nothing, Nothing)
+                L.Table.PrimaryKey = {L.Table.Columns(0), L.Table.Columns(1), L.Table.Columns(2), L.Table.Columns(3)}
+                For Each R As DataGridViewRow In Lines.Where(Function(x) Not IsNothing(L.Table.Rows.Find({ToInt(x.Cells("Line").Value), NullOK(x.Cells(0).Value), NullOK(x.Cells(3).Value), NullOK(x.Cells(5).Value)})))
                     If L.QuantityBelowReceived(R) OrElse L.FocBelowReceived(R) Then DGV.CurrentCell = R.Cells(6) : Return True
                 Next
             Case "Apply to GL Account"
@@ -134,23 +134,23 @@ Partial Public Class AP_PR
     ''' <summary>Spreads the header discount (DisDol, DisPer percent) over the lines, the last line taking what is left.</summary>
     Public Sub Calculate_Detail_Again_Disc(ByVal Type As String, ByVal DisPer As Double, Optional ByVal DisDol As Double = 0)
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso NullOK(r.Cells(0).Value) <> "").ToList
-        Dim D As New h With {.qo = DisPer, .qp = 0, .qq = Lines, .qr = ToDouble(DisDol, P_DEC_AMT_FOR), .qs = Type, .qt = Me}
-        Lines.ForEach(AddressOf D.qu)
+        Dim D As New DiscountSpread With {.DiscPercent = DisPer, .Position = 0, .Lines = Lines, .DiscLeft = ToDouble(DisDol, P_DEC_AMT_FOR), .LineType = Type, .OwnerForm = Me}
+        Lines.ForEach(AddressOf D.SpreadRow)
     End Sub
 
     ''' <summary>Sub total and discount from the lines; total = sub total - discount + VAT - WHT; balance = total - paid.</summary>
     Public Sub Calculate_Master()
-        Dim M As New i With {.qx = Me}
+        Dim M As New SubTotalAndDisc With {.Owner = Me}
         Dim Lines As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
         Select Case C_TYPE.Text.Trim
-            Case "Purchase Inventory", "Additional Costing" : Lines.ForEach(AddressOf M.qy)
-            Case "Apply to GL Account" : Lines.ForEach(AddressOf M.qz)
+            Case "Purchase Inventory", "Additional Costing" : Lines.ForEach(AddressOf M.AddItemRow)
+            Case "Apply to GL Account" : Lines.ForEach(AddressOf M.AddAccountRow)
         End Select
-        T_SUB.T_1.Text = ToDoubleFormat(M.qw, CInt(P_DEC_AMT_FOR))
-        T_DISC.T_1.Text = ToDoubleFormat(M.qv, CInt(P_DEC_AMT_FOR))
+        T_SUB.T_1.Text = ToDoubleFormat(M.SubTotal, CInt(P_DEC_AMT_FOR))
+        T_DISC.T_1.Text = ToDoubleFormat(M.Disc, CInt(P_DEC_AMT_FOR))
         T_VAT.T_1.Text = ToDoubleFormat(CObj(T_VAT.T_1.Text.Trim), CInt(P_DEC_AMT_FOR))
         T_WHT.T_1.Text = ToDoubleFormat(CObj(T_WHT.T_1.Text.Trim), CInt(P_DEC_AMT_FOR))
-        Dim Total As Double = ToDouble(M.qw - M.qv + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) - ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
+        Dim Total As Double = ToDouble(M.SubTotal - M.Disc + ToDouble(T_VAT.T_1.Text.Trim, P_DEC_AMT_FOR) - ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
         T_TOTAL_FUN.T_1.Text = ToDoubleFormat(Total * ToDoubleNoRound(T_RATE1.Text.Trim), CInt(P_DEC_AMT_FUN))
         T_TOTAL.T_1.Text = ToDoubleFormat(Total, CInt(P_DEC_AMT_FOR))
         T_PAID.T_1.Text = ToDoubleFormat(CObj(T_PAID.T_1.Text.Trim), CInt(P_DEC_AMT_FOR))
@@ -159,16 +159,16 @@ Partial Public Class AP_PR
 
     ''' <summary>VAT and WHT at the header rates on the lines ticked VAT or WHT (gross when tax comes before discount, else net), then the totals.</summary>
     Public Sub Calculate_Tax()
-        Dim T As New j With {.rc = Me}
+        Dim T As New TaxBaseTotals With {.Owner = Me}
         Dim Vat As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso ToBoolean(r.Cells("VAT").Value)).ToList
         Dim Wht As List(Of DataGridViewRow) = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso ToBoolean(r.Cells("WHT").Value)).ToList
         If C_TYPE.Text.Trim = "Apply to GL Account" Then
-            If Tax_Bf_Disc Then Vat.ForEach(AddressOf T.rf) : Wht.ForEach(AddressOf T.rg) Else Vat.ForEach(AddressOf T.rj) : Wht.ForEach(AddressOf T.rk)
+            If Tax_Bf_Disc Then Vat.ForEach(AddressOf T.AddAccountToVatBase) : Wht.ForEach(AddressOf T.AddAccountToWhtBase) Else Vat.ForEach(AddressOf T.AddAccountNetToVatBase) : Wht.ForEach(AddressOf T.AddAccountNetToWhtBase)
         Else
-            If Tax_Bf_Disc Then Vat.ForEach(AddressOf T.rd) : Wht.ForEach(AddressOf T.re) Else Vat.ForEach(AddressOf T.rh) : Wht.ForEach(AddressOf T.ri)
+            If Tax_Bf_Disc Then Vat.ForEach(AddressOf T.AddItemToVatBase) : Wht.ForEach(AddressOf T.AddItemToWhtBase) Else Vat.ForEach(AddressOf T.AddItemNetToVatBase) : Wht.ForEach(AddressOf T.AddItemNetToWhtBase)
         End If
-        T_VAT.T_1.Text = ToDoubleFormat(ToDouble(T.ra * ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
-        T_WHT.T_1.Text = ToDoubleFormat(ToDouble(T.rb * ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
+        T_VAT.T_1.Text = ToDoubleFormat(ToDouble(T.VatBase * ToDouble(TXT_HIDE(1).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
+        T_WHT.T_1.Text = ToDoubleFormat(ToDouble(T.WhtBase * ToDouble(TXT_HIDE(2).Text.Trim, P_DEC_PER_SYS) / 100, P_DEC_AMT_FOR), CInt(P_DEC_AMT_FOR))
         Calculate_Master()
     End Sub
 

@@ -5,26 +5,26 @@ Partial Public Class AP_PR
 
 #Region "Vouchers"
 
-    Partial Friend Class a
+    Partial Friend Class InventoryRowChecks
         ''' <summary>
-        ''' Find throws unless pk has a primary key matching the number of values given. One
+        ''' Find throws unless Table has a primary key matching the number of values given. One
         ''' instance therefore serves either the four-column checks or the single-column ones.
         ''' </summary>
-        Public pk As DataTable
-        Public pl As AP_PR
+        Public Table As DataTable
+        Public Owner As AP_PR
 
         Public Function QuantityBelowReceived(r As DataGridViewRow) As Boolean
             Dim c As DataRow
-            ' The lookup values must follow pk's key order: Line, then cells 0, 3 and 5.
-            c = pk.Rows.Find(New Object() {r.Cells("Line").Value, r.Cells(0).Value, r.Cells(3).Value, r.Cells(5).Value})
+            ' The lookup values must follow Table's key order: Line, then cells 0, 3 and 5.
+            c = Table.Rows.Find(New Object() {r.Cells("Line").Value, r.Cells(0).Value, r.Cells(3).Value, r.Cells(5).Value})
 
             ' Both sides are rounded to P_DEC_QTY_FUN first, so differences below that
             ' precision do not block. Returns True, after the warning, when the stored order
             ' quantity exceeds the quantity in cell 6.
-            If ToDouble(c("dou_orderqty"), pl.P_DEC_QTY_FUN) > ToDouble(r.Cells(6).Value, pl.P_DEC_QTY_FUN) Then
+            If ToDouble(c("dou_orderqty"), Owner.P_DEC_QTY_FUN) > ToDouble(r.Cells(6).Value, Owner.P_DEC_QTY_FUN) Then
                 MsgBox("The quantity order cannot less than quantity recieved." & vbCrLf & _
-                       "- Quantity Received : " & ToDouble(c("dou_orderqty"), pl.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
-                       "- Quantity Request : " & ToDouble(r.Cells(6).Value, pl.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
+                       "- Quantity Received : " & ToDouble(c("dou_orderqty"), Owner.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
+                       "- Quantity Request : " & ToDouble(r.Cells(6).Value, Owner.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
                        "Operation not allowed!", _
                        MsgBoxStyle.Exclamation, AppMsg)
                 Return True
@@ -35,14 +35,14 @@ Partial Public Class AP_PR
 
         Public Function FocBelowReceived(ByVal r As DataGridViewRow) As Boolean
             Dim c As DataRow
-            c = pk.Rows.Find(New Object() {r.Cells("Line").Value, r.Cells(0).Value, r.Cells(3).Value, r.Cells(5).Value})
+            c = Table.Rows.Find(New Object() {r.Cells("Line").Value, r.Cells(0).Value, r.Cells(3).Value, r.Cells(5).Value})
 
             ' Same rule as QuantityBelowReceived, applied to the free quantity in cell 12
             ' against dou_orderfoc.
-            If ToDouble(c("dou_orderfoc"), pl.P_DEC_QTY_FUN) > ToDouble(r.Cells(12).Value, pl.P_DEC_QTY_FUN) Then
+            If ToDouble(c("dou_orderfoc"), Owner.P_DEC_QTY_FUN) > ToDouble(r.Cells(12).Value, Owner.P_DEC_QTY_FUN) Then
                 MsgBox("The FOC order cannot less than FOC recieved." & vbCrLf & _
-                       "- FOC Received : " & ToDouble(c("dou_orderfoc"), pl.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
-                       "- FOC Request : " & ToDouble(r.Cells(12).Value, pl.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
+                       "- FOC Received : " & ToDouble(c("dou_orderfoc"), Owner.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
+                       "- FOC Request : " & ToDouble(r.Cells(12).Value, Owner.P_DEC_QTY_FUN) & " " & r.Cells(5).Value & vbCrLf & _
                        "Operation not allowed!", _
                        MsgBoxStyle.Exclamation, AppMsg)
                 Return True
@@ -54,22 +54,22 @@ Partial Public Class AP_PR
         Public Function VendorNotFound(r6 As DataGridViewRow) As Boolean
             ' VB And evaluates every operand, so Find runs even on the new row or a blank
             ' vendor. The result is True only for a filled, non-new row whose vendor is absent
-            ' from pk.
-            Return Not r6.IsNewRow And NullOK(r6.Cells("Vendor ID").Value) <> "" And IsNothing(pk.Rows.Find(r6.Cells("Vendor ID").Value))
+            ' from Table.
+            Return Not r6.IsNewRow And NullOK(r6.Cells("Vendor ID").Value) <> "" And IsNothing(Table.Rows.Find(r6.Cells("Vendor ID").Value))
         End Function
 
         Public Function Cell0NotFound(r7 As DataGridViewRow) As Boolean
             ' There is no blank check here, so an empty cell on a committed row is looked up
             ' like any other value.
-            Return Not r7.IsNewRow And IsNothing(pk.Rows.Find(r7.Cells(0).Value))
+            Return Not r7.IsNewRow And IsNothing(Table.Rows.Find(r7.Cells(0).Value))
         End Function
 
         Public Function Cell3NotFound(r8 As DataGridViewRow) As Boolean
-            Return Not r8.IsNewRow And IsNothing(pk.Rows.Find(r8.Cells(3).Value))
+            Return Not r8.IsNewRow And IsNothing(Table.Rows.Find(r8.Cells(3).Value))
         End Function
 
         Public Function Cell4NotFound(r9 As DataGridViewRow) As Boolean
-            Return Not r9.IsNewRow And IsNothing(pk.Rows.Find(r9.Cells(4).Value))
+            Return Not r9.IsNewRow And IsNothing(Table.Rows.Find(r9.Cells(4).Value))
         End Function
 #End Region
 
@@ -387,7 +387,7 @@ Partial Public Class AP_PR
         End Class
     End Class
 
-    Partial Friend Class h
+    Partial Friend Class DiscountSpread
         Public Amount As Double
         Public Count As Integer
         Public Rows As List(Of DataGridViewRow)
@@ -399,7 +399,7 @@ Partial Public Class AP_PR
         ''' Rows is copied by reference, so both instances share one list.
         ''' </summary>
         <DebuggerNonUserCode()>
-        Public Sub New(other As h)
+        Public Sub New(other As DiscountSpread)
             If other IsNot Nothing Then
                 Me.Owner = other.Owner
                 Me.Amount = other.Amount
