@@ -197,17 +197,17 @@ Partial Public Class AP_PY
         ' earlier save.
         FUN_AR_NET = 0
 
-        ' The lines go in through br: the invoices paid (FUN_AR_NET adds the payables they clear
+        ' The lines go in through DetailState: the invoices paid (FUN_AR_NET adds the payables they clear
         ' at their own rates) or the accounts of a prepayment (at the payment's rate).
-        Dim Lines As New br With {.ads = Num, .adt = RATE, .adu = Me}
+        Dim Lines As New DetailState With {.Num = Num, .Rate = RATE, .Owner = Me}
         Select Case C_TYPE.Text.Trim
             Case "Apply to Purchase Invoice"
                 Dim DgvEx = (From R As DataGridViewRow In DGV.Rows Where Not R.IsNewRow AndAlso ToDouble(R.Cells(8).Value) + ToDouble(R.Cells(9).Value) + ToDouble(R.Cells(11).Value) <> 0).ToList
                 Dim Dt_INV = GetTable("dorvolio_ap_in T1", "T1.var_id, T1.dou_rate", "T1.var_id", {"T1.var_id", "IN", (From R As DataGridViewRow In DgvEx Select NullOK(R.Cells(0).Value)).ToArray}, Nothing, Nothing)
                 Dt_INV.PrimaryKey = {Dt_INV.Columns(0)}
-                DgvEx.ForEach(AddressOf New br.bs With {.aeh = Lines, .adw = Dt_INV}.aei)
+                DgvEx.ForEach(AddressOf New DetailState.InvoiceLineWriter With {.State = Lines, .InvoiceRates = Dt_INV}.AddRow)
             Case Else
-                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow AndAlso ToDouble(R.Cells(4).Value) <> 0).ToList.ForEach(AddressOf New br.bt With {.ael = Lines}.aem)
+                DGV.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow AndAlso ToDouble(R.Cells(4).Value) <> 0).ToList.ForEach(AddressOf New DetailState.AccountLineWriter With {.State = Lines}.AddRow)
                 ' Example: lines of 40 and 60 at rate 1.5 give 150, rounded to P_DEC_AMT_FUN
                 ' decimals.
                 FUN_AR_NET = ToDouble(FUN_AR_NET * ToDoubleNoRound(T_RATE1.Text.Trim), P_DEC_AMT_FUN)
