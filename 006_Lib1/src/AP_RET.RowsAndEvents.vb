@@ -13,7 +13,7 @@ Partial Public Class AP_RET
         AddRowDGV(R.Table, DGV, R)
     End Sub
 
-    Sub mq(ByVal R As DataRow)
+    Sub Add_Invoice_Line(ByVal R As DataRow)
         AddRowDGV(R.Table, DGV, R)
     End Sub
 

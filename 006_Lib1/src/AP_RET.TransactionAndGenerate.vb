@@ -86,7 +86,7 @@ Partial Public Class AP_RET
             ' invoice.
             Dim DS As DataSet = GetProcedure("DORVOLIO_PRO_LOAD_ORDER", "P1", "AP-IN", "P2", "'" & P1 & "'", _
                                              "P3", T_ID.Text.Trim & ";" & UID, "P4", T_CUR.Text.Trim)
-            DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf mq)
+            DS.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(AddressOf Add_Invoice_Line)
             ' Totals run only after all lines are added.
             Calculate_Master()
         Catch ex As Exception
