@@ -321,8 +321,8 @@ Partial Public Class SYS_IE
             End If
 
             totals.GroupRows = LineSourceTable.Rows.Cast(Of DataRow).Where(AddressOf totals.IsSameEntry).ToList
-            totals.FirstRow = totals.GroupRows.Where(AddressOf se).LastOrDefault
-            Dim lastRow As DataRow = totals.GroupRows.Where(AddressOf sf).LastOrDefault
+            totals.FirstRow = totals.GroupRows.Where(AddressOf IsPrimaryLine).LastOrDefault
+            Dim lastRow As DataRow = totals.GroupRows.Where(AddressOf IsSecondaryLine).LastOrDefault
             ' The rate is taken unrounded, as the credit note's window saves it.
             totals.ExchangeRate = ToDoubleNoRound(groupScope.Entry("Exchange Rate"))
 
@@ -364,7 +364,7 @@ Partial Public Class SYS_IE
 
             If totals.NetSubTotal <> 0 Then
 
-                discountRow = FundTable.Rows.Cast(Of DataRow).Where(AddressOf sg).LastOrDefault
+                discountRow = FundTable.Rows.Cast(Of DataRow).Where(AddressOf IsDiscountAccountRow).LastOrDefault
                 ' If no fund row matches, the amount is not recorded anywhere.
                 If Not IsNothing(discountRow) Then
                     discountRow("dou_fundisdol") = ToDouble(discountRow("dou_fundisdol") + totals.NetSubTotal, BaseAmountDecimals)
@@ -376,7 +376,7 @@ Partial Public Class SYS_IE
 
             If totals.NetVatBase <> 0 Then
 
-                vatRow = FundTable.Rows.Cast(Of DataRow).Where(AddressOf sh).LastOrDefault
+                vatRow = FundTable.Rows.Cast(Of DataRow).Where(AddressOf IsVatAccountRow).LastOrDefault
                 If Not IsNothing(vatRow) Then
                     vatRow("dou_funtaxdol") = ToDouble(vatRow("dou_funtaxdol") + totals.NetVatBase, BaseAmountDecimals)
                 End If
@@ -384,7 +384,7 @@ Partial Public Class SYS_IE
 
             If totals.NetSctBase <> 0 Then
 
-                sctRow = FundTable.Rows.Cast(Of DataRow).Where(AddressOf si).LastOrDefault
+                sctRow = FundTable.Rows.Cast(Of DataRow).Where(AddressOf IsSctAccountRow).LastOrDefault
                 If Not IsNothing(sctRow) Then
                     sctRow("dou_funtaxdol1") = ToDouble(sctRow("dou_funtaxdol1") + totals.NetSctBase, BaseAmountDecimals)
                 End If

@@ -33,8 +33,8 @@ Partial Public Class SYS_IE
             ' vatRestLine picks the line that absorbs the VAT remainder and whtRestLine the WHT
             ' remainder. When one is Nothing, every line gets zero of that tax, even though the
             ' header totals are still computed.
-            Dim vatRestLine As DataRow = lst.Where(AddressOf pq).LastOrDefault
-            Dim whtRestLine As DataRow = lst.Where(AddressOf pr).LastOrDefault
+            Dim vatRestLine As DataRow = lst.Where(AddressOf IsPrimaryLine).LastOrDefault
+            Dim whtRestLine As DataRow = lst.Where(AddressOf IsWhtTaxedLine).LastOrDefault
             ' Home-currency values are entry-currency values multiplied by this rate. For
             ' example, a discount of 10 at a rate of 4000 becomes 40000.
             Dim exc_rat As Double = ToDoubleNoRound(r("Exchange Rate"))
@@ -188,11 +188,11 @@ Partial Public Class SYS_IE
                                      )
                             line_no += 1
                         End Sub)
-            ' Adds the leftover home-currency discount to the last row selected by ps. Net is
-            ' then recomputed from the adjusted discount.
+            ' Adds the leftover home-currency discount to the last row selected by
+            ' IsDiscountAccountRow. Net is then recomputed from the adjusted discount.
             If disc_rest = 0 Then
             Else
-                Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf ps).LastOrDefault
+                Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf IsDiscountAccountRow).LastOrDefault
                 If Not IsNothing(r1) Then
                     r1("dou_fundisdol") = ToDouble(r1("dou_fundisdol") + disc_rest, CurrencyDecimals)
                     ' dou_funnet must equal dou_funsub - dou_fundisdol, so it is rebuilt after
@@ -202,14 +202,14 @@ Partial Public Class SYS_IE
             End If
             If tax_rest = 0 Then
             Else
-                Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf pt).LastOrDefault
+                Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf IsVatAccountRow).LastOrDefault
                 If Not IsNothing(r1) Then
                     r1("dou_funtaxdol") = ToDouble(r1("dou_funtaxdol") + tax_rest, CurrencyDecimals)
                 End If
             End If
             If tax1_rest = 0 Then
             Else
-                Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf pu).LastOrDefault
+                Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf IsSctAccountRow).LastOrDefault
                 If Not IsNothing(r1) Then
                     r1("dou_funtaxdol1") = ToDouble(r1("dou_funtaxdol1") + tax1_rest, CurrencyDecimals)
                 End If

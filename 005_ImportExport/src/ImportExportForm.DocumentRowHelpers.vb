@@ -91,11 +91,7 @@ Partial Public Class SYS_IE
         Return IsTaxedLine(r, "VAT (0 OR 1)") OrElse IsTaxedLine(r, "SCT (0 OR 1)")
     End Function
 
-    Friend Shared Function pq(ByVal r As DataRow) As Boolean
-        Return IsTaxedLine(r, "VAT (0 OR 1)")
-    End Function
-
-    Friend Shared Function pr(ByVal r As DataRow) As Boolean
+    Friend Shared Function IsWhtTaxedLine(ByVal r As DataRow) As Boolean
         Return IsTaxedLine(r, "WHT (0 OR 1)")
     End Function
 
@@ -112,22 +108,6 @@ Partial Public Class SYS_IE
     End Function
 
     Friend Shared Function IsSecondaryLine(ByVal r As DataRow) As Boolean
-        Return IsTaxedLine(r, "SCT (0 OR 1)")
-    End Function
-
-    Friend Shared Function se(ByVal r As DataRow) As Boolean
-        Return IsTaxedLine(r, "VAT (0 OR 1)")
-    End Function
-
-    Friend Shared Function sf(ByVal r As DataRow) As Boolean
-        Return IsTaxedLine(r, "SCT (0 OR 1)")
-    End Function
-
-    Friend Shared Function uu(ByVal r As DataRow) As Boolean
-        Return IsTaxedLine(r, "VAT (0 OR 1)")
-    End Function
-
-    Friend Shared Function uw(ByVal r As DataRow) As Boolean
         Return IsTaxedLine(r, "SCT (0 OR 1)")
     End Function
 #End Region
@@ -149,18 +129,6 @@ Partial Public Class SYS_IE
 
     Friend Shared Function IsSctAccountRow(ByVal r As DataRow) As Boolean
         Return HasAmount(r, "dou_funtaxdol1")
-    End Function
-
-    Friend Shared Function ps(ByVal r As DataRow) As Boolean
-        Return IsDiscountAccountRow(r)
-    End Function
-
-    Friend Shared Function pt(ByVal r As DataRow) As Boolean
-        Return IsVatAccountRow(r)
-    End Function
-
-    Friend Shared Function pu(ByVal r As DataRow) As Boolean
-        Return IsSctAccountRow(r)
     End Function
 
     Friend Shared Function IsFundDiscountRow(ByVal r As DataRow) As Boolean
@@ -187,31 +155,7 @@ Partial Public Class SYS_IE
         Return IsSctAccountRow(r)
     End Function
 
-    Friend Shared Function sg(ByVal r As DataRow) As Boolean
-        Return IsDiscountAccountRow(r)
-    End Function
-
-    Friend Shared Function sh(ByVal r As DataRow) As Boolean
-        Return IsVatAccountRow(r)
-    End Function
-
-    Friend Shared Function si(ByVal r As DataRow) As Boolean
-        Return IsSctAccountRow(r)
-    End Function
-
-    Friend Shared Function ux(ByVal r As DataRow) As Boolean
-        Return IsDiscountAccountRow(r)
-    End Function
-
-    Friend Shared Function uy(ByVal r As DataRow) As Boolean
-        Return IsVatAccountRow(r)
-    End Function
-
-    Friend Shared Function uz(ByVal r As DataRow) As Boolean
-        Return IsSctAccountRow(r)
-    End Function
-
-    Friend Shared Function va(ByVal r As DataRow) As Boolean
+    Friend Shared Function IsServiceChargeAccountRow(ByVal r As DataRow) As Boolean
         Return HasAmount(r, "dou_funsvcdol")
     End Function
 #End Region

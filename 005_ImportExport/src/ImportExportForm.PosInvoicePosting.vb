@@ -70,8 +70,8 @@ Partial Public Class SYS_IE
                 End If
                 ' Each is the last matching row that passes its filter, or Nothing when no row
                 ' does.
-                calc.LastAccountRow = calc.MatchingRows.Where(AddressOf uu).LastOrDefault()
-                calc.LastFundRow = calc.MatchingRows.Where(AddressOf uw).LastOrDefault()
+                calc.LastAccountRow = calc.MatchingRows.Where(AddressOf IsPrimaryLine).LastOrDefault()
+                calc.LastFundRow = calc.MatchingRows.Where(AddressOf IsSecondaryLine).LastOrDefault()
                 ' Rounded to the currency's rate decimals, taken from the currency row found
                 ' above, or from an earlier entry.
                 calc.ExchangeRate = CustomModule.ToDouble(entry.SourceRow("Exchange Rate"), ExchangeRateDecimals)
@@ -115,7 +115,7 @@ Partial Public Class SYS_IE
                 calc.LineNumber = 1
                 calc.MatchingRows.ForEach(AddressOf calc.cjl)
                 If calc.FundDollars <> 0 Then
-                    Dim discountRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf ux).LastOrDefault()
+                    Dim discountRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf IsDiscountAccountRow).LastOrDefault()
                     If Not IsNothing(discountRow) Then
                         ' The net is recomputed from the updated discount so that sub minus
                         ' discount stays consistent on that row.
@@ -124,15 +124,15 @@ Partial Public Class SYS_IE
                     End If
                 End If
                 If calc.RemainingVat <> 0 Then
-                    Dim vatRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf uy).LastOrDefault()
+                    Dim vatRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf IsVatAccountRow).LastOrDefault()
                     If Not IsNothing(vatRow) Then vatRow("dou_funtaxdol") = CustomModule.ToDouble(vatRow("dou_funtaxdol") + calc.RemainingVat, CInt(ConversionPrecision))
                 End If
                 If calc.RemainingSct <> 0 Then
-                    Dim sctRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf uz).LastOrDefault()
+                    Dim sctRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf IsSctAccountRow).LastOrDefault()
                     If Not IsNothing(sctRow) Then sctRow("dou_funtaxdol1") = CustomModule.ToDouble(sctRow("dou_funtaxdol1") + calc.RemainingSct, CInt(ConversionPrecision))
                 End If
                 If calc.RemainingServiceValue <> 0 Then
-                    Dim serviceRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf va).LastOrDefault()
+                    Dim serviceRow As DataRow = FundingTable.Rows.Cast(Of DataRow)().Where(AddressOf IsServiceChargeAccountRow).LastOrDefault()
                     If Not IsNothing(serviceRow) Then serviceRow("dou_funsvcdol") = CustomModule.ToDouble(serviceRow("dou_funsvcdol") + calc.RemainingServiceValue, CInt(ConversionPrecision))
                 End If
                 ' Reset before the payment lines run, because PostMethodDetail adds each

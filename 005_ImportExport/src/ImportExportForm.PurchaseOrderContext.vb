@@ -88,8 +88,8 @@ Partial Public Class SYS_IE
             Dim FunWht As Double = ToDouble(Wht * Totals.ExchangeRate, BaseAmountDecimals)
             Totals.GroupDiscountAmount = Vat : Totals.GroupDiscountPercent = VatRate
             Totals.GroupWhtDiscountAmount = Wht : Totals.GroupWhtDiscountPercent = WhtRate
-            Totals.GroupFirstRow = Totals.RowList.Where(AddressOf pq).LastOrDefault
-            Totals.GroupWhtFirstRow = Totals.RowList.Where(AddressOf pr).LastOrDefault
+            Totals.GroupFirstRow = Totals.RowList.Where(AddressOf IsPrimaryLine).LastOrDefault
+            Totals.GroupWhtFirstRow = Totals.RowList.Where(AddressOf IsWhtTaxedLine).LastOrDefault
             Totals.NetDiscountTotal = FunDisc : Totals.NetVatDiscount = FunVat : Totals.NetWhtDiscount = FunWht
             Totals.RowNumber = 1
             Totals.RowList.ForEach(AddressOf Totals.AddOutputRow)
