@@ -3,7 +3,7 @@ Imports CustomClass.CustomModule
 Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
-    Partial Friend Class ImportContext8
+    Partial Friend Class PurchaseInvoiceImportContext
 
         Public Sub ImportEntry(r As DataRow)
             Dim c_cur As String = Nothing
@@ -207,7 +207,7 @@ Partial Public Class SYS_IE
 
         Partial Friend Class FocValidationScope
             Public ValidationMessage As String
-            Public Importer As ImportContext8
+            Public Importer As PurchaseInvoiceImportContext
 
             Public Sub ValidateReceipt(r As DataRow)
                 ' Runs only while no earlier check has set a message.

@@ -14,7 +14,7 @@ Partial Public Class SYS_IE
 
         Try
 
-            Dim IMP As New ImportContext8 With {.Form = Me}
+            Dim IMP As New PurchaseInvoiceImportContext With {.Form = Me}
 
             With IMP
 
@@ -68,7 +68,7 @@ Partial Public Class SYS_IE
 
                 If .SourceTable.Rows.Count > 0 Then
 
-                    Dim IP As New ImportContext8.FocValidationScope With {.Importer = IMP, .ValidationMessage = ""}
+                    Dim IP As New PurchaseInvoiceImportContext.FocValidationScope With {.Importer = IMP, .ValidationMessage = ""}
 
                     .ReceiptRows.Rows.Cast(Of DataRow).ToList().ForEach(AddressOf IP.ValidateReceipt)
 
@@ -199,13 +199,13 @@ Partial Public Class SYS_IE
 
                 Dim CNT As Integer = 0
                 Dim LNO As New List(Of Object)
-                Dim PR As ImportContext8.ProgressReporter = Nothing
+                Dim PR As PurchaseInvoiceImportContext.ProgressReporter = Nothing
 
                 For Each R1 As DataRow In .ImportedRecords.Rows
 
                     ' Each pass gets its own reporter because BeginInvoke runs the callback later.
                     ' A shared object could already hold a later row by then.
-                    PR = New ImportContext8.ProgressReporter(PR)
+                    PR = New PurchaseInvoiceImportContext.ProgressReporter(PR)
                     PR.CurrentVariant = R1
                     PR.Context = IMP
 

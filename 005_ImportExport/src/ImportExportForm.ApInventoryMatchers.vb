@@ -5,7 +5,7 @@ Imports CustomClass
 Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
-    Partial Friend Class ImportContext8
+    Partial Friend Class PurchaseInvoiceImportContext
         Partial Friend Class FocValidationScope
             Partial Friend Class FocValidator
                 Public Validator As FocValidationScope
@@ -51,7 +51,7 @@ Partial Public Class SYS_IE
                 Public RemainingWhtBase As Double
                 Public WhtRate As Double
                 Public Entry As EntryContext
-                Public Context As ImportContext8
+                Public Context As PurchaseInvoiceImportContext
 
                 Public Function IsSameEntry(ByVal r1 As DataRow) As Boolean
                     Return NullOK(r1("Entry No")) = NullOK(Entry.CurrentEntry("Entry No"))
@@ -251,7 +251,7 @@ Partial Public Class SYS_IE
         Friend Class ProgressReporter
 
             Public CurrentVariant As DataRow
-            Public Context As ImportContext8
+            Public Context As PurchaseInvoiceImportContext
 
             Public Sub UpdateProgress()
                 ' CurrentIndex - 1 is reported as the number of records already done.
@@ -281,7 +281,7 @@ Partial Public Class SYS_IE
         End Class
     End Class
 
-    Partial Friend Class ImportContext9
+    Partial Friend Class DebitNoteImportContext
         Public DetailTable As DataTable
         Public EntryTable As DataTable
         Public ReceiptTable As DataTable

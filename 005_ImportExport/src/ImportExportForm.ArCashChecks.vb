@@ -4,7 +4,7 @@ Imports CustomClass.CustomModule
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext12
+    Partial Friend Class CreditNoteImportContext
 
         Public Function IsLocationMissing(ByVal r As DataRow) As Boolean
             ' True only when the entry has a "General Item Sale" row in AuxiliaryTable and its
@@ -112,7 +112,7 @@ Partial Public Class SYS_IE
                 Public DiscountRemaining As Double
                 Public DiscountPercent As Double
                 Public Group As EntryGroup
-                Public Importer As ImportContext12
+                Public Importer As CreditNoteImportContext
 
                 Public Function IsSameEntry(ByVal r1 As DataRow) As Boolean
                     Return NullOK(r1("Entry No")) = NullOK(Group.Entry("Entry No"))
@@ -224,7 +224,7 @@ Partial Public Class SYS_IE
 
         Friend Class ImportRow
             Public VariableRow As DataRow
-            Public Importer As ImportContext12
+            Public Importer As CreditNoteImportContext
 
             Public Sub AdvanceProgress()
                 Importer.Owner.lblLoading.Text = "Now importing " & Importer.Owner.ProgressValue & " " & Importer.ImportedCount - 1 & " of " & Importer.RecordCount & " records"

@@ -6,9 +6,9 @@ Partial Public Class SYS_IE
 
     Sub ImportArCashEntries()
         Dim isCancelled As Boolean
-        Dim importRow As ImportContext12.ImportRow = Nothing
+        Dim importRow As CreditNoteImportContext.ImportRow = Nothing
         Try
-            Dim context As New ImportContext12()
+            Dim context As New CreditNoteImportContext()
             context.Owner = Me
             ' The result tables are used by position from 0 to 11. The procedure must keep
             ' returning them in this order, or every key and lookup here points at the wrong
@@ -233,7 +233,7 @@ Partial Public Class SYS_IE
             Dim replacedIds As New List(Of Object)
             For Each Row As DataRow In context.InvoiceTable.Rows
                 ' Each ImportRow is built from the previous one. The first is built from Nothing.
-                importRow = New ImportContext12.ImportRow(importRow)
+                importRow = New CreditNoteImportContext.ImportRow(importRow)
                 importRow.VariableRow = Row
                 importRow.Importer = context
 

@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 
 Partial Public Class SYS_IE
     Inherits Form
-    Partial Friend Class ImportContext11
+    Partial Friend Class SaleInvoiceImportContext
         ''' <summary>
         ''' Every row of the entry is totalled here, then one header row is added to HeaderTable.
         ''' Nothing is written when HasErrors is already set from an earlier entry.
@@ -181,7 +181,7 @@ Partial Public Class SYS_IE
             Partial Friend Class EntryTotals
                 Public DiscountInDollars, TaxInDollars, SctInDollars As Double, EntryRows As List(Of DataRow), LineSequence As Integer, ExchangeRate As Double, FirstRow As DataRow
                 Public TotalDiscount, VatDiscount, SctDiscount, SubTotal, VatSubTotal, SctSubTotal, RemainingVatAmount, VatPercent, RemainingDiscountAmount, DiscountRate As Double
-                Public Holder As ItemScope, Context As ImportContext11
+                Public Holder As ItemScope, Context As SaleInvoiceImportContext
                 Function IsSameEntry(ByVal r1 As DataRow) As Boolean
                     Return NullOK(r1.Item("Entry No")) = NullOK(Holder.Row.Item("Entry No"))
                 End Function

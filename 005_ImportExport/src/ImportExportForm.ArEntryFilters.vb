@@ -3,7 +3,7 @@ Imports CustomClass.CustomModule
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext11
+    Partial Friend Class SaleInvoiceImportContext
 
         Partial Friend Class ItemScope
 
@@ -87,7 +87,7 @@ Partial Public Class SYS_IE
                 Friend Class EntryRowSaver
 
                     Public Index As Integer
-                    Public Owner As ImportContext11
+                    Public Owner As SaleInvoiceImportContext
 
                     Public Sub New()
                     End Sub
@@ -214,7 +214,7 @@ Partial Public Class SYS_IE
         Friend Class ImportRowState
 
             Public VarRow As DataRow
-            Public Owner As ImportContext11
+            Public Owner As SaleInvoiceImportContext
 
             Public Sub New(other As ImportRowState)
                 If Not IsNothing(other) Then VarRow = other.VarRow
@@ -251,7 +251,7 @@ Partial Public Class SYS_IE
 
     End Class
 
-    Partial Friend Class ImportContext12
+    Partial Friend Class CreditNoteImportContext
 
         Public FundTable As DataTable
         Public InvoiceTable As DataTable
@@ -273,7 +273,7 @@ Partial Public Class SYS_IE
         ''' This is a shallow copy: tables, the dataset and rows are shared with the source, not
         ''' cloned. A null source leaves every field at its default.
         ''' </summary>
-        Public Sub New(other As ImportContext12)
+        Public Sub New(other As CreditNoteImportContext)
             If Not IsNothing(other) Then
                 CurrencyRow = other.CurrencyRow
                 QuantityDecimals = other.QuantityDecimals

@@ -10,7 +10,7 @@ Partial Public Class SYS_IE
     ''' </summary>
     Public Sub ImportArEntries()
         Try
-            Dim ThreadFunction As New ImportContext11
+            Dim ThreadFunction As New SaleInvoiceImportContext
             ThreadFunction.Owner = Me
             ThreadFunction.DataSet = GetProcedure("DORVOLIO_PRO_IMP_EXP_1", "P1", FormName.ToString)
             ' Rows.Find below searches by var_id plus "Open", so this table needs this two-column
@@ -194,10 +194,10 @@ Partial Public Class SYS_IE
             ThreadFunction.HeaderTable.AcceptChanges()
             Dim i = 0
             Dim List As New List(Of Object)
-            Dim RowState As ImportContext11.ImportRowState = Nothing
+            Dim RowState As SaleInvoiceImportContext.ImportRowState = Nothing
             For Each HeaderRow As DataRow In ThreadFunction.HeaderTable.Rows
                 ' Each RowState is built from the one before it.
-                RowState = New ImportContext11.ImportRowState(RowState)
+                RowState = New SaleInvoiceImportContext.ImportRowState(RowState)
                 RowState.VarRow = HeaderRow
                 RowState.Owner = ThreadFunction
                 BeginInvoke(New UiCallback(AddressOf RowState.ReportProgress))

@@ -8,7 +8,7 @@ Imports OfficeOpenXml.Drawing.Chart
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext16
+    Partial Friend Class MembershipCardTypeImportContext
         Public BlockedCodes As String()
         Public Data As DataSet
         Public ExistingKeys As String()
@@ -193,7 +193,7 @@ Partial Public Class SYS_IE
         End Sub
     End Class
 
-    Friend Class ImportContext17
+    Friend Class MembershipCardImportContext
         Public ExcludedItemCodes As String()
         Public Data As DataSet
         Public Security As CustomClass.DORVOLIOSecurity
@@ -206,7 +206,7 @@ Partial Public Class SYS_IE
         ''' <summary>
         ''' Copies references only, so both instances share the same arrays, DataSet and owner form.
         ''' </summary>
-        Public Sub New(other As ImportContext17)
+        Public Sub New(other As MembershipCardImportContext)
             If other IsNot Nothing Then
                 ExcludedItemCodes = other.ExcludedItemCodes
                 ExcludedCodesUpper = other.ExcludedCodesUpper
@@ -300,7 +300,7 @@ Partial Public Class SYS_IE
         End Sub
     End Class
 
-    Partial Friend Class ImportContext18
+    Partial Friend Class ItemImportContext
         Public Data As DataSet
         Public ExcludedValues As String()
         Public Lookup As Object
@@ -313,7 +313,7 @@ Partial Public Class SYS_IE
         Public CurrentRow As DataRow
         Public Owner As SYS_IE
 
-        Public Sub New(other As ImportContext18)
+        Public Sub New(other As ItemImportContext)
             If other IsNot Nothing Then
                 Data = other.Data
                 CurrentIndex = other.CurrentIndex

@@ -7,7 +7,7 @@ Partial Public Class SYS_IE
 
     Public Sub IMP_POS_CARD()
         Try
-            Dim context As New ImportContext17 With {.Owner = Me}
+            Dim context As New MembershipCardImportContext With {.Owner = Me}
             With context
                 .Data = GetProcedure("GALLATIX_1", "P1", FormName.ToString)
                 ' Rows.Find needs a primary key, so each lookup table is keyed on its first

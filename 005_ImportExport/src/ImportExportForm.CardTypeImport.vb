@@ -8,7 +8,7 @@ Partial Public Class SYS_IE
     Public Sub IMP_POS_CARD_TYPE()
         Try
 
-            Dim params As New ImportContext16
+            Dim params As New MembershipCardTypeImportContext
             With params
                 .Form = Me
                 ' This is a fresh read of existing records. The Find calls in the classification

@@ -10,7 +10,7 @@ Partial Public Class SYS_IE
     ''' SHEET1 columns used here: 6 discount type, 7 payment type, 8 card payable account,
     ''' 9 saving point account (Data table 1 holds the accounts).
     ''' </summary>
-    Partial Friend Class ImportContext16
+    Partial Friend Class MembershipCardTypeImportContext
         Public ExcludedCodes As String()
         Public ItemCriteria As Object
 

@@ -5,7 +5,7 @@ Imports System.Threading
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext9
+    Partial Friend Class DebitNoteImportContext
 
         ''' <summary>
         ''' Builds one purchase entry from header row r. It adds a numbered detail row for each

@@ -14,7 +14,7 @@ Partial Public Class SYS_IE
             Dim dr_find As DataRow
             Dim msg As String()
             Dim int_cost_max_digit As Integer
-            Dim conf As New ImportContext9 With {
+            Dim conf As New DebitNoteImportContext With {
                 .Form = Me
             }
             With conf
@@ -134,11 +134,11 @@ Partial Public Class SYS_IE
                 .EntryTable.AcceptChanges()
                 Dim addedCount As Integer = 0
                 Dim replacedIds As New List(Of Object)
-                Dim rowState As ImportContext9.ProgressRowState = Nothing
+                Dim rowState As DebitNoteImportContext.ProgressRowState = Nothing
                 For Each row As DataRow In .EntryTable.Rows
                     ' Each queued progress callback gets its own state object. A shared one could
                     ' be overwritten by a later row before the callback runs.
-                    rowState = New ImportContext9.ProgressRowState(rowState)
+                    rowState = New DebitNoteImportContext.ProgressRowState(rowState)
                     rowState.Row = row
                     rowState.Owner = conf
                     Me.BeginInvoke(New UiCallback(AddressOf rowState.UpdateProgress))

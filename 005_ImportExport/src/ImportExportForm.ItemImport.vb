@@ -15,7 +15,7 @@ Partial Public Class SYS_IE
             Dim R_ITEs As List(Of DataRow)
 
             Dim InfoGet() As String = {"1", "0"}
-            Dim H As New ImportContext18 With {
+            Dim H As New ItemImportContext With {
                 .Owner = Me,
                 .ExcludedValues = InfoGet,
                 .Data = GetProcedure("DORVOLIO_PRO_IMP_EXP_1", "P1", FormName.ToString)}

@@ -7,7 +7,7 @@ Imports CustomClass
 Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
-    Partial Friend Class ImportContext18
+    Partial Friend Class ItemImportContext
 
         Public Function IsMissingPrefix(ByVal r As DataRow) As Boolean
             Return IsNothing(Data.Tables(4).Rows.Find(r("Prefix Item Detail")))
@@ -259,7 +259,7 @@ Partial Public Class SYS_IE
 
         Friend Class RowImporter
             Public SourceRow As DataRow
-            Public Owner As ImportContext18
+            Public Owner As ItemImportContext
 
             Public Sub CopyColumnValue(ByVal cl As DataColumn)
                 ' Blank cells add no row. The column name must match a row in Data.Tables(6).
@@ -277,7 +277,7 @@ Partial Public Class SYS_IE
         End Class
     End Class
 
-    Partial Friend Class ImportContext19
+    Partial Friend Class UnusedOptionalFieldImportContext
         Public ExcludedFields As String()
         Public ItemsTable As DataTable
         Public ExistingTable As DataTable

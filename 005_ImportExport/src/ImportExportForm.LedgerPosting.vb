@@ -7,7 +7,7 @@ Imports System.Linq
 Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
-    Partial Friend Class ImportContext13
+    Partial Friend Class UnusedJournalEntryImportContext
         Partial Friend Class AccountCurrencyChecker
 
             Public Function IsSameEntryNo(r1 As DataRow) As Boolean
@@ -76,7 +76,7 @@ Partial Public Class SYS_IE
                 Public DebitTotal As Double
                 Public CreditTotal As Double
                 Public Owner As LedgerPosting
-                Public Context As ImportContext13
+                Public Context As UnusedJournalEntryImportContext
 
                 ''' <summary>
                 ''' Owner is not copied, so it must be set before IsOwnerEntry or ApplyPosting is
@@ -137,7 +137,7 @@ Partial Public Class SYS_IE
 
         Friend Class ImportRowContext
             Public EntryRow As DataRow
-            Public Context As ImportContext13
+            Public Context As UnusedJournalEntryImportContext
 
             ''' <summary>
             ''' Context is not copied and must be set before UpdateProgress or RemoveRow.

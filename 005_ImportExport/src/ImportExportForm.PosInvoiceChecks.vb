@@ -9,7 +9,7 @@ Partial Public Class SYS_IE
     ''' DORVOLIO_PRO_IMP_EXP_1: 0 invoices (id, status), 1 customers, 4 locations, 5 items,
     ''' 6 item units, 7 currencies, 10 employees, 11 price codes, 12 payment methods.
     ''' </summary>
-    Partial Friend Class ImportContext15
+    Partial Friend Class PosInvoiceImportContext
         Public dt_e1 As DataTable
         Public profit_min As Integer
         Public row_currency As DataRow
@@ -99,7 +99,7 @@ Partial Public Class SYS_IE
         ''' <summary>One invoice of the save loop; each progress callback gets its own copy.</summary>
         Friend Class RowRemover
             Public ItemRow As DataRow
-            Public Context As ImportContext15
+            Public Context As PosInvoiceImportContext
 
             Public Sub New()
             End Sub
@@ -138,7 +138,7 @@ Partial Public Class SYS_IE
         ''' (line, item, location, unit, quantity with FOC).
         ''' </summary>
         Friend Class RowSaveContext
-            Public Context As ImportContext15
+            Public Context As PosInvoiceImportContext
             Public Sequence As Integer
 
             Public Sub cjo(ByVal r1 As DataRow)

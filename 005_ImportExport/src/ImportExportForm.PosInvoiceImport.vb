@@ -18,7 +18,7 @@ Partial Public Class SYS_IE
     Public Sub IMP_AR_IN_POS()
         Try
             ' IMP_AR_IN_POS
-            Dim context As New ImportContext15
+            Dim context As New PosInvoiceImportContext
             context.ParentForm = Me
             context.LookupDataSet = CustomClass.CustomModule.GetProcedure("DORVOLIO_PRO_IMP_EXP_1", "P1", FormName.ToString)
 
@@ -161,12 +161,12 @@ Partial Public Class SYS_IE
 
             Dim int_id As Integer = 0
             Dim list_id As New List(Of Object)
-            Dim remover As ImportContext15.RowRemover = Nothing
+            Dim remover As PosInvoiceImportContext.RowRemover = Nothing
 
             For Each r As DataRow In context.EntryTable.Rows
                 ' Each row gets its own remover, so the queued progress callback and the delete
                 ' handlers see that row and not a later one.
-                remover = New ImportContext15.RowRemover(remover)
+                remover = New PosInvoiceImportContext.RowRemover(remover)
                 remover.ItemRow = r
                 remover.Context = context
                 Me.BeginInvoke(New UiCallback(AddressOf remover.ShowRowProgress))

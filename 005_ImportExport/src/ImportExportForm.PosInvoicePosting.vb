@@ -4,7 +4,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext15
+    Partial Friend Class PosInvoiceImportContext
 
         Public FundingTable As DataTable
         Public EntryTable As DataTable
@@ -249,7 +249,7 @@ Partial Public Class SYS_IE
                 Public VatSubTotal As Double
                 Public SctSubTotal As Double
                 Public Entry As EntryData
-                Public Context As ImportContext15
+                Public Context As PosInvoiceImportContext
 
                 ''' <summary>
                 ''' Adds one payment line to DetailTable and to AllocatedAmount. Rate must not

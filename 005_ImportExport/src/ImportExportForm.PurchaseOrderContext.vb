@@ -8,7 +8,7 @@ Partial Public Class SYS_IE
     ''' lookup set of DORVOLIO_PRO_IMP_EXP_1: 0 orders (id, status), 1 vendors, 2 classes,
     ''' 4 locations, 5 items, 6 item units, 7 currencies, 8 decimal places, 9 terms.
     ''' </summary>
-    Partial Friend Class ImportContext7
+    Partial Friend Class PurchaseOrderImportContext
         Public Owner As SYS_IE
         Public Ds As DataSet
         Public DtMaster, DtDetail, DtSheet1, DtSheet2, DtSysGenerate, OrderLines As DataTable
@@ -178,7 +178,7 @@ Partial Public Class SYS_IE
         End Sub
 
         Partial Friend Class LineChecks
-            Public Context As ImportContext7
+            Public Context As PurchaseOrderImportContext
             Public Str As String
             Public Message As String
 
@@ -218,7 +218,7 @@ Partial Public Class SYS_IE
     End Class
 
     ' Each progress callback gets its own copy, made from the previous one.
-    Partial Friend Class ImportContext8
+    Partial Friend Class PurchaseInvoiceImportContext
         Partial Friend Class ProgressReporter
             Public Sub New()
             End Sub
@@ -232,7 +232,7 @@ Partial Public Class SYS_IE
         End Class
     End Class
 
-    Partial Friend Class ImportContext9
+    Partial Friend Class DebitNoteImportContext
         Partial Friend Class ProgressRowState
             Public Sub New()
             End Sub
@@ -246,7 +246,7 @@ Partial Public Class SYS_IE
         End Class
     End Class
 
-    Partial Friend Class ImportContext12
+    Partial Friend Class CreditNoteImportContext
         Partial Friend Class ImportRow
             Public Sub New()
             End Sub

@@ -10,7 +10,7 @@ Partial Public Class SYS_IE
     ''' </summary>
     Public Sub ImportPurchaseOrders()
         Try
-            Dim context As New ImportContext7()
+            Dim context As New PurchaseOrderImportContext()
             With context
                 .Owner = Me
                 .Ds = CustomModule.GetProcedure("DORVOLIO_PRO_IMP_EXP_1", "P1", FormName.ToString)
@@ -51,7 +51,7 @@ Partial Public Class SYS_IE
                 ' Line checks run only when the config row exists. Any text left in Str stops the
                 ' import before the other validations.
                 If .DtSysGenerate.Rows.Count > 0 Then
-                    Dim checks As New ImportContext7.LineChecks()
+                    Dim checks As New PurchaseOrderImportContext.LineChecks()
                     With checks
                         .Context = context
                         .Str = ""
@@ -110,11 +110,11 @@ Partial Public Class SYS_IE
 
                 Dim DocCount As Integer = 0
                 Dim ar As New List(Of Object)
-                Dim rowState As ImportContext7.RowImportState = Nothing
+                Dim rowState As PurchaseOrderImportContext.RowImportState = Nothing
                 For Each row As DataRow In .DtMaster.Rows
                     ' BeginInvoke queues the callback to run later. A fresh state object per row
                     ' keeps each queued progress update bound to its own row.
-                    rowState = New ImportContext7.RowImportState(rowState)
+                    rowState = New PurchaseOrderImportContext.RowImportState(rowState)
                     rowState.VariantRow = row
                     rowState.ImportContext = context
                     BeginInvoke(New UiCallback(AddressOf rowState.UpdateProgress))

@@ -3,7 +3,7 @@ Imports CustomClass
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext7
+    Partial Friend Class PurchaseOrderImportContext
         Partial Friend Class LineChecks
             Partial Friend Class OrderLineValidator
                 Public ExistingRow As DataRow
@@ -71,7 +71,7 @@ Partial Public Class SYS_IE
                 Public GroupWhtDiscountAmount As Double
                 Public GroupWhtDiscountPercent As Double
                 Public RowWrapper As EntryRowHolder
-                Public Context As ImportContext7
+                Public Context As PurchaseOrderImportContext
 
                 Public Function MatchesEntry(ByVal r1 As DataRow) As Boolean
                     ' The entry number comparison here is case-sensitive, unlike
@@ -233,7 +233,7 @@ Partial Public Class SYS_IE
 
         Friend Class RowImportState
             Public VariantRow As DataRow
-            Public ImportContext As ImportContext7
+            Public ImportContext As PurchaseOrderImportContext
 
             Public Sub UpdateProgress()
 
@@ -267,7 +267,7 @@ Partial Public Class SYS_IE
         End Class
     End Class
 
-    Partial Friend Class ImportContext8
+    Partial Friend Class PurchaseInvoiceImportContext
         Public SourceTable As DataTable
         Public FundingRows As DataTable
         Public VariantTable As DataTable

@@ -133,7 +133,7 @@ Partial Public Class SYS_IE
 
             ' Each request is built as the purchase order import builds an order, in the currency
             ' of its lines' vendor as on AP_PR; then its requester and each line's vendor are set.
-            Dim Context As New ImportContext7 With {.Owner = Me, .Ds = DsCompany, .DtMaster = Dt_1, .DtDetail = Dt_2, .DtSheet1 = Dt_Sheet1, .DtSheet2 = Dt_Sheet2, .IntQty = MaxQty, .IntAmt = MaxAmt}
+            Dim Context As New PurchaseOrderImportContext With {.Owner = Me, .Ds = DsCompany, .DtMaster = Dt_1, .DtDetail = Dt_2, .DtSheet1 = Dt_Sheet1, .DtSheet2 = Dt_Sheet2, .IntQty = MaxQty, .IntAmt = MaxAmt}
             Dt_Sheet1.Columns.Add("Term") : Dt_Sheet1.Columns.Add("Vendor ID")
             For Each Dr As DataRow In Dt_Sheet1.Rows
                 Dr("Vendor ID") = (From D As DataRow In Dt_Sheet2.Rows Where D("Entry No") = Dr("Entry No") Select D("Vendor ID")).FirstOrDefault

@@ -162,7 +162,7 @@ Partial Public Class SYS_IE
 #End Region
         End Class
     End Class
-    Partial Friend Class ImportContext10
+    Partial Friend Class UnusedSaleInvoiceImportContext
         Friend _fundTable As DataTable
         Friend _journalTable As DataTable
         Friend _lineTable As DataTable

@@ -6,7 +6,7 @@ Imports OfficeOpenXml
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext9
+    Partial Friend Class DebitNoteImportContext
 
         Partial Friend Class EntryRowMatcher
             Public ItemUomRecord As DataRow
@@ -19,7 +19,7 @@ Partial Public Class SYS_IE
 
         Friend Class ProgressRowState
             Public Row As DataRow
-            Public Owner As ImportContext9
+            Public Owner As DebitNoteImportContext
 
             Public Sub UpdateProgress()
                 Owner.Form.lblLoading.Text = "Now importing " & Owner.Form.ProgressValue & " " & (Owner.ProcessedCount2 - 1) & " of " & Owner.FirstIndex & " records"

@@ -6,7 +6,7 @@ Imports OfficeOpenXml
 Partial Public Class SYS_IE
     Inherits Form
 
-    Partial Friend Class ImportContext10
+    Partial Friend Class UnusedSaleInvoiceImportContext
         Public ImportRows As DataTable
         Public TargetDataSet As DataSet
         Public TotalRecords As Integer
@@ -104,7 +104,7 @@ Partial Public Class SYS_IE
                 Public SctDiscountRemaining As Double
                 Public SctRate As Double
                 Public Context As EntryContext
-                Public Worker As ImportContext10
+                Public Worker As UnusedSaleInvoiceImportContext
 
                 ''' <summary>
                 ''' Context is not copied, and EntryRows is the same list object as in other.
@@ -303,7 +303,7 @@ Partial Public Class SYS_IE
 
         Friend Class ProgressStep
             Public TargetRow As DataRow
-            Public Worker As ImportContext10
+            Public Worker As UnusedSaleInvoiceImportContext
 
             ''' <summary>
             ''' Worker is not copied, so set it before calling any member that reads it.
@@ -336,7 +336,7 @@ Partial Public Class SYS_IE
         End Class
     End Class
 
-    Partial Friend Class ImportContext11
+    Partial Friend Class SaleInvoiceImportContext
         Public AccountsTable As DataTable
         Public HeaderTable As DataTable
         Public EntriesTable As DataTable
@@ -361,7 +361,7 @@ Partial Public Class SYS_IE
         ''' <summary>
         ''' This is a shallow copy, so the tables, rows and ColumnNames are shared with other.
         ''' </summary>
-        Public Sub New(ByVal other As ImportContext11)
+        Public Sub New(ByVal other As SaleInvoiceImportContext)
             If other IsNot Nothing Then
                 EntriesTable = other.EntriesTable
                 CurrentRow = other.CurrentRow

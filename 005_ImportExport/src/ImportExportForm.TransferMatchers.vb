@@ -136,7 +136,7 @@ Partial Public Class SYS_IE
 
     End Class
 
-    Partial Class ImportContext13
+    Partial Class UnusedJournalEntryImportContext
         Public SourceEntries As DataTable
         Public GlRows As DataTable
         Public ItemLines As DataTable

@@ -10,7 +10,7 @@ Partial Public Class SYS_IE
     ''' 3 terms, 4 payment methods, 5 vendor groups, 6 accounts, 7 prefix, 8 optional fields (by
     ''' name), 9 optional values.
     ''' </summary>
-    Friend Class ImportContext3
+    Friend Class VendorImportContext
         Public Owner As SYS_IE
         Public DbTables As DataSet
         Public int_lastid, int_length As Integer
@@ -81,7 +81,7 @@ Partial Public Class SYS_IE
 
         ''' <summary>SHEET2: the optional field values of the vendors.</summary>
         Friend Class SheetContext
-            Public Parent As ImportContext3
+            Public Parent As VendorImportContext
             Public DT_Excel2 As DataTable
             Public List As List(Of String)
 

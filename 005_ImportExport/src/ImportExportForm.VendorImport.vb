@@ -8,7 +8,7 @@ Partial Public Class SYS_IE
 #Region "MT-VEN"
     Public Sub ImportVendors()
         Try
-            Dim P As New ImportContext3
+            Dim P As New VendorImportContext
             P.Owner = Me
 
 
@@ -180,7 +180,7 @@ Partial Public Class SYS_IE
                 Me.BeginInvoke(New UiCallback(AddressOf Progress4))
                 _dataSet.Tables(2).Rows.Clear()
 
-                Dim R As New ImportContext3.SheetContext
+                Dim R As New VendorImportContext.SheetContext
                 R.Parent = P
                 ' The master data is reloaded, so the second sheet is checked against the vendors
                 ' just written by the first pass.
