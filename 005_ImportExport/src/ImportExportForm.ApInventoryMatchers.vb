@@ -287,16 +287,16 @@ Partial Public Class SYS_IE
         Public ReceiptTable As DataTable
         Public ExistingTable As DataTable
         Public ImportDataSet As DataSet
-        Public InterestAmount As Double
-        Public CurrencyDecimals As Double
-        Public InterestCost As Integer
-        Public ProcessedCount As Integer
-        Public ErrorCount As Integer
+        Public AmountDecimals As Double
+        Public BaseAmountDecimals As Double
+        Public CostDecimals As Integer
+        Public QuantityDecimals As Integer
+        Public RateDecimals As Integer
         Public ColumnNames() As String
-        Public InterestRow As DataRow
-        Public FirstIndex As Integer
-        Public ProcessedCount2 As Integer
-        Public PreviousRow As DataRow
+        Public CurrencyRow As DataRow
+        Public RecordCount As Integer
+        Public CurrentRecord As Integer
+        Public VendorRow As DataRow
         Public Form As SYS_IE
     End Class
 End Class

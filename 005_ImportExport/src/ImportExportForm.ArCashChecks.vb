@@ -13,11 +13,6 @@ Partial Public Class SYS_IE
             Return Not IsNothing(AuxiliaryTable.Rows.Cast(Of DataRow)().Where(Function(r1) NullOK(r1("Entry No")) = NullOK(r("Entry No")) And NullOK(r1("Type")) = "General Item Sale").FirstOrDefault()) And IsNothing(Database.Tables(4).Rows.Find(r("Location ID")))
         End Function
 
-        Public Function IsClassMissing2(ByVal r As DataRow) As Boolean
-            ' Unlike the other checks, this one applies to rows of every type.
-            Return IsNothing(Database.Tables(2).Rows.Find(r("Class ID")))
-        End Function
-
         Public Function IsAccountMissing(ByVal r As DataRow) As Boolean
             ' Checked only for entries that have an "Apply to GL Account" row.
             Return Not IsNothing(AuxiliaryTable.Rows.Cast(Of DataRow)().Where(Function(r1) NullOK(r1("Entry No")) = NullOK(r("Entry No")) And NullOK(r1("Type")) = "Apply to GL Account").FirstOrDefault()) And IsNothing(Database.Tables(3).Rows.Find(r("Account ID")))

@@ -174,7 +174,7 @@ Partial Public Class SYS_IE
 
             ' Check Class
             InvalidRow = context.LineSourceTable.Rows.Cast(Of DataRow)().
-             Where(Function(x) context.IsClassMissing2(x) AndAlso (ClassRequired OrElse NullOK(x.Item("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault()
+             Where(Function(x) context.IsClassMissing(x) AndAlso (ClassRequired OrElse NullOK(x.Item("Class ID")).Trim <> "")).Select(Function(x) x).FirstOrDefault()
 
             If Not IsNothing(InvalidRow) Then
                 MsgBox("The class id: '" & NullOK(InvalidRow.Item("Class ID")) & "' is not found in Sheet2." & vbNewLine &

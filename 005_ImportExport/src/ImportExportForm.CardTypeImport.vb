@@ -60,16 +60,16 @@ Partial Public Class SYS_IE
             End If
 
             'Find Check duplicate
-            params.ItemCriteria = (From row As DataRow In table1.Rows
+            params.RepeatedGroup = (From row As DataRow In table1.Rows
                                    Where Not IsDBNull(row(0))
                                    Group By Name = New With {Key .ItemCode = row(0)} Into Rows = Group
                                    Where Rows.Count() > 1).FirstOrDefault()
-            If Not IsNothing(params.ItemCriteria) Then
+            If Not IsNothing(params.RepeatedGroup) Then
                 ' The reported line is the last row that matches the filter.
-                rowTable1 = (From row As DataRow In table1.Rows Where params.TemporaryFilter(row) Select row).LastOrDefault()
+                rowTable1 = (From row As DataRow In table1.Rows Where params.IsRowOfRepeatedId(row) Select row).LastOrDefault()
                 ' Only an OK button is shown, so a duplicate card id always stops the import even
                 ' though the text asks whether to continue.
-                MsgBox("The membership card id: '" & params.ItemCriteria.Name.ItemCode & "' is already existed in line number: " & table1.Rows.IndexOf(rowTable1) + 2 & vbCrLf & "Do you want to continue?", vbExclamation, AppMsg)
+                MsgBox("The membership card id: '" & params.RepeatedGroup.Name.ItemCode & "' is already existed in line number: " & table1.Rows.IndexOf(rowTable1) + 2 & vbCrLf & "Do you want to continue?", vbExclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
@@ -83,15 +83,15 @@ Partial Public Class SYS_IE
             End If
 
             'Find Check duplicate
-            params.ItemCriteria = (From row As DataRow In table1.Rows
+            params.RepeatedGroup = (From row As DataRow In table1.Rows
                                    Where Not IsDBNull(row(0))
                                    Group By Name = New With {Key .ItemCode = row(1)} Into Rows = Group
                                    Where Rows.Count() > 1).FirstOrDefault()
-            If Not IsNothing(params.ItemCriteria) Then
-                rowTable1 = (From row As DataRow In table1.Rows Where params.TemporaryFilter2(row) Select row).LastOrDefault()
+            If Not IsNothing(params.RepeatedGroup) Then
+                rowTable1 = (From row As DataRow In table1.Rows Where params.IsRowOfRepeatedName(row) Select row).LastOrDefault()
                 ' A repeated name is only a warning. The user may go on, and the default button is
                 ' No, so pressing Enter cancels.
-                If MsgBox("The name: '" & params.ItemCriteria.Name.ItemCode & "' is already existed in line number: " & table1.Rows.IndexOf(rowTable1) + 2 & vbCrLf & "Do you want to continue?", vbQuestion + vbYesNo + vbDefaultButton2, AppMsg) = vbNo Then
+                If MsgBox("The name: '" & params.RepeatedGroup.Name.ItemCode & "' is already existed in line number: " & table1.Rows.IndexOf(rowTable1) + 2 & vbCrLf & "Do you want to continue?", vbQuestion + vbYesNo + vbDefaultButton2, AppMsg) = vbNo Then
                     EndProcess()
                     Exit Sub
                 End If

@@ -12,15 +12,15 @@ Partial Public Class SYS_IE
     ''' </summary>
     Partial Friend Class MembershipCardTypeImportContext
         Public ExcludedCodes As String()
-        Public ItemCriteria As Object
+        Public RepeatedGroup As Object
 
         ' The rows that repeat the card type id (column 0) or name (column 1) found twice.
-        Public Function TemporaryFilter(ByVal row As DataRow) As Boolean
-            Return NullOK(row(0)) = NullOK(ItemCriteria.Name.ItemCode)
+        Public Function IsRowOfRepeatedId(ByVal row As DataRow) As Boolean
+            Return NullOK(row(0)) = NullOK(RepeatedGroup.Name.ItemCode)
         End Function
 
-        Public Function TemporaryFilter2(ByVal row As DataRow) As Boolean
-            Return NullOK(row(1)) = NullOK(ItemCriteria.Name.ItemCode)
+        Public Function IsRowOfRepeatedName(ByVal row As DataRow) As Boolean
+            Return NullOK(row(1)) = NullOK(RepeatedGroup.Name.ItemCode)
         End Function
 
         Public Function InvalidDiscountType(ByVal row As DataRow) As Boolean
@@ -43,24 +43,24 @@ Partial Public Class SYS_IE
 
 #Region "Report export progress"
     Friend Class ExportState
-        Public obj As SYS_IE
+        Public Form As SYS_IE
         Public RecordCount As Integer
         Public Value As Integer
 
         Public Sub Excel()
-            obj.ProgressIndicator.Value = 0
-            obj.ProgressIndicator.Maximum = RecordCount
+            Form.ProgressIndicator.Value = 0
+            Form.ProgressIndicator.Maximum = RecordCount
         End Sub
 
         Public Sub Display()
-            obj.lblLoading.Text = "Now exporting " & obj.ProgressValue & " " & (Value - 1) & " of " & RecordCount & " records"
-            obj.PercentLabel.Text = If(RecordCount > 0, ((Value - 1) * 100 / RecordCount).ToString("0.##"), "0") & " %"
-            If obj.ProgressIndicator.Value < obj.ProgressIndicator.Maximum Then obj.ProgressIndicator.Value += 1
+            Form.lblLoading.Text = "Now exporting " & Form.ProgressValue & " " & (Value - 1) & " of " & RecordCount & " records"
+            Form.PercentLabel.Text = If(RecordCount > 0, ((Value - 1) * 100 / RecordCount).ToString("0.##"), "0") & " %"
+            If Form.ProgressIndicator.Value < Form.ProgressIndicator.Maximum Then Form.ProgressIndicator.Value += 1
         End Sub
 
         Public Sub Compltet()
-            obj.ProgressIndicator.Value = obj.ProgressIndicator.Maximum
-            obj.PercentLabel.Text = "100 %"
+            Form.ProgressIndicator.Value = Form.ProgressIndicator.Maximum
+            Form.PercentLabel.Text = "100 %"
         End Sub
     End Class
 #End Region

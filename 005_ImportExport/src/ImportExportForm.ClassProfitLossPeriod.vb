@@ -9,7 +9,7 @@ Partial Public Class SYS_IE
         Try
 
             Dim progress As New ExportState
-            progress.obj = Me
+            progress.Form = Me
             ' + binds tighter than &, so 1 is added to RPT_NAME before it is joined into the
             ' procedure name.
             Dim _dsRPT As DataSet = CustomClass.CustomModule.GetProcedure("DORVOLIO_PRO_REP_RPT_" & RPT_ID & "_" & If(RPT_TYPE = 0, "M", "D") & "" & RPT_NAME + 1, RPT_PARAM)

@@ -14,17 +14,17 @@ Partial Public Class SYS_IE
         ''' </summary>
         Sub AddImportRow(ByVal r As DataRow)
             ' The fields set here persist between calls. If the vendor is not found, var_cur
-            ' stays Nothing and InterestCost, InterestAmount and ErrorCount keep the values
+            ' stays Nothing and CostDecimals, AmountDecimals and RateDecimals keep the values
             ' from the previous entry.
-            PreviousRow = ImportDataSet.Tables(1).Rows.Find(r("Vendor ID"))
+            VendorRow = ImportDataSet.Tables(1).Rows.Find(r("Vendor ID"))
             Dim var_cur As String = Nothing
-            If Not IsNothing(PreviousRow) Then
-                var_cur = PreviousRow("var_cur")
-                InterestRow = ImportDataSet.Tables(7).Rows.Find(var_cur)
-                If Not IsNothing(InterestRow) Then
-                    InterestCost = InterestRow("int_cost")
-                    InterestAmount = InterestRow("int_amt")
-                    ErrorCount = InterestRow("int_rate")
+            If Not IsNothing(VendorRow) Then
+                var_cur = VendorRow("var_cur")
+                CurrencyRow = ImportDataSet.Tables(7).Rows.Find(var_cur)
+                If Not IsNothing(CurrencyRow) Then
+                    CostDecimals = CurrencyRow("int_cost")
+                    AmountDecimals = CurrencyRow("int_amt")
+                    RateDecimals = CurrencyRow("int_rate")
                 End If
             End If
             ' Selects the detail lines whose "Entry No" matches this header. With no matches,
@@ -50,30 +50,30 @@ Partial Public Class SYS_IE
             ' Sums are over all lines. The *_sum2 sums cover only VAT-flagged lines and the
             ' *_sum3 sums only WHT-flagged lines, so each tax applies to its own base.
             lst.ForEach(Sub(r1 As DataRow)
-                            subtotal_sum1 = ToDouble(subtotal_sum1 + ToDouble(r1("Sub Total"), InterestAmount), InterestAmount)
-                            discount_sum1 = ToDouble(discount_sum1 + ToDouble(r1("Discount $"), InterestAmount), InterestAmount)
+                            subtotal_sum1 = ToDouble(subtotal_sum1 + ToDouble(r1("Sub Total"), AmountDecimals), AmountDecimals)
+                            discount_sum1 = ToDouble(discount_sum1 + ToDouble(r1("Discount $"), AmountDecimals), AmountDecimals)
                             If ToBoolean(r1("VAT (0 OR 1)")) Then
-                                subtotal_sum2 = ToDouble(subtotal_sum2 + ToDouble(r1("Sub Total"), InterestAmount), InterestAmount)
-                                discount_sum2 = ToDouble(discount_sum2 + ToDouble(r1("Discount $"), InterestAmount), InterestAmount)
+                                subtotal_sum2 = ToDouble(subtotal_sum2 + ToDouble(r1("Sub Total"), AmountDecimals), AmountDecimals)
+                                discount_sum2 = ToDouble(discount_sum2 + ToDouble(r1("Discount $"), AmountDecimals), AmountDecimals)
                             End If
                             If ToBoolean(r1("WHT (0 OR 1)")) Then
-                                subtotal_sum3 = ToDouble(subtotal_sum3 + ToDouble(r1("Sub Total"), InterestAmount), InterestAmount)
-                                discount_sum3 = ToDouble(discount_sum3 + ToDouble(r1("Discount $"), InterestAmount), InterestAmount)
+                                subtotal_sum3 = ToDouble(subtotal_sum3 + ToDouble(r1("Sub Total"), AmountDecimals), AmountDecimals)
+                                discount_sum3 = ToDouble(discount_sum3 + ToDouble(r1("Discount $"), AmountDecimals), AmountDecimals)
                             End If
                         End Sub)
             vat_rat = ToDouble(r("VAT %"), P_DEC_PER_SYS)
             wht_rat = ToDouble(r("WHT %"), P_DEC_PER_SYS)
             ' Example: VAT-flagged subtotal 300, discount 0, VAT 7% gives vat_tot 21.
-            vat_tot = ToDouble(ToDouble(subtotal_sum2 - discount_sum2, InterestAmount) * vat_rat / 100, InterestAmount)
-            wht_tot = ToDouble(ToDouble(subtotal_sum3 - discount_sum3, InterestAmount) * wht_rat / 100, InterestAmount)
+            vat_tot = ToDouble(ToDouble(subtotal_sum2 - discount_sum2, AmountDecimals) * vat_rat / 100, AmountDecimals)
+            wht_tot = ToDouble(ToDouble(subtotal_sum3 - discount_sum3, AmountDecimals) * wht_rat / 100, AmountDecimals)
 
             ' Example: 300 - 10 + 21 - 5 gives a net of 306.
-            netprice = ToDouble(subtotal_sum1 - discount_sum1 + vat_tot - wht_tot, InterestAmount)
-            dou_funsub = ToDouble(subtotal_sum1 * exc_rat, CurrencyDecimals)
-            dou_fundisdol = ToDouble(discount_sum1 * exc_rat, CurrencyDecimals)
-            dou_funtaxdol = ToDouble(vat_tot * exc_rat, CurrencyDecimals)
-            dou_funtaxdol1 = ToDouble(wht_tot * exc_rat, CurrencyDecimals)
-            dou_funnet = ToDouble(netprice * exc_rat, CurrencyDecimals)
+            netprice = ToDouble(subtotal_sum1 - discount_sum1 + vat_tot - wht_tot, AmountDecimals)
+            dou_funsub = ToDouble(subtotal_sum1 * exc_rat, BaseAmountDecimals)
+            dou_fundisdol = ToDouble(discount_sum1 * exc_rat, BaseAmountDecimals)
+            dou_funtaxdol = ToDouble(vat_tot * exc_rat, BaseAmountDecimals)
+            dou_funtaxdol1 = ToDouble(wht_tot * exc_rat, BaseAmountDecimals)
+            dou_funnet = ToDouble(netprice * exc_rat, BaseAmountDecimals)
 
             ' These start at the home-currency header totals. Each line subtracts its own
             ' share, and whatever is left after the loop goes onto one detail row, so the
@@ -91,7 +91,7 @@ Partial Public Class SYS_IE
 
             lst.ForEach(Sub(r1 As DataRow)
                             Dim fun_cost, fun_sub, fun_disc, fun_vat, fun_wht As Double
-                            Dim grand_total As Double = ToDouble(r1("Grand Total"), InterestAmount)
+                            Dim grand_total As Double = ToDouble(r1("Grand Total"), AmountDecimals)
                             Dim cost, subtotal, disc_per, discount, vat_r, vat, wht_r, wht As Double
 
                             ' A line with a zero Grand Total is still added, but with all
@@ -106,10 +106,10 @@ Partial Public Class SYS_IE
                                 wht_r = 0
                                 wht = 0
                             Else
-                                cost = ToDouble(r1("Cost"), InterestAmount)
-                                subtotal = ToDouble(r1("Sub Total"), InterestAmount)
+                                cost = ToDouble(r1("Cost"), AmountDecimals)
+                                subtotal = ToDouble(r1("Sub Total"), AmountDecimals)
                                 disc_per = ToDouble(r1("Discount %"), P_DEC_PER_SYS)
-                                discount = ToDouble(r1("Discount $"), InterestAmount)
+                                discount = ToDouble(r1("Discount $"), AmountDecimals)
 
                                 If Not IsNothing(vatRestLine) And ToBoolean(r1("VAT (0 OR 1)")) Then
                                     ' Lines other than vatRestLine take rate × grand_total and
@@ -122,8 +122,8 @@ Partial Public Class SYS_IE
                                         vat = vat_tot
                                     Else
                                         vat_r = vat_rat
-                                        vat = ToDouble(vat_r / 100 * grand_total, InterestAmount)
-                                        vat_tot = ToDouble(vat_tot - vat, InterestAmount)
+                                        vat = ToDouble(vat_r / 100 * grand_total, AmountDecimals)
+                                        vat_tot = ToDouble(vat_tot - vat, AmountDecimals)
                                     End If
                                 Else
                                     vat_r = 0
@@ -136,22 +136,22 @@ Partial Public Class SYS_IE
                                         wht = wht_tot
                                     Else
                                         wht_r = wht_rat
-                                        wht = ToDouble(wht_r / 100 * grand_total, InterestAmount)
-                                        wht_tot = ToDouble(wht_tot - wht, InterestAmount)
+                                        wht = ToDouble(wht_r / 100 * grand_total, AmountDecimals)
+                                        wht_tot = ToDouble(wht_tot - wht, AmountDecimals)
                                     End If
                                 Else
                                     wht_r = 0
                                     wht = 0
                                 End If
-                                fun_cost = ToDouble(cost * exc_rat, CurrencyDecimals)
-                                fun_sub = ToDouble(subtotal * exc_rat, CurrencyDecimals)
-                                fun_disc = ToDouble(discount * exc_rat, CurrencyDecimals)
-                                fun_vat = ToDouble(vat * exc_rat, CurrencyDecimals)
-                                fun_wht = ToDouble(wht * exc_rat, CurrencyDecimals)
+                                fun_cost = ToDouble(cost * exc_rat, BaseAmountDecimals)
+                                fun_sub = ToDouble(subtotal * exc_rat, BaseAmountDecimals)
+                                fun_disc = ToDouble(discount * exc_rat, BaseAmountDecimals)
+                                fun_vat = ToDouble(vat * exc_rat, BaseAmountDecimals)
+                                fun_wht = ToDouble(wht * exc_rat, BaseAmountDecimals)
 
-                                disc_rest = ToDouble(disc_rest - fun_disc, CurrencyDecimals)
-                                tax_rest = ToDouble(tax_rest - fun_vat, CurrencyDecimals)
-                                tax1_rest = ToDouble(tax1_rest - fun_wht, CurrencyDecimals)
+                                disc_rest = ToDouble(disc_rest - fun_disc, BaseAmountDecimals)
+                                tax_rest = ToDouble(tax_rest - fun_vat, BaseAmountDecimals)
+                                tax1_rest = ToDouble(tax1_rest - fun_wht, BaseAmountDecimals)
                             End If
 
                             ' Values must follow DetailTable's column order. line_no fills two
@@ -165,7 +165,7 @@ Partial Public Class SYS_IE
                                          r1("Location ID"),
                                          r1("Class ID"),
                                          r1("Uom ID"),
-                                         ToDouble(r1("Quantity"), ProcessedCount),
+                                         ToDouble(r1("Quantity"), QuantityDecimals),
                                          cost,
                                          subtotal,
                                          disc_per,
@@ -175,7 +175,7 @@ Partial Public Class SYS_IE
                                          wht_r,
                                          wht,
                                          grand_total,
-                                         ToDouble(r1("FOC"), ProcessedCount),
+                                         ToDouble(r1("FOC"), QuantityDecimals),
                                          ToBoolean(r1("VAT (0 OR 1)")),
                                          ToBoolean(r1("WHT (0 OR 1)")),
                                          line_no,
@@ -184,7 +184,7 @@ Partial Public Class SYS_IE
                                          fun_disc,
                                          fun_vat,
                                          fun_wht,
-                                         ToDouble(fun_sub - fun_disc, CurrencyDecimals)
+                                         ToDouble(fun_sub - fun_disc, BaseAmountDecimals)
                                      )
                             line_no += 1
                         End Sub)
@@ -194,24 +194,24 @@ Partial Public Class SYS_IE
             Else
                 Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf IsDiscountAccountRow).LastOrDefault
                 If Not IsNothing(r1) Then
-                    r1("dou_fundisdol") = ToDouble(r1("dou_fundisdol") + disc_rest, CurrencyDecimals)
+                    r1("dou_fundisdol") = ToDouble(r1("dou_fundisdol") + disc_rest, BaseAmountDecimals)
                     ' dou_funnet must equal dou_funsub - dou_fundisdol, so it is rebuilt after
                     ' the discount changes.
-                    r1("dou_funnet") = ToDouble(r1("dou_funsub") - r1("dou_fundisdol"), CurrencyDecimals)
+                    r1("dou_funnet") = ToDouble(r1("dou_funsub") - r1("dou_fundisdol"), BaseAmountDecimals)
                 End If
             End If
             If tax_rest = 0 Then
             Else
                 Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf IsVatAccountRow).LastOrDefault
                 If Not IsNothing(r1) Then
-                    r1("dou_funtaxdol") = ToDouble(r1("dou_funtaxdol") + tax_rest, CurrencyDecimals)
+                    r1("dou_funtaxdol") = ToDouble(r1("dou_funtaxdol") + tax_rest, BaseAmountDecimals)
                 End If
             End If
             If tax1_rest = 0 Then
             Else
                 Dim r1 As DataRow = DetailTable.Rows.Cast(Of DataRow)().Where(AddressOf IsSctAccountRow).LastOrDefault
                 If Not IsNothing(r1) Then
-                    r1("dou_funtaxdol1") = ToDouble(r1("dou_funtaxdol1") + tax1_rest, CurrencyDecimals)
+                    r1("dou_funtaxdol1") = ToDouble(r1("dou_funtaxdol1") + tax1_rest, BaseAmountDecimals)
                 End If
             End If
 
@@ -285,39 +285,39 @@ Partial Public Class SYS_IE
         End Function
         Sub ResetProgress()
             Form.ProgressIndicator.Value = 0
-            Form.ProgressIndicator.Maximum = FirstIndex
+            Form.ProgressIndicator.Maximum = RecordCount
         End Sub
         Sub ResetProgressBar()
             Form.ProgressIndicator.Value = 0
-            Form.ProgressIndicator.Maximum = FirstIndex
+            Form.ProgressIndicator.Maximum = RecordCount
         End Sub
         ''' <summary>
         ''' Marks the row as Added so a later update treats it as an insert. SetAdded throws
         ''' unless the row is Unchanged.
         ''' </summary>
         Sub ProcessRow(ByVal r As DataRow)
-            ' BeginInvoke runs UpdateProgress later on the UI thread. By then ProcessedCount2
+            ' BeginInvoke runs UpdateProgress later on the UI thread. By then CurrentRecord
             ' has already been incremented, which the "- 1" in the labels accounts for.
             Form.BeginInvoke(New UiCallback(AddressOf UpdateProgress))
-            ProcessedCount2 += 1
+            CurrentRecord += 1
             r.SetAdded()
             ' Briefly yields so the queued UI updates get a chance to run.
             Thread.Sleep(1)
         End Sub
         Sub UpdateProgress()
-            ' Keeps Value below FirstIndex - 1 so it never passes Maximum. ShowFinalProgress
+            ' Keeps Value below RecordCount - 1 so it never passes Maximum. ShowFinalProgress
             ' sets the last step.
-            If Form.ProgressIndicator.Value < FirstIndex - 1 Then
-                Form.lblLoading.Text = "Now importing " & Form.ProgressValue & " " & ProcessedCount2 - 1 & " of " & FirstIndex & " records"
-                ' Because "/" returns a Double, a FirstIndex of 0 gives Infinity or NaN here
+            If Form.ProgressIndicator.Value < RecordCount - 1 Then
+                Form.lblLoading.Text = "Now importing " & Form.ProgressValue & " " & CurrentRecord - 1 & " of " & RecordCount & " records"
+                ' Because "/" returns a Double, a RecordCount of 0 gives Infinity or NaN here
                 ' rather than an exception.
-                Form.PercentLabel.Text = (((ProcessedCount2 - 1) * 100) / FirstIndex).ToString("0.##") & " %"
+                Form.PercentLabel.Text = (((CurrentRecord - 1) * 100) / RecordCount).ToString("0.##") & " %"
                 Form.ProgressIndicator.Value += 1
             End If
         End Sub
         Sub ShowFinalProgress()
-            Form.lblLoading.Text = "Now importing " & Form.ProgressValue & " " & ProcessedCount2 - 1 & " of " & FirstIndex & " records"
-            Form.PercentLabel.Text = (((ProcessedCount2 - 1) * 100) / FirstIndex).ToString("0.##") & " %"
+            Form.lblLoading.Text = "Now importing " & Form.ProgressValue & " " & CurrentRecord - 1 & " of " & RecordCount & " records"
+            Form.PercentLabel.Text = (((CurrentRecord - 1) * 100) / RecordCount).ToString("0.##") & " %"
             Form.ProgressIndicator.Value = Form.ProgressIndicator.Maximum
         End Sub
     End Class

@@ -39,20 +39,20 @@ Partial Public Class SYS_IE
                 .EntryTable.Columns("var_status").DefaultValue = "Open"
                 .ExistingTable = ExcelToDatatable(FilePath, "SHEET1")
                 .ReceiptTable = ExcelToDatatable(FilePath, "SHEET2")
-                .InterestRow = Nothing
-                .ProcessedCount = 5
+                .CurrencyRow = Nothing
+                .QuantityDecimals = 5
                 int_cost_max_digit = 6
-                .CurrencyDecimals = 2
-                .InterestCost = 6
-                .InterestAmount = 2
-                .ErrorCount = 6
-                ' When this table has a row, it overrides ProcessedCount, int_cost_max_digit and
-                ' CurrencyDecimals. InterestCost, InterestAmount and ErrorCount always keep the
+                .BaseAmountDecimals = 2
+                .CostDecimals = 6
+                .AmountDecimals = 2
+                .RateDecimals = 6
+                ' When this table has a row, it overrides QuantityDecimals, int_cost_max_digit and
+                ' BaseAmountDecimals. CostDecimals, AmountDecimals and RateDecimals always keep the
                 ' values set above.
                 If .ImportDataSet.Tables(8).Rows.Count > 0 Then
-                    .ProcessedCount = .ImportDataSet.Tables(8).Rows(0)("int_qty")
+                    .QuantityDecimals = .ImportDataSet.Tables(8).Rows(0)("int_qty")
                     int_cost_max_digit = .ImportDataSet.Tables(8).Rows(0)("int_cost")
-                    .CurrencyDecimals = .ImportDataSet.Tables(8).Rows(0)("int_amt")
+                    .BaseAmountDecimals = .ImportDataSet.Tables(8).Rows(0)("int_amt")
                 End If
                 .ExistingTable.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .AddImportRow)
                 dr_find = .ExistingTable.Rows.Cast(Of DataRow).Where(AddressOf .IsNewOpenEntry).Select(Function(dr) dr).FirstOrDefault
@@ -124,8 +124,8 @@ Partial Public Class SYS_IE
                     EndProcess()
                     Exit Sub
                 End If
-                .FirstIndex = .EntryTable.Rows.Count
-                .ProcessedCount2 = 1
+                .RecordCount = .EntryTable.Rows.Count
+                .CurrentRecord = 1
                 ' BeginInvoke queues the callback on the UI thread and returns at once. The
                 ' callback may run after later steps here.
                 Me.BeginInvoke(New UiCallback(AddressOf .ResetProgress))
@@ -142,7 +142,7 @@ Partial Public Class SYS_IE
                     rowState.Row = row
                     rowState.Owner = conf
                     Me.BeginInvoke(New UiCallback(AddressOf rowState.UpdateProgress))
-                    .ProcessedCount2 += 1
+                    .CurrentRecord += 1
                     ' In update mode, an entry found as Open is updated and any other is inserted.
                     ' Every var_id is collected so all of its stored lines are replaced.
                     If UpdateModeRadio.Checked Then
@@ -168,8 +168,8 @@ Partial Public Class SYS_IE
                     End If
                     Threading.Thread.Sleep(1)
                 Next
-                .FirstIndex = .DetailTable.Rows.Count
-                .ProcessedCount2 = 1
+                .RecordCount = .DetailTable.Rows.Count
+                .CurrentRecord = 1
                 Me.BeginInvoke(New UiCallback(AddressOf .ResetProgressBar))
                 ' This resets every detail row to Unchanged. Only states set later by ProcessRow
                 ' reach the adapter, and rows already marked Deleted leave the table with no

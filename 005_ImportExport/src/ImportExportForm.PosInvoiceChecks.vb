@@ -4,16 +4,16 @@ Partial Public Class SYS_IE
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Point-of-sale invoices read from a workbook (AR_IN_POS): SHEET1 (dt_e1) the invoices,
+    ''' Point-of-sale invoices read from a workbook (AR_IN_POS): SHEET1 (InvoiceSheet) the invoices,
     ''' SHEET2 their lines, SHEET3 their payments. LookupDataSet is the lookup set of
     ''' DORVOLIO_PRO_IMP_EXP_1: 0 invoices (id, status), 1 customers, 4 locations, 5 items,
     ''' 6 item units, 7 currencies, 10 employees, 11 price codes, 12 payment methods.
     ''' </summary>
     Partial Friend Class PosInvoiceImportContext
-        Public dt_e1 As DataTable
-        Public profit_min As Integer
-        Public row_currency As DataRow
-        Public chj As DataRow
+        Public InvoiceSheet As DataTable
+        Public QuantityDecimals As Integer
+        Public FirstPaymentMethodRow As DataRow
+        Public PaymentMethodRow As DataRow
         Public types As String()
         Public max, current As Integer
 
@@ -142,7 +142,7 @@ Partial Public Class SYS_IE
             Public Sequence As Integer
 
             Public Sub cjo(ByVal r1 As DataRow)
-                Context.ParentForm._dataSet.Tables(3).Rows.Add(Sequence, r1("Item ID"), r1("Location ID"), r1("Uom ID"), ToDouble(ToDouble(r1("Quantity"), Context.profit_min) + ToDouble(r1("FOC"), Context.profit_min), Context.profit_min))
+                Context.ParentForm._dataSet.Tables(3).Rows.Add(Sequence, r1("Item ID"), r1("Location ID"), r1("Uom ID"), ToDouble(ToDouble(r1("Quantity"), Context.QuantityDecimals) + ToDouble(r1("FOC"), Context.QuantityDecimals), Context.QuantityDecimals))
                 Sequence += 1
             End Sub
         End Class
@@ -199,10 +199,10 @@ Partial Public Class SYS_IE
                     RemainingServiceValue = ToDouble(RemainingServiceValue - FunSvc, Fun)
                     Dim Line As DataRow = Context.FundingTable.NewRow()
                     SetColumns(Line, "var_id", r1("Entry No"), "int_line", LineNumber, "var_itemid", r1("Item ID"), "var_desc", r1("Description"),
-                               "var_locid", r1("Location ID"), "var_uomid", r1("Uom ID"), "dou_qty", ToDouble(r1("Quantity"), Context.profit_min),
+                               "var_locid", r1("Location ID"), "var_uomid", r1("Uom ID"), "dou_qty", ToDouble(r1("Quantity"), Context.QuantityDecimals),
                                "dou_price", Price, "dou_sub", LineSub, "dou_disper", DisPer, "dou_disdol", DisDol, "dou_taxper", VatPer, "dou_taxdol", VatDol,
                                "dou_taxper1", SctPer, "dou_taxdol1", SctDol, "dou_svcper", SvcPer, "dou_svcdol", SvcDol, "dou_net", Grand,
-                               "dou_foc", ToDouble(r1("FOC"), Context.profit_min), "tin_vat", ToBoolean(r1("VAT (0 OR 1)")), "tin_sct", ToBoolean(r1("SCT (0 OR 1)")),
+                               "dou_foc", ToDouble(r1("FOC"), Context.QuantityDecimals), "tin_vat", ToBoolean(r1("VAT (0 OR 1)")), "tin_sct", ToBoolean(r1("SCT (0 OR 1)")),
                                "tin_svc", ToBoolean(r1("SVC (0 OR 1)")), "dou_funsub", FunSub, "dou_fundisdol", FunDis, "dou_funtaxdol", FunVat,
                                "dou_funtaxdol1", FunSct, "dou_funsvcdol", FunSvc, "dou_funnet", ToDouble(FunSub - FunDis, Fun))
                     Context.FundingTable.Rows.Add(Line)
@@ -216,7 +216,7 @@ Partial Public Class SYS_IE
             Public Owner As EntryData.EntryCalculator
             Public VarId As String
 
-            Public Function cjr(ByVal r As DataRow) As Boolean
+            Public Function IsSameMethod(ByVal r As DataRow) As Boolean
                 Return NullOK(r(0)) = VarId
             End Function
         End Class

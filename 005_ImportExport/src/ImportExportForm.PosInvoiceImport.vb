@@ -43,13 +43,13 @@ Partial Public Class SYS_IE
             context.DetailTable = _dataSet.Tables(2).Copy
 
             ' SHEET1 holds the headers, SHEET2 the item lines and SHEET3 the payments.
-            context.dt_e1 = ExcelToDatatable(FilePath, "SHEET1")
+            context.InvoiceSheet = ExcelToDatatable(FilePath, "SHEET1")
             context.SourceTable = ExcelToDatatable(FilePath, "SHEET2")
             context.ReferenceTable = ExcelToDatatable(FilePath, "SHEET3")
 
             context.CurrencyRow = Nothing
             ' These are defaults. When table 8 has rows, only its first row overrides them.
-            context.profit_min = 5
+            context.QuantityDecimals = 5
             Dim profit_max_price As Integer = 6
             context.ConversionPrecision = 2.0
             context.PriceLevel = 6
@@ -57,7 +57,7 @@ Partial Public Class SYS_IE
             context.ExchangeRateDecimals = 6
 
             If context.LookupDataSet.Tables(8).Rows.Count > 0 Then
-                context.profit_min = context.LookupDataSet.Tables(8).AsEnumerable.ElementAtOrDefault(0)("int_qty")
+                context.QuantityDecimals = context.LookupDataSet.Tables(8).AsEnumerable.ElementAtOrDefault(0)("int_qty")
                 profit_max_price = context.LookupDataSet.Tables(8).AsEnumerable.ElementAtOrDefault(0)("int_price")
                 context.ConversionPrecision = context.LookupDataSet.Tables(8).AsEnumerable.ElementAtOrDefault(0)("int_amt")
             End If
@@ -67,11 +67,11 @@ Partial Public Class SYS_IE
             ' This rate is used only when table 12 has no row. Otherwise the first row's dou_rate
             ' replaces it.
             context.SecondaryAmount = 0.00025
-            context.row_currency = context.LookupDataSet.Tables(12).Rows.Cast(Of DataRow).Where(Function(x) True).FirstOrDefault
+            context.FirstPaymentMethodRow = context.LookupDataSet.Tables(12).Rows.Cast(Of DataRow).Where(Function(x) True).FirstOrDefault
 
-            If Not IsNothing(context.row_currency) Then context.SecondaryAmount = context.row_currency("dou_rate")
+            If Not IsNothing(context.FirstPaymentMethodRow) Then context.SecondaryAmount = context.FirstPaymentMethodRow("dou_rate")
 
-            context.dt_e1.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf context.PostEntry)
+            context.InvoiceSheet.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf context.PostEntry)
 
             ' If PostEntry leaves Saved set, the import ends here without checking or saving
             ' anything.
@@ -80,47 +80,47 @@ Partial Public Class SYS_IE
             Dim row As DataRow
 
             '=========================================================================================================
-            ' dt_e1
+            ' InvoiceSheet
             '=========================================================================================================
-            row = context.dt_e1.Rows.Cast(Of DataRow).Where(AddressOf context.IsPostedOrDeleted).Select(Function(x) x).FirstOrDefault
+            row = context.InvoiceSheet.Rows.Cast(Of DataRow).Where(AddressOf context.IsPostedOrDeleted).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(row) Then
                 ' The column number is one-based, and the record number adds a header row to the
                 ' zero-based index. For example, index 0 is reported as record 2, which is the
                 ' first data row in Excel.
-                MsgBox("The entry no: '" + NullOK(row.Item("Entry No")) + "'" + " is already posted or deleted." + vbNewLine + "- Column Number: " + (context.dt_e1.Columns.IndexOf("Entry No") + 1).ToString + vbNewLine + "- Record Number: " + (context.dt_e1.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
+                MsgBox("The entry no: '" + NullOK(row.Item("Entry No")) + "'" + " is already posted or deleted." + vbNewLine + "- Column Number: " + (context.InvoiceSheet.Columns.IndexOf("Entry No") + 1).ToString + vbNewLine + "- Record Number: " + (context.InvoiceSheet.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
                 EndProcess() : Exit Sub
             End If
 
             ' The types must be set before IsUnknownType runs, since that check reads them.
             context.types = New String() {"Retails", "Dine In", "Take Away"}
 
-            row = context.dt_e1.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownType).Select(Function(x) x).FirstOrDefault
+            row = context.InvoiceSheet.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownType).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("The type: '" + NullOK(row.Item("Type")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.dt_e1.Columns.IndexOf("Type") + 1).ToString + vbNewLine + "- Record Number: " + (context.dt_e1.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
+                MsgBox("The type: '" + NullOK(row.Item("Type")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.InvoiceSheet.Columns.IndexOf("Type") + 1).ToString + vbNewLine + "- Record Number: " + (context.InvoiceSheet.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
                 EndProcess() : Exit Sub
             End If
 
-            row = context.dt_e1.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownCustomer).Select(Function(x) x).FirstOrDefault
+            row = context.InvoiceSheet.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownCustomer).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("The customer id: '" + NullOK(row.Item("Customer ID")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.dt_e1.Columns.IndexOf("Customer ID") + 1).ToString + vbNewLine + "- Record Number: " + (context.dt_e1.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
+                MsgBox("The customer id: '" + NullOK(row.Item("Customer ID")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.InvoiceSheet.Columns.IndexOf("Customer ID") + 1).ToString + vbNewLine + "- Record Number: " + (context.InvoiceSheet.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
                 EndProcess() : Exit Sub
             End If
 
-            row = context.dt_e1.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownEmployee).Select(Function(x) x).FirstOrDefault
+            row = context.InvoiceSheet.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownEmployee).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("The employee id: '" + NullOK(row.Item("Employee ID")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.dt_e1.Columns.IndexOf("Employee ID") + 1).ToString + vbNewLine + "- Record Number: " + (context.dt_e1.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
+                MsgBox("The employee id: '" + NullOK(row.Item("Employee ID")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.InvoiceSheet.Columns.IndexOf("Employee ID") + 1).ToString + vbNewLine + "- Record Number: " + (context.InvoiceSheet.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
                 EndProcess() : Exit Sub
             End If
 
-            row = context.dt_e1.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownPriceCode).Select(Function(x) x).FirstOrDefault
+            row = context.InvoiceSheet.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownPriceCode).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("The price code: '" + NullOK(row.Item("Price Code")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.dt_e1.Columns.IndexOf("Price Code") + 1).ToString + vbNewLine + "- Record Number: " + (context.dt_e1.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
+                MsgBox("The price code: '" + NullOK(row.Item("Price Code")) + "'" + " is not found." + vbNewLine + "- Column Number: " + (context.InvoiceSheet.Columns.IndexOf("Price Code") + 1).ToString + vbNewLine + "- Record Number: " + (context.InvoiceSheet.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
                 EndProcess() : Exit Sub
             End If
 
-            row = context.dt_e1.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownHeaderLocation).Select(Function(x) x).FirstOrDefault
+            row = context.InvoiceSheet.Rows.Cast(Of DataRow).Where(AddressOf context.IsUnknownHeaderLocation).Select(Function(x) x).FirstOrDefault
             If Not IsNothing(row) Then
-                MsgBox("The location id: '" + NullOK(row.Item("Location ID")) + "'" + " is not found in Sheet1." + vbNewLine + "- Column Number : " + (context.dt_e1.Columns.IndexOf("Location ID") + 1).ToString + vbNewLine + "- Record Number : " + (context.dt_e1.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
+                MsgBox("The location id: '" + NullOK(row.Item("Location ID")) + "'" + " is not found in Sheet1." + vbNewLine + "- Column Number : " + (context.InvoiceSheet.Columns.IndexOf("Location ID") + 1).ToString + vbNewLine + "- Record Number : " + (context.InvoiceSheet.Rows.IndexOf(row) + 2).ToString, MsgBoxStyle.Exclamation, CustomClass.CustomModule.AppMsg)
                 EndProcess() : Exit Sub
             End If
 

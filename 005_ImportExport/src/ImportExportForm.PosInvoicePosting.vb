@@ -264,9 +264,9 @@ Partial Public Class SYS_IE
                     Dim currencyCode As String = ""
                     ' The first matching method row decides the currency. If none matches, the
                     ' line is recorded as USD.
-                    Context.chj = Context.LookupDataSet.Tables(12).Rows.Cast(Of DataRow)().Where(AddressOf lineContext.cjr).FirstOrDefault()
-                    If Not IsNothing(Context.chj) Then
-                        currencyCode = CStr(Context.chj("var_cur"))
+                    Context.PaymentMethodRow = Context.LookupDataSet.Tables(12).Rows.Cast(Of DataRow)().Where(AddressOf lineContext.IsSameMethod).FirstOrDefault()
+                    If Not IsNothing(Context.PaymentMethodRow) Then
+                        currencyCode = CStr(Context.PaymentMethodRow("var_cur"))
                     Else
                         currencyCode = "USD"
                     End If

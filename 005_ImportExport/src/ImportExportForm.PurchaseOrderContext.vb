@@ -16,7 +16,7 @@ Partial Public Class SYS_IE
         Public IntQty, IntUnitCost, IntUnitPrice As Integer
         Public IntAmt, IntTotalAmt As Double
         Public AmountDecimals As Integer
-        Public ArFind5 As String()
+        Public AllowedTypes As String()
         Public Max, Progress As Integer
 
         Public ReadOnly Property Form As SYS_IE
@@ -61,7 +61,7 @@ Partial Public Class SYS_IE
         ''' lines share the VAT and WHT of the order, and the home-currency rests go to the last
         ''' line that carries each amount. A repeated Entry No adds nothing.
         ''' </summary>
-        Public Sub Validate3(ByVal r As DataRow)
+        Public Sub AddOrder(ByVal r As DataRow)
             If DtMaster.Rows.Cast(Of DataRow).Any(Function(m) NullOK(m("var_id")) = NullOK(r("Entry No"))) Then Exit Sub
             Dim Currency As String = Nothing
             AmountDecimals = CInt(IntAmt)
@@ -116,47 +116,43 @@ Partial Public Class SYS_IE
         End Sub
 
         ' The entry exists but is no longer open.
-        Public Function Validate4(ByVal r As DataRow) As Boolean
+        Public Function IsEntryNotOpen(ByVal r As DataRow) As Boolean
             Return Ds.Tables(0).Rows.Cast(Of DataRow).Any(Function(o) NullOK(o(0)) = NullOK(r("Entry No"))) And IsNothing(Ds.Tables(0).Rows.Find({r("Entry No"), "Open"}))
         End Function
 
-        Public Function Validate5(ByVal r As DataRow) As Boolean
-            Return Not ArFind5.Contains(NullOK(r("Type")))
+        Public Function IsTypeUnknown(ByVal r As DataRow) As Boolean
+            Return Not AllowedTypes.Contains(NullOK(r("Type")))
         End Function
 
-        Public Function Validate6(ByVal r As DataRow) As Boolean
+        Public Function IsVendorMissing(ByVal r As DataRow) As Boolean
             Return IsNothing(Ds.Tables(1).Rows.Find(r("Vendor ID")))
         End Function
 
         ' A blank term is allowed.
-        Public Function Validate7(ByVal r As DataRow) As Boolean
+        Public Function IsTermMissing(ByVal r As DataRow) As Boolean
             Return NullOK(r("Term")) <> "" AndAlso IsNothing(Ds.Tables(9).Rows.Find(r("Term")))
         End Function
 
-        Public Function Validate8(ByVal r As DataRow) As Boolean
+        Public Function IsClassMissing(ByVal r As DataRow) As Boolean
             Return IsNothing(Ds.Tables(2).Rows.Find(r("Class ID")))
         End Function
 
-        Public Function Validate9(ByVal r As DataRow) As Boolean
+        Public Function IsLocationMissing(ByVal r As DataRow) As Boolean
             Return IsNothing(Ds.Tables(4).Rows.Find(r("Location ID")))
         End Function
 
-        Public Function Validate10(ByVal r As DataRow) As Boolean
-            Return IsNothing(Ds.Tables(2).Rows.Find(r("Class ID")))
-        End Function
-
-        Public Function Validate11(ByVal r As DataRow) As Boolean
+        Public Function IsItemMissing(ByVal r As DataRow) As Boolean
             Return IsNothing(Ds.Tables(5).Rows.Find(r("Item ID")))
         End Function
 
-        Public Function Validate12(ByVal r As DataRow) As Boolean
+        Public Function IsItemUomMissing(ByVal r As DataRow) As Boolean
             Return IsNothing(Ds.Tables(6).Rows.Find({r("Item ID"), r("Uom ID")}))
         End Function
 
         ''' <summary>
         ''' The lines of every saved order are replaced, so each line left in DtDetail is inserted.
         ''' </summary>
-        Public Sub Assign2(ByVal r As DataRow)
+        Public Sub MarkLineAdded(ByVal r As DataRow)
             r.SetAdded()
         End Sub
 

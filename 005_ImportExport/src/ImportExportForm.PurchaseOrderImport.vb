@@ -60,45 +60,45 @@ Partial Public Class SYS_IE
                     End With
                 End If
 
-                .DtSheet1.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .Validate3)
+                .DtSheet1.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .AddOrder)
 
-                Dim dr As DataRow = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .Validate4).Select(AddressOf SelectDeletedEntryRow).FirstOrDefault
+                Dim dr As DataRow = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .IsEntryNotOpen).Select(AddressOf SelectDeletedEntryRow).FirstOrDefault
                 ' Record number is the 0-based row index plus one for 1-based counting and one for
                 ' the header row, so the first data row reports as 2. Only the first failing row
                 ' is shown, and the import stops.
                 If Not IsNothing(dr) Then MsgBox("The entry no: '" & CustomModule.NullOK(dr("Entry No")) & "' is already deleted." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Entry No") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                .ArFind5 = {"Purchase Inventory"}
-                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .Validate5).Select(AddressOf SelectTypeRow).FirstOrDefault
+                .AllowedTypes = {"Purchase Inventory"}
+                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .IsTypeUnknown).Select(AddressOf SelectTypeRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The type: '" & CustomModule.NullOK(dr("Type")) & "' is not found." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Type") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
 
-                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .Validate6).Select(AddressOf SelectVendorRow).FirstOrDefault
+                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .IsVendorMissing).Select(AddressOf SelectVendorRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The vendor id: '" & CustomModule.NullOK(dr("Vendor ID")) & "' is not found." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Vendor ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .Validate7).Select(AddressOf SelectTermRow).FirstOrDefault
+                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(AddressOf .IsTermMissing).Select(AddressOf SelectTermRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The term: '" & CustomModule.NullOK(dr("Term")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Term") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
                 ' SysClass("") is the CLASS setting, read once for the class checks below.
                 Dim ClassRequired As Boolean = CustomModule.SysClass("")
-                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(Function(r) .Validate8(r) AndAlso (ClassRequired OrElse CustomModule.NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectClassRow).FirstOrDefault
+                dr = .DtSheet1.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissing(r) AndAlso (ClassRequired OrElse CustomModule.NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
                     ' The query above takes only rows with a class id, or all when ClassRequired.
                     MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet1." & vbCrLf & "- Column Number: " & CStr(.DtSheet1.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet1.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
                 End If
 
-                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate9).Select(AddressOf SelectLocationRow).FirstOrDefault
+                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .IsLocationMissing).Select(AddressOf SelectLocationRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The location id: '" & CustomModule.NullOK(dr("Location ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number : " & CStr(.DtSheet2.Columns.IndexOf("Location ID") + 1) & vbCrLf & "- Record Number : " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(Function(r) .Validate10(r) AndAlso (ClassRequired OrElse CustomModule.NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectDetailClassRow).FirstOrDefault
+                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(Function(r) .IsClassMissing(r) AndAlso (ClassRequired OrElse CustomModule.NullOK(r("Class ID")).Trim <> "")).Select(AddressOf SelectDetailClassRow).FirstOrDefault
                 If Not IsNothing(dr) Then
                     MsgBox("The class id: '" & CustomModule.NullOK(dr("Class ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number: " & CStr(.DtSheet2.Columns.IndexOf("Class ID") + 1) & vbCrLf & "- Record Number: " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
                 End If
 
-                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate11).Select(AddressOf SelectItemRow).FirstOrDefault
+                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .IsItemMissing).Select(AddressOf SelectItemRow).FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The item id: '" & CustomModule.NullOK(dr("Item ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number : " & CStr(.DtSheet2.Columns.IndexOf("Item ID") + 1) & vbCrLf & "- Record Number : " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
-                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .Validate12).Select(AddressOf SelectUomRow).Distinct().FirstOrDefault
+                dr = .DtSheet2.Rows.Cast(Of DataRow).Where(AddressOf .IsItemUomMissing).Select(AddressOf SelectUomRow).Distinct().FirstOrDefault
                 If Not IsNothing(dr) Then MsgBox("The uom id: '" & CustomModule.NullOK(dr("Uom ID")) & "' is not found in Sheet2." & vbCrLf & "- Column Number : " & CStr(.DtSheet2.Columns.IndexOf("Uom ID") + 1) & vbCrLf & "- Record Number : " & CStr(.DtSheet2.Rows.IndexOf(dr) + 2), vbExclamation, CustomModule.AppMsg) : EndProcess() : Return
 
                 .Max = .DtMaster.Rows.Count : .Progress = 1
@@ -145,10 +145,10 @@ Partial Public Class SYS_IE
                 BeginInvoke(New UiCallback(AddressOf .StartDetailProgress))
 
 
-                ' States are cleared first so that only what Assign2 marks reaches the detail
+                ' States are cleared first so that only what MarkLineAdded marks reaches the detail
                 ' update.
                 .DtDetail.AcceptChanges()
-                .DtDetail.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .Assign2)
+                .DtDetail.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf .MarkLineAdded)
 
 
                 IsUpdateDatabase = True

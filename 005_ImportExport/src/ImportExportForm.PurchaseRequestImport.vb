@@ -137,7 +137,7 @@ Partial Public Class SYS_IE
             Dt_Sheet1.Columns.Add("Term") : Dt_Sheet1.Columns.Add("Vendor ID")
             For Each Dr As DataRow In Dt_Sheet1.Rows
                 Dr("Vendor ID") = (From D As DataRow In Dt_Sheet2.Rows Where D("Entry No") = Dr("Entry No") Select D("Vendor ID")).FirstOrDefault
-                Context.Validate3(Dr)
+                Context.AddOrder(Dr)
                 Dt_1.Rows(Dt_1.Rows.Count - 1)("var_empid") = Dr("Employee ID")
             Next
             For Each Dr As DataRow In Dt_2.Rows

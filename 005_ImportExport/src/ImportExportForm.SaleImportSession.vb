@@ -22,8 +22,8 @@ Partial Public Class SYS_IE
             Public Owner As DebitNoteImportContext
 
             Public Sub UpdateProgress()
-                Owner.Form.lblLoading.Text = "Now importing " & Owner.Form.ProgressValue & " " & (Owner.ProcessedCount2 - 1) & " of " & Owner.FirstIndex & " records"
-                Owner.Form.PercentLabel.Text = (((Owner.ProcessedCount2 - 1) * 100) / Owner.FirstIndex).ToString("0.##") & " %"
+                Owner.Form.lblLoading.Text = "Now importing " & Owner.Form.ProgressValue & " " & (Owner.CurrentRecord - 1) & " of " & Owner.RecordCount & " records"
+                Owner.Form.PercentLabel.Text = (((Owner.CurrentRecord - 1) * 100) / Owner.RecordCount).ToString("0.##") & " %"
                 Owner.Form.ProgressIndicator.Value += 1
             End Sub
 

@@ -17,7 +17,7 @@ Partial Public Class SYS_IE
         Public var_id As String
         Public Vendor As Object
         Public col_qty As Integer
-        Public max1, val1 As Integer
+        Public RecordCount, CurrentRecord As Integer
 
         ' SHEET1 captions and the dorvolio_mt_ven columns they fill (as MT_VEN saves them).
         Private Shared ReadOnly Columns As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
@@ -28,7 +28,7 @@ Partial Public Class SYS_IE
             {"Credit Limit", "dou_limit"}, {"Inactive", "tin_inactive"}}
 
         ''' <summary>Gives a flagged row the next Vendor ID of the MT-VEN prefix.</summary>
-        Public Sub ListActive_ForEach(ByVal dr As DataRow)
+        Public Sub AssignNewVendorId(ByVal dr As DataRow)
             dr("Vendor ID") = var_id & int_lastid.ToString().PadLeft(int_length, "0"c)
             int_lastid += 1
         End Sub
@@ -37,7 +37,7 @@ Partial Public Class SYS_IE
         ''' Adds the vendor of a SHEET1 row to the vendor table (a repeated ID keeps the later row)
         ''' and its payable account to the account settings, as MT_VEN does ("AP", id, "NA").
         ''' </summary>
-        Public Sub ListAll_ForEach(ByVal dr As DataRow)
+        Public Sub AddVendor(ByVal dr As DataRow)
             Dim Vendors As DataTable = Owner._dataSet.Tables(0)
             Dim Id As String = NullOK(dr("Vendor ID")).ToUpper
             Dim Row As DataRow = Vendors.Rows.Cast(Of DataRow).FirstOrDefault(Function(v) NullOK(v(0)) = Id)
@@ -55,7 +55,7 @@ Partial Public Class SYS_IE
         End Sub
 
         ''' <summary>Account settings: a new one is inserted, a known one updated in update mode.</summary>
-        Public Sub AssignField_ForEach(ByVal dr As DataRow)
+        Public Sub MarkAccountSetting(ByVal dr As DataRow)
             If IsNothing(DbTables.Tables(1).Rows.Find({dr(0), dr(1), dr(2)})) Then
                 dr.SetAdded()
             ElseIf Owner.UpdateModeRadio.Checked Then
@@ -63,18 +63,18 @@ Partial Public Class SYS_IE
             End If
         End Sub
 
-        Public Sub Progress1()
+        Public Sub StartProgress()
             Owner.ProgressIndicator.Value = 0
-            Owner.ProgressIndicator.Maximum = max1
+            Owner.ProgressIndicator.Maximum = RecordCount
         End Sub
 
-        Public Sub Progress2()
-            Owner.lblLoading.Text = "Now importing " & Owner.ProgressValue & " " & (val1 - 1) & " of " & max1 & " records"
-            Owner.PercentLabel.Text = If(max1 > 0, ((val1 - 1) * 100 / max1).ToString("0.##"), "0") & " %"
+        Public Sub ShowProgress()
+            Owner.lblLoading.Text = "Now importing " & Owner.ProgressValue & " " & (CurrentRecord - 1) & " of " & RecordCount & " records"
+            Owner.PercentLabel.Text = If(RecordCount > 0, ((CurrentRecord - 1) * 100 / RecordCount).ToString("0.##"), "0") & " %"
             If Owner.ProgressIndicator.Value < Owner.ProgressIndicator.Maximum Then Owner.ProgressIndicator.Value += 1
         End Sub
 
-        Public Sub Progress3()
+        Public Sub FinishProgress()
             Owner.ProgressIndicator.Value = Owner.ProgressIndicator.Maximum
             Owner.PercentLabel.Text = "100 %"
         End Sub
@@ -89,16 +89,16 @@ Partial Public Class SYS_IE
             ''' One value row (field id, "MT_VEN", vendor id, value) per optional field column that
             ''' names a known field; the first column is the Vendor ID.
             ''' </summary>
-            Public Sub ListAll2_ForEach(ByVal dr As DataRow)
+            Public Sub AddFieldValues(ByVal dr As DataRow)
                 For Each Name As String In List.Skip(1)
                     Dim Field As DataRow = Parent.DbTables.Tables(8).Rows.Find(Name)
                     If Not IsNothing(Field) Then Parent.Owner._dataSet.Tables(2).Rows.Add(Field(0), "MT_VEN", NullOK(dr(0)).ToUpper, NullOK(dr(Name)))
                 Next
             End Sub
 
-            Public Sub HeaderDetail_ForEach(ByVal dr As DataRow)
-                Parent.Owner.BeginInvoke(New UiCallback(AddressOf Parent.Progress2))
-                Parent.val1 += 1
+            Public Sub MarkFieldValue(ByVal dr As DataRow)
+                Parent.Owner.BeginInvoke(New UiCallback(AddressOf Parent.ShowProgress))
+                Parent.CurrentRecord += 1
                 If IsNothing(Parent.DbTables.Tables(9).Rows.Find({dr(0), dr(2)})) Then
                     dr.SetAdded()
                 ElseIf Parent.Owner.UpdateModeRadio.Checked Then
@@ -106,12 +106,12 @@ Partial Public Class SYS_IE
                 End If
             End Sub
 
-            Public Sub Progress1()
-                Parent.Progress3()
+            Public Sub FinishProgress()
+                Parent.FinishProgress()
             End Sub
 
-            Public Sub Progress2()
-                Parent.Progress1()
+            Public Sub StartProgress()
+                Parent.StartProgress()
             End Sub
         End Class
     End Class

@@ -52,7 +52,7 @@ Partial Public Class SYS_IE
                 P.int_lastid = P.DbTables.Tables(7)(0)("int_lastid")
             End If
             Dim ListActive = (From dr As DataRow In DT_Excel.Rows Where dr.ItemArray(0) = "1").ToList
-            ListActive.ForEach(AddressOf P.ListActive_ForEach)
+            ListActive.ForEach(AddressOf P.AssignNewVendorId)
 
             DR_Error = (From dr As DataRow In ListActive Where (From row As DataRow In DT_Excel.AsEnumerable Where row("Vendor ID") = dr("Vendor ID")).Count > 1).FirstOrDefault
             If Not IsNothing(DR_Error) Then
@@ -121,13 +121,13 @@ Partial Public Class SYS_IE
             ' This is the index of the last column, for example 9 for a sheet with 10 columns.
             P.col_qty = DT_Excel.Columns.Count - 1
             Dim ListAll = (From dr As DataRow In DT_Excel.Rows).ToList
-            ListAll.ForEach(AddressOf P.ListAll_ForEach)
-            P.max1 = _dataSet.Tables(0).Rows.Count
-            P.val1 = 1
+            ListAll.ForEach(AddressOf P.AddVendor)
+            P.RecordCount = _dataSet.Tables(0).Rows.Count
+            P.CurrentRecord = 1
 
             ' BeginInvoke queues the call on the form's UI thread and returns without waiting, so
             ' progress can lag behind the loop.
-            Me.BeginInvoke(New UiCallback(AddressOf P.Progress1))
+            Me.BeginInvoke(New UiCallback(AddressOf P.StartProgress))
 
             ' All rows become Unchanged, so the loop alone decides what Update writes. In update
             ' mode, existing IDs become UPDATEs and new IDs become INSERTs. Otherwise existing IDs
@@ -135,8 +135,8 @@ Partial Public Class SYS_IE
             _dataSet.Tables(0).AcceptChanges()
             Dim MT_VEN_COL_HEADER As DataRow
             For Each MT_VEN_COL_HEADER In _dataSet.Tables(0).Rows
-                Me.BeginInvoke(New UiCallback(AddressOf P.Progress2))
-                P.val1 += 1
+                Me.BeginInvoke(New UiCallback(AddressOf P.ShowProgress))
+                P.CurrentRecord += 1
                 If UpdateModeRadio.Checked = True Then
                     If Not IsNothing(P.DbTables.Tables(0).Rows.Find(MT_VEN_COL_HEADER.Item(0))) Then
                         MT_VEN_COL_HEADER.SetModified()
@@ -152,10 +152,10 @@ Partial Public Class SYS_IE
                 Threading.Thread.Sleep(1)
             Next
 
-            ' Rows become Unchanged, so only rows that AssignField_ForEach changes are written.
+            ' Rows become Unchanged, so only rows that MarkAccountSetting changes are written.
             _dataSet.Tables(1).AcceptChanges()
             Dim ListAssign = (From dr As DataRow In _dataSet.Tables(1).Rows).ToList
-            ListAssign.ForEach(AddressOf P.AssignField_ForEach)
+            ListAssign.ForEach(AddressOf P.MarkAccountSetting)
 
             'do update
             IsUpdateDatabase = True
@@ -175,7 +175,7 @@ Partial Public Class SYS_IE
                 UpdateTable("dorvolio_sys_prefix", {"var_modid", "=", "MT-VEN"}, {"int_lastid", P.int_lastid})
             End If
 
-            Me.BeginInvoke(New UiCallback(AddressOf P.Progress3))
+            Me.BeginInvoke(New UiCallback(AddressOf P.FinishProgress))
             If IsValidExcelSheet(FilePath, "SHEET2") Then
                 Me.BeginInvoke(New UiCallback(AddressOf Progress4))
                 _dataSet.Tables(2).Rows.Clear()
@@ -200,15 +200,15 @@ Partial Public Class SYS_IE
                 ' excluded from R.List.
                 R.List = (From col As DataColumn In R.DT_Excel2.Columns Where col.ColumnName <> "String.Empty" AndAlso col.ColumnName.StartsWith("Date").Equals(False) AndAlso col.ColumnName.StartsWith("Param").Equals(False) Select col.ColumnName).ToList
                 Dim ListAll2 = (From dr As DataRow In R.DT_Excel2.Rows).ToList
-                ListAll2.ForEach(AddressOf R.ListAll2_ForEach)
-                P.max1 = _dataSet.Tables(2).Rows.Count
-                P.val1 = 1
+                ListAll2.ForEach(AddressOf R.AddFieldValues)
+                P.RecordCount = _dataSet.Tables(2).Rows.Count
+                P.CurrentRecord = 1
 
-                Me.BeginInvoke(New UiCallback(AddressOf R.Progress2))
+                Me.BeginInvoke(New UiCallback(AddressOf R.StartProgress))
 
                 _dataSet.Tables(2).AcceptChanges()
                 Dim ListHeaderDetail = (From dr As DataRow In _dataSet.Tables(2).Rows).ToList
-                ListHeaderDetail.ForEach(AddressOf R.HeaderDetail_ForEach)
+                ListHeaderDetail.ForEach(AddressOf R.MarkFieldValue)
                 'do update
                 IsUpdateDatabase = True
 
@@ -216,7 +216,7 @@ Partial Public Class SYS_IE
 
                 _dataAdapters(2).Update(_dataSet.Tables(2))
 
-                Me.BeginInvoke(New UiCallback(AddressOf R.Progress1))
+                Me.BeginInvoke(New UiCallback(AddressOf R.FinishProgress))
             End If
 
             CloseForm("import")
