@@ -278,14 +278,14 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
             'Find Check invalid
-            rowTable1 = (From row As DataRow In table4.Rows Where InvalidAmountExtable4(row)).FirstOrDefault
+            rowTable1 = (From row As DataRow In table4.Rows Where IsInvalidConversionAmount(row)).FirstOrDefault
             If Not IsNothing(rowTable1) Then
                 MsgBox("Invalid amount in SHEET4 in line number: " & table4.Rows.IndexOf(rowTable1) + 2, vbExclamation, AppMsg)
                 EndProcess()
                 Exit Sub
             End If
             'Find Check invalid
-            rowTable1 = (From row As DataRow In table4.Rows Where InvalidPointExtable4(row)).FirstOrDefault
+            rowTable1 = (From row As DataRow In table4.Rows Where IsInvalidConversionPoint(row)).FirstOrDefault
             If Not IsNothing(rowTable1) Then
                 MsgBox("Invalid point in SHEET4 in line number: " & table4.Rows.IndexOf(rowTable1) + 2, vbExclamation, AppMsg)
                 EndProcess()
@@ -314,7 +314,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
             'Find Check invalid
-            rowTable1 = (From row As DataRow In table5.Rows Where InvalidPointExtable5(row)).FirstOrDefault
+            rowTable1 = (From row As DataRow In table5.Rows Where IsInvalidItemPoint(row)).FirstOrDefault
             If Not IsNothing(rowTable1) Then
                 MsgBox("Invalid point in SHEET5 in line number: " & table5.Rows.IndexOf(rowTable1) + 2, vbExclamation, AppMsg)
                 EndProcess()
@@ -324,11 +324,11 @@ Partial Public Class SYS_IE
 
             'BEGIN SET DEFAULTS HERE
 
-            table1.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetDefault)
-            table2.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetDefault2)
-            table3.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetDefault3)
-            table4.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetDefault4)
-            table5.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf SetDefault5)
+            table1.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddCardType)
+            table2.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddDiscountItem)
+            table3.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddPaymentItem)
+            table4.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddPointConversion)
+            table5.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf AddItemPoint)
 
             'BEGIN PROCESS
             params.TotalRecords = _dataSet.Tables(0).Rows.Count

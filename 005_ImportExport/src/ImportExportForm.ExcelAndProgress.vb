@@ -202,7 +202,7 @@ Partial Public Class SYS_IE
     ''' Mode 0 starts a bar of Total records, 1 moves it one record, an even mode above 1 shows it
     ''' finished and an odd one clears it after a failure.
     ''' </summary>
-    Private Sub PBS(ByVal Mode As Integer, Optional ByVal Total As Integer = 0)
+    Private Sub ShowProgressStage(ByVal Mode As Integer, Optional ByVal Total As Integer = 0)
         If Mode = 0 Then
             ShowProgress(0, Total)
         ElseIf Mode = 1 Then
@@ -218,7 +218,7 @@ Partial Public Class SYS_IE
     ''' Reset starts a bar of Maximum records, StepIt moves it one record; Text follows Title in
     ''' the status label.
     ''' </summary>
-    Private Sub ProgressDialog2(ByVal Title As String, ByVal Text As String, ByVal Maximum As Integer, ByVal StepIt As Boolean, ByVal Reset As Boolean)
+    Private Sub ShowTitledProgress(ByVal Title As String, ByVal Text As String, ByVal Maximum As Integer, ByVal StepIt As Boolean, ByVal Reset As Boolean)
         If Reset Then ShowProgress(0, Maximum)
         If StepIt Then StepProgress()
         lblLoading.Text = Title & " - " & Text
@@ -230,14 +230,14 @@ Partial Public Class SYS_IE
     End Sub
 
     ' A percentage bar: a text starts a new stage, each call adds 5 %.
-    Private Sub LoadingPB1_5(ByVal Text As String)
+    Private Sub StepPercentProgress(ByVal Text As String)
         If Text <> "" Then lblLoading.Text = Text
         ProgressIndicator.Maximum = 100
         ProgressIndicator.Value = Math.Min(ProgressIndicator.Value + 5, 100)
         PercentLabel.Text = ProgressIndicator.Value & " %"
     End Sub
 
-    Private Sub LoadingPB1_100()
+    Private Sub FillPercentProgress()
         ProgressIndicator.Maximum = 100
         ProgressIndicator.Value = 100
         PercentLabel.Text = "100 %"
@@ -278,15 +278,6 @@ Partial Public Class SYS_IE
     Private Sub ShowMsgError()
         ClearProgress()
         lblLoading.Text = "Operation not completed. There are some errors in excel file."
-    End Sub
-
-    ' Vendors: the second sheet starts, or the import failed.
-    Private Sub Progress4()
-        ClearProgress()
-    End Sub
-
-    Private Sub Progress5()
-        ShowMsgError()
     End Sub
 
     Private Sub ResetImportProgress()
@@ -368,7 +359,7 @@ Partial Public Class SYS_IE
         Return UCase(NullOK(Value).Trim())
     End Function
 
-    Private Shared Function NT(ByVal Value As Object) As Double
+    Private Shared Function ToNumber(ByVal Value As Object) As Double
         Return Val(NullOK(Value))
     End Function
 
@@ -512,15 +503,15 @@ Partial Public Class SYS_IE
         Return Not IsNumeric(Value) OrElse Val(NullOK(Value)) < 0
     End Function
 
-    Private Shared Function InvalidAmountExtable4(ByVal row As DataRow) As Boolean
+    Private Shared Function IsInvalidConversionAmount(ByVal row As DataRow) As Boolean
         Return IsInvalidNumber(row(2))
     End Function
 
-    Private Shared Function InvalidPointExtable4(ByVal row As DataRow) As Boolean
+    Private Shared Function IsInvalidConversionPoint(ByVal row As DataRow) As Boolean
         Return IsInvalidNumber(row(3))
     End Function
 
-    Private Shared Function InvalidPointExtable5(ByVal row As DataRow) As Boolean
+    Private Shared Function IsInvalidItemPoint(ByVal row As DataRow) As Boolean
         Return Enumerable.Range(4, Math.Max(row.Table.Columns.Count - 4, 0)).Any(Function(i) IsInvalidNumber(row(i)))
     End Function
 
@@ -528,7 +519,7 @@ Partial Public Class SYS_IE
     ''' Membership card types: SHEET1 gives the type and its four accounts (payable, saving
     ''' point, discount, service charge in columns 8 to 11, stored as on POS_CARD_TYPE).
     ''' </summary>
-    Private Sub SetDefault(ByVal row As DataRow)
+    Private Sub AddCardType(ByVal row As DataRow)
         ' Columns 0 to 7, then the flags from column 12 on (refill ... refund point, negative
         ' amount and point, inactive); the accounts go to the account settings.
         AddSheetRow(_dataSet.Tables(0), row, {0, 1, 2, 3, 4, 5, 6, 7, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21, 22})
@@ -538,19 +529,19 @@ Partial Public Class SYS_IE
         Next
     End Sub
 
-    Private Sub SetDefault2(ByVal row As DataRow)
+    Private Sub AddDiscountItem(ByVal row As DataRow)
         AddSheetRow(_dataSet.Tables(2), row, {0, 1, 3})
     End Sub
 
-    Private Sub SetDefault3(ByVal row As DataRow)
+    Private Sub AddPaymentItem(ByVal row As DataRow)
         AddSheetRow(_dataSet.Tables(3), row, {0, 1, 3})
     End Sub
 
-    Private Sub SetDefault4(ByVal row As DataRow)
+    Private Sub AddPointConversion(ByVal row As DataRow)
         AddSheetRow(_dataSet.Tables(4), row)
     End Sub
 
-    Private Sub SetDefault5(ByVal row As DataRow)
+    Private Sub AddItemPoint(ByVal row As DataRow)
         AddSheetRow(_dataSet.Tables(5), row, {0, 1, 3, 4})
     End Sub
 #End Region

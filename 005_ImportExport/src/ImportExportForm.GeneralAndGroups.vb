@@ -35,10 +35,10 @@ Partial Public Class SYS_IE
                                                                         End Sub)
                 'VALUE
                 drc = Dt.Tables(i).Rows.Count : dri = 1
-                Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("EXPORT REPORT", "LOADING...", drc, False, True)))
+                Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("EXPORT REPORT", "LOADING...", drc, False, True)))
                 For Each dr As DataRow In Dt.Tables(i).Rows
                     Dim line As Integer = dri : Dim total As Integer = drc
-                    Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("EXPORT REPORT", "EXPORT LINE: " & line & " OF " & total, total, True, False)))
+                    Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("EXPORT REPORT", "EXPORT LINE: " & line & " OF " & total, total, True, False)))
                     dri += 1
                     Dt.Tables(i).Columns.Cast(Of DataColumn).ToList.ForEach(Sub(col)
                                                                                 Select Case col.DataType
@@ -59,7 +59,7 @@ Partial Public Class SYS_IE
 
             Dim info As New FileInfo(FilePath) : Excel.SaveAs(info)
             End Using
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("EXPORT REPORT", "COMPLETED", Dt.Tables.Count, True, False)))
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("EXPORT REPORT", "COMPLETED", Dt.Tables.Count, True, False)))
             CloseForm("export")
         Catch ex As Exception
             EndProcess() : Call Loading_Message(MSG_TYPE.MSG_Error, MSG_KEY.Common_File_Msg, {ex.Message})
@@ -106,12 +106,12 @@ Partial Public Class SYS_IE
             'ADD VALUE TO TABLE
             Dt.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) _dataSet.Tables(0).ImportRow(r))
             Dim drc As Integer = _dataSet.Tables(0).Rows.Count : Dim dri As Integer = 1
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "LOADING...", drc, False, True)))
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "LOADING...", drc, False, True)))
 
             'EDIT OR ADD DATA TO DATABASE
             _dataSet.Tables(0).AcceptChanges()
             For Each r As DataRow In _dataSet.Tables(0).Rows
-                Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "IMPORT LINE: " & dri & " OF " & drc, _dataSet.Tables(0).Rows.Count, True, False)))
+                Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "IMPORT LINE: " & dri & " OF " & drc, _dataSet.Tables(0).Rows.Count, True, False)))
                 dri += 1
                 ' Update mode marks rows for names already in the database as modified and the
                 ' rest as added.
@@ -131,11 +131,11 @@ Partial Public Class SYS_IE
             ' The command builder must exist before Update, or the adapter has no insert or update
             ' command. Update stops at the first failing row, and rows before it stay written.
             Dim cmb As New MySqlCommandBuilder(_dataAdapters(0)) : _dataAdapters(0).Update(_dataSet.Tables(0))
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "COMPLETED", _dataSet.Tables(0).Rows.Count, True, False)))
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "COMPLETED", _dataSet.Tables(0).Rows.Count, True, False)))
             CloseForm("import")
         Catch ex As Exception
             ' The progress dialog is closed on failure too, before the error is shown.
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "COMPLETED", 100, True, False))) : EndProcess()
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "COMPLETED", 100, True, False))) : EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
     End Sub
@@ -182,12 +182,12 @@ Partial Public Class SYS_IE
             'ADD VALUE TO TABLE
             Dt.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportVendorGroupRows)
             Dim drc As Integer = _dataSet.Tables(0).Rows.Count : Dim dri As Integer = 1
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "LOADING...", drc, False, True)))
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "LOADING...", drc, False, True)))
 
             'EDIT OR ADD DATA TO DATABASE
             _dataSet.Tables(0).AcceptChanges()
             For Each r As DataRow In _dataSet.Tables(0).Rows
-                Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "IMPORT LINE: " & dri & " OF " & drc, _dataSet.Tables(0).Rows.Count, True, False)))
+                Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "IMPORT LINE: " & dri & " OF " & drc, _dataSet.Tables(0).Rows.Count, True, False)))
                 dri += 1
                 If UpdateModeRadio.Checked Then
                     If Not IsNothing(Ds.Tables(0).Rows.Find(r(0))) Then
@@ -203,10 +203,10 @@ Partial Public Class SYS_IE
             ' The group table is saved before the dependent table, and each adapter gets its own
             ' command builder so Update has generated INSERT, UPDATE and DELETE commands.
             Dim cmb As New MySqlCommandBuilder(_dataAdapters(0)) : _dataAdapters(0).Update(_dataSet.Tables(0)) : cmb = New MySqlCommandBuilder(_dataAdapters(1)) : _dataAdapters(1).Update(_dataSet.Tables(1))
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "COMPLETED", _dataSet.Tables(0).Rows.Count, True, False)))
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "COMPLETED", _dataSet.Tables(0).Rows.Count, True, False)))
             CloseForm("import")
         Catch ex As Exception
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "COMPLETED", 100, True, False))) : EndProcess()
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "COMPLETED", 100, True, False))) : EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
     End Sub
@@ -253,12 +253,12 @@ Partial Public Class SYS_IE
             'ADD VALUE TO TABLE
             Dt.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf ImportCustomerGroupRows)
             Dim drc As Integer = _dataSet.Tables(0).Rows.Count : Dim dri As Integer = 1
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "LOADING...", drc, False, True)))
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "LOADING...", drc, False, True)))
 
             'EDIT OR ADD DATA TO DATABASE
             _dataSet.Tables(0).AcceptChanges()
             For Each r As DataRow In _dataSet.Tables(0).Rows
-                Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "IMPORT LINE: " & dri & " OF " & drc, _dataSet.Tables(0).Rows.Count, True, False)))
+                Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "IMPORT LINE: " & dri & " OF " & drc, _dataSet.Tables(0).Rows.Count, True, False)))
                 dri += 1
                 If UpdateModeRadio.Checked Then
                     If Not IsNothing(Ds.Tables(0).Rows.Find(r(0))) Then
@@ -272,10 +272,10 @@ Partial Public Class SYS_IE
                 Thread.Sleep(1)
             Next : _dataSet.Tables(1).AcceptChanges() : _dataSet.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) If _dataSet.Tables(0).Rows(_dataSet.Tables(1).Rows.IndexOf(r)).RowState <> DataRowState.Unchanged Then If Ds.Tables(1).Rows.Contains(r(1)) Then r.SetModified() Else r.SetAdded()) : IsUpdateDatabase = True
             Dim cmb As New MySqlCommandBuilder(_dataAdapters(0)) : _dataAdapters(0).Update(_dataSet.Tables(0)) : cmb = New MySqlCommandBuilder(_dataAdapters(1)) : _dataAdapters(1).Update(_dataSet.Tables(1))
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "COMPLETED", _dataSet.Tables(0).Rows.Count, True, False)))
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "COMPLETED", _dataSet.Tables(0).Rows.Count, True, False)))
             CloseForm("import")
         Catch ex As Exception
-            Me.BeginInvoke(New UiCallback(Sub() ProgressDialog2("IMPORT DATA", "COMPLETED", 100, True, False))) : EndProcess()
+            Me.BeginInvoke(New UiCallback(Sub() ShowTitledProgress("IMPORT DATA", "COMPLETED", 100, True, False))) : EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
     End Sub

@@ -50,7 +50,7 @@ Partial Public Class SYS_IE
                 Exit Sub
             End If
             ROW = (From efs As DataRow In ItemsTable.Rows
-                   Where (IsDBNull(efs.Item(0)) AndAlso NT(efs.Item(3)) = 6)).FirstOrDefault
+                   Where (IsDBNull(efs.Item(0)) AndAlso ToNumber(efs.Item(3)) = 6)).FirstOrDefault
             If Not IsNothing(ROW) Then
                 MsgBox("Invalid Parent type in line number: " & ItemsTable.Rows.IndexOf(ROW) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()
@@ -120,7 +120,7 @@ Partial Public Class SYS_IE
                 EndProcess()
                 Exit Sub
             End If
-            ROW = (From efs As DataRow In ExistingTable.Rows Where (IsDBNull(efs.Item(0)) AndAlso NT(efs.Item(2)) = 0)).FirstOrDefault
+            ROW = (From efs As DataRow In ExistingTable.Rows Where (IsDBNull(efs.Item(0)) AndAlso ToNumber(efs.Item(2)) = 0)).FirstOrDefault
             If Not IsNothing(ROW) Then
                 MsgBox("Invalid Line Value in line: " & ExistingTable.Rows.IndexOf(ROW) + 2, MsgBoxStyle.Exclamation, AppMsg)
                 EndProcess()

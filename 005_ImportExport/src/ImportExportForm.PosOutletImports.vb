@@ -77,13 +77,13 @@ Partial Public Class SYS_IE
                 End Sub)
 
             Dim TotalRecords = _dataSet.Tables(0).Rows.Count, CurrentRecord = 1
-            BeginInvoke(New UiCallback(Sub() PBS(0, TotalRecords)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(0, TotalRecords)))
             ' AcceptChanges first marks every new row Unchanged, because SetAdded and SetModified
             ' throw on rows in any other state. The loop below then decides each row's state.
             _dataSet.Tables(0).AcceptChanges()
             For Each R As DataRow In _dataSet.Tables(0).Rows
                 ' BeginInvoke posts the progress step without waiting for the UI thread.
-                BeginInvoke(New UiCallback(Sub() PBS(1)))
+                BeginInvoke(New UiCallback(Sub() ShowProgressStage(1)))
                 CurrentRecord += 1
                 If UpdateModeRadio.Checked Then
                     If Not IsNothing(Data.Tables(0).Rows.Find(R(0))) Then
@@ -106,12 +106,12 @@ Partial Public Class SYS_IE
             ' Update writes only the rows marked Added or Modified, using the insert and update
             ' commands that the command builder generated.
             _dataAdapters(0).Update(_dataSet.Tables(0))
-            BeginInvoke(New UiCallback(Sub() PBS(2)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(2)))
             ' The form closes only after Update succeeds. Any exception lands in the handler
             ' instead.
             CloseForm("import")
         Catch ex As Exception
-            BeginInvoke(New UiCallback(Sub() PBS(3)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(3)))
             EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
@@ -163,10 +163,10 @@ Partial Public Class SYS_IE
                 End Sub)
 
             Dim TotalRecords = _dataSet.Tables(0).Rows.Count, CurrentRecord = 1
-            BeginInvoke(New UiCallback(Sub() PBS(0, TotalRecords)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(0, TotalRecords)))
             _dataSet.Tables(0).AcceptChanges()
             For Each R As DataRow In _dataSet.Tables(0).Rows
-                BeginInvoke(New UiCallback(Sub() PBS(1)))
+                BeginInvoke(New UiCallback(Sub() ShowProgressStage(1)))
                 CurrentRecord += 1
                 If UpdateModeRadio.Checked Then
                     If Not IsNothing(Pro.Tables(0).Rows.Find(R(0))) Then
@@ -184,10 +184,10 @@ Partial Public Class SYS_IE
             IsUpdateDatabase = True
             Dim CMB = New MySqlCommandBuilder(_dataAdapters(0))
             _dataAdapters(0).Update(_dataSet.Tables(0))
-            BeginInvoke(New UiCallback(Sub() PBS(4)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(4)))
             CloseForm("import")
         Catch ex As Exception
-            BeginInvoke(New UiCallback(Sub() PBS(5)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(5)))
             EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
@@ -236,10 +236,10 @@ Partial Public Class SYS_IE
                 End Sub)
 
             Dim TotalRecords = _dataSet.Tables(0).Rows.Count, CurrentRecord = 1
-            BeginInvoke(New UiCallback(Sub() PBS(0, TotalRecords)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(0, TotalRecords)))
             _dataSet.Tables(0).AcceptChanges()
             For Each R As DataRow In _dataSet.Tables(0).Rows
-                BeginInvoke(New UiCallback(Sub() PBS(1)))
+                BeginInvoke(New UiCallback(Sub() ShowProgressStage(1)))
                 CurrentRecord += 1
                 If UpdateModeRadio.Checked Then
                     If Not IsNothing(Pro.Tables(0).Rows.Find(R(0))) Then
@@ -257,10 +257,10 @@ Partial Public Class SYS_IE
             IsUpdateDatabase = True
             Dim CMB = New MySqlCommandBuilder(_dataAdapters(0))
             _dataAdapters(0).Update(_dataSet.Tables(0))
-            BeginInvoke(New UiCallback(Sub() PBS(6)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(6)))
             CloseForm("import")
         Catch ex As Exception
-            BeginInvoke(New UiCallback(Sub() PBS(7)))
+            BeginInvoke(New UiCallback(Sub() ShowProgressStage(7)))
             EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try

@@ -146,14 +146,14 @@ Partial Public Class SYS_IE
 
             Dim RowCount As Integer = Dt_1.Rows.Count
             Dim RowIndex As Integer = 1
-            BeginInvoke(New UiCallback(Sub() LoadingPB1_5("Save...")))
+            BeginInvoke(New UiCallback(Sub() StepPercentProgress("Save...")))
             ' AcceptChanges first puts every row back to Unchanged. SetAdded and SetModified throw
             ' on rows in any other state, and the adapter later writes only the rows marked below.
             Dt_1.AcceptChanges()
             Dim Cnt As Integer = 0
             Dim LstID As New List(Of Object)
             For Each Dr As DataRow In Dt_1.Rows
-                BeginInvoke(New UiCallback(Sub() LoadingPB1_5("")))
+                BeginInvoke(New UiCallback(Sub() StepPercentProgress("")))
                 RowIndex += 1
 
                 ' In update mode an existing var_id is marked Modified and a new one Added. Every
@@ -186,7 +186,7 @@ Partial Public Class SYS_IE
 
             RowCount = Dt_2.Rows.Count
             RowIndex = 1
-            BeginInvoke(New UiCallback(Sub() LoadingPB1_5("Save item...")))
+            BeginInvoke(New UiCallback(Sub() StepPercentProgress("Save item...")))
             Dt_2.AcceptChanges()
             Dt_2.Rows.Cast(Of DataRow).ToList.ForEach(Sub(DrM As DataRow)
                                                           ' Only the lines of the requests written (LstID), whose
@@ -215,7 +215,7 @@ Partial Public Class SYS_IE
                                                           ExecuteProcedue("DORVOLIO_PRO_UPDATE_PMT_STATUS_1", "P1", "AP-PR", "P2", D("var_id"), "P3", D("var_cur"))
                                                       End Sub)
 
-            BeginInvoke(New UiCallback(Sub() LoadingPB1_100()))
+            BeginInvoke(New UiCallback(Sub() FillPercentProgress()))
             CloseForm("import")
 
         Catch ex As Exception

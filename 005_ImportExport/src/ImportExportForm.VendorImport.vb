@@ -177,7 +177,7 @@ Partial Public Class SYS_IE
 
             Me.BeginInvoke(New UiCallback(AddressOf P.FinishProgress))
             If IsValidExcelSheet(FilePath, "SHEET2") Then
-                Me.BeginInvoke(New UiCallback(AddressOf Progress4))
+                Me.BeginInvoke(New UiCallback(AddressOf ClearProgress))
                 _dataSet.Tables(2).Rows.Clear()
 
                 Dim R As New VendorImportContext.SheetContext
@@ -224,7 +224,7 @@ Partial Public Class SYS_IE
         Catch ex As Exception
             ' Updates already sent before the failure stay in the database. Nothing here rolls
             ' them back.
-            Me.BeginInvoke(New UiCallback(AddressOf Progress5))
+            Me.BeginInvoke(New UiCallback(AddressOf ShowMsgError))
             EndProcess()
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, AppMsg)
         End Try
