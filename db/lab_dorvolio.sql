@@ -6400,7 +6400,7 @@ CREATE TABLE IF NOT EXISTS `dorvolio_ic_ip_det` (
   PRIMARY KEY (`var_id`, `int_line`)
 );
 
--- Adjustment lines, in the order IC_IA.f.hf adds them.
+-- Adjustment lines, in the order IC_IA.DetailWriter.AddRow adds them.
 CREATE TABLE IF NOT EXISTS `dorvolio_ic_ia_det` (
   `var_id` varchar(50) NOT NULL,
   `int_line` int NOT NULL,
@@ -7370,7 +7370,7 @@ DELIMITER ;
 
 -- ===== AR: sales return lines, refunds, instalment schedules, shared dispatchers =====
 
--- Lines of sales returns, in the order AR_RET adds them (AR_RET_F bz.AddReturnRow): the unit cost
+-- Lines of sales returns, in the order AR_RET adds them (AR_RET_F DetailState.DetailWriter.AddReturnRow): the unit cost
 -- of the invoice line before the line number, the invoice line (int_poline) and invoice
 -- (var_poid) it returns, home-currency amounts, lot and job line last.
 CREATE TABLE IF NOT EXISTS `dorvolio_ar_ret_det` (

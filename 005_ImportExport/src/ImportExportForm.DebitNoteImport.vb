@@ -47,8 +47,8 @@ Partial Public Class SYS_IE
                 .AmountDecimals = 2
                 .RateDecimals = 6
                 ' When this table has a row, it overrides QuantityDecimals, int_cost_max_digit and
-                ' BaseAmountDecimals. CostDecimals, AmountDecimals and RateDecimals always keep the
-                ' values set above.
+                ' BaseAmountDecimals; it does not override CostDecimals, AmountDecimals and
+                ' RateDecimals.
                 If .ImportDataSet.Tables(8).Rows.Count > 0 Then
                     .QuantityDecimals = .ImportDataSet.Tables(8).Rows(0)("int_qty")
                     int_cost_max_digit = .ImportDataSet.Tables(8).Rows(0)("int_cost")

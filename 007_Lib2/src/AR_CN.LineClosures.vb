@@ -271,8 +271,9 @@ Partial Public Class AR_CN
     End Class
 
     ''' <summary>
-    ''' Total and OtherTotal are separate totals, rounded after each addition. The Add...Amount
-    ''' methods add gross amounts, and the AddNet... ones add amounts net of discount.
+    ''' Total and OtherTotal are separate totals, rounded after each addition. AddAmount,
+    ''' AddOtherAmount, AddAccountAmount and AddOtherAccountAmount add gross amounts; the ...Net...
+    ''' ones add amounts net of discount.
     ''' </summary>
     Friend Class RoundedSums
 
