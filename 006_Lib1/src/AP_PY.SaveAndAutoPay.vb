@@ -213,8 +213,8 @@ Partial Public Class AP_PY
                                                              ' the amount open before this payment. Example:
                                                              ' balance 40 + discount 10 + payment 50 = 100.
                                                              D_Bill_bal += row.Cells(6).Value
-                                                             D_dis += row.Cells(9).Value
-                                                             D_pay += row.Cells(8).Value
+                                                             D_pay += row.Cells(9).Value
+                                                             D_dis += row.Cells(8).Value
                                                          End Sub)
 
         Dim autoPay As New Lib2.AUTOPAY(New Double() {ToDouble(D_Bill_bal + D_dis + D_pay, P_DEC_AMT_FOR), T_APP.T_1.Text.Trim, P_DEC_AMT_FOR})
