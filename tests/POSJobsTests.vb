@@ -147,6 +147,24 @@ Public Class POSJobsTests
     End Sub
 
     <Fact>
+    Public Sub Double_Click_On_A_Line_Delete_Removes_That_Line_Only()
+        Seed()
+        Try
+            Using P As POS.POS_SALE_RES = Order()
+                ' A double click on T-PA's delete image gives the grid a click and then a double click.
+                Dim G As DataGridView = Member(P, "DGV")
+                Dim E As New DataGridViewCellEventArgs(G.Columns("IMG").Index, 0)
+                GetType(DataGridView).GetMethod("OnCellClick", Any).Invoke(G, {E})
+                GetType(DataGridView).GetMethod("OnCellDoubleClick", Any).Invoke(G, {E})
+            End Using
+            Dim Lines As DataTable = CustomModule.GetTable("pos_bill_det", "var_itemid, dou_qty", "int_line", {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
+            Assert.Equal({"T-PB 2"}, Lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & CDbl(r(1))))
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Take_Away_Bill_Tendered_Totals_Its_Lines_Not_Their_Unit_Prices()
         Seed()
         Dim Id As String = ""

@@ -7,10 +7,10 @@ Partial Public Class POS_SALE_RES
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Handles both single and double click, so one double click runs the action twice. Header
-    ''' clicks (RowIndex -1) are ignored, and so is every click while IsChangeItem is True.
+    ''' Handles the single click only, so a double click runs the action once. Header clicks
+    ''' (RowIndex -1) are ignored, and so is every click while IsChangeItem is True.
     ''' </summary>
-    Private Sub DGV_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellDoubleClick, DGV.CellClick
+    Private Sub DGV_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellClick
         If e.RowIndex >= 0 And IsChangeItem = False Then
             Dim row As DataGridViewRow = DGV.Rows(e.RowIndex)
             Dim COL_NAME As String = DGV.Columns(e.ColumnIndex).Name
