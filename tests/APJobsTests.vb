@@ -601,4 +601,26 @@ Public Class APJobsTests
                     End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Debit_Note_Account_Lookup_Add_New_Opens_The_Account_Form()
+        WithMasters(Sub()
+                        Using F As New Lib1.AP_DN
+                            F.Show()
+                            F.Click_New()
+                            CType(Ctl(F, "C_TYPE"), ComboBox).SelectedItem = "Apply to GL Account"
+                            ' "4" typed in line 1's account, F12, then Add New in the list that opens.
+                            Dim G As DataGridView = Ctl(F, "DGV")
+                            G.CurrentCell = G.Rows(0).Cells("Account Id")
+                            G.BeginEdit(True) : G.EditingControl.Text = "4"
+                            F.OnKeyDownCell(G.EditingControl, New KeyEventArgs(Keys.F12))
+                            Dim Opened As Boolean
+                            Answer(AddressOf CType(F.Controls("SHOW"), CustomClass.SHOW).B_ADD.PerformClick, Function(Box)
+                                                                                                               Opened = Opened OrElse TypeOf Box Is MT.MT_ACC
+                                                                                                               Return False
+                                                                                                           End Function)
+                            Assert.True(Opened)
+                        End Using
+                    End Sub)
+    End Sub
+
 End Class

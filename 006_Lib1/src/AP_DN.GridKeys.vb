@@ -139,6 +139,8 @@ Partial Public Class AP_DN
                 MyAddNewLocation(DGV.Rows(DGV.CurrentCell.RowIndex))
             Case CTRL_KEYPRESS.T_ITE_UOM
                 MyAddNewItem(False, DGV.Rows(DGV.CurrentCell.RowIndex))
+            Case CTRL_KEYPRESS.T_ACC_DET
+                MyAddNewAccount(DGV.Rows(DGV.CurrentCell.RowIndex))
             Case CTRL_KEYPRESS.T_TERM
                 MyAddNewTerm()
         End Select
