@@ -96,6 +96,14 @@ Public Class Lib2Tests
     End Sub
 
     <Fact>
+    Public Sub Quotation_Discount_Dialog_Cancelled_Leaves_The_Lines_Undiscounted()
+        Using Q As Lib2.AR_QUO = Quotation({"A", 1000.0, 0.0, Nothing, Nothing})
+            TestDb.CloseMessages(Sub() Q.B_DISC_Click(Member(Q, "B_DISC"), EventArgs.Empty))
+            Assert.Equal(0.0, CDbl(Q.DGV.Rows(0).Cells("Disc").Value))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Refund_Takes_The_Delete_Key_On_Its_Empty_Grid()
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         TestDb.Connect()

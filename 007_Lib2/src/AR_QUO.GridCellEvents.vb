@@ -214,19 +214,13 @@ Partial Public Class AR_QUO
 
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
-                    ' Before the dialog opens, each discountable line's Disc cell is loaded with
-                    ' its Amount. Items flagged tin_no_disc = 1 get 0 in both Disc % and Disc.
+                    ' Before the dialog opens, items flagged tin_no_disc = 1 get 0 in both Disc %
+                    ' and Disc; the other lines keep their discount until the dialog is answered OK.
                     MyDet.ForEach(Sub(row)
-                                      If Dt_Disc_Item.Rows.Find(row.Cells("Item Id").Value) Is Nothing Then
-                                          row.Cells("Disc").Value = row.Cells("Amount").Value
-                                      Else
+                                      If Dt_Disc_Item.Rows.Find(row.Cells("Item Id").Value) IsNot Nothing Then
                                           row.Cells("Disc %").Value = 0
                                           row.Cells("Disc").Value = 0
                                       End If
-                                  End Sub)
-                Case "Apply to GL Account"
-                    MyDet.ForEach(Sub(row)
-                                      row.Cells("Disc").Value = row.Cells("Amount").Value
                                   End Sub)
             End Select
             Dim frm As New CustomClass.SYS_DISC
