@@ -104,6 +104,20 @@ Public Class Lib2Tests
     End Sub
 
     <Fact>
+    Public Sub Quotation_VAT_And_ST_Dialogs_Keep_The_Lines_Ticks_And_Tax_Only_The_Ticked_Lines()
+        Using Q As Lib2.AR_QUO = Quotation({"A", 1000.0, 0.0, "1", "1"}, {"B", 500.0, 0.0, Nothing, Nothing})
+            Dim Hide() As TextBox = Member(Q, "TXT_HIDE")
+            Hide(1).Text = "7" : Hide(2).Text = "2"
+            ' Each dialog is answered OK with its rate: ST 2% of 1,000; VAT 7% of 1,000 + 20.
+            TestDb.Answer(Sub() Q.B_DISC_Click(Member(Q, "B_WHT"), EventArgs.Empty))
+            TestDb.Answer(Sub() Q.B_DISC_Click(Member(Q, "B_VAT"), EventArgs.Empty))
+            Assert.False(CBool(Q.DGV.Rows(1).Cells("VAT").Value) OrElse CBool(Q.DGV.Rows(1).Cells("WHT").Value))
+            Assert.Equal("20.00", CType(Member(Q, "T_WHT"), CustomTextBox).T_1.Text)
+            Assert.Equal("71.40", CType(Member(Q, "T_VAT"), CustomTextBox).T_1.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Refund_Takes_The_Delete_Key_On_Its_Empty_Grid()
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         TestDb.Connect()

@@ -364,7 +364,7 @@ Partial Public Class AR_QUO
     End Class
 
     ''' <summary>
-    ''' The total the discount and ST dialogs work on: the line amounts when tax is figured before
+    ''' The total the discount dialog works on: the line amounts when tax is figured before
     ''' discount (Tax_Bf_Disc), the amounts less their line discounts otherwise.
     ''' </summary>
     Private ReadOnly Property Grand_Detail As Double
@@ -387,7 +387,7 @@ Partial Public Class AR_QUO
     Private ReadOnly Property Grand_Discount As Double
         Get
             Dim T As New SecondAmountTotal With {.FRM = Me}
-            Dim Rows = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+            Dim Rows = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso ToBoolean(r.Cells("VAT").Value)).ToList
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
                     If Tax_Bf_Disc Then Rows.ForEach(AddressOf T.AddItemAmount) Else Rows.ForEach(AddressOf T.AddItemNet)

@@ -254,24 +254,7 @@ Partial Public Class AR_QUO
                 End If
             End With
         ElseIf sender Is B_VAT Then 'ส่วน VAT
-            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where NullOK(row.Cells(0).Value) <> "").ToList 'Item ซึ่ง VAT 
             Dim sum As Double = Grand_Detail
-            Select Case C_TYPE.Text.Trim
-                Case "General Item Sale"
-                    ' Whether the VAT flag is set depends on Tax_Bf_Disc and on whether the line's
-                    ' discount cell holds a value.
-                    If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = Not row.Cells("Disc").Value IsNot Nothing)
-                    Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = row.Cells("Disc").Value IsNot Nothing)
-                    End If
-                Case "Apply to GL Account"
-                    If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = Not row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
-                    Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("VAT").Value = row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
-                    End If
-            End Select
             ' The VAT base is Grand_Discount plus the specific tax amount. For example, 900 + 50 =
             ' 950, and 66.50 VAT on that gives 7%.
             Dim AMT_VAT = ToDouble(Grand_Discount + ToDouble(T_WHT.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
@@ -295,8 +278,8 @@ Partial Public Class AR_QUO
                 End If
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     T_VAT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                    ' This percent is taken over AMT_VAT, not Grand_Detail, so it stays on the
-                    ' same base as the dialog.
+                    ' This percent is taken over AMT_VAT, so it stays on the same base as the
+                    ' dialog.
                     Dim VAT_Per_After As Double = If(AMT_VAT = 0, 0.0, ToDouble(ToDouble(T_VAT.T_1.Text, P_DEC_AMT_FOR) * 100 / AMT_VAT, P_DEC_PER_SYS))
                     If VAT_Per_After = 0 Then
                         VAT_Per_After = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
@@ -307,22 +290,23 @@ Partial Public Class AR_QUO
                 End If
             End With
         ElseIf sender Is B_WHT Then 'ส่วน WHT
-            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where NullOK(row.Cells(0).Value) <> "").ToList 'Item ซึ่ง WHT 
-            Dim sum As Double = Grand_Detail
+            Dim Row_Index_Arr = (From row As DataGridViewRow In DGV.Rows Where NullOK(row.Cells(0).Value) <> "" AndAlso ToBoolean(row.Cells("WHT").Value)).ToList 'Item ซึ่ง WHT 
+            Dim CLS As New clsCalculateTax With {.FRM = Me}
             Select Case C_TYPE.Text.Trim
                 Case "General Item Sale"
                     If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = Not row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
+                        Row_Index_Arr.ForEach(AddressOf CLS.clsCalculateTaxWHT_GS)
                     Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing) 'ถ้า ลด ก่อน ให้ลด
+                        Row_Index_Arr.ForEach(AddressOf CLS.clsCalculateTaxWHT_GS_1) 'ถ้า ลด ก่อน ให้ลด
                     End If
                 Case "Apply to GL Account"
                     If Tax_Bf_Disc Then
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = Not row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing)
+                        Row_Index_Arr.ForEach(AddressOf CLS.clsCalculateTaxWHT_GL)
                     Else
-                        Row_Index_Arr.ForEach(Sub(row) row.Cells("WHT").Value = row.Cells(AR_COL_DIS_DOL).Value IsNot Nothing) 'ถ้า ลด ก่อน ให้ลด
+                        Row_Index_Arr.ForEach(AddressOf CLS.clsCalculateTaxWHT_GL_1) 'ถ้า ลด ก่อน ให้ลด
                     End If
             End Select
+            Dim sum As Double = CLS.AMT_WHT
             Dim frm As New CustomClass.SYS_DISC
             With frm
                 .Text = "Specific Tax"
@@ -341,8 +325,8 @@ Partial Public Class AR_QUO
                 End If
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     T_WHT.T_1.Text = ToDoubleFormat(.T_DOL.Text.Trim, P_DEC_AMT_FOR)
-                    ' The specific tax percent is taken over Grand_Detail. The VAT percent uses
-                    ' the base that includes discount and specific tax.
+                    ' The specific tax percent is taken over the ST lines' sum. The VAT percent
+                    ' uses the base that includes discount and specific tax.
                     Dim WHT_Per_After As Double = If(sum = 0, 0.0, ToDouble(ToDouble(T_WHT.T_1.Text, P_DEC_AMT_FOR) * 100 / sum, P_DEC_PER_SYS))
                     If WHT_Per_After = 0 Then
                         WHT_Per_After = ToDouble(.T_PER.Text.Trim, P_DEC_PER)
