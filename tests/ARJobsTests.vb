@@ -308,6 +308,34 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Instalment_Receipt_Whose_Next_Number_Is_Already_A_Receipt_Is_Refused_As_Existing()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      CustomModule.InsertTable("dorvolio_ar_py_sd_det", "var_id", Inv, "int_id", 1, "int_line", 1, "dat_date", Today, "dou_principal", 50, "dou_total", 50)
+                      Dim Taken As String = Nothing
+                      Using P As New Lib2.AR_PY_SD_PAY
+                          C(P, "T_ID").Text = Inv
+                          Dim Msgs = Answer(Sub()
+                                                P.Show() : P.Load_Press()
+                                                CType(C(P, "M_PAY"), ToolStripMenuItem).PerformClick()
+                                            End Sub,
+                                            Function(Box)
+                                                If TypeOf Box IsNot Lib2.AR_IN_PY_SD Then Return False
+                                                ' A receipt entered elsewhere already holds the number the dialog would take.
+                                                Taken = CustomModule.GetFunction("DORVOLIO_FUN_PREFIX_CUSTOM", "P1", CType(C(Box, "C_PREFIX"), ComboBox).SelectedValue, "P2", "AR-PY", "P3", 0)
+                                                CustomModule.InsertTable("dorvolio_ar_py", "var_id", Taken, "var_type", "Prepayment", "var_cusid", "TAR-C", "var_cur", "USD")
+                                                Box.BeginInvoke(New Action(Sub()
+                                                                               CType(C(Box, "M_SAVE"), ToolStripMenuItem).PerformClick()
+                                                                               Box.Close()
+                                                                           End Sub))
+                                                Return True
+                                            End Function)
+                          Assert.Contains("payment " & Taken & " already exists.", Msgs)
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schedule_Of_Equal_Payments_Closes_On_The_Invoice_And_Rounds_Up_As_Chosen()
         WithSales(Sub()
                       CustomModule.InsertTable("dorvolio_mt_pmt_term_sd", "var_id", "TAR-T", "int_id", 1, "var_period", "Monthly", "var_method", "Accrue by Payment Period",

@@ -231,7 +231,7 @@ Public Class AR_IN_PY_SD : Inherits Form
                     ' The number is fetched twice: first with P3 = 0, which is checked by Exist,
                     ' and then with P3 = 1. The id that is saved is the one from the second call.
                     PYID = GetFunction("DORVOLIO_FUN_PREFIX_CUSTOM", "P1", Me.C_PREFIX.SelectedValue, "P2", "AR-PY", "P3", 0)
-                    If Exist("dorvolio_ap_py", "var_id", New Object() {"var_id", "=", PYID}, New String() {"payment", PYID}, True) Then
+                    If Exist("dorvolio_ar_py", "var_id", New Object() {"var_id", "=", PYID}, New String() {"payment", PYID}, True) Then
                         Exit Sub
                     End If
                     PYID = GetFunction("DORVOLIO_FUN_PREFIX_CUSTOM", "P1", Me.C_PREFIX.SelectedValue, "P2", "AR-PY", "P3", 1)
