@@ -142,6 +142,24 @@ Public Class ICJobsTests
     End Sub
 
     <Fact>
+    Public Sub IC_TF_With_Lot_Numbers_Saves_A_Lot_The_From_Location_Holds()
+        WithStock(Sub()
+                      Rows("UPDATE dorvolio_mt_ite SET tin_lot = 1 WHERE var_id = 'ICT-1'")
+                      InsertTable("dorvolio_sl_ic_batch", "var_itemid", "ICT-1", "var_locid", "ICT-A", "int_batchno", 900002, "int_lotid", 77, "dou_qty", 5, "dou_cost", 3)
+                      System_EnableLotNumber = True
+                      Try
+                          Using Frm As New Lib3.IC_TF
+                              NewDocument(Frm, Frm.DGV, {"Item Id", "ICT-1", "Uom Id", "PCS", "Quantity", 4, "From Location Id", "ICT-A", "To Location Id", "ICT-B", "Lot", 77, "Lot Number", "L77"})
+                              Click(Frm, "M_SAVE")
+                              Assert.Equal("Open", Ctl(Frm, "L_STATUS").Text)
+                          End Using
+                      Finally
+                          System_EnableLotNumber = False
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IC_IU_Posts_The_Usage_At_Cost_To_The_Usage_Account_And_Job_Details_Open_It()
         WithStock(Sub()
                       InsertTable("dorvolio_jc_job", "var_id", "ICT-J", "var_name", "Test job")

@@ -134,9 +134,9 @@ Partial Public Class IC_TF
                                                            Nothing, New Object() {"COALESCE(int_lotid, 0)", "<>", "0", _
                                                            "AND", "var_itemid", "IN", ItemIds}, Nothing, "var_itemid, var_locid, COALESCE(int_lotid, 0)")
             DT_LOT.PrimaryKey = New DataColumn() {DT_LOT.Columns(0), DT_LOT.Columns(1), DT_LOT.Columns(2)}
-            ' Checked only on rows where SysLot is True, and matched by item, cell 1 location and
-            ' cell 4 lot.
-            objCell = (From row As DataGridViewRow In DGV.Rows Where (SysLot(row)) AndAlso DT_LOT.Rows.Find(New Object() {CType(row.Cells(0).Value, String), CType(row.Cells(1).Value, String), CType(row.Cells(4).Value, String)}) Is Nothing AndAlso _
+            ' Checked only on rows where SysLot is True, and matched by item, cell 2 (From)
+            ' location and cell 4 lot.
+            objCell = (From row As DataGridViewRow In DGV.Rows Where (SysLot(row)) AndAlso DT_LOT.Rows.Find(New Object() {CType(row.Cells(0).Value, String), CType(row.Cells(2).Value, String), CType(row.Cells(4).Value, String)}) Is Nothing AndAlso _
                                                                             row.Cells(0).Value IsNot Nothing Select row.Cells(4)).FirstOrDefault
             If IsNothing(objCell) = False Then
                 Loading_Message(MSG_TYPE.Warning, MSG_KEY.Alert_Not_Have, "Lot Number")
