@@ -301,6 +301,25 @@ Public Class ICJobsTests
     End Sub
 
     <Fact>
+    Public Sub IC_IP_With_Lot_Numbers_Saves_An_Account_Line_Among_The_Components()
+        WithStock(Sub()
+                      InsertTable("dorvolio_sl_ic_batch", "var_itemid", "ICT-1", "var_locid", "ICT-A", "int_batchno", 900002, "int_lotid", 77, "dou_qty", 5, "dou_cost", 3)
+                      System_EnableLotNumber = True
+                      Try
+                          Using Frm As New Lib3.IC_IP
+                              NewDocument(Frm, Ctl(Frm, "DGV1"), {"Type", "Item", "Item Id", "ICT-1", "Location Id", "ICT-A", "Uom Id", "PCS", "Quantity", 4, "Lot", 77, "Lot Number", "L77"},
+                                          {"Type", "Account", "Account Id", "5200", "Amount", 8})
+                              AddProduct(Frm)
+                              Click(Frm, "M_SAVE")
+                              Assert.Equal("Open", Ctl(Frm, "L_STATUS").Text)
+                          End Using
+                      Finally
+                          System_EnableLotNumber = False
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IC_IP_F12_On_The_Unit_Lists_The_Units_Of_The_Line_Item()
         WithStock(Sub()
                       Using Frm As New Lib3.IC_IP

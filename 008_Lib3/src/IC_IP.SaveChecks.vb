@@ -70,10 +70,10 @@ Partial Public Class IC_IP
                 With Table_Lot
                     .PrimaryKey = {Table_Lot.Columns(0), Table_Lot.Columns(1), Table_Lot.Columns(2)}
                 End With
-                ' For component rows the lot key is built from column 1 for the item, column 2 for
+                ' For Item component rows the lot key is built from column 1 for the item, column 2 for
                 ' the location and column 13 (Lot) for the lot, and the error points at column 16
                 ' (Lot Number).
-                Cell = (From Row As DataGridViewRow In Row1 Where InvalidLineCode(Table_Lot, {Row.Cells(1).Value, Row.Cells(2).Value, Row.Cells(13).Value}, False) Select Row.Cells(16)).FirstOrDefault
+                Cell = (From Row As DataGridViewRow In Row1 Where NullOK(Row.Cells(0).Value) = "Item" AndAlso InvalidLineCode(Table_Lot, {Row.Cells(1).Value, Row.Cells(2).Value, Row.Cells(13).Value}, False) Select Row.Cells(16)).FirstOrDefault
                 If Not IsNothing(Cell) Then
                     Loading_Message(MSG_TYPE.Save, MSG_KEY.Invalid, "Lot Number")
                     TC.SelectedIndex = 0
