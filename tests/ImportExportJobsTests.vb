@@ -552,6 +552,43 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Membership card types: a discount item listed twice in SHEET2 fails its insert after the
+    ' card type is written; the import leaves nothing behind.
+    <Fact>
+    Public Sub Card_Type_Import_Writes_Nothing_When_A_Detail_Row_Fails()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim Clean As Action = Sub()
+                                  CustomModule.DeleteTable("pos_card_ite_dis", {"var_typeid", "=", "IECT2"})
+                                  CustomModule.DeleteTable("dorvolio_mt_acc_set", {"var_groupid", "=", "IECT2"})
+                                  CustomModule.DeleteTable("pos_card_type", {"var_id", "=", "IECT2"})
+                              End Sub
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI8", "var_name", "IE Item 8", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI8", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("pos_card_type", "var_id", "IECT2", "var_name", "IE Silver", "var_dis_type", "SELECTED ITEMS", "var_pmt_type", "ALL ITEMS")
+        CustomModule.InsertTable("dorvolio_mt_acc_set", "var_type", "MEM-CARD-PAY", "var_groupid", "IECT2", "var_subgroupid", "DEFAULT", "var_accid", "1000")
+        CustomModule.InsertTable("pos_card_ite_dis", "var_typeid", "IECT2", "var_itemid", "IEI8", "var_uomid", "PCS")
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.POS_CARD_TYPE, "card type"), FilePath, "EXP_GENERAL", "IECT2", "IECT2")
+            Clean()
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets("SHEET2")
+                Sheet.Cells(2, 1, 2, Sheet.Dimension.End.Column).Copy(Sheet.Cells(3, 1))
+                Book.Save()
+            End Using
+            TestDb.Messages.Clear()
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.POS_CARD_TYPE, "card type"), FilePath, "IMP_POS_CARD_TYPE")
+            Assert.Contains(TestDb.Messages, Function(m) m.StartsWith("Error:"))
+            Assert.Equal(0, CustomModule.GetTable("pos_card_type", "var_id", Nothing, {"var_id", "=", "IECT2"}, Nothing, Nothing).Rows.Count)
+            Assert.Equal(0, CustomModule.GetTable("dorvolio_mt_acc_set", "var_accid", Nothing, {"var_groupid", "=", "IECT2"}, Nothing, Nothing).Rows.Count)
+        Finally
+            Clean()
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI8"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI8"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     Private Shared Sub SetCells(FilePath As String, Sheet As String, ParamArray RowColValue() As Object)
         Using Book As New ExcelPackage(New FileInfo(FilePath))
             For i As Integer = 0 To RowColValue.Length - 1 Step 3

@@ -499,30 +499,33 @@ Partial Public Class SYS_IE
             ' fails partway.
             IsUpdateDatabase = True
 
-            ' Each Update call writes one table with no transaction around them. If a later call
-            ' throws, the tables already written stay written, and the catch block reports the
-            ' error.
-            Dim cmd As New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(0))
-            ' The tables are written in sheet order, card types first, then the rows that refer to
-            ' them by card type id.
-            _dataAdapters(0).Update(_dataSet.Tables(0))
-            cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(1))
-            _dataAdapters(1).Update(_dataSet.Tables(1))
-            cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(2))
-            _dataAdapters(2).Update(_dataSet.Tables(2))
-            cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(3))
-            _dataAdapters(3).Update(_dataSet.Tables(3))
-            cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(4))
-            _dataAdapters(4).Update(_dataSet.Tables(4))
-            cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(5))
-            _dataAdapters(5).Update(_dataSet.Tables(5))
+            ' Each Update call writes one table, all in one transaction. If a later call throws,
+            ' the scope is left without Complete, so the tables already written are rolled back,
+            ' and the catch block reports the error.
+            Using Scope As New Transactions.TransactionScope()
+                Dim cmd As New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(0))
+                ' The tables are written in sheet order, card types first, then the rows that refer to
+                ' them by card type id.
+                _dataAdapters(0).Update(_dataSet.Tables(0))
+                cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(1))
+                _dataAdapters(1).Update(_dataSet.Tables(1))
+                cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(2))
+                _dataAdapters(2).Update(_dataSet.Tables(2))
+                cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(3))
+                _dataAdapters(3).Update(_dataSet.Tables(3))
+                cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(4))
+                _dataAdapters(4).Update(_dataSet.Tables(4))
+                cmd = New MySql.Data.MySqlClient.MySqlCommandBuilder(_dataAdapters(5))
+                _dataAdapters(5).Update(_dataSet.Tables(5))
+                Scope.Complete()
+            End Using
 
             Me.BeginInvoke(New UiCallback(AddressOf params.CompleteProgress))
             ' The form closes only after all six tables have been written.
             CloseForm("import")
         Catch ex As Exception
             ' On any exception the process is reset and the message is shown. Rows written before
-            ' the failure are not rolled back here.
+            ' a failed Update were rolled back with the transaction.
             Me.BeginInvoke(New UiCallback(AddressOf UpdateLine))
             EndProcess()
             MsgBox("Error: " & ex.Message, vbCritical, AppMsg)
