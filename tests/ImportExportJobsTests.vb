@@ -369,6 +369,34 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Sale record (Excel report M007D002): an export of 100 at 4,000 riels shows 400,000 in its KHR
+    ' column, and that column's KHR total is the same 400,000, not converted a second time.
+    <Fact>
+    Public Sub Sale_Record_Totals_The_KHR_Column_Without_Converting_It_Again()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUSX", "var_name", "IE Export Client", "var_cur", "EUR")
+        CustomModule.InsertTable("dorvolio_ar_in", "var_id", "IERECX1", "var_cusid", "IECUSX", "var_status", "Posted", "dat_date", New Date(2019, 8, 12), "var_cur", "EUR")
+        CustomModule.InsertTable("dorvolio_ar_in_det", "var_id", "IERECX1", "int_line", 1, "dou_qty", 1, "dou_funnet", 100, "tin_vat", 1)
+        CustomModule.InsertTable("dorvolio_mt_cur_rate", "var_id", "KHR", "var_modid", "GL", "dat_date", New Date(2099, 1, 1), "dou_rate", 0.00025, "dou_rate1", 4000)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Excel_Report, SYS_IE.FORM_NAME.XLS_SHW_REP, "record") With {.RPT_ID = "M007D002", .RPT_NAME = 0, .RPT_TYPE = 0,
+                .RPT_PARAM = {"D1", "ADMIN", "D2", 0, "D3", "USD", "D4", "Date", "D5", "A-Z", "P1", New Date(2019, 8, 1)}}, FilePath, "EXP_RPT_M007D002")
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets(1)
+                Dim Last As Integer = Sheet.Dimension.End.Row
+                Assert.Equal({100.0, 400000.0}, {CDbl(Sheet.Cells(Last - 2, 8).Value), CDbl(Sheet.Cells(Last - 2, 10).Value)})
+                Assert.Equal(400000.0, CDbl(Sheet.Cells(Last, 10).Value), 6)
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_in_det", {"var_id", "=", "IERECX1"})
+            CustomModule.DeleteTable("dorvolio_ar_in", {"var_id", "=", "IERECX1"})
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUSX"})
+            CustomModule.DeleteTable("dorvolio_mt_cur_rate", {"var_id", "=", "KHR", "AND", "dat_date", "=", New Date(2099, 1, 1)})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Tax on salary (Excel report M007D004 of the report selector, as it runs it): an employee's
     ' salary of the month is listed in riels with the tax of its bracket (10% less 175,000 riels).
     <Fact>

@@ -532,7 +532,9 @@ Partial Public Class SYS_IE
                             End If
                         Else
                             .SetValue(RowIndex + 1, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0, Double.Parse(r(ColumnIndex)))))
-                            If ColumnIndex = Data.Tables(TableIndex).Columns.IndexOf("Qty") Then 'FOR Total Qty '
+                            ' The export KHR column already holds riels, so its KHR total is its plain
+                            ' sum, like the quantity's.
+                            If ColumnIndex = Data.Tables(TableIndex).Columns.IndexOf("Qty") OrElse ColumnIndex = Data.Tables(TableIndex).Columns.IndexOf("EXPORT/KHR") Then 'FOR Total Qty '
                                 .SetValue(RowIndex + 2, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0.0, Double.Parse(r(ColumnIndex)))))
                             Else
                                 .SetValue(RowIndex + 2, ColumnIndex + 1, Data.Tables(TableIndex).AsEnumerable().Sum(Function(r) If(r(ColumnIndex).ToString() = "", 0, Double.Parse(r(ColumnIndex)))) * If(dtExch.Tables(TableIndex).Rows.Count > 0, dtExch.Tables(TableIndex).Rows(0)(0), 1))
