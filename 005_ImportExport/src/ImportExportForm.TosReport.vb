@@ -476,9 +476,10 @@ Partial Public Class SYS_IE
                                                 ' when the other side is already above 1.9.
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Count(Function(F) Math.Round(CDbl(F("TOTAL_USD")), 2) > 1.9 Or Math.Round(CDbl(F("TOTAL_KHR")), 3) > 1.9)
                                             Case Else
-                                                ' The staff rows count entries whose Function is -1
+                                                ' The staff rows count entries whose S or F code is
+                                                ' that of the row (S on Salary, F on Fringe Benefit)
                                                 ' and whose KHR rounds above 1.9.
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) CInt(F("Function")) = -1).Count(Function(F) Math.Round(CDbl(F("KHR")), 2) > 1.9) ''Value
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Count(Function(F) Math.Round(CDbl(F("KHR")), 2) > 1.9) ''Value
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Nationality") + 1
                                         Select Case StatusCode
@@ -512,7 +513,7 @@ Partial Public Class SYS_IE
                                                 ' = 2.46, not 2.47.
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_USD")), 2))
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) CInt(F("Function")) = -1).Sum(Function(F) Math.Round(CDbl(F("USD")), 2))
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) Math.Round(CDbl(F("USD")), 2))
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("KHR") + 1
                                         Select Case StatusCode
@@ -523,7 +524,7 @@ Partial Public Class SYS_IE
                                                 ' USD totals are rounded to 2.
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_KHR")), 1))
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) CInt(F("Function")) = 1).Sum(Function(F) CDbl(F("KHR")))
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) CDbl(F("KHR")))
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Tax_Rate") + 1
                                         Select Case StatusCode
@@ -536,7 +537,7 @@ Partial Public Class SYS_IE
                                                 ' before the sum is divided by the conversion rate.
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_TAX_USD")), 2)) / If(dtRate.Tables(TableIndex).Rows.Count > 0, dtRate.Tables(TableIndex).Rows(0)(0), 1)
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) CInt(F("Function")) = 1).Sum(Function(F) CDbl(F("Tax_Rate"))) / If(dtRate.Tables(TableIndex).Rows.Count > 0, dtRate.Tables(TableIndex).Rows(0)(0), 1)
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) CDbl(F("Tax_Rate"))) / If(dtRate.Tables(TableIndex).Rows.Count > 0, dtRate.Tables(TableIndex).Rows(0)(0), 1)
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Tax_On_Salary") + 1
                                         Select Case StatusCode
@@ -545,7 +546,7 @@ Partial Public Class SYS_IE
                                             Case 4
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_TAX_KHR")), 1))
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) CInt(F("Function")) = 1).Sum(Function(F) CDbl(F("Tax_On_Salary")))
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) CDbl(F("Tax_On_Salary")))
                                         End Select
                                 End Select
                                 If StatusCode = 4 Then
