@@ -617,6 +617,33 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Purchase invoice entry (ImportEntry of the purchase importer): a line of 200 less 20
+    ' discount, with VAT at 10 %, gives the entry a subtotal of 200, discount 20, VAT 18 and 198.
+    <Fact>
+    Public Sub Purchase_Invoice_Entry_Totals_Add_Up_Its_Lines()
+        TestDb.Connect()
+        Dim Importer As Object = Activator.CreateInstance(GetType(SYS_IE).GetNestedType("PurchaseInvoiceImportContext", BindingFlags.NonPublic), True)
+        Dim Table = Function(Columns As String()) As DataTable
+                        Dim T As New DataTable
+                        Array.ForEach(Columns, Sub(C) T.Columns.Add(C))
+                        Return T
+                    End Function
+        Importer.LocationTable = Table({"Entry No", "class_id", "org_amount", "dis", "amount", "t", "Sub Total", "Discount $", "VAT (0 OR 1)", "WHT (0 OR 1)"})
+        Importer.LocationTable.Rows.Add("IEPIX", "", 200, 10, 0, 0, 200, 20, 1, 0)
+        Dim Entry As DataTable = Table({"Entry No", "Type", "Vendor ID", "Class ID", "Term", "Reference", "Remark", "PO Number", "Date (dd-MMM-YYYY)", "Due Date (dd-MMM-YYYY)", "Discount %", "VAT %", "WHT %", "Exchange Rate"})
+        Entry.Rows.Add("IEPIX", "Purchase Inventory", "IEV", "", "", "", "", "", "2024-03-05", "2024-04-04", 0, 10, 0, 1)
+        Dim Vendors As DataTable = Table({"var_id", "var_cur"})
+        Vendors.PrimaryKey = {Vendors.Columns(0)}
+        Importer.ImportDataSet = New DataSet
+        Importer.ImportDataSet.Tables.AddRange({Table({"var_id"}), Vendors})
+        Importer.ImportedRecords = Table(Enumerable.Range(1, 29).Select(Function(i) "C" & i).ToArray)
+        Importer.FundingRows = Table({"var_type"})
+        Importer.AmountPrecision = 2 : Importer.CostPrecision = 6 : Importer.FundPrecision = 2 : Importer.RatePrecision = 6
+        Importer.ImportEntry(Entry.Rows(0))
+        Dim Record As Object() = Importer.ImportedRecords.Rows(0).ItemArray
+        Assert.Equal({200.0, 20.0, 18.0, 198.0}, {CDbl(Record(14)), CDbl(Record(16)), CDbl(Record(18)), CDbl(Record(21))})
+    End Sub
+
     Private Shared Sub SetCells(FilePath As String, Sheet As String, ParamArray RowColValue() As Object)
         Using Book As New ExcelPackage(New FileInfo(FilePath))
             For i As Integer = 0 To RowColValue.Length - 1 Step 3

@@ -33,6 +33,10 @@ Partial Public Class SYS_IE
             Lines.ForEach(Sub(d)
                               d!amount = ToDouble(d!org_amount * (1 - d!dis / 100), CostPrecision)  'cập  nhật amount bằng org_amount  * (1-  %discount)
                           End Sub)
+            ' The entry's subtotal, discount and tax bases are the sums of its lines.
+            Dim Sums As New EntryContext.EntryAggregator With {.Context = Me}
+            Lines.ForEach(AddressOf Sums.AccumulateTotals)
+            SubTotalSum = Sums.SubTotalSum : TotalDiscount = Sums.TotalDiscount : VatSubTotal = Sums.VatSubTotal : VatDiscount = Sums.VatDiscount : WhtSubTotal = Sums.WhtSubTotal : WhtDiscount = Sums.WhtDiscount
             Dim VatRate As Double = ToDouble(r("VAT %"), P_DEC_PER_SYS)
             Dim WhtRate As Double = ToDouble(r("WHT %"), P_DEC_PER_SYS)
             ' The difference is converted at AmountPrecision before the rate is applied, and the
