@@ -462,6 +462,7 @@ Partial Public Class SYS_IE
                             ' StatusCode is the row offset from CurrentRecord + 4. 0 holds column
                             ' titles, 1 currency units, 2 Salary, 3 Fringe Benefit and 4 Total.
                             For StatusCode = 0 To 4
+                                Dim Fringe As New ExcelExportContext.FringeBenefitState With {.StatusCode = StatusCode}
                                 Select Case intCol
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Name_Of_Employee") + 1
                                         Select Case StatusCode
@@ -479,7 +480,7 @@ Partial Public Class SYS_IE
                                                 ' The staff rows count entries whose S or F code is
                                                 ' that of the row (S on Salary, F on Fringe Benefit)
                                                 ' and whose KHR rounds above 1.9.
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Count(Function(F) Math.Round(CDbl(F("KHR")), 2) > 1.9) ''Value
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(AddressOf Fringe.MatchesStatus1).Count(Function(F) Math.Round(CDbl(F("KHR")), 2) > 1.9) ''Value
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Nationality") + 1
                                         Select Case StatusCode
@@ -513,7 +514,7 @@ Partial Public Class SYS_IE
                                                 ' = 2.46, not 2.47.
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_USD")), 2))
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) Math.Round(CDbl(F("USD")), 2))
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(AddressOf Fringe.MatchesStatus1).Sum(Function(F) Math.Round(CDbl(F("USD")), 2))
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("KHR") + 1
                                         Select Case StatusCode
@@ -524,7 +525,7 @@ Partial Public Class SYS_IE
                                                 ' USD totals are rounded to 2.
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_KHR")), 1))
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) CDbl(F("KHR")))
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(AddressOf Fringe.MatchesStatus1).Sum(Function(F) CDbl(F("KHR")))
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Tax_Rate") + 1
                                         Select Case StatusCode
@@ -537,7 +538,7 @@ Partial Public Class SYS_IE
                                                 ' before the sum is divided by the conversion rate.
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_TAX_USD")), 2)) / If(dtRate.Tables(TableIndex).Rows.Count > 0, dtRate.Tables(TableIndex).Rows(0)(0), 1)
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) CDbl(F("Tax_Rate"))) / If(dtRate.Tables(TableIndex).Rows.Count > 0, dtRate.Tables(TableIndex).Rows(0)(0), 1)
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(AddressOf Fringe.MatchesStatus1).Sum(Function(F) CDbl(F("Tax_Rate"))) / If(dtRate.Tables(TableIndex).Rows.Count > 0, dtRate.Tables(TableIndex).Rows(0)(0), 1)
                                         End Select
                                     Case ExportDataSet.Tables(TableIndex).Columns.IndexOf("Tax_On_Salary") + 1
                                         Select Case StatusCode
@@ -546,7 +547,7 @@ Partial Public Class SYS_IE
                                             Case 4
                                                 .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Sum(Function(F) Math.Round(CDbl(F("TOTAL_TAX_KHR")), 1))
                                             Case Else
-                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(Function(F) NullOK(F("S_Or_F")) = If(StatusCode = 2, "S", "F")).Sum(Function(F) CDbl(F("Tax_On_Salary")))
+                                                .Cells(CurrentRecord + 4 + StatusCode, intCol).Value = ExportDataSet.Tables(TableIndex).AsEnumerable.Where(AddressOf Fringe.MatchesStatus1).Sum(Function(F) CDbl(F("Tax_On_Salary")))
                                         End Select
                                 End Select
                                 If StatusCode = 4 Then
