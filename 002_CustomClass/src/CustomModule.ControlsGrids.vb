@@ -225,6 +225,9 @@ Partial Public Module CustomModule
         End Function
     End Class
 
+    ''' <summary>The procedure, var_column text and values of each grid's last load by Pagination_GridView.</summary>
+    Private ReadOnly GridPaging As New Runtime.CompilerServices.ConditionalWeakTable(Of DataGridView, Object())
+
     ''' <summary>
     ''' Pages the master list: runs Pro_ProcedureName with Pro_Param as P1, P2, ... (after
     ''' var_column = Pro_ColumnName when set) and shows one page of 100 rows in Grid. Mode 2 shows
@@ -232,6 +235,15 @@ Partial Public Module CustomModule
     ''' </summary>
     Public Sub Pagination_GridView(Grid As DataGridView, PageBox As ToolStripTextBox, PageLabel As ToolStripMenuItem, Mode As Integer, Optional Page As Integer = 0)
         Const PageSize As Integer = 100
+        ' The procedure and values are shared by every list window, so a page move after another
+        ' window has loaded takes back the ones of this grid's own load.
+        Dim Own As Object() = Nothing
+        If Mode = 2 Then
+            GridPaging.Remove(Grid)
+            GridPaging.Add(Grid, {Pro_ProcedureName, Pro_ColumnName, Param.ToList})
+        ElseIf GridPaging.TryGetValue(Grid, Own) AndAlso Own(0) <> Pro_ProcedureName Then
+            Pro_ProcedureName = Own(0) : Param = CType(Own(2), List(Of Object)).ToList : Pro_ColumnName = Own(1)
+        End If
         Dim Args As New List(Of Object)
         If Pro_ColumnName <> "" Then Args.AddRange({"var_column", Pro_ColumnName})
         For i As Integer = 0 To Param.Count - 1
