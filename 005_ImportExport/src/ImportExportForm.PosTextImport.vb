@@ -411,6 +411,7 @@ Partial Public Class SYS_IE
 
             cbm = New MySqlCommandBuilder(_dataAdapters(1))
             _dataAdapters(1).Update(IMPT.DetailTable)
+            cbm = New MySqlCommandBuilder(_dataAdapters(2))
             _dataAdapters(2).Update(IMPT.OutputTable)
 
             Me.BeginInvoke(New UiCallback(AddressOf IMPT.comp))
