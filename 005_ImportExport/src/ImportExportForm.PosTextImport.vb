@@ -400,6 +400,10 @@ Partial Public Class SYS_IE
 
             IsUpdateDatabase = True
 
+            ' The headers, the deletes and the new lines and payments are written in one
+            ' transaction: if a later step throws, the scope is left without Complete, so the
+            ' headers written are undone and the old lines and payments come back.
+            Using Scope As New Transactions.TransactionScope()
             ' The command builder supplies the insert and update commands the adapter needs for
             ' the marked header rows.
             Dim cbm As New MySqlCommandBuilder(_dataAdapters(0))
@@ -413,6 +417,8 @@ Partial Public Class SYS_IE
             _dataAdapters(1).Update(IMPT.DetailTable)
             cbm = New MySqlCommandBuilder(_dataAdapters(2))
             _dataAdapters(2).Update(IMPT.OutputTable)
+            Scope.Complete()
+            End Using
 
             Me.BeginInvoke(New UiCallback(AddressOf IMPT.comp))
 
