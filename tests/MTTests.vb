@@ -144,4 +144,42 @@ Public Class MTTests
             CustomModule.DeleteTable("dorvolio_user_role", {"var_id", "=", "TUSR1"})
         End Try
     End Sub
+
+    <Fact>
+    Public Sub MT_ITE_MAIN_Save_Tells_Of_A_Product_Picture_It_Could_Not_Write()
+        Dim LastId As Object = TestDb.Scalar("SELECT int_lastid FROM dorvolio_sys_prefix WHERE var_modid = 'MT-ITE'")
+        Dim Img As Object = TestDb.Scalar("SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'IMG_PATH'")
+        Dim Dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "mt_main" & Guid.NewGuid.ToString("N"))).FullName
+        Dim IconFile As String = IO.Path.Combine(Dir, "pic.ico"), Id As String = ""
+        Using S As IO.Stream = IO.File.Create(IconFile) : SystemIcons.Application.Save(S) : End Using
+        CustomModule.UpdateTable("dorvolio_sys_config", {"var_id", "=", "IMG_PATH"}, "var_name", Dir)
+        CustomModule.InsertTable("dorvolio_mt_uom", "var_id", "TMU5", "var_name", "Main unit", "tin_inactive", 0)
+        Try
+            ' An icon has no encoder to write it with, so the product's picture cannot be saved.
+            Using F As New MT.MT_ITE_MAIN, Pic As Image = Image.FromFile(IconFile)
+                F.Show()
+                F.M_NEW.PerformClick()
+                F.T_NAME_EN.Text = "Test Main M28" : F.T_UOM.Text = "TMU5" : CType(F.Controls.Find("C_PREFIX", True)(0), ComboBox).SelectedValue = "MT-ITE"
+                CType(F.Controls.Find("R_1", True)(0), RadioButton).Checked = True
+                CType(F.Controls.Find("TV_1", True)(0), TreeView).Nodes(0).Checked = True
+                F.DGV1("Image", 0).Value = Pic
+                Dim Texts As List(Of String) = TestDb.Answer(Sub() F.M_SAVE.PerformClick(), CloseAll:=True)
+                Id = F.T_ID.Text
+                Assert.Equal(2, Texts.Count)
+                Assert.EndsWith("saved successfully.", Texts(1))
+                Assert.Equal("", TestDb.Scalar("SELECT var_img FROM dorvolio_mt_ite WHERE var_mainid = '" & Id & "'"))
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_mainid", "=", Id})
+            For Each T As String In {"sm_ite_det", "sm_ite_attr"}
+                CustomModule.DeleteTable(T, {"var_web_id", "=", Id})
+            Next
+            CustomModule.DeleteTable("sm_ite", {"var_id", "=", Id})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_uomid", "=", "TMU5"})
+            CustomModule.DeleteTable("dorvolio_mt_uom", {"var_id", "=", "TMU5"})
+            CustomModule.UpdateTable("dorvolio_sys_prefix", {"var_modid", "=", "MT-ITE"}, "int_lastid", LastId)
+            CustomModule.UpdateTable("dorvolio_sys_config", {"var_id", "=", "IMG_PATH"}, "var_name", Img)
+            IO.Directory.Delete(Dir, True)
+        End Try
+    End Sub
 End Class

@@ -157,6 +157,9 @@ Partial Public Class MT_ITE_MAIN
                     End Using
                 End If
             Catch ex As Exception
+                ' A picture that could not be written is named by no item, and the user is told.
+                FileName = ""
+                Loading_Message(MSG_TYPE.ERR, MSG_KEY.Err, ex.Message)
             End Try
             ' The item name is the English name, a space, then the row's combination names as
             ' shown in cell 2.
