@@ -2,7 +2,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' The POS jobs through their forms and the test database: a restaurant bill ordered, changed,
-''' discounted and tendered into a POS invoice; a bill split; a card type and a card transaction.
+''' discounted and tendered into a POS invoice; a bill split; items moved to another table; a card
+''' type and a card transaction.
 ''' </summary>
 Public Class POSJobsTests
 
@@ -222,6 +223,33 @@ Public Class POSJobsTests
             Dim Heads As DataTable = CustomModule.GetTable("pos_bill", "dou_sub", "int_billid", {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
             Assert.Equal({10.0, 10.0}, Heads.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(0))))
         Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Transfer_Moves_The_Ticked_Item_To_Another_Table_And_Totals_Both()
+        Seed()
+        CustomModule.InsertTable("pos_otl", {"var_id", "T-P2", "var_groupid", "T-PG", "var_name", "Test table 2"})
+        Try
+            Using P As POS.POS_SALE_RES = Order()
+                Answer(Sub() Click(Member(P, "B_TSF_ITE")), Function(W)
+                                                                 If TypeOf W IsNot POS.POS_TRF_ITE Then Return False
+                                                                 CType(Tile(Member(W, "CTR_OTL_GRO1"), "T-PG"), MyOtlGroup).Performclick()
+                                                                 Click(Tile(Member(W, "CTR_OTL1"), "T-P2"))
+                                                                 Dim G As DataGridView = Member(W, "DGV")
+                                                                 G.Rows(0).Cells("K").Value = True
+                                                                 Click(Member(W, "B_OK"))
+                                                                 Return True
+                                                             End Function)
+            End Using
+            Dim Lines As DataTable = CustomModule.GetTable("pos_bill_det", "var_otlid, int_billid, var_itemid, dou_qty", "var_otlid, int_billid, int_line", {"var_otlid", "IN", New String() {"T-P1", "T-P2"}}, Nothing, Nothing)
+            Assert.Equal({"T-P1 1 T-PB 2", "T-P2 1 T-PA 1"}, Lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1) & " " & r(2) & " " & CDbl(r(3))))
+            Dim Heads As DataTable = CustomModule.GetTable("pos_bill", "var_otlid, dou_sub", "var_otlid", {"var_otlid", "IN", New String() {"T-P1", "T-P2"}}, Nothing, Nothing)
+            Assert.Equal({"T-P1 10", "T-P2 10"}, Heads.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & CDbl(r(1))))
+        Finally
+            CleanUp("T-P2")
+            CustomModule.DeleteTable("pos_otl", "var_id", "=", "T-P2")
             CleanUp()
         End Try
     End Sub
