@@ -204,6 +204,24 @@ Public Class ReportsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Print_Form_Closed_Unsaved_Leaves_The_Default_Signatures_As_They_Were()
+        TestDb.Connect()
+        Try
+            ' As FL_USER_PRO_PRI_2's New opens the refund's print form: the new template shows the default lines.
+            Using F As New Reports.RPT_RF With {.Tag = "ADD"}
+                F.C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple
+                F.Param.AddRange({"", "", "", "AR-RF", ""})
+                F.Show()
+                F.DGV.Rows(0).Cells(1).Value = "TRP prepared by"
+                F.Close()
+            End Using
+            Assert.Equal("Prepared by", CStr(Scalar("SELECT var_desc1 FROM dorvolio_sys_sign WHERE var_id = 'AR-RF' AND int_line = 0 AND int_sortor = 1")))
+        Finally
+            CustomModule.UpdateTable("dorvolio_sys_sign", {"var_id", "=", "AR-RF", "AND", "int_line", "=", 0, "AND", "int_sortor", "=", 1}, {"var_desc1", "Prepared by"})
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Report_Selector_Lists_No_Report_Without_A_Licence_And_Builds_A_Reports_Criteria()
         TestDb.Connect()
         Using F As New Reports.RPT_CTRL
