@@ -138,4 +138,21 @@ Public Class MTMastersTests
             Assert.InRange(G.GetColumnDisplayRectangle(3, False).Right, 1, G.DisplayRectangle.Right)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub List_Window_Last_Page_After_Another_List_Window_Opens_Still_Lists_Its_Own_Rows()
+        TestDb.Connect()
+        CustomModule.InsertTable("dorvolio_mt_emp_gro", "var_id", "TPG", "var_name", "Paged group", "tin_inactive", 0)
+        Try
+            Using F As New MT.MT_EMP_GRO, Cur As New MT.MT_CUR
+                F.Show()
+                CType(C(F, "MAIN_1"), ToolStrip).Items("B_L").PerformClick()
+                Dim Codes = CType(C(F, "DGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(R) CStr(R.Cells(0).Value)).ToList
+                Assert.Contains("TPG", Codes)
+                Assert.DoesNotContain("USD", Codes)
+            End Using
+        Finally
+            CustomModule.DeleteTable("dorvolio_mt_emp_gro", {"var_id", "=", "TPG"})
+        End Try
+    End Sub
 End Class
