@@ -623,4 +623,25 @@ Public Class APJobsTests
                     End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Additional_Cost_Keeps_What_Was_Spread_When_Return_Is_Pressed_In_The_Vendor_Box()
+        WithMasters(Sub()
+                        PostedPurchase(10, 5, Sub(P)
+                                                  Using C As New Lib1.AP_IN_COST
+                                                      C.Param.AddRange({Txt(P, "T_ID"), 2, 2, 1.0})
+                                                      Dim Ven As TextBox = Ctl(C, "T_VEN")
+                                                      Ven.Text = "APT-V"
+                                                      C.Show()
+                                                      CType(Ctl(C, "T_AC_TYPE"), TextBox).Text = "AC1"
+                                                      CType(Ctl(C, "C_TYPE"), ComboBox).SelectedItem = "Value"
+                                                      CType(Ctl(C, "T_AC"), TextBox).Text = "20"
+                                                      CType(Ctl(C, "B_ADD"), Button).PerformClick()
+                                                      ' Return in the vendor box, which shows the purchase's vendor.
+                                                      Answer(Sub() C.TextBox_KeyPress(Ven, New KeyPressEventArgs(ChrW(Keys.Return))))
+                                                      Assert.Equal("20.00", Txt(C, "T_TAC"))
+                                                  End Using
+                                              End Sub)
+                    End Sub)
+    End Sub
+
 End Class

@@ -327,11 +327,12 @@ Public Class AP_IN_COST
     End Sub
     ''' <summary>
     ''' Enter in either lookup box opens an inline search list anchored under that box and stretched
-    ''' to the grid's right edge.
+    ''' to the grid's right edge, unless the box is read-only, as the vendor box (the invoice's
+    ''' vendor) is: picking there would reload the grid and drop the allocations entered.
     ''' </summary>
     Public Sub TextBox_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles T_VEN.KeyPress, T_AC_TYPE.KeyPress
         Try
-            If e.KeyChar = ChrW(Keys.Return) Then
+            If e.KeyChar = ChrW(Keys.Return) And Not CType(sender, TextBox).ReadOnly Then
                 Dim Temp_Form_SHOW As New SHOW
 
                 '------------------------------------TEMPLATE OF SHOW_FORM-------------------------------------------------------------------
