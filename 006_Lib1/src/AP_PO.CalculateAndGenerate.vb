@@ -49,7 +49,7 @@ Partial Public Class AP_PO
                     ' An edit to the amount column makes the unit cost follow as amount divided by
                     ' quantity, e.g. 90.00 over 4 gives 22.50. Any other edit makes the amount
                     ' follow as quantity times cost, e.g. 4 × 2.50 = 10.00.
-                    DGV_MASTER.Cells(7).Value = ToDouble(ToDouble(DGV_MASTER.Cells(8).Value, P_DEC_AMT_FOR) / DB_05, P_DEC_COST_FOR)
+                    If DB_05 <> 0 Then DGV_MASTER.Cells(7).Value = ToDouble(ToDouble(DGV_MASTER.Cells(8).Value, P_DEC_AMT_FOR) / DB_05, P_DEC_COST_FOR)
                     DB_08 = ToDouble(DGV_MASTER.Cells(8).Value, P_DEC_AMT_FOR)
                 Else
                     DGV_MASTER.Cells(8).Value = DB_08
