@@ -138,7 +138,7 @@ Partial Public Class AP_DN
                     ' When the amount column is edited, cost is worked back from it: 50.00 / 4 =
                     ' 12.50.
                     If ColInd = 8 Then
-                        RMaster.Cells(7).Value = ToDouble(ToDouble(RMaster.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
+                        If Qty <> 0 Then RMaster.Cells(7).Value = ToDouble(ToDouble(RMaster.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
                         amt = ToDouble(RMaster.Cells(8).Value, P_DEC_AMT_FOR)
                     Else
                         RMaster.Cells(8).Value = amt
