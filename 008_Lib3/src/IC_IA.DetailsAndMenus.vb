@@ -18,12 +18,16 @@ Partial Public Class IC_IA
             DGV.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow AndAlso NullOK(x.Cells(0).Value) <> "").ToList.ForEach(AddressOf F.AddRow)
             ' The stored lines for Num are deleted before Update, and every row in Ds.Tables(0) is
             ' newly added, so a save replaces the whole detail set rather than merging with it.
-            DeleteTable("dorvolio_ic_ia_det", "var_id", "=", Num)
-            ' Creating the command builder attaches it to Da(0) so Update can generate INSERT
-            ' statements. The variable is never read, but the builder must exist before Update
-            ' runs.
-            Dim cmd As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
-            Da(0).Update(Ds.Tables(0))
+            ' Both run in one transaction: an Update that fails puts the stored lines back.
+            Using Scope As New Transactions.TransactionScope()
+                DeleteTable("dorvolio_ic_ia_det", "var_id", "=", Num)
+                ' Creating the command builder attaches it to Da(0) so Update can generate INSERT
+                ' statements. The variable is never read, but the builder must exist before Update
+                ' runs.
+                Dim cmd As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
+                Da(0).Update(Ds.Tables(0))
+                Scope.Complete()
+            End Using
         End With
     End Sub
 
