@@ -659,16 +659,18 @@ Public Class APJobsTests
     End Sub
 
     <Fact>
-    Public Sub Debit_Note_Amount_Typed_On_A_Line_Without_Quantity_Keeps_Its_Unit_Cost()
+    Public Sub Debit_Note_Or_Return_Amount_Typed_On_A_Line_Without_Quantity_Keeps_Its_Unit_Cost()
         WithMasters(Sub()
-                        Using F As New Lib1.AP_DN
-                            F.Show()
-                            F.Click_New()
-                            Dim G As DataGridView = Ctl(F, "DGV")
-                            Line(G, "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Unit Cost", 30, "Amount", 90)
-                            F.Calculate_Detail(8, 0)
-                            Assert.Equal("30|90", G.Rows(0).Cells("Unit Cost").Value & "|" & G.Rows(0).Cells("Amount").Value)
-                        End Using
+                        For Each F As Object In New Form() {New Lib1.AP_DN, New Lib1.AP_RET}
+                            Using CType(F, Form)
+                                F.Show()
+                                F.Click_New()
+                                Dim G As DataGridView = Ctl(F, "DGV")
+                                Line(G, "Item Id", "APT-I", "Location Id", "APT-L", "Uom Id", "PCS", "Unit Cost", 30, "Amount", 90)
+                                F.Calculate_Detail(8, 0)
+                                Assert.Equal("30|90", G.Rows(0).Cells("Unit Cost").Value & "|" & G.Rows(0).Cells("Amount").Value)
+                            End Using
+                        Next
                     End Sub)
     End Sub
 

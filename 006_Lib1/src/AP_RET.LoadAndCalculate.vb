@@ -138,7 +138,7 @@ Partial Public Class AP_RET
                     ' Editing the gross amount (column 8) back-computes unit cost as gross / qty.
                     ' Any other edit recomputes gross as qty * cost.
                     If ColInd = 8 Then
-                        R.Cells(7).Value = ToDouble(ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
+                        If Qty <> 0 Then R.Cells(7).Value = ToDouble(ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
                         Gross = ToDouble(R.Cells(8).Value, P_DEC_AMT_FOR)
                     Else
                         R.Cells(8).Value = Gross
