@@ -455,6 +455,35 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Inventory transfer from a text file: a header record and the line record after it come in
+    ' as one open transfer with its line (the line's last field is its quantity).
+    <Fact>
+    Public Sub Transfer_Text_File_Import_Brings_The_Transfer_And_Its_Line()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        File.WriteAllLines(FilePath, {"IETF5|05032024|IEL5A|IEL5B|IE text", "IEL5B|IEL5A|IEI5|4|05032024|IE note|3.25"})
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL5A", "var_name", "IE From")
+        CustomModule.InsertTable("dorvolio_mt_loc", "var_id", "IEL5B", "var_name", "IE To")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI5", "var_name", "IE Item 5", "var_type", "Inventory Part", "var_uomid", "Ea")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI5", "var_uomid", "Ea", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_sl_ic_batch", "var_itemid", "IEI5", "var_locid", "IEL5A", "int_batchno", 99905, "dou_qty", 10, "dou_cost", 2, "dat_date", New Date(2024, 3, 1))
+        Try
+            Dim Dialog As New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.IC_TF, "inventory transfer")
+            Dialog.GetType().GetField("FilePaths", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Dialog, New String() {FilePath})
+            Run(Dialog, FilePath, "IMP_IC_TF_Text_File")
+            Assert.Equal({"Inventory Transfer", "Open", New Date(2024, 3, 5), "IE text"}, CustomModule.GetTable("dorvolio_ic_tf", "var_type, var_status, dat_date, var_desc", Nothing, {"var_id", "=", "IETF5"}, Nothing, Nothing).Rows(0).ItemArray)
+            Assert.Equal({"IEI5", "IE note", "IEL5A", "IEL5B", "Ea", 3.25, 1, DBNull.Value}, CustomModule.GetTable("dorvolio_ic_tf_det", "var_itemid, var_desc, var_fromlocid, var_tolocid, var_uomid, dou_qty, int_maxline, int_lotid", Nothing, {"var_id", "=", "IETF5"}, Nothing, Nothing).Rows(0).ItemArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ic_tf_det", {"var_id", "=", "IETF5"})
+            CustomModule.DeleteTable("dorvolio_ic_tf", {"var_id", "=", "IETF5"})
+            CustomModule.DeleteTable("dorvolio_sl_ic_batch", {"var_itemid", "=", "IEI5"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI5"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI5"})
+            CustomModule.DeleteTable("dorvolio_mt_loc", {"var_id", "IN", New String() {"IEL5A", "IEL5B"}})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Journal entry: the export's two sheets go back in through the journal import; the deleted
     ' open journal comes back with its number and both lines.
     <Fact>

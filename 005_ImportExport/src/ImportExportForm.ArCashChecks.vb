@@ -288,7 +288,7 @@ Partial Public Class SYS_IE
                 lines.ForEach(AddressOf context.AddLine)
                 ' The header is added after its lines. CDate parses with the current culture
                 ' and throws on text it cannot read.
-                OutputTable.Rows.Add(New Object() {holder.Row("Entry No"), holder.Row("Type"), holder.Row("Class ID"), holder.Row("Reference"), holder.Row("Remark"), UID, UID, Now, Now, CDate(holder.Row("Date (dd-MMM-YYYY)")), BatchReference, 1})
+                OutputTable.Rows.Add(New Object() {holder.Row("Entry No"), holder.Row("Type"), holder.Row("Class ID"), holder.Row("Reference"), holder.Row("Remark"), UID, UID, Now, Now, CDate(holder.Row("Date (dd-MMM-YYYY)")), BatchReference, "Open"})
             End If
         End Sub
 

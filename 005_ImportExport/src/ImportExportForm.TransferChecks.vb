@@ -107,9 +107,9 @@ Partial Public Class SYS_IE
                 End Function
 
                 Public Sub AddLine(r1 As DataRow)
-                    ' LineNumber fills both the line number and the last column, so the two always
-                    ' hold the same value.
-                    Job.HeaderTable.Rows.Add(r1("Entry No"), LineNumber, r1("Item ID"), r1("Description"), r1("From Location ID"), r1("To Location ID"), r1("Class ID"), r1("Uom ID"), ToDouble(r1("Quantity"), Job.BatchNumber), LineNumber)
+                    ' LineNumber is the line's number within its entry (the table numbers its rows
+                    ' itself).
+                    Job.HeaderTable.Rows.Add(r1("Entry No"), LineNumber, r1("Item ID"), r1("Description"), r1("From Location ID"), r1("To Location ID"), r1("Class ID"), r1("Uom ID"), ToDouble(r1("Quantity"), Job.BatchNumber))
                     LineNumber += 1
                 End Sub
 

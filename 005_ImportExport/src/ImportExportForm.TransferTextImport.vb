@@ -30,6 +30,9 @@ Partial Public Class SYS_IE
                 ' gives empty tables with the same schema to fill from the files.
                 .OutputTable = _dataSet.Tables(0).Copy
                 .HeaderTable = _dataSet.Tables(1).Copy
+                OrderColumns(.OutputTable, "var_id", "var_type", "var_claid", "var_ref", "var_desc", "var_create", "var_modify", "dat_create", "dat_modify", "dat_date", "var_cur", "var_status")
+                OrderColumns(.HeaderTable, "var_id", "int_maxline", "var_itemid", "var_desc", "var_fromlocid", "var_tolocid", "var_claid", "var_uomid", "dou_qty")
+                OrderColumns(_dataSet.Tables(2), "int_line", "var_itemid", "var_locid", "var_uomid", "dou_qty")
 
                 .DetailTable = Ds.Tables(0).Clone
                 .SourceTable = Ds.Tables(1).Clone
@@ -48,6 +51,7 @@ Partial Public Class SYS_IE
                 For Each FileName In FilePaths
                     Using objReader As New StreamReader(FileName)
                     Dim ctr As Boolean = True
+                    Dim DocNo As String = ""
                     While ctr = True
                         Dim sLine As String
                         sLine = objReader.ReadLine
@@ -63,7 +67,7 @@ Partial Public Class SYS_IE
                             ' The field count alone decides the record kind: 5 fields is a header,
                             ' 7 is a line, and any other count is skipped without a message.
                             If str.Count = 5 Then
-                                Dim DocNo As String = str(0)
+                                DocNo = str(0)
                                 ' The date is read by position: characters 1-2 are the day, 3-4
                                 ' the month and the rest the year. An empty field gives Nothing,
                                 ' and non-digits throw into the Catch below.
@@ -71,7 +75,7 @@ Partial Public Class SYS_IE
                                 Dim FromLoc As String = str(2)
                                 Dim ToLoc As String = str(3)
                                 Dim Remark As String = str(4)
-                                .DetailTable.Rows.Add(DocNo, DocDate, "Inventory Transfer", "", "", "")
+                                .DetailTable.Rows.Add(DocNo, "Inventory Transfer", "", "", Remark, DocDate)
                             ElseIf str.Count = 7 Then
                                 Dim ToLoc As String = str(0)
                                 Dim FromLoc As String = str(1)
@@ -83,8 +87,9 @@ Partial Public Class SYS_IE
                                 Dim Note As String = str(5)
                                 Dim Price As Double = ToDouble(str(6), .BatchNumber)
                                 ' Values go in by position, so their order must match the
-                                ' SourceTable columns. The unit is always "Ea".
-                                .SourceTable.Rows.Add(Item, "", ToLoc, FromLoc, Note, "", "Ea", Price)
+                                ' SourceTable columns. The unit is always "Ea", and the line
+                                ' belongs to the header read before it.
+                                .SourceTable.Rows.Add(DocNo, Item, Note, FromLoc, ToLoc, "", "Ea", Price)
                             End If
                         End If
                     End While
