@@ -552,6 +552,34 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Quotation_Account_Lookup_Add_New_Opens_The_Account_Form()
+        WithSales(Sub()
+                      ' A company whose quotations are GL first (the quotation keeps the first type of its list).
+                      Dim GlType As Object() = {"var_id", "=", "AR_IN_TT", "AND", "var_name", "=", "Apply to GL Account"}
+                      CustomModule.UpdateTable("dorvolio_sys_type", GlType, "int_sortor", 0)
+                      Try
+                          Dim Q As Lib2.AR_QUO = Nothing
+                          Answer(Sub() Q = New Lib2.AR_QUO)
+                          Using Q
+                              Answer(Sub() NewDocument(Q))
+                              ' "4" typed in line 1's account, F12, then Add New in the list that opens.
+                              Q.DGV.CurrentCell = Q.DGV.Rows(0).Cells("Account Id")
+                              Q.DGV.BeginEdit(True) : Q.DGV.EditingControl.Text = "4"
+                              Q.OnKeyDownCell(Q.DGV.EditingControl, New KeyEventArgs(Keys.F12))
+                              Dim Opened As Boolean
+                              Answer(AddressOf CType(Q.Controls("SHOW"), CustomClass.SHOW).B_ADD.PerformClick, Function(Box)
+                                                                                                                 Opened = Opened OrElse TypeOf Box Is MT.MT_ACC
+                                                                                                                 Return False
+                                                                                                             End Function)
+                              Assert.True(Opened)
+                          End Using
+                      Finally
+                          CustomModule.UpdateTable("dorvolio_sys_type", GlType, "int_sortor", 2)
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Location_Lookup_Of_A_Line_Searches_The_Location_Typed()
         WithSales(Sub()
                       For Each Make As Func(Of Form) In New Func(Of Form)() {Function() New Lib2.AR_QUO, Function() New Lib2.AR_CN, Function() New Lib2.AR_RET}

@@ -296,6 +296,8 @@ Partial Public Class AR_QUO
                 Call MyAddNewItem(True, DGV.Rows(DGV.CurrentCell.RowIndex))
             Case CTRL_KEYPRESS.T_ITE_UOM
                 Call MyAddNewItem(False, DGV.Rows(DGV.CurrentCell.RowIndex))
+            Case CTRL_KEYPRESS.T_ACC_DET
+                Call MyAddNewAccount(DGV.Rows(DGV.CurrentCell.RowIndex))
             Case CTRL_KEYPRESS.T_TERM
                 Call MyAddNewTerm()
             Case CTRL_KEYPRESS.T_SA
