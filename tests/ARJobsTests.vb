@@ -336,6 +336,33 @@ Public Class ARJobsTests
     End Sub
 
     <Fact>
+    Public Sub Instalment_Receipt_Saves_The_Total_Shown_After_A_Key_In_Its_Payment_Number()
+        WithSales(Sub()
+                      Dim Inv As String = PostedInvoice(1, 100)
+                      CustomModule.InsertTable("dorvolio_ar_py_sd_det", "var_id", Inv, "int_id", 1, "int_line", 1, "dat_date", Today, "dou_principal", 50, "dou_total", 50)
+                      Dim Shown As String = Nothing
+                      Using P As New Lib2.AR_PY_SD_PAY
+                          C(P, "T_ID").Text = Inv
+                          Answer(Sub()
+                                     P.Show() : P.Load_Press()
+                                     CType(C(P, "M_PAY"), ToolStripMenuItem).PerformClick()
+                                 End Sub,
+                                 Function(Box)
+                                     If TypeOf Box IsNot Lib2.AR_IN_PY_SD Then Return False
+                                     ' 0.50 of rounding to account 4200, then a key in the payment number reloads its amounts.
+                                     C(Box, "T_ROUNDING").Text = "4200"
+                                     CType(C(Box, "T_AMT_ROUNDING"), CustomTextBox).T_1.Text = "0.50"
+                                     CType(Box, Lib2.AR_IN_PY_SD).T_NUM_MyKeyUp(CType(C(Box, "T_NUM"), CustomTextBox).T_1, New KeyEventArgs(Keys.End))
+                                     Shown = CType(C(Box, "T_AMT_TOTAL"), CustomTextBox).T_1.Text
+                                     Box.BeginInvoke(New Action(Sub() CType(C(Box, "M_SAVE"), ToolStripMenuItem).PerformClick()))
+                                     Return True
+                                 End Function)
+                      End Using
+                      Assert.Equal(CDbl(Shown), CDbl(Value("dorvolio_ar_py", "dou_amt", "var_cusid", "=", "TAR-C", "AND", "int_sdline", "=", 1)))
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Schedule_Of_Equal_Payments_Closes_On_The_Invoice_And_Rounds_Up_As_Chosen()
         WithSales(Sub()
                       CustomModule.InsertTable("dorvolio_mt_pmt_term_sd", "var_id", "TAR-T", "int_id", 1, "var_period", "Monthly", "var_method", "Accrue by Payment Period",

@@ -580,6 +580,7 @@ Public Class AR_IN_PY_SD : Inherits Form
             Me.T_AMT_PRICIPAL.T_1.Text = ToDoubleFormat(C_PRINCIPAL, P_DEC_AMT_FOR)
             Me.T_AMT_INTEREST.T_1.Text = ToDoubleFormat(C_INTEREST, P_DEC_AMT_FOR)
             Me.T_AMT_PENALTY.T_1.Text = ToDoubleFormat(C_PENALTY, P_DEC_AMT_FOR)
+            Me.T_AMT_ROUNDING.T_1.Text = ToDoubleFormat(C_ROUNDING, P_DEC_AMT_FOR)
             Me.T_AMT_TOTAL.T_1.Text = ToDoubleFormat(C_PRINCIPAL + C_INTEREST + C_PENALTY + C_ROUNDING - ToDouble(T_AMT_WAVE.T_1.Text.Trim, P_DEC_AMT_FOR), P_DEC_AMT_FOR)
         Else
             T_AMT_TOTAL.T_1.Text = ToDoubleFormat(ToDouble(T_AMT_PRICIPAL.T_1.Text, P_DEC_AMT_FOR) +
