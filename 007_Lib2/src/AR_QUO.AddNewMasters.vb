@@ -142,7 +142,7 @@ Partial Public Class AR_QUO
                         End If
                         ' The first row takes the header class. Later rows copy class and location
                         ' from the row above the grid's current cell.
-                        If rr.Index = 0 Then rr.Cells("Class Id").Value = T_CLA.Text.Trim Else : Dim R2 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = R2.Cells("Class Id").Value : rr.Cells("Location Id").Value = R2.Cells("Location Id").Value
+                        If rr.Index = 0 Then : rr.Cells("Class Id").Value = T_CLA.Text.Trim : Else : Dim R2 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = R2.Cells("Class Id").Value : rr.Cells("Location Id").Value = R2.Cells("Location Id").Value : End If
                     End If
                 Else
                     ' If no UOM row is selected in the dialog, the row is left as it was.
@@ -177,7 +177,7 @@ Partial Public Class AR_QUO
                 If DT.Rows.Count > 0 Then
                     rr.Cells("Account Id").Value = DT(0).Item(0)
                     rr.Cells("Account Name").Value = DT(0).Item(1)
-                    If rr.Index = 0 Then rr.Cells("Class Id").Value = T_CLA.Text.Trim Else : Dim R2 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = R2.Cells("Class Id").Value
+                    If rr.Index = 0 Then : rr.Cells("Class Id").Value = T_CLA.Text.Trim : Else : Dim R2 As DataGridViewRow = DGV.Rows(DGV.CurrentCell.RowIndex - 1) : rr.Cells("Class Id").Value = R2.Cells("Class Id").Value : End If
                 End If
             End If
         End With
@@ -186,7 +186,7 @@ Partial Public Class AR_QUO
     Public Sub MyShipAddress()
         Dim DT As DataTable = GetTable("dorvolio_mt_ship_addr", "COALESCE(var_id, ''), COALESCE(var_name, ''), COALESCE(var_addr, '')", Nothing, {"var_type", "=", "MT-CUS", "AND", "var_num", "=", T_CUS.Text.Trim, "AND", "tin_default", "=", 1}, Nothing, Nothing)
         ' With no default ship-to address, the hidden ID and both address fields are cleared.
-        If DT.Rows.Count > 0 Then TXT_HIDE(3).Text = DT(0).Item(0) : T_SA.Text = DT(0).Item(1) : T_SA_NAME.Text = DT(0).Item(2) Else : ClearCtrl({TXT_HIDE(3), T_SA, T_SA_NAME}, True)
+        If DT.Rows.Count > 0 Then : TXT_HIDE(3).Text = DT(0).Item(0) : T_SA.Text = DT(0).Item(1) : T_SA_NAME.Text = DT(0).Item(2) : Else : ClearCtrl({TXT_HIDE(3), T_SA, T_SA_NAME}, True) : End If
     End Sub
     ''' <summary>
     ''' Action 1 treats the currency as the home currency: foreign decimals copy home decimals and
