@@ -594,15 +594,57 @@ Public Class ARJobsTests
                               Q.DGV.BeginEdit(True) : Q.DGV.EditingControl.Text = "4"
                               Q.OnKeyDownCell(Q.DGV.EditingControl, New KeyEventArgs(Keys.F12))
                               Dim Opened As Boolean
-                              Answer(AddressOf CType(Q.Controls("SHOW"), CustomClass.SHOW).B_ADD.PerformClick, Function(Box)
-                                                                                                                 Opened = Opened OrElse TypeOf Box Is MT.MT_ACC
-                                                                                                                 Return False
-                                                                                                             End Function)
+                              ' The account form is answered Yes with its first account, as after its save.
+                              Dim YesToAccount As Func(Of Form, Boolean) = Function(Box)
+                                                                               If TypeOf Box Is MT.MT_ACC Then Opened = True : Box.DialogResult = DialogResult.Yes : Return True
+                                                                               Return False
+                                                                           End Function
+                              Answer(AddressOf CType(Q.Controls("SHOW"), CustomClass.SHOW).B_ADD.PerformClick, YesToAccount)
                               Assert.True(Opened)
+                              Assert.NotEqual("", CStr(Q.DGV.Rows(0).Cells("Account Id").Value))
+                              ' With line 1 current, the new account is set without reading a line above it.
+                              Q.DGV.CurrentCell = Q.DGV.Rows(0).Cells("Account Id")
+                              Answer(Sub() Q.MyAddNewAccount(Q.DGV.Rows(0)), YesToAccount)
                           End Using
                       Finally
                           CustomModule.UpdateTable("dorvolio_sys_type", GlType, "int_sortor", 2)
                       End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Quotation_Customer_Shows_Its_Default_Ship_Address()
+        WithSales(Sub()
+                      CustomModule.InsertTable("dorvolio_mt_ship_addr", "var_id", "TAR-S", "var_name", "AR test dock", "var_addr", "1 Test Road", "tin_default", 1, "var_num", "TAR-C", "var_type", "MT-CUS")
+                      Try
+                          Dim Q As Lib2.AR_QUO = Nothing
+                          Answer(Sub() Q = New Lib2.AR_QUO)
+                          Using Q
+                              Answer(Sub() NewDocument(Q))
+                              Q.MyShipAddress()
+                              Assert.Equal("AR test dock|1 Test Road", C(Q, "T_SA").Text & "|" & C(Q, "T_SA_NAME").Text)
+                          End Using
+                      Finally
+                          CustomModule.DeleteTable("dorvolio_mt_ship_addr", {"var_id", "=", "TAR-S"})
+                      End Try
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Invoice_Or_Credit_Note_Amount_Typed_On_A_Line_Without_Quantity_Keeps_Its_Price()
+        WithSales(Sub()
+                      For Each Make As Func(Of Form) In New Func(Of Form)() {Function() New Lib2.AR_IN, Function() New Lib2.AR_CN}
+                          Dim F As Object = Nothing
+                          Answer(Sub() F = Make())
+                          Using CType(F, Form)
+                              Answer(Sub() NewDocument(F))
+                              Dim G As DataGridView = C(F, "DGV")
+                              Dim R As DataGridViewRow = G.Rows(G.Rows.Add())
+                              R.Cells("Item Id").Value = "TAR-I" : R.Cells("Price").Value = 30.0 : R.Cells("Amount").Value = 90.0
+                              F.Calculate_Detail(8, R.Index)
+                              Assert.Equal("30|90", R.Cells("Price").Value & "|" & R.Cells("Amount").Value)
+                          End Using
+                      Next
                   End Sub)
     End Sub
 

@@ -149,7 +149,7 @@ Partial Public Class AR_CN
                     ' When the amount column was edited, price = amount / qty. Otherwise amount =
                     ' qty * price.
                     If ColInd = 8 Then
-                        DGVR.Cells(7).Value = ToDouble(ToDouble(DGVR.Cells(8).Value, P_DEC_AMT_FOR) / M_Qty, P_DEC_COST_FOR)
+                        If M_Qty <> 0 Then DGVR.Cells(7).Value = ToDouble(ToDouble(DGVR.Cells(8).Value, P_DEC_AMT_FOR) / M_Qty, P_DEC_COST_FOR)
                         M_Sub = ToDouble(DGVR.Cells(8).Value, P_DEC_AMT_FOR)
                     Else
                         DGVR.Cells(8).Value = M_Sub

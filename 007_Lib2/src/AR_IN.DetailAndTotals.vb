@@ -185,8 +185,8 @@ Partial Public Class AR_IN
                     Dim Amt As Double = ToDouble(Qty * Cost, P_DEC_AMT_FOR)
                     If ColInd = 8 Then
                         ' Editing the amount back-computes unit cost, e.g. 150.00 over qty 4 gives
-                        ' 37.5; a quantity of zero has no finite result.
-                        Dr.Cells(7).Value = ToDouble(ToDouble(Dr.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
+                        ' 37.5; a quantity of zero leaves the cost as it is.
+                        If Qty <> 0 Then Dr.Cells(7).Value = ToDouble(ToDouble(Dr.Cells(8).Value, P_DEC_AMT_FOR) / Qty, P_DEC_COST_FOR)
                         Amt = ToDouble(Dr.Cells(8).Value, P_DEC_AMT_FOR)
                         ' P_DisPct or P_DisDol
                     Else
