@@ -278,6 +278,9 @@ Public Class ICJobsTests
                           Assert.Equal({16.0, 5.0}, {Qoh("ICT-1", "ICT-A"), Qoh("ICT-2", "ICT-B")})
                           Assert.Equal(4.0, ToDouble(Scalar("SELECT dou_cost FROM dorvolio_sl_ic_batch WHERE var_itemid = 'ICT-2'")))
                           Assert.Equal({"1200:0:12", "5200:0:8", "1200:20:0"}, Journal("dorvolio_ic_ip", ID))
+                          Click(Frm, "M_NEW")
+                          CType(Ctl(Frm, "B_L"), Button).PerformClick()
+                          Assert.Equal({"ICT-1", "5200", "ICT-2"}, {Frm.DGV1.Rows(0).Cells("Item Id").Value, Frm.DGV1.Rows(1).Cells("Account Id").Value, Frm.DGV2.Rows(0).Cells("Item Id").Value})
                       End Using
                   End Sub)
     End Sub
