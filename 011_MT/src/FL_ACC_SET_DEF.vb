@@ -103,9 +103,13 @@ Public Class FL_ACC_SET_DEF
             ' before Update is called.
             builder = New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
             ' Existing settings are removed first because every grid row is then inserted again;
-            ' running Update before this would leave duplicate rows.
-            ExecuteProcedue("DORVOLIO_PRO_LOAD_MT_GEN_SET_DEL")
-            Da(0).Update(Ds.Tables(0))
+            ' running Update before this would leave duplicate rows. Both run in one transaction:
+            ' an Update that fails puts the removed settings back.
+            Using Scope As New Transactions.TransactionScope()
+                ExecuteProcedue("DORVOLIO_PRO_LOAD_MT_GEN_SET_DEL")
+                Da(0).Update(Ds.Tables(0))
+                Scope.Complete()
+            End Using
 
             Loading_Message(, MSG_KEY.SAVE)
             Edited = False
