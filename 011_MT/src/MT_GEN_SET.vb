@@ -81,26 +81,31 @@ Public Class MT_GEN_SET
             End If
 
             ' This runs before the tables are rebuilt and the account rows re-inserted, so it has
-            ' to stay ahead of the adapter updates.
-            ExecuteProcedue("DORVOLIO_PRO_LOAD_MT_GEN_SET_DEL")
+            ' to stay ahead of the adapter updates. They run in one transaction with it: an update
+            ' that fails puts the deleted accounts back.
+            Dim cb As MySqlCommandBuilder
+            Using Scope As New Transactions.TransactionScope()
+                ExecuteProcedue("DORVOLIO_PRO_LOAD_MT_GEN_SET_DEL")
 
-            Ds.Tables(0).Rows.Clear() : Ds.Tables(1).Rows.Clear()
-            DGV1.Rows.Cast(Of DataGridViewRow)().ToList.ForEach(AddressOf Add_Ds_Det1)
-            DGV2.Rows.Cast(Of DataGridViewRow)().ToList.ForEach(AddressOf Add_Ds_Det2)
-            ' Rows.Add leaves the rows Added. AcceptChanges resets them to Unchanged, because
-            ' SetAdded and SetModified below throw on rows in any other state.
-            Ds.Tables(0).AcceptChanges() : Ds.Tables(1).AcceptChanges()
-            ' Every account row is sent as an INSERT. Additional-cost rows go out as UPDATEs
-            ' matched on var_id, so a cost type is only written if its row already exists.
-            Ds.Tables(0).Rows.Cast(Of DataRow)().ToList.ForEach(AddressOf Modify_Det)
-            Ds.Tables(1).Rows.Cast(Of DataRow)().ToList.ForEach(AddressOf SetModified)
+                Ds.Tables(0).Rows.Clear() : Ds.Tables(1).Rows.Clear()
+                DGV1.Rows.Cast(Of DataGridViewRow)().ToList.ForEach(AddressOf Add_Ds_Det1)
+                DGV2.Rows.Cast(Of DataGridViewRow)().ToList.ForEach(AddressOf Add_Ds_Det2)
+                ' Rows.Add leaves the rows Added. AcceptChanges resets them to Unchanged, because
+                ' SetAdded and SetModified below throw on rows in any other state.
+                Ds.Tables(0).AcceptChanges() : Ds.Tables(1).AcceptChanges()
+                ' Every account row is sent as an INSERT. Additional-cost rows go out as UPDATEs
+                ' matched on var_id, so a cost type is only written if its row already exists.
+                Ds.Tables(0).Rows.Cast(Of DataRow)().ToList.ForEach(AddressOf Modify_Det)
+                Ds.Tables(1).Rows.Cast(Of DataRow)().ToList.ForEach(AddressOf SetModified)
 
-            ' The builder supplies the adapter's INSERT and UPDATE commands, so it must exist
-            ' before Update is called. The variable itself is never read again.
-            Dim cb As New MySqlCommandBuilder(Da(0))
-            Da(0).Update(Ds.Tables(0))
-            cb = New MySqlCommandBuilder(Da(1))
-            Da(1).Update(Ds.Tables(1))
+                ' The builder supplies the adapter's INSERT and UPDATE commands, so it must exist
+                ' before Update is called. The variable itself is never read again.
+                cb = New MySqlCommandBuilder(Da(0))
+                Da(0).Update(Ds.Tables(0))
+                cb = New MySqlCommandBuilder(Da(1))
+                Da(1).Update(Ds.Tables(1))
+                Scope.Complete()
+            End Using
 
             ' Flags are sent as the strings "TRUE" and "FALSE" and read back with ToBoolean. P12
             ' sends the C_TYPE index, with 2 ("None") used when nothing is selected.
