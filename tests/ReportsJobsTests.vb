@@ -246,6 +246,31 @@ Public Class ReportsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Refund_Print_Form_Closed_After_Choosing_Another_Template_Leaves_The_First_Templates_Signatures_As_They_Were()
+        TestDb.Connect()
+        Try
+            ' Two refund templates whose options the user may change, each with its own signature line.
+            For Each L As Integer In {98, 99}
+                CustomModule.InsertTable("dorvolio_sys_pro_pri_2", "int_line", L, "var_modid", "AR-RF", "var_name", "TRP template", "var_desc", "0|-1|-1|0|0|0|0||-1", "tin_per", 1)
+                CustomModule.InsertTable("dorvolio_sys_sign", "var_id", "AR-RF", "int_line", L, "int_sortor", 1, "var_desc1", "Prepared by", "tin_display", 1)
+            Next
+            ' As the refund's Print opens it: the first template chosen, its line edited, the other template chosen, Close.
+            Using F As New Reports.RPT_RF
+                F.Param.AddRange({"", "", "", "AR-RF", ""})
+                F.Show()
+                F.C_PRO_PRINT.Focus() : F.C_PRO_PRINT.SelectedValue = 98
+                F.DGV.Rows(0).Cells(1).Value = "TRP prepared by"
+                F.C_PRO_PRINT.SelectedValue = 99
+                F.Close()
+            End Using
+            Assert.Equal("Prepared by", CStr(Scalar("SELECT var_desc1 FROM dorvolio_sys_sign WHERE var_id = 'AR-RF' AND int_line = 98 AND int_sortor = 1")))
+        Finally
+            CustomModule.DeleteTable("dorvolio_sys_sign", {"var_id", "=", "AR-RF", "AND", "int_line", "IN", New Integer() {98, 99}})
+            CustomModule.DeleteTable("dorvolio_sys_pro_pri_2", {"var_modid", "=", "AR-RF", "AND", "int_line", "IN", New Integer() {98, 99}})
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Report_Selector_Lists_No_Report_Without_A_Licence_And_Builds_A_Reports_Criteria()
         TestDb.Connect()
         Using F As New Reports.RPT_CTRL

@@ -287,6 +287,7 @@ Public Class RPT_CS
             ElseIf sender Is C_RANGE Then
                 CustomClass.CustomModule.LoadSysDateRange(Me.C_RANGE, Me.D_F, Me.D_T)
             Else
+                If Me.EditMode Then MyResetSignature() : Me.EditMode = False ' The lines edited on the template left are put back before the next one loads.
                 MyRefreshProfilePrinting(True)
             End If
         End If

@@ -237,6 +237,7 @@ Partial Public Class RPT_JC_JOB
             If sender Is C_HEADER Then
                 Call MyVisible()
             Else
+                If EditMode Then MyResetSignature() : EditMode = False ' The lines edited on the template left are put back before the next one loads.
                 Call MyRefreshProfilePrinting(True)
             End If
         End If

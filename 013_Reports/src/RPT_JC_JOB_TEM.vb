@@ -325,6 +325,7 @@ Public Class RPT_JC_JOB_TEM : Inherits System.Windows.Forms.Form
             If sender Is C_HEADER Then
                 MyVisible()
             Else
+                If EditMode Then MyResetSignature() : EditMode = False ' The lines edited on the template left are put back before the next one loads.
                 MyRefreshProfilePrinting(True)
             End If
         End If

@@ -309,6 +309,7 @@ Public Class RPT_SM
             If sender Is C_HEADER Then
                 MyVisible()
             Else
+                If EditMode Then MyResetSignature() : EditMode = False ' The lines edited on the template left are put back before the next one loads.
                 MyRefreshProfilePrinting(True)
             End If
         End If
