@@ -893,6 +893,42 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Credit note: the note listed twice in SHEET1 brings its line twice, so the second line 1
+    ' fails after the note is saved and its old line deleted; the stored line keeps its quantity
+    ' of 2, not the 3 of the sheet.
+    <Fact>
+    Public Sub Credit_Note_Import_Keeps_Its_Old_Line_When_A_Line_Fails()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_mt_cus", "var_id", "IECUS14", "var_name", "IE Customer 14", "var_cur", "USD")
+        CustomModule.InsertTable("dorvolio_mt_emp", "var_id", "IEE14", "var_name", "IE Seller 14")
+        CustomModule.InsertTable("dorvolio_mt_ite", "var_id", "IEI14", "var_name", "IE Item 14", "var_type", "Inventory Part", "var_uomid", "PCS")
+        CustomModule.InsertTable("dorvolio_mt_ite_uom", "var_id", "IEI14", "var_uomid", "PCS", "int_line", 1, "dou_con", 1, "tin_def", 1)
+        CustomModule.InsertTable("dorvolio_ar_cn", "var_id", "IECN1", "var_type", "General Item Sale", "var_cusid", "IECUS14", "var_empid", "IEE14", "var_pricecode", "RETAIL", "var_status", "Open", "dat_date", New Date(2024, 3, 5), "dat_due", New Date(2024, 3, 5), "var_cur", "USD", "dou_rate", 1, "dou_sub", 20, "dou_net", 20)
+        CustomModule.InsertTable("dorvolio_ar_cn_det", "var_id", "IECN1", "int_line", 1, "var_itemid", "IEI14", "var_locid", "MAIN", "var_uomid", "PCS", "dou_qty", 2, "dou_price", 10, "dou_amt", 20, "dou_net", 20)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.AR_CN, "credit note"), FilePath, "EXP_GENERAL", "IECN1", "IECN1")
+            SetCells(FilePath, "SHEET2", 2, 8, 3)
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets("SHEET1")
+                Sheet.Cells(2, 1, 2, Sheet.Dimension.End.Column).Copy(Sheet.Cells(3, 1))
+                Book.Save()
+            End Using
+            TestDb.Messages.Clear()
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.AR_CN, "credit note"), FilePath, "ImportArCashEntries")
+            Assert.Contains(TestDb.Messages, Function(m) m.StartsWith("Error:"))
+            Assert.Equal({2.0}, CustomModule.GetTable("dorvolio_ar_cn_det", "dou_qty", Nothing, {"var_id", "=", "IECN1"}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray)
+        Finally
+            CustomModule.DeleteTable("dorvolio_ar_cn_det", {"var_id", "=", "IECN1"})
+            CustomModule.DeleteTable("dorvolio_ar_cn", {"var_id", "=", "IECN1"})
+            CustomModule.DeleteTable("dorvolio_mt_ite_uom", {"var_id", "=", "IEI14"})
+            CustomModule.DeleteTable("dorvolio_mt_ite", {"var_id", "=", "IEI14"})
+            CustomModule.DeleteTable("dorvolio_mt_emp", {"var_id", "=", "IEE14"})
+            CustomModule.DeleteTable("dorvolio_mt_cus", {"var_id", "=", "IECUS14"})
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Purchase orders and debit notes (their Export and Import): a line that bears withholding tax
     ' but no VAT takes the document's withholding tax, so the lines add up to the header.
     <Fact>

@@ -274,6 +274,10 @@ Partial Public Class SYS_IE
             context.FundTable.Rows.Cast(Of DataRow).ToList.ForEach(AddressOf context.AddImportedRow)
 
             IsUpdateDatabase = True
+            ' The headers, the deletes and the new lines are written in one transaction: if a later
+            ' step throws, the scope is left without Complete, so the headers written are undone
+            ' and the old lines come back.
+            Using Scope As New Transactions.TransactionScope()
             Dim cb As MySqlCommandBuilder
             ' The builder must exist on the adapter before Update. Update takes its INSERT and
             ' UPDATE commands from it, even though cb is never read.
@@ -288,6 +292,8 @@ Partial Public Class SYS_IE
             cb = New MySqlCommandBuilder(_dataAdapters(1))
             ' Lines are saved only after their headers and after the old lines are deleted.
             _dataAdapters(1).Update(context.FundTable)
+            Scope.Complete()
+            End Using
             BeginInvoke(New UiCallback(AddressOf context.ShowFinalProgress))
             CloseForm("import")
 
