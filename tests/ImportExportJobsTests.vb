@@ -538,6 +538,43 @@ Public Class ImportExportJobsTests
         End Try
     End Sub
 
+    ' Journal entry: a new journal and a stored open one given the same Journal No; the stored one
+    ' fails on its number after the new one is saved, and the import leaves no new journal behind
+    ' without its lines.
+    <Fact>
+    Public Sub Journal_Import_Writes_Nothing_When_A_Later_Journal_Fails()
+        TestDb.Connect()
+        Dim FilePath As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        CustomModule.InsertTable("dorvolio_gl_je", "int_jid", 99973, "var_id", "IEJV3", "var_modid", "GL-JE", "dat_date", New Date(2024, 3, 9), "var_desc", "IE wages", "var_cur", "USD", "var_status", "Open")
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99973, "int_line", 1, "var_accid", "1000", "dou_debit", 80, "dou_credit", 0)
+        CustomModule.InsertTable("dorvolio_gl_je_det", "int_jid", 99973, "int_line", 2, "var_accid", "4000", "dou_debit", 0, "dou_credit", 80)
+        Try
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Export, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "EXP_GENERAL", "99973", "99973")
+            Using Book As New ExcelPackage(New FileInfo(FilePath))
+                Dim Sheet As ExcelWorksheet = Book.Workbook.Worksheets("SHEET1")
+                Sheet.Cells(2, 1, 2, Sheet.Dimension.End.Column).Copy(Sheet.Cells(3, 1))
+                Sheet.Cells(2, 1).Value = 99974
+                Sheet.Cells(2, 2).Value = "IEJV4"
+                Sheet.Cells(3, 2).Value = "IEJV4"
+                Sheet = Book.Workbook.Worksheets("SHEET2")
+                Sheet.Cells(2, 1, 3, Sheet.Dimension.End.Column).Copy(Sheet.Cells(4, 1))
+                Sheet.Cells(4, 1).Value = 99974
+                Sheet.Cells(5, 1).Value = 99974
+                Book.Save()
+            End Using
+            TestDb.Messages.Clear()
+            Run(New SYS_IE(SYS_IE.IMP_EXP.Import, SYS_IE.FORM_NAME.GL_JE, "journal entry"), FilePath, "ImportGlJournalEntries")
+            Assert.Contains(TestDb.Messages, Function(m) m.StartsWith("Error:"))
+            Assert.Equal(0, CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "=", "IEJV4"}, Nothing, Nothing).Rows.Count)
+        Finally
+            For Each Jid As Object In CustomModule.GetTable("dorvolio_gl_je", "int_jid", Nothing, {"var_id", "IN", New String() {"IEJV3", "IEJV4"}, "OR", "int_jid", "IN", New Integer() {99973, 99974}}, Nothing, Nothing).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToList
+                CustomModule.DeleteTable("dorvolio_gl_je_det", {"int_jid", "=", Jid})
+                CustomModule.DeleteTable("dorvolio_gl_je", {"int_jid", "=", Jid})
+            Next
+            File.Delete(FilePath)
+        End Try
+    End Sub
+
     ' Sales invoice: the export's two sheets go back in through the invoice import (its stock
     ' check staged for the entry); the deleted invoice comes back open with its line and totals.
     <Fact>

@@ -236,6 +236,10 @@ Partial Public Class SYS_IE
 
             IsUpdateDatabase = True
 
+            ' The headers, the deletes and the new detail lines are written in one transaction: if
+            ' a later step throws, the scope is left without Complete, so the headers written are
+            ' undone and the old detail lines come back.
+            Using Scope As New Transactions.TransactionScope()
             ' - Begin Save The Data To Database
             Dim Builder = New MySqlCommandBuilder(_dataAdapters(0))
             ' Headers are saved before their detail lines are deleted and reinserted.
@@ -248,6 +252,8 @@ Partial Public Class SYS_IE
             ' Save The Detail Rows Into Database
             Builder = New MySqlCommandBuilder(_dataAdapters(1))
             _dataAdapters(1).Update(SourceEntries)
+            Scope.Complete()
+            End Using
 
             Me.BeginInvoke(New ProgressCallback(Sub() FinishProgress()))
 
@@ -255,7 +261,7 @@ Partial Public Class SYS_IE
             CloseForm("import")
         Catch ex As Exception
             ' Any exception during checking or saving ends the process and shows the message.
-            ' Saves made before the exception are not undone here.
+            ' Saves made before the exception were rolled back with the transaction.
             EndProcess()
             MsgBox("Error: " & ex.Message, vbCritical, AppMsg)
         End Try
