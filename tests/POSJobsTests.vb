@@ -228,6 +228,28 @@ Public Class POSJobsTests
     End Sub
 
     <Fact>
+    Public Sub Break_Item_On_The_Second_Bill_Of_A_Table_Breaks_Its_Line_And_Keeps_The_First_Bill()
+        Seed()
+        Try
+            Using P As POS.POS_SALE_RES = Order()
+                ' T-PB's two units go to bill 2, whose line is numbered 1 like T-PA's on bill 1.
+                Answer(Sub() Click(Member(P, "B_SPL_BILL")), Function(W)
+                                                                 If TypeOf W IsNot POS.POS_SPL_BILL Then Return False
+                                                                 CType(Member(W, "DGV"), DataGridView).Rows(1).Cells("K").Value = True
+                                                                 Click(Member(W, "B_OK"))
+                                                                 Return True
+                                                             End Function)
+                CType(CType(Member(P, "TBL_BILL"), Control).Controls.Cast(Of Control).First(Function(B) B.Tag = 2), MyMenu).Performclick()
+                Click(Member(P, "B_BREAK_ITE"))
+            End Using
+            Dim Lines As DataTable = CustomModule.GetTable("pos_bill_det", "int_billid, var_itemid, dou_qty", "int_billid, int_line", {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
+            Assert.Equal({"1 T-PA 1", "2 T-PB 1", "2 T-PB 1"}, Lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1) & " " & CDbl(r(2))))
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Transfer_Moves_The_Ticked_Item_To_Another_Table_And_Totals_Both()
         Seed()
         CustomModule.InsertTable("pos_otl", {"var_id", "T-P2", "var_groupid", "T-PG", "var_name", "Test table 2"})

@@ -198,9 +198,9 @@ Partial Public Class POS_SALE_RES
 
         Dim LINE_ROW As DataRow = Nothing
         If SALE_STATUS = "Dine In" Then
-            LINE_ROW = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+            LINE_ROW = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED AndAlso p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
         ElseIf SALE_STATUS = "Take Away" Then
-            LINE_ROW = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+            LINE_ROW = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED AndAlso p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
         End If
 
 
@@ -306,17 +306,17 @@ Partial Public Class POS_SALE_RES
         DS_BILL.Tables(1).Rows.Clear()
         If SALE_STATUS = "Dine In" Then
             ' Every detail line of the bill is deleted from the database and rewritten from the
-            ' in-memory table, including the new single-unit lines.
+            ' bill's rows of the in-memory table, including the new single-unit lines.
             DeleteTable("pos_bill_det", {"var_otlid", "=", OTL.OTL_SELECTED.Name, "AND", "int_billid", "=", OTL.OTL_SELECTED.BILL_SELECTED})
             ' Rows whose int_line_main is -1 are never saved; the "= 0" clause adds nothing beyond
             ' "<> -1".
-            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
+            OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
                 Sub(r)
                     DS_BILL.Tables(1).ImportRow(r)
                 End Sub)
         ElseIf SALE_STATUS = "Take Away" Then
             DeleteTable("pos_bill_det", {"var_otlid", "=", TAKE_AWAY.OTL_SELECTED.Name, "AND", "int_billid", "=", TAKE_AWAY.OTL_SELECTED.BILL_SELECTED})
-            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
+            TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED).Where(Function(p) p.Item("int_line_main") <> -1 Or p.Item("int_line_main") = 0).ToList.ForEach(
                 Sub(r)
                     DS_BILL.Tables(1).ImportRow(r)
                 End Sub)
