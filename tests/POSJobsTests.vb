@@ -250,6 +250,26 @@ Public Class POSJobsTests
     End Sub
 
     <Fact>
+    Public Sub Break_Item_Breaks_The_Selected_Line_When_Its_Number_On_Screen_Differs_From_Its_Line()
+        Seed()
+        Try
+            Using P As POS.POS_SALE_RES = Order()
+                Dim G As DataGridView = Member(P, "DGV")
+                ' T-PB's two units become lines 3 and 4, shown as 2 and 3; line 3 then takes a second unit.
+                G.CurrentCell = G.Rows(1).Cells("int_line_dgv")
+                Click(Member(P, "B_BREAK_ITE"))
+                PlusOne(P)
+                G.CurrentCell = G.Rows(1).Cells("int_line_dgv")
+                Click(Member(P, "B_BREAK_ITE"))
+            End Using
+            Dim Lines As DataTable = CustomModule.GetTable("pos_bill_det", "var_itemid, dou_qty", "int_line", {"var_otlid", "=", "T-P1"}, Nothing, Nothing)
+            Assert.Equal({"T-PA 1", "T-PB 1", "T-PB 1", "T-PB 1"}, Lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & CDbl(r(1))))
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Transfer_Moves_The_Ticked_Item_To_Another_Table_And_Totals_Both()
         Seed()
         CustomModule.InsertTable("pos_otl", {"var_id", "T-P2", "var_groupid", "T-PG", "var_name", "Test table 2"})

@@ -198,9 +198,9 @@ Partial Public Class POS_SALE_RES
 
         Dim LINE_ROW As DataRow = Nothing
         If SALE_STATUS = "Dine In" Then
-            LINE_ROW = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED AndAlso p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+            LINE_ROW = OTL.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = OTL.OTL_SELECTED.BILL_SELECTED AndAlso p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_main").Value)).FirstOrDefault
         ElseIf SALE_STATUS = "Take Away" Then
-            LINE_ROW = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED AndAlso p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_dgv").Value)).FirstOrDefault
+            LINE_ROW = TAKE_AWAY.OTL_SELECTED.DS.Tables(1).Rows.Cast(Of DataRow).Where(Function(p) p.Item("int_billid") = TAKE_AWAY.OTL_SELECTED.BILL_SELECTED AndAlso p.Item("int_line_main") = ToInteger(ROW.Cells("int_line_main").Value)).FirstOrDefault
         End If
 
 
