@@ -278,21 +278,21 @@ Partial Public Class SYS_IE
             ' step throws, the scope is left without Complete, so the headers written are undone
             ' and the old lines come back.
             Using Scope As New Transactions.TransactionScope()
-            Dim cb As MySqlCommandBuilder
-            ' The builder must exist on the adapter before Update. Update takes its INSERT and
-            ' UPDATE commands from it, even though cb is never read.
-            cb = New MySqlCommandBuilder(_dataAdapters(0))
-            _dataAdapters(0).Update(context.InvoiceTable)
+                Dim cb As MySqlCommandBuilder
+                ' The builder must exist on the adapter before Update. Update takes its INSERT and
+                ' UPDATE commands from it, even though cb is never read.
+                cb = New MySqlCommandBuilder(_dataAdapters(0))
+                _dataAdapters(0).Update(context.InvoiceTable)
 
-            ' Stored lines are deleted for every id in replacedIds after the headers are saved and before
-            ' the lines are written. This keeps rewritten entries from keeping their old lines
-            ' next to the new ones.
-            DeleteTable("dorvolio_ar_cn_det", "var_id", "IN", replacedIds.ToArray)
+                ' Stored lines are deleted for every id in replacedIds after the headers are saved and before
+                ' the lines are written. This keeps rewritten entries from keeping their old lines
+                ' next to the new ones.
+                DeleteTable("dorvolio_ar_cn_det", "var_id", "IN", replacedIds.ToArray)
 
-            cb = New MySqlCommandBuilder(_dataAdapters(1))
-            ' Lines are saved only after their headers and after the old lines are deleted.
-            _dataAdapters(1).Update(context.FundTable)
-            Scope.Complete()
+                cb = New MySqlCommandBuilder(_dataAdapters(1))
+                ' Lines are saved only after their headers and after the old lines are deleted.
+                _dataAdapters(1).Update(context.FundTable)
+                Scope.Complete()
             End Using
             BeginInvoke(New UiCallback(AddressOf context.ShowFinalProgress))
             CloseForm("import")

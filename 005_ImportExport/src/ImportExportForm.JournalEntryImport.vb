@@ -240,19 +240,19 @@ Partial Public Class SYS_IE
             ' a later step throws, the scope is left without Complete, so the headers written are
             ' undone and the old detail lines come back.
             Using Scope As New Transactions.TransactionScope()
-            ' - Begin Save The Data To Database
-            Dim Builder = New MySqlCommandBuilder(_dataAdapters(0))
-            ' Headers are saved before their detail lines are deleted and reinserted.
-            _dataAdapters(0).Update(GlRows)
+                ' - Begin Save The Data To Database
+                Dim Builder = New MySqlCommandBuilder(_dataAdapters(0))
+                ' Headers are saved before their detail lines are deleted and reinserted.
+                _dataAdapters(0).Update(GlRows)
 
-            'Delete Update table GL-JE det
-            DeleteTable("dorvolio_gl_je_det", "int_jid", "IN", UpdateJid.ToArray())
+                'Delete Update table GL-JE det
+                DeleteTable("dorvolio_gl_je_det", "int_jid", "IN", UpdateJid.ToArray())
 
-            '----------------------------------------------------------------------------------------------------------------------
-            ' Save The Detail Rows Into Database
-            Builder = New MySqlCommandBuilder(_dataAdapters(1))
-            _dataAdapters(1).Update(SourceEntries)
-            Scope.Complete()
+                '----------------------------------------------------------------------------------------------------------------------
+                ' Save The Detail Rows Into Database
+                Builder = New MySqlCommandBuilder(_dataAdapters(1))
+                _dataAdapters(1).Update(SourceEntries)
+                Scope.Complete()
             End Using
 
             Me.BeginInvoke(New ProgressCallback(Sub() FinishProgress()))

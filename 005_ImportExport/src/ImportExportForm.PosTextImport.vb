@@ -404,20 +404,20 @@ Partial Public Class SYS_IE
             ' transaction: if a later step throws, the scope is left without Complete, so the
             ' headers written are undone and the old lines and payments come back.
             Using Scope As New Transactions.TransactionScope()
-            ' The command builder supplies the insert and update commands the adapter needs for
-            ' the marked header rows.
-            Dim cbm As New MySqlCommandBuilder(_dataAdapters(0))
-            _dataAdapters(0).Update(IMPT.HeaderTable)
+                ' The command builder supplies the insert and update commands the adapter needs for
+                ' the marked header rows.
+                Dim cbm As New MySqlCommandBuilder(_dataAdapters(0))
+                _dataAdapters(0).Update(IMPT.HeaderTable)
 
-            '--Delete Detail//
-            DeleteTable("pos_ar_in_det", "var_id", "IN", HeaderList.ToArray)
-            DeleteTable("pos_ar_in_pay_met", "var_salid", "IN", HeaderList.ToArray)
+                '--Delete Detail//
+                DeleteTable("pos_ar_in_det", "var_id", "IN", HeaderList.ToArray)
+                DeleteTable("pos_ar_in_pay_met", "var_salid", "IN", HeaderList.ToArray)
 
-            cbm = New MySqlCommandBuilder(_dataAdapters(1))
-            _dataAdapters(1).Update(IMPT.DetailTable)
-            cbm = New MySqlCommandBuilder(_dataAdapters(2))
-            _dataAdapters(2).Update(IMPT.OutputTable)
-            Scope.Complete()
+                cbm = New MySqlCommandBuilder(_dataAdapters(1))
+                _dataAdapters(1).Update(IMPT.DetailTable)
+                cbm = New MySqlCommandBuilder(_dataAdapters(2))
+                _dataAdapters(2).Update(IMPT.OutputTable)
+                Scope.Complete()
             End Using
 
             Me.BeginInvoke(New UiCallback(AddressOf IMPT.comp))
